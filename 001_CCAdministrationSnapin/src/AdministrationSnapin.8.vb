@@ -1,0 +1,510 @@
+Option Explicit On
+Option Strict Off
+
+Imports System.Threading
+Imports System.Deployment
+Imports System.Deployment.Application
+Imports System.Drawing
+Imports System.Drawing.Imaging
+Imports System.Windows.Forms
+Imports DevExpress.XtraBars.Alerter
+Imports System.Timers
+Imports wellevex.Client
+Imports wellevex.Client.GeneralDefinitions
+Imports wellevex.Client.ClientFunctions
+Imports wellevex.Client.ClientDefinitions
+Imports wellevex.ClientServerCommunication
+Imports wellevex.ServerDefinitions
+Imports wellevex.CoreLib
+Imports wellevex.CoreLib.CoreLibFunctions
+Imports wellevex.CoreLib.CoreLibDefinitions
+Imports wellevex.CoreLib.CoreLibGlobal
+Imports wellevex.Localization
+Imports CCAdministrationShared
+Imports CCAdministrationShared.SharedFunctions
+Imports VellaTo
+Imports VellaTo.GeneralTrace
+Imports VellaTo.GeneralFunctions
+Imports VellaTo.GeneralDefinitions
+Imports VellaTo.GeneralGlobal
+Imports VellaTo.GeneralEnums
+Imports wellevex.AdminAPI
+Imports PBXBaseLink
+Imports IconManager
+Imports Microsoft.ManagementConsole.Advanced
+Imports Microsoft.ManagementConsole
+
+Partial Public Class AdministrationSnapin
+    Inherits ScopeNode
+
+#Region "Error Events"
+    Private Sub Server_OnAdminErrorReceived(ByVal sender As Object, ByVal e As wellevex.AdminErrorEventArgs) Handles API.AdminErrorReceived
+        Try
+            ' Both values are converted to their enum types so the trace shows their names rather
+            ' than raw numbers.
+            Dim ErrorType As AdminErrorType = CType(e.ErrorType, AdminErrorType)
+            Dim ErrorSeverity As AdminSeverity = CType(e.Severity, AdminSeverity)
+            AdminTrace.Verbose("AdminErrorReceived: ", ErrorType.ToString, ", ", ErrorSeverity.ToString)
+            SnapIn.BeginInvokeIfRequired(Sub()
+                                             ' License errors are traced but show no message box
+                                             ' here. Every other error type shows its localized
+                                             ' text.
+                                             If ErrorType = AdminErrorType.License Then
+                                             Else
+                                                 MsgBox(Localizer.Localize(ErrorType), MsgBoxStyle.Exclamation, Application.ProductName)
+
+                                             End If
+                                         End Sub)
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+#End Region
+
+#Region "Login Events"
+
+    Private Sub LoginWindow_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles LoginWindow.FormClosed
+        Try
+            ' An empty admin name skips registration and the splash screen entirely.
+            If LoginWindow.AdminName.Length <> 0 Then
+                SnapIn.BeginInvokeIfRequired(Sub()
+                                                 Try
+                                                     If LoginWindow.UseWindowsLogin Then
+                                                         API.AdminName = LoginWindow.AdminName
+                                                         API.AdminDomain = LoginWindow.DomainName
+                                                     Else
+                                                         API.AdminName = LoginWindow.AdminName
+                                                         ' Without Windows login the domain is cleared, so a
+                                                         ' domain from an earlier Windows login is not sent
+                                                         ' with these credentials.
+                                                         API.AdminDomain = String.Empty
+                                                     End If
+                                                     API.Password = LoginWindow.Password
+                                                     ' Name, domain and password must all be set on API
+                                                     ' before this request.
+                                                     API.Request_Admin_Register()
+                                                     SplashScreen.ApplicationTitle.Text = String.Format("{0}: {1}", Localizer.Localize("ConnectToServer"), API.ServerName)
+                                                     ' A splash that is already visible is reused, with
+                                                     ' only its title updated.
+                                                     If Not SplashScreen.Visible Then
+                                                         ShowTopMostForm(SplashScreen)
+                                                     End If
+                                                 Catch ex As Exception
+                                                     Trace.Error(ex)
+                                                 End Try
+                                             End Sub)
+            End If
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub Server_OnConfigSyncComplete() Handles API.ConfigurationSynchronizationCompleted
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+                                             Try
+
+                                                 ' 300 is passed to InfoForm together with the API
+                                                 ' instance. The same localized text is used as both
+                                                 ' the message and the window title.
+                                                 Dim InfoPopup As New InfoForm(Me.API, 300)
+
+                                                 InfoPopup.InfoText.Text = Localizer.Localize("SyncComplete")
+                                                 InfoPopup.Text = Localizer.Localize("SyncComplete")
+                                                 ShowForm(InfoPopup)
+                                             Catch ex As Exception
+                                                 Trace.Error(ex)
+                                             End Try
+                                         End Sub)
+            ' Called outside the UI lambda because SetServerStrings does its own marshalling.
+            SetServerStrings()
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub Server_OnTrackingSyncComplete() Handles API.TrackingSynchronizationCompleted
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+                                             Try
+                                                 Dim InfoPopup As New InfoForm(Me.API, 300)
+
+                                                 InfoPopup.InfoText.Text = Localizer.Localize("SyncComplete")
+                                                 InfoPopup.Text = Localizer.Localize("SyncComplete")
+
+                                                 ShowForm(InfoPopup)
+                                             Catch ex As Exception
+                                                 Trace.Error(ex)
+                                             End Try
+                                         End Sub)
+            SetServerStrings()
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub Server_OnConfigSyncCount(ByVal sender As Object, ByVal e As wellevex.SynchronizationElementCountEventArgs) Handles API.SynchronizationElementCountReceived
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+                                             ShowSyncCountToolTip(e.Synchronized, e.All)
+                                         End Sub)
+            ' SetServerStrings is queued after the percentage update, so the node text reads the
+            ' new value.
+            SetServerStrings()
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub Server_OnServerDataReceived(ByVal sender As Object, ByVal e As wellevex.ServerDataEventArgs) Handles API.ServerConfigurationReceived
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+                                             Try
+                                                 ' Called on the UI thread after new configuration
+                                                 ' arrives, so the node text and the action items
+                                                 ' reflect it together.
+                                                 SetServerStrings()
+                                                 CreateActionItems()
+                                             Catch ex As Exception
+                                                 Trace.Error(ex)
+                                             End Try
+                                         End Sub)
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub Server_OnStandbyLicensingError(ByVal sender As Object, ByVal e As wellevex.StandbyLicensingErrorEventArgs) Handles API.StandbyLicensingErrorReceived
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+                                             ' The message reads "<agent> <NoLicense>!", then
+                                             ' e.Message, then a blank line and the CheckLicense
+                                             ' text. Only a Yes answer starts CCAdministrator.exe
+                                             ' from the master path with the argument "Server".
+                                             If (MsgBox(String.Format("{0} {1}!{2}{3}{2}{2}{4}", e.AgentName, Localizer.Localize("NoLicense"), vbNewLine, e.Message, Localizer.Localize("CheckLicense")), MsgBoxStyle.Critical Or MsgBoxStyle.YesNo,
+                                             "NoLicense") = MsgBoxResult.Yes) Then
+                                                 Dim tmpProcess As New Process
+                                                 tmpProcess.StartInfo.FileName = GetMasterPath() & "\CCAdministrator.exe"
+                                                 tmpProcess.StartInfo.CreateNoWindow = True
+                                                 tmpProcess.StartInfo.UseShellExecute = True
+                                                 tmpProcess.StartInfo.Arguments = "Server"
+                                                 tmpProcess.Start()
+                                             End If
+                                         End Sub)
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub Server_OnConnectionLost() Handles API.Disconnected
+        Try
+            SetServerStrings()
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub Server_OnUnregister(ByVal sender As Object, ByVal e As wellevex.UnregisterEventArgs) Handles API.Unregistered
+        Try
+            ' Only a failed registration shows a box. Every unregister reason still refreshes the
+            ' node, which then shows the disconnected state.
+            If e.UnregisterReason = UnregisterReason.RegistrationFailed Then
+                SnapIn.BeginInvokeIfRequired(Sub()
+                                                 MsgBox(Localizer.Localize("RegistraionFailed"), MsgBoxStyle.OkOnly, Localizer.Localize("LoginError"))
+                                             End Sub)
+            End If
+            SetServerStrings()
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+
+    Private Sub Server_OnBackupCreated(ByVal sender As Object, ByVal e As wellevex.DatabaseBackupEventArgs) Handles API.DatabaseBackupCreated
+        SnapIn.BeginInvokeIfRequired(Sub()
+                                         MsgBox(String.Format("{0}:{2}{1}", Localizer.Localize("DatabaseBackupCreated"), e.FileName, vbNewLine),
+                                                MsgBoxStyle.OkOnly, Localizer.Localize("Password"))
+                                     End Sub)
+    End Sub
+
+    Private Sub server_OnBackupDeleted(ByVal sender As Object, ByVal e As wellevex.DatabaseBackupEventArgs) Handles API.DatabaseBackupDeleted
+        SnapIn.BeginInvokeIfRequired(Sub()
+                                         MsgBox(String.Format("{0}:{2}{1}", Localizer.Localize("DatabaseBackupDeleted"), e.FileName, vbNewLine),
+                                                MsgBoxStyle.OkOnly, Localizer.Localize("Password"))
+                                     End Sub)
+    End Sub
+
+    Private Sub server_OnBackupRestored(ByVal sender As Object, ByVal e As wellevex.DatabaseBackupEventArgs) Handles API.DatabaseBackupRestored
+        SnapIn.BeginInvokeIfRequired(Sub()
+                                         ' Here {0} is the line break, so the text starts on a new
+                                         ' line and leaves a blank line before the
+                                         ' ServiceMustRestart notice.
+                                         MsgBox(String.Format("{0}:{1}{0}{0}{2}", vbNewLine, Localizer.Localize("DatabaseBackupRestored"), Localizer.Localize("ServiceMustRestart")),
+                                                MsgBoxStyle.OkOnly, Localizer.Localize("Password"))
+                                     End Sub)
+    End Sub
+
+    Private Sub ShowSyncCountToolTip(ByVal Synchronized As Integer,
+                                                   ByVal AllSynchronizationMessages As Integer)
+
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+                                             ' Me. is needed because the parameter Synchronized
+                                             ' shadows the field. The value is a percentage
+                                             ' rounded to one decimal: 37 of 120 messages gives
+                                             ' 3700 / 120 = 30.83, stored as 30.8.
+                                             Me.Synchronized = Math.Round(CDbl(Synchronized * 100) / CDbl(AllSynchronizationMessages), 1)
+                                         End Sub)
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub Server_OnSyncProceed(ByVal sender As Object, ByVal e As wellevex.SynchronizationProceedEventArgs) Handles API.SynchronizationProceedReceive
+        Synchronized = Math.Round((CDbl(e.Synchronized * 100) / CDbl(e.All)), 1)
+        SetServerStrings()
+    End Sub
+#End Region
+
+#Region "Tree Node Functions"
+    Private Sub SetServerStrings(ByVal sender As Object, e As ValueEventArgs(Of Struct_Administrator))
+        SetServerStrings()
+    End Sub
+
+    Private Sub ResetServerStrings(ByVal sender As Object, e As EventArgs)
+        SetServerStrings()
+    End Sub
+
+    Private Sub SetServerStrings()
+        SnapIn.BeginInvokeIfRequired(Sub()
+                                         Try
+                                             Dim ServerConnected As Boolean = False
+
+                                             ' Any failure while reading the connection counts as
+                                             ' disconnected, so the node falls back to the
+                                             ' disconnected icon instead of losing the update.
+                                             Try
+                                                 ServerConnected = API.ClientServerConnection.Connected
+                                             Catch ex As Exception
+                                                 'do nothing
+                                             End Try
+                                             ' Only the Master, UpdatingPerformance and
+                                             ' Synchronizing states set an icon. In any other
+                                             ' connected state the node keeps its previous icon
+                                             ' but still gets the full text from
+                                             ' CreateServerNodeString.
+                                             If ServerConnected Then
+                                                 DisplayName = String.Format("{0}", API.ServerName)
+                                                 If API.ServerConfiguration.State = ServerState.Master Then
+                                                     If Not API.LoggedinAdministrator Is Nothing AndAlso API.LoggedinAdministrator.HandleActivityRequests Then
+                                                         ' The same unselected bitmap is used for both
+                                                         ' indexes, so the icon does not change when the node
+                                                         ' is selected.
+                                                         ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_ApprovingMachine, ElementSelectionState.Unselected)
+                                                         SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_ApprovingMachine, ElementSelectionState.Unselected)
+                                                     Else
+                                                         ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Connected, ElementSelectionState.Unselected)
+                                                         SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Connected, ElementSelectionState.Unselected)
+                                                     End If
+                                                 ElseIf API.ServerConfiguration.State = ServerState.UpdatingPerformance Then
+                                                     ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_UpdatingStatistic, ElementSelectionState.Unselected)
+                                                     SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_UpdatingStatistic, ElementSelectionState.Unselected)
+                                                 ElseIf API.ServerConfiguration.State = ServerState.Synchronizing Then
+                                                     ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Synchronizing, ElementSelectionState.Unselected)
+                                                     SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Synchronizing, ElementSelectionState.Unselected)
+                                                 End If
+                                                 DisplayName = CreateServerNodeString()
+
+                                             Else
+                                                 DisplayName = String.Format("{0}", API.ServerName)
+                                                 ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Disconnected, ElementSelectionState.Unselected)
+                                                 SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Disconnected, ElementSelectionState.Unselected)
+                                             End If
+
+                                         Catch ex As Exception
+                                             Trace.Error(ex)
+                                         End Try
+
+                                     End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Builds the node text from the server name plus a role suffix. Examples: "Srv1[Standalone]"
+    ''' when master and standby are the same host, "Srv1[&lt;type&gt; -&gt; Srv2]" with failover
+    ''' enabled, and "Srv1[&lt;type&gt; -&gt; ?]" without it. A hot standby points at its
+    ''' StandbyServer; every other type points at MasterServer. If an exception occurs, the text
+    ''' built so far is returned, which is at least the server name.
+    ''' </summary>
+    Private Function CreateServerNodeString() As String
+        Dim NodeText As String = API.ServerName
+        Try
+            If API.ServerConfiguration.ServerType = ServerType.HotStandby Then
+                ' Only TriState.True counts as the same host. Any other result is treated as a
+                ' real master/standby pair.
+                If HostsEqual(API.ServerConfiguration.MasterServer, API.ServerConfiguration.StandbyServer) = TriState.True Then
+                    NodeText &= "[" & Localizer.Localize("Standalone") & "]"
+                Else
+                    If API.ServerConfiguration.FailoverEnabled Then
+                        NodeText &= "[" & Localizer.Localize(API.ServerConfiguration.ServerType) & " -> " & API.ServerConfiguration.StandbyServer & "]"
+                    Else
+                        NodeText &= "[" & Localizer.Localize(API.ServerConfiguration.ServerType) & " -> ?]"
+                    End If
+                End If
+            Else
+                If API.ServerConfiguration.FailoverEnabled Then
+                    NodeText &= "[" & Localizer.Localize(API.ServerConfiguration.ServerType) & " -> " & API.ServerConfiguration.MasterServer & "]"
+                Else
+                    NodeText &= "[" & Localizer.Localize(API.ServerConfiguration.ServerType) & " -> ?]"
+                End If
+            End If
+
+            If API.ServerConfiguration.State = ServerState.Synchronizing Then
+                ' Adds text like " Sync: {30.8%}", using the last value stored by
+                ' ShowSyncCountToolTip or Server_OnSyncProceed.
+                NodeText &= " Sync: {" & Synchronized & "%}"
+            End If
+            If API.isUpdating Then
+                ' The localized elapsed time since updateStartTime is appended with no leading
+                ' space.
+                NodeText &= Localizer.Localize("Updating") & " [" & Localizer.Localize(Now - API.updateStartTime) & "]"
+            End If
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+        Return NodeText
+    End Function
+
+#End Region
+
+#Region "Database Cleaning"
+    Private Sub Server_OnDatabaseCleanResult(sender As Object, e As wellevex.DatabaseCleanResultEventArgs) Handles API.DatabaseCleanResultReceived
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+                                             ' The result "OK" shows nothing. Any other result
+                                             ' text is shown to the user as an error.
+                                             If e.Result = "OK" Then
+                                             Else
+                                                 MsgBox(e.Result, MsgBoxStyle.Critical)
+                                             End If
+                                         End Sub)
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+#End Region
+
+    Private Sub OnSkillProfileRelations(ByVal sender As Object, ByVal e As wellevex.ProfileRelationEventArgs) Handles API.SkillProfileRelationsReceived
+        ' Only relations for the logged-in administrator's own ID rebuild the tree. Nodes are only
+        ' created once licensing data has arrived.
+        If e.ID = API.LoggedinAdministrator.ID Then
+            If Not API.Licensing Is Nothing Then
+                CreateNodes()
+            End If
+        End If
+    End Sub
+
+    Private Sub API_ServerFailoverEnabled(ByVal sender As Object, ByVal e As wellevex.ServerFailoverEnabledEventArgs) Handles API.ServerFailoverEnabled
+        SetServerStrings()
+    End Sub
+
+    Private Sub API_LicensingReceived(sender As Object, e As wellevex.Client.LicensingEventArgs) Handles API.LicensingReceived
+        ' The licensed server type overwrites the configured one before the nodes are rebuilt, so
+        ' CreateNodes and the node text see the licensed role.
+        API.ServerConfiguration.ServerType = e.Licensing.LicensingState.ServerType
+        CreateNodes()
+
+
+    End Sub
+
+    Private Sub API_AdministratorCultureChanged(sender As Object, e As wellevex.AdministratorCultureEventArgs) Handles API.AdministratorCultureChanged
+        Try
+            ' Both cultures are set on whichever thread raises this event. The change is not
+            ' passed through SnapIn.BeginInvokeIfRequired.
+            Thread.CurrentThread.CurrentCulture = e.Culture
+            Thread.CurrentThread.CurrentUICulture = e.Culture
+
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub API_UpdatingStateChanged(sender As Object, e As Boolean) Handles API.UpdatingStateChanged
+        If e Then
+            ' Ticks every second while the server is updating, so the elapsed time shown after
+            ' "Updating" stays current. AutoReset keeps it firing until UpdatingStateChanged
+            ' reports False.
+            Timer.Interval = 1000
+            Timer.AutoReset = True
+            Timer.Start()
+        Else
+            ' Stopping the timer leaves the last text in place until the SetServerStrings call
+            ' below redraws the node without the update suffix.
+            Timer.Stop()
+        End If
+        SetServerStrings()
+    End Sub
+
+    ''' <summary>
+    ''' Elapsed on a System.Timers.Timer fires on a thread-pool thread. SetServerStrings is safe to
+    ''' call from here because it marshals its work through SnapIn.BeginInvokeIfRequired.
+    ''' </summary>
+    Private Sub Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer.Elapsed
+        SetServerStrings()
+    End Sub
+
+#Region "Alarms"
+
+    Private Sub API_AlarmResolved(ByVal sender As Object, ByVal e As AlarmResolvedEvent) Handles API.AlarmResolved
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+                                             ' A popup is only closed if it is still registered
+                                             ' for this alarm ID and still found among the info
+                                             ' form components. Exceptions raised while closing
+                                             ' are ignored.
+                                             If InfoPopups.ContainsKey(e.Alarm.AlarmID) Then
+                                                 Try
+                                                     If Not InfoPopups(e.Alarm.AlarmID) Is Nothing AndAlso
+                                                GetInfoFormComponentIndex(CType(InfoPopups(e.Alarm.AlarmID), Control)) > -1 Then
+                                                         InfoPopups(e.Alarm.AlarmID).Close()
+                                                     End If
+                                                 Catch ex As Exception
+
+                                                 End Try
+
+                                             End If
+                                         End Sub)
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub API_AlarmsReceived(ByVal sender As Object, ByVal e As AlarmsReceivedEvent) Handles API.AlarmsReceived
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+
+                                         End Sub)
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub API_AlarmUpdated(ByVal sender As Object, ByVal e As AlarmUpdatedEvent) Handles API.AlarmUpdated
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+
+                                         End Sub)
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+    Private Sub API_AlarmOccurred(ByVal sender As Object, ByVal e As AlarmOccurredEvent) Handles API.AlarmOccurred
+        Try
+            SnapIn.BeginInvokeIfRequired(Sub()
+
+                                         End Sub)
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
+#End Region
+End Class

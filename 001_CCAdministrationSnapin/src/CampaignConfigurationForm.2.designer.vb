@@ -1,0 +1,65 @@
+Partial Class CampaignConfigurationForm
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents BusinessHoursTAB As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents DropCallOnNoAgentCB As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ConstraintsTAB As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents ClearListBTN As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents DataSourceLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents TablesCB As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents DsnCB As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents BTNCancel As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents TableLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents BTNSave As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents ContactsTAB As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents UsePinKnownAgentCB As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents SearchTimeLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents UseKnownAgentCB As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ConfigurationTABs As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents BaseConfigTAB As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents DialerModeLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents DialerSpecificTAB As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents PreviewCampaignLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents PreviewCampaignLB As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents CheckConfigBTN As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents HolidaysTAB As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents KnownAgentGroupBox As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents ModeGB As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents RedialTAB As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents RedialTimeConfig As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents RedialTimeAtAbandonLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents RedialTimeAtUnreachableLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents RedialTimeAtBusyLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents RedialTimeAtSecondaryCallLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents RedialTimeOccurence As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents RedialOccurencesAtAbandonEB As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents RedialOccurencesAtUnreachableEB As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents RedialOccurencesAtSecondaryCallEB As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents RedialOccurencesAtBusyEB As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents RedialOccurencesAtAbandonLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents RedialOccurencesAtUnreachableLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents RedialOccurencesAtBusyLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents RedialOccurencesAtSecondaryCallLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents RedialTimeAtNoAgentLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents RedialOccurencesAtNoAgentEB As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents RedialOccurencesAtNoAgentLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents MaxAlertingTimeLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents MaxTransferTimeLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents MaxConversationTimeLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents WarnConversationTimeLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents AbandonThresholdPercentLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents AbandonThresholdPercentValue As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents NumberToPresentLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents NumberToPresentValue As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents NumberPrefixLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents NumberPrefixValue As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents MaxLinesLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents MaxLinesValue As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents HolidayImages As System.Windows.Forms.ImageList
+    Friend WithEvents DSNUserEB As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents DSNPwdEB As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents DSNPwdLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents DSNUserLBL As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents CallRecordingTab As DevExpress.XtraTab.XtraTabPage
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class CampaignConfigurationForm
+    Inherits DevExpress.XtraEditors.XtraForm
+
+End Class

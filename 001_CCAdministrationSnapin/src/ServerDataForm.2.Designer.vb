@@ -1,0 +1,56 @@
+Partial Class ServerDataForm
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents BTNCancel As DevExpress.XtraEditors.SimpleButton
+        Friend WithEvents ServerGB As DevExpress.XtraEditors.GroupControl
+        Friend WithEvents UseAgentReleaseAtPauseToLong As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents UseForceAgentLogoutAtNoActivityCB As DevExpress.XtraEditors.CheckEdit
+        Friend WithEvents UseAgentPauseAtNoPickCB As DevExpress.XtraEditors.CheckEdit
+        Friend WithEvents UseAgentLogoutAtNoPickCB As DevExpress.XtraEditors.CheckEdit
+        Friend WithEvents PowerDialerUseWindowsAccount As DevExpress.XtraEditors.CheckEdit
+        Friend WithEvents LogonInfoGB As DevExpress.XtraEditors.GroupControl
+        Friend WithEvents BTNSave As DevExpress.XtraEditors.SimpleButton
+        Friend WithEvents AddLicenceBTN As DevExpress.XtraEditors.SimpleButton
+        Friend WithEvents BTNCheckPDConnectBTN As DevExpress.XtraEditors.SimpleButton
+        Friend WithEvents ScriptTAB As DevExpress.XtraTab.XtraTabPage
+        Friend WithEvents BTN_ScriptCheck As DevExpress.XtraEditors.SimpleButton
+        Friend WithEvents DefaultScriptEdit As DevExpress.XtraEditors.MemoEdit
+        Friend WithEvents PowerDialerTAB As DevExpress.XtraTab.XtraTabPage
+        Friend WithEvents AgentInactivityGB As DevExpress.XtraEditors.GroupControl
+    Friend WithEvents ConfigTabs As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents ConfigTAB As DevExpress.XtraTab.XtraTabPage
+        Friend WithEvents AgentPauseNoPickThresholdLabel As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents AgentPauseNoPickThresholdValue As DevExpress.XtraEditors.TextEdit
+        Friend WithEvents AgentReleaseAtPauseToLongLabel As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents PowerDialerPasswordLabel As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents PowerDialerPasswordValue As DevExpress.XtraEditors.TextEdit
+        Friend WithEvents PowerDialerGB As DevExpress.XtraEditors.GroupControl
+        Friend WithEvents PowerDialerUserLabel As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents ServerStateLBL As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents ConfiguredAgents As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents LoggedInAgents As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents LBLColorScheme As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents VersionLabel As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents MaxWrapupTimeLBL As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents StandbyTAB As DevExpress.XtraTab.XtraTabPage
+        Friend WithEvents MasterLBL As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents MasterEB As DevExpress.XtraEditors.TextEdit
+        Friend WithEvents StandbyLBL As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents StandbyEB As DevExpress.XtraEditors.TextEdit
+        Friend WithEvents SyncGroupBox As DevExpress.XtraEditors.GroupControl
+        Friend WithEvents SyncStatisticsCB As DevExpress.XtraEditors.CheckEdit
+        Friend WithEvents BTN_Sync As DevExpress.XtraEditors.SimpleButton
+        Friend WithEvents SyncConfigCB As DevExpress.XtraEditors.CheckEdit
+        Friend WithEvents DispatcherGroupBox As DevExpress.XtraEditors.GroupControl
+        Friend WithEvents BreakReaktivateCB As DevExpress.XtraEditors.CheckEdit
+        Friend WithEvents DataTAB As DevExpress.XtraTab.XtraTabPage
+        Friend WithEvents InternalHistogramGB As DevExpress.XtraEditors.GroupControl
+        Friend WithEvents HistogramCumulationPointsValue As DevExpress.XtraEditors.TextEdit
+        Friend WithEvents HistogramCumulationPointsLBL As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents HistogramLengthLBL As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents HistogramWidthLBL As DevExpress.XtraEditors.LabelControl
+        Friend WithEvents LogonToActivityLabelControl As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LogonToWrapupCB As DevExpress.XtraEditors.CheckEdit
+        Friend WithEvents UseBestCB As DevExpress.XtraEditors.CheckEdit
+        Friend WithEvents DatabaseLBL As DevExpress.XtraEditors.LabelControl
+End Class

@@ -1,0 +1,11 @@
+using System;
+
+/// <summary>
+/// Host fault mapped to DeviceAccessDeniedException by HidTelephonyDevice.
+/// </summary>
+internal sealed class AccessDeniedFault : ApplicationException
+{
+    public AccessDeniedFault(String message) : base(message)
+    {
+    }
+}

@@ -1,0 +1,6 @@
+''' <summary>
+''' Bands, parameters and the SQL source come from InitializeComponent in the designer half.
+''' </summary>
+Public Class ConversationTrackingReport
+
+End Class

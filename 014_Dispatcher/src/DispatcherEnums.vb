@@ -1,0 +1,3 @@
+Option Explicit On
+Option Strict On
+Imports wellevex.Tracing.TraceSwitches

@@ -1,0 +1,6 @@
+Imports wellevex.Client
+
+Partial Public Class AgentAPI
+    Inherits ClientAPI
+
+End Class

@@ -1,0 +1,8 @@
+Option Explicit On
+Option Strict On
+
+Public Interface IPerformanceIndicatorValues
+
+    Function GetValue(ID As Integer) As Object
+
+End Interface

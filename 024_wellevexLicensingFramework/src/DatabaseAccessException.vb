@@ -1,0 +1,4 @@
+Public Class DatabaseAccessException
+    Inherits Exception
+
+End Class

@@ -1,0 +1,5 @@
+Public Class DatabaseStateChangeEventArgs
+    Inherits EventArgs
+    Public Property State As DatabaseState
+
+End Class

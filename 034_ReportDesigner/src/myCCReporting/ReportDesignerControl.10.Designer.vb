@@ -1,0 +1,76 @@
+Namespace myCCReporting
+Partial Class ReportDesignerControl
+	Inherits DevExpress.XtraEditors.XtraUserControl
+
+	Friend WithEvents CommandBarItem80 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem81 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem82 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem83 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem84 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem85 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem86 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem87 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem88 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem89 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem90 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem91 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem92 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem93 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem94 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem95 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem96 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem97 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem98 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem99 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem100 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem101 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem102 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem103 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem104 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem105 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem106 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem107 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem108 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem109 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem110 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem111 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem112 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem113 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem114 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem115 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem116 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem117 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem118 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem119 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem120 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarCheckItem3 As DevExpress.XtraReports.UserDesigner.CommandBarCheckItem
+	Friend WithEvents CommandBarCheckItem4 As DevExpress.XtraReports.UserDesigner.CommandBarCheckItem
+	Friend WithEvents CommandBarCheckItem5 As DevExpress.XtraReports.UserDesigner.CommandBarCheckItem
+	Friend WithEvents CommandBarCheckItem6 As DevExpress.XtraReports.UserDesigner.CommandBarCheckItem
+	Friend WithEvents CommandBarCheckItem7 As DevExpress.XtraReports.UserDesigner.CommandBarCheckItem
+	Friend WithEvents CommandBarCheckItem8 As DevExpress.XtraReports.UserDesigner.CommandBarCheckItem
+	Friend WithEvents CommandBarItem121 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem122 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem123 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents CommandBarItem124 As DevExpress.XtraReports.UserDesigner.CommandBarItem
+	Friend WithEvents XrDesignBarButtonGroup1 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup2 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup3 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup4 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup5 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup6 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup7 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup8 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup9 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup10 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup11 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup12 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup13 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents XrDesignBarButtonGroup14 As DevExpress.XtraReports.UserDesigner.XRDesignBarButtonGroup
+	Friend WithEvents PrintPreviewBarItem1 As DevExpress.XtraPrinting.Preview.PrintPreviewBarItem
+	Friend WithEvents PrintPreviewBarItem2 As DevExpress.XtraPrinting.Preview.PrintPreviewBarItem
+	Friend WithEvents PrintPreviewBarItem3 As DevExpress.XtraPrinting.Preview.PrintPreviewBarItem
+	Friend WithEvents PrintPreviewBarItem4 As DevExpress.XtraPrinting.Preview.PrintPreviewBarItem
+
+End Class
+End Namespace

@@ -1,0 +1,23 @@
+using System;
+using Microsoft.EntityFrameworkCore;
+using Microsoft.EntityFrameworkCore.Infrastructure;
+
+namespace wellevex.Tickets
+{
+    public class TicketContextFactory : IDbContextFactory<TicketContext>
+    {
+        private IServiceProvider _serviceProvider;
+
+        /// <summary>
+        /// Builds the context for design-time tooling with a fixed SQL Server connection string,
+        /// ignoring the options argument.
+        /// </summary>
+        public TicketContext Create(DbContextFactoryOptions options)
+        {
+            var builder = new DbContextOptionsBuilder<TicketContext>();
+            builder.UseSqlServer("Server=db-host.example\\SQLEXPRESS;Initial Catalog=Ticket1;uid=sa;pwd=<password>");
+
+            return new TicketContext(builder.Options);
+        }
+    }
+}

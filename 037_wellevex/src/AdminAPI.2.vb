@@ -1,0 +1,6 @@
+Imports wellevex.Client
+
+Partial Public Class AdminAPI
+    Inherits ClientAPI
+
+End Class

@@ -1,0 +1,178 @@
+using System;
+using VellaTo.GeneralDefinitions;
+using VellaTo;
+using System.Linq;
+
+namespace wellevex.Client.GeneralDefinitions
+{
+    [Serializable]
+    public class DisplayCampaign : Struct_Campaign
+    {
+        /// <summary>
+        /// API is shared by every instance and must be set before any live property is read, or
+        /// they throw.
+        /// </summary>
+        public static ClientAPI API;
+
+        public DisplayCampaign() { }
+
+        public DisplayCampaign(Struct_Campaign Campaign)
+        {
+            // The base Update copies the campaign's fields. Holiday and the cached counts keep
+            // their defaults.
+            base.Update(Campaign);
+        }
+        public bool CalendarOpen
+        {
+            get
+            {
+                if (this.Business_Hours == null)
+                    return false;
+
+                return this.Business_Hours.HasActiveAppointment;
+            }
+        }
+
+        public bool Holiday { get; set; }
+
+        public int LoggedinAgents
+        {
+            get
+            {
+                // An agent counts once when logged in with an inbound or an outbound qualification
+                // for this campaign's ID. Passing int.MaxValue as the third argument keeps any
+                // qualification level from being filtered out.
+                return API.Agents.Where(Agent => Agent.Login && (Agent.HasSkillQualification(this.ID, VellaTo.GeneralEnums.SkillQualificationType.Inbound, int.MaxValue) || Agent.HasSkillQualification(this.ID, VellaTo.GeneralEnums.SkillQualificationType.Outbound, int.MaxValue))).Count();
+            }
+        }
+
+        public bool Open
+        {
+            get
+            {
+                // The campaign is open only when the calendar has an active appointment, the
+                // manual switch is on, and no holiday is set. A missing calendar counts as closed.
+                return this.CalendarOpen && this.ManualOpen && !this.Holiday;
+            }
+        }
+
+        public int CachedNewContacts { get; set; }
+        public int CachedRedialContacts { get; set; }
+
+        public new string ExternalCampaignName
+        {
+            get
+            {
+                // With no contact datasource, the external name reads as empty even if one is
+                // stored. The setter still stores the value.
+                if (this.ContactDatasourceType == VellaTo.GeneralEnums.ContactDatasourceType.None)
+                    return string.Empty;
+
+                return base.ExternalCampaignName;
+            }
+
+            set
+            {
+                base.ExternalCampaignName = value;
+            }
+        }
+
+        /// <summary>
+        /// When CacheSizeIsAbsoluteValue is false, the stored value is per agent and is scaled by
+        /// the agents logged in now, so it changes as agents log in or out. For example, 2.5 with 8
+        /// agents gives 20, and with no agents it gives 0.
+        /// </summary>
+        public new float CacheSize
+        {
+            get
+            {
+                if (this.CacheSizeIsAbsoluteValue)
+                    return base.CacheSize;
+                else
+                    return base.CacheSize * this.LoggedinAgents;
+            }
+            set
+            {
+                base.CacheSize = value;
+            }
+        }
+
+        public int TotalCalls
+        {
+            get
+            {
+                return API.RealtimeConversationStatistics.Count(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.Count(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.Count(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Preview, this.Skill);
+            }
+        }
+
+        public int CallsPerHour
+        {
+            get
+            {
+                // The three per-type rates are added and multiplied by 3600, which reads them as
+                // per-second rates scaled to an hour. For example, a sum of 0.05 gives 180.
+                // Convert.ToInt32 rounds to the nearest integer, with ties going to the even one.
+                return Convert.ToInt32((API.RealtimeConversationStatistics.Rate(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.Rate(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.Rate(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Preview, this.Skill)) * 3600);
+            }
+        }
+        public int CallAbandonedRate
+        {
+            get
+            {
+                return Convert.ToInt32((API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Preview, this.Skill)) * 3600);
+            }
+        }
+        public int CallConnectRate
+        {
+            get
+            {
+                return Convert.ToInt32((API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Preview, this.Skill)) * 3600);
+            }
+        }
+
+        public TimeSpan CallAVGWait
+        {
+            get
+            {
+                // This is the sum of three per-type averages, not an average over all calls. Two
+                // types averaging 10 s each and one averaging 0 give 20 s.
+                return API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.Preview, this.Skill);
+            }
+        }
+
+        public TimeSpan CallAVGHandling
+        {
+            get
+            {
+                return API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connect, ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connect, ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connect, ConversationType.Preview, this.Skill);
+            }
+        }
+
+        public int CurrentBroadcastCalls
+        {
+            get
+            {
+                // Conversations are matched on Skill.ID against the campaign ID, whereas the
+                // statistics above are queried by this.Skill. A conversation with a null Skill
+                // throws here.
+                return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID && C.ConversationType == ConversationType.Broadcast).Count());
+            }
+        }
+
+        public int CurrentPredictiveCalls
+        {
+            get
+            {
+                return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID && C.ConversationType == ConversationType.Predictive).Count());
+            }
+        }
+
+        public int CurrentPreviewCalls
+        {
+            get
+            {
+                return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID && C.ConversationType == ConversationType.Preview).Count());
+            }
+        }
+    }
+}

@@ -1,0 +1,216 @@
+using wellevex.DependencyInjection;
+using wellevex.Messaging.Serializer;
+using wellevex.Tracing;
+using wellevex.Versioning;
+using VellaTo;
+using Microsoft.EntityFrameworkCore;
+using Microsoft.Extensions.DependencyInjection;
+using System.Reflection;
+using Topshelf;
+
+namespace wellevex.Tickets.Service;
+
+public class TicketService : IDisposable
+{
+    private Trace Trace;
+
+    private TicketServiceListener _ticketServiceListener;
+    private IServiceProvider _serviceProvider;
+    private RegistryHelper _registryHelper;
+
+    private bool disposed = false;
+
+    public TicketService()
+    {
+        Trace = new Trace(TraceFacilities.TicketTraceFacility, TraceSwitches.TicketTraceSwitch, AssemblyChecker.GetAssemblyVersion(Assembly.GetExecutingAssembly()));
+        Trace.Head = "TicketService: ";
+        _registryHelper = new RegistryHelper();
+
+        InitiateMessageSerializer();
+    }
+
+    private void InitiateMessageSerializer()
+    {
+        try
+        {
+            MessageSerializer.Initalize(wellevex.Messaging.Mappings.CombinedMessages.CombinedMessageMapping);
+        }
+        catch (Exception e)
+        {
+            Trace.Error(e);
+        }
+    }
+
+    private void StartListening()
+    {
+        try
+        {
+            Trace.Info("Start listening");
+            _ticketServiceListener = new TicketServiceListener(_serviceProvider.GetService<PhoneCallService>());
+            _ticketServiceListener.StartListening();
+        }
+        catch (Exception e)
+        {
+            Trace.Error(e);
+        }
+    }
+
+    private void ConfigureServices()
+    {
+        try
+        {
+            var services = new ServiceCollection();
+
+            ConfigureDbContext(services);
+            services.AddTransient<TicketHelperService>();
+            services.AddTransient<IFactory<TicketHelperService>, wellevex.DependencyInjection.ServiceFactory<TicketHelperService>>();
+
+            services.AddSingleton<PhoneCallService>();
+
+            _serviceProvider = services.BuildServiceProvider();
+        }
+        catch (Exception e)
+        {
+            Trace.Error(e);
+        }
+    }
+
+    private void ConfigureDbContext(ServiceCollection services)
+    {
+        try
+        {
+            Trace.Info("Configure DbContext");
+
+            switch (GetSQLMonitoringDatabaseType())
+            {
+                case DatabaseType.SQLServer:
+                    Trace.Info("Ticket Database Type is ", DatabaseType.SQLServer);
+                    services.AddDbContextFactory<TicketContext>(options => options.UseSqlServer(GetSQLMonitoringConnectionString()));
+                    break;
+
+                case DatabaseType.PostgreSQL:
+                    Trace.Info("Ticket Database Type is ", DatabaseType.PostgreSQL);
+                    services.AddDbContextFactory<TicketContext>(options => options.UseNpgsql(GetPostgreSQLMonitoringConnectionString()));
+                    break;
+
+                default:
+                    Trace.Error("Database Type is not defined");
+                    break;
+            }
+        }
+        catch (Exception e)
+        {
+            Trace.Error(e);
+        }
+    }
+
+    private VellaTo.DatabaseType GetSQLMonitoringDatabaseType()
+    {
+        try
+        {
+            Trace.Verbose("Read SQLMonitoringDatabaseType from registry");
+
+            var defaultValue = (int)VellaTo.DatabaseType.NONE;
+            var dbType = (VellaTo.DatabaseType)_registryHelper.GetRegistryValue("MonitoringDatabaseType", defaultValue);
+
+            return dbType;
+        }
+        catch (Exception e)
+        {
+            Trace.Error(e);
+        }
+
+        return VellaTo.DatabaseType.NONE;
+    }
+
+    private string GetSQLMonitoringConnectionString()
+    {
+        try
+        {
+            Trace.Verbose("Read SQLMonitoringConnectionString from registry");
+
+            var defaultValue = @"Integrated Security=SSPI;server=" + Environment.MachineName + @"\SQLEXPRESS;initial catalog=myContactCenter";
+            var monitoringConnectionString = _registryHelper.GetRegistryValue("MonitoringConnectionString", string.Empty);
+
+            var connectionString = (string.IsNullOrEmpty(monitoringConnectionString) ? defaultValue : monitoringConnectionString) + ";Asynchronous Processing=true;MultipleActiveResultSets=True";
+
+            return connectionString;
+        }
+        catch (Exception e)
+        {
+            Trace.Error(e);
+        }
+
+        return string.Empty;
+    }
+
+    private string GetPostgreSQLMonitoringConnectionString()
+    {
+        try
+        {
+            Trace.Verbose("Read PostgreSQLMonitoringConnectionString from registry");
+
+            var monitoringConnectionString = _registryHelper.GetRegistryValue("MonitoringConnectionString", string.Empty);
+
+            var connectionString = monitoringConnectionString + ";Username=myContactCenterTicket;Password='<password>'";
+
+            return connectionString;
+        }
+        catch (Exception e)
+        {
+            Trace.Error(e);
+        }
+
+        return string.Empty;
+    }
+
+    public bool Start()
+    {
+        InitiateLogging();
+        ConfigureServices();
+        StartListening();
+        Trace.Always("Started.");
+
+        return true;
+    }
+
+    private void InitiateLogging()
+    {
+        Startup._logWriter = LogWriter.GetLogWriter();
+        Startup._logWriter.Connect();
+    }
+
+    public bool Stop()
+    {
+        Trace.Info("Stopping service..");
+
+        _ticketServiceListener.StopListening(UnregisterReason.QuitProcess);
+
+        Trace.Always("Stopped.");
+
+        //End all traces...
+        Startup._logWriter?.StopThread();
+        Startup._logWriter?.Close();
+
+        return true;
+    }
+
+    // Protected implementation of Dispose pattern.
+    protected virtual void Dispose(bool disposing)
+    {
+        if (!disposed)
+        {
+            if (disposing)
+            {
+                _ticketServiceListener.StopListening(UnregisterReason.QuitProcess);
+            }
+
+            disposed = true;
+        }
+    }
+
+    public void Dispose()
+    {
+        Dispose(true);
+    }
+}

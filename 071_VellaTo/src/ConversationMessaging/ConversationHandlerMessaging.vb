@@ -1,0 +1,3 @@
+Namespace ConversationMessaging
+
+End Namespace

@@ -1,0 +1,7 @@
+Imports ProtoBuf
+Namespace DispatcherMessaging
+#Region "Parking Lot Messaging"
+
+#End Region
+
+End Namespace

@@ -1,0 +1,4 @@
+Imports VellaTo.GeneralDefinitions
+
+Namespace FileTransfer
+End Namespace

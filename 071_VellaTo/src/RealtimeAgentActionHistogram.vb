@@ -1,0 +1,227 @@
+Imports System.Collections.Concurrent
+Imports ProtoBuf
+
+''' <summary>
+''' IgnoreListHandling makes protobuf-net write this class as a message with its members rather than
+''' as a list.
+''' </summary>
+<ProtoContract(IgnoreListHandling:=True)>
+Public Class RealtimeAgentActionHistogram
+    <ProtoMember(1)>
+    Public Entries As New ConcurrentDictionary(Of Integer, RealtimeAgentActionHistogramEntry)
+    ''' <summary>
+    ''' Bins carries no ProtoMember, so a deserialized instance keeps an empty list and every lookup
+    ''' through GetEntry lands in the Integer.MaxValue entry.
+    ''' </summary>
+    Dim Bins As New List(Of Integer)
+
+    Public Sub New(Bins() As Integer)
+        Me.Bins = Bins.ToList
+        ' The Integer.MaxValue bound catches every value above the highest given bin. Sorting puts
+        ' the bounds in ascending order for the walk in GetEntry, so {30, 10} becomes {10, 30,
+        ' Integer.MaxValue}.
+        Me.Bins.Add(Integer.MaxValue)
+        Me.Bins = (From Bin In Me.Bins Order By Bin).ToList
+    End Sub
+    Public Sub New()
+        ' used for deserialization
+    End Sub
+    Default Public ReadOnly Property GetEntry(v As Double) As RealtimeAgentActionHistogramEntry
+        Get
+            Dim re As RealtimeAgentActionHistogramEntry = Nothing
+            Dim ll As Integer = Integer.MinValue
+            For Each ul In Me.Bins
+                ' Ranges are half-open, [previous bound, bound), and each entry is keyed by its
+                ' upper bound. With bins {10, 30}, a value of 15 goes to key 30 and a value of -5
+                ' goes to key 10, since the first lower bound is Integer.MinValue.
+                If ll <= v AndAlso v < ul Then
+                    If Me.Entries.ContainsKey(ul) Then
+                        Return Me.Entries(ul)
+                    Else
+                        re = New RealtimeAgentActionHistogramEntry With {.Bin = ul}
+                        Me.Entries.AddOrUpdate(ul, re, Function() re)
+                    End If
+                End If
+                ll = ul
+            Next
+            ' This is reached when v is at or above Integer.MaxValue or when no bins exist. A new
+            ' entry is stored under Integer.MaxValue, replacing any entry held there.
+            If re Is Nothing Then
+                re = New RealtimeAgentActionHistogramEntry With {.Bin = Integer.MaxValue}
+                Me.Entries.AddOrUpdate(Integer.MaxValue, re, Function() re)
+            End If
+            Return re
+        End Get
+    End Property
+    Public Sub Add(item As RealtimeAgentActionHistogramEntry)
+        ' The item's Bin is overwritten with the resolved key, and the item replaces any entry
+        ' already stored under that key.
+        Dim bin As Integer = Me.getBin(item.Bin)
+        item.Bin = bin
+        Me.Entries.AddOrUpdate(bin, item, Function() item)
+    End Sub
+
+    ''' <summary>
+    ''' Returns the first key below v met while enumerating the entries. With no entries, or none
+    ''' below v, Integer.MaxValue is used.
+    ''' </summary>
+    Private Function getBin(v As Double) As Integer
+        For Each item In Me.Entries
+            If v > item.Key Then Return item.Key
+        Next
+        Return Integer.MaxValue
+    End Function
+
+    Public Sub SetToChanged()
+    End Sub
+
+    Private Function getSequence(lower As Integer, upper As Integer) As IEnumerable(Of RealtimeAgentActionHistogramEntry)
+        ' Lower is exclusive and upper inclusive because keys are upper bounds. Wrapup(10, 30)
+        ' covers only key 30, which is the range [10, 30). Starting at 0 leaves out keys at or
+        ' below 0.
+        Return (From Entry In Entries.Values Where Entry.Bin > lower AndAlso Entry.Bin <= upper)
+    End Function
+
+    Public Function Wrapup() As Integer
+        Dim sequence = Me.getSequence(0, Integer.MaxValue)
+        If sequence.Count > 0 Then
+            Return (From Entry In sequence Select Value = Entry.Wrapup).Sum
+        Else
+            Return 0
+        End If
+    End Function
+    Public Function Wrapup(upper As Integer) As Integer
+        Dim sequence = Me.getSequence(0, upper)
+        If sequence.Count > 0 Then
+            Return (From Entry In sequence Select Value = Entry.Wrapup).Sum
+        Else
+            Return 0
+        End If
+    End Function
+    Public Function Wrapup(lower As Integer, upper As Integer) As Integer
+        Dim sequence = Me.getSequence(lower, upper)
+        If sequence.Count > 0 Then
+            Return (From Entry In sequence Select Value = Entry.Wrapup).Sum
+        Else
+            Return 0
+        End If
+    End Function
+    Public Function WrapupDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, New TimeSpan((From Entry In Me.Entries.Values Select Entry.WrapupDuration.Ticks).Sum), New TimeSpan(0))
+    End Function
+    Public Function MaxWrapup() As Integer
+        ' Max, Min and Average throw on an empty sequence, so each of these reports 0 when there
+        ' are no entries.
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Wrapup).Max, 0)
+    End Function
+    Public Function MaxWrapupDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Value = Entry.MaxWrapupDuration).Max, New TimeSpan(0))
+    End Function
+    Public Function MinWrapup() As Integer
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Wrapup).Min, 0)
+    End Function
+    Public Function MinWrapupDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Value = Entry.MinWrapupDuration).Min, New TimeSpan(0))
+    End Function
+    Public Function AverageWrapup() As Double
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Wrapup).Average, 0)
+    End Function
+    Public Function AverageWrapupDuration() As TimeSpan
+        ' This averages the per-entry ratio of ticks to count, not total ticks over total count.
+        ' Entries of 600 s over 3 and 300 s over 1 give (200 + 300) / 2 = 250 s, not 900 / 4 = 225
+        ' s. A zero count makes the ratio infinite or NaN, and CLng then throws.
+        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Select Entry.WrapupDuration.Ticks / Entry.Wrapup).Average)), New TimeSpan(0))
+    End Function
+
+    Public Function Activity() As Integer
+        Dim sequence = Me.getSequence(0, Integer.MaxValue)
+        If sequence.Count > 0 Then
+            Return (From Entry In sequence Select Value = Entry.Activity).Sum
+        Else
+            Return 0
+        End If
+    End Function
+    Public Function Activity(upper As Integer) As Integer
+        Dim sequence = Me.getSequence(0, upper)
+        If sequence.Count > 0 Then
+            Return (From Entry In sequence Select Value = Entry.Activity).Sum
+        Else
+            Return 0
+        End If
+    End Function
+    Public Function Activity(lower As Integer, upper As Integer) As Integer
+        Dim sequence = Me.getSequence(lower, upper)
+        If sequence.Count > 0 Then
+            Return (From Entry In sequence Select Value = Entry.Activity).Sum
+        Else
+            Return 0
+        End If
+    End Function
+    Public Function ActivityDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, New TimeSpan((From Entry In Me.Entries.Values Select Entry.ActivityDuration.Ticks).Sum), New TimeSpan(0))
+    End Function
+    Public Function MaxActivity() As Integer
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Activity).Max, 0)
+    End Function
+    Public Function MaxActivityDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Value = Entry.MaxActivityDuration).Max, New TimeSpan(0))
+    End Function
+    Public Function MinActivity() As Integer
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Activity).Min, 0)
+    End Function
+    Public Function MinActivityDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Value = Entry.MinActivityDuration).Min, New TimeSpan(0))
+    End Function
+    Public Function AverageActivity() As Double
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Activity).Average, 0)
+    End Function
+    Public Function AverageActivityDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Select Entry.ActivityDuration.Ticks / Entry.Activity).Average)), New TimeSpan(0))
+    End Function
+
+    Public Function Idle() As Integer
+        Dim sequence = Me.getSequence(0, Integer.MaxValue)
+        If sequence.Count > 0 Then
+            Return (From Entry In sequence Select Value = Entry.Idle).Sum
+        Else
+            Return 0
+        End If
+    End Function
+    Public Function Idle(upper As Integer) As Integer
+        Dim sequence = Me.getSequence(0, upper)
+        If sequence.Count > 0 Then
+            Return (From Entry In sequence Select Value = Entry.Idle).Sum
+        Else
+            Return 0
+        End If
+    End Function
+    Public Function Idle(lower As Integer, upper As Integer) As Integer
+        Dim sequence = Me.getSequence(lower, upper)
+        If sequence.Count > 0 Then
+            Return (From Entry In sequence Select Value = Entry.Idle).Sum
+        Else
+            Return 0
+        End If
+    End Function
+    Public Function IdleDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, New TimeSpan((From Entry In Me.Entries.Values Select Entry.IdleDuration.Ticks).Sum), New TimeSpan(0))
+    End Function
+    Public Function MaxIdle() As Integer
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Idle).Max, 0)
+    End Function
+    Public Function MaxIdleDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Value = Entry.MaxIdleDuration).Max, New TimeSpan(0))
+    End Function
+    Public Function MinIdle() As Integer
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Idle).Min, 0)
+    End Function
+    Public Function MinIdleDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Value = Entry.MinIdleDuration).Min, New TimeSpan(0))
+    End Function
+    Public Function AverageIdle() As Double
+        Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Idle).Average, 0)
+    End Function
+    Public Function AverageIdleDuration() As TimeSpan
+        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Select Entry.IdleDuration.Ticks / Entry.Idle).Average)), New TimeSpan(0))
+    End Function
+End Class
