@@ -21,7 +21,7 @@ Public Class ActionBlock(Of TInput)
             Return _isOpen
         End Get
     End Property
-    Public ReadOnly Property Count As Integer
+    Public ReadOnly Property Count As Integer Implements IActionBlock(Of TInput).Count
         Get
             Return _queue.Count
         End Get

@@ -19,7 +19,7 @@ Public Class Trace
         End Get
     End Property
 
-    Private _osVersion As String
+    Private _osVersion As String = String.Empty
     Public Property Facility As TraceFacility
     Public Property VersionNumber As wellevex.Versioning.VersionNumber
     Public Property Switch As TraceSwitch
