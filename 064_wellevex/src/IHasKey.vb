@@ -16,6 +16,10 @@ Public Interface IRepository(Of TValue As {IHasStringKey, Class})
     Function TryAdd(value As TValue) As Boolean
     Function TryRemove(key As String) As Boolean
     Function AddOrUpdate(value As TValue) As Boolean
+    Sub Add(value As TValue)
+    Function ContainsKey(key As String) As Boolean
+    Function Contains(value As TValue) As Boolean
+    Function TryReplace(ByRef value As TValue) As Boolean
     Sub Clear()
 
 End Interface

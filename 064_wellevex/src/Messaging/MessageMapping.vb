@@ -1,26 +1,30 @@
-Public Class MessageMapping
+Namespace Messaging.Mappings
 
-    Sub New(Tag As Integer, Type As System.Type)
-        Me.Tag = Tag
-        Me.Type = Type
-    End Sub
+    Public Class MessageMapping
 
-    Sub New()
-    End Sub
+        Sub New(Tag As Integer, Type As System.Type)
+            Me.Tag = Tag
+            Me.Type = Type
+        End Sub
 
-    Public Property Type As System.Type
-    Public Property Tag As Integer
-End Class
+        Sub New()
+        End Sub
 
-Public Module Extensions
+        Public Property Type As System.Type
+        Public Property Tag As Integer
+    End Class
 
-    ''' <summary>
-    ''' List.Add takes one item, so two-argument add calls bind here and wrap tag and type
-    ''' together.
-    ''' </summary>
-    <System.Runtime.CompilerServices.Extension>
-    Sub add(x As List(Of MessageMapping), Tag As Integer, Type As System.Type)
-        x.Add(New MessageMapping With {.Type = Type, .Tag = Tag})
-    End Sub
+    Public Module Extensions
 
-End Module
+        ''' <summary>
+        ''' List.Add takes one item, so two-argument add calls bind here and wrap tag and type
+        ''' together.
+        ''' </summary>
+        <System.Runtime.CompilerServices.Extension>
+        Sub add(x As List(Of MessageMapping), Tag As Integer, Type As System.Type)
+            x.Add(New MessageMapping With {.Type = Type, .Tag = Tag})
+        End Sub
+
+    End Module
+
+End Namespace

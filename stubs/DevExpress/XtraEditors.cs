@@ -1,0 +1,103 @@
+// Stands in for DevExpress XtraEditors: forms, panels and editors on the matching System.Windows.Forms controls.
+using System;
+using System.Collections.ObjectModel;
+using System.ComponentModel;
+using System.Windows.Forms;
+using DevExpress.XtraEditors.Controls;
+using DevExpress.XtraEditors.Repository;
+
+namespace DevExpress.XtraEditors
+{
+    public class XtraForm : Form { }
+    public class XtraUserControl : UserControl { }
+    public class XtraScrollableControl : ScrollableControl { }
+    public class SimpleButton : Button { }
+
+    public enum LabelAutoSizeMode { Default, None, Horizontal, Vertical }
+
+    public class LabelControl : Label
+    {
+        LabelAutoSizeMode autoSizeMode;
+        public LabelControl() { AutoSize = true; }
+        /// <summary>Default and Horizontal size the label to its text; None and Vertical keep the size set.</summary>
+        public LabelAutoSizeMode AutoSizeMode
+        {
+            get { return autoSizeMode; }
+            set { autoSizeMode = value; AutoSize = value == LabelAutoSizeMode.Default || value == LabelAutoSizeMode.Horizontal; }
+        }
+    }
+
+    public class TextEdit : TextBox
+    {
+        public TextEdit() { Properties = new RepositoryItemTextEdit(this); }
+        public RepositoryItemTextEdit Properties { get; }
+    }
+
+    public class ComboBoxEdit : ComboBox
+    {
+        public ComboBoxEdit() { Properties = new RepositoryItemComboBox(this); }
+        public RepositoryItemComboBox Properties { get; }
+    }
+
+    public class CheckEdit : CheckBox
+    {
+        public CheckEdit() { Properties = new RepositoryItemCheckEdit(this); }
+        public RepositoryItemCheckEdit Properties { get; }
+    }
+
+    public class ListBoxControl : ListBox, ISupportInitialize
+    {
+        SortOrder sortOrder;
+        /// <summary>Ascending sorts the items; WinForms' list box knows no descending order, which leaves them unsorted.</summary>
+        public SortOrder SortOrder { get { return sortOrder; } set { sortOrder = value; Sorted = value == SortOrder.Ascending; } }
+        public void UnSelectAll() => ClearSelected();
+        public void BeginInit() => BeginUpdate();
+        public void EndInit() => EndUpdate();
+    }
+}
+
+namespace DevExpress.XtraEditors.Repository
+{
+    /// <summary>The settings of an editor; they act on the control that owns them.</summary>
+    public class RepositoryItem : ISupportInitialize
+    {
+        public RepositoryItem(Control owner) { OwnerEdit = owner; }
+        public Control OwnerEdit { get; }
+        public void BeginInit() => OwnerEdit.SuspendLayout();
+        public void EndInit() => OwnerEdit.ResumeLayout();
+    }
+
+    public class RepositoryItemTextEdit : RepositoryItem { public RepositoryItemTextEdit(Control owner) : base(owner) { } }
+
+    public class RepositoryItemButtonEdit : RepositoryItemTextEdit
+    {
+        public RepositoryItemButtonEdit(Control owner) : base(owner) { }
+        public EditorButtonCollection Buttons { get; } = new EditorButtonCollection();
+    }
+
+    public class RepositoryItemComboBox : RepositoryItemButtonEdit { public RepositoryItemComboBox(Control owner) : base(owner) { } }
+
+    public class RepositoryItemCheckEdit : RepositoryItem
+    {
+        public RepositoryItemCheckEdit(CheckBox owner) : base(owner) { }
+        /// <summary>The text beside the box, the same as the editor's Text.</summary>
+        public string Caption { get { return OwnerEdit.Text; } set { OwnerEdit.Text = value; } }
+        public bool AutoWidth { get { return ((CheckBox)OwnerEdit).AutoSize; } set { ((CheckBox)OwnerEdit).AutoSize = value; } }
+    }
+}
+
+namespace DevExpress.XtraEditors.Controls
+{
+    public enum ButtonPredefines { Glyph, Combo, Ellipsis }
+
+    public class EditorButton
+    {
+        public EditorButton(ButtonPredefines kind) { Kind = kind; }
+        public ButtonPredefines Kind { get; set; }
+    }
+
+    public class EditorButtonCollection : Collection<EditorButton>
+    {
+        public void AddRange(EditorButton[] buttons) { foreach (var b in buttons) Add(b); }
+    }
+}
