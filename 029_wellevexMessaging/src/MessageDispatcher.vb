@@ -81,9 +81,9 @@ Public Class MessageDispatcher
                 If HandlerMappings.ContainsKey(Message.MessageID) Then
                     ' Deflated payloads are decompressed before the handler sees them. Any
                     ' other serializer type is logged and dropped.
-                    If Message.SerializerType = SerializerType.DefaultSerialization Then
+                    If Message.SerializerType = SerializerType.TaggedProtoBuf Then
                         HandlerMappings(Message.MessageID).Invoke(Message.Message)
-                    ElseIf Message.SerializerType = SerializerType.DefaultDeflate Then
+                    ElseIf Message.SerializerType = SerializerType.DeflateTaggedProtoBuf Then
                         Dim DeflatedMessage As Byte() = Serializer.Decompress(Message.Message)
                         HandlerMappings(Message.MessageID).Invoke(DeflatedMessage)
                     Else
