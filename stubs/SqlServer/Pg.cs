@@ -80,6 +80,9 @@ namespace SqlServerStandIn
 
         public static void Invalidate(string db) => tables.TryRemove(db, out _);
 
+        /// <summary>After CREATE/DROP DATABASE: a database made again under an old name needs its setup again.</summary>
+        public static void Forget() { lock (ready) ready.Clear(); tables.Clear(); }
+
         /// <summary>Names as created, identity, key and null facts of a table's columns, cached until the next DDL.</summary>
         public static TableInfo Table(NpgsqlConnection c, uint oid)
         {

@@ -477,7 +477,7 @@ namespace SqlServerStandIn
             if (tr.CreateDb)
             {
                 if (tranCount > 0) throw new TSqlException(226, "CREATE/DROP DATABASE statement not allowed within multi-statement transaction.");
-                NpgsqlConnection.ClearAllPools(); PgExec(tr.Sql.ToString()); return;
+                NpgsqlConnection.ClearAllPools(); PgExec(tr.Sql.ToString()); Pg.Forget(); return;
             }
             var res = Query(tr.Sql.ToString(), tr.Vars, fmtonly ? CommandBehavior.SchemaOnly : CommandBehavior.Default);
             if (tr.Ddl) { foreach (var a in tr.After) PgExec(a); Pg.Invalidate(pg.Database); }
