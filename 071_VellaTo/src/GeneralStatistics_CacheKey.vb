@@ -105,7 +105,7 @@ Public Class CacheKeyWithBounds
 
     Sub New(TimeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer)
         ' A missing TimeStamp gives the default DateTime, which is DateTime.MinValue.
-        Me.Key = New Tuple(Of DateTime, Integer, Integer, ConversationType, GeneralEnums.ConversationState, Integer, Integer)(If(TimeStamp Is Nothing, Nothing, TimeStamp.RefP67Instant), If(skill Is Nothing, 0, skill.ID), If(language Is Nothing, 0, language.ID), conversationType, conversationState, lower, upper)
+        Me.Key = New Tuple(Of DateTime, Integer, Integer, ConversationType, GeneralEnums.ConversationState, Integer, Integer)(If(TimeStamp Is Nothing, Nothing, TimeStamp.TimeStamp), If(skill Is Nothing, 0, skill.ID), If(language Is Nothing, 0, language.ID), conversationType, conversationState, lower, upper)
     End Sub
 
     Sub New(TimeStamp As DateTime, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skillId As Integer, languageId As Integer, lower As Integer, upper As Integer)

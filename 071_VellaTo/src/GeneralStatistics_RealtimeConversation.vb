@@ -44,7 +44,7 @@ Public Class RealtimeConversationStatisticsKey
 
     Sub New(TimeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language)
         ' A missing TimeStamp gives the default DateTime, which is DateTime.MinValue.
-        Me.Key = New Tuple(Of DateTime, Integer, Integer, ConversationType)(If(TimeStamp Is Nothing, Nothing, TimeStamp.RefP67Instant), If(skill Is Nothing, 0, skill.ID), If(language Is Nothing, 0, language.ID), conversationType)
+        Me.Key = New Tuple(Of DateTime, Integer, Integer, ConversationType)(If(TimeStamp Is Nothing, Nothing, TimeStamp.TimeStamp), If(skill Is Nothing, 0, skill.ID), If(language Is Nothing, 0, language.ID), conversationType)
     End Sub
 
     Sub New(TimeStamp As DateTime, conversationType As ConversationType, skillId As Integer, languageId As Integer)

@@ -1,5 +1,4 @@
 Imports MimeKit
-Imports protobuf = ProtoBuf
 Imports wellevex.Extensions
 
 <protobuf.ProtoContract()> Public Class HeaderAttachedDataFilter

@@ -19,7 +19,7 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     ''' <summary>
     ''' Head is set in the constructors so every log line is prefixed with Name.
     ''' </summary>
-    Protected Trace As New Tracing.Trace(Tracing.TraceFacilities.DefaultTraceFacility, Tracing.TraceSwitches.DefaultTraceSwitch, Versioning.AssemblyChecker.GetAssemblyVersion(Assembly.GetExecutingAssembly))
+    Protected Trace As New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.DefaultTraceFacility, wellevex.Tracing.TraceSwitches.DefaultTraceSwitch, Versioning.AssemblyChecker.GetAssemblyVersion(Assembly.GetExecutingAssembly))
 
     Public Event Reset As EventHandler
     Public Event ValueAdded As EventHandler(Of ValueEventArgs(Of T))
@@ -178,7 +178,7 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     ''' Returns True when nothing was stored because the value or key was empty. Returns False
     ''' only when an exception was caught.
     ''' </summary>
-    Public Overridable Function AddOrUpdate(Value As T) As Boolean
+    Public Overridable Function AddOrUpdate(Value As T) As Boolean Implements wellevex.IRepository(Of T).AddOrUpdate
         Try
             If Value Is Nothing = False AndAlso String.IsNullOrEmpty(Value.Key) = False Then
                 Dim k As String = Value.Key
@@ -328,7 +328,7 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     ''' Values that are not IFilterable are dropped. Every IFilterable value must be a T, or the
     ''' cast throws.
     ''' </summary>
-    Public Shared Sub ApplyFilter(Data As IEnumerable(Of IHasStringKey), Filter As GeneralDefinitions.GALSARENFilter, FilteredData As List(Of T))
+    Public Shared Sub ApplyFilter(Data As IEnumerable(Of IHasStringKey), Filter As GeneralDefinitions.MCCFilter, FilteredData As List(Of T))
         FilteredData.Clear()
         For Each Value As IHasStringKey In Data
             If TypeOf Value Is IFilterable Then
@@ -352,7 +352,7 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     ''' An exception from MatchesFilter counts as a match, so the value is kept in the filtered
     ''' list.
     ''' </summary>
-    Public Shared Function FilterMatchesValue(Filter As GALSARENFilter, Value As IFilterable) As Boolean
+    Public Shared Function FilterMatchesValue(Filter As MCCFilter, Value As IFilterable) As Boolean
         Try
             Return Value.MatchesFilter(Filter)
         Catch ex As Exception
@@ -436,7 +436,7 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
 
     Public Sub UpdateTraceHead(referenceName As String)
         Try
-            Trace.Head = Tracing.Trace.CreateString(referenceName, " ", Name, ": ")
+            Trace.Head = wellevex.Tracing.Trace.CreateString(referenceName, " ", Name, ": ")
         Catch ex As Exception
             Trace.Error(ex)
             ' Fixed head so tracing still has a prefix if building the name fails.

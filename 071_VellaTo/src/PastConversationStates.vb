@@ -1,5 +1,4 @@
 Imports OEMSettings
-Imports protobuf = ProtoBuf
 
 
 

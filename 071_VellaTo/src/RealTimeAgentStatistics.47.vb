@@ -26,7 +26,7 @@ Partial Public Class RealtimeAgentStatistics
 
 
     ''' <summary>
-    ''' Totals PickedDateTime.Ticks across every entry that getConversationResultData returns
+    ''' Totals the picked durations of the histogram bins in lower..upper across every entry that getConversationResultData returns
     ''' for the given filters. The total is computed once per key, and later calls are served
     ''' from PickedDurationResults.
     ''' </summary>
@@ -49,10 +49,10 @@ Partial Public Class RealtimeAgentStatistics
             If conversations.Count() > 0 Then
                 ' Enumerable.Sum over Long uses checked arithmetic, so a total beyond
                 ' Long.MaxValue ticks throws OverflowException instead of wrapping, and
-                ' nothing is cached for the key. Example: entries whose PickedDateTime.Ticks
+                ' nothing is cached for the key. Example: entries whose picked durations
                 ' are 300,000,000 and 900,000,000 give 1,200,000,000 ticks, which New TimeSpan
                 ' turns into 2 minutes.
-                duration = New TimeSpan(conversations.Sum(Function(conversation) conversation.Value.PickedDateTime.Ticks))
+                duration = New TimeSpan(conversations.Sum(Function(conversation) conversation.Value.ConversationHistogram.PickedDuration(lower, upper).Ticks))
             Else
                 duration = TimeSpan.Zero
             End If

@@ -121,7 +121,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' For example, three entries giving 2, 0 and 5 produce 7 for this key. Integer Sum
                 ' is checked, so a total above Integer.MaxValue throws OverflowException, and then
                 ' nothing is cached.
-                value = conversationResultData.Sum(Function(kvp) kvp.Value.UniqueQuickPicked(lower, upper))
+                value = conversationResultData.Sum(Function(kvp) kvp.Value.ConversationHistogram.UniqueQuickPicked(lower, upper))
             Else
                 value = 0
             End If

@@ -230,7 +230,7 @@ Partial Public Class RealtimeConversationStatistics
 				' that does not describe it.
 				Dim r = getResultData(key)
 				If r.Count > 0 Then
-					sum = r.Sum(Function(i) i.Value.Rejected.Value)
+					sum = r.Sum(Function(i) i.Value.OutcomeHistogram.Rejected(lower, upper))
 				Else
 					' An empty result is stored as 0 like any other total, so a filter with no
 					' matching data is not queried again on the next call.

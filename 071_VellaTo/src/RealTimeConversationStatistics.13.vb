@@ -291,7 +291,7 @@ Partial Public Class RealtimeConversationStatistics
                 If AllResults.Count > 0 Then
                     ' Each result is read through its Value, and only the Transferred member
                     ' of that value is compared.
-                    res = AllResults.Min(Function(x) x.Value.Transferred)
+                    res = AllResults.Min(Function(x) x.Value.OutcomeHistogram.Transferred(lower, upper))
                 Else
                     ' An empty selection yields 0, and that 0 is cached like any other result.
                     ' Later calls with the same key return 0 without asking getResultData

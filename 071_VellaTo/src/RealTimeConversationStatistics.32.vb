@@ -2,12 +2,6 @@ Imports System.Collections.Concurrent
 
 Partial Public Class RealtimeConversationStatistics
 
-  ''' <summary>
-  ''' Serialized by protobuf-net under field number 2. That number, not the field name, identifies
-  ''' the value in stored or transmitted data, so changing it breaks reading of data written
-  ''' earlier. Its EntryWidth is the per-entry width in the minimum-rate divisor.
-  ''' </summary>
-  <ProtoBuf.ProtoMember(2)> Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
 #Region "Min Pushed Rate"
 
@@ -364,7 +358,7 @@ Partial Public Class RealtimeConversationStatistics
           ' minimum. In Visual Basic "/" is always floating-point division, so an EntryWidth of 0
           ' gives Infinity or NaN here rather than an exception. That value is then cached like
           ' any other.
-          newMinPushedRate = resultData.Min(Function(x) x.Value.SetupsCompleted) / CDbl(resultData.Count * StatisticsConfiguration.EntryWidth)
+          newMinPushedRate = resultData.Min(Function(x) x.Value.OutcomeHistogram.Pushed(lower, upper)) / CDbl(resultData.Count * StatisticsConfiguration.EntryWidth)
         Else
           newMinPushedRate = 0
         End If

@@ -25,7 +25,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' for the key built from all seven arguments. The result is cached under that key on first
     ''' computation.
     ''' </summary>
-    Public Function ConnectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal ConversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal ConversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As TimeSpan
 
         Dim ConnectedDurationResult As TimeSpan
         ' lower and upper are part of the key. The same agent, type, skill and language with
@@ -44,7 +44,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' ticks, which is 2 minutes. Enumerable.Sum over Long is checked, so a total
                 ' beyond Long.MaxValue throws OverflowException, and nothing is cached for the
                 ' key.
-                ConnectedDurationResult = New TimeSpan(ConnectedDurations.Sum(Function(item As Collections.Generic.KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) item.Value.ConnectedDuration(lower, upper).Ticks))
+                ConnectedDurationResult = New TimeSpan(ConnectedDurations.Sum(Function(item As Collections.Generic.KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) item.Value.ConversationHistogram.ConnectedDuration(lower, upper).Ticks))
             Else
                 ' An empty match set gives Zero, the same value Sum would return for an empty
                 ' sequence. That Zero is cached like any other total, so later calls with this

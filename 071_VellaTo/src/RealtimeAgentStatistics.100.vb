@@ -16,7 +16,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' does not take are passed as Nothing, and conversation type as ConversationType.Undefined. A
     ''' shortcut therefore builds its key from the same values as a full call given those arguments.
     ''' </summary>
-    Public Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
@@ -24,89 +24,89 @@ Partial Public Class RealtimeAgentStatistics
     ''' Overloads that take skill or language but no conversation type pass
     ''' ConversationType.Undefined in its place.
     ''' </summary>
-    Public Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, agent, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, Nothing, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(timeStamp, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
     ''' <summary>
     ''' From here the overloads take no time stamp and pass Nothing for it.
     ''' </summary>
-    Public Function UniquePresented(agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, agent, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, agent, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, agent, conversationType, skill, language, lower, upper)
     End Function
 
     ' ---
 
-    Public Function UniquePresented(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         ' These overloads pass Nothing for both time stamp and agent.
         Return UniquePresented(Nothing, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, Nothing, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function UniquePresented(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
@@ -114,19 +114,19 @@ Partial Public Class RealtimeAgentStatistics
     ''' Single-filter shortcuts; every other filter goes down as Nothing or
     ''' ConversationType.Undefined.
     ''' </summary>
-    Public Function UniquePresented(agent As Struct_Agent, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(agent As Struct_Agent, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function UniquePresented(language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return UniquePresented(Nothing, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
@@ -134,7 +134,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' Every UniquePresented overload ends here. Inside this method the name ConversationType
     ''' refers to the parameter.
     ''' </summary>
-    Public Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function UniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         ' own optimized search
         Dim key As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         Dim result As Integer
@@ -149,7 +149,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' counts are added; entries counting 3, 0 and 5 give 8. Integer Sum is checked, so
                 ' a total above Integer.MaxValue throws OverflowException and nothing is cached
                 ' for the key.
-                result = data.Sum(Function(entry) entry.Value.UniquePresented(lower, upper))
+                result = data.Sum(Function(entry) entry.Value.ConversationHistogram.UniquePresented(lower, upper))
             Else
                 result = 0
             End If

@@ -210,7 +210,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' Example: matched entries with UniquePresented 3, 7 and 5 give 7. That 7 is
                 ' stored, and any later call with an equal key returns it without querying again.
                 x.maxUniquePresented = result.Max(Function(ra_cse_kvp)
-                                                      Return ra_cse_kvp.Value.UniquePresented
+                                                      Return ra_cse_kvp.Value.ConversationHistogram.MaxUniquePresented(x.lower, x.upper)
                                                   End Function)
             Else
                 ' A filter that matches nothing yields 0, and that 0 is cached too. Callers cannot
@@ -235,7 +235,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' With no arguments, no filter is set, lower is Nothing (0) and upper is Integer.MaxValue, so
     ''' every value is in range.
     ''' </summary>
-    Public Function MinUniquePresented() As Integer
+    Public Overloads Function MinUniquePresented() As Integer
         Return MinUniquePresented(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, Nothing, Integer.MaxValue)
     End Function
 
@@ -244,63 +244,63 @@ Partial Public Class RealtimeAgentStatistics
     ''' above. None of these overloads takes a lower bound, so lower is always passed as Nothing,
     ''' i.e. 0.
     ''' </summary>
-    Public Function MinUniquePresented(timeStamp As TimeStamp) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp) As Integer
         Return MinUniquePresented(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent) As Integer
         Return MinUniquePresented(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType) As Integer
         Return MinUniquePresented(timeStamp, Nothing, conversationType, Nothing, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, skill As Struct_Skill) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, skill As Struct_Skill) As Integer
         Return MinUniquePresented(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, language As Struct_Language) As Integer
         Return MinUniquePresented(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType) As Integer
         Return MinUniquePresented(timeStamp, agent, conversationType, Nothing, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill) As Integer
         Return MinUniquePresented(timeStamp, agent, ConversationType.Undefined, skill, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinUniquePresented(timeStamp, agent, ConversationType.Undefined, skill, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language) As Integer
         Return MinUniquePresented(timeStamp, agent, ConversationType.Undefined, Nothing, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return MinUniquePresented(timeStamp, agent, conversationType, skill, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Integer
         Return MinUniquePresented(timeStamp, agent, conversationType, Nothing, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return MinUniquePresented(timeStamp, Nothing, conversationType, skill, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinUniquePresented(timeStamp, Nothing, conversationType, skill, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Integer
         Return MinUniquePresented(timeStamp, Nothing, conversationType, Nothing, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinUniquePresented(timeStamp, Nothing, ConversationType.Undefined, skill, language, Nothing, Integer.MaxValue)
     End Function
 
@@ -309,64 +309,64 @@ Partial Public Class RealtimeAgentStatistics
     ''' Overloads from here to the upper-only group have no time stamp; it is passed as Nothing, and
     ''' the range stays 0 to Integer.MaxValue.
     ''' </summary>
-    Public Function MinUniquePresented(agent As Struct_Agent, conversationType As ConversationType) As Integer
+    Public Overloads Function MinUniquePresented(agent As Struct_Agent, conversationType As ConversationType) As Integer
         Return MinUniquePresented(Nothing, agent, conversationType, Nothing, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(agent As Struct_Agent, skill As Struct_Skill) As Integer
+    Public Overloads Function MinUniquePresented(agent As Struct_Agent, skill As Struct_Skill) As Integer
         Return MinUniquePresented(Nothing, agent, ConversationType.Undefined, skill, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(agent As Struct_Agent, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(agent As Struct_Agent, language As Struct_Language) As Integer
         Return MinUniquePresented(Nothing, agent, ConversationType.Undefined, Nothing, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinUniquePresented(Nothing, agent, ConversationType.Undefined, skill, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function MinUniquePresented(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return MinUniquePresented(Nothing, agent, conversationType, skill, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Integer
         Return MinUniquePresented(Nothing, agent, conversationType, Nothing, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinUniquePresented(Nothing, agent, conversationType, skill, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function MinUniquePresented(conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return MinUniquePresented(Nothing, Nothing, conversationType, skill, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(conversationType As ConversationType, language As Struct_Language) As Integer
         Return MinUniquePresented(Nothing, Nothing, conversationType, Nothing, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinUniquePresented(Nothing, Nothing, conversationType, skill, language, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinUniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, language, Nothing, Integer.MaxValue)
     End Function
 
 
-    Public Function MinUniquePresented(agent As Struct_Agent) As Integer
+    Public Overloads Function MinUniquePresented(agent As Struct_Agent) As Integer
         Return MinUniquePresented(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(conversationType As ConversationType) As Integer
+    Public Overloads Function MinUniquePresented(conversationType As ConversationType) As Integer
         Return MinUniquePresented(Nothing, Nothing, conversationType, Nothing, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(skill As Struct_Skill) As Integer
+    Public Overloads Function MinUniquePresented(skill As Struct_Skill) As Integer
         Return MinUniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, Nothing, Integer.MaxValue)
     End Function
 
-    Public Function MinUniquePresented(language As Struct_Language) As Integer
+    Public Overloads Function MinUniquePresented(language As Struct_Language) As Integer
         Return MinUniquePresented(Nothing, Nothing, ConversationType.Undefined, Nothing, language, Nothing, Integer.MaxValue)
     End Function
 
@@ -374,26 +374,26 @@ Partial Public Class RealtimeAgentStatistics
     ''' Here the single Integer is the upper bound, not a lower bound. For example,
     ''' MinUniquePresented(50) covers 0 to 50 with no filters set.
     ''' </summary>
-    Public Function MinUniquePresented(upper As Integer) As Integer
+    Public Overloads Function MinUniquePresented(upper As Integer) As Integer
         Return MinUniquePresented(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, Nothing, upper)
     End Function
 
     ''' <summary>
     ''' These last overloads combine an explicit upper bound with one or two filters; lower stays 0.
     ''' </summary>
-    Public Function MinUniquePresented(timeStamp As TimeStamp, upper As Integer) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, upper As Integer) As Integer
         Return MinUniquePresented(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, Nothing, upper)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, upper As Integer) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, upper As Integer) As Integer
         Return MinUniquePresented(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, Nothing, upper)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Integer
         Return MinUniquePresented(timeStamp, Nothing, conversationType, Nothing, Nothing, Nothing, upper)
     End Function
 
-    Public Function MinUniquePresented(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MinUniquePresented(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As Integer
         Return MinUniquePresented(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, Nothing, upper)
     End Function
 

@@ -285,9 +285,9 @@ Partial Public Class RealtimeAgentStatistics
             ' Enumerable.Min throws InvalidOperationException on an empty sequence, so the count
             ' must be checked before taking the minimum.
             If AgentResults.Count > 0 Then
-                ' This is the minimum across entries of each entry's own MinNumberUniquePresented.
+                ' This is the minimum across entries of each entry's own smallest unique presented count.
                 ' For example, entries holding 4, 2 and 7 give 2.
-                result = AgentResults.Min(Function(q) q.Value.MinNumberUniquePresented)
+                result = AgentResults.Min(Function(q) q.Value.ConversationHistogram.MinUniquePresented(lower, upper))
             Else
                 ' An empty result set yields 0, and that 0 is cached like any other result, so a
                 ' cached 0 can mean either no data or a true minimum of zero.

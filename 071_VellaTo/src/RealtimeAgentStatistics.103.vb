@@ -16,7 +16,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' Overloads without lower or upper use the full range of 0 to Integer.MaxValue. Those without
     ''' a time stamp pass Nothing for it.
     ''' </summary>
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
@@ -24,7 +24,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' This overload differs from the skill version only by the type of its third argument, so the
     ''' compiler picks between them by the declared type passed in.
     ''' </summary>
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
@@ -32,7 +32,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' This is the only form without a range that filters on both skill and language together with
     ''' an agent and a conversation type.
     ''' </summary>
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -40,321 +40,321 @@ Partial Public Class RealtimeAgentStatistics
     ''' Without an agent argument, the agent filter is passed as Nothing, so these results are not
     ''' restricted to one agent by this call.
     ''' </summary>
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Where no conversation type is given, Undefined is passed in its place.
     ''' </summary>
-    Public Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
+    Public Overloads Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' This is the single-filter shortcut for one agent. Type, skill, language and time stamp all
     ''' take their omitted values.
     ''' </summary>
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent) As Double
-        Return AverageUniquePresented(Nothing, agent, Definitions.ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent) As Double
+        Return AverageUniquePresented(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
+    Public Overloads Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePresented(language As GeneralDefinitions.Struct_Language) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
+    Public Overloads Function AverageUniquePresented(language As GeneralDefinitions.Struct_Language) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Overloads that take only upper fix lower at 0. AverageUniquePresented(10) is the same query
     ''' as AverageUniquePresented(0, 10).
     ''' </summary>
-    Public Function AverageUniquePresented(upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, Nothing, Nothing, 0, upper)
+    Public Overloads Function AverageUniquePresented(upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Time-stamp overloads with upper keep lower at 0. They can be replaced by the forms that take
     ''' lower and upper by passing 0 explicitly.
     ''' </summary>
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, Nothing, Definitions.ConversationType.Undefined, Nothing, Nothing, 0, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, agent, Definitions.ConversationType.Undefined, Nothing, Nothing, 0, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, conversationType As Definitions.ConversationType, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, Nothing, Definitions.ConversationType.Undefined, skill, Nothing, 0, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, Nothing, Definitions.ConversationType.Undefined, Nothing, language, 0, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, agent, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, agent, Definitions.ConversationType.Undefined, skill, Nothing, 0, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, agent, Definitions.ConversationType.Undefined, skill, language, 0, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, agent, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, agent, Definitions.ConversationType.Undefined, Nothing, language, 0, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, agent, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, agent, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, Nothing, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, Nothing, Definitions.ConversationType.Undefined, skill, language, 0, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' These forms take upper but no time stamp, so the time stamp is passed as Nothing.
     ''' </summary>
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, agent, Definitions.ConversationType.Undefined, skill, Nothing, 0, upper)
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, agent, Definitions.ConversationType.Undefined, Nothing, language, 0, upper)
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, agent, Definitions.ConversationType.Undefined, skill, language, 0, upper)
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, agent, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, skill, language, 0, upper)
+    Public Overloads Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Because the parameter types differ, AverageUniquePresented(agent, 5) resolves to this
     ''' overload while AverageUniquePresented(5) resolves to the upper-only form.
     ''' </summary>
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, agent, Definitions.ConversationType.Undefined, Nothing, Nothing, 0, upper)
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, skill, Nothing, 0, upper)
+    Public Overloads Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniquePresented(language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, Nothing, language, 0, upper)
+    Public Overloads Function AverageUniquePresented(language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' From here on, both range bounds are supplied by the caller and forwarded unchanged, with no
     ''' check that lower is not greater than upper.
     ''' </summary>
-    Public Function AverageUniquePresented(lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, Nothing, Nothing, lower, upper)
+    Public Overloads Function AverageUniquePresented(lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
     ''' <summary>
     ''' This is the time-stamp-plus-range form with every other filter omitted.
     ''' </summary>
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, Nothing, Definitions.ConversationType.Undefined, Nothing, Nothing, lower, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, agent, Definitions.ConversationType.Undefined, Nothing, Nothing, lower, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, conversationType As Definitions.ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, Nothing, Definitions.ConversationType.Undefined, skill, Nothing, lower, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, Nothing, Definitions.ConversationType.Undefined, Nothing, language, lower, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, agent, Definitions.ConversationType.Undefined, skill, Nothing, lower, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, agent, Definitions.ConversationType.Undefined, skill, language, lower, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, agent, Definitions.ConversationType.Undefined, Nothing, language, lower, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, agent, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, Nothing, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(timeStamp, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(timeStamp, Nothing, Definitions.ConversationType.Undefined, skill, language, lower, upper)
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(timeStamp, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
     ''' <summary>
     ''' These range forms have no time stamp, so Nothing is forwarded for it, just as in the
     ''' shortcuts above.
     ''' </summary>
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, agent, Definitions.ConversationType.Undefined, skill, Nothing, lower, upper)
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, agent, Definitions.ConversationType.Undefined, Nothing, language, lower, upper)
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, agent, Definitions.ConversationType.Undefined, skill, language, lower, upper)
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, agent, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, skill, language, lower, upper)
+    Public Overloads Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
     ''' <summary>
     ''' This overload is the agent-only counterpart of the one taking an agent and upper, with an
     ''' explicit lower bound.
     ''' </summary>
-    Public Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, agent, Definitions.ConversationType.Undefined, Nothing, Nothing, lower, upper)
+    Public Overloads Function AverageUniquePresented(agent As GeneralDefinitions.Struct_Agent, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(conversationType As Definitions.ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return AverageUniquePresented(Nothing, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, skill, Nothing, lower, upper)
+    Public Overloads Function AverageUniquePresented(skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniquePresented(language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
-        Return AverageUniquePresented(Nothing, Nothing, Definitions.ConversationType.Undefined, Nothing, language, lower, upper)
+    Public Overloads Function AverageUniquePresented(language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+        Return AverageUniquePresented(Nothing, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
     ''' <summary>
@@ -363,7 +363,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' Integer.MaxValue. Any call passing those same values explicitly builds the same key as the
     ''' matching shortcut.
     ''' </summary>
-    Public Function AverageUniquePresented(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent, ConversationType As Definitions.ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUniquePresented(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, ConversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
         Dim value As Double
 
         ' All seven inputs go into the key, so changing any one of them, including lower or upper,
@@ -386,7 +386,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' This is an unweighted mean of the per-element averages, not a recount across all
                 ' conversations. For example, two elements holding 2.0 and 5.0 give 3.5 even if
                 ' one stands for many more conversations than the other.
-                value = data.Average(Function(d) d.Value.AverageUniquePresented)
+                value = data.Average(Function(d) d.Value.ConversationHistogram.AverageUniquePresented(lower, upper))
             Else
                 value = 0
             End If
@@ -412,28 +412,28 @@ Partial Public Class RealtimeAgentStatistics
     ''' same selection.
     ''' </summary>
     Public Function Rejected() As Integer
-        Return Rejected(Nothing, Nothing, Definitions.ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
+        Return Rejected(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' This limits the count to one time stamp and leaves every other filter at its omitted value.
     ''' </summary>
-    Public Function Rejected(timeStamp As Classes.TimeStamp) As Integer
-        Return Rejected(timeStamp, Nothing, Definitions.ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
+    Public Function Rejected(timeStamp As TimeStamp) As Integer
+        Return Rejected(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' This narrows the time-stamp count to one agent, with conversation type Undefined.
     ''' </summary>
-    Public Function Rejected(timeStamp As Classes.TimeStamp, agent As GeneralDefinitions.Struct_Agent) As Integer
-        Return Rejected(timeStamp, agent, Definitions.ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
+    Public Function Rejected(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent) As Integer
+        Return Rejected(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' This narrows the time-stamp count to one conversation type, with the agent passed as
     ''' Nothing.
     ''' </summary>
-    Public Function Rejected(timeStamp As Classes.TimeStamp, conversationType As Definitions.ConversationType) As Integer
+    Public Function Rejected(timeStamp As TimeStamp, conversationType As ConversationType) As Integer
         Return Rejected(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 

@@ -40,10 +40,10 @@ Partial Public Class RealtimeAgentStatistics
     If Not RejectedResults.TryGetValue(key, result) Then
       Dim filter = getConversationResultData(key)
       If filter.Count > 0 Then
-        ' Adds ResultsCount across every matched entry. For example, counts of 3, 0 and 5 give 8.
+        ' Adds the rejected counts of every matched entry. For example, counts of 3, 0 and 5 give 8.
         ' Enumerable.Sum over Integer is checked, so a total above Integer.MaxValue throws
         ' OverflowException, and nothing is cached for that key.
-        result = filter.Sum(Function(x) x.Value.ResultsCount)
+        result = filter.Sum(Function(x) x.Value.ConversationHistogram.TotalRejected(lower, upper))
       Else
         ' An empty match yields 0. That zero is cached like any other result, so repeated calls
         ' for a filter with no data don't query again.

@@ -336,9 +336,9 @@ Partial Public Class RealtimeAgentStatistics
             ' Enumerable.Max throws InvalidOperationException on an empty sequence of Integer, so
             ' this count check has to stay ahead of the Max call.
             If allEntries.Count > 0 Then
-                ' The figure taken is the QueueCounter of each entry's Value. With counters 3, 7
+                ' The figure taken is each entry's largest rejected count. With counts 3, 7
                 ' and 5 the result is 7.
-                maxValue = allEntries.Max(Function(x) x.Value.QueueCounter)
+                maxValue = allEntries.Max(Function(x) x.Value.ConversationHistogram.MaxTotalRejected(lower, upper))
             Else
                 ' When there are no entries the result is 0. That 0 is cached like any other
                 ' result, so a later call with the same key returns 0 without looking again.
@@ -364,7 +364,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected() As Integer
+    Public Overloads Function MinRejected() As Integer
         ' This shortcut and every MinRejected shortcut below forward to a seven-argument
         ' MinRejected, with the filters they don't take set to Nothing or
         ' ConversationType.Undefined. When no bounds are given they pass lower 0 and upper
@@ -375,7 +375,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp) As Integer
         ' The time stamp shortcuts start here. Each keeps the time stamp and adds some mix of
         ' agent, type, skill and language.
         Return MinRejected(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
@@ -384,105 +384,105 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent) As Integer
         Return MinRejected(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As Integer
         Return MinRejected(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill) As Integer
         Return MinRejected(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language) As Integer
         Return MinRejected(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType) As Integer
         Return MinRejected(timeStamp, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill) As Integer
         Return MinRejected(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
         Return MinRejected(timeStamp, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language) As Integer
         Return MinRejected(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
         Return MinRejected(timeStamp, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
         Return MinRejected(timeStamp, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
         Return MinRejected(timeStamp, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
         Return MinRejected(timeStamp, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
         Return MinRejected(timeStamp, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
         Return MinRejected(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType) As Integer
         ' From here on the time stamp is passed as Nothing, and only agent, conversation type,
         ' skill and language are carried.
         Return MinRejected(Nothing, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
@@ -491,77 +491,77 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, skill As Struct_Skill) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, skill As Struct_Skill) As Integer
         Return MinRejected(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, language As Struct_Language) As Integer
         Return MinRejected(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinRejected(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return MinRejected(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Integer
         Return MinRejected(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinRejected(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function MinRejected(ByVal conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return MinRejected(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal conversationType As ConversationType, language As Struct_Language) As Integer
         Return MinRejected(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinRejected(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal skill As Struct_Skill, language As Struct_Language) As Integer
         Return MinRejected(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent) As Integer
         ' These are the single-filter shortcuts without bounds: agent here, then conversation
         ' type, skill and language.
         Return MinRejected(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
@@ -570,28 +570,28 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal conversationType As ConversationType) As Integer
+    Public Overloads Function MinRejected(ByVal conversationType As ConversationType) As Integer
         Return MinRejected(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal skill As Struct_Skill) As Integer
+    Public Overloads Function MinRejected(ByVal skill As Struct_Skill) As Integer
         Return MinRejected(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal language As Struct_Language) As Integer
+    Public Overloads Function MinRejected(ByVal language As Struct_Language) As Integer
         Return MinRejected(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal upper As Integer) As Integer
         ' A single Integer is taken as upper, not lower, and lower stays 0. MinRejected(10) passes
         ' 0 and 10 with no filters set.
         Return MinRejected(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
@@ -600,7 +600,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal upper As Integer) As Integer
         ' Each shortcut from here mirrors one above, but takes a caller-supplied upper bound in
         ' place of Integer.MaxValue. Lower stays 0 in all of them.
         Return MinRejected(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
@@ -609,105 +609,105 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, agent, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, agent, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, agent, conversationType, skill, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, agent, conversationType, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, Nothing, conversationType, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
         Return MinRejected(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As Integer
         ' From here on the upper-bounded shortcuts pass Nothing as the time stamp, like their
         ' unbounded forms above.
         Return MinRejected(Nothing, agent, conversationType, Nothing, Nothing, 0, upper)
@@ -716,77 +716,77 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As Integer
         Return MinRejected(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, language As Struct_Language, upper As Integer) As Integer
         Return MinRejected(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MinRejected(Nothing, agent, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return MinRejected(Nothing, agent, conversationType, skill, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return MinRejected(Nothing, agent, conversationType, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MinRejected(Nothing, agent, conversationType, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return MinRejected(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return MinRejected(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MinRejected(Nothing, Nothing, conversationType, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MinRejected(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal agent As Struct_Agent, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal agent As Struct_Agent, upper As Integer) As Integer
         ' These are the single-filter shortcuts with an upper bound: agent here, then conversation
         ' type, skill and language.
         Return MinRejected(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
@@ -795,28 +795,28 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal conversationType As ConversationType, upper As Integer) As Integer
         Return MinRejected(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal skill As Struct_Skill, upper As Integer) As Integer
         Return MinRejected(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal language As Struct_Language, upper As Integer) As Integer
         Return MinRejected(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal lower As Integer, upper As Integer) As Integer
         ' Only this overload and the next let a caller choose lower. Every other MinRejected
         ' shortcut fixes it at 0.
         Return MinRejected(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
@@ -825,7 +825,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Gets the min rejected entries
     ''' </summary>
-    Public Function MinRejected(ByVal timeStamp As TimeStamp, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MinRejected(ByVal timeStamp As TimeStamp, lower As Integer, upper As Integer) As Integer
         ' This is like the overload above but also keeps the time stamp. Agent, skill and language
         ' stay Nothing, and the conversation type stays Undefined.
         Return MinRejected(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)

@@ -239,9 +239,9 @@ Partial Public Class RealtimeAgentStatistics
             ' empty sequence of plain numbers throws. Without this check, a filter that matches
             ' nothing would raise an exception instead of returning 0.
             If l_Data.Count > 0 Then
-                ' Only the Rejected field of each entry's Value is compared. For example, matching
+                ' Only each entry's smallest rejected count is compared. For example, matching
                 ' entries with Rejected 3, 1 and 4 give 1, which is then cached and returned.
-                l_Result = l_Data.Min(Function(x) x.Value.Rejected)
+                l_Result = l_Data.Min(Function(x) x.Value.ConversationHistogram.MinTotalRejected(lower, upper))
             Else
                 ' An empty result is reported as 0, so a caller cannot tell "no matching
                 ' conversations" from a real minimum of 0. This 0 is cached like any other result.

@@ -9,7 +9,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' none of them has a default upper bound, so a caller must always pass one. Overloads that
     ''' take only upper set lower to 0.
     ''' </summary>
-    Public Function AverageRejected(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         ' A missing filter is passed as Nothing, and a missing conversation type as
         ' ConversationType.Undefined. Omitting a filter and passing those values yourself forward
         ' the same arguments, so both give the same result.
@@ -20,35 +20,35 @@ Partial Public Class RealtimeAgentStatistics
     ''' This overload and the next differ only in the type of the third argument, Struct_Skill or
     ''' Struct_Language. Whichever of the two is not given is passed as Nothing.
     ''' </summary>
-    Public Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, conversationType, Nothing, language, 0, upper)
     End Function
     ''' <summary>
     ''' All four filters at once, with bounds 0 to upper and no time window.
     ''' </summary>
-    Public Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, conversationType, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' Overloads without an agent pass Nothing in its place.
     ''' </summary>
-    Public Function AverageRejected(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageRejected(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageRejected(conversationType As ConversationType, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageRejected(conversationType As ConversationType, language As Struct_Language, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
-    Public Function AverageRejected(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageRejected(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function AverageRejected(skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageRejected(skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
@@ -58,19 +58,19 @@ Partial Public Class RealtimeAgentStatistics
     ''' AverageRejected(agent, 60) filters by agent with bounds 0 to 60. AverageRejected(10, 60)
     ''' applies bounds 10 to 60 with no other filter.
     ''' </summary>
-    Public Function AverageRejected(agent As Struct_Agent, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageRejected(conversationType As ConversationType, upper As Integer) As Double
+    Public Overloads Function AverageRejected(conversationType As ConversationType, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageRejected(skill As Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageRejected(skill As Struct_Skill, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageRejected(language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageRejected(language As Struct_Language, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
@@ -78,108 +78,108 @@ Partial Public Class RealtimeAgentStatistics
     ''' This is the only AverageRejected overload that takes both bounds and no filter; it also
     ''' passes Nothing for the time window.
     ''' </summary>
-    Public Function AverageRejected(lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
     ''' <summary>
     ''' From here on the overloads take both bounds. The first group takes timeStamp and passes the
     ''' missing filters as Nothing or ConversationType.Undefined.
     ''' </summary>
-    Public Function AverageRejected(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
-    Public Function AverageRejected(timeStamp As TimeStamp, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(timeStamp As TimeStamp, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
-    Public Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
-    Public Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, agent, conversationType, Nothing, language, lower, upper)
     End Function
-    Public Function AverageRejected(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, Nothing, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AverageRejected(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
-    Public Function AverageRejected(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(timeStamp, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
     ''' <summary>
     ''' The same combinations without a time window: timeStamp is passed as Nothing.
     ''' </summary>
-    Public Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
-    Public Function AverageRejected(agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
-    Public Function AverageRejected(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, conversationType, Nothing, language, lower, upper)
     End Function
-    Public Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AverageRejected(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
-    Public Function AverageRejected(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AverageRejected(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
@@ -187,19 +187,19 @@ Partial Public Class RealtimeAgentStatistics
     ''' Single-filter overloads with both bounds. For example, AverageRejected(skill, 5, 30)
     ''' forwards as (Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 5, 30).
     ''' </summary>
-    Public Function AverageRejected(agent As Struct_Agent, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(agent As Struct_Agent, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageRejected(language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageRejected(language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AverageRejected(Nothing, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 #End Region

@@ -756,7 +756,7 @@ Partial Public Class RealtimeAgentStatistics
         ' not show up for this key from this method.
         If Not RejectedDurationResults.TryGetValue(key, retVal) Then
             ' The whole key is handed over, so the filters applied here are the ones the key
-            ' holds. Lower and upper are used again below in the aht call, so the range reaches
+            ' holds. Lower and upper are used again below for the histogram, so the range reaches
             ' the calculation both through the key and directly.
             Dim results = getConversationResultData(key)
             ' With no matching results the total is TimeSpan.Zero. That zero is cached like any
@@ -767,7 +767,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' 750,000,000 ticks, which is 1 min 15 s. Enumerable.Sum over Long is checked, so
                 ' a total beyond Long.MaxValue ticks throws OverflowException instead of wrapping,
                 ' and nothing is cached for that key.
-                retVal = New TimeSpan(results.Sum(Function(p) p.Value.aht(lower, upper).Value.RejectedDuration.Ticks))
+                retVal = New TimeSpan(results.Sum(Function(p) p.Value.ConversationHistogram.RejectedDuration(lower, upper).Ticks))
             Else
                 retVal = TimeSpan.Zero
             End If
@@ -789,7 +789,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' RejectedDuration overloads do. They always pass the widest range, 0 to Integer.MaxValue,
     ''' since none of them accepts bounds.
     ''' </summary>
-    Public Function MaxRejectedDuration() As TimeSpan
+    Public Overloads Function MaxRejectedDuration() As TimeSpan
         ' With every filter empty and the full range, this is the request with no restriction at
         ' all.
         Return MaxRejectedDuration(Nothing,
@@ -803,7 +803,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' Time-period overloads. Each one fixes the range at 0 to Integer.MaxValue and sets the
     ''' filters it does not take to Nothing or ConversationType.Undefined.
     ''' </summary>
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        Nothing,
                        ConversationType.Undefined,
@@ -812,7 +812,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        agent, ConversationType.Undefined,
                        Nothing,
@@ -820,7 +820,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        Nothing,
                        conversationType,
@@ -829,7 +829,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        Nothing,
                        ConversationType.Undefined,
@@ -838,7 +838,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        Nothing,
                        ConversationType.Undefined,
@@ -852,7 +852,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' pattern: given values are passed through in the fixed order timeStamp, agent,
     ''' conversationType, skill, language, lower, upper.
     ''' </summary>
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        agent, conversationType,
                        Nothing,
@@ -860,7 +860,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        agent, ConversationType.Undefined,
                        skill,
@@ -868,7 +868,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        agent, ConversationType.Undefined,
                        skill,
@@ -876,7 +876,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        agent, ConversationType.Undefined,
                        Nothing,
@@ -884,7 +884,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        agent, conversationType,
                        skill,
@@ -892,7 +892,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        agent, conversationType,
                        Nothing,
@@ -904,7 +904,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' The channel-based combinations without an agent pass Nothing in the agent position, so they
     ''' stay separate from the agent-specific requests.
     ''' </summary>
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        Nothing,
                        conversationType,
@@ -913,7 +913,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        Nothing,
                        conversationType,
@@ -922,7 +922,7 @@ Partial Public Class RealtimeAgentStatistics
                        0, Integer.MaxValue)
     End Function
 
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As TimeSpan
         Return MaxRejectedDuration(timeStamp,
                        Nothing,
                        conversationType,

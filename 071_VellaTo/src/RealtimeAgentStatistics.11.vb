@@ -105,7 +105,7 @@ Partial Public Class RealtimeAgentStatistics
             ' empty case must be handled before Max is called.
             If values.Count > 0 Then
                 ' Example: connected durations of 00:02:10, 00:05:00 and 00:00:45 give 00:05:00.
-                result = values.Max(Function(x) x.Value.ConnectedDuration)
+                result = values.Max(Function(x) x.Value.ConversationHistogram.MaxConnectedDuration(lower, upper))
             Else
                 ' With no matching entries the result is zero. Callers cannot tell this apart from
                 ' matches whose longest connected time is zero, and the zero is cached like any

@@ -21,7 +21,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' the conversation type as Undefined; only language and the range bounds are given by the
     ''' caller. Lower and upper are passed through unchanged, with no defaults applied here.
     ''' </summary>
-    Public Function MaxRejectedDuration(ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As TimeSpan
         Return MaxRejectedDuration(Nothing, _
                                Nothing, _
                                ConversationType.Undefined, _
@@ -37,7 +37,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' this method returns it as is and never recomputes it, so later changes to the underlying
     ''' data do not show up for that key.
     ''' </summary>
-    Public Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal ConversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As TimeSpan
+    Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal ConversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As TimeSpan
         ' The bounds go into the key exactly as passed. Calls that differ only in lower or upper
         ' get separate cache entries.
         Dim lowerDefault As Int32 = lower
@@ -62,7 +62,7 @@ Partial Public Class RealtimeAgentStatistics
             ' This guard is required. Enumerable.Max over an empty sequence of non-nullable
             ' TimeSpan throws InvalidOperationException instead of returning a value.
             If conversationResults.Count > 0 Then
-                result = conversationResults.Max(Function(pair) pair.Value.RejectedDuration)
+                result = conversationResults.Max(Function(pair) pair.Value.ConversationHistogram.MaxRejectedDuration(lowerDefault, upperDefault))
             Else
                 ' With no matching conversations the result is zero. A caller cannot tell this
                 ' apart from matches whose longest rejected duration is itself zero. The zero is

@@ -136,7 +136,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' The result is the smallest of the per-entry minimums. For example, matching
                 ' entries whose MinRejectedDuration values are 00:00:12, 00:00:04 and 00:00:09
                 ' give 00:00:04.
-                iResult = AllDurationDictionary.Min(Function(x) x.Value.MinRejectedDuration)
+                iResult = AllDurationDictionary.Min(Function(x) x.Value.ConversationHistogram.MinRejectedDuration(lower, upper))
             Else
                 iResult = TimeSpan.Zero
             End If

@@ -147,9 +147,6 @@ Partial Public Class RealtimeAgentStatistics
     ''' not give arrives as Nothing, ConversationType.Undefined, or a lower bound of 0.
     ''' </summary>
     Public Function AverageRejectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower%, upper% ) As TimeSpan
-        ' Selects the rejected figures from each entry's Duration, which is indexed by result
-        ' type.
-        Const _Type As ConversationResultType = ConversationResultType.Rejected
         Dim RejectedLower% = lower%
         Dim RejectedUpper% = upper%
 
@@ -181,7 +178,7 @@ Partial Public Class RealtimeAgentStatistics
             ' halves going to even, so 12.5 ticks becomes 12.
             If Results.Count > 0 Then
                 'Überlauf von average verhindern
-                AverageResult = TimeSpan.FromTicks(CLng(Results.Average(Function(entry) entry.Value.Duration(_Type).Average.Ticks)))
+                AverageResult = TimeSpan.FromTicks(CLng(Results.Average(Function(entry) entry.Value.ConversationHistogram.AverageRejectedDuration(RejectedLower%, RejectedUpper%).Ticks)))
             Else
                 ' An empty result set yields zero, and that zero is cached like any other value.
                 ' Callers cannot tell "no matching rejected conversations" from a real average of

@@ -1279,7 +1279,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' throws OverflowException and nothing is cached for this key.
                 rejectedCount = resultsData.Sum(Function(item)
 
-                                                    Return item.Value.UniqueRejected
+                                                    Return item.Value.ConversationHistogram.UniqueRejected(lower, upper)
 
                                                 End Function)
             Else

@@ -915,7 +915,7 @@ Partial Public Class RealtimeAgentStatistics
         If answerCount > 0 Then
             ' The result is the single largest UniqueRejected value among the matching entries,
             ' not a sum. Entries holding 2, 5 and 3 give 5.
-            count = selection.Max(Function(e) e.Value.UniqueRejected)
+            count = selection.Max(Function(e) e.Value.ConversationHistogram.MaxUniqueRejected(lower, upper))
         Else
             ' No matching entry gives 0, and that 0 is cached like any other result. Callers
             ' therefore see the same value for no data as for data with no rejections.

@@ -61,7 +61,7 @@ Partial Public Class RealtimeAgentStatistics
         Return MinUniqueRejected(Nothing, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
     ''' <summary>
-    ''' Full form of MinUniqueRejected. It finds the smallest uniqueFailedSearchResults.Count
+    ''' Full form of MinUniqueRejected. It finds the smallest unique rejected count
     ''' among the entries that getConversationResultData returns for this key, and caches the
     ''' result per key. It is the only MinUniqueRejected overload that takes a time stamp; every
     ''' other overload passes Nothing for it.
@@ -81,9 +81,9 @@ Partial Public Class RealtimeAgentStatistics
             ' Enumerable.Min throws InvalidOperationException on an empty sequence, so the
             ' count is checked first. When no entry matches, the result is 0.
             If searchResults.Count > 0 Then
-                ' The figure compared is each entry's uniqueFailedSearchResults.Count. For
+                ' The figure compared is each entry's smallest unique rejected count. For
                 ' example, entries with counts 3, 1 and 4 give a minimum of 1.
-                minResult = searchResults.Min(Function(item) item.Value.uniqueFailedSearchResults.Count)
+                minResult = searchResults.Min(Function(item) item.Value.ConversationHistogram.MinUniqueRejected(lower, upper))
             Else
                 ' This 0 is cached like any other minimum. Later calls with the same key get 0
                 ' from the cache and do not query again.

@@ -117,10 +117,10 @@ Partial Public Class RealtimeAgentStatistics
             ' result becomes 0 here instead. That 0 is cached like any other result, so later
             ' calls with the same key get 0 without querying again.
             If data.Count > 0 Then
-                ' Each element contributes its Key.AverageUniqueRejength value once, and all
+                ' Each element contributes its histogram's AverageUniqueRejected value once, and all
                 ' elements are weighted equally. For three elements with 2, 3 and 7, the result is
                 ' 4.0.
-                averageResult = data.Average(Function(element) element.Key.AverageUniqueRejength)
+                averageResult = data.Average(Function(element) element.Value.ConversationHistogram.AverageUniqueRejected(lower, upper))
             Else
                 averageResult = 0
             End If

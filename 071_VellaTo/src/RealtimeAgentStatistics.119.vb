@@ -484,7 +484,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' OverflowException if the total exceeds Integer.MaxValue.
                 uniqueTransferredCount = conversationResultData.Sum(
                     Function(kvp)
-                        Return kvp.Value.UniqueTransferred
+                        Return kvp.Value.ConversationHistogram.UniqueTransferred(lower, upper)
                     End Function)
             Else
                 uniqueTransferredCount = defaultValue

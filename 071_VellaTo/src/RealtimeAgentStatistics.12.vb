@@ -473,7 +473,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' Example: connected durations of 00:02:10, 00:00:45 and 00:05:00 give 00:00:45.
                 ' Only the Value member of each entry is read.
                 result = dataEntries.Min(Function(rtstatEntry)
-                                             Return rtstatEntry.Value.ConnectedDuration
+                                             Return rtstatEntry.Value.ConversationHistogram.MinConnectedDuration(lower, upper)
                                          End Function)
             Else
                 ' Zero stands for "no matching entries" and is cached like any other result. A

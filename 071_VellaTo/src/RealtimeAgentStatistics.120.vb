@@ -452,10 +452,10 @@ Partial Public Class RealtimeAgentStatistics
         ' the whole sequence unless it is a collection, and Max walks it a second time. Both
         ' passes must therefore see the same entries.
         If rt.Count > 0 Then
-            ' The result is the highest TransferredTo among the returned entries; for entries with
-            ' 2, 5 and 3 it is 5. No bound is applied on this line: lower and upper reach the data
-            ' only as part of pk.
-            mr = rt.Max(Function(x) x.Value.TransferredTo)
+            ' The result is the highest unique transferred count among the returned entries; for entries with
+            ' 2, 5 and 3 it is 5. lower and upper select the histogram bins of each entry and are also
+            ' part of pk.
+            mr = rt.Max(Function(x) x.Value.ConversationHistogram.MaxUniqueTransferred(lower, upper))
         Else
             ' No matching entries gives 0, the same value as a real maximum of 0, and it is cached
             ' like any other result. A caller cannot tell an empty match from conversations that

@@ -51,7 +51,7 @@ Partial Public Class RealtimeAgentStatistics
 
         ' Takes the smallest per-entry sum, not a total over the entries: entries with sums of 4,
         ' 1 and 7 give 1.
-        result = entries.Min(Function(entry) entry.Value.UniqueTransferredSum)
+        result = entries.Min(Function(entry) entry.Value.ConversationHistogram.MinUniqueTransferred(lower, upper))
 
       Else
 

@@ -114,11 +114,11 @@ Partial Public Class RealtimeAgentStatistics
             Dim conversationResults = getConversationResultData(conversationStatisticKey)
             ' Enumerable.Average throws InvalidOperationException on an empty sequence, so the
             ' empty case is handled separately. An empty result set therefore yields 0. That is
-            ' the same value as a set whose conversations all have a TransferedCount of 0.
+            ' the same value as a set whose conversations all average 0 unique transfers.
             If (conversationResults.Count > 0) Then
-                ' This is the mean of TransferedCount over the matching conversations, returned as
+                ' This is the mean of the per-entry average unique transferred counts, returned as
                 ' a Double. For example, counts of 1, 2 and 4 give 7 / 3, about 2.333.
-                averageResult = conversationResults.Average(Function(c) c.Value.TransferedCount)
+                averageResult = conversationResults.Average(Function(c) c.Value.ConversationHistogram.AverageUniqueTransferred(lower, upper))
             Else
                 averageResult = 0
             End If

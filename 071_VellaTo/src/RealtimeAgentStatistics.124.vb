@@ -178,13 +178,12 @@ Partial Public Class RealtimeAgentStatistics
          Dim _ConversationResults As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = getConversationResultData(k)
          ' An empty selection returns 0 and, like any other result, is cached under the key.
          If _ConversationResults.Count > 0 Then
-            ' Each entry is asked with the filter fields of its own key, not those of the
-            ' query, while lower and upper always come from the query. The narrowing by time
+            ' Each entry gives its transferred count for the histogram bins in lower..upper.
+            ' The narrowing by time
             ' slot, agent, type, skill and language therefore has to happen in
-            ' getConversationResultData. The duration bounds are passed through unchanged to
-            ' every entry. The total is an Integer, so the sum of all matching entries must fit
-            ' in Int32.
-            result = _ConversationResults.Sum(Function(kvp) kvp.Value.GetTransferred(kvp.Key.TimeStamp, kvp.Key.Agent, kvp.Key.ConversationType, kvp.Key.Skill, kvp.Key.Language, lower, upper))
+            ' getConversationResultData. The total is an Integer, so the sum of all matching
+            ' entries must fit in Int32.
+            result = _ConversationResults.Sum(Function(kvp) kvp.Value.ConversationHistogram.TotalTransferred(lower, upper))
          Else
             result = 0
          End If

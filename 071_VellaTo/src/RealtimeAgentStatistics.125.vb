@@ -370,7 +370,7 @@ Partial Public Class RealtimeAgentStatistics
         If Not Me.MaxTransferredResults.TryGetValue(key, maxTransfered) Then
 
             ' Which entries come back for a given key is decided by getConversationResultData
-            ' alone. This method only reads the TransferCounter of whatever it returns.
+            ' alone. This method only reads the histogram of whatever it returns.
             Dim data As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = Me.getConversationResultData(key)
 
             ' The empty case is handled separately because Enumerable.Max on an empty sequence of
@@ -378,9 +378,9 @@ Partial Public Class RealtimeAgentStatistics
             ' sequence, and Max then walks it again.
             If data.Count > 0 Then
 
-                ' The maximum is taken over the TransferCounter held in each result key, not over
-                ' the entry values. For matching keys with counters 1, 4 and 2, the result is 4.
-                maxTransfered = data.Max(Function(x) x.Key.TransferCounter)
+                ' The maximum is taken over each entry's largest transferred count. For
+                ' matching entries with counts 1, 4 and 2, the result is 4.
+                maxTransfered = data.Max(Function(x) x.Value.ConversationHistogram.MaxTotalTransferred(lower, upper))
 
             Else
                 ' Zero is returned and cached both when nothing matches and when the highest

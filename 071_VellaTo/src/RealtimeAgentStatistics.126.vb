@@ -316,7 +316,7 @@ Partial Public Class RealtimeAgentStatistics
 
   ''' <summary>
   ''' Core calculation that every MinTransferred overload ends in. The seven arguments become one
-  ''' cache key. On a miss, the smallest TransferredCount among the matching conversation entries is
+  ''' cache key. On a miss, the smallest transferred count among the matching conversation entries is
   ''' computed, stored and returned. On a hit, the stored value is returned without looking at
   ''' current data.
   ''' </summary>
@@ -341,10 +341,8 @@ Partial Public Class RealtimeAgentStatistics
       If TransferredResults.Count > 0 Then
         Result = TransferredResults.Min(
           Function(x As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
-            ' CInt converts whatever numeric type TransferredCount has. If that type is wider than
-            ' Integer, a value outside the Integer range raises OverflowException instead of
-            ' wrapping.
-            Return CInt(x.Value.TransferredCount)
+            ' The histogram's count is already an Integer, so CInt does not change it.
+            Return CInt(x.Value.ConversationHistogram.MinTotalTransferred(lower, upper))
           End Function)
       Else
         ' No matching conversations gives 0. This is indistinguishable from a real minimum of zero

@@ -370,7 +370,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' This is a plain mean of the per-entry Transferred values, with every entry
                 ' weighted equally. Example: three matching entries with Transferred 2, 0 and
                 ' 1 give 3 / 3 = 1.0.
-                res = value.Average(Function(item) item.Value.Transferred)
+                res = value.Average(Function(item) item.Value.ConversationHistogram.AverageTotalTransferred(lower, upper))
             Else
                 ' The zero is cached like any other result. A filter combination that matched
                 ' nothing therefore keeps returning 0.0 on later calls, and that looks the

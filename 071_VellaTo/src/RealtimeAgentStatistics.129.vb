@@ -86,7 +86,7 @@ Partial Public Class RealtimeAgentStatistics
 				' 300,000,000 ticks give 900,000,000 ticks, which is 90 seconds.
 				' Enumerable.Sum over Long values is checked, so a total beyond Long.MaxValue
 				' throws OverflowException rather than wrapping.
-				Result = New TimeSpan(StatisticsData.Sum(Function(x) x.Value.spantransfer_ticks))
+				Result = New TimeSpan(StatisticsData.Sum(Function(x) x.Value.ConversationHistogram.TransferredDuration(lower, upper).Ticks))
 			Else
 				Result = TimeSpan.Zero
 			End If

@@ -781,7 +781,7 @@ Partial Public Class RealtimeAgentStatistics
             ' The data is fetched with the same key that is used for the cache, so the cached
             ' value and the data it was computed from always describe the same filter. Each item
             ' is read through .Value below, so the result is treated as a sequence of key/value
-            ' pairs whose values expose Total.
+            ' pairs whose values hold a conversation histogram.
             Dim ConversationResult = Me.getConversationResultData(key)
 
             ' Enumerable.Average throws InvalidOperationException on an empty sequence, so this
@@ -789,15 +789,13 @@ Partial Public Class RealtimeAgentStatistics
             ' A caller therefore cannot tell "no conversations" from "conversations averaging
             ' zero"; the zero is also cached like any other result.
             If ConversationResult.Count > 0 Then
-                ' Each conversation counts once, however long it was: this is the mean of the
-                ' per-conversation "ConnectedDuration" totals, not total time divided by some
+                ' Each entry counts once, however long it was: this is the mean of the per-entry
+                ' average connected durations over the bins in lower..upper, not total time divided by some
                 ' other count. Average over Long ticks returns a Double, and CLng rounds it back
-                ' to whole ticks with VB's round-half-to-even rule. Example: totals of 90 s and
+                ' to whole ticks with VB's round-half-to-even rule. Example: averages of 90 s and
                 ' 120 s are 900,000,000 and 1,200,000,000 ticks, their mean is 1,050,000,000
-                ' ticks, giving 105 s. Totals of 1, 1 and 2 ticks average 1.33 and become 1 tick.
-                ' The total is picked by the string name "ConnectedDuration", so the compiler does
-                ' not check that name.
-                AverageConnectedDuration = New TimeSpan(CLng(ConversationResult.Average(Function(item) item.Value.Total("ConnectedDuration").Ticks)))
+                ' ticks, giving 105 s. Averages of 1, 1 and 2 ticks give 1.33 and become 1 tick.
+                AverageConnectedDuration = New TimeSpan(CLng(ConversationResult.Average(Function(item) item.Value.ConversationHistogram.AverageConnectedDuration(lower, upper).Ticks)))
             Else
                 AverageConnectedDuration = TimeSpan.Zero
             End If

@@ -171,7 +171,7 @@ Public Partial Class RealtimeAgentStatistics
             If lResults.Count > 0 Then
                 ' Each element is a key/value pair, and only the Value's TransferredDuration
                 ' takes part in the maximum.
-                result = (From ele In lResults Select ele.Value.TransferredDuration).Max
+                result = (From ele In lResults Select ele.Value.ConversationHistogram.MaxTransferredDuration(lower, upper)).Max
             Else
                 result = System.TimeSpan.Zero
             End If

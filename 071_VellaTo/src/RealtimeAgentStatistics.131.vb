@@ -259,7 +259,7 @@ Partial Public Class RealtimeAgentStatistics
             If Result.Count > 0 Then
                 ' The smallest TransferredDuration across the matching entries. For example,
                 ' 00:02:10, 00:00:45 and 00:03:00 give 00:00:45.
-                MinTransferredDuration = Result.Min(Function(e) e.Value.TransferredDuration)
+                MinTransferredDuration = Result.Min(Function(e) e.Value.ConversationHistogram.MinTransferredDuration(lower, upper))
             Else
                 ' No matching conversations give TimeSpan.Zero. Callers cannot tell this apart
                 ' from a genuine minimum of zero.

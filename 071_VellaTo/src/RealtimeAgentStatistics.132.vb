@@ -14,7 +14,7 @@ Partial Public Class RealtimeAgentStatistics
             If Data.Count > 0 Then
                 ' Average works on the tick counts as Double and CLng rounds back to whole ticks.
                 ' For example, 10 s and 15 s give 125,000,000 ticks, which is 12.5 s.
-                Result = New TimeSpan(CLng(Data.Average(Function(e) e.Value.TransferredDuration(lower, upper).Ticks)))
+                Result = New TimeSpan(CLng(Data.Average(Function(e) e.Value.ConversationHistogram.AverageTransferredDuration(lower, upper).Ticks)))
             Else
                 Result = TimeSpan.Zero
             End If
@@ -26,9 +26,6 @@ Partial Public Class RealtimeAgentStatistics
     End Function
 #Region "Aggregations"
 
-    Private Property AppliedFilter As GeneralDefinitions.MCCFilter
-    Public Property FilteredMinTimeStamp As Date
-    Public Property FilteredMaxTimeStamp As Date
     Public ReadOnly Property ConversationData As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
         Get
             ' When no filtered view exists, the full store is used.

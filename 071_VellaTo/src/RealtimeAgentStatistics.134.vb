@@ -201,7 +201,7 @@ Partial Public Class RealtimeAgentStatistics
                         ' latest StopTime per type, agent, skill and language. An older record
                         ' never moves the stored value back, so out-of-order records are safe.
                         LastConversationTermination.AddOrUpdate(key, data.StopTime, Function(currentKey As LastConversationTerminationKey, maxStopTime As DateTime)
-                                                                                        If GeneralDefinitions.DateIsGreater(Nothing, data.StopTime, maxStopTime) Then
+                                                                                        If data.StopTime > maxStopTime Then
                                                                                             Return data.StopTime
                                                                                         Else
                                                                                             Return maxStopTime

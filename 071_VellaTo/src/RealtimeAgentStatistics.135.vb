@@ -4,20 +4,10 @@ Imports wellevex.Serializer
 
 Partial Public Class RealtimeAgentStatistics
 
-  <ProtoBuf.ProtoMember(1)>
-  Public AgentConversationStatisticsStore As ConcurrentDictionary(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)
 
-  <ProtoBuf.ProtoMember(2)>
-  Public AgentActionStatisticsStore As ConcurrentDictionary(Of RealtimeAgentActionStatisticsKey, RealtimeAgentActionStatisticsEntry)
 
-  ''' <summary>
-  ''' Field numbers 1, 2 and 4 identify these members in the protobuf data; renumbering them stops
-  ''' existing serialized data from mapping back.
-  ''' </summary>
-  <ProtoBuf.ProtoMember(4)>
-  Public LastConversationTermination As ConcurrentDictionary(Of LastConversationTerminationKey, Date)
 
-  Public Function Clone(ByVal agentIds As IEnumerable(Of Long)) As RealtimeAgentStatistics
+  Public Overloads Function Clone(ByVal agentIds As IEnumerable(Of Long)) As RealtimeAgentStatistics
 
     Try
       SyncLock cloneLock
@@ -32,11 +22,11 @@ Partial Public Class RealtimeAgentStatistics
         If agentIds IsNot Nothing AndAlso agentIds.Count > 0 Then
           ' Removing while enumerating is allowed here because ConcurrentDictionary enumerators
           ' tolerate concurrent changes. Only the copy loses these agents; Me keeps them.
-          For Each kvp As KeyValuePair(Of RealtimeAgentActionStatisticsKey, RealtimeAgentActionStatisticsEntry) In stats.AgentActionStatisticsStore.Where(Function(s) agentIds.Contains(s.Key.Agent.Rec_Id))
+          For Each kvp As KeyValuePair(Of RealtimeAgentActionStatisticsKey, RealtimeAgentActionStatisticsEntry) In stats.AgentActionStatisticsStore.Where(Function(s) agentIds.Contains(s.Key.AgentId))
             Dim r As RealtimeAgentActionStatisticsEntry = Nothing
             stats.AgentActionStatisticsStore.TryRemove(kvp.Key, r)
           Next
-          For Each kvp As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry) In stats.AgentConversationStatisticsStore.Where(Function(s) agentIds.Contains(s.Key.Agent.Rec_Id))
+          For Each kvp As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry) In stats.AgentConversationStatisticsStore.Where(Function(s) agentIds.Contains(s.Key.AgentId))
             Dim r As RealtimeAgentConversationStatisticsEntry = Nothing
             stats.AgentConversationStatisticsStore.TryRemove(kvp.Key, r)
           Next
@@ -56,13 +46,13 @@ Partial Public Class RealtimeAgentStatistics
     For Each key In AgentConversationStatisticsStore.Keys
       ' Only the slot identifier is copied; slots shared by several agents or by both stores
       ' collapse to one entry.
-      Dim model As New TimeStamp With {.timeStampID = key.TimeStamp}
+      Dim model As New TimeStamp With {.TimeStamp = key.TimeStamp}
       ' Duplicate detection relies on TimeStamp equality. Order is first-seen: conversation slots,
       ' then action-only slots.
       If result.Contains(model) = False Then result.Add(model)
     Next
     For Each key In AgentActionStatisticsStore.Keys
-      Dim model As New TimeStamp With {.timeStampID = key.TimeStamp}
+      Dim model As New TimeStamp With {.TimeStamp = key.TimeStamp}
       If result.Contains(model) = False Then result.Add(model)
     Next
     ' Empty stores give an empty list, never Nothing.
@@ -70,7 +60,7 @@ Partial Public Class RealtimeAgentStatistics
   End Function
 
   Public Function LastTerminatedConversation(ByVal conversationType As ConversationType, ByVal agent As GeneralDefinitions.Struct_Agent, ByVal language As GeneralDefinitions.Struct_Language) As Date
-    Dim entries = LastConversationTermination.Where(Function(Entry) Entry.Key.ConversationType = conversationType AndAlso Entry.Key.Agent = agent AndAlso Entry.Key.Language = language)
+    Dim entries = LastConversationTermination.Where(Function(Entry) Entry.Key.ConversationType = conversationType AndAlso Entry.Key.AgentID = agent.ID AndAlso Entry.Key.LanguageID = language.ID)
     ' Unlike the other overloads, this one has no fallback: with no matching entry, Max over an
     ' empty Date sequence throws InvalidOperationException. Entries for every skill of the agent
     ' count.

@@ -286,7 +286,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' 0 and 5 give 8. Enumerable.Sum on Integer values throws OverflowException if
                 ' the total passes Integer.MaxValue. In that case the exception leaves the
                 ' method before AddOrUpdate, so nothing is cached for the key.
-                Ignored = result.Sum(Function(kvp) kvp.Value.Ignored)
+                Ignored = result.Sum(Function(kvp) kvp.Value.ConversationHistogram.TotalIgnored(lower, upper))
             Else
                 Ignored = 0
             End If

@@ -79,7 +79,7 @@ Partial Public Class RealtimeAgentStatistics
             ' Max over an empty sequence of Integer throws InvalidOperationException, so the empty
             ' case has to be settled before Max is called.
             If l.Count > 0 Then
-                value = l.Max(Function(x) x.Value.Ignored)
+                value = l.Max(Function(x) x.Value.ConversationHistogram.MaxTotalIgnored(lower, upper))
             Else
                 ' The 0 for an empty result is cached like any other value. Callers cannot tell
                 ' "no matching entries" from entries whose highest Ignored count is 0.

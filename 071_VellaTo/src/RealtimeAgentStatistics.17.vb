@@ -6,12 +6,6 @@ Imports VellaTo.GeneralDefinitions
 Partial Public Class RealtimeAgentStatistics
 #Region "Fields"
 
-    ''' <summary>
-    ''' Cache of computed minimums, with one entry per filter combination and duration range.
-    ''' Nothing in this file removes entries, so the count grows with every distinct combination
-    ''' asked for. MinIgnored reads it without a check, so it must be created before the first call.
-    ''' </summary>
-    Private MinIgnoredResults As ConcurrentDictionary(Of RealtimeAgentConversationStatisticsKey, Integer)
 
 #End Region
 #Region "Statistic-Functions"
@@ -268,9 +262,9 @@ Partial Public Class RealtimeAgentStatistics
         If Not Me.MinIgnoredResults.TryGetValue(conversationRequestKey, value) Then
             Dim values = Me.getConversationResultData(conversationRequestKey)
             If values.Count > 0 Then
-                ' Shortest duration among the matches: entries with ConversationSeconds 45, 12 and
+                ' Smallest ignored count among the matches: entries with minima 45, 12 and
                 ' 30 give 12.
-                value = values.Min(Function(k) k.Value.ConversationSeconds)
+                value = values.Min(Function(k) k.Value.ConversationHistogram.MinTotalIgnored(lowerBound, upperBound))
             Else
                 ' Min throws InvalidOperationException on an empty sequence, which is why this
                 ' branch exists. A result of 0 means either no matching entries or a shortest

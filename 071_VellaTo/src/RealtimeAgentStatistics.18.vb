@@ -156,9 +156,9 @@ Partial Public Class RealtimeAgentStatistics
 			' other result, and a caller cannot tell "no matching conversations" from "nothing
 			' ignored".
 			If KeyValuePairs.Count() > 0 Then
-				' Averages the Ignored field over every matched entry. For example, Ignored values
+				' Averages each matched entry's average ignored count. For example, values
 				' 2, 0 and 1 give 1.0.
-				Average = KeyValuePairs.Average(Function(keyValue) keyValue.Value.Ignored)
+				Average = KeyValuePairs.Average(Function(keyValue) keyValue.Value.ConversationHistogram.AverageTotalIgnored(lower, upper))
 			Else
 				Average = 0
 			End If
@@ -177,10 +177,10 @@ Partial Public Class RealtimeAgentStatistics
 	''' allows. IgnoredDuration() is the call with every filter at its empty value and that full
 	''' range.
 	''' </summary>
-	Public Function IgnoredDuration() As TimeSpan
+	Public Overloads Function IgnoredDuration() As TimeSpan
 		Return IgnoredDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
 	End Function
 	''' <summary>
@@ -188,126 +188,126 @@ Partial Public Class RealtimeAgentStatistics
 	''' ConversationType.Undefined. Calling this with Nothing for agent therefore matches
 	''' IgnoredDuration(timeStamp).
 	''' </summary>
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As TimeSpan
+	Public Overloads Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As TimeSpan
 		Return IgnoredDuration(Nothing, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
+	Public Overloads Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
 		Return IgnoredDuration(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
+	Public Overloads Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
 		Return IgnoredDuration(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
+	Public Overloads Function IgnoredDuration(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As TimeSpan
 		Return IgnoredDuration(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent) As TimeSpan
+	Public Overloads Function IgnoredDuration(agent As GeneralDefinitions.Struct_Agent) As TimeSpan
 		Return IgnoredDuration(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(conversationType As ConversationType) As TimeSpan
+	Public Overloads Function IgnoredDuration(conversationType As ConversationType) As TimeSpan
 		Return IgnoredDuration(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(skill As GeneralDefinitions.Struct_Skill) As TimeSpan
+	Public Overloads Function IgnoredDuration(skill As GeneralDefinitions.Struct_Skill) As TimeSpan
 		Return IgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
 	End Function
-	Public Function IgnoredDuration(language As GeneralDefinitions.Struct_Language) As TimeSpan
+	Public Overloads Function IgnoredDuration(language As GeneralDefinitions.Struct_Language) As TimeSpan
 		Return IgnoredDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 	End Function
 	''' <summary>
 	''' From here on the overloads take upper but keep lower at 0. IgnoredDuration(Integer.MaxValue)
 	''' therefore forwards the same arguments as IgnoredDuration().
 	''' </summary>
-	Public Function IgnoredDuration(upper As Integer) As TimeSpan
+	Public Overloads Function IgnoredDuration(upper As Integer) As TimeSpan
 		Return IgnoredDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, upper As Integer) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, upper As Integer) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, upper As Integer) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, upper As Integer) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, upper)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
 		Return IgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, upper As Integer) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, upper As Integer) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, conversationType, Nothing, Nothing, 0, upper)
 	End Function
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
 	End Function
 	''' <summary>
 	''' Passing Integer.MaxValue as upper forwards the same arguments as IgnoredDuration(timeStamp,
 	''' agent, skill, language).
 	''' </summary>
-	Public Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
+	Public Overloads Function IgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
 		Return IgnoredDuration(timeStamp, agent, ConversationType.Undefined, skill, language, 0, upper)
 	End Function
 End Class

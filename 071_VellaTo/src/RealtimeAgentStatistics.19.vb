@@ -258,7 +258,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' giving 90 s and 30 s add up to 1,200,000,000 ticks, which is 120 s.
                 ' Enumerable.Sum on Long throws OverflowException if the total passes
                 ' Int64.MaxValue ticks.
-                _timespan = New TimeSpan(_conversationResultData.Sum(Function(a) a.Value.IgnoredDuration(lower, upper).Ticks))
+                _timespan = New TimeSpan(_conversationResultData.Sum(Function(a) a.Value.ConversationHistogram.IgnoredDuration(lower, upper).Ticks))
             Else
                 _timespan = TimeSpan.Zero
             End If

@@ -899,24 +899,10 @@ Partial Public Class RealtimeAgentStatistics
     Private AddAgentIdleStatisticsActionBlock As New ActionBlock(Of RealtimeAgentActionStatisticsData)(Sub(Statistics As RealtimeAgentActionStatisticsData) HandleIdleStatisticsData(Statistics))
 
     ''' <summary>
-    ''' Both stores are ConcurrentDictionary instances, so single reads and writes may overlap
-    ''' across threads. A read followed by a separate write is still not atomic as a whole.
-    ''' </summary>
-    Private AgentConversationStatisticsStore As New ConcurrentDictionary(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)
-    Private AgentActionStatisticsStore As New ConcurrentDictionary(Of RealtimeAgentActionStatisticsKey, RealtimeAgentActionStatisticsEntry)
-    Private LastConversationTermination As New ConcurrentDictionary(Of LastConversationTerminationKey, Date)
-    ''' <summary>
     ''' Unlike the other maps, this is a plain Dictionary, which does not support concurrent writes.
     ''' Any use from more than one thread needs outside synchronization.
     ''' </summary>
     Private presentedValues As New Dictionary(Of RealtimeAgentConversationStatisticsKey, Integer)
-    ''' <summary>
-    ''' With these opposite starting values, Min(FilteredMinTimeStamp, t) and
-    ''' Max(FilteredMaxTimeStamp, t) both return t for a first time stamp t. As long as both fields
-    ''' keep these values, the minimum is later than the maximum.
-    ''' </summary>
-    Private FilteredMinTimeStamp As Date = Date.MaxValue
-    Private FilteredMaxTimeStamp As Date = Date.MinValue
     ''' <summary>
     ''' This object is private, so no code outside this class can take a lock on it.
     ''' </summary>

@@ -27,7 +27,7 @@ Partial Public Class RealtimeAgentStatistics
             If data.Count > 0 Then
                 ' Takes the largest of the per-entry maxima. For example, entries with
                 ' 00:00:40, 00:01:15 and 00:00:05 give 00:01:15.
-                GetMaxIgnoredDurationResult = data.Max(Function(d) d.Value.IgnoredDurationMaximum)
+                GetMaxIgnoredDurationResult = data.Max(Function(d) d.Value.ConversationHistogram.MaxIgnoredDuration(lower, upper))
             Else
                 ' With no matching entries the result is TimeSpan.Zero. This is also cached,
                 ' so "no data" and "longest wait of zero" look the same to callers.

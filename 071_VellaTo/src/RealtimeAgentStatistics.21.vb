@@ -119,7 +119,7 @@ Partial Public Class RealtimeAgentStatistics
             ' such as TimeSpan, so the empty case has to be handled before Min is called.
             If resultData.Count > 0 Then
                 ' Example: ignored durations of 00:00:12, 00:00:05 and 00:01:00 give 00:00:05.
-                result = resultData.Min(Function(x) x.Value.IgnoredDuration)
+                result = resultData.Min(Function(x) x.Value.ConversationHistogram.MinIgnoredDuration(lower, upper))
             Else
                 ' With no matching entries the result is TimeSpan.Zero, and that zero is cached
                 ' like any other result. Callers cannot tell "nothing matched" from a real minimum

@@ -15,44 +15,44 @@ Partial Public Class RealtimeAgentStatistics
     ''' place build the same key arguments.
     ''' </summary>
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, skill, language, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, skill, language, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, conversationType, skill, Nothing, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, conversationType, skill, Nothing, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, conversationType, Nothing, language, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, conversationType, Nothing, language, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, conversationType, skill, language, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, conversationType, skill, language, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, conversationType, skill, language, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, conversationType, skill, language, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
     ''' <summary>
     ''' Forwards exactly what AverageIgnoredDuration(agent, 0, upper) forwards, so both calls build
     ''' the same key arguments and reach the same cache entry.
     ''' </summary>
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(conversationType As ConversationType, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(skill As GeneralDefinitions.Struct_Skill, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
     Public Function AverageIgnoredDuration(language As GeneralDefinitions.Struct_Language, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
@@ -60,97 +60,97 @@ Partial Public Class RealtimeAgentStatistics
     ''' stamp pass Nothing for it.
     ''' </summary>
     Public Function AverageIgnoredDuration(lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, Nothing, conversationType, Nothing, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, agent, ConversationType.Undefined, skill, language, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, agent, conversationType, Nothing, language, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, agent, conversationType, Nothing, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, Nothing, conversationType, skill, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, Nothing, conversationType, skill, language, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, Nothing, conversationType, skill, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, Nothing, conversationType, Nothing, language, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, skill, language, lower, upper)
+        Return Me.AverageIgnoredDuration(timeStamp, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, conversationType, Nothing, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, Nothing, language, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, skill, language, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, conversationType, skill, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, conversationType, skill, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, conversationType, Nothing, language, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, conversationType, Nothing, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, conversationType, skill, language, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, conversationType, skill, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, conversationType, skill, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, conversationType, Nothing, language, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, conversationType, skill, language, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, conversationType, skill, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, language, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(agent As GeneralDefinitions.Struct_Agent, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, conversationType, Nothing, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
     Public Function AverageIgnoredDuration(language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Return RealtimeAgentStatistics.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
+        Return Me.AverageIgnoredDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
     ''' <summary>
@@ -178,7 +178,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' ticks, which is 37.5 s. Ticks of 10 and 15 give 12.5, which CLng rounds to 12.
                 ' Enumerable.Average sums the ticks as Long with overflow checking, so a total
                 ' beyond Long.MaxValue raises OverflowException rather than wrapping.
-                result = New TimeSpan(CLng(conversations.Average(Function(kvp As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) kvp.Value.IgnoredDuration.Ticks)))
+                result = New TimeSpan(CLng(conversations.Average(Function(kvp As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) kvp.Value.ConversationHistogram.AverageIgnoredDuration(lower, upper).Ticks)))
             Else
                 ' Zero from an empty match is cached like any other result. The key keeps
                 ' answering zero even after matching conversations appear, until its entry is
@@ -203,108 +203,108 @@ Partial Public Class RealtimeAgentStatistics
     ''' given Nothing or Undefined in that place.
     ''' </summary>
     Public Function OnHold() As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, conversationType As ConversationType) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
+        Return Me.OnHold(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
     ''' <summary>
     ''' From here on the overloads take no time stamp and pass Nothing for it, keeping the full 0 to
     ''' Integer.MaxValue range.
     ''' </summary>
     Public Function OnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(agent As GeneralDefinitions.Struct_Agent) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(conversationType As ConversationType) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(skill As GeneralDefinitions.Struct_Skill) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function OnHold(language As GeneralDefinitions.Struct_Language) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
+        Return Me.OnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
     ''' <summary>
     ''' This is the only OnHold overload here that takes a bound. Lower stays 0 and the caller sets
     ''' upper, while every filter is left as Nothing or ConversationType.Undefined.
     ''' </summary>
     Public Function OnHold(upper As Integer) As Integer
-        Return RealtimeAgentStatistics.OnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
+        Return Me.OnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
 #End Region

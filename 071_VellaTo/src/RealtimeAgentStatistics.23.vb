@@ -481,12 +481,12 @@ Partial Public Class RealtimeAgentStatistics
             ' An empty group yields 0, and that 0 is cached like any other result. A filter that
             ' matches no conversations is therefore not looked up again on the next call.
             If conversationsInSameGroup.Count > 0 Then
-                ' The range is applied to each conversation entry through its own OnHold(lower,
+                ' The range is applied to each conversation entry through its histogram's TotalOnHold(lower,
                 ' upper), and the results are then added up. For example, entries giving 2, 0 and
                 ' 3 sum to 5. Enumerable.Sum over Integer uses checked arithmetic, so an
                 ' overflowing total throws OverflowException. In that case nothing is cached and
                 ' the exception reaches the caller.
-                rv = conversationsInSameGroup.Sum(Function(pair) pair.Value.OnHold(lower, upper))
+                rv = conversationsInSameGroup.Sum(Function(pair) pair.Value.ConversationHistogram.TotalOnHold(lower, upper))
             Else
                 rv = 0
             End If

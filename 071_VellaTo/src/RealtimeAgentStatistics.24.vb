@@ -353,9 +353,9 @@ Partial Public Class RealtimeAgentStatistics
             ' on an empty sequence. Count and Max each enumerate the sequence, so a deferred
             ' query behind getConversationResultData runs twice.
             If conversationResultData.Count > 0 Then
-                ' The largest entry Value among the matching pairs is the result; for entry
+                ' The largest per-entry maximum of the on-hold count is the result; for entry
                 ' values 40, 125 and 90 it is 125.
-                result = conversationResultData.Max(Function(p) p.Value.Value)
+                result = conversationResultData.Max(Function(p) p.Value.ConversationHistogram.MaxTotalOnHold(lower, upper))
             Else
                 ' With no matching entries the result is 0, which callers cannot tell apart
                 ' from a real maximum of 0. This 0 is cached like any other result.

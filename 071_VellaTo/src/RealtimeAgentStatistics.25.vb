@@ -21,7 +21,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' the third. The compiler picks between them from the declared type of that argument, so a
     ''' value typed as one kind of filter can never reach the other overload.
     ''' </summary>
-    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType) As Integer
         Return Me.MinOnHold(timeStamp, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill) As Integer
@@ -33,19 +33,19 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language) As Integer
         Return Me.MinOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return Me.MinOnHold(timeStamp, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, language As Struct_Language) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Integer
         Return Me.MinOnHold(timeStamp, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, language As Struct_Language) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
     Public Function MinOnHold(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Integer
@@ -55,7 +55,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' From here on, the overloads take no time slot and pass Nothing in its place. Otherwise they
     ''' repeat the filter combinations above with the same defaults.
     ''' </summary>
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function MinOnHold(agent As Struct_Agent, skill As Struct_Skill) As Integer
@@ -67,22 +67,22 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Integer
         Return Me.MinOnHold(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, language As Struct_Language) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, language As Struct_Language) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, language As Struct_Language) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
     Public Function MinOnHold(skill As Struct_Skill, language As Struct_Language) As Integer
@@ -91,7 +91,7 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(agent As Struct_Agent) As Integer
         Return Me.MinOnHold(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType) As Integer
+    Public Function MinOnHold(conversationType As ConversationType) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     Public Function MinOnHold(skill As Struct_Skill) As Integer
@@ -120,7 +120,7 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
     Public Function MinOnHold(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As Integer
@@ -129,7 +129,7 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(timeStamp As TimeStamp, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, conversationType, Nothing, Nothing, 0, upper)
     End Function
     Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As Integer
@@ -141,25 +141,25 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, conversationType, skill, Nothing, 0, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, conversationType, Nothing, language, 0, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, skill, language, 0, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
     Public Function MinOnHold(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, upper As Integer) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, Nothing, Nothing, 0, upper)
     End Function
     Public Function MinOnHold(agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As Integer
@@ -171,22 +171,22 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, ConversationType.Undefined, skill, language, 0, upper)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, skill, Nothing, 0, upper)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, Nothing, language, 0, upper)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, skill, language, 0, upper)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, skill, language, 0, upper)
     End Function
     Public Function MinOnHold(skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
@@ -195,7 +195,7 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(agent As Struct_Agent, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, upper As Integer) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
     Public Function MinOnHold(skill As Struct_Skill, upper As Integer) As Integer
@@ -227,7 +227,7 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
     Public Function MinOnHold(timeStamp As TimeStamp, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
@@ -236,7 +236,7 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(timeStamp As TimeStamp, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
     Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
@@ -252,25 +252,25 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, agent, conversationType, Nothing, language, lower, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, skill, language, lower, upper)
     End Function
-    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As GeneralDefinitions.ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
     Public Function MinOnHold(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
     Public Function MinOnHold(agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
@@ -282,26 +282,26 @@ Partial Public Class RealtimeAgentStatistics
     Public Function MinOnHold(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, skill, Nothing, lower, upper)
     End Function
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, Nothing, language, lower, upper)
     End Function
     ''' <summary>
     ''' The widest overload without a time slot. Every other filter and both bounds come from the
     ''' caller, and timeStamp is passed as Nothing.
     ''' </summary>
-    Public Function MinOnHold(agent As Struct_Agent, conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, agent, conversationType, skill, language, lower, upper)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
-    Public Function MinOnHold(conversationType As GeneralDefinitions.ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Function MinOnHold(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return Me.MinOnHold(Nothing, Nothing, conversationType, skill, language, lower, upper)
     End Function
     ''' <summary>

@@ -88,9 +88,9 @@ Partial Public Class RealtimeAgentStatistics
             ' Enumerable.Average throws InvalidOperationException on an empty sequence, so the
             ' empty case has to be handled before calling it.
             If conversationResult.Count > 0 Then
-                ' This is the mean of the awaiting-connection field over all matching entries. For
+                ' This is the mean of the per-entry average on-hold counts over all matching entries. For
                 ' example, 30, 60 and 90 give 60.0.
-                AverageOnHold = conversationResult.Average(Function(x) x.Value.AwaitingConnectionDurationSec)
+                AverageOnHold = conversationResult.Average(Function(x) x.Value.ConversationHistogram.AverageTotalOnHold(lower, upper))
             Else
                 ' When no conversations match, the result is 0. That 0 is cached like any other
                 ' value, so a caller cannot tell "no data" from a real zero average.

@@ -307,7 +307,7 @@ Partial Public Class RealtimeAgentStatistics
         ' + 450,000,000 = 750,000,000 ticks, which is a TimeSpan of 75 s. Enumerable.Sum over Long
         ' is checked, so a total above Long.MaxValue ticks throws OverflowException and nothing is
         ' cached for the key.
-        result = New TimeSpan(conversationResult.Sum(Function(x) x.Value.OnHoldDuration.Ticks))
+        result = New TimeSpan(conversationResult.Sum(Function(x) x.Value.ConversationHistogram.OnHoldDuration(lower, upper).Ticks))
       Else
         result = TimeSpan.Zero
       End If

@@ -393,7 +393,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' is kept, and which entry it came from is not recorded.
                 MaxOnHoldDuration = (From dictEntry As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)
                                                 In conversationResultData
-                                                Select dictEntry.Value.OnHoldDuration()).Max()
+                                                Select dictEntry.Value.ConversationHistogram.MaxOnHoldDuration(lower, upper)).Max()
 
             Else
 

@@ -56,7 +56,7 @@ Partial Public Class RealtimeAgentStatistics
             If respectiveData.Count > 0 Then
                 ' Each element's Value carries the hold time. For example, holds of 00:02:10,
                 ' 00:00:45 and 00:01:30 give 00:00:45.
-                result = respectiveData.Min(Function(x) x.Value.OnHoldDuration)
+                result = respectiveData.Min(Function(x) x.Value.ConversationHistogram.MinOnHoldDuration(lower, upper))
             Else
                 ' With no matching conversations the result is TimeSpan.Zero, and this zero is
                 ' cached like any other result. Callers therefore cannot tell "no data" apart from

@@ -207,7 +207,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' Example: holds of 1 s and 2 s are 10,000,000 and 20,000,000 ticks, which average
                 ' to 15,000,000 ticks, or 1.5 s. Ticks of 10,000,000 and 20,000,001 average to
                 ' 15,000,000.5, which rounds to 15,000,000.
-                AverageOnHoldDurationResult = New System.TimeSpan(CLng(Conversations.Average(Function(x) x.Value.OnHoldDuration.Ticks)))
+                AverageOnHoldDurationResult = New System.TimeSpan(CLng(Conversations.Average(Function(x) x.Value.ConversationHistogram.AverageOnHoldDuration(lower, upper).Ticks)))
             Else
                 ' No matching conversations yields Zero, and that Zero is cached like any other
                 ' result. Callers cannot tell "no conversations" apart from "every hold lasted

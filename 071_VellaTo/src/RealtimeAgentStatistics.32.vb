@@ -206,14 +206,14 @@ Partial Public Class RealtimeAgentStatistics
         ' On a hit the data is not read at all. A stored value comes back exactly as it was
         ' first computed, and nothing in this method refreshes it.
         If Not QuickPickedResults.TryGetValue(key, value) Then
-            ' The result is the sum of TimeStamp.QuickPicked taken from the Key of each
-            ' returned entry, not a count of entries. Example: three entries with QuickPicked
+            ' The result is the sum of each returned entry's quick-picked count over the bins in
+            ' lower..upper, not a count of entries. Example: three entries with QuickPicked
             ' 2, 0 and 5 give 7.
             Dim entries = getConversationResultData(key)
             ' An empty result is stored as 0. A filter that matched nothing is therefore
             ' cached too and is not looked up again on the next call.
             If entries.Count > 0 Then
-                value = entries.Sum(Function(x) x.Key.TimeStamp.QuickPicked)
+                value = entries.Sum(Function(x) x.Value.ConversationHistogram.TotalQuickPicked(lower, upper))
             Else
                 value = 0
             End If

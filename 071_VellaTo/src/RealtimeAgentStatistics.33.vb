@@ -329,7 +329,7 @@ Partial Public Class RealtimeAgentStatistics
             ' sequence, so the count has to be checked first. Example: entries with QuickPicked 3,
             ' 7 and 5 give 7.
             If conversationResultData.Count > 0 Then
-                maxQuickPickedValue = conversationResultData.Max(Function(x) x.Value.QuickPicked)
+                maxQuickPickedValue = conversationResultData.Max(Function(x) x.Value.ConversationHistogram.MaxTotalQuickPicked(lower, upper))
             Else
                 ' An empty result set gives 0, and that 0 is cached like any other value. A caller
                 ' cannot tell "no matching conversations" from "highest value is 0".

@@ -344,7 +344,7 @@ Partial Public Class RealtimeAgentStatistics
             ' Enumerable.Min over an empty sequence of non-nullable Integer values throws
             ' InvalidOperationException. The empty case has to be handled before calling it.
             If (ConversationResultData.Count > 0) Then
-                pMinQuickPicked = ConversationResultData.Min(Function(i) i.Value.ConversationResult.QuickPicked)
+                pMinQuickPicked = ConversationResultData.Min(Function(i) i.Value.ConversationHistogram.MinTotalQuickPicked(lower, upper))
             Else
                 ' An empty result gives 0, which callers cannot tell apart from a real minimum of
                 ' 0. This 0 is cached like any other value, so the empty answer is kept for the

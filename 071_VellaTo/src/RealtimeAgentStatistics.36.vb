@@ -63,7 +63,7 @@ Partial Public Class RealtimeAgentStatistics
             If (data.Count > 0) Then
                 ' Plain mean over the matching entries. For example, QuickPicked values 2, 4 and 9
                 ' give (2 + 4 + 9) / 3 = 5.0.
-                result = data.Average(Function(i) i.Value.QuickPicked)
+                result = data.Average(Function(i) i.Value.ConversationHistogram.AverageTotalQuickPicked(lower, upper))
             Else
                 ' An empty match yields 0, and that 0 is cached like any other result. Callers
                 ' cannot tell "no data" apart from a real average of zero.

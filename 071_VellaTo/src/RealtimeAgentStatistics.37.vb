@@ -154,7 +154,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' which is 75 s. The LINQ Int64 Sum is checked, so a total above
                 ' Int64.MaxValue throws OverflowException before anything is stored for the
                 ' key.
-                result = New TimeSpan(resultData.Sum(Function(resultEntry) resultEntry.Value.QuickPickedDuration.Ticks))
+                result = New TimeSpan(resultData.Sum(Function(resultEntry) resultEntry.Value.ConversationHistogram.QuickPickedDuration(lower, upper).Ticks))
             Else
                 result = TimeSpan.Zero
             End If

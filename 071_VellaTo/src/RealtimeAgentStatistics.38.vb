@@ -296,7 +296,7 @@ Partial Public Class RealtimeAgentStatistics
       If values.Count > 0 Then
         ' Takes the largest QuickPickedDuration among the matching entries. For example, entries
         ' of 00:00:04, 00:00:09 and 00:00:06 give 00:00:09.
-        result = values.Max(Function(data As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) data.Value.QuickPickedDuration)
+        result = values.Max(Function(data As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) data.Value.ConversationHistogram.MaxQuickPickedDuration(lower, upper))
       Else
         ' With no matching entry the result is TimeSpan.Zero. Callers cannot tell this apart
         ' from entries whose largest duration is zero. The zero is cached like any other result.

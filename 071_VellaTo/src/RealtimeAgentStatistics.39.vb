@@ -324,7 +324,7 @@ Partial Public Class RealtimeAgentStatistics
             ' InvalidOperationException on an empty sequence, so this count check has to come
             ' before it.
             If Data.Count > 0 Then
-                Result = Data.Min(Function(x) x.Value.PickedDuration)
+                Result = Data.Min(Function(x) x.Value.ConversationHistogram.MinQuickPickedDuration(lower, upper))
             Else
                 ' Zero is cached like any other result. A filter that matches no conversations
                 ' therefore reads the same as one whose fastest pickup took no time.

@@ -91,12 +91,12 @@ Partial Public Class RealtimeAgentStatistics
             ' to be caught before it runs.
             If averageCallData.Count > 0 Then
 
-                ' Each entry adds AgentMoveEndStamp minus AgentMoveStartStamp as a Long. CLng
-                ' rounds the Double average, and the TimeSpan constructor reads the result as
-                ' ticks of 100 ns. Differences of 3,000 and 5,000 average 4,000, which gives 0.4
-                ' ms. Differences of 3,000 and 3,001 average 3,000.5, which CLng rounds to the
-                ' even 3,000. The stamps must be in ticks for the result to be a real duration.
-                averagePickedDuration = New TimeSpan(CLng(averageCallData.Average(Function(r) CLng(CLng(r.Key.Timespan.AgentMoveEndStamp) - CLng(r.Key.Timespan.AgentMoveStartStamp)))))
+                ' Each entry gives its average quick-picked duration over the bins in lower..upper. CLng
+                ' rounds the Double average of their ticks, and the TimeSpan constructor reads the result as
+                ' ticks of 100 ns. Averages of 3,000 and 5,000 ticks give 4,000, which is 0.4
+                ' ms. Averages of 3,000 and 3,001 give 3,000.5, which CLng rounds to the
+                ' even 3,000.
+                averagePickedDuration = New TimeSpan(CLng(averageCallData.Average(Function(r) r.Value.ConversationHistogram.AverageQuickPickedDuration(lower, upper).Ticks)))
             Else
                 ' When no entries match, the result is zero. It is cached like any other result
                 ' and looks the same as a true average of zero.

@@ -529,7 +529,7 @@ Partial Public Class RealtimeAgentStatistics
 			If data.Count > 0 Then
 				' Adds up the Picked count of every entry returned for the key. For example, three
 				' entries with Picked 4, 0 and 7 give 11, which is then cached and returned.
-				result = data.Sum(Function(kvp) kvp.Value.Picked)
+				result = data.Sum(Function(kvp) kvp.Value.ConversationHistogram.TotalPicked(lower, upper))
 			Else
 				' An empty result is cached as 0 like any other count. Repeat calls for a filter
 				' combination with no matching data are then answered from the cache without

@@ -185,10 +185,10 @@ Partial Class RealtimeAgentStatistics
             ' calculate maximum
             Dim conversationResultData = getConversationResultData(key)
             If conversationResultData.Count > 0 Then
-                ' Takes the largest NConversations of any single record, with no summing
-                ' across records. For example, records holding 3, 5 and 5 conversations give
+                ' Takes the largest picked count of any single bin of any entry, with no summing
+                ' across entries. For example, bins holding 3, 5 and 5 picks give
                 ' 5, not 13, and the tie at 5 still counts once.
-                result = conversationResultData.Max(Function(x) x.Value.NConversations)
+                result = conversationResultData.Max(Function(x) x.Value.ConversationHistogram.MaxTotalPicked(lower, upper))
             Else
                 ' an empty data set would make Max() throw an invalid operation exception
                 result = 0

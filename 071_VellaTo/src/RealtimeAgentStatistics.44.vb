@@ -281,8 +281,8 @@ Partial Public Class RealtimeAgentStatistics
             ' The sequence is walked twice, once by Count and again by Min, so it must yield
             ' the same entries both times. With no matching entries the result is 0. A cached
             ' 0 therefore cannot tell "nothing matched" apart from "the lowest count was 0".
-            ' For example, entries whose MinPicked(lower, upper) give 3, 1 and 4 produce 1.
-            If data.Count > 0 Then result = data.Min(Function(value) value.Key.MinPicked(lower, upper)) Else result = 0
+            ' For example, entries whose MinTotalPicked(lower, upper) give 3, 1 and 4 produce 1.
+            If data.Count > 0 Then result = data.Min(Function(value) value.Value.ConversationHistogram.MinTotalPicked(lower, upper)) Else result = 0
             ' The lookup and this write are separate steps, not one atomic one. Two callers
             ' that miss the same key at the same time may both compute, and the later write
             ' replaces the earlier. The update delegate ignores the stored value and writes

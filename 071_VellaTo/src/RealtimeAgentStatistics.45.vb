@@ -826,7 +826,7 @@ Partial Public Class RealtimeAgentStatistics
         ' the cache to stay correct.
         Dim containerKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         ' Receives the cached value on a hit, otherwise the freshly computed average. It is
-        ' always in milliseconds.
+        ' an average count of picks.
         Dim averagePickedValue As Double
 
         ' The cache is read first so that repeated calls with the same filters skip the data
@@ -838,11 +838,11 @@ Partial Public Class RealtimeAgentStatistics
             ' Enumerable.Average throws InvalidOperationException on an empty sequence, so an
             ' empty result set is handled separately.
             If ConversationResults.Count > 0 Then
-                ' This averages one value per entry, the OldAverageSpeakingTime with allowRing
-                ' False converted to milliseconds. Each entry weighs the same regardless of
-                ' how many pickups lie behind it. Entries with 10,000 ms and 20,000 ms give
-                ' 15,000 ms.
-                averagePickedValue = ConversationResults.Average(Function(entry) entry.Value.OldAverageSpeakingTime(allowRing:=False).TotalMilliseconds)
+                ' This averages one value per entry, its average picked count over the bins in
+                ' lower..upper. Each entry weighs the same regardless of
+                ' how many pickups lie behind it. Entries averaging 10 and 20 give
+                ' 15.
+                averagePickedValue = ConversationResults.Average(Function(entry) entry.Value.ConversationHistogram.AverageTotalPicked(lower, upper))
             Else
                 ' With no matching conversations the result is 0, and that 0 is cached like a
                 ' real average. A caller cannot tell "no data" apart from a zero average.

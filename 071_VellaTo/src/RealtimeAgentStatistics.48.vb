@@ -199,7 +199,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' Each entry carries its own maximum, and the overall maximum is the largest of
                 ' these. For entries whose maxima are 00:00:12, 00:01:05 and 00:00:40 the result
                 ' is 00:01:05.
-                result = data.Max(Function(p) p.Value.MaxPickedDuration())
+                result = data.Max(Function(p) p.Value.ConversationHistogram.MaxPickedDuration(localLower, localupper))
             Else
                 result = TimeSpan.Zero
             End If

@@ -201,7 +201,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' The smallest of the per-entry minimums is also the smallest pick-up time
                 ' overall. For example, entries holding 00:00:12, 00:00:05 and 00:00:30 give
                 ' 00:00:05.
-                minPickedDurationResult = conversationStatisticsForKey.Min(Function(item) item.Value.MinPickedDuration)
+                minPickedDurationResult = conversationStatisticsForKey.Min(Function(item) item.Value.ConversationHistogram.MinPickedDuration(lower, upper))
             Else
                 ' With no matching statistics, the result is zero and is cached like any other
                 ' value. Callers cannot tell "no data" from a real zero minimum.

@@ -8,13 +8,6 @@ Partial Public Class RealtimeAgentStatistics
 
 #Region "Number of connected conversations"
 
-    ''' <summary>
-    ''' Cache of Connected results, one entry per distinct RealtimeAgentConversationStatisticsKey.
-    ''' Connected reads it with TryGetValue and writes it with AddOrUpdate, so several threads may
-    ''' query at once without a lock of their own. Connected dereferences it without a check, so it
-    ''' must be assigned before the first call.
-    ''' </summary>
-    Private ConnectedResults As ConcurrentDictionary(Of RealtimeAgentConversationStatisticsKey, Integer)
 
 #End Region
 
@@ -229,7 +222,7 @@ Partial Public Class RealtimeAgentStatistics
             If conversationResultData.Count > 0 Then
                 ' Adds up the Connected value of every returned entry; entries holding 2, 0 and 3
                 ' give 5.
-                Result = conversationResultData.Sum(Function(a) a.Value.Connected)
+                Result = conversationResultData.Sum(Function(a) a.Value.ConversationHistogram.TotalConnected(lower, upper))
             Else
                 Result = 0
             End If

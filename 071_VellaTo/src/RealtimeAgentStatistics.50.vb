@@ -286,7 +286,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' checked Int64, so a sum past Int64.MaxValue raises OverflowException. CLng
                 ' rounds to the nearest tick, with ties going to the even value. Ticks 10 and 15
                 ' average 12.5, which gives 12; ticks 13 and 14 average 13.5, which gives 14.
-                Result = New TimeSpan(CLng(data.Average(Function(kvp) kvp.Value.PickedDuration.Ticks)))
+                Result = New TimeSpan(CLng(data.Average(Function(kvp) kvp.Value.ConversationHistogram.AveragePickedDuration(lower, upper).Ticks)))
             Else
                 ' No matching entries give zero rather than an error. This zero is cached like any
                 ' other result, so the key keeps returning zero even if matching entries appear

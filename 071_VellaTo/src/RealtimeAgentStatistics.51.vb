@@ -392,9 +392,9 @@ Partial Public Class RealtimeAgentStatistics
             If resultData.Count > 0 Then
                 ' Enumerable.Sum over Integer uses checked arithmetic. If the counts add up past
                 ' Integer.MaxValue (2,147,483,647), it throws OverflowException and nothing is
-                ' cached for this key. Each x is a pair whose Value is handed to
-                ' getPresentedFromData. For example, entries giving 3, 0 and 5 yield 8.
-                Resultvalue = resultData.Sum(Function(x) thisStruct.getPresentedFromData(x.Value))
+                ' cached for this key. Each x is a pair whose Value's histogram gives its presented
+                ' count for lower..upper. For example, entries giving 3, 0 and 5 yield 8.
+                Resultvalue = resultData.Sum(Function(x) x.Value.ConversationHistogram.TotalPresented(lower, upper))
             Else
                 Resultvalue = 0
             End If

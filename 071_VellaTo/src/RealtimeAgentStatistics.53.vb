@@ -61,9 +61,9 @@ Partial Public Class RealtimeAgentStatistics
             ' The Count check keeps Max from running on an empty sequence, which throws when the
             ' selected value is a non-nullable type.
             If tResultData.Count > 0 Then
-                ' This is the largest single MaxPresentedSum among the returned entries, not a
+                ' This is the largest single per-entry maximum among the returned entries, not a
                 ' total across them. For example, entries with 3, 7 and 5 give 7.
-                tMax = Aggregate tempConversationResultData In tResultData Into Max(tempConversationResultData.Value.MaxPresentedSum)
+                tMax = Aggregate tempConversationResultData In tResultData Into Max(tempConversationResultData.Value.ConversationHistogram.MaxTotalPresented(tTempLower, tTempUpper))
             Else
                 ' An empty result gives 0. That 0 is cached like any other value, so later calls
                 ' for the same key also get 0 while the entry stays.

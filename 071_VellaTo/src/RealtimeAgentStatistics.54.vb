@@ -125,7 +125,7 @@ Partial Public Class RealtimeAgentStatistics
             If conversationResultData.Count > 0 Then
                 ' Takes the lowest MinPresented across the matching entries. For entries with
                 ' MinPresented 3, 1 and 4 the result is 1.
-                result = conversationResultData.Min(Function(keypair As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) keypair.Value.MinPresented)
+                result = conversationResultData.Min(Function(keypair As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) keypair.Value.ConversationHistogram.MinTotalPresented(lower, upper))
             Else
                 ' When nothing matches, the result is 0. It is cached like any other result and
                 ' cannot be told apart from a genuine minimum of 0.

@@ -580,9 +580,9 @@ Partial Public Class RealtimeAgentStatistics
       If ConversationResult.Count > 0 Then
         ' Average over an empty sequence throws InvalidOperationException, which is why the count
         ' is checked first. Count and Average each enumerate the sequence, so a deferred query is
-        ' evaluated twice. TotalSeconds keeps fractions: presented durations of 30 s, 45 s and
-        ' 61.5 s give (30 + 45 + 61.5) / 3 = 45.5.
-        Result = ConversationResult.Average(Function(x) x.Value.PresentedDuration.TotalSeconds)
+        ' evaluated twice. Each entry gives its average presented count over the bins in
+        ' lower..upper: averages of 30, 45 and 61.5 give (30 + 45 + 61.5) / 3 = 45.5.
+        Result = ConversationResult.Average(Function(x) x.Value.ConversationHistogram.AverageTotalPresented(lower, upper))
       Else
         ' With no matching conversations the result is 0. That 0 is cached like any other value,
         ' so callers cannot tell "no data" from an average of zero. Once a key is in the cache,

@@ -717,7 +717,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' to 1,200,000,000 ticks, which is 00:02:00. LINQ Sum over Long uses checked
                 ' arithmetic. A total above Long.MaxValue ticks therefore throws OverflowException
                 ' instead of wrapping round, and no value is cached for that key.
-                res = New TimeSpan(data.Sum(Function(x) x.Value.PresentedDuration.Ticks))
+                res = New TimeSpan(data.Sum(Function(x) x.Value.ConversationHistogram.PresentedDuration(lower, upper).Ticks))
             Else
                 ' Summing an empty sequence would also give 0 ticks, so both branches agree when
                 ' nothing matches.

@@ -370,7 +370,7 @@ Partial Public Class RealtimeAgentStatistics
             If CVResults.Count > 0 Then
                 ' Only PresentedDuration of each matching entry's value is compared; the key half
                 ' of each pair plays no part.
-                Res = CVResults.Max(Function(Entry) Entry.Value.PresentedDuration)
+                Res = CVResults.Max(Function(Entry) Entry.Value.ConversationHistogram.MaxPresentedDuration(lower, upper))
             Else
                 Res = TimeSpan.Zero
             End If

@@ -78,7 +78,7 @@ Partial Public Class RealtimeAgentStatistics
             If (resultData.Count > 0) Then
                 ' The smallest PresentedDuration among the matching entries wins. For example,
                 ' entries of 12 s, 4 s and 30 s give 4 s.
-                result = resultData.Min(Function(e) e.Value.PresentedDuration())
+                result = resultData.Min(Function(e) e.Value.ConversationHistogram.MinPresentedDuration(lower, upper))
             Else
                 ' No matching entries is reported as TimeSpan.Zero, and that value is cached like
                 ' any other. A caller cannot tell an empty result apart from a real zero-length

@@ -289,7 +289,7 @@ Partial Public Class RealtimeAgentStatistics
             If filteredStatistics.Count > 0 Then
                 ' For example, three matching entries with 2, 5 and 3 connected conversations
                 ' give 5.
-                result = filteredStatistics.Max(Function(x) x.Value.NumberOfConnectedConversation)
+                result = filteredStatistics.Max(Function(x) x.Value.ConversationHistogram.MaxTotalConnected(lower, upper))
 
             Else
                 ' An empty filter result is stored and returned as 0. That is the same value

@@ -185,7 +185,7 @@ Partial Public Class RealtimeAgentStatistics
                     ' conversations and the second covers one. Average works on Long ticks and
                     ' returns a Double, and CLng rounds halves to even, so 10 and 11 ticks
                     ' average 10.5 and become 10 ticks (one tick is 100 ns).
-                    average = New TimeSpan(CLng(details.Average(Function(x) x.Value.AveragePresentedDuration(lower, upper).Ticks)))
+                    average = New TimeSpan(CLng(details.Average(Function(x) x.Value.ConversationHistogram.AveragePresentedDuration(lower, upper).Ticks)))
 
                 Else
 

@@ -337,7 +337,7 @@ Partial Public Class RealtimeAgentStatistics
         ' a miss TryGetValue leaves result at 0 until it is computed below.
         If Not PushedResults.TryGetValue(agentConversationStatisticsKey, result) Then
 
-            ' Value.PushedResults(lower, upper) on each selected item is that item's count for the
+            ' Value.ConversationHistogram.TotalPushed(lower, upper) on each selected item is that item's count for the
             ' same bounds that went into the key, not this class's cache.
             With getConversationResultData(agentConversationStatisticsKey)
 
@@ -347,7 +347,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' other count, so the key keeps returning 0 for as long as its entry stays in
                 ' PushedResults.
                 If count > 0 Then
-                    result = .Sum(Function(CompleteResult) CompleteResult.Value.PushedResults(lower, upper))
+                    result = .Sum(Function(CompleteResult) CompleteResult.Value.ConversationHistogram.TotalPushed(lower, upper))
                 Else
                     result = Nothing
                 End If

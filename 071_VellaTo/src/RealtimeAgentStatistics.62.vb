@@ -285,10 +285,10 @@ Partial Public Class RealtimeAgentStatistics
             ' Enumerable.Max on an empty Integer sequence throws InvalidOperationException, so the
             ' empty case has to be caught here.
             If oStatSet.Count > 0 Then
-                ' Each entry is reduced to one number by the MaxPushed overload for its
-                ' Conversations, and the largest of those is the result. For example, entries
+                ' Each entry is reduced to one number, the largest pushed count of its histogram
+                ' bins in lower..upper, and the largest of those is the result. For example, entries
                 ' giving 3, 7 and 5 return 7.
-                oRes = oStatSet.Max(Function(s) MaxPushed(s.Value.Conversations))
+                oRes = oStatSet.Max(Function(s) s.Value.ConversationHistogram.MaxTotalPushed(lower, upper))
             Else
                 ' No matching entries gives 0, and that 0 is cached like any other result. It is
                 ' returned for this key from then on unless the entry is removed elsewhere.

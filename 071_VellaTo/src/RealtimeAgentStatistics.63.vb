@@ -287,9 +287,9 @@ Partial Public Class RealtimeAgentStatistics
             ' result set must not reach it. Returning 0 means a caller cannot tell "no matching
             ' conversations" apart from "minimum of zero pushed documents".
             If conversationResultData.Count > 0 Then
-                ' The minimum is taken over each entry's PushedDocuments value. Example: pushed
+                ' The minimum is taken over each entry's smallest pushed count. Example: pushed
                 ' counts 4, 2 and 7 give 2.
-                result = conversationResultData.Min(Function(x) x.Value.PushedDocuments.Value)
+                result = conversationResultData.Min(Function(x) x.Value.ConversationHistogram.MinTotalPushed(lower, upper))
             Else
                 result = 0
             End If
@@ -309,26 +309,26 @@ Partial Public Class RealtimeAgentStatistics
     ''' This overload applies no filter. It uses the same defaults as the MinPushed shortcuts:
     ''' Nothing, ConversationType.Undefined, 0 and Integer.MaxValue.
     ''' </summary>
-    Public Function AveragePushed() As Double
+    Public Overloads Function AveragePushed() As Double
         Return AveragePushed(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     ''' <summary>
     ''' Shortcuts filtered by time stamp, each with at most one further filter. They use the same 0
     ''' to Integer.MaxValue range as the overload above.
     ''' </summary>
-    Public Function AveragePushed(timeStamp As TimeStamp) As Double
+    Public Overloads Function AveragePushed(timeStamp As TimeStamp) As Double
         Return AveragePushed(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AveragePushed(timeStamp As TimeStamp, agent As Struct_Agent) As Double
+    Public Overloads Function AveragePushed(timeStamp As TimeStamp, agent As Struct_Agent) As Double
         Return AveragePushed(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AveragePushed(timeStamp As TimeStamp, conversationType As ConversationType) As Double
+    Public Overloads Function AveragePushed(timeStamp As TimeStamp, conversationType As ConversationType) As Double
         Return AveragePushed(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AveragePushed(timeStamp As TimeStamp, skill As Struct_Skill) As Double
+    Public Overloads Function AveragePushed(timeStamp As TimeStamp, skill As Struct_Skill) As Double
         Return AveragePushed(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AveragePushed(timeStamp As TimeStamp, language As Struct_Language) As Double
+    Public Overloads Function AveragePushed(timeStamp As TimeStamp, language As Struct_Language) As Double
         Return AveragePushed(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 #End Region

@@ -7,13 +7,13 @@ Partial Public Class RealtimeAgentStatistics
     ''' none of them fills in a default range. Each passes Nothing, or ConversationType.Undefined,
     ''' for the criteria it does not take.
     ''' </summary>
-    Function AveragePushed(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Overloads Function AveragePushed(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return AveragePushed(Nothing, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
-    Function AveragePushed(skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Overloads Function AveragePushed(skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return AveragePushed(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
-    Function AveragePushed(language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Overloads Function AveragePushed(language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return AveragePushed(Nothing, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
     ''' <summary>
@@ -21,7 +21,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' seconds over the entries getConversationResultData yields for the key, or 0 when it yields
     ''' none. The parameter named ConversationType hides the type name inside this method.
     ''' </summary>
-    Function AveragePushed(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Overloads Function AveragePushed(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         ' The key holds every filter and both range bounds. Calls that differ only in lower or
         ' upper, such as (0, 60) and (0, 120), get separate cache entries and are computed
         ' separately.
@@ -37,10 +37,10 @@ Partial Public Class RealtimeAgentStatistics
             ' empty case must be caught here. Removing this check turns "no matching entries" into
             ' an exception instead of 0.
             If toConsider.Count > 0 Then
-                ' Result is in seconds as a Double, not a TimeSpan. upper is passed into Duration
-                ' as well as into the key. Example: two matching entries of 30 s and 90 s give
+                ' Each entry gives its average pushed count over the bins in lower..upper, and the
+                ' entries count equally. Example: two matching entries averaging 30 and 90 give
                 ' 60.0.
-                average = toConsider.Average(Function(cr) cr.Value.Duration(upper).TotalSeconds)
+                average = toConsider.Average(Function(cr) cr.Value.ConversationHistogram.AverageTotalPushed(lower, upper))
             Else
                 ' This zero is stored in the cache below like any computed average.
                 average = 0

@@ -158,7 +158,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' 1,200,000,000 + 300,000,000 = 1,500,000,000 ticks, which is 2:30. Enumerable.Sum
                 ' over Long is checked arithmetic. A total beyond Long.MaxValue ticks throws
                 ' OverflowException, and nothing is cached for the key.
-                result = New TimeSpan(data.Sum(Function(entry) entry.Value.PushedDuration(lower, upper).Ticks))
+                result = New TimeSpan(data.Sum(Function(entry) entry.Value.ConversationHistogram.PushedDuration(lower, upper).Ticks))
             Else
                 ' No matching entries gives a zero duration, and that zero is cached like any
                 ' other result, so an empty selection is not looked up again.

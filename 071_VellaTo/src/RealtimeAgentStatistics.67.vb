@@ -153,7 +153,7 @@ Partial Public Class RealtimeAgentStatistics
             If conversations.Count > 0 Then
                 ' Only the PushedDuration of each entry's Value is compared. For pushed durations
                 ' of 00:01:30, 00:04:10 and 00:00:45 the result is 00:04:10.
-                durationResult = conversations.Max(Function(conversation) conversation.Value.PushedDuration)
+                durationResult = conversations.Max(Function(conversation) conversation.Value.ConversationHistogram.MaxPushedDuration(lower, upper))
             Else
                 ' An empty selection reports TimeSpan.Zero and is cached like any other result.
                 ' Callers cannot tell it apart from a selection whose longest pushed duration

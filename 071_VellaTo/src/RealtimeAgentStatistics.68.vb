@@ -283,9 +283,9 @@ Partial Public Class RealtimeAgentStatistics
             ' Min on an empty sequence of TimeSpan throws InvalidOperationException, so the empty
             ' case must be handled before Min is called.
             If conversationResultData.Count > 0 Then
-                ' The shortest PushedDurationRaw across the selected pairs. For example, values of
+                ' The shortest pushed duration across the selected pairs. For example, values of
                 ' 00:00:12, 00:00:05 and 00:00:30 give 00:00:05.
-                MinPushedDuration = conversationResultData.Min(Function(pair) pair.Value.PushedDurationRaw)
+                MinPushedDuration = conversationResultData.Min(Function(pair) pair.Value.ConversationHistogram.MinPushedDuration(lower, upper))
             Else
                 ' An empty selection gives TimeSpan.Zero. Callers cannot tell this apart from a
                 ' real minimum of zero. The zero is also cached, so the key keeps returning it on

@@ -419,9 +419,9 @@ Partial Public Class RealtimeAgentStatistics
             ' the check and the minimum can disagree.
             If resultData.Count > 0 Then
                 ' This takes the smallest of the per-entry minima. For example, entries whose
-                ' MinConnected values are 45, 30 and 60 give 30. Only Value.MinConnected is read;
+                ' MinTotalConnected values are 45, 30 and 60 give 30. Only the entry's histogram is read;
                 ' the key half of each pair plays no part here.
-                result = resultData.Min(Function(x) x.Value.MinConnected)
+                result = resultData.Min(Function(x) x.Value.ConversationHistogram.MinTotalConnected(lower, upper))
             Else
                 ' No matching entries gives 0, and that 0 is cached like any other result. A
                 ' caller cannot tell "no conversations matched" apart from a real minimum of 0.
@@ -446,7 +446,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' these shorter forms touch MinConnectedResults; they only forward to the seven-argument
     ''' AverageConnected.
     ''' </summary>
-    Public Function AverageConnected() As Double
+    Public Overloads Function AverageConnected() As Double
         Return AverageConnected(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
@@ -455,89 +455,89 @@ Partial Public Class RealtimeAgentStatistics
     ''' filters are passed in the same order as everywhere else, with Nothing or Undefined for each
     ''' one left out.
     ''' </summary>
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp) As Double
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp) As Double
         Return AverageConnected(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal agent As GeneralDefinitions.Struct_Agent) As Double
         Return AverageConnected(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal conversationType As ConversationType) As Double
         Return AverageConnected(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageConnected(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal conversationType As ConversationType) As Double
         Return AverageConnected(timeStamp, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageConnected(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal skill As GeneralDefinitions.Struct_Skill,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(timeStamp, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal conversationType As ConversationType,
                                      ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageConnected(timeStamp, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal conversationType As ConversationType,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(timeStamp, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal conversationType As ConversationType,
                                      ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageConnected(timeStamp, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal conversationType As ConversationType,
                                      ByVal skill As GeneralDefinitions.Struct_Skill,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(timeStamp, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal conversationType As ConversationType,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(timeStamp, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal skill As GeneralDefinitions.Struct_Skill,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
@@ -547,80 +547,80 @@ Partial Public Class RealtimeAgentStatistics
     ''' These forms take no timeStamp, so Nothing is passed for it, and the range stays at 0 to
     ''' Integer.MaxValue.
     ''' </summary>
-    Public Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
+    Public Overloads Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal conversationType As ConversationType) As Double
         Return AverageConnected(Nothing, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
+    Public Overloads Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageConnected(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
+    Public Overloads Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
+    Public Overloads Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal skill As GeneralDefinitions.Struct_Skill,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
+    Public Overloads Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal conversationType As ConversationType,
                                      ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageConnected(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
+    Public Overloads Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal conversationType As ConversationType,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
+    Public Overloads Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent,
                                      ByVal conversationType As ConversationType,
                                      ByVal skill As GeneralDefinitions.Struct_Skill,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal conversationType As ConversationType,
+    Public Overloads Function AverageConnected(ByVal conversationType As ConversationType,
                                      ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageConnected(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal conversationType As ConversationType,
+    Public Overloads Function AverageConnected(ByVal conversationType As ConversationType,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal conversationType As ConversationType,
+    Public Overloads Function AverageConnected(ByVal conversationType As ConversationType,
                                      ByVal skill As GeneralDefinitions.Struct_Skill,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal skill As GeneralDefinitions.Struct_Skill,
+    Public Overloads Function AverageConnected(ByVal skill As GeneralDefinitions.Struct_Skill,
                                      ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent) As Double
+    Public Overloads Function AverageConnected(ByVal agent As GeneralDefinitions.Struct_Agent) As Double
         Return AverageConnected(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal conversationType As ConversationType) As Double
+    Public Overloads Function AverageConnected(ByVal conversationType As ConversationType) As Double
         Return AverageConnected(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageConnected(ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return AverageConnected(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageConnected(ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageConnected(ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return AverageConnected(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
@@ -629,7 +629,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' upper bound, while a ConversationType argument binds to the conversationType-only form
     ''' above. A number meant as a conversation type would therefore be read as a bound here.
     ''' </summary>
-    Public Function AverageConnected(ByVal upper As Integer) As Double
+    Public Overloads Function AverageConnected(ByVal upper As Integer) As Double
         Return AverageConnected(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
@@ -638,7 +638,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' the shorter forms take a lower bound, so a non-zero lower has to go through the
     ''' seven-argument form.
     ''' </summary>
-    Public Function AverageConnected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(ByVal timeStamp As TimeStamp,
                                      ByVal upper As Integer) As Double
         Return AverageConnected(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function

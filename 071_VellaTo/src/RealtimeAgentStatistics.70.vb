@@ -31,7 +31,7 @@ Partial Public Class RealtimeAgentStatistics
         ' the key stays in the dictionary.
         If AveragePushedDurationResults.TryGetValue(key, result) = False Then
             ' The key supplies the filters for the source entries. The range is also applied to
-            ' each entry through getQuickPickEntry below.
+            ' each entry's histogram below.
             souceData = getConversationResultData(key)
             ' Enumerable.Average throws InvalidOperationException on an empty sequence, so the
             ' count has to be checked first. Count can enumerate the query once, and Average then
@@ -41,9 +41,8 @@ Partial Public Class RealtimeAgentStatistics
                 ' TimeSpan. For example, pushes of 1 s and 2 s are 10,000,000 and 20,000,000
                 ' ticks, which average to 15,000,000 ticks, or 1.5 s. Every entry in the source
                 ' counts, so an entry whose PushedDuration is zero lowers the average rather than
-                ' being skipped. getQuickPickEntry must return an object for every entry, because
-                ' PushedDuration is read from it without a check for Nothing.
-                result = New TimeSpan(souceData.Average(Function(x) x.Value.getQuickPickEntry(lower, upper).PushedDuration.Ticks))
+                ' being skipped.
+                result = New TimeSpan(souceData.Average(Function(x) x.Value.ConversationHistogram.AveragePushedDuration(lower, upper).Ticks))
             Else
                 ' When no entries match, the result is zero, and that zero is cached below like a
                 ' real average. Later calls with the same key return zero without reading the data

@@ -350,7 +350,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' This is the maximum of the per-entry maxima, all computed with the same
                 ' bounds. Example: entries returning 3, 7 and 5 give 7.
                 maxInt = values.Max(Function(x)
-                                        Return x.Value.MaxUniqueQuickPicked(
+                                        Return x.Value.ConversationHistogram.MaxUniqueQuickPicked(
                                                                    lower,
                                                                    upper)
                                     End Function

@@ -909,7 +909,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' Each entry's Value is asked for its UniqueQuickPicked count within lower..upper,
                 ' and the smallest is kept. For example, entries giving 4, 2 and 7 yield 2. If two
                 ' entries share the smallest count, either gives the same result.
-                Result = ConversationResultData.Min(Function(y) y.Value.UniqueQuickPicked(lower, upper))
+                Result = ConversationResultData.Min(Function(y) y.Value.ConversationHistogram.MinUniqueQuickPicked(lower, upper))
             Else
                 ' A 0 from this branch means no matching conversation data was found. A caller
                 ' cannot tell it apart from a real minimum of 0, and it is cached like any other

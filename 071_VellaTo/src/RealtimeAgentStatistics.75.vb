@@ -50,11 +50,10 @@ Partial Public Class RealtimeAgentStatistics
             ' Enumerable.Average throws InvalidOperationException on an empty sequence, and this
             ' guard is what stops a filter with no matching conversations from failing.
             If data.Count > 0 Then
-                ' Each conversation contributes the number of distinct values in its QuickPicks,
-                ' so reusing the same answer within one conversation counts once. For example,
-                ' three conversations with quick-pick values {A, A, B}, {C} and {} give 2, 1 and
-                ' 0, and the average is 1.0. The integer counts are averaged as a Double.
-                returnValue = data.Average(Function(item) item.Value.conversationScript.QuickPicks.Values.Distinct.Count)
+                ' Each entry gives its average unique quick-picked count over the bins in
+                ' lower..upper, and the entries count equally. For example, three entries
+                ' averaging 2, 1 and 0 give 1.0.
+                returnValue = data.Average(Function(item) item.Value.ConversationHistogram.AverageUniqueQuickPicked(lower, upper))
             Else
                 ' When no conversations match, the result is 0, and that 0 is cached like any real
                 ' result. Callers therefore cannot tell "no data" apart from "no quick picks

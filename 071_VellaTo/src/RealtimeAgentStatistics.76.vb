@@ -111,7 +111,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' and 2 give 5. Enumerable.Sum over Integer uses checked addition, so a total
                 ' beyond Integer.MaxValue throws OverflowException instead of wrapping, and
                 ' nothing is cached for that key.
-                value = resultData.Sum(Function(o) o.Value.PushedByAgent(lower, upper))
+                value = resultData.Sum(Function(o) o.Value.ConversationHistogram.UniquePushed(lower, upper))
             Else
                 value = 0
             End If

@@ -358,7 +358,7 @@ Partial Public Class RealtimeAgentStatistics
             ' the empty case is handled separately.
             If data.Count > 0 Then
                 'save result
-                maxPushed = data.Max(Function(a) a.Key.TimeStamp.Seconds)
+                maxPushed = data.Max(Function(a) a.Value.ConversationHistogram.MaxUniquePushed(nestedlowerbound, nesteduperbound))
             Else
                 ' With no data the result is 0, and that 0 is cached like any other result. A
                 ' later call with the same key returns 0 without querying again.

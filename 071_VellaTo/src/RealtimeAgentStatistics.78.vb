@@ -251,7 +251,7 @@ Partial Public Class RealtimeAgentStatistics
             ' Only UniquePushed of each entry's Value is compared. The entry keys play no part in
             ' the minimum.
             result = data.Min(Function(x)
-                                  Return x.Value.UniquePushed
+                                  Return x.Value.ConversationHistogram.MinUniquePushed(zLower, zUpper)
                               End Function)
         Else
             ' Zero therefore means either "no matching data" or "the smallest value really is 0".
@@ -280,7 +280,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' Integer.MaxValue. To average within a range, call the seven-argument AverageUniquePushed
     ''' directly, because no overload here takes lower or upper.
     ''' </summary>
-    Public Function AverageUniquePushed() As Double
+    Public Overloads Function AverageUniquePushed() As Double
         Return AverageUniquePushed(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
@@ -288,107 +288,107 @@ Partial Public Class RealtimeAgentStatistics
     ''' Time slot only; agent, skill and language go in as Nothing, and the conversation type as
     ''' Undefined.
     ''' </summary>
-    Public Function AverageUniquePushed(timeStamp As TimeStamp) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp) As Double
         Return AverageUniquePushed(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent) As Double
         Return AverageUniquePushed(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, conversationType As ConversationType) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, conversationType As ConversationType) As Double
         Return AverageUniquePushed(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, skill As Struct_Skill) As Double
         Return AverageUniquePushed(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, language As Struct_Language) As Double
         Return AverageUniquePushed(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType) As Double
         Return AverageUniquePushed(timeStamp, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill) As Double
         Return AverageUniquePushed(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Double
         Return AverageUniquePushed(timeStamp, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language) As Double
         Return AverageUniquePushed(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Double
         Return AverageUniquePushed(timeStamp, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Double
         Return AverageUniquePushed(timeStamp, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Double
         Return AverageUniquePushed(timeStamp, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
         Return AverageUniquePushed(timeStamp, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Double
         Return AverageUniquePushed(timeStamp, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Double
         Return AverageUniquePushed(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(agent As Struct_Agent, conversationType As ConversationType) As Double
+    Public Overloads Function AverageUniquePushed(agent As Struct_Agent, conversationType As ConversationType) As Double
         Return AverageUniquePushed(Nothing, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(agent As Struct_Agent, skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniquePushed(agent As Struct_Agent, skill As Struct_Skill) As Double
         Return AverageUniquePushed(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(agent As Struct_Agent, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(agent As Struct_Agent, language As Struct_Language) As Double
         Return AverageUniquePushed(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As Double
         Return AverageUniquePushed(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniquePushed(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As Double
         Return AverageUniquePushed(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As Double
         Return AverageUniquePushed(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
         Return AverageUniquePushed(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(conversationType As ConversationType, skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniquePushed(conversationType As ConversationType, skill As Struct_Skill) As Double
         Return AverageUniquePushed(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(conversationType As ConversationType, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(conversationType As ConversationType, language As Struct_Language) As Double
         Return AverageUniquePushed(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
         Return AverageUniquePushed(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageUniquePushed(skill As Struct_Skill, language As Struct_Language) As Double
         Return AverageUniquePushed(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -396,11 +396,11 @@ Partial Public Class RealtimeAgentStatistics
     ''' The single-filter averages by agent or by conversation type apply no time slot. The time
     ''' slot is passed as Nothing, not the current slot.
     ''' </summary>
-    Public Function AverageUniquePushed(agent As Struct_Agent) As Double
+    Public Overloads Function AverageUniquePushed(agent As Struct_Agent) As Double
         Return AverageUniquePushed(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniquePushed(conversationType As ConversationType) As Double
+    Public Overloads Function AverageUniquePushed(conversationType As ConversationType) As Double
         Return AverageUniquePushed(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 

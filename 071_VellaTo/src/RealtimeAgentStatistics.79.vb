@@ -236,8 +236,8 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' This is the overload that every AverageUniquePushed overload above forwards to. If a value
     ''' is cached for this filter set, that value is returned. Otherwise the method averages
-    ''' History.AverageUniquePushed over the matching entries, stores the result and returns it. The
-    ''' method does not check lower against upper; both values go into the key and to History
+    ''' AverageUniquePushed of each matching entry's histogram, stores the result and returns it. The
+    ''' method does not check lower against upper; both values go into the key and to the histogram
     ''' unchanged.
     ''' </summary>
     Public Overloads Function AverageUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
@@ -258,11 +258,11 @@ Partial Public Class RealtimeAgentStatistics
             ' same value a real average of zero gives, so a caller cannot tell the two apart. The
             ' 0 is also cached like any other result.
             If ConversationResult.Count > 0 Then
-                ' Each entry contributes one value from History.AverageUniquePushed, using the
+                ' Each entry contributes its histogram's AverageUniquePushed, using the
                 ' same lower and upper that went into the key. The mean is unweighted, so entries
                 ' that yield 2, 4 and 9 give (2 + 4 + 9) / 3 = 5, whatever the size of each entry.
                 result = ConversationResult.Average(Function(x As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
-                                                        Return History.AverageUniquePushed(x.Key, x.Value, lower, upper)
+                                                        Return x.Value.ConversationHistogram.AverageUniquePushed(lower, upper)
                                                     End Function)
             Else
                 result = 0

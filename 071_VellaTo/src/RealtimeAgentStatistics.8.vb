@@ -305,9 +305,9 @@ Partial Public Class RealtimeAgentStatistics
             ' empty case has to be handled before calling it. Count and Average each enumerate
             ' resultData.
             If resultData.Count > 0 Then
-                ' Example: connected times of 1000, 2000 and 4500 ms give 2500.0. The value
-                ' stays in milliseconds and is not converted to a TimeSpan here.
-                averageDuration = resultData.Average(Function(kvp) kvp.Value.ConnectedMilliseconds)
+                ' Each entry gives its average connected count over the bins in lower..upper, and
+                ' these are averaged with equal weight. Example: 1, 2 and 4.5 give 2.5.
+                averageDuration = resultData.Average(Function(kvp) kvp.Value.ConversationHistogram.AverageTotalConnected(lower, upper))
             Else
                 ' A filter with no matching conversations gives 0.0. That result is cached
                 ' like any other, so it cannot be told apart from a real average of zero.

@@ -511,7 +511,7 @@ Partial Class RealtimeAgentStatistics
 				' no check across entries for repeats. For example, three entries whose counts are
 				' 3, 0 and 5 give 8. LINQ's Integer Sum is checked, so a total above
 				' Integer.MaxValue throws OverflowException and nothing is cached for the key.
-				resultData = conversationResults.Sum(Function(x) x.Value.UniquePicked.Count)
+				resultData = conversationResults.Sum(Function(x) x.Value.ConversationHistogram.UniquePicked(LowerBound, UpperBound))
 			Else
 				' An empty result is stored as 0 like any other result. A combination with no data
 				' is therefore answered from the cache on the next call instead of being queried

@@ -133,7 +133,7 @@ Partial Public Class RealtimeAgentStatistics
 
         ' Only a miss reads conversation data. Once a key is stored, later calls with an equal key
         ' return the stored number without reading again, so in this method a stored maximum does
-        ' not follow later changes to the data. Example: if pr gives 3, 7 and 5 for three items, 7
+        ' not follow later changes to the data. Example: if the entries give 3, 7 and 5, 7
         ' is returned and cached, and the next identical query returns 7 straight from the
         ' dictionary.
         If Not Me.MaxUniquePickedResults.TryGetValue(key, result) Then
@@ -146,8 +146,8 @@ Partial Public Class RealtimeAgentStatistics
             ' therefore mean either no matching data or a real maximum of 0, and both are cached
             ' the same way.
             If resultData.Count > 0 Then
-                ' Max applies pr to each item and keeps the largest Integer it returns.
-                result = resultData.Max(AddressOf pr)
+                ' Max asks each entry's histogram for its largest unique picked count and keeps the largest.
+                result = resultData.Max(Function(x) x.Value.ConversationHistogram.MaxUniquePicked(lower, upper))
             Else
                 result = 0
             End If

@@ -128,12 +128,12 @@ Partial Public Class RealtimeAgentStatistics
 			' values, so an empty result has to be handled here. It yields 0, and that 0 is cached
 			' like any other minimum.
 			If result.Count > 0 Then
-				' Takes the smallest UniquePickedCalls over all matching entries; for example 4, 2
+				' Takes the smallest unique picked count over all matching entries; for example 4, 2
 				' and 9 give 2. CInt throws OverflowException if a value falls outside the Integer
 				' range, and the exception leaves the method before AddOrUpdate, so nothing is
 				' cached for this key.
 				minValue = result.Min(Function(e As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
-						  Return CInt(e.Value.UniquePickedCalls)
+						  Return CInt(e.Value.ConversationHistogram.MinUniquePicked(lower, upper))
 					  End Function)
 			Else
 				minValue = 0

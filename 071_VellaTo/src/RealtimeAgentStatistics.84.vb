@@ -327,10 +327,10 @@ Partial Public Class RealtimeAgentStatistics
             ' empty case is handled first. An empty match set therefore reads as 0 and is cached
             ' like any other result. Callers cannot tell it apart from a real average of zero.
             If pickedResults.Count > 0 Then
-                ' This is the mean of UniquePickedAmount over all matching entries. For example,
+                ' This is the mean of the per-entry average unique picked counts. For example,
                 ' 2, 3 and 7 give 12 / 3 = 4.0, and 1 and 2 give 1.5, because the result is a
                 ' Double and not a truncated whole number.
-                AverageUniquePickedResult = pickedResults.Average(Function(x) x.Value.UniquePickedAmount)
+                AverageUniquePickedResult = pickedResults.Average(Function(x) x.Value.ConversationHistogram.AverageUniquePicked(lower, upper))
             Else
                 ' 0 is also what gets cached here, so a later call with the same filters still
                 ' returns 0 even if matching entries appear afterwards.

@@ -219,9 +219,9 @@ Partial Public Class RealtimeAgentStatistics
             ' Empty data yields 0, and that 0 is cached like any other count. An empty filter
             ' combination is therefore not queried again by this method.
             If resultData.Count > 0 Then
-                ' The count is the sum of TotalQueued over the returned entries. For example,
+                ' The count is the sum of the unique connected counts of the returned entries. For example,
                 ' entries holding 2, 0 and 5 give 7.
-                result = resultData.Sum(Function(x) x.Value.TotalQueued)
+                result = resultData.Sum(Function(x) x.Value.ConversationHistogram.UniqueConnected(lower, upper))
             Else
                 result = 0
             End If

@@ -354,9 +354,9 @@ Partial Public Class RealtimeAgentStatistics
             ' InvalidOperationException on an empty sequence. This check keeps an empty result
             ' away from Max and turns it into zero.
             If entries.Count > 0 Then
-                ' The result is the largest UniqueCounterConnectedExclusive among the returned
+                ' The result is the largest per-entry maximum of the unique connected count among the returned
                 ' entries, not their sum. Entries with 2, 5 and 3 give 5.
-                maxUnique = entries.Max(Function(x) x.Value.UniqueCounterConnectedExclusive)
+                maxUnique = entries.Max(Function(x) x.Value.ConversationHistogram.MaxUniqueConnected(lower, upper))
             Else
                 ' Zero is cached like any other result, so a combination with no entries keeps
                 ' returning 0 from the cache on later calls.

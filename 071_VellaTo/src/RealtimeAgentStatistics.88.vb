@@ -173,7 +173,7 @@ Partial Public Class RealtimeAgentStatistics
             If resultData.Count > 0 Then
                 ' Each element carries its figures in Value, and only UniqueConnected takes part
                 ' in the minimum.
-                result = resultData.Min(Function(x) x.Value.UniqueConnected)
+                result = resultData.Min(Function(x) x.Value.ConversationHistogram.MinUniqueConnected(lower, upper))
             Else
                 ' LINQ Min over an empty sequence of Integer throws InvalidOperationException, so
                 ' no match is reported as 0 instead. This 0 is also cached, so callers cannot tell

@@ -189,7 +189,7 @@ Partial Public Class RealtimeAgentStatistics
 
 	''' <summary>
 	''' Seven-argument form that every overload above reaches. It returns the mean of
-	''' AverageUniqueSessionsConnected over all matching entries, or 0 when nothing matches. A
+	''' each entry's average unique connected count over all matching entries, or 0 when nothing matches. A
 	''' computed value is served from AverageUniqueConnectedResults on later calls with an equal
 	''' key.
 	''' </summary>
@@ -217,7 +217,7 @@ Partial Public Class RealtimeAgentStatistics
 				' with 2.0, 3.0 and 4.0 give 3.0, whatever the number of sessions behind each
 				' entry.
 				result = (From entry In data
-						  Select entry.Value.AverageUniqueSessionsConnected).Average()
+						  Select entry.Value.ConversationHistogram.AverageUniqueConnected(lower, upper)).Average()
 			Else
 				' A 0 for an empty match is cached like any other value. Later calls with this key
 				' keep returning 0 for as long as the entry stays in the dictionary, even if

@@ -14,31 +14,31 @@ Partial Public Class RealtimeAgentStatistics
     ''' result as leaving that filter out. Overloads without bounds pass 0 and Integer.MaxValue.
     ''' That is the widest range an Integer pair allows with a lower bound of zero.
     ''' </summary>
-    Public Function ConnectedDuration(agent As Struct_Agent, language As Struct_Language) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, language As Struct_Language) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
 
@@ -48,31 +48,31 @@ Partial Public Class RealtimeAgentStatistics
     ''' From here to the bounded overloads the agent is passed as Nothing. This is the same value
     ''' the other agent-less overloads use for an unset agent.
     ''' </summary>
-    Public Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(conversationType As ConversationType, language As Struct_Language) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, language As Struct_Language) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(skill As Struct_Skill, language As Struct_Language) As TimeSpan
+    Public Overloads Function ConnectedDuration(skill As Struct_Skill, language As Struct_Language) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
 
@@ -83,19 +83,19 @@ Partial Public Class RealtimeAgentStatistics
     ''' ConversationType argument binds here and an Integer argument binds below. A caller who means
     ''' a conversation type must pass the enum member, not its numeric value.
     ''' </summary>
-    Public Function ConnectedDuration(conversationType As ConversationType) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(skill As Struct_Skill) As TimeSpan
+    Public Overloads Function ConnectedDuration(skill As Struct_Skill) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
 
     End Function
 
-    Public Function ConnectedDuration(language As Struct_Language) As TimeSpan
+    Public Overloads Function ConnectedDuration(language As Struct_Language) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 
@@ -106,7 +106,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' example, ConnectedDuration(120) forwards lower 0 and upper 120 with every filter unset. To
     ''' set only a lower bound, use the two-Integer overload with Integer.MaxValue as upper.
     ''' </summary>
-    Public Function ConnectedDuration(upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 
@@ -116,31 +116,31 @@ Partial Public Class RealtimeAgentStatistics
     ''' Every overload that takes a point in time also takes an upper bound; none takes a point in
     ''' time alone. To keep the default range with a point in time, pass Integer.MaxValue as upper.
     ''' </summary>
-    Public Function ConnectedDuration(timeStamp As TimeStamp, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
 
@@ -150,61 +150,61 @@ Partial Public Class RealtimeAgentStatistics
     ''' Each of these passes the point in time and the upper bound through unchanged and fixes the
     ''' lower bound at 0. Only the filters named in the signature are set.
     ''' </summary>
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, conversationType, Nothing, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, ConversationType.Undefined, skill, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, conversationType, skill, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, conversationType, Nothing, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, conversationType, skill, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, conversationType, skill, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, conversationType, Nothing, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, upper)
 
@@ -215,7 +215,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' overload and the (agent, lower, upper) overload both start with an agent. A ConversationType
     ''' second argument selects this one, and an Integer second argument selects that one.
     ''' </summary>
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, Nothing, Nothing, 0, upper)
 
@@ -226,61 +226,61 @@ Partial Public Class RealtimeAgentStatistics
     ''' parameter types in the same order would not compile, so each filter combination can appear
     ''' only once per bound form.
     ''' </summary>
-    Public Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, skill, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, skill, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, Nothing, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, skill, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(conversationType As ConversationType, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, skill, language, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(skill As Struct_Skill, language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, upper)
 
@@ -290,7 +290,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' An agent and a single Integer give an upper bound, with lower fixed at 0. They do not give a
     ''' lower bound.
     ''' </summary>
-    Public Function ConnectedDuration(agent As Struct_Agent, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 
@@ -301,19 +301,19 @@ Partial Public Class RealtimeAgentStatistics
     ''' type. A ConversationType first argument binds here, and an Integer first argument is read as
     ''' a lower bound.
     ''' </summary>
-    Public Function ConnectedDuration(conversationType As ConversationType, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(skill As Struct_Skill, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(skill As Struct_Skill, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
 
     End Function
 
-    Public Function ConnectedDuration(language As Struct_Language, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(language As Struct_Language, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
 
@@ -324,7 +324,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' lower 30 and upper 120 with every filter unset. Swapping them passes a lower bound above the
     ''' upper bound unchanged, because no overload here reorders or checks them.
     ''' </summary>
-    Public Function ConnectedDuration(lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 
@@ -335,31 +335,31 @@ Partial Public Class RealtimeAgentStatistics
     ''' lower bound instead of 0, so a nonzero lower bound is reachable only through the two-bound
     ''' overloads.
     ''' </summary>
-    Public Function ConnectedDuration(timeStamp As TimeStamp, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, conversationType, Nothing, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
 
@@ -369,61 +369,61 @@ Partial Public Class RealtimeAgentStatistics
     ''' The arguments are forwarded in the shared order whatever order the signature lists them in.
     ''' The agent comes before the conversation type, which comes before skill and language.
     ''' </summary>
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, ConversationType.Undefined, skill, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, agent, conversationType, Nothing, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, conversationType, skill, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, conversationType, skill, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, conversationType, Nothing, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(timeStamp, Nothing, ConversationType.Undefined, skill, language, lower, upper)
 
@@ -433,67 +433,67 @@ Partial Public Class RealtimeAgentStatistics
     ''' With no TimeStamp parameter, the point in time is passed as Nothing, as in every other
     ''' overload without one.
     ''' </summary>
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, Nothing, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, Nothing, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, skill, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, skill, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, Nothing, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, conversationType, skill, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, skill, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, Nothing, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, skill, language, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, skill, language, lower, upper)
 
@@ -503,7 +503,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' An agent followed by two Integers binds here as lower and upper. An agent, a
     ''' ConversationType and one Integer binds to the upper-only overload instead.
     ''' </summary>
-    Public Function ConnectedDuration(agent As Struct_Agent, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(agent As Struct_Agent, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 
@@ -513,13 +513,13 @@ Partial Public Class RealtimeAgentStatistics
     ''' A ConversationType followed by two Integers gives lower and upper. A ConversationType with
     ''' one Integer gives only an upper bound, with lower 0.
     ''' </summary>
-    Public Function ConnectedDuration(conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(conversationType As ConversationType, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, conversationType, Nothing, Nothing, lower, upper)
 
     End Function
 
-    Public Function ConnectedDuration(skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(skill As Struct_Skill, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
 
@@ -530,7 +530,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' type and skill are all passed unset, and only the language and both bounds come from the
     ''' caller.
     ''' </summary>
-    Public Function ConnectedDuration(language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
+    Public Overloads Function ConnectedDuration(language As Struct_Language, lower As Integer, upper As Integer) As TimeSpan
 
         Return ConnectedDuration(Nothing, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
 

@@ -376,12 +376,12 @@ Partial Public Class RealtimeAgentStatistics
             Dim data As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = getConversationResultData(key)
 
             If data.Count > 0 Then
-                ' element.Value.UniqueIgnored is the entry's own member, not this method. Each
+                ' element.Value.ConversationHistogram.UniqueIgnored is the histogram's count, not this method. Each
                 ' matching entry adds its count, so entries holding 2, 0 and 5 give 7.
                 ' Enumerable.Sum over Integer values is checked: a total above Integer.MaxValue
                 ' throws OverflowException, the exception leaves this method, and nothing is
                 ' stored for the key.
-                results = (From element In data Select ignored = element.Value.UniqueIgnored).Sum()
+                results = (From element In data Select ignored = element.Value.ConversationHistogram.UniqueIgnored(lower, upper)).Sum()
             Else
                 ' An empty result is stored as 0 like any other count, so a filter with no data is
                 ' not looked up again on the next call. Sum over an empty sequence would also give

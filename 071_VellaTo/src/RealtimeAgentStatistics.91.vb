@@ -535,7 +535,7 @@ Partial Public Class RealtimeAgentStatistics
       If conversationData.Count > 0 Then
         ' Takes the largest single entry, not a total. For entries holding 3, 7 and 5 the result
         ' is 7, and 7 is what gets cached for this key.
-        result = conversationData.Max(Function(x) x.Value.UniqueIgnoredResults)
+        result = conversationData.Max(Function(x) x.Value.ConversationHistogram.MaxUniqueIgnored(lower, upper))
       Else
         ' An empty match is reported and cached as 0. That is the same value as a match whose
         ' largest entry is 0, so callers cannot tell the two cases apart.

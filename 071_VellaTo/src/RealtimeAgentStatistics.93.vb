@@ -22,7 +22,7 @@ Partial Public Class RealtimeAgentStatistics
 
     ''' <summary>
     ''' Full form of the minimum: time stamp, agent, conversation type, skill and language
-    ''' select the data, and lower and upper bound the ResultCount values that are counted. The
+    ''' select the data, and lower and upper select the histogram bins that are counted. The
     ''' result is always 0 or more.
     ''' </summary>
     Public Function MinUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal ConversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
@@ -38,13 +38,11 @@ Partial Public Class RealtimeAgentStatistics
             ' This emptiness check must stay ahead of Min. Min over an empty sequence of
             ' Integer throws InvalidOperationException instead of returning a value.
             If queryEnumberatot.Count > 0 Then
-                ' Each entry scores the number of its ignored results whose ResultCount lies
-                ' between lower and upper, both ends included. The smallest score across all
-                ' entries is kept. For example, with lower 2 and upper 8, an entry with counts
-                ' 1, 3 and 7 scores 2, and an entry with counts 2 and 9 scores 1, so the
-                ' result is 1. One entry with no count in range scores 0 and pulls the result
-                ' down to 0. When lower is greater than upper every score is 0.
-                intMinUniqueIgnored = queryEnumberatot.Min(Function(x) x.Value.IgnoredResults.Where(Function(z) z.Value.ResultCount >= lower And z.Value.ResultCount <= upper).Count)
+                ' Each entry scores the smallest unique ignored count of its histogram bins in
+                ' lower..upper. The smallest score across all entries is kept. For example,
+                ' an entry with bins holding 3 and 7 scores 3, and an entry with bins holding
+                ' 1 and 9 scores 1, so the result is 1.
+                intMinUniqueIgnored = queryEnumberatot.Min(Function(x) x.Value.ConversationHistogram.MinUniqueIgnored(lower, upper))
             Else
                 ' When no entries come back the result is 0. That 0 is cached like any
                 ' computed value.
@@ -60,10 +58,10 @@ Partial Public Class RealtimeAgentStatistics
 
     ''' <summary>
     ''' With no arguments the average uses no filters and the range 0 to Integer.MaxValue. No
-    ''' Integer exceeds Integer.MaxValue, so every non-negative ResultCount falls inside the
+    ''' Integer exceeds Integer.MaxValue, so every non-negative bin falls inside the
     ''' range.
     ''' </summary>
-    Public Function AverageUniqueIgnored() As Double
+    Public Overloads Function AverageUniqueIgnored() As Double
         Return AverageUniqueIgnored(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
@@ -72,131 +70,131 @@ Partial Public Class RealtimeAgentStatistics
     ''' and language in that fixed order. Every filter left unnamed is passed as Nothing, or
     ''' Undefined for conversation type, and the range stays 0 to Integer.MaxValue.
     ''' </summary>
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType) As Double
         Return AverageUniqueIgnored(timeStamp, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Double
         Return AverageUniqueIgnored(timeStamp, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(timeStamp, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType) As Double
         Return AverageUniqueIgnored(Nothing, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal skill As Struct_Skill) As Double
         Return AverageUniqueIgnored(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Double
         Return AverageUniqueIgnored(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent) As Double
         Return AverageUniqueIgnored(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal conversationType As ConversationType) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal conversationType As ConversationType) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal skill As Struct_Skill) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal skill As Struct_Skill) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal language As Struct_Language) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal language As Struct_Language) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' A single Integer is taken as upper, with lower fixed at 0. A call with 5 counts
-    ''' ResultCount values from 0 to 5 inclusive.
+    ''' the bins whose upper edges lie in (0, 5].
     ''' </summary>
-    Public Function AverageUniqueIgnored(ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
@@ -204,131 +202,131 @@ Partial Public Class RealtimeAgentStatistics
     ''' Each overload in this group takes the filters in the same order as above and ends with
     ''' upper only. Lower is always 0 here.
     ''' </summary>
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, agent, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, agent, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, agent, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, agent, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, agent, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal agent As Struct_Agent, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' With two Integers, the first is lower and the second is upper. A call with 3 and 3
-    ''' counts only results whose ResultCount is exactly 3.
+    ''' selects no bin, as the range (lower, upper] is then empty.
     ''' </summary>
-    Public Function AverageUniqueIgnored(ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
@@ -336,43 +334,43 @@ Partial Public Class RealtimeAgentStatistics
     ''' Each overload in this group ends with both bounds and passes them through unchanged, so
     ''' any lower value can be used with these filter combinations.
     ''' </summary>
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Double
+    Public Overloads Function AverageUniqueIgnored(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Double
         Return AverageUniqueIgnored(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
     End Function
 

@@ -106,7 +106,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' This is an unweighted mean of each entry's own average, not one average over all
                 ' contacts. An entry with one contact counts as much as an entry with a hundred.
                 ' For example, entry averages of 2 and 4 give 3, whatever their sizes.
-                result = conversationResultData.Average(Function(e) e.Value.AverageUniqueIgnored())
+                result = conversationResultData.Average(Function(e) e.Value.ConversationHistogram.AverageUniqueIgnored(lower, upper))
             Else
                 result = 0
             End If

@@ -376,10 +376,9 @@ Partial Public Class RealtimeAgentStatistics
                 ' An empty result gives 0 directly. A Sum over an empty sequence would also give
                 ' 0, so both branches agree.
                 If onHold.Count > 0 Then
-                    ' Each entry in the returned collection adds at most 1, and only when its
-                    ' stage is OnHold. For example, five entries with two at OnHold give 2. The
-                    ' result is a count of entries, not of stages or hold events.
-                    .onHold = onHold.Sum(Function(v) If(v.Value.Stage = ConversationResultStages.OnHold, 1, 0))
+                    ' Each entry in the returned collection adds its unique on-hold count over the
+                    ' bins in lower..upper. For example, entries with 2, 0 and 1 give 3.
+                    .onHold = onHold.Sum(Function(v) v.Value.ConversationHistogram.UniqueOnHold(.lower, .upper))
                 Else
                     .onHold = 0
                 End If

@@ -8,31 +8,31 @@ Partial Public Class RealtimeAgentStatistics
     ''' ConversationType.Undefined for the type, and with a lower bound of 0. It then defers to the
     ''' seven-argument form at the end of this region, so only that method holds logic.
     ''' </summary>
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
@@ -40,66 +40,66 @@ Partial Public Class RealtimeAgentStatistics
     ''' Overloads without a time stamp pass Nothing for it. Their results are keyed and cached apart
     ''' from any call that supplies one.
     ''' </summary>
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, skill As Struct_Skill, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
     ''' <summary>
     ''' The single-filter forms here are bounded above only; the lower bound stays 0.
     ''' </summary>
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(conversationType As ConversationType, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(skill As Struct_Skill, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(language As Struct_Language, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
@@ -108,130 +108,130 @@ Partial Public Class RealtimeAgentStatistics
     ''' exactly. A conversation type must be passed as a ConversationType to reach the overload just
     ''' above. This form applies no filter and limits only the count range.
     ''' </summary>
-    Public Function MaxUniqueOnHold(lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
     ''' <summary>
     ''' From here on, each overload takes an explicit lower bound instead of defaulting it to 0.
     ''' </summary>
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, agent, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(agent As Struct_Agent, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(agent As Struct_Agent, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(skill As Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function MaxUniqueOnHold(language As Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function MaxUniqueOnHold(language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Return MaxUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
@@ -241,7 +241,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' in the lower to upper range, or 0 when nothing matches. The result is cached per argument
     ''' set.
     ''' </summary>
-    Public Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType,
+    Public Overloads Function MaxUniqueOnHold(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType,
                              skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Dim ret As Integer
         ' The key holds all seven arguments, including lower and upper. The same filters with a
@@ -262,7 +262,7 @@ Partial Public Class RealtimeAgentStatistics
             ' The count check keeps an empty result at 0 instead.
             If data.Count > 0 Then
                 ' Example: matching groups with counts 2, 5 and 3 give 5.
-                ret = data.Max(Function(x) x.Key.Count)
+                ret = data.Max(Function(x) x.Value.ConversationHistogram.MaxUniqueOnHold(lower, upper))
             Else
                 ret = 0
             End If

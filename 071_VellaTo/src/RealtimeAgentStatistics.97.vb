@@ -359,9 +359,9 @@ Partial Public Class RealtimeAgentStatistics
             ' With no matching data the result is 0, the same value a real minimum of 0 gives.
             ' Callers cannot tell an empty selection from one whose lowest count is 0.
             If res.Count > 0 Then
-                ' Takes the lowest uniqueonholddelta among the returned entries. For values 3,
+                ' Takes the lowest unique on-hold count among the returned entries. For values 3,
                 ' 1 and 4 this gives 1.
-                result = res.Min(Function(x) x.Value.uniqueonholddelta)
+                result = res.Min(Function(x) x.Value.ConversationHistogram.MinUniqueOnHold(lower, upper))
             Else : result = 0
             End If
             ' Two callers that miss on the same key at once both compute the value. The update
@@ -377,7 +377,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' ConversationType.Undefined and the range 0 to Integer.MaxValue, forwarded to the full
     ''' AverageUniqueOnHold.
     ''' </summary>
-    Public Function AverageUniqueOnHold() As Double
+    Public Overloads Function AverageUniqueOnHold() As Double
         Return AverageUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
@@ -385,7 +385,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' <summary>
     ''' Filters by time stamp only. The other filters and the range take the defaults above.
     ''' </summary>
-    Public Function AverageUniqueOnHold(ByVal timeStamp As timeStamp) As Double
+    Public Overloads Function AverageUniqueOnHold(ByVal timeStamp As timeStamp) As Double
         Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
@@ -394,7 +394,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' Filters by time stamp and agent only. Conversation type is Undefined and the range is 0
     ''' to Integer.MaxValue.
     ''' </summary>
-    Public Function AverageUniqueOnHold(ByVal timeStamp As timeStamp, ByVal agent As Struct_Agent) As Double
+    Public Overloads Function AverageUniqueOnHold(ByVal timeStamp As timeStamp, ByVal agent As Struct_Agent) As Double
         Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 

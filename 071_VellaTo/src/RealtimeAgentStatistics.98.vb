@@ -11,7 +11,7 @@ Partial Public Class RealtimeAgentStatistics
   ''' defaults the same in every overload, or one question asked through two different overloads
   ''' will give two different answers.
   ''' </summary>
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
   End Function
 
@@ -19,11 +19,11 @@ Partial Public Class RealtimeAgentStatistics
   ''' There is no conversation type here, so Undefined stands in for it. Agent and language go as
   ''' Nothing.
   ''' </summary>
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
   End Function
 
@@ -31,11 +31,11 @@ Partial Public Class RealtimeAgentStatistics
   ''' The agent is forwarded in second position, right after the time stamp. Skill and language go
   ''' as Nothing, and the full 0 to Integer.MaxValue range applies.
   ''' </summary>
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As Double
     Return AverageUniqueOnHold(timeStamp, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
   End Function
 
@@ -44,38 +44,38 @@ Partial Public Class RealtimeAgentStatistics
   ''' Undefined. The argument order here differs from the signature only in that Undefined is
   ''' inserted before skill.
   ''' </summary>
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
     Return AverageUniqueOnHold(timeStamp, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(timeStamp, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
   End Function
 
   ''' <summary>
   ''' Every filter except the agent is given, so the agent goes as Nothing.
   ''' </summary>
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
   End Function
 
@@ -83,47 +83,47 @@ Partial Public Class RealtimeAgentStatistics
   ''' The overloads from here on take no time stamp and pass Nothing in its place. Whatever the
   ''' seven-argument overload does with a Nothing time stamp decides the period for all of them.
   ''' </summary>
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType) As Double
     Return AverageUniqueOnHold(Nothing, agent, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
     Return AverageUniqueOnHold(Nothing, agent, conversationType, skill, Nothing, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(Nothing, agent, conversationType, Nothing, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(Nothing, agent, conversationType, skill, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
+  Public Overloads Function AverageUniqueOnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, conversationType, skill, Nothing, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, conversationType, Nothing, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, conversationType, skill, language, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
   End Function
 
@@ -131,7 +131,7 @@ Partial Public Class RealtimeAgentStatistics
   ''' The agent is the only filter. Time stamp, skill and language go as Nothing, the conversation
   ''' type goes as Undefined, and the range is 0 to Integer.MaxValue.
   ''' </summary>
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
   End Function
 
@@ -140,14 +140,14 @@ Partial Public Class RealtimeAgentStatistics
   ''' conversation type send. The seven-argument overload therefore cannot tell an explicit
   ''' Undefined from an omitted type.
   ''' </summary>
-  Public Function AverageUniqueOnHold(conversationType As ConversationType) As Double
+  Public Overloads Function AverageUniqueOnHold(conversationType As ConversationType) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
   End Function
-  Public Function AverageUniqueOnHold(skill As GeneralDefinitions.Struct_Skill) As Double
+  Public Overloads Function AverageUniqueOnHold(skill As GeneralDefinitions.Struct_Skill) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
   End Function
 
-  Public Function AverageUniqueOnHold(language As GeneralDefinitions.Struct_Language) As Double
+  Public Overloads Function AverageUniqueOnHold(language As GeneralDefinitions.Struct_Language) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
   End Function
 
@@ -157,7 +157,7 @@ Partial Public Class RealtimeAgentStatistics
   ''' the lower bound cannot sit beside this one, because Visual Basic overloads may not differ by
   ''' parameter name alone.
   ''' </summary>
-  Public Function AverageUniqueOnHold(upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
   End Function
   ''' <summary>
@@ -166,14 +166,14 @@ Partial Public Class RealtimeAgentStatistics
   ''' and an Integer selects this one and becomes the upper bound. Changing either parameter type
   ''' could quietly move existing callers from one overload to the other.
   ''' </summary>
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, 0, upper)
   End Function
   ''' <summary>
   ''' Only the upper bound comes from the caller, and the lower bound is fixed at 0. Excluding small
   ''' counts needs one of the lower/upper overloads further down.
   ''' </summary>
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
   End Function
 
@@ -181,103 +181,103 @@ Partial Public Class RealtimeAgentStatistics
   ''' The conversation type here is an enum argument, so callers holding an Integer in a variable
   ''' reach the (timeStamp, upper) overload instead.
   ''' </summary>
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, Nothing, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, conversationType, Nothing, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, skill, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, conversationType, skill, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, conversationType, Nothing, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, skill, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, skill, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, Nothing, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, conversationType, Nothing, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, Nothing, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, conversationType, skill, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, conversationType, Nothing, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, conversationType, skill, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, conversationType, skill, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, conversationType, Nothing, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, conversationType, skill, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, skill, language, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, Nothing, Nothing, 0, upper)
   End Function
 
@@ -285,15 +285,15 @@ Partial Public Class RealtimeAgentStatistics
   ''' Same enum-versus-Integer split as above. A ConversationType followed by an Integer always
   ''' lands here, with that Integer as the upper bound.
   ''' </summary>
-  Public Function AverageUniqueOnHold(conversationType As ConversationType, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(conversationType As ConversationType, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, conversationType, Nothing, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, skill, Nothing, 0, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(language As GeneralDefinitions.Struct_Language, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, language, 0, upper)
   End Function
 
@@ -302,72 +302,72 @@ Partial Public Class RealtimeAgentStatistics
   ''' AverageUniqueOnHold(3, 10) asks for 3 to 10. Neither value is checked here. A negative lower
   ''' bound, or a lower bound above the upper one, goes to the seven-argument overload unchanged.
   ''' </summary>
-  Public Function AverageUniqueOnHold(lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
   End Function
   ''' <summary>
   ''' From here on both bounds come from the caller, and neither defaults. Pass 0 and
   ''' Integer.MaxValue to get the same range as the overloads without bounds.
   ''' </summary>
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, Nothing, lower, upper)
   End Function
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, Nothing, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, Nothing, Nothing, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, Nothing, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, Nothing, language, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, conversationType, Nothing, Nothing, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
     ' In each forwarding call, lower and upper are both Integer. Swapping them would still
     ' compile, so keep lower before upper, matching the seven-argument order of time stamp, agent,
     ' conversation type, skill, language, lower, upper.
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, skill, language, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, ConversationType.Undefined, Nothing, language, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, conversationType, skill, Nothing, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, agent, conversationType, Nothing, language, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, skill, Nothing, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, skill, language, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, conversationType, Nothing, language, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(timeStamp, Nothing, ConversationType.Undefined, skill, language, lower, upper)
   End Function
 
@@ -375,19 +375,19 @@ Partial Public Class RealtimeAgentStatistics
   ''' Without a time stamp, Nothing is forwarded for it, and the caller's lower and upper go through
   ''' unchanged.
   ''' </summary>
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, conversationType, Nothing, Nothing, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, Nothing, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, Nothing, language, lower, upper)
   End Function
 
-  Public Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
+  Public Overloads Function AverageUniqueOnHold(agent As GeneralDefinitions.Struct_Agent, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
     Return AverageUniqueOnHold(Nothing, agent, ConversationType.Undefined, skill, language, lower, upper)
   End Function
 

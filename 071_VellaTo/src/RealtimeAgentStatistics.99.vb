@@ -116,9 +116,9 @@ Partial Public Class RealtimeAgentStatistics
             'If not in the dictionary
             If datadictionary.Count > 0 Then
                 ' Average throws on an empty sequence, which is why the count is checked first.
-                ' Example: three entries with UniqueCountOnHold of 0, 1 and 2 give 1.0, and a
+                ' Example: three entries averaging 0, 1 and 2 unique on-hold conversations give 1.0, and a
                 ' single entry of 3 gives 3.0.
-                UniqueOnHoldAverage = datadictionary.Average(Function(x) x.Value.UniqueCountOnHold)
+                UniqueOnHoldAverage = datadictionary.Average(Function(x) x.Value.ConversationHistogram.AverageUniqueOnHold(lower, upper))
             Else
                 ' An empty result is returned and cached as 0, so to a caller "no matching
                 ' conversations" looks the same as "no conversation was put on hold".

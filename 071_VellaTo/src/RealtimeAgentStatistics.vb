@@ -37,10 +37,10 @@ Partial Public Class RealtimeAgentStatistics
     ''' unreadable or read into the wrong field.
     ''' </summary>
     <ProtoMember(1)>
-    Public AgentConversationStatisticsStore As ConcurrentDictionary(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)
+    Public AgentConversationStatisticsStore As New ConcurrentDictionary(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)
 
     <ProtoMember(2)>
-    Public AgentActionStatisticsStore As ConcurrentDictionary(Of RealtimeAgentActionStatisticsKey, RealtimeAgentActionStatisticsEntry)
+    Public AgentActionStatisticsStore As New ConcurrentDictionary(Of RealtimeAgentActionStatisticsKey, RealtimeAgentActionStatisticsEntry)
 
     ''' <summary>
     ''' protobuf-net picks members by their ProtoMember tag, not their access level, so this
@@ -54,15 +54,19 @@ Partial Public Class RealtimeAgentStatistics
     ''' survives a round trip together with the two stores and the configuration.
     ''' </summary>
     <ProtoMember(4)>
-    Public LastConversationTermination As ConcurrentDictionary(Of LastConversationTerminationKey, Date)
+    Public LastConversationTermination As New ConcurrentDictionary(Of LastConversationTerminationKey, Date)
 
     ''' <summary>
     ''' These auto-properties are Public by default and carry no ProtoMember tag. The applied
     ''' filter and its time bounds are therefore not part of the serialized state.
     ''' </summary>
     Property AppliedFilter As GeneralDefinitions.MCCFilter
-    Property FilteredMinTimeStamp As Date
-    Property FilteredMaxTimeStamp As Date
+    ''' <summary>
+    ''' With these opposite starting values, Min(FilteredMinTimeStamp, t) and
+    ''' Max(FilteredMaxTimeStamp, t) both return t for a first time stamp t.
+    ''' </summary>
+    Property FilteredMinTimeStamp As Date = Date.MaxValue
+    Property FilteredMaxTimeStamp As Date = Date.MinValue
 
 
     Dim _ConversationData As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))

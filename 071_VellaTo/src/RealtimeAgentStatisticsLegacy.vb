@@ -41,9 +41,9 @@ Partial Public Class RealtimeAgentStatistics
 			' the count has to be checked first. Count on a plain IEnumerable walks the sequence,
 			' and Min then walks it again.
 			If objects.Count > 0 Then
-				' Each entry is asked for its pause seconds with the same lower and upper that
+				' Each entry is asked for its smallest on-hold count with the same lower and upper that
 				' went into the key. For example, entries giving 45, 12 and 90 produce 12.
-				result = objects.Min(Function(x As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) x.Value.Get_PauseSeconds(lower, upper))
+				result = objects.Min(Function(x As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) x.Value.ConversationHistogram.MinTotalOnHold(lower, upper))
 			Else
 				' A filter that matches no conversation gives 0. That 0 is cached like any other
 				' value, so a caller cannot tell "no data" from a real shortest hold of 0 seconds.

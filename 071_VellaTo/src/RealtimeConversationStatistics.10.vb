@@ -20,7 +20,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' ConversationState.Initialized, ConversationType.Undefined or Nothing. Whether those
     ''' values mean "no filter" is decided by getResultData, not here.
     ''' </summary>
-    Public Function Transferred(timeStamp As TimeStamp, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
@@ -29,7 +29,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' overload instead of this one, because Integer matches that parameter exactly. A state
     ''' held in an Integer is then read as a lower bound.
     ''' </summary>
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
@@ -37,15 +37,15 @@ Partial Public Class RealtimeConversationStatistics
     ''' As with the state overload, an Integer second argument resolves to (timeStamp, lower,
     ''' upper) rather than to this one.
     ''' </summary>
-    Public Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
@@ -55,43 +55,43 @@ Partial Public Class RealtimeConversationStatistics
     ''' (timeStamp, conversationState, lower, upper) has the same argument count. An Integer
     ''' third argument binds there and becomes the lower bound instead of a channel type.
     ''' </summary>
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
@@ -103,7 +103,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Overloads from here pass Nothing as timeStamp and an upper bound only, with 0 as the
     ''' lower bound. This one exposes every filter except the time slot and the lower bound.
     ''' </summary>
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, conversationType, skill, language, 0, upper)
     End Function
 
@@ -111,22 +111,22 @@ Partial Public Class RealtimeConversationStatistics
     ''' Transferred(lower, upper) has the same shape. Two Integer arguments bind to that
     ''' overload, so only a value typed as ConversationState reaches this one.
     ''' </summary>
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
     ''' <summary>
     ''' An Integer first argument binds to Transferred(lower, upper), not here.
     ''' </summary>
-    Public Function Transferred(conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationType As ConversationType, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Transferred(skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
@@ -136,43 +136,43 @@ Partial Public Class RealtimeConversationStatistics
     ''' An Integer second argument binds to (conversationState, lower, upper) and is taken as
     ''' the lower bound.
     ''' </summary>
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function Transferred(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Transferred(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function Transferred(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function Transferred(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Transferred(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
@@ -183,7 +183,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' combination that has no dedicated overload; the result is cached under the same key as
     ''' any other overload called with equal values.
     ''' </summary>
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, conversationType, skill, language, lower, upper)
     End Function
 
@@ -191,7 +191,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Both bounds with every other filter left at its default. Two Integer arguments always
     ''' resolve here rather than to the state or channel overloads taking an upper bound.
     ''' </summary>
-    Public Function Transferred(lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
@@ -202,65 +202,65 @@ Partial Public Class RealtimeConversationStatistics
     ''' upper-only overloads above, so the static type of the middle argument decides which one
     ''' is chosen.
     ''' </summary>
-    Public Function Transferred(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
 #Region "Two Parameters"
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, conversationState, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function Transferred(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
@@ -271,7 +271,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' <summary>
     ''' Like the full overload, but with Nothing as timeStamp.
     ''' </summary>
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, conversationType, skill, language, lower, upper)
     End Function
 
@@ -279,61 +279,61 @@ Partial Public Class RealtimeConversationStatistics
     ''' Shares its argument count with (conversationState, conversationType, upper). An Integer
     ''' second argument lands here as the lower bound.
     ''' </summary>
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
 #Region "Two Parameters"
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, conversationState, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function Transferred(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Transferred(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function Transferred(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function Transferred(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+    Public Overloads Function Transferred(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Return getTransferred(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
@@ -352,7 +352,7 @@ Partial Public Class RealtimeConversationStatistics
 
             Dim tmp As Integer
             ' All seven arguments are part of the key. Calls that differ only in lower or
-            ' upper get separate cache entries. The key holds no granularity value.
+            ' upper get separate cache entries.
             Dim key As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
             ' TryGetValue and AddOrUpdate are two separate operations. Two threads missing on
             ' the same key can both compute it, and the later AddOrUpdate wins.
@@ -368,20 +368,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' past Integer.MaxValue it throws OverflowException, which the Catch below
                     ' turns into 0. For example, three entries of 1,000,000,000 each overflow,
                     ' because 3,000,000,000 is more than 2,147,483,647.
-                    tmp = r.Sum(Function(te)
-                                    ' _Granularity is read at summing time, but it is not part
-                                    ' of the cache key. A count cached under one granularity
-                                    ' is returned unchanged after _Granularity changes, until
-                                    ' that entry is replaced.
-                                    If _Granularity <> GranularityType.Conversations Then
-                                        Return te.Value.Transferred
-                                    Else
-                                        ' At Conversations granularity the per-conversation
-                                        ' field is summed. Every other granularity sums
-                                        ' Transferred.
-                                        Return te.Value.TransferredConversations
-                                    End If
-                                End Function)
+                    tmp = r.Sum(Function(te) te.Value.OutcomeHistogram.Transferred(lower, upper))
                 Else
                     ' An empty result is cached as 0 like any other count. A filter with no
                     ' matching entries is not queried again while its key stays in the cache.

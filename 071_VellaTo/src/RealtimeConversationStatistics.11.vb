@@ -558,7 +558,7 @@ Partial Public Class RealtimeConversationStatistics
           ' Worked example: matching entries whose Transferred values are 1, 0 and 4 average to 5
           ' / 3, about 1.667. The result stays a Double and is not rounded to a whole number of
           ' transfers.
-          calculateAverage.value = resultData.Average(Function(a) a.Value.Transferred)
+          calculateAverage.value = resultData.Average(Function(a) a.Value.OutcomeHistogram.Transferred(lower, upper))
         Else
           calculateAverage.value = 0.0R
         End If

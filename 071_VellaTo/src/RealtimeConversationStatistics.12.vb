@@ -746,7 +746,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' Each element exposes Value.Transferred, and the result is the largest of
                     ' those among the matching entries. For example, Transferred values 2, 7 and 4
                     ' give 7.
-                    result = resultQuery.Max(Function(x) x.Value.Transferred)
+                    result = resultQuery.Max(Function(x) x.Value.OutcomeHistogram.Transferred(lower, upper))
                 Else
                     ' 0 is also what the error path returns, so the value alone cannot tell "no
                     ' matching data" from a failure.

@@ -288,7 +288,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' and 0 transferred cases and an EntryWidth of 10 give 7 / (3 * 10) ≈
                     ' 0.233. Both sides are Double, so an EntryWidth of 0 yields Infinity or
                     ' NaN instead of throwing.
-                    _result = CDbl(data.Sum(Function(x) x.Value.TransferredCases(lower, upper))) / CDbl(data.Count * StatisticsConfiguration.EntryWidth)
+                    _result = CDbl(data.Sum(Function(x) x.Value.OutcomeHistogram.Transferred(lower, upper))) / CDbl(data.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     _result = 0
                 End If

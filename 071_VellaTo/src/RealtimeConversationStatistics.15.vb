@@ -2,12 +2,6 @@ Imports System.Collections.Concurrent
 
 Partial Public Class RealtimeConversationStatistics
     ''' <summary>
-    ''' Field number 2 is this member's protobuf-net wire identity. Changing it means previously
-    ''' serialized data no longer maps onto this field.
-    ''' </summary>
-    <ProtoBuf.ProtoMember(2)>
-    Friend StatisticsConfiguration As Struct_StatisticsConfiguration
-    ''' <summary>
     ''' The overloads from here on take only an upper bound and fix lower at 0. Any filter left out
     ''' is passed as Nothing for time slot, skill and language, ConversationType.Undefined for the
     ''' type, or ConversationState.Initialized for the state.
@@ -215,15 +209,13 @@ Partial Public Class RealtimeConversationStatistics
                 ' The count check keeps the divisor from being zero and keeps Max away from an
                 ' empty sequence.
                 If resultEntries.Count > 0 Then
-                    ' The largest value at index upper among the returned entries is divided by
+                    ' The largest transferred count within the bounds among the returned entries is divided by
                     ' the entry count times EntryWidth. The divisor grows with every entry, even
                     ' though only one entry supplies the numerator. Example: entries whose
-                    ' values(upper) are 4, 9 and 6, with EntryWidth 3, give 9 / (3 * 3) = 1.0.
-                    ' Lower plays no part in this line; it only reaches getResultData through the
-                    ' key. VB's / does not truncate the way \ would, so integer operands still
-                    ' give a fractional rate. An upper that values cannot be indexed by throws
-                    ' here and lands in the Catch below.
-                    cachedValue = resultEntries.Max(Function(entry As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) entry.Value.values(upper)) / (resultEntries.Count * StatisticsConfiguration.EntryWidth)
+                    ' counts are 4, 9 and 6, with EntryWidth 3, give 9 / (3 * 3) = 1.0.
+                    ' VB's / does not truncate the way \ would, so integer operands still
+                    ' give a fractional rate.
+                    cachedValue = resultEntries.Max(Function(entry As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) entry.Value.OutcomeHistogram.Transferred(lower, upper)) / (resultEntries.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     ' An empty result is cached as 0 like any other value. Later calls with the
                     ' same key return 0 without calling getResultData again for as long as the

@@ -307,12 +307,12 @@ Partial Public Class RealtimeConversationStatistics
                 ' This guards the Min call, which throws on an empty sequence, and it guards the
                 ' division against an entry count of zero.
                 If resultData.Count > 0 Then
-                    ' The smallest per-entry sum of the four transfer counters is divided by the
-                    ' entry count times EntryWidth. For example, four entries whose sums are 3, 6,
+                    ' The smallest per-entry transferred count is divided by the
+                    ' entry count times EntryWidth. For example, four entries whose counts are 3, 6,
                     ' 9 and 12 with an EntryWidth of 15 give 3 / (4 * 15) = 0.05. With integral
                     ' operands the / operator returns a Double, so the counters are not truncated
                     ' before the division.
-                    result = resultData.Min(Function(keyPair) keyPair.Value.TransferredInEntry + keyPair.Value.TransferredInHoldEntry + keyPair.Value.TransferredOutEntry + keyPair.Value.TransferredCallbackEntry) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+                    result = resultData.Min(Function(keyPair) keyPair.Value.OutcomeHistogram.Transferred(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     ' An empty selection reports 0.0, the same value as a minimum of zero
                     ' transfers, and it is cached like any other result.

@@ -254,7 +254,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' and 6 have a mean of 4, and with an EntryWidth of 5 the result is 4 / (3 *
                     ' 5) ≈ 0.267. A change to EntryWidth affects only results computed after it,
                     ' because cached values are returned as stored.
-                    outerValue = data.Average(Function(x) x.Value.TransferredConversationsCount) / (data.Count * StatisticsConfiguration.EntryWidth)
+                    outerValue = data.Average(Function(x) x.Value.OutcomeHistogram.Transferred(lower, upper)) / (data.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     outerValue = 0
                 End If

@@ -330,7 +330,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' with counts 2, 0 and 5 give 7. The integer Sum is checked, so a total above
                     ' Integer.MaxValue throws OverflowException. That exception is caught below,
                     ' and nothing is cached for the key.
-                    result = resultData.Sum(Function(a) a.Value.Count)
+                    result = resultData.Sum(Function(a) a.Value.StateHistogram.Total(conversationState, lower, upper))
                 Else
                     ' An empty result is still cached as 0, so a later call with the same key does
                     ' not query again.
@@ -362,7 +362,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Missing filters are filled the same way as in Total: state Initialized, type Undefined,
     ''' skill and language Nothing.
     ''' </summary>
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
         Return getAverageTotal(timeStamp, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -370,74 +370,74 @@ Partial Public Class RealtimeConversationStatistics
     ''' No filters at all. This is the same call as AverageTotal(Nothing) with every filter left at
     ''' its fixed fill-in value.
     ''' </summary>
-    Public Function AverageTotal() As Double
+    Public Overloads Function AverageTotal() As Double
         Return getAverageTotal(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState) As Double
         Return getAverageTotal(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, skill As Struct_Skill) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, skill As Struct_Skill) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, language As Struct_Language) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType) As Double
         Return getAverageTotal(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill) As Double
         Return getAverageTotal(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language) As Double
         Return getAverageTotal(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Double
         Return getAverageTotal(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Double
         Return getAverageTotal(timeStamp, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Double
         Return getAverageTotal(timeStamp, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' No time stamp: Nothing is passed for it, and the remaining filters come from the caller.
     ''' </summary>
-    Public Function AverageTotal(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
         Return getAverageTotal(Nothing, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -445,59 +445,59 @@ Partial Public Class RealtimeConversationStatistics
     ''' A ConversationState argument binds here, not to AverageTotal(upper As Integer), because the
     ''' enum parameter is an exact match.
     ''' </summary>
-    Public Function AverageTotal(conversationState As ConversationState) As Double
+    Public Overloads Function AverageTotal(conversationState As ConversationState) As Double
         Return getAverageTotal(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationType As ConversationType) As Double
+    Public Overloads Function AverageTotal(conversationType As ConversationType) As Double
         Return getAverageTotal(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(skill As Struct_Skill) As Double
+    Public Overloads Function AverageTotal(skill As Struct_Skill) As Double
         Return getAverageTotal(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(language As Struct_Language) As Double
         Return getAverageTotal(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationState As ConversationState, conversationType As ConversationType) As Double
+    Public Overloads Function AverageTotal(conversationState As ConversationState, conversationType As ConversationType) As Double
         Return getAverageTotal(Nothing, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationState As ConversationState, skill As Struct_Skill) As Double
+    Public Overloads Function AverageTotal(conversationState As ConversationState, skill As Struct_Skill) As Double
         Return getAverageTotal(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationState As ConversationState, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(conversationState As ConversationState, language As Struct_Language) As Double
         Return getAverageTotal(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Double
         Return getAverageTotal(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Double
+    Public Overloads Function AverageTotal(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Double
         Return getAverageTotal(Nothing, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Double
         Return getAverageTotal(Nothing, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationType As ConversationType, skill As Struct_Skill) As Double
+    Public Overloads Function AverageTotal(conversationType As ConversationType, skill As Struct_Skill) As Double
         Return getAverageTotal(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationType As ConversationType, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(conversationType As ConversationType, language As Struct_Language) As Double
         Return getAverageTotal(Nothing, ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Double
         Return getAverageTotal(Nothing, ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function AverageTotal(skill As Struct_Skill, language As Struct_Language) As Double
+    Public Overloads Function AverageTotal(skill As Struct_Skill, language As Struct_Language) As Double
         Return getAverageTotal(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -507,7 +507,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Full filter set with an upper bound. Lower is passed as Nothing, which for an Integer is 0,
     ''' the same value the overloads above pass explicitly.
     ''' </summary>
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         ' Lower is left as Nothing, so this gives the same inputs as the unbounded overload with
         ' upper set to Integer.MaxValue.
         Return getAverageTotal(timeStamp, conversationState, conversationType, skill, language, Nothing, upper)
@@ -520,34 +520,34 @@ Partial Public Class RealtimeConversationStatistics
     ''' same fixed values as elsewhere. AverageTotal(Integer.MaxValue) therefore makes the same call
     ''' as AverageTotal().
     ''' </summary>
-    Public Function AverageTotal(upper As Integer) As Double
+    Public Overloads Function AverageTotal(upper As Integer) As Double
         Return getAverageTotal(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, Nothing, upper)
     End Function
 
     ''' <summary>
     ''' AverageTotal(ts, Integer.MaxValue) makes the same call as AverageTotal(ts).
     ''' </summary>
-    Public Function AverageTotal(timeStamp As TimeStamp, upper As Integer) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, upper As Integer) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, Nothing, upper)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, upper As Integer) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, upper As Integer) As Double
         Return getAverageTotal(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, Nothing, upper)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, Nothing, upper)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, Nothing, upper)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, language As Struct_Language, upper As Integer) As Double
         Return getAverageTotal(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, Nothing, upper)
     End Function
 
-    Public Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Double
+    Public Overloads Function AverageTotal(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Double
         Return getAverageTotal(timeStamp, conversationState, conversationType, Nothing, Nothing, Nothing, upper)
     End Function
 

@@ -324,7 +324,7 @@ Partial Public Class RealtimeConversationStatistics
                 If (data.Count > 0) Then
                     ' Example: totals 3, 4 and 8 give (3 + 4 + 8) / 3 = 5.0. Totals 3 and 4 give
                     ' 3.5, which is why the result is a Double.
-                    averageTotal = data.Average(Function(item) item.Value.Total)
+                    averageTotal = data.Average(Function(item) item.Value.StateHistogram.Total(conversationState, lower, upper))
                 Else
                     averageTotal = 0
                 End If

@@ -329,7 +329,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' 7 give 11. The Integer sum is checked, so a total past Integer.MaxValue
                     ' throws OverflowException. That lands in the Catch, returns 0 and stores
                     ' nothing.
-                    localResult = resultData.Sum(Function(x) x.Value.Received(localLower, localUpper))
+                    localResult = resultData.Sum(Function(x) x.Value.OutcomeHistogram.Received(localLower, localUpper))
                 Else
                     ' An empty result is stored as 0 like any other count. Later calls with the
                     ' same key read that 0 from the cache rather than asking getResultData again.
@@ -354,45 +354,45 @@ Partial Public Class RealtimeConversationStatistics
     ''' Received: Nothing, Initialized, Undefined, Nothing, Nothing. Lower is always 0 and upper is
     ''' Integer.MaxValue unless given. Nothing in these overloads reads or writes ReceivedResults.
     ''' </summary>
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState,
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState,
                                     ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(timeStamp, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
     ''' <summary>
     ''' With no arguments, all defaults and the full range 0 to Integer.MaxValue are used.
     ''' </summary>
-    Public Function AverageReceived() As Double
+    Public Overloads Function AverageReceived() As Double
         Return getAverageReceived(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp) As Double
         Return getAverageReceived(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
     ''' <summary>
     ''' A ConversationState value resolves here and a ConversationType value resolves to the next
     ''' overload, by exact type match on the second parameter.
     ''' </summary>
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState) As Double
         Return getAverageReceived(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As Double
         Return getAverageReceived(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return getAverageReceived(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType) As Double
         Return getAverageReceived(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return getAverageReceived(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -400,29 +400,29 @@ Partial Public Class RealtimeConversationStatistics
     ''' These pair a time slot with a type and a skill or language. Where no state is taken,
     ''' Initialized is passed.
     ''' </summary>
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return getAverageReceived(timeStamp, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(timeStamp, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return getAverageReceived(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' AverageReceived overloads without a timeStamp parameter pass Nothing for it.
     ''' </summary>
-    Public Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(Nothing, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -430,46 +430,46 @@ Partial Public Class RealtimeConversationStatistics
     ''' A state, type, skill or language argument alone resolves by its type. An Integer alone
     ''' resolves to the upper-bound overload at the end of the region instead.
     ''' </summary>
-    Public Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState) As Double
+    Public Overloads Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState) As Double
         Return getAverageReceived(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationType As ConversationType) As Double
+    Public Overloads Function AverageReceived(ByVal conversationType As ConversationType) As Double
         Return getAverageReceived(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageReceived(ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return getAverageReceived(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType) As Double
+    Public Overloads Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType) As Double
         Return getAverageReceived(Nothing, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return getAverageReceived(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return getAverageReceived(Nothing, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(Nothing, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function AverageReceived(ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill) As Double
         Return getAverageReceived(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationType As ConversationType, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal conversationType As ConversationType, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function AverageReceived(ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function AverageReceived(ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language) As Double
         Return getAverageReceived(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -477,14 +477,14 @@ Partial Public Class RealtimeConversationStatistics
     ''' Only this overload and the one after it take a bound for averages, and only an upper one. No
     ''' overload in this region lets a caller set lower for an average.
     ''' </summary>
-    Public Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function AverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, ByVal conversationType As ConversationType,
                              ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language, ByVal upper As Integer) As Double
         Return getAverageReceived(timeStamp, conversationState, conversationType, skill, language, 0, upper)
     End Function
     ''' <summary>
     ''' AverageReceived(Integer.MaxValue) forwards the same arguments as AverageReceived().
     ''' </summary>
-    Public Function AverageReceived(ByVal upper As Integer) As Double
+    Public Overloads Function AverageReceived(ByVal upper As Integer) As Double
         Return getAverageReceived(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 

@@ -9,91 +9,91 @@ Partial Public Class RealtimeConversationStatistics
 	''' language become Nothing, state becomes Initialized, and type becomes Undefined. Leaving out
 	''' the state therefore filters on Initialized, not on no state.
 	''' </summary>
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, conversationType, skill, Nothing, 0, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, conversationType, Nothing, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, conversationType, skill, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationType As ConversationType, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationType As ConversationType, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
 	End Function
 
-	Public Function MaxTotal(skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
 	End Function
 
-	Public Function MaxTotal(language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, conversationType, Nothing, Nothing, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, conversationType, skill, Nothing, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, conversationType, Nothing, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, 0, upper)
 	End Function
 
-	Public Function MaxTotal(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
 	End Function
 
@@ -101,7 +101,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Full form. Every other MaxTotal overload reduces to this argument list with the defaults
 	''' filled in. From here on the overloads take both lower and upper.
 	''' </summary>
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, conversationType, skill, language, lower, upper)
 	End Function
 
@@ -109,127 +109,127 @@ Partial Public Class RealtimeConversationStatistics
 	''' Only the bounds are given, so every filter takes its default. Calls with two Integer
 	''' arguments land here rather than on an overload that takes a single filter plus upper.
 	''' </summary>
-	Public Function MaxTotal(lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, conversationType, Nothing, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, ConversationType.Undefined, skill, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, conversationType, skill, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, conversationState, conversationType, Nothing, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(timeStamp As TimeStamp, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(timeStamp, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, conversationType, skill, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, conversationType, Nothing, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, ConversationType.Undefined, skill, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, conversationType, skill, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, conversationState, conversationType, Nothing, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationType As ConversationType, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, conversationType, skill, language, lower, upper)
 	End Function
 
-	Public Function MaxTotal(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
+	Public Overloads Function MaxTotal(skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		Return getMaxTotal(Nothing, GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
 	End Function
 
@@ -254,12 +254,9 @@ Partial Public Class RealtimeConversationStatistics
 				' throws InvalidOperationException. Without it, an empty result set would go
 				' through the catch block instead of returning 0 directly.
 				If res.Count > 0 Then
-					' A total outside the range lower to upper counts as 0 rather than being
-					' dropped. With totals 3, 12 and 7, lower 0 and upper 10 give 7, while upper 2
-					' gives 0. When lower is above 0, the 0 for an out-of-range total is itself
-					' below the range. The result is then 0 whenever no total matches, not a value
-					' within the bounds.
-					ret = res.Max(Function(x) If(x.Value.Total >= lower AndAlso x.Value.Total <= upper, x.Value.Total, 0))
+					' Each entry counts the state's occurrences in the bins within lower to upper,
+					' and the largest of those totals is kept. With totals 3, 12 and 7 the result is 12.
+					ret = res.Max(Function(x) x.Value.StateHistogram.Total(conversationState, lower, upper))
 				Else
 					' A zero result for an empty set is stored in the cache like any other result.
 					' Later calls with the same key return 0 without querying the results again.

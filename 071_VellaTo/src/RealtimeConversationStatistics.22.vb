@@ -328,7 +328,7 @@ Partial Public Class RealtimeConversationStatistics
         If entries.Count > 0 Then
           ' Example: four entries with WaitingTime 30, 45, 15 and 30 sum to 120. With EntryWidth
           ' 60 the result is 120 / (4 * 60) = 0.5.
-          result = CDbl(Aggregate rcse In entries Into Sum(rcse.Value.WaitingTime)) / CDbl((entries.Count * StatisticsConfiguration.EntryWidth))
+          result = CDbl(Aggregate rcse In entries Into Sum(rcse.Value.StateHistogram.Total(conversationState, lower, upper))) / CDbl((entries.Count * StatisticsConfiguration.EntryWidth))
         Else
           result = 0
         End If

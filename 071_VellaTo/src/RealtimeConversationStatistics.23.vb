@@ -411,7 +411,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' TotalRate(lower, upper) is 12, with an EntryWidth of 3, give 12 / (4 * 3) =
                     ' 1.0. CDbl makes this a Double division, so a zero EntryWidth gives Infinity
                     ' or NaN instead of throwing, and that value is cached like any other.
-                    resultValue = CDbl(resultData.Max(Function(x) x.Value.TotalRate(lower, upper))) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+                    resultValue = CDbl(resultData.Max(Function(x) x.Value.StateHistogram.Total(conversationState, lower, upper))) / (resultData.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     resultValue = 0
                 End If

@@ -260,14 +260,14 @@ Partial Public Class RealtimeConversationStatistics
                 ' empty sequence, so without it an empty selection would end in the Catch and
                 ' return 0 without being cached.
                 If resultData.Count > 0 Then
-                    ' The rate is the smallest TotalDuration divided by the time all returned
+                    ' The rate is the smallest total divided by the time all returned
                     ' entries span together, which is count times EntryWidth. Example: three
-                    ' entries with TotalDurations 120, 150 and 200 and an EntryWidth of 60 give
+                    ' entries with totals 120, 150 and 200 and an EntryWidth of 60 give
                     ' 120 / (3 * 60) = 0.667. The divisor grows with the number of entries, so
                     ' widening lower..upper lowers the result even when the minimum stays the
                     ' same. The VB / operator always divides as floating point, so an integer
-                    ' TotalDuration is not truncated here.
-                    result = resultData.Min(Function(y) y.Value.TotalDuration) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+                    ' total is not truncated here.
+                    result = resultData.Min(Function(y) y.Value.StateHistogram.Total(conversationState, lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     ' An empty selection yields 0, and that 0 is stored like any other result.
                     ' Later calls with the same key return 0 from the cache without calling

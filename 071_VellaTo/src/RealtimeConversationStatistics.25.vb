@@ -218,7 +218,7 @@ Partial Public Class RealtimeConversationStatistics
 				' value is cached like any other.
 				If resultData.Count > 0 Then _
 					AverageTotalRate = resultData.Average(
-						Function(averageItem) averageItem.Value.Total(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth) _
+						Function(averageItem) averageItem.Value.StateHistogram.Total(conversationState, lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth) _
 				Else _
 					AverageTotalRate = 0D
 

@@ -276,7 +276,7 @@ Partial Public Class RealtimeConversationStatistics
                        ' 0 and 5 give 7. Enumerable.Sum over Integer is checked, so a total above
                        ' Integer.MaxValue throws OverflowException. The catch below turns that
                        ' into 0, and nothing is stored for the key.
-                       result = data.Sum(Function(item) item.Value.Pushed(lower, upper))
+                       result = data.Sum(Function(item) item.Value.OutcomeHistogram.Pushed(lower, upper))
                    Else
                        result = 0
                    End If

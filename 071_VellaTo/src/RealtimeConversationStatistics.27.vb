@@ -297,7 +297,7 @@ Partial Public Class RealtimeConversationStatistics
                     averageAsync = resultData.Average(Function(entry)
                                                            ' Only each entry's Value.pushed is read. The keys
                                                            ' of resultData play no part in the mean.
-                                                           Return entry.Value.pushed
+                                                           Return entry.Value.OutcomeHistogram.Pushed(lower, upper)
                                                        End Function)
                 Else
                     ' This 0 is cached just like a real average, so later calls with an equal key

@@ -245,7 +245,7 @@ Partial Public Class RealtimeConversationStatistics
                 ' on every call.
                 If data.Count > 0 Then
                     ' For example, three matching entries with Pushed 2, 5 and 3 give 5.
-                    maxPushedValue = data.Max(Function(x) x.Value.Pushed)
+                    maxPushedValue = data.Max(Function(x) x.Value.OutcomeHistogram.Pushed(lower, upper))
                 Else
                     ' An empty result is cached as 0 like any other value. If the same filter
                     ' later gains matches, this key still returns 0 from the cache.

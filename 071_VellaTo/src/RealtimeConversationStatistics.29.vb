@@ -201,7 +201,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' The minimum is taken over the Pushed field of each matched entry. For
                     ' example, entries with Pushed 4, 2 and 7 give 2.
                     minPushedValue = resultData.Min(Function(item As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) As Integer
-                                                        Return item.Value.Pushed
+                                                        Return item.Value.OutcomeHistogram.Pushed(lower, upper)
                                                     End Function)
                 Else
                     ' An empty match is cached as 0 as well, so later calls with the same key

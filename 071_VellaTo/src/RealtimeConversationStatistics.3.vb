@@ -48,7 +48,7 @@ Partial Public Class RealtimeConversationStatistics
                 If query.Count > 0 Then
                     ' Each element is a pair whose Value carries the Received count. The mean is
                     ' taken as Double, so counts 3 and 4 give 3.5, and counts 2, 4 and 9 give 5.0.
-                    result = query.Average(Function(kvp) kvp.Value.Received)
+                    result = query.Average(Function(kvp) kvp.Value.OutcomeHistogram.Received(lower, upper))
                 Else
                     ' This 0 is cached like any other result, so later calls with the same key
                     ' return 0 without querying again. A returned 0 cannot be told apart from a

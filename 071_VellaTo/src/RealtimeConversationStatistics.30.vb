@@ -2,14 +2,6 @@ Imports System.Collections.Concurrent
 
 Partial Public Class RealtimeConversationStatistics
 
-    ''' <summary>
-    ''' This is protobuf-net field number 2. Data already serialised under this number only
-    ''' reads back into this field while the number stays 2, so changing it breaks existing
-    ''' messages. The EntryWidth of this configuration is the divisor in the pushed-rate
-    ''' average.
-    ''' </summary>
-    <ProtoBuf.ProtoMember(2)>
-    Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
 #Region "Consider Bounds"
 
@@ -309,7 +301,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' count times EntryWidth. For example, three entries giving 6, 9 and 15
                     ' with EntryWidth 5 give 30 / (3 × 5) = 2. The bounds are applied by each
                     ' entry, not by this sum.
-                    _result = resultData.Sum(Function(x) x.Value.PushedRate(lower, upper)) / (resultData.Count * Me.StatisticsConfiguration.EntryWidth)
+                    _result = resultData.Sum(Function(x) x.Value.OutcomeHistogram.Pushed(lower, upper)) / (resultData.Count * Me.StatisticsConfiguration.EntryWidth)
                 Else
                     _result = 0
                 End If

@@ -6,12 +6,6 @@ Imports VellaTo.GeneralDefinitions
 Partial Public Class RealtimeConversationStatistics
 #Region "MinPushedRate/MaxPushedRate cache"
 
-  ''' <summary>
-  ''' protobuf-net field number 2. The number is part of the serialized form, so changing it stops
-  ''' data written under number 2 from filling this field.
-  ''' </summary>
-  <ProtoBuf.ProtoMember(2)>
-  Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
   ''' <summary>
   ''' Overloads that take only an upper bound pass Nothing as lower, which an Integer receives as 0.
@@ -198,7 +192,7 @@ Partial Public Class RealtimeConversationStatistics
           ' The highest bounded pushed count among the entries is divided by the entry count times
           ' StatisticsConfiguration.EntryWidth. For example, 4 entries, an EntryWidth of 15 and a
           ' highest count of 9 give 9 / (4 * 15) = 0.15.
-          minPushedRateResult = CDbl(resultData.Max(Function(x) x.Value.PushedCalls(lower, upper))) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+          minPushedRateResult = CDbl(resultData.Max(Function(x) x.Value.OutcomeHistogram.Pushed(lower, upper))) / (resultData.Count * StatisticsConfiguration.EntryWidth)
         Else
           ' An empty result is stored in the cache as 0.0, the same way as a computed rate.
           minPushedRateResult = 0.0

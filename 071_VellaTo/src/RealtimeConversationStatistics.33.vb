@@ -7,13 +7,6 @@ Imports VellaTo.GeneralDefinitions
 
 Public Partial Class RealtimeConversationStatistics
 
-    ''' <summary>
-    ''' protobuf-net serializes this field under field number 2. That number is part of the
-    ''' serialized format, so changing it stops earlier serialized data from filling this field.
-    ''' Its EntryWidth is a divisor in getAveragePushedRate.
-    ''' </summary>
-    <Global.ProtoBuf.ProtoMemberAttribute(2)>
-    Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
 #Region "AveragePushedRate"
     ''' <summary>
@@ -184,7 +177,7 @@ Public Partial Class RealtimeConversationStatistics
                     ' The mean of VCH_SUM_MEDIATION_TARGET is divided by the entry count times
                     ' EntryWidth. For example, 4 entries with values 8, 12, 10 and 10 have a
                     ' mean of 10. With EntryWidth 5 the result is 10 / (4 * 5) = 0.5.
-                    result = resultsList.Average(Function(a) a.Value.VCH_SUM_MEDIATION_TARGET) / (resultsList.Count * StatisticsConfiguration.EntryWidth)
+                    result = resultsList.Average(Function(a) a.Value.OutcomeHistogram.Pushed(lower, upper)) / (resultsList.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     ' A zero from an empty match is cached like any other value, so this key
                     ' keeps returning 0 while its entry stays, even after matching data
@@ -213,115 +206,115 @@ Public Partial Class RealtimeConversationStatistics
     ''' this first group also take no upper bound and pass Integer.MaxValue, the widest range an
     ''' Integer bound allows.
     ''' </summary>
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getPicked(timeStamp, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
     ''' <summary>
     ''' No filters at all: default state and type, no time stamp, skill or language, and bounds
     ''' from 0 to Integer.MaxValue.
     ''' </summary>
-    Public Function Picked() As Integer
+    Public Overloads Function Picked() As Integer
         Return getPicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState) As Integer
         Return getPicked(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationType As ConversationType) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationType As ConversationType) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, skill As Struct_Skill) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, skill As Struct_Skill) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, language As Struct_Language) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, language As Struct_Language) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType) As Integer
         Return getPicked(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill) As Integer
         Return getPicked(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language) As Integer
         Return getPicked(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getPicked(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return getPicked(timeStamp, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Integer
         Return getPicked(timeStamp, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getPicked(Nothing, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
     ''' <summary>
     ''' The single-argument overloads are resolved only by argument type. A ConversationState
     ''' binds here, a ConversationType to the next overload, and an Integer to Picked(upper).
     ''' </summary>
-    Public Function Picked(conversationState As ConversationState) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState) As Integer
         Return getPicked(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationType As ConversationType) As Integer
+    Public Overloads Function Picked(conversationType As ConversationType) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(skill As Struct_Skill) As Integer
+    Public Overloads Function Picked(skill As Struct_Skill) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(language As Struct_Language) As Integer
+    Public Overloads Function Picked(language As Struct_Language) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationState As ConversationState, conversationType As ConversationType) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, conversationType As ConversationType) As Integer
         Return getPicked(Nothing, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationState As ConversationState, skill As Struct_Skill) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, skill As Struct_Skill) As Integer
         Return getPicked(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationState As ConversationState, language As Struct_Language) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, language As Struct_Language) As Integer
         Return getPicked(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getPicked(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return getPicked(Nothing, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Integer
         Return getPicked(Nothing, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function Picked(conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function Picked(conversationType As ConversationType, language As Struct_Language) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Picked(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
-    Public Function Picked(skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Picked(skill As Struct_Skill, language As Struct_Language) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
     ''' <summary>
     ''' From here each overload takes an upper bound and still passes 0 as lower. This is the
     ''' full form with every filter given.
     ''' </summary>
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(timeStamp, conversationState, conversationType, skill, language, 0, upper)
     End Function
     ''' <summary>
@@ -329,85 +322,85 @@ Public Partial Class RealtimeConversationStatistics
     ''' here and a ConversationState resolves to the state overload, so a state value converted
     ''' to Integer is treated as an upper bound instead of a state filter.
     ''' </summary>
-    Public Function Picked(upper As Integer) As Integer
+    Public Overloads Function Picked(upper As Integer) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, upper As Integer) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, upper As Integer) As Integer
         Return getPicked(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Integer
         Return getPicked(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, upper As Integer) As Integer
         Return getPicked(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return getPicked(timeStamp, conversationState, conversationType, skill, Nothing, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(timeStamp, conversationState, conversationType, Nothing, language, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, conversationType, skill, language, 0, upper)
     End Function
-    Public Function Picked(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
     End Function
-    Public Function Picked(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(Nothing, conversationState, conversationType, skill, language, 0, upper)
     End Function
-    Public Function Picked(conversationState As ConversationState, upper As Integer) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, upper As Integer) As Integer
         Return getPicked(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
-    Public Function Picked(conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Picked(conversationType As ConversationType, upper As Integer) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
     End Function
-    Public Function Picked(skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Picked(skill As Struct_Skill, upper As Integer) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
-    Public Function Picked(language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(language As Struct_Language, upper As Integer) As Integer
         Return getPicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
-    Public Function Picked(conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Integer
         Return getPicked(Nothing, conversationState, conversationType, Nothing, Nothing, 0, upper)
     End Function
-    Public Function Picked(conversationState As ConversationState, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, skill As Struct_Skill, upper As Integer) As Integer
         Return getPicked(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
-    Public Function Picked(conversationState As ConversationState, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
-    Public Function Picked(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, upper)
     End Function
-    Public Function Picked(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return getPicked(Nothing, conversationState, conversationType, skill, Nothing, 0, upper)
     End Function
-    Public Function Picked(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Picked(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return getPicked(Nothing, conversationState, conversationType, Nothing, language, 0, upper)
     End Function
 #End Region

@@ -646,7 +646,7 @@ Partial Public Class RealtimeConversationStatistics
           ' added. For example, entries returning 2, 0 and 5 give 7. The Integer sum is checked,
           ' so a total above Integer.MaxValue throws OverflowException. That exception lands in
           ' the catch, and the call returns 0 without caching anything.
-          resValue = resData.Sum(Function(e) e.Value.Picked(lower, upper))
+          resValue = resData.Sum(Function(e) e.Value.OutcomeHistogram.Picked(lower, upper))
         Else
           ' Stored like any other result, so an empty filter costs one data selection and is then
           ' served from the cache.

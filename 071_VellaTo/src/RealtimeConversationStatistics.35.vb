@@ -162,7 +162,7 @@ Partial Public Class RealtimeConversationStatistics
                 If resultData.Count > 0 Then
                     ' Each element's Value.count is compared. For example, counts of 3, 7 and
                     ' 5 give 7.
-                    result = resultData.Max(Function(a) a.Value.count)
+                    result = resultData.Max(Function(a) a.Value.OutcomeHistogram.Picked(lower, upper))
                 Else
                     ' An empty result is cached as 0 just like any other value. Later calls
                     ' with the same key get 0 even if matching entries appear afterwards.

@@ -1,7 +1,6 @@
 Imports System.Collections.Concurrent
 Imports VellaTo.GeneralDefinitions
 Imports VellaTo.GeneralEnums
-Imports protobuf = ProtoBuf
 Partial Public Class RealtimeConversationStatistics
 
 #Region " Min Picked "
@@ -187,7 +186,7 @@ Partial Public Class RealtimeConversationStatistics
         If Data.Count > 0 Then
           ' The result is the smallest Key.picked among the returned elements. For example, picked
           ' values 4, 2 and 7 give 2.
-          result = Data.Min(Function(d) d.Key.picked)
+          result = Data.Min(Function(d) d.Value.OutcomeHistogram.Picked(lower, upper))
         Else
           ' A 0 for an empty selection is stored like any other result. Later calls with the same
           ' key return 0 from the cache, even after matching data appears.

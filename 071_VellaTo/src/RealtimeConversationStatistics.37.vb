@@ -5,12 +5,6 @@ Partial Public Class RealtimeConversationStatistics
 
 #Region "PickedRate"
 
-    ''' <summary>
-    ''' protobuf-net writes this member under field number 2. Changing the number means data written
-    ''' earlier is no longer read into this member.
-    ''' </summary>
-    <ProtoBuf.ProtoMember(2)>
-    Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
     ''' <summary>
     ''' Overloads that take no conversation type pass ConversationType.Undefined. Skill or language,
@@ -167,7 +161,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' floating-point result, so integer counts are not truncated. For example, 3
                     ' entries with 4, 5 and 6 picks and an EntryWidth of 10 give 15 / (3 * 10) =
                     ' 0.5.
-                    result = statisticsEntries.Sum(Function(entry) entry.Value.ConversationsPicked(lower, upper)) / (statisticsEntries.Count * StatisticsConfiguration.EntryWidth)
+                    result = statisticsEntries.Sum(Function(entry) entry.Value.OutcomeHistogram.Picked(lower, upper)) / (statisticsEntries.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     result = 0
                 End If

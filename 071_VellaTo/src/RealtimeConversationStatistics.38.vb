@@ -139,7 +139,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' quotient keeps its fraction. A divisor of 0 gives Infinity, or NaN when the
                     ' maximum is also 0, instead of an exception, and that value is then cached
                     ' like any other.
-                    res = CDbl(maxPickedData.Max(Function(x) x.Value.WaitingDurationSum)) / CDbl(maxPickedData.Count * StatisticsConfiguration.EntryWidth)
+                    res = CDbl(maxPickedData.Max(Function(x) x.Value.OutcomeHistogram.Picked(lower, upper))) / CDbl(maxPickedData.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     ' A zero result is cached as well, so an empty filter keeps returning 0 for
                     ' this key until the entry is removed.

@@ -4,13 +4,6 @@ Imports VellaTo.GeneralEnums
 
 Partial Public Class RealtimeConversationStatistics
 
-  ''' <summary>
-  ''' protobuf-net writes this field under tag 2. Changing the number stops data serialized earlier
-  ''' from being read back into this field. EntryWidth from here is a factor in the denominator of
-  ''' the minimum rate.
-  ''' </summary>
-  <ProtoBuf.ProtoMember(2)>
-  Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
 #Region "Eigenschaften"
 
@@ -265,7 +258,7 @@ Partial Public Class RealtimeConversationStatistics
           ' the entry count times EntryWidth. Example: entries with 6, 9 and 12 picked calls and
           ' an EntryWidth of 2 give 6 / (3 * 2) = 1.0. Both operands are Double, so the division
           ' never throws; a zero denominator yields Infinity or NaN.
-          minPickedRateValue = CDbl(minPickedRateQuery.Min(Function(s) s.Value.NumberOfPickedCalls)) / CDbl(minPickedRateQuery.Count * StatisticsConfiguration.EntryWidth)
+          minPickedRateValue = CDbl(minPickedRateQuery.Min(Function(s) s.Value.OutcomeHistogram.Picked(lower, upper))) / CDbl(minPickedRateQuery.Count * StatisticsConfiguration.EntryWidth)
 
         Else
 

@@ -26,7 +26,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
 
 		' Overloads without a state argument pass ConversationState.Initialized, and those without
 		' a type pass ConversationType.Undefined. Those without a skill or language pass Nothing,
@@ -45,7 +45,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
 
@@ -58,7 +58,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
 
@@ -71,7 +71,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, upper)
 
@@ -85,7 +85,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
 
@@ -98,7 +98,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
 
@@ -107,7 +107,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, upper)
 
@@ -120,7 +120,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, conversationType, skill, Nothing, 0, upper)
 
@@ -129,7 +129,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, conversationType, Nothing, language, 0, upper)
 
@@ -138,7 +138,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
 
@@ -147,7 +147,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
 
@@ -156,7 +156,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, conversationType, skill, language, 0, upper)
 
@@ -165,7 +165,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
 
@@ -174,7 +174,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		' Overloads without a time stamp pass Nothing, and that Nothing is part of the cache key
 		' as well.
@@ -185,7 +185,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal upper As Integer) As Integer
 
 		' An enum value as first argument selects this overload or the ConversationType one below.
 		' An exact match wins over the enum-to-Integer widening that MaxReceived(lower, upper)
@@ -197,7 +197,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
 
@@ -207,7 +207,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
 
@@ -217,7 +217,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="language">Language des Gespräches</param>
-	Public Function MaxReceived(ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
 
@@ -226,7 +226,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, conversationType, Nothing, Nothing, 0, upper)
 
@@ -236,7 +236,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
 
@@ -246,7 +246,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="language">Language des Gespräches</param>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
 
@@ -255,7 +255,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, upper)
 
@@ -265,7 +265,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, conversationType, skill, Nothing, 0, upper)
 
@@ -275,7 +275,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="language">Language des Gespräches</param>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, conversationType, Nothing, language, 0, upper)
 
@@ -284,7 +284,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
 
@@ -293,7 +293,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
 
@@ -302,7 +302,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, conversationType, skill, language, 0, upper)
 
@@ -311,7 +311,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
 
@@ -328,7 +328,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		' Only MaxReceived overload taking every filter and both bounds. All others forward a
 		' subset and fill in the defaults described at the first overload.
@@ -343,7 +343,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		' Two Integer arguments resolve here, not to the state or type overloads. Option Strict On
 		' does not allow the narrowing from Integer to an enum. An enum value passed first matches
@@ -355,7 +355,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 
@@ -364,7 +364,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 
@@ -373,7 +373,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
 
@@ -383,7 +383,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
 
@@ -393,7 +393,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="language">Language des Gespräches</param>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
 
@@ -402,7 +402,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, conversationType, Nothing, Nothing, lower, upper)
 
@@ -412,7 +412,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
 
@@ -422,7 +422,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="language">Language des Gespräches</param>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
 
@@ -431,7 +431,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, ConversationType.Undefined, skill, language, lower, upper)
 
@@ -441,7 +441,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, conversationType, skill, Nothing, lower, upper)
 
@@ -451,7 +451,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="language">Language des Gespräches</param>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, conversationState, conversationType, Nothing, language, lower, upper)
 
@@ -460,7 +460,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
 
@@ -469,7 +469,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
 
@@ -478,7 +478,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, conversationType, skill, language, lower, upper)
 
@@ -487,7 +487,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
 
@@ -496,7 +496,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, conversationType, skill, language, lower, upper)
 
@@ -505,7 +505,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
 
@@ -514,7 +514,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Aufzählung aller offerten Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
 
@@ -524,7 +524,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
 
@@ -534,7 +534,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="language">Language des Gespräches</param>
-	Public Function MaxReceived(ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
 
@@ -543,7 +543,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, conversationType, Nothing, Nothing, lower, upper)
 
@@ -553,7 +553,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
 
@@ -563,7 +563,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="language">Language des Gespräches</param>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
 
@@ -572,7 +572,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, ConversationType.Undefined, skill, language, lower, upper)
 
@@ -582,7 +582,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="skill">Skill eines Gespräches</param>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, conversationType, skill, Nothing, lower, upper)
 
@@ -592,7 +592,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
 	''' <param name="language">Language des Gespräches</param>
-	Public Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, conversationState, conversationType, Nothing, language, lower, upper)
 
@@ -601,7 +601,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
 
@@ -610,7 +610,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
 
@@ -619,7 +619,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, conversationType, skill, language, lower, upper)
 
@@ -628,7 +628,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' <summary>
 	''' Ermittelt die Anzahl selektierter Gespräche - seit Start der Warteschlange
 	''' </summary>
-	Public Function MaxReceived(ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
+	Public Overloads Function MaxReceived(ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 
 		Return Me.getMaxReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
 
@@ -670,7 +670,7 @@ Partial Public Class RealtimeConversationStatistics
 					' The lower and upper that are part of the cache key also go to each entry's
 					' Received, and the largest returned value is kept. For entries returning 3, 7
 					' and 5 the result is 7.
-					result = resultData.Max(Function(item) item.Value.Received(lower, upper))
+					result = resultData.Max(Function(item) item.Value.OutcomeHistogram.Received(lower, upper))
 				Else
 					result = 0
 				End If
@@ -707,7 +707,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Only MinReceived overload taking every filter without a bound. Its counterpart with a
 	''' caller-supplied upper bound follows further down.
 	''' </summary>
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
 
 		' MinReceived overloads without an upper argument pass the full range from 0 to
 		' Integer.MaxValue as bounds. No MinReceived overload accepts a lower bound, so lower is
@@ -720,7 +720,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' No filter at all: Nothing for the time stamp, state Initialized, type Undefined, and no
 	''' skill or language.
 	''' </summary>
-	Public Function MinReceived() As Integer
+	Public Overloads Function MinReceived() As Integer
 
 		' MinReceived() and MinReceived(Integer.MaxValue) hand identical arguments to
 		' getMinReceived.
@@ -728,7 +728,7 @@ Partial Public Class RealtimeConversationStatistics
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp) As Integer
 
 		' MinReceived(timeStamp) and MinReceived(timeStamp, Integer.MaxValue) forward identical
 		' arguments.
@@ -736,175 +736,175 @@ Partial Public Class RealtimeConversationStatistics
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState) As Integer
 
 		Return Me.getMinReceived(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType) As Integer
 
 		Return Me.getMinReceived(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill) As Integer
 
 		Return Me.getMinReceived(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
 
 		Return Me.getMinReceived(timeStamp, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(timeStamp, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(Nothing, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationState As ConversationState) As Integer
+	Public Overloads Function MinReceived(ByVal conversationState As ConversationState) As Integer
 
 		Return Me.getMinReceived(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationType As ConversationType) As Integer
+	Public Overloads Function MinReceived(ByVal conversationType As ConversationType) As Integer
 
 		Return Me.getMinReceived(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal skill As Struct_Skill) As Integer
+	Public Overloads Function MinReceived(ByVal skill As Struct_Skill) As Integer
 
 		Return Me.getMinReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType) As Integer
+	Public Overloads Function MinReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType) As Integer
 
 		Return Me.getMinReceived(Nothing, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill) As Integer
+	Public Overloads Function MinReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill) As Integer
 
 		Return Me.getMinReceived(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationState As ConversationState, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal conversationState As ConversationState, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
+	Public Overloads Function MinReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
 
 		Return Me.getMinReceived(Nothing, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(Nothing, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
+	Public Overloads Function MinReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill) As Integer
 
 		Return Me.getMinReceived(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal conversationType As ConversationType, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(Nothing, ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(Nothing, ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
 
 	End Function
 
-	Public Function MinReceived(ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
+	Public Overloads Function MinReceived(ByVal skill As Struct_Skill, ByVal language As Struct_Language) As Integer
 
 		Return Me.getMinReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
 
@@ -914,7 +914,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' Same filters as the full overload above, but with a caller-supplied upper bound; lower stays
 	''' 0.
 	''' </summary>
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMinReceived(timeStamp, conversationState, conversationType, skill, language, 0, upper)
 
@@ -925,7 +925,7 @@ Partial Public Class RealtimeConversationStatistics
 	''' value selects the overloads above that match it exactly. MinReceived(5) therefore limits by
 	''' upper 5 and does not filter by state.
 	''' </summary>
-	Public Function MinReceived(ByVal upper As Integer) As Integer
+	Public Overloads Function MinReceived(ByVal upper As Integer) As Integer
 
 		Return Me.getMinReceived(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 
@@ -936,31 +936,31 @@ Partial Public Class RealtimeConversationStatistics
 	''' time stamp alone or a time stamp with one other filter. All other combinations always get
 	''' Integer.MaxValue.
 	''' </summary>
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal upper As Integer) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal upper As Integer) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal upper As Integer) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal upper As Integer) As Integer
 
 		Return Me.getMinReceived(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal upper As Integer) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal upper As Integer) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
 
 	End Function
 
-	Public Function MinReceived(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
+	Public Overloads Function MinReceived(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal upper As Integer) As Integer
 
 		Return Me.getMinReceived(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
 

@@ -462,7 +462,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' EntryWidth of 10 the result is 4 / (3 * 10), about 0.133. VB's / operator
                     ' never does integer division, so the fraction is kept rather than truncated
                     ' to 0.
-                    averagePickRate = resultData.Average(selector:=Function(_data) _data.Value.PickedConversations) /
+                    averagePickRate = resultData.Average(selector:=Function(_data) _data.Value.OutcomeHistogram.Picked(lower, upper)) /
                                       (resultData.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     averagePickRate = 0
@@ -496,7 +496,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' as AveragePickedRate. Overloads without bounds pass 0 and Int32.MaxValue, which span every
     ''' non-negative Int32. This one takes all filters but no bounds.
     ''' </summary>
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
@@ -514,7 +514,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' No filters at all: Nothing time stamp, Initialized state, Undefined type, no skill or
     ''' language, and the full 0 to Int32.MaxValue range.
     ''' </summary>
-    Public Function Connected() As Int32
+    Public Overloads Function Connected() As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
                             ConversationType.Undefined,
@@ -524,7 +524,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp) As Int32
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp) As Int32
         Return getConnected(timeStamp,
                             ConversationState.Initialized,
                             ConversationType.Undefined,
@@ -534,7 +534,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState) As Int32
         Return getConnected(timeStamp,
                             conversationState,
@@ -545,7 +545,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationType As ConversationType) As Int32
         Return getConnected(timeStamp,
                             ConversationState.Initialized,
@@ -556,7 +556,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal skill As Struct_Skill) As Int32
         Return getConnected(timeStamp,
                             ConversationState.Initialized,
@@ -567,7 +567,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(timeStamp,
                             ConversationState.Initialized,
@@ -578,7 +578,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType) As Int32
         Return getConnected(timeStamp,
@@ -590,7 +590,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal skill As Struct_Skill) As Int32
         Return getConnected(timeStamp,
@@ -602,7 +602,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(timeStamp,
@@ -614,7 +614,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language) As Int32
@@ -627,7 +627,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill) As Int32
@@ -640,7 +640,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal language As Struct_Language) As Int32
@@ -653,7 +653,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill) As Int32
         Return getConnected(timeStamp,
@@ -665,7 +665,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationType As ConversationType,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(timeStamp,
@@ -677,7 +677,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language) As Int32
@@ -690,7 +690,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(timeStamp,
@@ -707,7 +707,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' From here on, overloads without a time stamp pass Nothing for it, otherwise mirroring the
     ''' time-stamped overloads above.
     ''' </summary>
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language) As Int32
@@ -720,7 +720,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState) As Int32
+    Public Overloads Function Connected(ByVal conversationState As ConversationState) As Int32
         Return getConnected(Nothing,
                             conversationState,
                             ConversationType.Undefined,
@@ -730,7 +730,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationType As ConversationType) As Int32
+    Public Overloads Function Connected(ByVal conversationType As ConversationType) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
                             conversationType,
@@ -740,7 +740,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal skill As Struct_Skill) As Int32
+    Public Overloads Function Connected(ByVal skill As Struct_Skill) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
                             ConversationType.Undefined,
@@ -750,7 +750,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal language As Struct_Language) As Int32
+    Public Overloads Function Connected(ByVal language As Struct_Language) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
                             ConversationType.Undefined,
@@ -760,7 +760,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType) As Int32
         Return getConnected(Nothing,
                             conversationState,
@@ -771,7 +771,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal skill As Struct_Skill) As Int32
         Return getConnected(Nothing,
                             conversationState,
@@ -782,7 +782,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(Nothing,
                             conversationState,
@@ -793,7 +793,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(Nothing,
@@ -805,7 +805,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill) As Int32
         Return getConnected(Nothing,
@@ -817,7 +817,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(Nothing,
@@ -829,7 +829,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationType As ConversationType,
+    Public Overloads Function Connected(ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
@@ -840,7 +840,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationType As ConversationType,
+    Public Overloads Function Connected(ByVal conversationType As ConversationType,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
@@ -851,7 +851,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal conversationType As ConversationType,
+    Public Overloads Function Connected(ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(Nothing,
@@ -863,7 +863,7 @@ Partial Public Class RealtimeConversationStatistics
                             Int32.MaxValue)
     End Function
 
-    Public Function Connected(ByVal skill As Struct_Skill,
+    Public Overloads Function Connected(ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
@@ -878,7 +878,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' From here on, a single trailing Int32 is the upper bound and the lower bound is fixed at 0.
     ''' Only the overloads that take two trailing Int32 values let the caller set the lower bound.
     ''' </summary>
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
@@ -898,7 +898,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Connected(conversationType) take enum parameters, so a plain Int32 argument resolves to this
     ''' overload, which is an exact match. The value is never treated as a state or type.
     ''' </summary>
-    Public Function Connected(ByVal upper As Int32) As Int32
+    Public Overloads Function Connected(ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
                             ConversationType.Undefined,
@@ -912,7 +912,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Connected(timeStamp, 5) sets upper to 5, while Connected(timeStamp, 5, 10) sets lower to 5
     ''' and upper to 10. Adding a second number changes what the first one means.
     ''' </summary>
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal upper As Int32) As Int32
         Return getConnected(timeStamp,
                             ConversationState.Initialized,
@@ -923,7 +923,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal upper As Int32) As Int32
         Return getConnected(timeStamp,
@@ -935,7 +935,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationType As ConversationType,
                               ByVal upper As Int32) As Int32
         Return getConnected(timeStamp,
@@ -947,7 +947,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal skill As Struct_Skill,
                               ByVal upper As Int32) As Int32
         Return getConnected(timeStamp,
@@ -959,7 +959,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
         Return getConnected(timeStamp,
@@ -971,7 +971,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal upper As Int32) As Int32
@@ -984,7 +984,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal skill As Struct_Skill,
                               ByVal upper As Int32) As Int32
@@ -997,7 +997,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
@@ -1010,7 +1010,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language,
@@ -1024,7 +1024,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
@@ -1038,7 +1038,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal language As Struct_Language,
@@ -1052,7 +1052,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
                               ByVal upper As Int32) As Int32
@@ -1065,7 +1065,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationType As ConversationType,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
@@ -1078,7 +1078,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language,
@@ -1092,7 +1092,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
@@ -1105,7 +1105,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language,
@@ -1123,7 +1123,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' With an enum first and an Int32 second, the number is the upper bound. Connected(lower,
     ''' upper) below instead reads two Int32 values as lower then upper.
     ''' </summary>
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
                             conversationState,
@@ -1134,7 +1134,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationType As ConversationType,
+    Public Overloads Function Connected(ByVal conversationType As ConversationType,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
@@ -1145,7 +1145,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal skill As Struct_Skill,
+    Public Overloads Function Connected(ByVal skill As Struct_Skill,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
@@ -1156,7 +1156,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal language As Struct_Language,
+    Public Overloads Function Connected(ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
@@ -1167,7 +1167,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
@@ -1179,7 +1179,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal skill As Struct_Skill,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
@@ -1191,7 +1191,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
@@ -1203,7 +1203,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
@@ -1216,7 +1216,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
                               ByVal upper As Int32) As Int32
@@ -1229,7 +1229,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationState As ConversationState,
+    Public Overloads Function Connected(ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
@@ -1242,7 +1242,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationType As ConversationType,
+    Public Overloads Function Connected(ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
@@ -1254,7 +1254,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationType As ConversationType,
+    Public Overloads Function Connected(ByVal conversationType As ConversationType,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
@@ -1266,7 +1266,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal conversationType As ConversationType,
+    Public Overloads Function Connected(ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
@@ -1279,7 +1279,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal skill As Struct_Skill,
+    Public Overloads Function Connected(ByVal skill As Struct_Skill,
                               ByVal language As Struct_Language,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
@@ -1295,7 +1295,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Full form with every filter and both bounds. Each argument reaches getConnected unchanged,
     ''' and no check is made here that lower &lt;= upper.
     ''' </summary>
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal skill As Struct_Skill,
@@ -1315,7 +1315,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Two Int32 arguments with no filters are read as lower then upper, with the state and type
     ''' defaults and no time stamp, skill or language.
     ''' </summary>
-    Public Function Connected(ByVal lower As Int32,
+    Public Overloads Function Connected(ByVal lower As Int32,
                               ByVal upper As Int32) As Int32
         Return getConnected(Nothing,
                             ConversationState.Initialized,
@@ -1330,7 +1330,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Time stamp plus both bounds. The other filters take the same defaults as in
     ''' Connected(timeStamp).
     ''' </summary>
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal lower As Int32,
                               ByVal upper As Int32) As Int32
         Return getConnected(timeStamp,
@@ -1346,7 +1346,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' The remaining overloads with a lower bound cover only time stamp combinations with one or
     ''' two further filters. Every other combination has to use the full form to set a lower bound.
     ''' </summary>
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal lower As Int32,
                               ByVal upper As Int32) As Int32
@@ -1359,7 +1359,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationType As ConversationType,
                               ByVal lower As Int32,
                               ByVal upper As Int32) As Int32
@@ -1372,7 +1372,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal skill As Struct_Skill,
                               ByVal lower As Int32,
                               ByVal upper As Int32) As Int32
@@ -1385,7 +1385,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal language As Struct_Language,
                               ByVal lower As Int32,
                               ByVal upper As Int32) As Int32
@@ -1398,7 +1398,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal conversationType As ConversationType,
                               ByVal lower As Int32,
@@ -1412,7 +1412,7 @@ Partial Public Class RealtimeConversationStatistics
                             upper)
     End Function
 
-    Public Function Connected(ByVal timeStamp As TimeStamp,
+    Public Overloads Function Connected(ByVal timeStamp As TimeStamp,
                               ByVal conversationState As ConversationState,
                               ByVal skill As Struct_Skill,
                               ByVal lower As Int32,

@@ -439,7 +439,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' throws OverflowException. The Catch then turns it into 0 and nothing is
                     ' cached for the key. For example, two entries of 1,500,000,000 each give
                     ' 0, not 3,000,000,000.
-                    result = results.Sum(Function(entry) entry.Value.Connected(lower, upper))
+                    result = results.Sum(Function(entry) entry.Value.OutcomeHistogram.Connected(lower, upper))
                 Else
                     result = 0
                 End If

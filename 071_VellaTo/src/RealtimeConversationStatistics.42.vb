@@ -12,7 +12,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(timeStamp As TimeStamp, conversationState As [GeneralEnums].ConversationState,
+    Public Overloads Function AverageConnected(timeStamp As TimeStamp, conversationState As [GeneralEnums].ConversationState,
                                      conversationType As ConversationType, language As [GeneralDefinitions].Struct_Language,
                                      lower As Integer, upper As Integer) As Double
         ' Takes a state and a language but no skill, so Nothing is passed for skill; the time slot
@@ -23,7 +23,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(timeStamp As TimeStamp,
                                      conversationType As ConversationType, skill As [GeneralDefinitions].Struct_Skill,
                                      lower As Integer, upper As Integer) As Double
         ' No state argument here, so ConversationState.Initialized is passed. This call therefore
@@ -35,7 +35,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(timeStamp As TimeStamp,
                                      conversationType As ConversationType, language As [GeneralDefinitions].Struct_Language,
                                      lower As Integer, upper As Integer) As Double
         ' State defaults to ConversationState.Initialized; skill is passed as Nothing.
@@ -45,7 +45,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(timeStamp As TimeStamp,
                                      conversationType As ConversationType, skill As [GeneralDefinitions].Struct_Skill,
                                      language As [GeneralDefinitions].Struct_Language, lower As Integer,
                                      upper As Integer) As Double
@@ -58,7 +58,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(timeStamp As TimeStamp,
+    Public Overloads Function AverageConnected(timeStamp As TimeStamp,
                                      skill As [GeneralDefinitions].Struct_Skill,
                                      language As [GeneralDefinitions].Struct_Language, lower As Integer, upper As Integer) _
         As Double
@@ -72,7 +72,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
+    Public Overloads Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
                                      conversationType As ConversationType,
                                      skill As [GeneralDefinitions].Struct_Skill,
                                      language As [GeneralDefinitions].Struct_Language, lower As Integer,
@@ -86,7 +86,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationState As [GeneralEnums].ConversationState, lower As Integer, upper As Integer) _
+    Public Overloads Function AverageConnected(conversationState As [GeneralEnums].ConversationState, lower As Integer, upper As Integer) _
         As Double
         ' This overload and the type, skill and language overloads with the same shape all take
         ' three arguments, the last two Integer. A bare Nothing as the first argument converts to
@@ -99,7 +99,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageConnected(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         ' Time slot, skill and language are passed as Nothing and the state as
         ' ConversationState.Initialized.
         Return getAverageConnected(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
@@ -109,7 +109,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(skill As [GeneralDefinitions].Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageConnected(skill As [GeneralDefinitions].Struct_Skill, lower As Integer, upper As Integer) As Double
         ' A bare Nothing for skill makes this call ambiguous with the language overload of the
         ' same shape. An omitted type becomes ConversationType.Undefined and an omitted state
         ' becomes ConversationState.Initialized.
@@ -121,7 +121,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(language As [GeneralDefinitions].Struct_Language, lower As Integer, upper As Integer) _
+    Public Overloads Function AverageConnected(language As [GeneralDefinitions].Struct_Language, lower As Integer, upper As Integer) _
         As Double
         ' Same ambiguity as the skill overload when called with a bare Nothing. Skill, time slot
         ' and type take their default values.
@@ -133,7 +133,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
+    Public Overloads Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
                                      conversationType As ConversationType, lower As Integer,
                                      upper As Integer) As Double
         ' Time slot, skill and language are passed as Nothing.
@@ -144,7 +144,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationState As [GeneralEnums].ConversationState, skill As [GeneralDefinitions].Struct_Skill, lower As Integer, upper As Integer) _
+    Public Overloads Function AverageConnected(conversationState As [GeneralEnums].ConversationState, skill As [GeneralDefinitions].Struct_Skill, lower As Integer, upper As Integer) _
         As Double
         ' Type defaults to ConversationType.Undefined; time slot and language are passed as
         ' Nothing.
@@ -155,7 +155,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
+    Public Overloads Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
                                      language As [GeneralDefinitions].Struct_Language, lower As Integer, upper As Integer) As Double
         ' Type defaults to ConversationType.Undefined; time slot and skill are passed as Nothing.
         Return getAverageConnected(Nothing, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
@@ -165,7 +165,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
+    Public Overloads Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
                                      skill As [GeneralDefinitions].Struct_Skill,
                                      language As [GeneralDefinitions].Struct_Language, lower As Integer, upper As Integer) _
         As Double
@@ -177,7 +177,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
+    Public Overloads Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
                                      conversationType As ConversationType,
                                      skill As [GeneralDefinitions].Struct_Skill, lower As Integer, upper As Integer) As Double
         ' Time slot and language are passed as Nothing.
@@ -188,7 +188,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
+    Public Overloads Function AverageConnected(conversationState As [GeneralEnums].ConversationState,
                                      conversationType As ConversationType,
                                      language As [GeneralDefinitions].Struct_Language, lower As Integer, upper As Integer) As Double
         ' Time slot and skill are passed as Nothing.
@@ -199,7 +199,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationType As ConversationType, skill As [GeneralDefinitions].Struct_Skill, lower As Integer, upper As Integer) _
+    Public Overloads Function AverageConnected(conversationType As ConversationType, skill As [GeneralDefinitions].Struct_Skill, lower As Integer, upper As Integer) _
         As Double
         ' State defaults to ConversationState.Initialized; time slot and language are passed as
         ' Nothing.
@@ -210,7 +210,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationType As ConversationType,
+    Public Overloads Function AverageConnected(conversationType As ConversationType,
                                      language As [GeneralDefinitions].Struct_Language, lower As Integer, upper As Integer) As Double
         ' State defaults to ConversationState.Initialized; time slot and skill are passed as
         ' Nothing.
@@ -221,7 +221,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(conversationType As ConversationType,
+    Public Overloads Function AverageConnected(conversationType As ConversationType,
                                      skill As [GeneralDefinitions].Struct_Skill,
                                      language As [GeneralDefinitions].Struct_Language, lower As Integer, upper As Integer) As Double
         ' State defaults to ConversationState.Initialized and the time slot to Nothing.
@@ -232,7 +232,7 @@ Partial Class RealtimeConversationStatistics
     '''     Returns the average of connected states, between the from and to parameters. Skill or language can be null. Skill takes precendece over
     '''     Language
     ''' </summary>
-    Public Function AverageConnected(skill As [GeneralDefinitions].Struct_Skill,
+    Public Overloads Function AverageConnected(skill As [GeneralDefinitions].Struct_Skill,
                                      language As [GeneralDefinitions].Struct_Language, lower As Integer, upper As Integer) _
         As Double
         ' State and type take their defaults, Initialized and Undefined, and the time slot is
@@ -278,7 +278,7 @@ Partial Class RealtimeConversationStatistics
                 If resultData.Count > 0 Then
                     ' Example: entries whose Connected values are 2, 3 and 7 give (2 + 3 + 7) / 3
                     ' = 4.0. The result is a Double, so values of 2 and 3 give 2.5 rather than 2.
-                    res = resultData.Average(Function(x) x.Value.Connected)
+                    res = resultData.Average(Function(x) x.Value.OutcomeHistogram.Connected(lower, upper))
                 Else
                     res = 0
                 End If

@@ -113,7 +113,7 @@ Partial Public Class RealtimeConversationStatistics
                 ' empty case into 0. Count() walks the whole sequence and Max walks it again, so
                 ' the sequence must yield the same entries on both passes.
                 If resultData.Count() > 0 Then
-                    result = resultData.Max(Function(item) item.Value.Connected(lower, upper))
+                    result = resultData.Max(Function(item) item.Value.OutcomeHistogram.Connected(lower, upper))
                 Else
                     ' The 0 for an empty match is cached like any other result. Later calls with
                     ' this key return 0 without asking getResultData again while the entry stays.

@@ -123,7 +123,7 @@ Partial Public Class RealtimeConversationStatistics
                 If resultData.Count > 0 Then
                     ' The result is the smallest MinConnected among the matching entries. For
                     ' example, values 4, 2 and 7 give 2.
-                    resMinConnected = resultData.Min(Function(x) x.Value.MinConnected)
+                    resMinConnected = resultData.Min(Function(x) x.Value.OutcomeHistogram.Connected(lower, upper))
                 Else
                     ' An empty filtered set gives 0, and that 0 is cached like any other result.
                     ' Callers cannot tell "no matching data" apart from a real minimum of 0.

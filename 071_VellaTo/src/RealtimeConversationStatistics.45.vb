@@ -103,14 +103,14 @@ Partial Public Class RealtimeConversationStatistics
                 ' looks the same to the caller as a zero share. It also looks the same as the
                 ' error path below.
                 If count > 0 Then
-                    ' Each entry counts once if its ConnectedCalls_Calc is above zero, however
-                    ' many calls it holds, and the total is divided by entries times
-                    ' StatisticsConfiguration.EntryWidth. For example, 12 entries of which 3 have
+                    ' Each entry adds its connected conversations within the bounds, and the
+                    ' total is divided by entries times
+                    ' StatisticsConfiguration.EntryWidth. For example, 12 entries holding 3
                     ' connected calls, with an EntryWidth of 2, give 3 / (12 * 2) = 0.125; with an
                     ' EntryWidth of 1 the same data gives 0.25. The / operator in Visual Basic
                     ' does not truncate, so the fraction survives even when both operands are
                     ' whole numbers.
-                    rate = (qf.Sum(Function(kvp) If(kvp.Value.ConnectedCalls_Calc > 0, 1, 0)) / (count * StatisticsConfiguration.EntryWidth))
+                    rate = (qf.Sum(Function(kvp) kvp.Value.OutcomeHistogram.Connected(lower, upper)) / (count * StatisticsConfiguration.EntryWidth))
                 Else
                     rate = 0
                 End If

@@ -9,13 +9,6 @@ Imports VellaTo.GeneralEnums
 Partial Public Class RealtimeConversationStatistics
 #Region "Declarations"
 
-    ''' <summary>
-    ''' Protobuf tag 2 identifies this field in serialized data, so data written earlier can only be
-    ''' read back while the tag stays the same. Its EntryWidth is the per-entry width used as a
-    ''' divisor in getMaxConnectedRate.
-    ''' </summary>
-    <ProtoBuf.ProtoMember(2)>
-    Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
 #End Region
 
@@ -140,7 +133,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' For example, counts 3, 7 and 5 over three entries with EntryWidth 10 give 7
                     ' / (3 * 10) ≈ 0.233. VB's / operator divides in floating point, so integer
                     ' counts do not truncate the rate.
-                    result = resultData.Max(Function(kvp) kvp.Value.ConnectedConversationCount(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+                    result = resultData.Max(Function(kvp) kvp.Value.OutcomeHistogram.Connected(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     result = 0
                 End If

@@ -102,7 +102,7 @@ Partial Class RealtimeConversationStatistics
                                              ' EntrySum gets the same lower and upper that are
                                              ' stored in the key. A cached value therefore always
                                              ' belongs to the bounds it was computed with.
-                                             Return kvp.Value.EntrySum(lower, upper)
+                                             Return kvp.Value.OutcomeHistogram.Connected(lower, upper)
                                          End Function) / (hitlist.Count() * StatisticsConfiguration.EntryWidth)
                 Else
                     ' An empty hitlist yields 0 instead of dividing by a zero count. That 0 is

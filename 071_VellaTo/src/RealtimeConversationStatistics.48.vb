@@ -216,7 +216,7 @@ Partial Public Class RealtimeConversationStatistics
           ' StatisticsConfiguration.EntryWidth. For example, four entries with rates 10, 20, 30
           ' and 40 have a mean of 25; with an EntryWidth of 15 the result is 25 / (4 * 15) ≈
           ' 0.417. Changing either factor changes every figure this method returns.
-          average = resultData.Average(Function(en) en.Value.ConnectedRate) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+          average = resultData.Average(Function(en) en.Value.OutcomeHistogram.Connected(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
         Else
           average = 0
         End If

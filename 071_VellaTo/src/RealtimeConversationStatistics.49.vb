@@ -137,7 +137,7 @@ Partial Class RealtimeConversationStatistics
                     ' returning 2, 0 and 5 give 7. Enumerable.Sum over Integer is checked, so a
                     ' total above Integer.MaxValue throws OverflowException. The catch below turns
                     ' that into a traced error and a result of 0.
-                    resultkeyvalue = lst.Sum(Function(q) q.Value.Abandoned(lower, upper))
+                    resultkeyvalue = lst.Sum(Function(q) q.Value.OutcomeHistogram.Abandoned(lower, upper))
                 Else
                     resultkeyvalue = 0
                 End If

@@ -222,7 +222,7 @@ Partial Public Class RealtimeConversationStatistics
                 If Data.Count > 0 Then
                     ' Only Value.Received is compared, and the keys play no part. For example,
                     ' entries with Received 7, 3 and 12 give 3.
-                    Result = Data.Min(Function(kvp As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) kvp.Value.Received)
+                    Result = Data.Min(Function(kvp As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) kvp.Value.OutcomeHistogram.Received(lower, upper))
                 Else
                     ' An empty match is stored like any other result, so it is cached as 0 and not
                     ' looked up again on the next call.

@@ -131,7 +131,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' CalculatedAbandoned for every entry, so a cached average always belongs to
                     ' its bounds. For three entries yielding 2, 3 and 7 the result is 12 / 3 =
                     ' 4.0.
-                    result = resultData.Average(Function(x) x.Value.CalculatedAbandoned(lower, upper))
+                    result = resultData.Average(Function(x) x.Value.OutcomeHistogram.Abandoned(lower, upper))
                 Else
                     result = 0
                 End If

@@ -140,7 +140,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' This is the largest Abandoned value among the returned entries. For entries
                     ' with 3, 7 and 2 abandoned it yields 7.
                     maxAbandonedValue = realtimeStatistics.Max(Function(element As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) As Integer
-                                                                   Return element.Value.Abandoned
+                                                                   Return element.Value.OutcomeHistogram.Abandoned(lower, upper)
                                                                End Function)
                 Else
                     ' Nothing assigned to an Integer is 0, so an empty result is returned and

@@ -131,7 +131,7 @@ Partial Public Class RealtimeConversationStatistics
                 ' filter result from ending up in the catch block.
                 If result.Count > 0 Then
                     'evaluate results
-                    myResult = result.Min(Function(e) e.value.abandonedNr)
+                    myResult = result.Min(Function(e) e.Value.OutcomeHistogram.Abandoned(lower, upper))
                 Else
                     ' An empty result counts as 0 and is cached like any other value. For example,
                     ' a skill with no entries keeps returning 0 for this key even after entries

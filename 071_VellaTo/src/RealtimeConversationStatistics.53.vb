@@ -246,7 +246,7 @@ Partial Public Class RealtimeConversationStatistics
                                                      ' count and are also part of the key. Changing how
                                                      ' the count uses them changes the meaning of results
                                                      ' that are already cached.
-                                                     Return x.Value.AbandonedConversationsCount(lower, upper)
+                                                     Return x.Value.OutcomeHistogram.Abandoned(lower, upper)
                                                  End Function)) / CDbl(resultData.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     ' With no entries the divisor would be 0 and the rate NaN, so 0 is used

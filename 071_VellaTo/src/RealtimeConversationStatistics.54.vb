@@ -6,13 +6,6 @@ Imports VellaTo.GeneralDefinitions
 
 Partial Public Class RealtimeConversationStatistics
     
-    ''' <summary>
-    ''' protobuf-net writes this field under tag 2. Changing the number stops data written under the
-    ''' old number from being read back into this field. Its EntryWidth scales every maximum rate
-    ''' computed below.
-    ''' </summary>
-    <ProtoBuf.ProtoMember(2)> _
-    Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 #Region "MaxAbandonedRate"
 
 
@@ -220,7 +213,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' 2 and 0 give 9 / (3 * 20) = 0.15. A fourth entry with a count of 0 drops
                     ' this to 9 / 80 = 0.1125. In VB "/" is never integer division, so 9 / 60
                     ' stays 0.15 and does not truncate to 0.
-                    result = Data.Max(function(pair) pair.Value.Abandoned(lower, upper)) / (Data.Count * StatisticsConfiguration.EntryWidth)
+                    result = Data.Max(function(pair) pair.Value.OutcomeHistogram.Abandoned(lower, upper)) / (Data.Count * StatisticsConfiguration.EntryWidth)
                     
                 Else
                     result = 0

@@ -185,7 +185,7 @@ Partial Public Class RealtimeConversationStatistics
                 If resultData.Count > 0 Then
                     ' Min is only called when there is at least one entry, so it never runs on an
                     ' empty sequence.
-                    Dim minimum = resultData.Min(Function(a) a.Key.Value)
+                    Dim minimum = resultData.Min(Function(a) a.Value.OutcomeHistogram.Abandoned(lower, upper))
                     ' Worked example: 4 entries, EntryWidth 15 and a smallest value of 30 give 30
                     ' / (4 * 15) = 0.5. In Visual Basic the "/" operator always divides in
                     ' floating point, so integer operands are not truncated. The divisor grows

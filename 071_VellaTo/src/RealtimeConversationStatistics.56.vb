@@ -187,7 +187,7 @@ Partial Public Class RealtimeConversationStatistics
                 ' Per-entry rates are averaged, and the average is then divided by the entry count
                 ' times EntryWidth. For example, four entries with rates 2, 4, 6 and 8 average 5.
                 ' With EntryWidth 15 the result is 5 / (4 * 15), about 0.083.
-                result = resultData.Average(Function(e) e.Value.AbandonedRate(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+                result = resultData.Average(Function(e) e.Value.OutcomeHistogram.Abandoned(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
             Else
                 result = 0
             End If
@@ -207,11 +207,11 @@ Partial Public Class RealtimeConversationStatistics
     ''' AverageAbandonedRate: Nothing for time stamp, skill and language, Initialized for state and
     ''' Undefined for type.
     ''' </summary>
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getCount(timeStamp, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count() As Integer
+    Public Overloads Function Count() As Integer
         Return getCount(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
@@ -220,126 +220,126 @@ Partial Public Class RealtimeConversationStatistics
     ''' cannot resolve to a single overload. Use Count() for the unfiltered count, or pass a typed
     ''' variable.
     ''' </summary>
-    Public Function Count(timeStamp As TimeStamp) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState) As Integer
         Return getCount(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationType As ConversationType) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationType As ConversationType) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, skill As Struct_Skill) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, skill As Struct_Skill) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, language As Struct_Language) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, language As Struct_Language) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType) As Integer
         Return getCount(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill) As Integer
         Return getCount(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language) As Integer
         Return getCount(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getCount(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return getCount(timeStamp, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Integer
         Return getCount(timeStamp, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
     ''' <summary>
     ''' The Count overloads from here to the bounded set take no time stamp and pass Nothing for it.
     ''' </summary>
-    Public Function Count(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getCount(Nothing, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationState As ConversationState) As Integer
+    Public Overloads Function Count(conversationState As ConversationState) As Integer
         Return getCount(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationType As ConversationType) As Integer
+    Public Overloads Function Count(conversationType As ConversationType) As Integer
         Return getCount(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(skill As Struct_Skill) As Integer
+    Public Overloads Function Count(skill As Struct_Skill) As Integer
         Return getCount(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(language As Struct_Language) As Integer
+    Public Overloads Function Count(language As Struct_Language) As Integer
         Return getCount(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationState As ConversationState, conversationType As ConversationType) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, conversationType As ConversationType) As Integer
         Return getCount(Nothing, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationState As ConversationState, skill As Struct_Skill) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, skill As Struct_Skill) As Integer
         Return getCount(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationState As ConversationState, language As Struct_Language) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, language As Struct_Language) As Integer
         Return getCount(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getCount(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return getCount(Nothing, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language) As Integer
         Return getCount(Nothing, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationType As ConversationType, skill As Struct_Skill) As Integer
+    Public Overloads Function Count(conversationType As ConversationType, skill As Struct_Skill) As Integer
         Return getCount(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationType As ConversationType, language As Struct_Language) As Integer
+    Public Overloads Function Count(conversationType As ConversationType, language As Struct_Language) As Integer
         Return getCount(Nothing, ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Count(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language) As Integer
         Return getCount(Nothing, ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function Count(skill As Struct_Skill, language As Struct_Language) As Integer
+    Public Overloads Function Count(skill As Struct_Skill, language As Struct_Language) As Integer
         Return getCount(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -347,131 +347,131 @@ Partial Public Class RealtimeConversationStatistics
     ''' Each Count overload from here takes an upper bound on duration, forwarded with lower 0. They
     ''' mirror the unbounded overloads above, filter for filter.
     ''' </summary>
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getCount(timeStamp, conversationState, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function Count(upper As Integer) As Integer
+    Public Overloads Function Count(upper As Integer) As Integer
         Return getCount(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, upper As Integer) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, upper As Integer) As Integer
         Return getCount(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, skill As Struct_Skill, upper As Integer) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, language As Struct_Language, upper As Integer) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Integer
         Return getCount(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, upper As Integer) As Integer
         Return getCount(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language, upper As Integer) As Integer
         Return getCount(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getCount(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return getCount(timeStamp, conversationState, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return getCount(timeStamp, conversationState, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function Count(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getCount(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function Count(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getCount(Nothing, conversationState, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function Count(conversationState As ConversationState, upper As Integer) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, upper As Integer) As Integer
         Return getCount(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Count(conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Count(conversationType As ConversationType, upper As Integer) As Integer
         Return getCount(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Count(skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Count(skill As Struct_Skill, upper As Integer) As Integer
         Return getCount(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Count(language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(language As Struct_Language, upper As Integer) As Integer
         Return getCount(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function Count(conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Integer
         Return getCount(Nothing, conversationState, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function Count(conversationState As ConversationState, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, skill As Struct_Skill, upper As Integer) As Integer
         Return getCount(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Count(conversationState As ConversationState, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, language As Struct_Language, upper As Integer) As Integer
         Return getCount(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function Count(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getCount(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function Count(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return getCount(Nothing, conversationState, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Count(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return getCount(Nothing, conversationState, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function Count(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
+    Public Overloads Function Count(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Integer
         Return getCount(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function Count(conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(conversationType As ConversationType, language As Struct_Language, upper As Integer) As Integer
         Return getCount(Nothing, ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function Count(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getCount(Nothing, ConversationState.Initialized, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function Count(skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
+    Public Overloads Function Count(skill As Struct_Skill, language As Struct_Language, upper As Integer) As Integer
         Return getCount(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 

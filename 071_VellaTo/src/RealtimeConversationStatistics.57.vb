@@ -138,7 +138,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' the key. Sum over Integer throws OverflowException if the total passes
                     ' Integer.MaxValue. That is caught below, so nothing is stored and the
                     ' next call computes again.
-                    retVal = list.Sum(Function(iResults) iResults.Value.CachedCount)
+                    retVal = list.Sum(Function(iResults) iResults.Value.OutcomeHistogram.Count(lower, upper))
                 Else
                     ' An empty match is stored as 0 like any other result, so a repeated empty
                     ' query is also answered from the cache without calling getResultData.

@@ -10,15 +10,15 @@ Partial Public Class RealtimeConversationStatistics
     ''' ConversationType.Undefined for type. Every Average overload needs both lower and upper; none
     ''' supply default bounds.
     ''' </summary>
-    Public Function Average(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverage(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Average(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function Average(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(timeStamp, conversationState, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
@@ -27,11 +27,11 @@ Partial Public Class RealtimeConversationStatistics
     ''' ConversationType.Undefined, and a call that passes Undefined explicitly maps to the same
     ''' key.
     ''' </summary>
-    Public Function Average(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverage(timeStamp, conversationState, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Average(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(timeStamp, conversationState, conversationType, Nothing, language, lower, upper)
     End Function
 
@@ -40,19 +40,19 @@ Partial Public Class RealtimeConversationStatistics
     ''' the same cache key, and so returns the same cached value, as one that passes Initialized
     ''' explicitly.
     ''' </summary>
-    Public Function Average(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverage(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Average(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function Average(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(timeStamp, ConversationState.Initialized, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function Average(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
@@ -61,66 +61,66 @@ Partial Public Class RealtimeConversationStatistics
     ''' cache key, so these calls share entries with each other but not with calls that pass a
     ''' timestamp.
     ''' </summary>
-    Public Function Average(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, conversationState, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function Average(conversationState As ConversationState, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationState As ConversationState, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function Average(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
     ''' <summary>
     ''' Overloads with a single skill or language filter pass Nothing for the other one.
     ''' </summary>
-    Public Function Average(skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Average(language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function Average(conversationState As ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationState As ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, conversationState, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function Average(conversationState As ConversationState, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationState As ConversationState, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Average(conversationState As ConversationState, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationState As ConversationState, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function Average(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, conversationState, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function Average(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, conversationState, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Average(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, conversationState, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function Average(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function Average(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function Average(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, ConversationState.Initialized, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function Average(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function Average(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverage(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
@@ -141,12 +141,12 @@ Partial Public Class RealtimeConversationStatistics
                 ' Enumerable.Average throws InvalidOperationException on an empty sequence, so
                 ' this test is what turns "no matching data" into 0 instead of an error.
                 If realtimeData.Count > 0 Then
-                    ' The lambda calls the two-argument getAverage overload for each entry, not
-                    ' this method. Enumerable.Average then takes the plain mean of those per-entry
+                    ' Each entry gives its count within lower and upper.
+                    ' Enumerable.Average then takes the plain mean of those per-entry
                     ' figures, so each entry counts equally: entries giving 10, 20 and 30 produce
                     ' 20.
                     value = realtimeData.
-                        Average(Function(kvp) getAverage(kvp, conversationState))
+                        Average(Function(kvp) kvp.Value.OutcomeHistogram.Count(lower, upper))
                 Else
                     ' This 0 is cached like any other result, so later calls with this key return
                     ' 0 without fetching data again.

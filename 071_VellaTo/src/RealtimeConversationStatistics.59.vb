@@ -98,7 +98,7 @@ Partial Public Class RealtimeConversationStatistics
                 If res.Count > 0 Then
                     ' The maximum is taken over Value of each entry, not over the keys. For
                     ' example, values 3, 7 and 5 give 7.
-                    tResult = res.Max(Function(p As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) p.Value.Value)
+                    tResult = res.Max(Function(p As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) p.Value.OutcomeHistogram.Count(lower, upper))
                 Else
                     ' No matching entry gives 0. A caller cannot tell this from a real maximum of
                     ' 0, and this 0 is cached like any other result.

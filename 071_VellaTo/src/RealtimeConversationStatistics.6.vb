@@ -16,21 +16,21 @@ Partial Public Class RealtimeConversationStatistics
     ''' Every ReceivedRate overload requires upper, and those without lower pass 0. This overload
     ''' takes both skill and language but no type, so it passes ConversationType.Undefined.
     ''' </summary>
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal conversationState As ConversationState,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, conversationState, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal language As Struct_Language,
                                  ByVal upper As Integer) As Double
@@ -41,23 +41,23 @@ Partial Public Class RealtimeConversationStatistics
     ''' Overloads that take a conversationType but no state pass ConversationState.Initialized.
     ''' Those that take a state but no type pass ConversationType.Undefined.
     ''' </summary>
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
                                  ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
@@ -67,77 +67,77 @@ Partial Public Class RealtimeConversationStatistics
     ''' Overloads without a timeStamp pass Nothing for it, and that Nothing is part of the cache
     ''' key.
     ''' </summary>
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal upper As Integer) As Double
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
+    Public Overloads Function ReceivedRate(ByVal conversationType As ConversationType, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
+    Public Overloads Function ReceivedRate(ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal language As Struct_Language, ByVal upper As Integer) As Double
+    Public Overloads Function ReceivedRate(ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState,
                                  ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal language As Struct_Language,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal language As Struct_Language,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationType As ConversationType,
                                  ByVal language As Struct_Language, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal skill As Struct_Skill, ByVal language As Struct_Language,
+    Public Overloads Function ReceivedRate(ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
     End Function
@@ -146,7 +146,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' The only ReceivedRate overload that passes every filter and both bounds through unchanged.
     ''' Every other overload fixes at least one of them.
     ''' </summary>
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
@@ -158,184 +158,184 @@ Partial Public Class RealtimeConversationStatistics
     ''' ConversationType overloads above, because Integer is the exact match. A typed enum value is
     ''' needed to reach those overloads.
     ''' </summary>
-    Public Function ReceivedRate(ByVal lower As Integer,
+    Public Overloads Function ReceivedRate(ByVal lower As Integer,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal lower As Integer,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal conversationState As ConversationState,
                                  ByVal lower As Integer,
                                  ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal skill As Struct_Skill,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, conversationState, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal conversationState As ConversationState,
                                  ByVal skill As Struct_Skill,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal conversationState As ConversationState,
                                  ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal conversationState As ConversationState,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, conversationState, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, conversationState, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, conversationState, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
                                  ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal timeStamp As TimeStamp,
+    Public Overloads Function ReceivedRate(ByVal timeStamp As TimeStamp,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationType As ConversationType,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal skill As Struct_Skill,
+    Public Overloads Function ReceivedRate(ByVal skill As Struct_Skill,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal language As Struct_Language,
+    Public Overloads Function ReceivedRate(ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState,
                                  ByVal skill As Struct_Skill,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState,
                                  ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                  ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, conversationState, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationType As ConversationType,
                                  ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal conversationType As ConversationType,
+    Public Overloads Function ReceivedRate(ByVal conversationType As ConversationType,
                                  ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function ReceivedRate(ByVal skill As Struct_Skill,
+    Public Overloads Function ReceivedRate(ByVal skill As Struct_Skill,
                                  ByVal language As Struct_Language,
                                  ByVal lower As Integer, ByVal upper As Integer) As Double
         Return getReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
@@ -378,7 +378,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' times StatisticsConfiguration.EntryWidth. For example, three entries
                     ' counting 6, 9 and 3 with an EntryWidth of 2 give 18 / (3 * 2) = 3.0. The VB
                     ' / operator never does integer division, so a fractional rate is kept.
-                    value = entries.Sum(Function(p) p.Value.ReceivedCount(boundLower, boundUpper)) / (entries.Count * StatisticsConfiguration.EntryWidth)
+                    value = entries.Sum(Function(p) p.Value.OutcomeHistogram.Received(boundLower, boundUpper)) / (entries.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     value = 0.0
                 End If

@@ -82,7 +82,7 @@ Partial Public Class RealtimeConversationStatistics
                 If ds.Count > 0 Then
                     ' The minimum is taken over HoldWaitingExData on each row's Key. For example,
                     ' rows whose keys hold 40, 12 and 95 give 12.
-                    resultIntegerValue = ds.Min(Function(row) row.Key.HoldWaitingExData)
+                    resultIntegerValue = ds.Min(Function(row) row.Value.OutcomeHistogram.Count(lower, upper))
                 Else : resultIntegerValue = 0
                 End If
 

@@ -67,7 +67,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' EntryWidth of 5 give 12 / (3 * 5) = 0.8, not 0. The result is the mean count
                     ' per entry, divided by the entry width.
                     result = (From entry As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry) In resultData
-                             Select entry.Value.ConversationCount).Sum() / (resultData.Count() * Me.StatisticsConfiguration.EntryWidth)
+                             Select entry.Value.OutcomeHistogram.Count(lower, upper)).Sum() / (resultData.Count() * Me.StatisticsConfiguration.EntryWidth)
                 Else
                     ' An empty selection is cached as 0 as well. Later calls for this key return 0
                     ' from the cache without selecting the data again.

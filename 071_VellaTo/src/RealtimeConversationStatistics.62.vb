@@ -23,7 +23,7 @@ Partial Public Class RealtimeConversationStatistics
 					' The division is floating point, so nothing is truncated. Example: 4 entries
 					' whose largest StatisticsData count is 7, with an EntryWidth of 2, gives 7 /
 					' (4 * 2) = 0.875.
-					maxRate = data.Max(Function(x) x.Value.StatisticsData.Count()) / (data.Count * StatisticsConfiguration.EntryWidth)
+					maxRate = data.Max(Function(x) x.Value.OutcomeHistogram.Count(lower, upper)) / (data.Count * StatisticsConfiguration.EntryWidth)
 				Else
 					' An empty result is cached as 0 like any other value. Later calls with the
 					' same key get 0 from the cache even if data arrives afterwards.

@@ -36,7 +36,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' StatisticsConfiguration.EntryWidth. With rates 3, 5 and 8 and an EntryWidth
                     ' of 2 this gives 3 / (3 * 2) = 0.5. A larger entry count lowers the result
                     ' even when the minimum stays the same.
-                    result = resultData.Min(Function(item) item.Value.Rate) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+                    result = resultData.Min(Function(item) item.Value.OutcomeHistogram.Count(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     result = 0.0
                 End If

@@ -41,7 +41,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' and an EntryWidth of 10, the mean of 5 becomes 5 / (4 * 10) = 0.125.
                     ' Changing either divisor changes every cached rate, and rates stored earlier
                     ' keep the old scale.
-                    result = data.Average(Function(i) i.Value.Value) / (data.Count * StatisticsConfiguration.EntryWidth)
+                    result = data.Average(Function(i) i.Value.OutcomeHistogram.Count(lower, upper)) / (data.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     result = 0
                 End If
@@ -232,7 +232,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' ticks sum to 1,800,000,000 ticks, which is three minutes. If the sum exceeds
                     ' the range of its type, Sum throws inside the Try, and the method returns
                     ' zero instead of a total.
-                    result = New TimeSpan(data.Sum(Function(i) i.Key.Value))
+                    result = New TimeSpan(data.Sum(Function(i) i.Value.StateHistogram.Duration(conversationState).Ticks))
                 Else
                     result = New TimeSpan(0)
                 End If
@@ -412,7 +412,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' Average yields a Double, and CLng rounds it to the nearest tick with halves
                     ' going to the even number. Entries of 5 and 6 ticks give 5.5 and a result of
                     ' 6 ticks, while entries of 4 and 5 ticks give 4.5 and a result of 4 ticks.
-                    result = New TimeSpan(CLng(data.Average(Function(i) i.Key.Value)))
+                    result = New TimeSpan(CLng(data.Average(Function(i) i.Value.StateHistogram.AverageDuration(conversationState).Ticks)))
                 Else
                     result = New TimeSpan(0)
                 End If

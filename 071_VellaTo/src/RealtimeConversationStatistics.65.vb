@@ -109,7 +109,7 @@ Partial Public Class RealtimeConversationStatistics
                 ' values. The count check turns an empty filter result into 0 ticks instead, and
                 ' that zero is then cached like any other result.
                 Dim maxVal = If(resultData.Count > 0,
-                                resultData.Max(Function(x) x.Value.Duration(conversationState)),
+                                resultData.Max(Function(x) x.Value.StateHistogram.MaxDuration(conversationState).Ticks),
                                 0L)
 
                 ' TimeSpan(Long) reads the value as ticks of 100 nanoseconds. For example,
@@ -426,7 +426,7 @@ Partial Public Class RealtimeConversationStatistics
                 ' Min throws on an empty sequence, so an empty filter result becomes 0 ticks. That
                 ' zero is cached and returned as TimeSpan.Zero.
                 Dim minVal = If(resultData.Count > 0,
-                                resultData.Min(Function(x) x.Value.Duration(conversationState)),
+                                resultData.Min(Function(x) x.Value.StateHistogram.MinDuration(conversationState).Ticks),
                                 0L)
 
                 result = New TimeSpan(minVal)

@@ -424,7 +424,7 @@ Partial Public Class RealtimeConversationStatistics
 
                     ' Mean of the entries' AccuRejectedContacts as a Double. Values 2, 3 and 7
                     ' give 4.0, and values 1 and 2 give 1.5 rather than a truncated 1.
-                    avg = result.Average(Function(entry) entry.Value.AccuRejectedContacts)
+                    avg = result.Average(Function(entry) entry.Value.OutcomeHistogram.Rejected(lower, upper))
                 Else
 
                     ' This 0.0 is cached too. A key that had no data on first request keeps

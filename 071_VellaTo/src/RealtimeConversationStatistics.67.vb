@@ -211,7 +211,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' Each entry is reduced to one integer by countRejected with the same bounds,
                     ' and the largest one is kept. For example, three entries giving 2, 7 and 4
                     ' yield 7.
-                    result = entries.Max(Function(entry) countRejected(entry, RealLower, RealUpper))
+                    result = entries.Max(Function(entry) entry.Value.OutcomeHistogram.Rejected(RealLower, RealUpper))
                 Else
                     result = defaultValue
                 End If

@@ -194,7 +194,7 @@ Partial Public Class RealtimeConversationStatistics
 				If resultData.Count > 0 Then
 					' Example: entries whose Rejected values are 4, 1 and 7 give 1. Only the Value
 					' side of each pair is read, so the keys play no part in the minimum.
-					totalResult = resultData.Min(Function(x) x.Value.Rejected)
+					totalResult = resultData.Min(Function(x) x.Value.OutcomeHistogram.Rejected(lower, upper))
 				Else
 					' An empty match is cached as 0 like any other result. While that entry is
 					' present, later calls with this key return 0 without asking getResultData

@@ -172,7 +172,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' and an EntryWidth of 2 give 6 / (3 * 2) = 1.0. VB's "/" always divides in
                     ' floating point, so integer counts are not truncated; switching to "\" would
                     ' change the results.
-                    result = data.Sum(Function(itm) itm.Value.RejectedCalls(lower, upper)) / (data.Count * StatisticsConfiguration.EntryWidth)
+                    result = data.Sum(Function(itm) itm.Value.OutcomeHistogram.Rejected(lower, upper)) / (data.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     result = 0
                 End If

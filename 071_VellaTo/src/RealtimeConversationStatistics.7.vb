@@ -304,7 +304,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' The rate is the largest MaximalReceived in the selection divided by the
                     ' total width the selection covers. For example, 3 entries with EntryWidth 60
                     ' and a largest MaximalReceived of 90 give 90 / (3 * 60) = 0.5.
-                    result = resultData.Max(Function(item) item.Value.MaximalReceived) / (resultData.Count * Me.StatisticsConfiguration.EntryWidth)
+                    result = resultData.Max(Function(item) item.Value.OutcomeHistogram.Received(lower, upper)) / (resultData.Count * Me.StatisticsConfiguration.EntryWidth)
                 Else
                     ' An empty selection yields 0.0 instead of calling Max, because Max on an
                     ' empty sequence throws. This 0.0 is cached like any other result.

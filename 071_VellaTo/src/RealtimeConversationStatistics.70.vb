@@ -6,14 +6,6 @@ Imports VellaTo.GeneralEnums
 
 Partial Public Class RealtimeConversationStatistics
 
-    ''' <summary>
-    ''' Field number 2 identifies this member in the protobuf-net serialized form. Changing it makes
-    ''' data written earlier land in a different member or be skipped. The number must also stay
-    ''' unique across every part of this partial class. EntryWidth from this configuration scales
-    ''' the denominator of the maximum rate.
-    ''' </summary>
-    <ProtoBuf.ProtoMember(2)>
-    Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
 #Region "MaxRejectedRate"
 
@@ -291,7 +283,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' entry alone would give 10 / 5 = 2. More entries lower the result even when
                     ' the peak stays the same. In VB the / operator never divides as integers, so
                     ' the fraction is not truncated.
-                    maxValue = (resultData.Max(Function(s) s.Value.NotReachableConversations + s.Value.RejectedConversations + s.Value.TimeOutConversations) / (resultData.Count * StatisticsConfiguration.EntryWidth))
+                    maxValue = (resultData.Max(Function(s) s.Value.OutcomeHistogram.Rejected(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth))
 #Enable Warning BC42016 ' Conversion from Integer to Double may lose precision
                 Else
                     maxValue = 0

@@ -474,7 +474,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' VB's / does not truncate integer operands, so the quotient keeps its
                     ' fraction. Example: a smallest Maximum of 6 over 4 entries with
                     ' EntryWidth 3 gives 6 / (4 * 3) = 0.5.
-                    result = entries.Min(Function(value) value.Value.Maximum) / (entries.Count * StatisticsConfiguration.EntryWidth)
+                    result = entries.Min(Function(value) value.Value.OutcomeHistogram.Rejected(lower, upper)) / (entries.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     ' No matching entries gives 0, and this 0 is stored in the cache like any
                     ' computed value.

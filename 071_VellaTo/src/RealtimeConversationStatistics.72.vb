@@ -4,13 +4,6 @@ Imports VellaTo.GeneralDefinitions
 
 Partial Public Class RealtimeConversationStatistics
 
-    ''' <summary>
-    ''' protobuf-net serializes this field as member number 2. Keep that number when renaming or
-    ''' moving members, or stored data will no longer map onto this field. Its EntryWidth is part of
-    ''' the divisor of every average rejected rate.
-    ''' </summary>
-    <ProtoBuf.ProtoMember(2)>
-    Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
 #Region "Methods relevant for workload"
 
@@ -302,7 +295,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' have a mean of 5. With EntryWidth 15 the divisor is 4 * 15 = 60, giving 5 /
                     ' 60 ≈ 0.083. The count enters both the mean and the divisor, so 8 entries
                     ' with 5 rejects each give 5 / 120 ≈ 0.042.
-                    result = data.Average(Function(x) x.Value.TotalReject) / (data.Count * StatisticsConfiguration.EntryWidth)
+                    result = data.Average(Function(x) x.Value.OutcomeHistogram.Rejected(lower, upper)) / (data.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     ' This zero is cached like any other result, so later calls with the same key
                     ' get 0 from the cache.

@@ -207,11 +207,11 @@ Partial Public Class RealtimeConversationStatistics
                 ' Sum over an empty sequence is 0 as well, so both branches give 0 when no data
                 ' matches.
                 If queues.Count > 0 Then
-                    ' Each entry is called with upper first and lower second. The total is an
+                    ' Each entry counts within lower and upper. The total is an
                     ' Integer sum, and LINQ Sum checks for overflow. A total above
                     ' Integer.MaxValue therefore throws, is caught below and yields 0, and nothing
                     ' is cached for that key.
-                    result = queues.Sum(Function(item As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) item.Value.Unhandled(upper, lower))
+                    result = queues.Sum(Function(item As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) item.Value.OutcomeHistogram.Unhandled(lower, upper))
                 Else
                     result = 0
                 End If

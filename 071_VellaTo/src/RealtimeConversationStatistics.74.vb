@@ -323,7 +323,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' 4.0 and 9.0 yield 5.0. The lambda uses the same lower and upper that went
                     ' into the key, which keeps the stored value tied to those bounds.
                     result = tmpResult.Average(Function(entry)
-                                                   Return entry.Value.UnhandledAverage(lower, upper)
+                                                   Return entry.Value.OutcomeHistogram.Unhandled(lower, upper)
                                                End Function)
                 Else
                     result = 0

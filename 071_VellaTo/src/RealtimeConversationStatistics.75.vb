@@ -197,7 +197,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' of those values is kept. Example: entries giving 3, 7 and 5 for bounds 0 and
                     ' 10 produce 7. A second call with the same seven arguments returns 7 from the
                     ' cache without calling getResultData.
-                    result = results.Max(Function(kvp) kvp.Value.MaxUnhandled(lower, upper))
+                    result = results.Max(Function(kvp) kvp.Value.OutcomeHistogram.Unhandled(lower, upper))
                 Else
                     ' No matching entries gives 0, and that 0 is cached like any other result. The
                     ' filter then keeps returning 0 from this method even if matching data appears

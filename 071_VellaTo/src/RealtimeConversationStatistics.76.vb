@@ -156,7 +156,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' CInt throws OverflowException for a value outside the Integer range, which
                     ' lands in the catch. If UnhandledResults holds fractions, CInt rounds half to
                     ' even: 2.5 becomes 2 and 3.5 becomes 4.
-                    result = resultDataArray.Min(Function(x) CInt(x.Value.UnhandledResults))
+                    result = resultDataArray.Min(Function(x) x.Value.OutcomeHistogram.Unhandled(lower, upper))
                 Else
                     ' The 0 for an empty result is cached like any other value. A later call with
                     ' the same key returns 0 without asking for data again.

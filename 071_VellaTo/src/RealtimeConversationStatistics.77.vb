@@ -176,7 +176,7 @@ Partial Public Class RealtimeConversationStatistics
           ' example, three entries holding 2, 4 and 0 unhandled calls with an EntryWidth of 10
           ' give 6 / (3 * 10) = 0.2. VB's "/" always divides in floating point, so an integer sum
           ' is not truncated.
-          ret = RealtimeConversationStatisticsEntries.Sum(Function(e) e.Value.UnhandledCalls) / (RealtimeConversationStatisticsEntries.Count * StatisticsConfiguration.EntryWidth)
+          ret = RealtimeConversationStatisticsEntries.Sum(Function(e) e.Value.OutcomeHistogram.Unhandled(lower, upper)) / (RealtimeConversationStatisticsEntries.Count * StatisticsConfiguration.EntryWidth)
         Else
           ' A zero from an empty result is stored in the cache like any computed rate. That key
           ' keeps answering 0 from the cache until its entry is replaced or removed.

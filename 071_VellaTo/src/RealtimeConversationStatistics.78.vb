@@ -215,7 +215,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' entries lower the rate even when the peak stays the same. For example, one
                     ' entry with 6 overflowed and an EntryWidth of 10 gives 6 / 10 = 0.6, while
                     ' the same peak among four entries gives 6 / (4 * 10) = 0.15.
-                    result = resultSet.Max(Function(entry) entry.Value.NumberOverFlowed) / (resultSet.Count * StatisticsConfiguration.EntryWidth)
+                    result = resultSet.Max(Function(entry) entry.Value.OutcomeHistogram.Unhandled(lower, upper)) / (resultSet.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     result = 0
                 End If
@@ -243,131 +243,131 @@ Partial Public Class RealtimeConversationStatistics
     ''' the MaxUnhandledRate ones. None of them takes a lower bound, so lower is always 0, and upper
     ''' is Integer.MaxValue when the caller gives none.
     ''' </summary>
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate() As Double
+    Public Overloads Function MinUnhandledRate() As Double
         Return getMinUnhandledRate(Nothing, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(Nothing, conversationState, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState) As Double
         Return getMinUnhandledRate(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationType As ConversationType) As Double
+    Public Overloads Function MinUnhandledRate(conversationType As ConversationType) As Double
         Return getMinUnhandledRate(Nothing, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function MinUnhandledRate(skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
         Return getMinUnhandledRate(Nothing, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(Nothing, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType) As Double
         Return getMinUnhandledRate(Nothing, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
         Return getMinUnhandledRate(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(Nothing, conversationState, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
         Return getMinUnhandledRate(Nothing, conversationState, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(Nothing, conversationState, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
+    Public Overloads Function MinUnhandledRate(conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill) As Double
         Return getMinUnhandledRate(Nothing, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(Nothing, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(Nothing, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, skill, language, 0, Integer.MaxValue)
     End Function
 
-    Public Function MinUnhandledRate(skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
+    Public Overloads Function MinUnhandledRate(skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language) As Double
         Return getMinUnhandledRate(Nothing, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
     End Function
 
@@ -375,7 +375,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' Same as the five-filter overload above, except that the caller's upper bound replaces
     ''' Integer.MaxValue.
     ''' </summary>
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, conversationType, skill, language, 0, upper)
     End Function
 
@@ -383,75 +383,75 @@ Partial Public Class RealtimeConversationStatistics
     ''' An Integer argument binds here as the upper bound, not to the ConversationState overload, so
     ''' MinUnhandledRate(5) applies only bounds and the default filters.
     ''' </summary>
-    Public Function MinUnhandledRate(upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(upper As Integer) As Double
         Return getMinUnhandledRate(Nothing, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, skill As VellaTo.GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, skill As VellaTo.GeneralDefinitions.Struct_Skill, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, conversationType, Nothing, Nothing, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, conversationState, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, skill, Nothing, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, Nothing, language, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(timeStamp As TimeStamp, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(timeStamp As TimeStamp, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return getMinUnhandledRate(timeStamp, VellaTo.GeneralEnums.ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, conversationType As ConversationType, skill As VellaTo.GeneralDefinitions.Struct_Skill, language As VellaTo.GeneralDefinitions.Struct_Language, upper As Integer) As Double
         Return getMinUnhandledRate(Nothing, conversationState, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, upper As Integer) As Double
+    Public Overloads Function MinUnhandledRate(conversationState As VellaTo.GeneralEnums.ConversationState, upper As Integer) As Double
         Return getMinUnhandledRate(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, upper)
     End Function
 

@@ -2,7 +2,6 @@ Imports wellevex.CoreLib
 Imports wellevex.DataFlow
 Imports VellaTo.GeneralDefinitions
 Imports RentaRen
-Imports protobuf = ProtoBuf
 Imports DevExpress.XtraScheduler
 
 Partial Public Class RealtimeConversationStatistics
@@ -12,14 +11,6 @@ Partial Public Class RealtimeConversationStatistics
 
 #Region "Configuration"
 
-    ''' <summary>
-    ''' protobuf-net identifies this member in serialized data by field number 2. Changing the
-    ''' number means previously serialized instances load without their configuration. EntryWidth
-    ''' from this configuration is part of the divisor in getMinUnhandledRate but not part of the
-    ''' cache key, so rates already cached keep the EntryWidth they were computed with.
-    ''' </summary>
-    <protobuf.ProtoMember(2)>
-    Friend StatisticsConfiguration As Struct_StatisticsConfiguration
 
 #End Region
 
@@ -927,7 +918,7 @@ Partial Public Class RealtimeConversationStatistics
                 If Results.Count > 0 Then
 
                     'get the weighted minimum unhandled rate
-                    Result = Results.Min(Function(value As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) value.Key.X) / (Results.Count * StatisticsConfiguration.EntryWidth)
+                    Result = Results.Min(Function(value As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) value.Value.OutcomeHistogram.Unhandled(lower, upper)) / (Results.Count * StatisticsConfiguration.EntryWidth)
 
                 Else
 

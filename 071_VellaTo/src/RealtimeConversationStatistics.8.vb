@@ -661,7 +661,7 @@ Partial Public Class RealtimeConversationStatistics
                ' combined width of all entries, Count * EntryWidth. With three entries counting
                ' 12, 9 and 15 and an EntryWidth of 60, the result is 9 / (3 * 60) = 0.05. The VB /
                ' operator never does integer division, so integer operands are not truncated.
-               cacheResult = resultData.Min(Function(x) x.Value.ReceivedCount(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+               cacheResult = resultData.Min(Function(x) x.Value.OutcomeHistogram.Received(lower, upper)) / (resultData.Count * StatisticsConfiguration.EntryWidth)
             Else
                ' An empty result set gives 0. That 0 is stored in the cache like any computed
                ' rate, so later calls with the same key return it without calling getResultData
@@ -697,7 +697,7 @@ Partial Public Class RealtimeConversationStatistics
    ''' <param name="timeStamp">The interval to use to calculate the entries</param>
    ''' <returns>entries per second</returns>
    ''' <remarks>The rate will be calculated across the full conversation state</remarks>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal conversationState As ConversationState,
                                    conversationType As ConversationType,
                                    ByVal skill As Struct_Skill,
@@ -707,47 +707,47 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate() As Double
+   Public Overloads Function AverageReceivedRate() As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp) As Double
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp) As Double
       'Calculated cached results
       Return getAverageReceivedRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal conversationState As ConversationState) As Double
       'Calculated cached results
       Return getAverageReceivedRate(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    conversationType As ConversationType) As Double
       'Calculated cached results
       Return getAverageReceivedRate(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal skill As Struct_Skill) As Double
       'Calculated cached results
       Return getAverageReceivedRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal language As Struct_Language) As Double
       'Calculated cached results
       Return getAverageReceivedRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal conversationState As ConversationState,
                                    conversationType As ConversationType) As Double
       'Calculated cached results
@@ -755,7 +755,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal conversationState As ConversationState,
                                    ByVal skill As Struct_Skill) As Double
       'Calculated cached results
@@ -763,7 +763,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal conversationState As ConversationState,
                                    ByVal language As Struct_Language) As Double
       'Calculated cached results
@@ -771,7 +771,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal conversationState As ConversationState,
                                    ByVal skill As Struct_Skill,
                                    ByVal language As Struct_Language) As Double
@@ -780,7 +780,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal conversationState As ConversationState,
                                    conversationType As ConversationType,
                                    ByVal skill As Struct_Skill) As Double
@@ -789,7 +789,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal conversationState As ConversationState,
                                    conversationType As ConversationType,
                                    ByVal language As Struct_Language) As Double
@@ -798,7 +798,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    conversationType As ConversationType,
                                    ByVal skill As Struct_Skill) As Double
       'Calculated cached results
@@ -806,7 +806,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    conversationType As ConversationType,
                                    ByVal language As Struct_Language) As Double
       'Calculated cached results
@@ -814,7 +814,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    conversationType As ConversationType,
                                    ByVal skill As Struct_Skill,
                                    ByVal language As Struct_Language) As Double
@@ -824,7 +824,7 @@ Partial Public Class RealtimeConversationStatistics
 
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                    ByVal skill As Struct_Skill,
                                    ByVal language As Struct_Language) As Double
       'Calculated cached results
@@ -832,7 +832,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal conversationState As ConversationState,
+   Public Overloads Function AverageReceivedRate(ByVal conversationState As ConversationState,
                                        conversationType As ConversationType,
                                        ByVal skill As Struct_Skill,
                                        ByVal language As Struct_Language) As Double
@@ -841,52 +841,52 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal conversationState As ConversationState) As Double
+   Public Overloads Function AverageReceivedRate(ByVal conversationState As ConversationState) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(conversationType As ConversationType) As Double
+   Public Overloads Function AverageReceivedRate(conversationType As ConversationType) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal skill As Struct_Skill) As Double
+   Public Overloads Function AverageReceivedRate(ByVal skill As Struct_Skill) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal language As Struct_Language) As Double
+   Public Overloads Function AverageReceivedRate(ByVal language As Struct_Language) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal conversationState As ConversationState,
+   Public Overloads Function AverageReceivedRate(ByVal conversationState As ConversationState,
                                        conversationType As ConversationType) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, conversationState, conversationType, Nothing, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal conversationState As ConversationState,
+   Public Overloads Function AverageReceivedRate(ByVal conversationState As ConversationState,
                                        ByVal skill As Struct_Skill) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal conversationState As ConversationState,
+   Public Overloads Function AverageReceivedRate(ByVal conversationState As ConversationState,
                                        ByVal language As Struct_Language) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, conversationState, ConversationType.Undefined, Nothing, language, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal conversationState As ConversationState,
+   Public Overloads Function AverageReceivedRate(ByVal conversationState As ConversationState,
                                        ByVal skill As Struct_Skill,
                                        ByVal language As Struct_Language) As Double
       'Calculated cached results
@@ -894,7 +894,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal conversationState As ConversationState,
+   Public Overloads Function AverageReceivedRate(ByVal conversationState As ConversationState,
                                        conversationType As ConversationType,
                                        ByVal skill As Struct_Skill) As Double
       'Calculated cached results
@@ -902,7 +902,7 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal conversationState As ConversationState,
+   Public Overloads Function AverageReceivedRate(ByVal conversationState As ConversationState,
                                        conversationType As ConversationType,
                                        ByVal language As Struct_Language) As Double
       'Calculated cached results
@@ -911,7 +911,7 @@ Partial Public Class RealtimeConversationStatistics
 
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(conversationType As ConversationType,
+   Public Overloads Function AverageReceivedRate(conversationType As ConversationType,
                                        ByVal skill As Struct_Skill) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, 0, Integer.MaxValue)
@@ -922,14 +922,14 @@ Partial Public Class RealtimeConversationStatistics
    ''' Type and language only, with no time stamp and no skill filter. The state is Initialized, and
    ''' upper is Integer.MaxValue as in the other overloads that take no bound.
    ''' </summary>
-   Public Function AverageReceivedRate(conversationType As ConversationType,
+   Public Overloads Function AverageReceivedRate(conversationType As ConversationType,
                                        ByVal language As Struct_Language) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, ConversationState.Initialized, conversationType, Nothing, language, 0, Integer.MaxValue)
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(conversationType As ConversationType,
+   Public Overloads Function AverageReceivedRate(conversationType As ConversationType,
                                        ByVal skill As Struct_Skill,
                                        ByVal language As Struct_Language) As Double
       'Calculated cached results
@@ -937,13 +937,13 @@ Partial Public Class RealtimeConversationStatistics
    End Function
 
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(ByVal skill As Struct_Skill,
+   Public Overloads Function AverageReceivedRate(ByVal skill As Struct_Skill,
                                        ByVal language As Struct_Language) As Double
       'Calculated cached results
       Return getAverageReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, Integer.MaxValue)
    End Function
    ''' <inheritdoc cref="AverageReceivedRate(timeStamp As TimeStamp, ByVal language As Struct_Language)"/>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp,
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp,
                                        ByVal conversationState As ConversationState,
                                        conversationType As ConversationType,
                                        ByVal skill As Struct_Skill,
@@ -959,14 +959,14 @@ Partial Public Class RealtimeConversationStatistics
    ''' Upper bound only, with every filter at its default. An Integer argument binds here rather
    ''' than to the single-argument overloads taking a ConversationState or ConversationType.
    ''' </summary>
-   Public Function AverageReceivedRate(upper As Integer) As Double
+   Public Overloads Function AverageReceivedRate(upper As Integer) As Double
       Return getAverageReceivedRate(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
    End Function
    ''' <summary>
    ''' Time stamp and upper bound; state Initialized, type Undefined, no skill or language filter,
    ''' and lower 0.
    ''' </summary>
-   Public Function AverageReceivedRate(timeStamp As TimeStamp, upper As Integer) As Double
+   Public Overloads Function AverageReceivedRate(timeStamp As TimeStamp, upper As Integer) As Double
       Return getAverageReceivedRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, 0, upper)
    End Function
 

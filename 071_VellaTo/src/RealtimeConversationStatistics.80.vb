@@ -20,72 +20,72 @@ Partial Public Class RealtimeConversationStatistics
     ''' becomes 0. The arguments together form the cache key, so calls with equal arguments
     ''' share one cached result.
     ''' </summary>
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, ConversationState.Initialized, conversationType, skill, language, 0, upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, 0, upper)
     End Function
 
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=conversationType, skill:=skill, language:=language, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=Nothing, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationType As ConversationType, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationType As ConversationType, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=conversationType, skill:=Nothing, language:=Nothing, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(skill As Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(skill As Struct_Skill, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=skill, language:=Nothing, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=language, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, conversationType As ConversationType, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=conversationType, skill:=Nothing, language:=Nothing, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, skill As Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, skill As Struct_Skill, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=skill, language:=Nothing, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=language, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=skill, language:=language, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=conversationType, skill:=skill, language:=Nothing, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=conversationType, skill:=Nothing, language:=language, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationType As ConversationType, skill As Struct_Skill, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=conversationType, skill:=skill, language:=Nothing, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationType As ConversationType, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationType As ConversationType, language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=conversationType, skill:=Nothing, language:=language, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=conversationType, skill:=skill, language:=language, lower:=0, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(skill As Struct_Skill, language As Struct_Language, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=skill, language:=language, lower:=0, upper:=upper)
     End Function
 
@@ -93,129 +93,129 @@ Partial Public Class RealtimeConversationStatistics
     ''' This overload takes every filter explicitly. Use it when a default, such as state
     ''' Initialized, must not apply.
     ''' </summary>
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, conversationState, conversationType, skill, language, lower, upper)
     End Function
-    Public Function AverageUnhandledRate(lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=timeStamp, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As ConversationState, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=timeStamp, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=timeStamp, conversationState:=ConversationState.Initialized, conversationType:=conversationType, skill:=Nothing, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=timeStamp, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=skill, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=timeStamp, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=language, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=timeStamp, conversationState:=conversationState, conversationType:=conversationType, skill:=Nothing, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=timeStamp, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=skill, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As ConversationState, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=timeStamp, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=language, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, conversationState, ConversationType.Undefined, skill, language, lower, upper)
     End Function
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, conversationState, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, conversationState, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, ConversationState.Initialized, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AverageUnhandledRate(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(timeStamp As TimeStamp, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=conversationType, skill:=skill, language:=language, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=conversationType, skill:=Nothing, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=skill, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=language, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=conversationType, skill:=Nothing, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=skill, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=Nothing, language:=language, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=ConversationType.Undefined, skill:=skill, language:=language, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=conversationType, skill:=skill, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationState As ConversationState, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=conversationState, conversationType:=conversationType, skill:=Nothing, language:=language, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationType As ConversationType, skill As Struct_Skill, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=conversationType, skill:=skill, language:=Nothing, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationType As ConversationType, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=conversationType, skill:=Nothing, language:=language, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=conversationType, skill:=skill, language:=language, lower:=lower, upper:=upper)
     End Function
 
-    Public Function AverageUnhandledRate(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Public Overloads Function AverageUnhandledRate(skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Return getAverageUnhandledRate(timeStamp:=Nothing, conversationState:=ConversationState.Initialized, conversationType:=ConversationType.Undefined, skill:=skill, language:=language, lower:=lower, upper:=upper)
     End Function
 
@@ -224,7 +224,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' removed. On an exception the error is logged and 0 is returned. Nothing is cached in
     ''' that case, so the next call tries again.
     ''' </summary>
-    Private Function getAverageUnhandledRate(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
+    Private Function getAverageUnhandledRate(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Double
         Try
             Dim myResult As Double
             Dim myKey = New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
@@ -234,7 +234,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' The mean UnhandledRateSum is divided by the entry count times
                     ' EntryWidth. For example, two entries with sums 30 and 90 and an
                     ' EntryWidth of 60 give 60 / (2 * 60) = 0.5.
-                    myResult = myResultData.Average(Function(Pair) Pair.Value.UnhandledRateSum) / (myResultData.Count * StatisticsConfiguration.EntryWidth)
+                    myResult = myResultData.Average(Function(Pair) Pair.Value.OutcomeHistogram.Unhandled(lower, upper)) / (myResultData.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     ' An empty result set gives 0. That 0 is cached like any other result.
                     myResult = 0
@@ -303,7 +303,7 @@ Partial Public Class RealtimeConversationStatistics
     Public Function getTimeStamps() As IEnumerable(Of TimeStamp)
         Dim myResult = New List(Of TimeStamp)
         For Each myKey In ConversationStatisticsStore.Keys
-            Dim myTimeStamp = New TimeStamp() With {.DateTime = myKey.TimeStamp}
+            Dim myTimeStamp = New TimeStamp() With {.TimeStamp = myKey.TimeStamp}
             If Not myResult.Contains(myTimeStamp) Then
                 myResult.Add(myTimeStamp)
             End If

@@ -198,7 +198,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' </summary>
     Public Sub EnqueueAdd(ByVal conversation As Struct_Conversation)
         Try
-            If conversation IsNot Nothing AndAlso conversation.ConversationType <> ConversationType.Unknown Then
+            If conversation IsNot Nothing AndAlso conversation.ConversationType <> ConversationType.Undefined Then
                 For Each skill In conversation.pastStates.Skills
                     For Each language In conversation.pastStates.Languages
                         Dim nextStep = New RealtimeConversationStatisticsData With {

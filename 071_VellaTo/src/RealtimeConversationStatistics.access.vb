@@ -9,7 +9,7 @@ Partial Public Class RealtimeConversationStatistics
     ''' values for the filters they omit. This signature sets the parameter order every overload
     ''' keeps: time stamp, state, type, skill, language, lower, upper.
     ''' </summary>
-    Public Function AveragePicked(
+    Public Overloads Function AveragePicked(
         ByVal timeStamp As TimeStamp,
         ByVal conversationState As ConversationState,
         ByVal conversationType As ConversationType,
@@ -20,7 +20,7 @@ Partial Public Class RealtimeConversationStatistics
         Return Me.getAveragePicked(timeStamp, conversationState, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal lower As Int32, ByVal upper As Int32) As Double
         ' An omitted time stamp, skill or language is passed as Nothing. An omitted state is
         ' passed as ConversationState.Initialized and an omitted type as
         ' ConversationType.Undefined. A call that passes these same values explicitly reaches
@@ -29,11 +29,11 @@ Partial Public Class RealtimeConversationStatistics
         Return Me.getAveragePicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
@@ -42,55 +42,55 @@ Partial Public Class RealtimeConversationStatistics
     ''' not repeat the type sequence of an existing one. The filters must keep the fixed order,
     ''' which is why no overload takes, for example, a skill before a type.
     ''' </summary>
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, conversationState, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, conversationState, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, conversationState, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, conversationState, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, ConversationState.Initialized, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal timeStamp As TimeStamp, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(timeStamp, ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
@@ -98,63 +98,63 @@ Partial Public Class RealtimeConversationStatistics
     ''' The overloads from here to the end of the AveragePicked group omit the time stamp and pass
     ''' Nothing for it.
     ''' </summary>
-    Public Function AveragePicked(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, conversationState, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationState As ConversationState, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationState As ConversationState, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, conversationState, ConversationType.Undefined, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationType As ConversationType, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationType As ConversationType, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, ConversationState.Initialized, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, conversationState, conversationType, Nothing, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, conversationState, ConversationType.Undefined, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationState As ConversationState, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, conversationState, ConversationType.Undefined, Nothing, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationState As ConversationState, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, conversationState, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, conversationState, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, conversationState, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, ConversationState.Initialized, conversationType, skill, Nothing, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationType As ConversationType, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, ConversationState.Initialized, conversationType, Nothing, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, ConversationState.Initialized, conversationType, skill, language, lower, upper)
     End Function
 
-    Public Function AveragePicked(ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
+    Public Overloads Function AveragePicked(ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As Double
         Return Me.getAveragePicked(Nothing, ConversationState.Initialized, ConversationType.Undefined, skill, language, lower, upper)
     End Function
 
@@ -190,7 +190,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' Average returns a Double even over integer values. For example, Picked
                     ' values 1, 2 and 4 give 7 / 3, about 2.33.
                     entry = resultdata.Average(Function(ByVal statisticsEntry)
-                                                   Return statisticsEntry.Value.WaitState.Picked
+                                                   Return statisticsEntry.Value.OutcomeHistogram.Picked(lower, upper)
                                                End Function)
                 Else
                     ' An empty selection is cached as 0.0 as well. Repeated queries for a filter

@@ -297,13 +297,13 @@ Namespace AlarmSystem
 
         End Function
 
-#Region "Property IndexA"
+#Region "Property Index"
 
         ''' <summary>
         ''' This is a zero-based index from the level, e.g. Severity 1 gives 0 and Severity 3 gives
         ''' 2. A level of 0 gives -1.
         ''' </summary>
-        Public ReadOnly Property IndexA As Integer
+        Public ReadOnly Property Index As Integer
 
             Get
                 Return Me.Severity - 1

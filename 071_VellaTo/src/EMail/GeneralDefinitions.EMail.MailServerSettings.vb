@@ -80,7 +80,7 @@ Namespace EMail
             With Client
                 ' Passes this instance so the check can consult these settings.
                 .ServerCertificateValidationCallback = New RemoteCertificateValidationCallback(
-                    Function(sender As Object, certificate As X509Certificate, chain As X509Chain, sslPolicyError As SslPolicyErrors) CertificateCheck.ValidateServerCertificate(sender, certificate, chain, sslPolicyError, Me))
+                    Function(sender As Object, certificate As X509Certificate, chain As X509Chain, sslPolicyError As SslPolicyErrors) CertificateCheck.rh(sender, certificate, chain, sslPolicyError, Me))
                 If EnableSSL Then
                     .Connect(Host, Port, MailKit.Security.SecureSocketOptions.Auto)
                 Else

@@ -51,7 +51,7 @@ Namespace GeneralDefinitions
             Dim result As New List(Of ContactDataElement)
             Try
                 If Data IsNot Nothing Then
-                    For Each Filter In Data
+                    For Each Filter As KeyValuePair(Of ContactDataElement, List(Of String)) In Data
                         Dim found As ContactDataElement = Apply(Input, Filter)
                         If found IsNot Nothing Then result.Add(found)
                     Next
@@ -71,7 +71,7 @@ Namespace GeneralDefinitions
             Try
                 If FilterInputs IsNot Nothing AndAlso Data IsNot Nothing Then
                     For Each filterInput In FilterInputs
-                        For Each filter In Data
+                        For Each filter As KeyValuePair(Of ContactDataElement, List(Of String)) In Data
                             Dim filteritem As ContactDataElement = Apply(filterInput, filter)
                             If filteritem IsNot Nothing Then result.Add(filteritem)
                         Next

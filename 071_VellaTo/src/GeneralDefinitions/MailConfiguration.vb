@@ -15,7 +15,7 @@ Public Class MailConfiguration
     <ProtoMember(1)>
     Public Property POPServer As New EMail.MailServerSettings
     <ProtoMember(2)>
-    Public Property SMTPServer As New GeneralDefinitions.SMTPServerSettings
+    Public Property SMTPServer As New VellaTo.SMTPServerSettings
     <ProtoMember(3)>
     Public Property SkillFilter As New GeneralDefinitions.RegExpFilter
     <ProtoMember(4)>
@@ -23,6 +23,6 @@ Public Class MailConfiguration
     <ProtoMember(5)>
     Public Property AttachedDataFilter As New GeneralDefinitions.AttachedDataFilter
     <ProtoMember(6)>
-    Public Property HeaderAttachedDataFilter As New GeneralDefinitions.HeaderAttachedDataFilter
+    Public Property HeaderAttachedDataFilter As New VellaTo.HeaderAttachedDataFilter
 End Class
 End Namespace

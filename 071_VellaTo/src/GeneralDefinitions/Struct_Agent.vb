@@ -781,7 +781,7 @@ Public Class Struct_Agent
     ''' Phone-call history comes from Lines, and every other channel type comes from the entries in
     ''' Channels of that type. Either source may be empty, which yields an empty sequence.
     ''' </summary>
-    Private Default ReadOnly Iterator Property _channelStateChanges(ByVal channelType As ChannelType) As IEnumerable(Of PastChannelStates)
+    Private ReadOnly Iterator Property _channelStateChanges(ByVal channelType As ChannelType) As IEnumerable(Of PastChannelStates)
         Get
             Select Case channelType
                 Case ChannelType.PhoneCall

@@ -103,6 +103,15 @@ Public Class Struct_Conversation
 
     <ProtoBuf.ProtoMember(3)>
     Public Property Name As String Implements IHasName.Name
+    ''' <summary>Another name of Name, the conversation's GUID.</summary>
+    Public Property GUID As String
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
     ''' <summary>
     ''' Name doubles as the key, and the = operator compares conversations by it.
     ''' </summary>

@@ -1,4 +1,3 @@
-Imports protobuf=ProtoBuf
 Imports VellaTo.GeneralDefinitions
 
 Namespace GeneralDefinitions

@@ -81,7 +81,7 @@ Namespace GeneralDefinitions
 
 		Try
 			For Each acdQualificationType As SkillQualificationType In [Enum].GetValues(GetType(SkillQualificationType))
-				If acdQualificationType <> SkillQualificationType.UndefinedSkillQualificationType AndAlso
+				If acdQualificationType <> SkillQualificationType.Undefined AndAlso
 				 Struct_Conversation.IsAcdSkillQualificationType(acdQualificationType) AndAlso
 				 KnowledgeLevel.IsQualified(Me.Qualification(acdQualificationType), minSkillQualificationLevel(acdQualificationType)) Then
 					Return True
@@ -238,7 +238,7 @@ Namespace GeneralDefinitions
 						' Every type other than Undefined is tested, without the ACD filter that
 						' HasAnyAcdQualification applies.
 						For Each acdQualificationType As SkillQualificationType In [Enum].GetValues(GetType(SkillQualificationType))
-							If acdQualificationType <> SkillQualificationType.UndefinedSkillQualificationType AndAlso
+							If acdQualificationType <> SkillQualificationType.Undefined AndAlso
 				 				skillQualificationEntryA.IsQualified(acdQualificationType) AndAlso
 								skillQualificationEntryB.IsQualified(acdQualificationType) Then
 								Return True
@@ -303,7 +303,7 @@ Namespace GeneralDefinitions
 						' skill qualified on both sides at different levels still counts as
 						' unchanged, unlike in SkillSetsEqual.
 						For Each acdQualificationType As SkillQualificationType In [Enum].GetValues(GetType(SkillQualificationType))
-							If acdQualificationType <> SkillQualificationType.UndefinedSkillQualificationType AndAlso
+							If acdQualificationType <> SkillQualificationType.Undefined AndAlso
 		   					(
 									(skillQualificationEntryA.IsQualified(acdQualificationType) AndAlso
 			 							skillQualificationEntryB.HasNoQualificationAtAll(acdQualificationType)) OrElse

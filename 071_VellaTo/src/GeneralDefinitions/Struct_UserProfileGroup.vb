@@ -1,4 +1,3 @@
-Imports RentaRen.RentaRen
 Imports protobuf
 Imports wellevex
 Namespace GeneralDefinitions

@@ -235,7 +235,7 @@ Public Class TraceSettingsStore(Of SettingsType)
     ''' This overwrites the whole file (append is False) and never creates it. An unsupported
     ''' type throws only when the file exists.
     ''' </summary>
-    Sub Save(ByVal Settings As SettingsType)
+    Sub Save(ByVal Settings As Object)
         If IO.File.Exists(FileName) Then
             Select Case GetType(SettingsType)
                 Case GetType(MSG_PBXScript_TraceSettings)
@@ -258,6 +258,10 @@ Public Class TraceSettingsStore(Of SettingsType)
     End Sub
 
     Function Read() As SettingsType
+        Return ReadStored()
+    End Function
+
+    Private Function ReadStored() As Object
         ' The constructor creates the file, so BaseSetting is used only when creation failed
         ' or the file was removed afterwards. An existing empty file is passed to the
         ' deserializer as it is.
@@ -288,7 +292,7 @@ Public Class TraceSettingsStore(Of SettingsType)
     ''' swallows the exception thrown for an unsupported type, so this returns Nothing for it
     ''' instead of failing.
     ''' </summary>
-    Private Function BaseSetting() As SettingsType
+    Private Function BaseSetting() As Object
         Try
             Select Case GetType(SettingsType)
                 Case GetType(MSG_PBXScript_TraceSettings)

@@ -56,7 +56,7 @@ End Class
     ''' <summary>
     ''' Only this list is serialized. The constructor that takes a list replaces it.
     ''' </summary>
-    <ProtoMember(1)> Public ReadOnly m_Conditions As New List(Of Wallboard.Condition(Of ValueDataType))
+    <ProtoMember(1)> Public ReadOnly m_Conditions As New List(Of Condition(Of ValueDataType))
 
     Private Function IntColorOf(Value As ValueDataType) As Color
         Try

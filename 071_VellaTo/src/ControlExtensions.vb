@@ -1,0 +1,41 @@
+Imports System.Runtime.CompilerServices
+Imports System.Windows.Forms
+
+''' <summary>
+''' Runs an action on the thread that owns a control: directly when the caller is on it (or the
+''' control has no handle yet), else through Invoke (waiting) or BeginInvoke (queued).
+''' Called as control.InvokeIfRequired(action), ControlExtensions.InvokeIfRequired(control, action)
+''' or, inside a control, InvokeIfRequired(control, action): there VB passes Me as the extension's
+''' first argument, which the three-argument forms take and pass by.
+''' </summary>
+Public Module ControlExtensions
+
+    <Extension()>
+    Public Sub InvokeIfRequired(control As Control, action As Action)
+        If control IsNot Nothing AndAlso control.InvokeRequired Then
+            control.Invoke(action)
+        Else
+            action()
+        End If
+    End Sub
+
+    <Extension()>
+    Public Sub BeginInvokeIfRequired(control As Control, action As Action)
+        If control IsNot Nothing AndAlso control.InvokeRequired Then
+            control.BeginInvoke(action)
+        Else
+            action()
+        End If
+    End Sub
+
+    <Extension()>
+    Public Sub InvokeIfRequired(caller As Control, control As Control, action As Action)
+        InvokeIfRequired(control, action)
+    End Sub
+
+    <Extension()>
+    Public Sub BeginInvokeIfRequired(caller As Control, control As Control, action As Action)
+        BeginInvokeIfRequired(control, action)
+    End Sub
+
+End Module

@@ -1,0 +1,40 @@
+''' <summary>
+''' Qualification levels: a lower number is a better level; Integer.MaxValue (and a negative
+''' value, the unset marker) mean no qualification. A minimum of Integer.MaxValue accepts any
+''' qualification.
+''' </summary>
+Public Module KnowledgeLevel
+
+    Public Function IsQualified(level As Integer, minLevel As Integer) As Boolean
+        Return level >= 0 AndAlso level <> Integer.MaxValue AndAlso level <= minLevel
+    End Function
+
+    Public Function IsBetter(levelA As Integer, levelB As Integer) As Boolean
+        Return levelA < levelB
+    End Function
+
+    Public Function IsBetterOrEqual(levelA As Integer, levelB As Integer) As Boolean
+        Return levelA <= levelB
+    End Function
+
+    Public Function IsWorse(levelA As Integer, levelB As Integer) As Boolean
+        Return levelA > levelB
+    End Function
+
+    Public Function IsWorseOrEqual(levelA As Integer, levelB As Integer) As Boolean
+        Return levelA >= levelB
+    End Function
+
+    Public Function AreEqual(levelA As Integer, levelB As Integer) As Boolean
+        Return levelA = levelB
+    End Function
+
+    Public Function GetBetter(levelA As Integer, levelB As Integer) As Integer
+        Return If(IsBetter(levelA, levelB), levelA, levelB)
+    End Function
+
+    Public Function GetWorse(levelA As Integer, levelB As Integer) As Integer
+        Return If(IsWorse(levelA, levelB), levelA, levelB)
+    End Function
+
+End Module
