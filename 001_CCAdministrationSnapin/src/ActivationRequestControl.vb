@@ -155,14 +155,14 @@ Public Class ActivationRequestControl
         Dim d As DisplayActivationReason = DirectCast(ReasonCB.SelectedItem, DisplayActivationReason)
 
         ' Pay-by-use is checked first and wins. The CheckedChanged handlers keep at most one of
-        ' the two boxes checked, and neither checked sends Mode.None without a server type.
+        ' the two boxes checked, and neither checked sends Mode.KeyUsage without a server type.
         If Me.ActivateAsPayByUseCheckEdit.Checked = True Then
-            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.PayByUsage, c, ServerType.Client)
+            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.PayPerUse, c, ServerType.Client)
 
         ElseIf Me.ActivateAsPayByUseStandbyCheckEdit.Checked = True Then
-            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.PayByUsage, c, ServerType.Standby)
+            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.PayPerUse, c, ServerType.Standby)
         Else
-            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.None, c)
+            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.KeyUsage, c)
         End If
     End Sub
 #End Region
@@ -195,11 +195,11 @@ Public Class ActivationRequestControl
             Me.BeginInvokeIfRequired(Sub()
                                          Try
                                              _ApplyCustomerData()
-                                             ' Mode.None clears only the pay-by-use box. The
+                                             ' Mode.KeyUsage clears only the pay-by-use box. The
                                              ' standby box is left as it is.
-                                             If Me.API.Licensing.LicensingState.Mode = Mode.None Then
+                                             If Me.API.Licensing.LicensingState.Mode = Mode.KeyUsage Then
                                                  Me.ActivateAsPayByUseCheckEdit.CheckState = CheckState.Unchecked
-                                             ElseIf Me.API.Licensing.LicensingState.Mode = Mode.PayByUsage Then
+                                             ElseIf Me.API.Licensing.LicensingState.Mode = Mode.PayPerUse Then
                                                  Me.ActivateAsPayByUseCheckEdit.CheckState = CheckState.Checked
                                                  If Me.API.Licensing.LicensingState.ServerType = ServerType.Standby Then
                                                      Me.ActivateAsPayByUseStandbyCheckEdit.Checked = True

@@ -55,9 +55,9 @@ Public Class LicenseManager
                         ShowFormLicensingNotOK(e.Licensing.LicensingState)
                     End If
 
-                    ' Agent mode shows Limits instead of Warranty and Features. Every other mode
-                    ' is handled like Base here.
-                    If e.Licensing.LicensingState.Mode = Mode.Agent Then
+                    ' Pay-per-use mode shows Limits instead of Warranty and Features. Every other mode
+                    ' is handled like key usage here.
+                    If e.Licensing.LicensingState.Mode = Mode.PayPerUse Then
                         Me.TabControl.TabPages.Remove(Me.SUSTabPage)
                         Me.TabControl.TabPages.Remove(Me.LicensedFeaturesTabPage)
                         Me.TabControl.TabPages.Add(Me.LicenseLimitTabPage)
@@ -117,9 +117,9 @@ Public Class LicenseManager
 
             ' This reads the licensing state already held by the API. If it throws, the error is
             ' only logged and all five designer tabs stay visible.
-            If API.Licensing.LicensingState.Mode = Mode.Base Then
+            If API.Licensing.LicensingState.Mode = Mode.KeyUsage Then
                 TabControl.TabPages.Remove(LicenseLimitTabPage)
-            ElseIf API.Licensing.LicensingState.Mode = Mode.Agent Then
+            ElseIf API.Licensing.LicensingState.Mode = Mode.PayPerUse Then
                 TabControl.TabPages.Remove(SUSTabPage)
                 TabControl.TabPages.Remove(LicensedFeaturesTabPage)
             End If

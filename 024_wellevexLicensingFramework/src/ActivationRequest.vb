@@ -93,7 +93,7 @@ Public Class ActivationRequest
                 .AppendLine(String.Format("- Feature SUSs: {0}", String.Join(",", (From entry As KeyState In FeatureSusKeyStates Select entry.SerialNumber))))
                 .AppendLine(String.Format("- Package licenses: {0}", String.Join(",", (From entry As LicenseKeyState In PackageLicenseKeyStates Select entry.SerialNumber))))
                 .AppendLine(String.Format("- Package SUSs: {0}", String.Join(",", (From entry As KeyState In PackageSusKeyStates Select entry.SerialNumber))))
-                .AppendLine(String.Format("- Deleted keys: {0}", DeletedKeys.CreateCommaSeparatedString()))
+                .AppendLine(String.Format("- Deleted keys: {0}", CreateCommaSeparatedString(DeletedKeys)))
                 ' If CurrentActivationKey is Nothing this throws, and the fixed fallback text
                 ' replaces all lines.
                 .AppendLine(String.Format("- Current activation key: {0}", CurrentActivationKey.SerialNumber))

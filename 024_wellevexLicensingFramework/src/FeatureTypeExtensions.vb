@@ -1,10 +1,12 @@
 Module FeatureTypeExtensions
+    <System.Runtime.CompilerServices.Extension>
     Public Function GetMinValue(featureType As FeatureType) As FeatureType
         Return FeatureType.AGENT_EMailAnswering
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function GetMaxAllowedValue(featureType As FeatureType) As FeatureType
-        Return FeatureType.AllowMaxValue
+        Return FeatureType.ADMINISTRATION_ReportModule
     End Function
 
 End Module

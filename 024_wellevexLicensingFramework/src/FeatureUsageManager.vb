@@ -24,7 +24,7 @@ Public Class FeatureUsageManager
         Trace.Head = "FeatureUsageManager: "
     End Sub
 
-    Friend ReadOnly Property Features() As IEnumerable(Of Feature)
+    Friend ReadOnly Property Features() As IEnumerable(Of Feature) Implements IFeatureUsageManager.Features
         Get
             Return _features?.Values
         End Get

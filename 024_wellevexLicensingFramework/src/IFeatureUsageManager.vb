@@ -2,6 +2,8 @@ Public Interface IFeatureUsageManager
     Event FeatureBooked As EventHandler(Of FeatureUsageChangedEventArgs)
     Event FeatureUnbooked As EventHandler(Of FeatureUsageChangedEventArgs)
 
+    ReadOnly Property Features As IEnumerable(Of Feature)
+
     Sub UpdateFeatures(features As IEnumerable(Of KeyValuePair(Of FeatureType, String)))
 
     ''' <summary>

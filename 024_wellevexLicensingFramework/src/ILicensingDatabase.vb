@@ -7,6 +7,9 @@ Imports System.Threading.Tasks
 Public Interface ILicensingDatabase
     ReadOnly Property CurrentActivationKey As ActivationKey
     ReadOnly Property CurrentHardwareIdentifiers As HardwareIdentifiers
+    ReadOnly Property CurrentSystemInformation As SystemInformation
+    ReadOnly Property DatabaseState As DatabaseState
+    ReadOnly Property UsageTracker As UsageTracker
     ReadOnly Property DeletedKeys As IEnumerable(Of Integer)
     ReadOnly Property LicensingState As LicensingState
     ReadOnly Property ServerKey As FeatureLicenseKey

@@ -173,7 +173,7 @@ Public Class KeyDecryptor
             If licenseKeyState IsNot Nothing Then
                 Dim decryptedKey As Key = Decrypt(licenseKeyState.LicenseCode)
                 If decryptedKey IsNot Nothing Then
-                    If decryptedKey.KeyType = KeyType.BaseLicense OrElse decryptedKey.KeyType = KeyType.PackageLicense Then
+                    If decryptedKey.KeyType = KeyType.FeatureLicense OrElse decryptedKey.KeyType = KeyType.PackageLicense Then
                         Dim licenseKeyItem As LicenseKey = CType(decryptedKey, LicenseKey)
 
                         Dim savedState As KeyState = licenseKeyItem.GetKeyState

@@ -96,7 +96,7 @@ Public Class Licensing
 
     Public ReadOnly Property Feature(featureType As FeatureType) As Feature
         Get
-            Return MyBase.Item(featureType)
+            Return MyBase.Feature(featureType)
         End Get
     End Property
 
@@ -109,6 +109,12 @@ Public Class Licensing
     Public ReadOnly Property PayPerUseLicenseLimits As LicenseQuantities
         Get
             Return _database.PayPerUseLicenseLimits
+        End Get
+    End Property
+
+    Private ReadOnly Property FeatureUsageManagerFeatures As IEnumerable(Of Feature) Implements IFeatureUsageManager.Features
+        Get
+            Return Features
         End Get
     End Property
 

@@ -1,10 +1,12 @@
 Module PackageTypeExtensions
+    <System.Runtime.CompilerServices.Extension>
     Public Function GetMinValue(packageType As PackageType) As PackageType
         Return PackageType.Agent_Entry
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function GetMaxAllowedValue(packageType As PackageType) As PackageType
-        Return PackageType.AllowMaxValue
+        Return PackageType.Wallboard_Premium
     End Function
 
 End Module

@@ -359,7 +359,7 @@ Public Class UsageTracker
                 ' Date.MaxValue is treated as no start date received. The method returns, and
                 ' Finally still re-arms the timer.
                 If timestamp = Date.MaxValue Then
-                    EventLogWriter.WriteEventLog(GeneralEnums.EventLogID.EConf_FrontEnd, "Usage Tracking - Failed at transmitting data.", EventLogWriter.LogSources.ApplicationEventLogSource, AlarmSystem.EventLogType.Error)
+                    EventLogWriter.WriteEventLog(GeneralEnums.EventLogID.Licensing, "Usage Tracking - Failed at transmitting data.", EventLogWriter.LogSources.ApplicationEventLogSource, AlarmSystem.EventLogType.Error)
                     Trace.Info("Failed at receiving timestamp for usage tracking data. Webservice can not be reached")
                     Return
                 End If
@@ -373,13 +373,13 @@ Public Class UsageTracker
                         }
                 Dim resultOk As Boolean = Await dataClient.SendUsageTrackingData(usageTrackingDataModel)
                 If Not resultOk Then
-                    EventLogWriter.WriteEventLog(GeneralEnums.EventLogID.EConf_FrontEnd, "Usage Tracking - Failed at transmitting data.", EventLogWriter.LogSources.ApplicationEventLogSource, AlarmSystem.EventLogType.Error)
+                    EventLogWriter.WriteEventLog(GeneralEnums.EventLogID.Licensing, "Usage Tracking - Failed at transmitting data.", EventLogWriter.LogSources.ApplicationEventLogSource, AlarmSystem.EventLogType.Error)
                     Trace.Info("Failed at transmitting usage tracking data. Webservice can not be reached")
                 End If
             End Using
 
         Catch ex As Exception
-            EventLogWriter.WriteEventLog(GeneralEnums.EventLogID.EConf_FrontEnd, "Usage Tracking - Failed at transmitting data: " & ex.Message, EventLogWriter.LogSources.ApplicationEventLogSource, AlarmSystem.EventLogType.Warning)
+            EventLogWriter.WriteEventLog(GeneralEnums.EventLogID.Licensing, "Usage Tracking - Failed at transmitting data: " & ex.Message, EventLogWriter.LogSources.ApplicationEventLogSource, AlarmSystem.EventLogType.Warning)
             Trace.Error(ex)
         Finally
             ' Runs on every path, including the early returns, and re-arms the non-restarting

@@ -110,9 +110,9 @@ End Class
 ''' migrations' SqlServer annotations depend on that provider.
 ''' </summary>
 Public Class MigrationsLicensingDataContextFactory
-    Implements Microsoft.EntityFrameworkCore.Infrastructure.IDbContextFactory(Of LicensingDataContext)
+    Implements Microsoft.EntityFrameworkCore.Design.IDesignTimeDbContextFactory(Of LicensingDataContext)
 
-    Public Function Create(options As Microsoft.EntityFrameworkCore.Infrastructure.DbContextFactoryOptions) As LicensingDataContext Implements Microsoft.EntityFrameworkCore.Infrastructure.IDbContextFactory(Of LicensingDataContext).Create
+    Public Function Create(args As String()) As LicensingDataContext Implements Microsoft.EntityFrameworkCore.Design.IDesignTimeDbContextFactory(Of LicensingDataContext).CreateDbContext
         Dim myOptions = New Microsoft.EntityFrameworkCore.DbContextOptionsBuilder(Of LicensingDataContext)()
 
         myOptions.UseSqlServer("Server=Dummy")

@@ -2,7 +2,7 @@ Imports Microsoft.EntityFrameworkCore
 Imports Microsoft.EntityFrameworkCore.Infrastructure
 Imports Microsoft.EntityFrameworkCore.Metadata
 
-Namespace wellevex.LicensingFramework.wellevex.LicensingFramework.Migrations
+Namespace Migrations
     ''' <summary>
     ''' EF compares the live model against this snapshot when it scaffolds the next migration. Keep
     ''' it equal to the latest migration's target model, or the next migration will carry spurious

@@ -5,7 +5,7 @@ Imports Microsoft.EntityFrameworkCore.Metadata
 Imports Microsoft.EntityFrameworkCore.Migrations
 
 
-Namespace wellevex.LicensingFramework.wellevex.LicensingFramework.Migrations
+Namespace Migrations
 
     <DbContext(GetType(LicensingDataContext))>
     <Migration("20161028120217_LicensingData_Migration2")>

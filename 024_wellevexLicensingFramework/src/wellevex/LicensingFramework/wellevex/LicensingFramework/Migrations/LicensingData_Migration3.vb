@@ -3,7 +3,7 @@ Imports Microsoft.EntityFrameworkCore.Infrastructure
 Imports Microsoft.EntityFrameworkCore.Metadata
 Imports Microsoft.EntityFrameworkCore.Migrations
 
-Namespace wellevex.LicensingFramework.wellevex.LicensingFramework.Migrations
+Namespace Migrations
     <DbContext(GetType(LicensingDataContext))>
     <Migration("20170118125418_LicensingData_Migration3")> Public Class LicensingData_Migration3
         Inherits Migration
