@@ -93,7 +93,7 @@ Public Class ACD
                                                                                           ACDTrace.[Error](ex)
                                                                                       End Try
                                                                                   End Sub)
-                    ACDTrace.Verbose("Servertime.Now in Init:", Conversations.Count(Function(C) C.Value.State = GeneralEnums.ConversationState.StateEntered))
+                    ACDTrace.Verbose("Servertime.Now in Init:", Conversations.Where(Function(C) C.Value.State = GeneralEnums.ConversationState.StateEntered).Count())
                     InboundConversationDistribution.DistributeConversations()
                 Else
                     ' When closed, every queued conversation, whatever its state, is handed to

@@ -126,8 +126,8 @@ Public Class AdminErrorManager
                     .Severity = errorMessage.ErrorSeverity,
                     .FirstOccurrenceTimeStamp = errorMessage.FirstOccurrenceTimeStamp,
                     .LastOccurrenceTimeStamp = errorMessage.LastOccurrenceTimeStamp,
-                    .ErrorText = errorMessage.ErrorText.ToListOfString(),
-                    .AdditionalInfoAboutLastOccurence = errorMessage.AdditionalInfoAboutLastOccurence.ToListOfString(),
+                    .ErrorText = errorMessage.ErrorText.ToList(),
+                    .AdditionalInfoAboutLastOccurence = errorMessage.AdditionalInfoAboutLastOccurence.ToList(),
                     .NumberOfOccurrences = errorMessage.NumberOfOccurrences
                 }
 
@@ -308,7 +308,7 @@ Public Class AdminErrorManager
         End Try
     End Sub
 
-    Public Sub InformAdmin(errorSeverity As GeneralEnums.AdminSeverity, errorType As GeneralEnums.AdminErrorType, errorIdentifier As String, errorText As String, Optional additionalInfo As IEnumerable(Of String) = Nothing)
+    Public Sub InformAdmin(errorSeverity As GeneralEnums.AdminSeverity, errorType As GeneralEnums.AdminErrorType, errorIdentifier As String, errorText As String, additionalInfo As IEnumerable(Of String))
         If Me._disposed Then Throw New ObjectDisposedException("AdminErrorManager object is already disposed.")
 
         Try

@@ -263,7 +263,7 @@ Partial Public Class Administration
             End If
         Catch ex As Exception
             AdminTrace.Error(TraceHead, ex)
-            SendMessage(New MSG_Admin_Error() With {.ErrorType = AdminErrorType.Invalid_Resource_Amount})
+            SendMessage(New MSG_Admin_Error() With {.ErrorType = AdminErrorType.LicenseLimitSaveFailed})
         End Try
 
     End Sub
@@ -319,9 +319,9 @@ Partial Public Class Administration
         Try
             Dim result As Tuple(Of String, GetActivationRequestResult)
 
-            ' A standalone request always carries ServerType.Unknown, whatever server type the
+            ' A key-usage request always carries ServerType.Unknown, whatever server type the
             ' client sent.
-            If message.Mode = Mode.Standalone Then
+            If message.Mode = Mode.KeyUsage Then
                 result = Licensing.GetActivationRequestJsonString(message.Customer, message.Reason, message.Mode, message.RequestingUser, ServerType.Unknown)
             Else
                 result = Licensing.GetActivationRequestJsonString(message.Customer, message.Reason, message.Mode, message.RequestingUser, message.ServerType)

@@ -12,7 +12,7 @@ Partial Public Class Administration
     ''' reply. Changes are applied before the full list is sent out, so the list reflects the
     ''' change.
     ''' </summary>
-    Public Sub HandleMessage(ByVal Message As VellaTo.VIPMessaging.MSG_Delete_SkillVIP, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.VIPMessaging.MSG_Delete_SkillVIP).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.VIPMessaging.MSG_Delete_SkillVIP, localOnly As Boolean)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: DeleteSkillVIP: ", Message.SkillVIP.RegExpression)
 
@@ -26,7 +26,7 @@ Partial Public Class Administration
 #End Region
 
 #Region "Phones Administration"
-    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_ConversationClassFilters) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.ConversationClassMessaging.MSG_ConversationClassFilters).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_ConversationClassFilters)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AllPhones")
@@ -36,7 +36,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Save_ConversationClassFilter, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.ConversationClassMessaging.MSG_Save_ConversationClassFilter).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Save_ConversationClassFilter, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: SavePhone: ", Message.ConversationClassFilter.Name)
@@ -50,7 +50,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Delete_ConversationClassFilter, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.ConversationClassMessaging.MSG_Delete_ConversationClassFilter).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Delete_ConversationClassFilter, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: DeletePhone: ", Message.ConversationClassFilter.Name)
@@ -62,7 +62,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_ConversationClasses) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.ConversationClassMessaging.MSG_ConversationClasses).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_ConversationClasses)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AllPhoneClasses")
             Response_PhoneClasses()
@@ -70,7 +70,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Save_ConversationClass, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.ConversationClassMessaging.MSG_Save_ConversationClass).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Save_ConversationClass, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: SavePhoneClass: ", Message.ConversationClass.Name)
@@ -82,7 +82,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Delete_ConversationClass, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.ConversationClassMessaging.MSG_Delete_ConversationClass).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Delete_ConversationClass, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: DeletePhoneClass: ", Message.ConversationClass.Name)
@@ -97,7 +97,7 @@ Partial Public Class Administration
 #End Region
 
 #Region "SkillPhones Administration"
-    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_SkillConversationClassFilters) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.ConversationClassMessaging.MSG_SkillConversationClassFilters).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_SkillConversationClassFilters)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AllSkillPhones")
             Response_SkillPhones(Message.ConversationClassFilter)
@@ -105,7 +105,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Save_SkillConversationClassFilter, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.ConversationClassMessaging.MSG_Save_SkillConversationClassFilter).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Save_SkillConversationClassFilter, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: SaveSkillPhone: ", Message.SkillConversationClassFilter.RegExpression)
@@ -119,7 +119,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Delete_SkillConversationClassFilter, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.ConversationClassMessaging.MSG_Delete_SkillConversationClassFilter).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.ConversationClassMessaging.MSG_Delete_SkillConversationClassFilter, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: DeleteSkillPhone: ", Message.SkillConversationClassFilter.RegExpression)
@@ -134,7 +134,7 @@ Partial Public Class Administration
 #End Region
 
 #Region "SkillGroups Administration"
-    Public Sub HandleMessage(ByVal Message As VellaTo.SkillMessaging.MSG_All_SkillGroups) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.SkillMessaging.MSG_All_SkillGroups).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.SkillMessaging.MSG_All_SkillGroups)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AllSkillGroups")
             ' This answers only the requesting connection. The save and delete handlers below
@@ -144,7 +144,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.SkillMessaging.MSG_Save_SkillGroup, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.SkillMessaging.MSG_Save_SkillGroup).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.SkillMessaging.MSG_Save_SkillGroup, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: SaveSkillGroup: ", Message.SkillGroup.Name)
@@ -162,7 +162,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.SkillMessaging.MSG_Delete_SkillGroup, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.SkillMessaging.MSG_Delete_SkillGroup).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.SkillMessaging.MSG_Delete_SkillGroup, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: DeleteSkillGroup: ", Message.SkillGroup.Name)
@@ -178,7 +178,7 @@ Partial Public Class Administration
 #End Region
 
 #Region "LanguageGroups Administration"
-    Public Sub HandleMessage(ByVal Message As VellaTo.LanguageMessaging.MSG_LanguageGroups) Implements wellevex.Messaging.IHandleMessage(Of MSG_LanguageGroups).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.LanguageMessaging.MSG_LanguageGroups)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AllLanguageGroups")
             SendMessage(New VellaTo.LanguageMessaging.MSG_LanguageGroups With {.LanguageGroups = LanguageGroupAdminTasks.getLanguageGroupDictionary()})
@@ -186,7 +186,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As MSG_Save_LanguageGroup, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of MSG_Save_LanguageGroup).HandleMessage
+    Public Sub HandleMessage(ByVal Message As MSG_Save_LanguageGroup, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: SaveLanguageGroup: ", Message.LanguageGroup.Name)
@@ -203,7 +203,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As MSG_Delete_LanguageGroup, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of MSG_Delete_LanguageGroup).HandleMessage
+    Public Sub HandleMessage(ByVal Message As MSG_Delete_LanguageGroup, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: DeleteLanguageGroup: ", Message.LanguageGroup.Name)
@@ -217,7 +217,7 @@ Partial Public Class Administration
 #End Region
 
 #Region "AgentProfiles Administration"
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Save_UserProfileGroup, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Save_UserProfileGroup).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Save_UserProfileGroup, localOnly As Boolean)
         Try
             ' The profile save and the broadcast after it run on a background task, so this
             ' handler returns before the save finishes. The Catch below only sees errors from
@@ -232,7 +232,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Delete_AgentProfileGroup, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Delete_AgentProfileGroup).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Delete_AgentProfileGroup, localOnly As Boolean)
         Try
 
             ' This runs synchronously, unlike the save handler above, so the broadcast that
@@ -244,7 +244,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_AgentProfileGroups) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_AgentProfileGroups).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_AgentProfileGroups)
         Try
             Response_AgentProfiles()
         Catch Ex As Exception
@@ -255,7 +255,7 @@ Partial Public Class Administration
 #End Region
 
 #Region "Agent Administration"
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agents) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Agents).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agents)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AllAgents")
             Response_Agents()
@@ -263,7 +263,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Request_Agent) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Request_Agent).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Request_Agent)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: Agent: ", Message.AgentID)
             Response_Agent(Message.AgentID)
@@ -271,7 +271,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_Request_GreetingFiles) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Agent_Request_GreetingFiles).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_Request_GreetingFiles)
         Try
             ' The reply carries the requested ID and is sent even when that ID is not a known
             ' agent. In that case this handler adds no files to it.
@@ -297,7 +297,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_GreetingFiles, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Agent_GreetingFiles).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_GreetingFiles, localOnly As Boolean)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AgentGreeting: ", Message.ID)
 
@@ -313,7 +313,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Save_Agent, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Save_Agent).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Save_Agent, localOnly As Boolean)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: SaveAgent: ", Message.Agent.Name)
 
@@ -334,7 +334,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Save_AgentDict, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Save_AgentDict).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Save_AgentDict, localOnly As Boolean)
         Try
             ' A request without a dictionary is only traced with "-". Nothing is saved, broadcast
             ' or refreshed.
@@ -354,7 +354,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Delete_Agent, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Delete_Agent).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Delete_Agent, localOnly As Boolean)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: DeleteAgent: ", Message.Agent.Name)
@@ -365,7 +365,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Delete_AgentDict, localOnly As Boolean) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Delete_AgentDict).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Delete_AgentDict, localOnly As Boolean)
         Try
             ' A request without a dictionary does nothing and writes no trace line.
             If Message.Agents IsNot Nothing Then
@@ -377,7 +377,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Copy_AgentConfiguration) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Copy_AgentConfiguration).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Copy_AgentConfiguration)
         Try
 
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: Copy Agent Configuration: ", Message.From, " to ", Message.To.Count)
@@ -401,7 +401,7 @@ Partial Public Class Administration
         End Try
 
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Copy_AgentLayout) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Copy_AgentLayout).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Copy_AgentLayout)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: Copy Agent Layout: ", Message.From, " to ", Message.To.Count)
 
@@ -427,7 +427,7 @@ Partial Public Class Administration
         End Try
 
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_ControlLayouts) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Agent_ControlLayouts).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_ControlLayouts)
         Try
             ' The incoming message object is filled with the stored layouts and sent back, so its
             ' other fields return as the client sent them.
@@ -438,7 +438,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Save_Agent_ControlLayouts) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Save_Agent_ControlLayouts).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Save_Agent_ControlLayouts)
         Try
             Dim DesktopAgent As VellaTo.GeneralDefinitions.Struct_Agent = AgentAdminTasks.GetAgent(Message.AgentID)
             ' The layouts are set on the agent object and stored before any push. Only a logged-in
@@ -454,7 +454,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_Activity) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Agent_Activity).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_Activity)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AgentActivity: ", Message.AgentID)
 
@@ -475,7 +475,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_Wrapup) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Agent_Wrapup).HandleMessage
+    Public Sub HandleMessage(ByVal Message As VellaTo.AgentMessaging.MSG_Agent_Wrapup)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AgentWrapup: ", Message.AgentID)
             ' Wrap-up is set through AgentHelperFunctions with Admin as the activator. This
@@ -500,7 +500,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal message As VellaTo.AgentMessaging.MSG_Agent_Logoff) Implements wellevex.Messaging.IHandleMessage(Of VellaTo.AgentMessaging.MSG_Agent_Logoff).HandleMessage
+    Public Sub HandleMessage(ByVal message As VellaTo.AgentMessaging.MSG_Agent_Logoff)
         Try
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: Agent_Logoff: ", message.AgentID)
             TryLogoffAgent(message.AgentID, message.Reason)

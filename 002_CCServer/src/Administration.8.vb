@@ -35,7 +35,7 @@ Partial Public Class Administration
 #Region "          Handle_VellaTo"
 
 
-    Public Sub HandleMessage(Message As MSG_Conversations) Implements IHandleMessageBase(Of MSG_Conversations).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Conversations)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: Contact_Dict")
             ' SendMessage gets a function that builds the reply, not a finished message.
@@ -50,7 +50,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Conversation_Terminate) Implements IHandleMessageBase(Of MSG_Conversation_Terminate).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Conversation_Terminate)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: Contact_Terminate ", Message.GUID)
             TerminateConversation(Message.GUID)
@@ -59,7 +59,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(message As MSG_ACD) Implements IHandleMessageBase(Of MSG_ACD).HandleMessage
+    Public Sub HandleMessage(message As MSG_ACD)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: ACD: ", message.ACD.Name)
             Response_ACD(message.SkillID)
@@ -69,7 +69,7 @@ Partial Public Class Administration
     End Sub
 
 
-    Public Sub HandleMessage(Message As MSG_ACDs) Implements IHandleMessageBase(Of MSG_ACDs).HandleMessage
+    Public Sub HandleMessage(Message As MSG_ACDs)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: AllACDs")
             Response_ACDs()
@@ -79,7 +79,7 @@ Partial Public Class Administration
     End Sub
 
 
-    Public Sub HandleMessage(Message As MSG_Copy_ACDSettings) Implements IHandleMessageBase(Of MSG_Copy_ACDSettings).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Copy_ACDSettings)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: Copy ACD Settings")
             Dim sourceACD As Struct_ACD = ACDAdminTasks.AllACDs.Item(Message.From)
@@ -96,7 +96,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Copy_CampaignSettings) Implements IHandleMessageBase(Of MSG_Copy_CampaignSettings).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Copy_CampaignSettings)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: Copy Campaign Settings")
             Dim sourceCampaign As Struct_Campaign = CampaignAdminTasks.AllCampaigns.Item(Message.From)
@@ -111,7 +111,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Copy_LanguageGroupSettings) Implements IHandleMessageBase(Of MSG_Copy_LanguageGroupSettings).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Copy_LanguageGroupSettings)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: Copy Language Group Settings")
             Dim sourceLanguageGroup As Struct_LanguageGroup = LanguageGroupAdminTasks.LanguageGroups.Item(Message.From)
@@ -129,7 +129,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Copy_SkillGroupSettings) Implements IHandleMessageBase(Of MSG_Copy_SkillGroupSettings).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Copy_SkillGroupSettings)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: Copy Skill Group Settings")
             Dim sourceSkillGroup As Struct_SkillGroup = SkillGroupAdminTasks.SkillGroups.Item(Message.From)
@@ -145,7 +145,7 @@ Partial Public Class Administration
             AdminTrace.Error(TraceHead, ex)
         End Try
     End Sub
-    Public Sub HandleMessage(Message As MSG_Copy_UserProfileGroupSettings) Implements IHandleMessageBase(Of MSG_Copy_UserProfileGroupSettings).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Copy_UserProfileGroupSettings)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: Copy User Profile Settings")
             Dim sourceUserProfileGroup As Struct_UserProfileGroup = UserProfileGroupAdminTasks.UserProfileGroups.Item(Message.From)
@@ -162,7 +162,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(message As MSG_Save_ACD, localOnly As Boolean) Implements IHandleMessageBase(Of MSG_Save_ACD).HandleMessage
+    Public Sub HandleMessage(message As MSG_Save_ACD, localOnly As Boolean)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: SaveACD: ", message.ACD.Name)
             ' E-mail and fax settings arrive as separate fields. They are copied onto the ACD
@@ -177,7 +177,7 @@ Partial Public Class Administration
     End Sub
 
 
-    Public Sub HandleMessage(Message As MSG_Campaign_EffectiveOverdial) Implements IHandleMessageBase(Of MSG_Campaign_EffectiveOverdial).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Campaign_EffectiveOverdial)
         Try
             If (CampaignAdminTasks.AllCampaigns.ContainsKey(Message.SkillID)) Then
                 Dim theCampaign As Campaign = CampaignAdminTasks.AllCampaigns.Item(Message.SkillID)
@@ -190,7 +190,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Campaign_CachedData) Implements IHandleMessageBase(Of MSG_Campaign_CachedData).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Campaign_CachedData)
         Try
             If (CampaignAdminTasks.AllCampaigns.ContainsKey(Message.SkillID)) Then
                 Dim theCampaign As Campaign = CampaignAdminTasks.AllCampaigns.Item(Message.SkillID)
@@ -201,7 +201,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Campaign_Dict) Implements IHandleMessageBase(Of MSG_Campaign_Dict).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Campaign_Dict)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: AllCampaigns")
             Response_Campaigns()
@@ -210,7 +210,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Save_CampaignList, localOnly As Boolean) Implements IHandleMessageBase(Of MSG_Save_CampaignList).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Save_CampaignList, localOnly As Boolean)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: SaveCampaignList: ", Message.Campaigns.Count)
             CampaignAdminTasks.Save_CampaignList(Message.Campaigns, localOnly)
@@ -220,7 +220,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Save_Campaign, localOnly As Boolean) Implements IHandleMessageBase(Of MSG_Save_Campaign).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Save_Campaign, localOnly As Boolean)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: SaveCampaign: ", Message.Campaign.Name)
             CampaignAdminTasks.Save_Campaign(Message.Campaign, localOnly)
@@ -230,7 +230,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Delete_Campaign, localOnly As Boolean) Implements IHandleMessageBase(Of MSG_Delete_Campaign).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Delete_Campaign, localOnly As Boolean)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: DeleteCampaign: ", Message.Campaign.Name)
             CampaignAdminTasks.Delete_Campaign(Message.Campaign, localOnly)
@@ -240,7 +240,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_All_ODBCDataSources) Implements IHandleMessageBase(Of MSG_All_ODBCDataSources).HandleMessage
+    Public Sub HandleMessage(Message As MSG_All_ODBCDataSources)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: ODBCDataSources")
             Response_ODBCSources(Message.Campaign)
@@ -249,7 +249,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_All_ODBCDataSourceTables) Implements IHandleMessageBase(Of MSG_All_ODBCDataSourceTables).HandleMessage
+    Public Sub HandleMessage(Message As MSG_All_ODBCDataSourceTables)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: ODBCDataSourceTabless")
             Response_ODBCSourceTables(Message.ODBCDataSource, Message.Campaign)
@@ -258,7 +258,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_All_ODBCDataSourceTableFields) Implements IHandleMessageBase(Of MSG_All_ODBCDataSourceTableFields).HandleMessage
+    Public Sub HandleMessage(Message As MSG_All_ODBCDataSourceTableFields)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: ODBCDataSourceTableFields")
             Response_ODBCSourceTableFields(Message.ODBCDataSource, Message.ODBCDataTable, Message.Campaign)
@@ -267,7 +267,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_ODBCSourceCheckConnect) Implements IHandleMessageBase(Of MSG_ODBCSourceCheckConnect).HandleMessage
+    Public Sub HandleMessage(Message As MSG_ODBCSourceCheckConnect)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: ODBCDataSourceCheckConnect")
             CheckDBConnect(Message.Campaign)
@@ -276,7 +276,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_PowerDialerLogonTest) Implements IHandleMessageBase(Of MSG_PowerDialerLogonTest).HandleMessage
+    Public Sub HandleMessage(Message As MSG_PowerDialerLogonTest)
         Try
             AdminTrace.Verbose(TraceHead, "REQUEST: PowerDialerLogonTest")
             PowerDialerGeneral.LogonPowerDialer(Message.PowerDialerLogonData)
@@ -285,7 +285,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Sync_Tracking_Count) Implements IHandleMessageBase(Of MSG_Sync_Tracking_Count).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Sync_Tracking_Count)
         Try
             ' No reply while a synchronisation is running. The count is also stored on
             ' Synchronizing, and the request message itself is sent back carrying it.
@@ -299,7 +299,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Synchronize_Servers) Implements IHandleMessageBase(Of MSG_Synchronize_Servers).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Synchronize_Servers)
         Try
             ' Runs on a separate task so the handler returns at once. Exceptions inside the task
             ' are not caught by this Try.
@@ -309,7 +309,7 @@ Partial Public Class Administration
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Clean_Database, localOnly As Boolean) Implements IHandleMessageBase(Of MSG_Clean_Database).HandleMessage
+    Public Sub HandleMessage(Message As MSG_Clean_Database, localOnly As Boolean)
         Try
             ' Like synchronisation, this runs on a separate task. Panic's failures never reach
             ' this catch.
@@ -323,7 +323,7 @@ Partial Public Class Administration
     End Sub
 
 
-    Public Sub HandleMessage(message As MSG_Admin_Register) Implements IHandleMessageBase(Of MSG_Admin_Register).HandleMessage
+    Public Sub HandleMessage(message As MSG_Admin_Register)
         Try
             AdminTrace.Verbose("Handling MSG_Admin_Register.")
 

@@ -155,8 +155,8 @@ Partial Public Class Administration : Inherits Struct_Administrator
 
                 If Not AdministrationAdminTasks.LoggedinAdmins.ContainsKey(ID) Then
 
-                    AdminFeatureSetRequester.RequestFeatureSet(New FeatureType() {FeatureType.Administrator, FeatureType.OEMConfiguration})
-                    If Not AdminFeatureSetRequester.BookedFeatures.Contains(FeatureType.Administrator) And IsRootAdmin Then
+                    AdminFeatureSetRequester.RequestFeatureSet(New FeatureType() {FeatureType.ADMINISTRATION_Key, FeatureType.OEMConfiguration})
+                    If Not AdminFeatureSetRequester.BookedFeatures.Contains(FeatureType.ADMINISTRATION_Key) And IsRootAdmin Then
                         ' search for an admin to unregister due to missing license
                         For Each ad As Administration In AdministrationAdminTasks.LoggedinAdmins.Values
                             If Not ad.IsRootAdmin Then
@@ -166,7 +166,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
                         Next
                     End If
 
-                    If AdminFeatureSetRequester.BookedFeatures.Contains(FeatureType.Administrator) AndAlso ServerDataAdminTasks.ServerFeatureSetRequester.BookedFeatures.Contains(FeatureType.Server) Then
+                    If AdminFeatureSetRequester.BookedFeatures.Contains(FeatureType.ADMINISTRATION_Key) AndAlso ServerDataAdminTasks.ServerFeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_Key) Then
 
                         LoginDeviceIPAddress = TCPConnection.RemoteEndPoint
                         LoginTime = wellevex.ServerTime.Now

@@ -230,9 +230,9 @@ Partial Public Class Agent
                         ' localOnly. This is the only Case routed there.
                         GlobalMessageHandlers.HandleMessage(CType(message, MSG_Save_ReportDesign), localOnly)
                     Case Else
-                        ' An unknown type is traced but is not an error. The method still logs the
-                        ' elapsed time and returns Nothing.
-                        Trace.Info("Unknown Message ", message.GetType)
+                        ' The remaining agent requests are dispatched in Agent.18's HandleMessage,
+                        ' which traces a type it doesn't know either.
+                        HandleMessage(message)
                 End Select
                 ' The whole message object is written here, not its TraceString as in the opening
                 ' entry.

@@ -19,27 +19,27 @@ Partial Public Class Agent
 
 #Region "Methods (Public)"
 
-    Public Sub HandleMessage(message As ConversationMessaging.MSG_Conversation_ConversationAttachedData) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As ConversationMessaging.MSG_Conversation_ConversationAttachedData)
         Dim tmpConversation As Conversation = Nothing
         If ConversationAdminTasks.Conversations.TryGetValue(message.GUID, tmpConversation) Then
             GlobalMessageHandlers.Handle_Message(tmpConversation, message)
         End If
     End Sub
 
-    Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_Request_ConversationContent) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_Request_ConversationContent)
         TicketMessageHandlers.HandleMessage(message, TCPConnection)
-        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
         Trace.[Error]("Couldn't sent MSG_request_ConversationContent via Port 6007.")
     End Sub
 
-    Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_Request_CorrespondingConversationContent) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_Request_CorrespondingConversationContent)
         TicketMessageHandlers.HandleMessage(message, TCPConnection)
-        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
         Trace.[Error]("Couldn't sent MSG_request_ConversationContent via Port 6007.")
     End Sub
 
 
-    Public Sub HandleMessage(message As MSG_ReportDesigns) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As MSG_ReportDesigns)
         Try
             message.Designs = ReportDesignAdminTasks.Get_ReportDesigns(ID)
             SendMessage(message)
@@ -48,7 +48,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(message As MSG_Agent_AssignConversationToLine) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As MSG_Agent_AssignConversationToLine)
         Try
             If message.AgentID = ID Then
                 If ConversationAdminTasks.Conversations.ContainsKey(message.ConversationGUID) Then
@@ -73,7 +73,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Change_ConversationID) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Change_ConversationID)
         Try
             If ConversationAdminTasks.Conversations.ContainsKey(Message.GUID) Then
                 Dim conv = ConversationAdminTasks.Conversations.Item(Message.GUID)
@@ -87,7 +87,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Conversation_State) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Conversation_State)
         Try
             If ConversationAdminTasks.Conversations.ContainsKey(Message.GUID) Then
                 Dim conv As Conversation = ConversationAdminTasks.Conversations.Item(Message.GUID)
@@ -102,7 +102,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Conversation_Register2) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Conversation_Register2)
         Dim callconversation As New Inboundcall(ConversationType.OutboundCall)
         With callconversation
             .Agent = Me
@@ -115,7 +115,7 @@ Partial Public Class Agent
         SendMessagesToAll.SendAll_ConversationRegisterMessage(callconversation)
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Conversation_RecordingState) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Conversation_RecordingState)
         Try
             If ConversationAdminTasks.Conversations.ContainsKey(Message.GUID) Then
                 Dim conv As Struct_Conversation = ConversationAdminTasks.Conversations.Item(Message.GUID)
@@ -127,7 +127,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_WebChat_Feed) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_WebChat_Feed)
         Try
             If ConversationAdminTasks.Conversations.ContainsKey(Message.GUID) Then
                 Dim chat As WebChat = ConversationAdminTasks.Conversations.Item(Message.GUID)
@@ -145,7 +145,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_WebChat_Message) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_WebChat_Message)
         Try
             If ConversationAdminTasks.Conversations.ContainsKey(Message.GUID) Then
                 Dim chat As WebChat = ConversationAdminTasks.Conversations.Item(Message.GUID)
@@ -156,7 +156,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_WebChat_Comment) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_WebChat_Comment)
         Try
             If ConversationAdminTasks.Conversations.ContainsKey(Message.GUID) Then
                 Dim chat As WebChat = ConversationAdminTasks.Conversations.Item(Message.GUID)
@@ -167,7 +167,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_WebChat_Comments) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_WebChat_Comments)
         Try
             If ConversationAdminTasks.Conversations.ContainsKey(Message.GUID) Then
                 Dim chat As WebChat = ConversationAdminTasks.Conversations.Item(Message.GUID)
@@ -177,7 +177,7 @@ Partial Public Class Agent
             Trace.Error(ex)
         End Try
     End Sub
-    Public Sub HandleMessage(Message As MSG_SpellCheckerDictionary_By_ID) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_SpellCheckerDictionary_By_ID)
         Try
             Message.SpellCheckerDictionary = SpellCheckerDictionariesAdminTasks.Get_SpellCheckerDictionary(Message.ID)
             SendMessage(Message)
@@ -185,7 +185,7 @@ Partial Public Class Agent
             Trace.Error(ex)
         End Try
     End Sub
-    Public Sub HandleMessage(Message As MSG_SpellCheckerDictionaries_WithoutContents) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_SpellCheckerDictionaries_WithoutContents)
         Try
             Message.SpellCheckerDictionaries = SpellCheckerDictionariesAdminTasks.Get_SpellCheckerDictionaries_WithoutContents()
             SendMessage(Message)
@@ -194,11 +194,11 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(message As MSG_Agent_Request_GreetingFiles) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As MSG_Agent_Request_GreetingFiles)
         Try
             SendMessage(GetRequiredGreetingFiles(message.ExistingInboundGreetingAudioFiles))
             Try
-                GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+                GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
             Catch ex As Exception
                 Trace.Error(ex)
             End Try
@@ -208,12 +208,12 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(message As MSG_Agent_GreetingFiles) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As MSG_Agent_GreetingFiles)
         Try
             message.InboundGreetingAudioFiles = GreetingAudioFiles
             SendMessage(message)
             Try
-                GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+                GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
                 Trace.[Error]("Couldn't sent MSG_Agent_Request_GreetingFiles via Port 6007.")
             Catch ex As Exception
                 Trace.Error(ex)
@@ -223,27 +223,27 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_QueueConversationPrivate) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Agent_QueueConversationPrivate)
         GlobalMessageHandlers.HandleMessage(Message, TCPConnection)
-        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
         Trace.[Error]("Couldn't sent MSG_Agent_QueueConversationPrivate via Port 6007.")
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_TransferConversationToSkillLanguage) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Agent_TransferConversationToSkillLanguage)
         GlobalMessageHandlers.HandleMessage(Message, TCPConnection)
-        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
         Trace.[Error]("Couldn't sent MSG_Agent_TransferConversationToSkillLanguage via Port 6007.")
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agents) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Agents)
         Response_All_Agents()
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_CrystalReports) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_CrystalReports)
         Response_All_Reports()
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Conversation_DefaultTemplate) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Conversation_DefaultTemplate)
         If ConversationAdminTasks.Conversations.ContainsKey(Message.GUID) Then
             Dim conv As Struct_Conversation = ConversationAdminTasks.Conversations.Item(Message.GUID)
             Select Case conv.ConversationType
@@ -264,47 +264,47 @@ Partial Public Class Agent
         End If
     End Sub
 
-    Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_EMail_MimeMessage) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_EMail_MimeMessage)
         MimeMessageHandlers.HandleMessage(message, TCPConnection)
         Try
-            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
         Trace.[Error]("Couldn't sent MSG_Conversation_MimeMessage via Port 6007.")
     End Sub
 
-    Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_EMail_GetOriginal_MimeMessage) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_EMail_GetOriginal_MimeMessage)
         MimeMessageHandlers.HandleMessage(message, TCPConnection)
         Try
-            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
         Trace.[Error]("Couldn't sent MSG_EMail_GetOriginal_MimeMessage via Port 6007.")
     End Sub
 
-    Public Sub HandleMessage(Message As wellevex.Tickets.Messages.MSG_Find_Tickets) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As wellevex.Tickets.Messages.MSG_Find_Tickets)
         TicketMessageHandlers.HandleMessage(Message, TCPConnection)
         Try
-            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
         Trace.[Error]("Couldn't sent MSG_Find_Tickets via Port 6007.")
     End Sub
 
-    Public Sub HandleMessage(Message As wellevex.Tickets.Messages.MSG_Find_TicketsByTicketString) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As wellevex.Tickets.Messages.MSG_Find_TicketsByTicketString)
         TicketMessageHandlers.HandleMessage(Message, TCPConnection)
         Try
-            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Underground, AdminErrorType.ErrorTransmitMessageViaPort6007, Name, Nothing)
+            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Info, AdminErrorType.Port6007ConnectionFailed, Name, Nothing)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
         Trace.[Error]("Couldn't sent MSG_Find_Tickets via Port 6007.")
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_Set_IsEMailSupervised) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Agent_Set_IsEMailSupervised)
         Try
             Dim loggedInAgent = AgentAdminTasks.GetLoggedinAgent(Message.AgentID)
             If loggedInAgent IsNot Nothing Then
@@ -317,7 +317,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_Chat_Intrusion) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Agent_Chat_Intrusion)
         Try
             Dim AgentIDs = AgentAdminTasks.GetLoggedInAgentIDs
             If AgentIDs.Contains(Message.SupervisorAgentID) Then
@@ -335,7 +335,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_Chat_Intrusion_End) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Agent_Chat_Intrusion_End)
         Try
             Dim CF As InboundConversation = Nothing
             InboundConversationAdminTasks.InboundConversations.TryGetValue(Message.ConversationGUID, CF)
@@ -349,7 +349,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As wellevex.EMail.Messages.MSG_Supervise_EMails) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As wellevex.EMail.Messages.MSG_Supervise_EMails)
         Try
             Dim CF As InboundConversation = Nothing
             InboundConversationAdminTasks.InboundConversations.TryGetValue(Message.GUID, CF)
@@ -376,7 +376,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub HandleMessage(message As MSG_Agent_TryCreateManualConversation) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(message As MSG_Agent_TryCreateManualConversation)
         Select Case message.ConversationType
             Case ConversationType.Fax, ConversationType.OutboundEMail
                 Dim Result As ManualCreateResult
@@ -431,16 +431,16 @@ Partial Public Class Agent
         End Select
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Conversation_Terminate) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Conversation_Terminate)
         Trace.Verbose("Handling Message PhonecallTerminate ", Message.GUID)
         GlobalElements.TerminateConversation(Message.GUID)
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Request_Server_Time) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Request_Server_Time)
         SendMessage(New MSG_ServerTime With {.Time = ServerTime.Now})
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_ExtendConversationTime) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Agent_ExtendConversationTime)
         Task.Factory.StartNew(Sub()
                                   Dim conv As Struct_Conversation = Nothing
                                   ConversationAdminTasks.Conversations.TryGetValue(Message.GUID, conv)
@@ -449,7 +449,7 @@ Partial Public Class Agent
                               End Sub)
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_ClassifyConversation) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As MSG_Agent_ClassifyConversation)
         Task.Factory.StartNew(Sub()
                                   Dim conv As Struct_Conversation = Nothing
                                   ConversationAdminTasks.Conversations.TryGetValue(Message.GUID, conv)
@@ -458,7 +458,7 @@ Partial Public Class Agent
                               End Sub)
     End Sub
 
-    Public Sub HandleMessage(Message As ConversationMessaging.MSG_Conversation_QuickPick) Implements IHandleMessage.HandleMessage
+    Public Sub HandleMessage(Message As ConversationMessaging.MSG_Conversation_QuickPick)
         Task.Factory.StartNew(Sub()
                                   Dim conv As Struct_Conversation = Nothing
                                   ConversationAdminTasks.Conversations.TryGetValue(Message.GUID, conv)

@@ -409,7 +409,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
     Public Sub HandleMessage(message As wellevex.EMail.Messages.MSG_EMail_Send_MimeMessage)
         Try
             MimeMessageHandlers.HandleMessage(message)
-            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.ConversationError, Me.Name, Nothing)
+            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.Port6007ConnectionFailed, Me.Name, Nothing)
             Trace.Error("Couldn't sent MSG_Contact_SendMimeMessage via Port 6007.")
 
         Catch ex As Exception
@@ -420,7 +420,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
     Public Sub HandleMessage(message As wellevex.EMail.Messages.MSG_EMail_RequestReview_MimeMessage)
         Try
             MimeMessageHandlers.HandleMessage(message)
-            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.ConversationError, Me.Name, Nothing)
+            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.Port6007ConnectionFailed, Me.Name, Nothing)
             Trace.Error("Couldn't sent MSG_Conversation_RequestReview_MimeMessage via Port 6007.")
 
         Catch ex As Exception
@@ -431,7 +431,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
     Public Sub HandleMessage(message As wellevex.EMail.Messages.MSG_EMail_RequestCorrections_MimeMessage)
         Try
             MimeMessageHandlers.HandleMessage(message)
-            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.ConversationError, Me.Name, Nothing)
+            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.Port6007ConnectionFailed, Me.Name, Nothing)
             Trace.Error("Couldn't sent MSG_Conversation_RequestCorrections_MimeMessage via Port 6007.")
 
         Catch ex As Exception
@@ -442,7 +442,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
     Public Sub HandleMessage(message As wellevex.EMail.Messages.MSG_EMail_Park_MimeMessage)
         Try
             MimeMessageHandlers.HandleMessage(message)
-            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.ConversationError, Me.Name, Nothing)
+            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.Port6007ConnectionFailed, Me.Name, Nothing)
             Trace.Error("Couldn't sent MSG_Conversation_Park_MimeMessage via Port 6007.")
 
         Catch ex As Exception
@@ -453,7 +453,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
     Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_GetMimeMessage)
         Try
             GlobalMessageHandlers.HandleMessage(message, Me.TCPConnection)
-            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.ConversationError, Me.Name, Nothing)
+            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.Port6007ConnectionFailed, Me.Name, Nothing)
             Trace.Error("Couldn't sent MSG_Contact_SendMimeMessage via Port 6007.")
 
         Catch ex As Exception

@@ -367,7 +367,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Overloads Async Function HandleMessage(message As MSG_Conversation_RecordingStarted) As Task
+    Public Async Function HandleMessage(message As MSG_Conversation_RecordingStarted) As Task
         Try
             If _nipoChannelHandler IsNot Nothing AndAlso NipoConversationWithGUIDExists(message.GUID) Then
                 ' The path is joined with a backslash, so RecordingPath is expected without a

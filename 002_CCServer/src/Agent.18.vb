@@ -21,7 +21,7 @@ Partial Public Class Agent
     ''' and is ignored. Exceptions thrown synchronously in any case are traced here and not
     ''' rethrown.
     ''' </summary>
-    Private Sub HandleMessage(ByVal message As IMessage) Implements wellevex.Messaging.IHandleMessage.HandleMessage
+    Private Sub HandleMessage(ByVal message As MessageBase)
         Try
             Select Case message.GetType
                 Case GetType(MSG_Agent_PickConversation)
@@ -330,6 +330,8 @@ Partial Public Class Agent
                         Unmark(False)
                     End If
 
+            Case Else
+                Trace.Info("Unknown Message ", message.GetType)
             End Select
         Catch ex As Exception
             Trace.Error(ex)

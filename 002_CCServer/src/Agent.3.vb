@@ -55,16 +55,16 @@ Partial Public Class Agent
                     AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseVoiceChat)
                 End If
                 'UseVoiceCall UseVoiceCall
-                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.VoiceT)) Then
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseVoiceCall)
+                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.InboundCall)) Then
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_InboundCallAnswering)
                 End If
                 'UseWebChat UseWebChat
-                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.WebInt)) Then
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseWebChat)
+                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.WebChat)) Then
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_WebChatAnswering)
                 End If
                 'UseEmail UseEmail
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.Email)) Then
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseEmail)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_EMailAnswering)
                 End If
                 'UseSMS UseSMS
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.SMS)) Then
@@ -72,7 +72,7 @@ Partial Public Class Agent
                 End If
                 'UseFax UseFax
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.Fax)) Then
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseFax)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_FaxAnswering)
                 End If
                 'UseBlog UseBlog
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.Blog)) Then
@@ -102,64 +102,64 @@ Partial Public Class Agent
         Try
             With ProfileToLicense
                 If .AllowWebBrowsing Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.UseWebBrowsing)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.UseWebBrowsing) Then .AllowWebBrowsing = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_Browser)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_Browser) Then .AllowWebBrowsing = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseWebBrowsing)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_Browser)
                 End If
                 If .IsSupervisor Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.IsSupervisor)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.IsSupervisor) Then .IsSupervisor = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_Supervisor)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_Supervisor) Then .IsSupervisor = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.IsSupervisor)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_Supervisor)
                 End If
                 If .AllowCallRecording Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.UseCallRecording)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.UseCallRecording) Then .AllowCallRecording = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_CallRecording)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_CallRecording) Then .AllowCallRecording = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseCallRecording)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_CallRecording)
                 End If
                 If .AllowQuickPick Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.UseQuickPick)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.UseQuickPick) Then .AllowQuickPick = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_QuickPick)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_QuickPick) Then .AllowQuickPick = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseQuickPick)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_QuickPick)
                 End If
                 'destroy Agentstatistics if license is not enabled
                 If .ConversationStatisticsVisibility.Any(Function(P) P.Value) Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.UseAgentStatistics)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.UseAgentStatistics) Then
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_StatisticsChart)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_StatisticsChart) Then
                         .ConversationStatisticsVisibility.Clear()
                         .AgentTimeUsageStatisticsVisibility = False
                     End If
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseAgentStatistics)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_StatisticsChart)
                 End If
                 'limit the possibilities for call distribution
                 'limit t allow only scheduled conversation to be sent
                 If .PermitManualConversations AndAlso .QualifiedContactMatrix.Values.Any(Function(Q) Q.EMail Or Q.Fax Or Q.Phonecall) Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.PermitManualDispatching)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.PermitManualDispatching) Then .PermitManualConversations = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_ManualConversationCreation)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_ManualConversationCreation) Then .PermitManualConversations = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.PermitManualDispatching)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_ManualConversationCreation)
                 End If
                 If .PermitGraphicalInterface Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.PermitGraphicalInterface)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.PermitGraphicalInterface) Then .PermitGraphicalInterface = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_GraphicalUserInterface)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_GraphicalUserInterface) Then .PermitGraphicalInterface = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.PermitGraphicalInterface)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_GraphicalUserInterface)
                 End If
                 If .PermitSearchModule Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.PermitSearchModule)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.PermitSearchModule) Then .PermitSearchModule = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_SearchModule)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_SearchModule) Then .PermitSearchModule = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.PermitSearchModule)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_SearchModule)
                 End If
                 If .PermitAgentScripting Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.PermitAgentScripting)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.PermitAgentScripting) Then .PermitAgentScripting = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_Scripting)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_Scripting) Then .PermitAgentScripting = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.PermitAgentScripting)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_Scripting)
                 End If
                 ' This must run after the IsSupervisor step, because it reads IsSupervisor from
                 ' the copy, which is already False if that feature could not be booked. Otherwise
@@ -167,17 +167,17 @@ Partial Public Class Agent
                 bookReportingLicenses(ProfileToLicense)
 
                 If .PermitClassification Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.PermitClassification)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.PermitClassification) Then .PermitClassification = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_Classifiers)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_Classifiers) Then .PermitClassification = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.PermitClassification)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_Classifiers)
                 End If
 
                 If .UseIntegratedSofphone Then
-                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.UseIntegratedSofphone)
-                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.UseIntegratedSofphone) Then .UseIntegratedSofphone = False
+                    AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_InternalSoftphone)
+                    If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_InternalSoftphone) Then .UseIntegratedSofphone = False
                 Else
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseIntegratedSofphone)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_InternalSoftphone)
                 End If
 
             End With
@@ -195,19 +195,19 @@ Partial Public Class Agent
             ' and the flag is cleared even if it was set.
             If .PermitReportExecution AndAlso .IsSupervisor Then
                 '...if permitted declare permitReportExecution
-                AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.PermitReportExecution)
-                If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.PermitReportExecution) Then .PermitReportExecution = False
+                AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_RunReports)
+                If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_RunReports) Then .PermitReportExecution = False
             Else
-                AgentFeatureSetRequester.TryRemoveFeature(FeatureType.PermitReportExecution)
+                AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_RunReports)
                 '...if not permitted revoke PermitReportExecution
                 .PermitReportExecution = False
             End If
             '...if ! PermitReportDesigning => revoke PermitReportDesigning
             If .PermitReportDesigner AndAlso .IsSupervisor Then
-                AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.PermitReportDesigning)
-                If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.PermitReportDesigning) Then .PermitReportDesigner = False
+                AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_DesignReports)
+                If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_DesignReports) Then .PermitReportDesigner = False
             Else
-                AgentFeatureSetRequester.TryRemoveFeature(FeatureType.PermitReportDesigning)
+                AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_DesignReports)
                 .PermitReportDesigner = False
             End If
         End With

@@ -171,7 +171,7 @@ Partial Public Class Agent
 
 #Region "Wrapup"
 
-   Public Overloads Property Wrapup(Optional activator As GeneralEnums.ActionActivator = GeneralEnums.ActionActivator.OWNER, Optional conversation As Conversation = Nothing) As Boolean
+   Public Overloads Property Wrapup(Optional activator As GeneralEnums.ActionActivator = GeneralEnums.ActionActivator.ByAgent, Optional conversation As Conversation = Nothing) As Boolean
       Get
          Return MyBase.Wrapup()
       End Get

@@ -270,7 +270,7 @@ Partial Public Class Agent
         End Try
     End Sub
 
-    Public Sub ApplyMCCPick(ByRef PickMode As PickMode?, ByRef TargetName As String) Implements IHandleMessage.ApplyMCCPick
+    Public Sub ApplyMCCPick(ByRef PickMode As PickMode?, ByRef TargetName As String)
         ' Fills both values only when no pick mode was given. An existing mode and target are left
         ' unchanged.
         If (Not PickMode.HasValue) AndAlso (Not String.IsNullOrEmpty(MCCPickTargetName)) Then

@@ -83,7 +83,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements IHandleMessage
 
 #Region "Agent factory"
 
-    Public Shared Function CreateDummyAgent(pbxUserName As String, phoneNumber As String, Optional dummyType As DummyType = DummyType.UnknownAgent) As Agent
+    Public Shared Function CreateDummyAgent(pbxUserName As String, phoneNumber As String, Optional dummyType As DummyType = DummyType.Undefined) As Agent
         Try
             ' A match needs both the PBX user name and the phone number; only then does the dummy
             ' keep the stored agent's ID.
@@ -103,7 +103,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements IHandleMessage
     End Function
 
 
-    Public Shared Function CreateDummyAgent(dummyAgentName As String, Optional dummyType As DummyType = DummyType.UnknownAgent) As Agent
+    Public Shared Function CreateDummyAgent(dummyAgentName As String, Optional dummyType As DummyType = DummyType.Undefined) As Agent
         Try
             If Not String.IsNullOrEmpty(dummyAgentName) Then
                 Dim result As Agent = New Agent(dummyType, 0, dummyAgentName)
@@ -117,7 +117,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements IHandleMessage
         Return UnknownDummyAgent
     End Function
 
-    Public Shared Function CreateDummyAgent(pbxUser As Struct_Agent, Optional dummyType As DummyType = DummyType.UnknownAgent) As Agent
+    Public Shared Function CreateDummyAgent(pbxUser As Struct_Agent, Optional dummyType As DummyType = DummyType.Undefined) As Agent
         Try
             ' A Nothing pbxUser yields Nothing without an exception, and the trace below still
             ' logs it as created.

@@ -11,7 +11,7 @@ Imports wellevex.Tickets
 Imports wellevex.Tickets.Data
 Imports wellevex.Tickets.Data.Enums
 Imports wellevex.Tickets.Messages
-Imports Interop.CLMGR
+Imports IpPbx.CLMgrLib
 Imports Microsoft.Extensions.Logging
 Imports myCC.SharedClasses
 Imports myCC.SharedClasses.Campaigns

@@ -36,7 +36,7 @@ Module AgentHelperFunctions
             If AgentTraceSwitch.TraceError Then GlobalElements.AgentTrace.Error(ex)
         End Try
     End Sub
-    Public Sub SetAgentUnregister(ByVal AgentID As Int64, Optional ByVal Activator As GeneralEnums.ActionActivator = GeneralEnums.ActionActivator.Agent)
+    Public Sub SetAgentUnregister(ByVal AgentID As Int64, Optional ByVal Activator As GeneralEnums.ActionActivator = GeneralEnums.ActionActivator.ByAgent)
         Try
             For Each ag As Agent In AgentAdminTasks.GetLoggedInAgents()
                 If ag.ID = AgentID Then

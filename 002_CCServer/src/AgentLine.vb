@@ -290,7 +290,7 @@ Public Class AgentLine
 
   Public ReadOnly Property ConversationType As ConversationType
     Get
-      Return If(HasConversation, Conversation.ConversationType, VellaTo.ConversationType.Unknown)
+      Return If(HasConversation, Conversation.ConversationType, VellaTo.ConversationType.Undefined)
     End Get
   End Property
 
@@ -324,7 +324,7 @@ Public Class AgentLine
       CA.ChannelID = ID
       CA.ConversationID = ConversationID
       CA.DisconnectReason = newLineData.DisconnectReason
-      CA.ConversationType = ConversationType.Unknown
+      CA.ConversationType = ConversationType.Undefined
       CA.TargetName = Agent.TargetName
       CA.PickMode = Agent.PickMode
       CA.ManuallyCreated = False
@@ -750,7 +750,7 @@ Public Class AgentLine
 
 
                 ' ansonsten geht ein push agent bzw. pick agent
-                Trace.Info(GeneralFunctions.OTOS(inboundConv), " was picked by ", GeneralFunctions.OTOS(Agent), ". Use ", newLineData.LineStateChangeTime, " as alerting starttime of the picker")
+                Trace.Info(VellaTo.GeneralFunctions.OTOS(inboundConv), " was picked by ", VellaTo.GeneralFunctions.OTOS(Agent), ". Use ", newLineData.LineStateChangeTime, " as alerting starttime of the picker")
                 inboundConv.SetState(ConversationState.ConversationStateConnected, newLineData.LineStateChangeTime)
               Else
                 Trace.Info(Conversation, " was picked by same agent ", Agent, ", expect call back from same agent for this conversation.")
@@ -1094,7 +1094,7 @@ Public Class AgentLine
                         Else
                           Trace.Info("CallOnOtherLineWasTransferredEvent was not signaled (timeout)")
                         End If
-                        unregisterConversation.Unregister()
+                        unregisterConversation.Unregister(wellevex.UnregisterReason.Normal)
                       Catch ex As Exception
                         Trace.Error(ex)
                       End Try
@@ -1579,11 +1579,11 @@ Public Class AgentLine
         If (HasPredictiveDialerCallInTransferMode OrElse HasPreviewDialerCall) AndAlso HasManualConversation = False Then
           If Agent Is Conversation.Agent AndAlso (Conversation.State <> ConversationState.PostCallHandling AndAlso Not Conversation.UnregisterTaskStarted) Then
             Trace.Info("Unregister ", Conversation)
-            Conversation.Unregister()
+            Conversation.Unregister(wellevex.UnregisterReason.Normal)
           End If
         ElseIf HasAcdCall AndAlso CallUnregisterAllowed AndAlso Agent Is Conversation.Agent AndAlso Conversation.State <> ConversationState.PostCallHandling Then
           Trace.Info("Unregister ", Conversation)
-          Conversation.Unregister()
+          Conversation.Unregister(wellevex.UnregisterReason.Normal)
         ElseIf HasCallBackCall Then
           Select Case newLineData.DisconnectReason
             Case DisconnectReason.UnknownDestination
@@ -1606,7 +1606,7 @@ Public Class AgentLine
                     Trace.Verbose("Dispatch to agent count corrected to: ", .DispatchToAgentCount, " Callbacktime set to: ", .CallBackStartTime)
 
                     Try
-                      GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.DispatchToAgentFailed, Agent.Name, newLineData.DisconnectReason.ToString, {newLineData.DisconnectReason.ToString, Conversation.ID, Conversation.Recipient})
+                      GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.LineFailure, Agent.Name, newLineData.DisconnectReason.ToString, {newLineData.DisconnectReason.ToString, Conversation.ID, Conversation.Recipient})
                     Catch ex As Exception
                       Trace.Error(ex)
                     End Try
@@ -1618,7 +1618,7 @@ Public Class AgentLine
                 If Conversation.WasConnected Then
                   If CallUnregisterAllowed AndAlso Agent Is Conversation.Agent Then
                     Trace.Info("Unregister ", Conversation, ", CallBack Call was connected and was not transferred to another agent")
-                    Conversation.Unregister()
+                    Conversation.Unregister(wellevex.UnregisterReason.Normal)
                   End If
                 Else
                   If Agent Is Conversation.Agent OrElse Agent Is Conversation.PreviousAgent Then
@@ -1661,7 +1661,7 @@ Public Class AgentLine
                   ' CallBack Conversation needs a regular disconnection and may not be unregistered because of any exceptional disconnect
                   If CallUnregisterAllowed AndAlso Agent Is Conversation.Agent Then
                     Trace.Info("Unregister ", Conversation, ", CallBack Call was connected and was not transferred to another agent")
-                    Conversation.Unregister()
+                    Conversation.Unregister(wellevex.UnregisterReason.Normal)
                   End If
                 Else
                   If Agent Is Conversation.Agent OrElse Agent Is Conversation.PreviousAgent Then

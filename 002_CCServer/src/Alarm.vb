@@ -479,9 +479,9 @@ Public Class Alarm
                 If IsAlarmUpdate Then
                     ' Both raise and update entries use the AlarmRegistered event ID. Only the
                     ' RAISED or UPDATED suffix in the text tells them apart.
-                    EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.Alarms, VellaTo.GeneralEnums.EventLogID.AlarmRegistered, Me.Name & "[" & Severity.Name & "] UPDATED", Severity.Eventlog, "")
+                    EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.Alarms, VellaTo.GeneralEnums.EventLogID.AlarmSystem, Me.Name & "[" & Severity.Name & "] UPDATED", Severity.Eventlog, "")
                 Else
-                    EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.Alarms, VellaTo.GeneralEnums.EventLogID.AlarmRegistered, Me.Name & "[" & Severity.Name & "] RAISED", Severity.Eventlog, "")
+                    EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.Alarms, VellaTo.GeneralEnums.EventLogID.AlarmSystem, Me.Name & "[" & Severity.Name & "] RAISED", Severity.Eventlog, "")
                 End If
 
             End If

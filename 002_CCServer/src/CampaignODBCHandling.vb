@@ -27,14 +27,14 @@ Module CampaignODBCHandling
             ' a missing key.
             If (tmpListOfTables.Count = 0) Then
                 'got no ODBC sources -> maybe we are on a 64 bit os with no 32 bit drivers
-                VellaTo.EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.Server, VellaTo.GeneralEnums.EventLogID.Campaign_No_Account, String.Empty)
+                VellaTo.EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.Server, VellaTo.GeneralEnums.EventLogID.ODBCNotConfigured, String.Empty)
             End If
 
             Return tmpListOfTables
         Catch ex As Exception
             'this is normal -> we just have no ODBC Sources configured
             ServerTrace.Info("No ODBC sources configured. Please configure 32 Bit ODBC source for Campaign system")
-            VellaTo.EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.Server, VellaTo.GeneralEnums.EventLogID.Campaign_No_Account, String.Empty)
+            VellaTo.EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.Server, VellaTo.GeneralEnums.EventLogID.ODBCNotConfigured, String.Empty)
         End Try
 
         Return Nothing

@@ -681,6 +681,30 @@ Public MustInherit Class EMailBase
         Return Nothing
     End Function
 
+
+    ''' <summary>
+    ''' The stored message in whatever state it is now (drafted, parked, reviewed, answered), with
+    ''' its body data; Nothing for other channels, when none is stored and on error.
+    ''' </summary>
+    Public Function LoadMessage() As wellevex.Tickets.EMail
+        Try
+            If ChannelType = GeneralEnums.ChannelType.Email Or ChannelType = GeneralEnums.ChannelType.Fax Then
+                Dim mailFaxMessage As wellevex.Tickets.EMail = TicketAdminTasks.MailFaxTicketService.GetTicketMessagesByGUID(GUID, ChannelType, Nothing).FirstOrDefault
+                If mailFaxMessage IsNot Nothing Then
+                    If mailFaxMessage.Ticket IsNot Nothing Then TicketID = mailFaxMessage.Ticket.ID
+                    Dim eMailData As EMailData = TicketAdminTasks.MailFaxTicketService.GetTicketMessageData(ChannelType, mailFaxMessage.GUID).FirstOrDefault()
+                    If eMailData IsNot Nothing Then
+                        mailFaxMessage.EMailData = eMailData
+                    End If
+                    Return mailFaxMessage
+                End If
+            End If
+        Catch exc As Exception
+            Me.Trace.Error(exc)
+        End Try
+        Return Nothing
+    End Function
+
 #End Region
     '------------------------------------------------------------------------------
     'EMailBase
@@ -972,7 +996,7 @@ Public MustInherit Class EMailBase
             ' The ticket is closed with the comments last stored by SendMimeMessage, Park or
             ' Review, and only then is the conversation unregistered.
             TicketAdminTasks.MailFaxTicketService.Update(Me, e.Message, Comments, ServerTime.Now, WorkingState.Closed)
-            Me.Unregister()
+            Me.Unregister(UnregisterReason.CloseAsAnsweredByAgent)
         Catch exc As Exception
             Me.Trace.Error(exc)
         End Try

@@ -186,21 +186,21 @@ Public MustInherit Class EMailRetrieverBase(Of TMail As {EMailBase, New})
                                             ' Oversized mails are downloaded for this report but
                                             ' never deleted, so the admin is informed again on
                                             ' every poll.
-                                            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.MinorError, AdminErrorType.MailSizeExceed, PopClient.GetMessage(MailIndex).MessageId, CreateHeaderString(PopClient.GetMessage(MailIndex), PopClient.GetMessageSize(MailIndex)), Nothing)
+                                            GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.ErrorMailSizeToBig, PopClient.GetMessage(MailIndex).MessageId, CreateHeaderString(PopClient.GetMessage(MailIndex), PopClient.GetMessageSize(MailIndex)), Nothing)
                                         Catch ex As Exception
                                             Trace.Error(ex)
                                         End Try
                                     End If
                                 Catch ex As Pop3ProtocolException
                                     Try
-                                        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.MinorError, AdminErrorType.AverageMailSize, ex.Message, Nothing)
+                                        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.RetreivingMailProtocolException, ex.Message, Nothing)
                                     Catch Ex1 As Exception
                                         Trace.Error(Ex1)
                                     End Try
                                     Trace.Error(ex.Message)
                                 Catch ex As Pop3CommandException
                                     Try
-                                        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.MinorError, AdminErrorType.CorruptHeader, ex.Message, Nothing)
+                                        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.ParsingMail, ex.Message, Nothing)
                                     Catch ex1 As Exception
                                         Trace.Error(ex1)
                                     End Try
@@ -209,7 +209,7 @@ Public MustInherit Class EMailRetrieverBase(Of TMail As {EMailBase, New})
                                     Try
                                         ' MessageID and Headers may still be empty here if the
                                         ' header fetch itself failed.
-                                        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.MinorError, AdminErrorType.CorruptMail, MessageID, OTOS(ex1.Message), {OTOS(ex1.Message), OTOS(Trace.Head), GetHeaderString(Headers)})
+                                        GlobalElements.AdminErrorManager.InformAdmin(AdminSeverity.Warning, AdminErrorType.ParsingMail, MessageID, OTOS(ex1.Message), {OTOS(ex1.Message), OTOS(Trace.Head), GetHeaderString(Headers)})
                                     Catch ex2 As Exception
                                         Trace.Error(ex2)
                                     End Try

@@ -10,7 +10,7 @@ Imports wellevex.EMail.Messages
 
 
 Public Class GeneralListener
-    Inherits TCPListener
+    Inherits wellevex.Net.Listener.TCPListener
 
     Public Sub New()
         MyBase.New("General", 6007)

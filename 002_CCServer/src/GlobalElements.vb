@@ -176,9 +176,9 @@ Public Module GlobalElements
                 "Activation:" & vbTab & Licensing.LicensingState.VersionActivationState.ToString & " / " & Licensing.LicensingState.SystemActivatedForVersion.ToString & Environment.NewLine &
                 "Warranty  :" & vbTab & Licensing.LicensingState.IsInWarranty(Now).ToString & " (" & Licensing.LicensingState.WarrantyPeriodStart.ToString & ")" & Environment.NewLine &
                 "Licensed  :" & vbTab & CStr(Licensing.IsFullyLicensed())
-            ' Productive systems list their license quantities and support state. Other modes show
+            ' Key-usage systems list their license quantities and support state. Other modes show
             ' the expiry date and always report support as True.
-            If Licensing.LicensingState.Mode = Mode.Productive Then
+            If Licensing.LicensingState.Mode = Mode.KeyUsage Then
                 logfileHead = logfileHead & Environment.NewLine & "Licenses  :" & vbTab & String.Join(",", Licensing.KeyAggregator.GetLicenseQuantities())
                 logfileHead = logfileHead & Environment.NewLine & "Support   :" & vbTab & CStr(Licensing.KeyAggregator.HasSus(Now))
             Else

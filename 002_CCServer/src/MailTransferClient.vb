@@ -34,12 +34,12 @@ Public Class MailTransferClient
                 ' This stays usable for tracing when no message exists.
                 Return "Message> Is Nothing."
             Else
-                Return "Message> From: " & GeneralFunctions.OTOS(Message.From) &
-                    "; Sender: " & GeneralFunctions.OTOS(Message.Sender) &
-                    "; ReplyTo: " & GeneralFunctions.OTOS(Message.ReplyTo) &
-                    "; To: " & GeneralFunctions.OTOS(Message.To) &
-                    "; CC: " & GeneralFunctions.OTOS(Message.Cc) &
-                    "; BCC: " & GeneralFunctions.OTOS(Message.Bcc)
+                Return "Message> From: " & VellaTo.GeneralFunctions.OTOS(Message.From) &
+                    "; Sender: " & VellaTo.GeneralFunctions.OTOS(Message.Sender) &
+                    "; ReplyTo: " & VellaTo.GeneralFunctions.OTOS(Message.ReplyTo) &
+                    "; To: " & VellaTo.GeneralFunctions.OTOS(Message.To) &
+                    "; CC: " & VellaTo.GeneralFunctions.OTOS(Message.Cc) &
+                    "; BCC: " & VellaTo.GeneralFunctions.OTOS(Message.Bcc)
 
             End If
         End Get

@@ -188,38 +188,38 @@ Public Class Wallboard
                         Dim display = GetWallboardDisplay(displayID)
                         If Not displayList.Contains(display) Then
                             If display.hasTexts Then
-                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WallboardText)
-                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WallboardText) Then
+                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WALLBOARD_TextElements)
+                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WALLBOARD_TextElements) Then
                                     display.hasTexts = False
                                 End If
                             End If
                             If display.hasTables Then
-                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WallboardDataTable)
-                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WallboardDataTable) Then
+                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WALLBOARD_TableElements)
+                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WALLBOARD_TableElements) Then
                                     display.hasTables = False
                                 End If
                             End If
                             If display.hasGauges Then
-                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WallboardGauge)
-                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WallboardGauge) Then
+                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WALLBOARD_GaugeElements)
+                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WALLBOARD_GaugeElements) Then
                                     display.hasGauges = False
                                 End If
                             End If
                             If display.hasCharts Then
-                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WallboardChart)
-                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WallboardChart) Then
+                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WALLBOARD_ChartElements)
+                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WALLBOARD_ChartElements) Then
                                     display.hasCharts = False
                                 End If
                             End If
                             If display.hasBrowsers Then
-                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WallboardWebBrowser)
-                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WallboardWebBrowser) Then
+                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WALLBOARD_BrowserElements)
+                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WALLBOARD_BrowserElements) Then
                                     display.hasBrowsers = False
                                 End If
                             End If
                             If display.hasPictures Then
-                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WallboardPicture)
-                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WallboardPicture) Then
+                                WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WALLBOARD_PictureElements)
+                                If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WALLBOARD_PictureElements) Then
                                     display.hasPictures = False
                                 End If
                             End If
@@ -232,8 +232,8 @@ Public Class Wallboard
         End If
 
         If displayList.Count > 1 Then
-            WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WallboardScreenRotation)
-            If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WallboardScreenRotation) Then
+            WallboardFeatureSetRequester.RequestAdditionalFeature(FeatureType.WALLBOARD_MultiDisplays)
+            If Not WallboardFeatureSetRequester.BookedFeatures.Contains(FeatureType.WALLBOARD_MultiDisplays) Then
                 Dim firstDisplay = displayList.First
                 displayList.Clear()
                 displayList.Add(firstDisplay)

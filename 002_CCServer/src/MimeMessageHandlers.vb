@@ -15,7 +15,7 @@ Friend Module MimeMessageHandlers
             GlobalElements.ServerTrace.Info("Handling MSG_Conversation_Park_MimeMessage ", message.GUID)
             ' An unknown GUID is ignored without a log entry or reply. An exception from
             ' converting the serialized MIME is logged and dropped.
-            Dim InboundConversation = InboundConversationAdminTasks.GetInboundConversationWithGUID(message.GUID)
+            Dim InboundConversation = InboundConversationAdminTasks.GetEMailBaseWithGUID(message.GUID)
             If InboundConversation IsNot Nothing Then
                 InboundConversation.Park(message.SerializedMimeMessage.ToMimeMessage, message.Comments)
             End If
@@ -27,7 +27,7 @@ Friend Module MimeMessageHandlers
     Public Sub HandleMessage(message As wellevex.EMail.Messages.MSG_EMail_RequestCorrections_MimeMessage)
         Try
             GlobalElements.ServerTrace.Info("Handling MSG_Conversation_RequestCorrections_MimeMessage ", message.GUID)
-            Dim InboundConversation = InboundConversationAdminTasks.GetInboundConversationWithGUID(message.GUID)
+            Dim InboundConversation = InboundConversationAdminTasks.GetEMailBaseWithGUID(message.GUID)
             If InboundConversation IsNot Nothing Then
                 ' A conversation with no assigned agent drops the request without a log entry.
                 Dim conversationAgent As Agent = InboundConversation.Agent
@@ -49,7 +49,7 @@ Friend Module MimeMessageHandlers
     Public Sub HandleMessage(message As wellevex.EMail.Messages.MSG_EMail_RequestReview_MimeMessage)
         Try
             GlobalElements.ServerTrace.Info("Handling MSG_Conversation_RequestReview_MimeMessage ", message.GUID)
-            Dim InboundConversation = InboundConversationAdminTasks.GetInboundConversationWithGUID(message.GUID)
+            Dim InboundConversation = InboundConversationAdminTasks.GetEMailBaseWithGUID(message.GUID)
             If InboundConversation IsNot Nothing Then
                 Dim conversationAgent As Agent = InboundConversation.Agent
                 If conversationAgent IsNot Nothing Then
@@ -74,7 +74,7 @@ Friend Module MimeMessageHandlers
         Task.Factory.StartNew(Sub()
                                   Try
                                       GlobalElements.ServerTrace.Info("Handling MSG_Contact_SendMimeMessage ", message.GUID)
-                                      Dim InboundConversation = InboundConversationAdminTasks.GetInboundConversationWithGUID(message.GUID)
+                                      Dim InboundConversation = InboundConversationAdminTasks.GetEMailBaseWithGUID(message.GUID)
                                       If InboundConversation IsNot Nothing Then
                                           InboundConversation.SendMimeMessage(message)
                                       End If

@@ -90,7 +90,7 @@ Public Class ODBCContactManager
     ''' <param name="Contact">Contact to update</param>
     ''' <param name="NewCampaignName">Name of new campaign</param>
     ''' <remarks></remarks>
-    Private Sub UpdateContact(Contact As VellaTo.GeneralDefinitions.Struct_Contact, NewCampaignName As String)
+    Private Overloads Sub UpdateContact(Contact As VellaTo.GeneralDefinitions.Struct_Contact, NewCampaignName As String)
         ' The driver is detected on first use. An unrecognised driver stays NotSet, so each call
         ' here runs detection again and then throws.
         If Me.DriverType = DataDriver.NotSet Then
@@ -389,10 +389,10 @@ Public Class ODBCContactManager
         End If
         Select Case Me.DriverType
             Case DataDriver.Jet, DataDriver.FileMaker
-                UpdateRedialers_Jet(contacts.ToListOfString())
+                UpdateRedialers_Jet(contacts.ToList())
 
             Case DataDriver.SQLServer
-                UpdateRedialers_SQL(contacts.ToListOfString())
+                UpdateRedialers_SQL(contacts.ToList())
 
             Case Else
                 Trace.Info("Driver not supported")
@@ -556,10 +556,10 @@ Public Class ODBCContactManager
         End If
         Select Case Me.DriverType
             Case DataDriver.Jet, DataDriver.FileMaker
-                BulkUpdateNews_Jet(contacts.ToListOfString())
+                BulkUpdateNews_Jet(contacts.ToList())
 
             Case DataDriver.SQLServer
-                BulkUpdateNews_SQL(contacts.ToListOfString())
+                BulkUpdateNews_SQL(contacts.ToList())
 
             Case Else
                 Trace.Info("Driver not supported")
@@ -1981,7 +1981,7 @@ Public Class ODBCContactManager
             ' The event log entry holds only the DSN and the queue length. Any failure to report
             ' is ignored.
             VellaTo.EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.CampaignServer,
-                                                        VellaTo.GeneralEnums.EventLogID.OtherWarnings,
+                                                        VellaTo.GeneralEnums.EventLogID.ODBCServerPerformanceLow,
                                                         connectionStringBuilder.Dsn & "(Queued statements: " &
                                                         Me.ContactUpdates.Count & ")")
             GlobalElements.SendOrStoreAdminMessage(InfoMessage)

@@ -225,11 +225,11 @@ Public MustInherit Class OutboundCall
     Try
       ' State and agent together take exactly 40 characters, padded or cut. That keeps trace lines
       ' aligned whatever their lengths.
-      Trace.Head = GeneralFunctions.OTOS(ConversationID) + " " +
-                   GeneralFunctions.OTOS(ID) + " " +
-                   GeneralFunctions.OTOS(ConversationType) + " " +
-                   (GeneralFunctions.OTOS(State) + " " +
-                    GeneralFunctions.OTOS(Agent)).PadRight(40, " "c).Substring(0, 40) + ": "
+      Trace.Head = VellaTo.GeneralFunctions.OTOS(ConversationID) + " " +
+                   VellaTo.GeneralFunctions.OTOS(ID) + " " +
+                   VellaTo.GeneralFunctions.OTOS(ConversationType) + " " +
+                   (VellaTo.GeneralFunctions.OTOS(State) + " " +
+                    VellaTo.GeneralFunctions.OTOS(Agent)).PadRight(40, " "c).Substring(0, 40) + ": "
     Catch ex As Exception
       Trace.Error(ex)
       ' This fixed head is used if building the head fails.

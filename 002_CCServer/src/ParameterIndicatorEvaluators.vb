@@ -28,7 +28,7 @@ Public Class ParameterIndicatorEvaluators(Of TParameter)
         End Get
     End Property
 
-    Public ReadOnly Property Count As Integer
+    Public ReadOnly Property Count As Integer Implements IPerformanceIndicatorValues.Count
         Get
             Return Me.Data.Count
         End Get

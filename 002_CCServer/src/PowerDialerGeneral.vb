@@ -295,7 +295,7 @@ Module PowerDialerGeneral
                                         End Try
 
                                         If (PowerDialerPhoneLoggedOn) Then
-                                            EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PDStartID, String.Empty)
+                                            EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PowerDialerLoggedInSuccess, String.Empty)
                                             ' Clears the throttle so the next failure after a
                                             ' successful logon is reported at once.
                                             PowerDialerWarningSend = False
@@ -307,9 +307,9 @@ Module PowerDialerGeneral
                                                         If Not String.IsNullOrEmpty(PBXClusterMember.PBXServer) Then
                                                             Dim PbxStandby As String = If(String.IsNullOrEmpty(PBXClusterMember.PBXStandby), PBXClusterMember.PBXServer, PBXClusterMember.PBXStandby)
                                                             If (LogonData.UseWindowsLogon) Then
-                                                                EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PDOtherExcID, "Used windows account information of service to connect to Master " + PBXClusterMember.PBXServer + " and Standby " + PbxStandby)
+                                                                EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PowerDialerLoggedInFailure, "Used windows account information of service to connect to Master " + PBXClusterMember.PBXServer + " and Standby " + PbxStandby)
                                                             Else
-                                                                EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PDOtherExcID, "Used PBX logon failed for " + LogonData.UserName + " to connect to Master " + PBXClusterMember.PBXServer + " and Standby " + PbxStandby)
+                                                                EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PowerDialerLoggedInFailure, "Used PBX logon failed for " + LogonData.UserName + " to connect to Master " + PBXClusterMember.PBXServer + " and Standby " + PbxStandby)
                                                             End If
                                                         End If
                                                     End If
@@ -324,7 +324,7 @@ Module PowerDialerGeneral
                                             End If
                                         End If
                                     Catch ex As Exception
-                                        EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PDOtherExcID, ex.Message)
+                                        EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PowerDialerLoggedInFailure, ex.Message)
                                         PowerDialerTrace.Info("Comex: Is SwyxIT! installed and Linemanager DCOM configured?")
                                         If (PowerDialerTraceSwitch.TraceError) Then
                                             PowerDialerTrace.Error(ex)
@@ -335,7 +335,7 @@ Module PowerDialerGeneral
                                         End If
                                     End Try
                                 Catch ex As System.Runtime.InteropServices.COMException
-                                    EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PDComExID, ex.Message)
+                                    EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PowerDialerSoftphoneInstalled, ex.Message)
                                     PowerDialerTrace.Info("Is SwyxIT! installed and Linemanager DCOM configured?")
                                     If (PowerDialerTraceSwitch.TraceError) Then
                                         PowerDialerTrace.Error(ex)
@@ -345,7 +345,7 @@ Module PowerDialerGeneral
                                         SendMessagesToAll.Admin_SendAll(New MSG_Admin_PowerDialerState With {.State = False, .Details = ex.Message})
                                     End If
                                 Catch ex As Exception
-                                    EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PDOtherExcID, ex.Message)
+                                    EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PowerDialerLoggedInFailure, ex.Message)
                                     PowerDialerTrace.Info("Is SwyxIT! installed and Linemanager DCOM configured?")
                                     If (PowerDialerTraceSwitch.TraceError) Then
                                         PowerDialerTrace.Error(ex)
@@ -402,7 +402,7 @@ Module PowerDialerGeneral
             Try
                 If (Not DialerLines Is Nothing) Then DialerLines.Reset()
                 If (Not Dialer Is Nothing) Then
-                    EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PDStopID, String.Empty)
+                    EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PowerDialerLoggedOffSuccess, String.Empty)
                     PowerDialerTrace.Info("Unregister Power Dialer")
                     ' Every line is hung up before the user is released, so no dialer call stays
                     ' connected to the PBX.

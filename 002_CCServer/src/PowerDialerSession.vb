@@ -321,7 +321,7 @@ Public Class PowerDialerSession
             Else
                 Me.CreateMediaStreamLink()
                 Me.ConversationClass = GlobalElements.DummyPhoneClass
-                Trace.Info("This call uses Statistics based on ", GeneralFunctions.OTOS(Me.ConversationClass))
+                Trace.Info("This call uses Statistics based on ", VellaTo.GeneralFunctions.OTOS(Me.ConversationClass))
                 Me.PhoneCall.ConversationClass = Me.ConversationClass
                 Me.UpdateTraceHead()
 
@@ -387,7 +387,7 @@ Public Class PowerDialerSession
                 Me.UnregisterPhonecall()
             Else
                 Me.ConversationClass = GlobalElements.DummyPhoneClass
-                Trace.Info("This call uses Statistics based on ", GeneralFunctions.OTOS(Me.ConversationClass))
+                Trace.Info("This call uses Statistics based on ", VellaTo.GeneralFunctions.OTOS(Me.ConversationClass))
                 Me.PhoneCall.ConversationClass = Me.ConversationClass
                 Me.UpdateTraceHead()
 
@@ -573,7 +573,7 @@ Public Class PowerDialerSession
                             If lastCustomerLineState = ChannelState.Connecting Then
                                 Me.CustomerLineStateChanged(ChannelState.Alerting)
                             End If
-                            Trace.Info("Customer line is active with agent ", GeneralFunctions.OTOS(Me.Agent))
+                            Trace.Info("Customer line is active with agent ", VellaTo.GeneralFunctions.OTOS(Me.Agent))
                             Me.CustomerConnected = True
                             If Not Me.PhoneCall Is Nothing Then
                                 If (Me.CustomerLineLastState = ChannelState.Dialing Or (Me.CustomerLineLastState = ChannelState.Dialing1)) Then

@@ -193,7 +193,7 @@ Public Class PreviewDialerSession
 
             'U014 Start
             If Not PhoneCall Is Nothing Then
-                Trace.Info("Update Contact , Last State of PhoneCall: ", GeneralFunctions.OTOS(PhoneCall.State))
+                Trace.Info("Update Contact , Last State of PhoneCall: ", VellaTo.GeneralFunctions.OTOS(PhoneCall.State))
                 ' A banned call keeps the counted attempt and the default redial time, but is
                 ' marked Rescheduled5 with an unknown outcome.
                 If PhoneCall.State <> VellaTo.GeneralEnums.ConversationState.BannedCustomer Then

@@ -9,7 +9,7 @@ Imports wellevex.Versioning
 ''' connects to this listener to send updates at DB level
 ''' </summary>
 ''' <remarks></remarks>
-Public Class ReplicationListener : Inherits TCPListener
+Public Class ReplicationListener : Inherits wellevex.Net.Listener.TCPListener
 
     ''' <summary>
     ''' Replication listener constructor

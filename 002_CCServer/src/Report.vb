@@ -48,8 +48,8 @@ Public Class Report
 			' state becomes Active only if the feature was actually booked, otherwise
 			' Disabled.
 			If Not Data.AutoRunCalendar Is Nothing AndAlso Not Data.AutoRunCalendar.Appointments Is Nothing AndAlso Data.AutoRunCalendar.Appointments.Count > 0 Then
-				FeatureSetRequester.RequestAdditionalFeature(FeatureType.AutoRun)
-				If FeatureSetRequester.BookedFeatures.Contains(FeatureType.AutoRun) Then
+				FeatureSetRequester.RequestAdditionalFeature(FeatureType.SERVER_ScheduledReports)
+				If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_ScheduledReports) Then
 					AutoRunState = VellaTo.AutoRunState.Active
 				Else
 					AutoRunState = VellaTo.AutoRunState.Disabled
@@ -57,7 +57,7 @@ Public Class Report
 			Else
 				' With no appointments the feature is handed back, so it does not hold a
 				' licence.
-				FeatureSetRequester.TryRemoveFeature(FeatureType.AutoRun)
+				FeatureSetRequester.TryRemoveFeature(FeatureType.SERVER_ScheduledReports)
 				AutoRunState = VellaTo.AutoRunState.NotUsed
 			End If
 
@@ -152,7 +152,7 @@ Public Class Report
 				SyncLock RenderLock
 					' Checked again inside the lock, because the licence can change between
 					' the trigger and the render.
-					If FeatureSetRequester.BookedFeatures.Contains(FeatureType.AutoRun) Then
+					If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_ScheduledReports) Then
 						CurrentRenderTime.Reset()
 						CurrentRenderTime.Start()
 

@@ -648,7 +648,7 @@ Public Class SQLBuilder
                 .InfoHead = "INFO"
                 .InfoText = Nothing
             End With
-            VellaTo.EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.MCCCoreServer, VellaTo.GeneralEnums.EventLogID.SQLStatementsWaiting, Environment.MachineName & "(" & StatementCount() & ")")
+            VellaTo.EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.MCCCoreServer, VellaTo.GeneralEnums.EventLogID.SQLServerPerformanceLow, Environment.MachineName & "(" & StatementCount() & ")")
             GlobalElements.SendOrStoreAdminMessage(Warning)
         End If
         GlobalElements.StatisticsTrace.Info("SQL Writer performance low. Warning level reached [", WarningLevel, "]")

@@ -256,6 +256,20 @@ Public Module SendMessagesToAll
         End Try
     End Sub
 #End Region
+#Region "InboundContact_SendMessageALL"
+    ''' <summary>
+    ''' To the PBX script of every registered inbound call (the ACD's average talk and wait times).
+    ''' </summary>
+    Public Sub InboundContact_SendMessageALL(ByVal Message As MessageBase)
+        Try
+            For Each inboundCall As Inboundcall In InboundConversationAdminTasks.InboundConversations.Values.OfType(Of Inboundcall)()
+                If inboundCall.IsRegistered AndAlso Not inboundCall.isUnregistered Then inboundCall.SendMessage(Message)
+            Next
+        Catch ex As Exception
+            ACDTrace.Error(ex)
+        End Try
+    End Sub
+#End Region
 #Region "Agent_SendAll"
     Public Sub Agent_SendAll(ByVal Message As MessageBase)
         Try

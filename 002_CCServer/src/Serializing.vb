@@ -27,7 +27,7 @@ Public Module Serializing
             ' The exception is logged but not rethrown, so startup continues and later users of
             ' Serializer may find it Nothing.
             VellaTo.EventLogWriter.WriteEventLog(VellaTo.EventLogWriter.LogSources.myCC,
-                                   VellaTo.GeneralEnums.EventLogID.myCC_ServerFunction,
+                                   VellaTo.GeneralEnums.EventLogID.StartFailure,
                                     "Initialize serializer failed " & Environment.NewLine & ex.ToString)
         End Try
 

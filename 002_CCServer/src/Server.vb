@@ -152,7 +152,7 @@ Public Class Server
             message = String.Format("Server version is {0}.", ServerVersion)
             ' The start attempt is logged before anything that can fail, including reading the
             ' connection string.
-            VellaTo.EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.EVENT_STARTED, message, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
+            VellaTo.EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.Starting, message, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
             ' The connection string must be loaded before ConnectToDatabase, and before the first
             ' DbContext is created from the providers.
             ReadSQLConnectionStringFromRegistry()
@@ -169,7 +169,7 @@ Public Class Server
                 If ServerVersion <> VersionInDatabase Then
                     message = String.Format("Server version {0} is NOT version in database {1} -> STOP.", ServerVersion, VersionInDatabase)
                     ServerTrace.Error(message)
-                    VellaTo.EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.GENERAL_ERROR, message, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
+                    VellaTo.EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.StartFailure, message, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
                     Me.Stop()
                     Exit Sub
                 End If
@@ -331,7 +331,7 @@ Public Class Server
             Minidump.WriteCrashLogToFile(sourceException.ToString())
 
             Minidump.Dump()
-            VellaTo.EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.EVENT_CRASHED, sourceException.ToString, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
+            VellaTo.EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.UnhandledException, sourceException.ToString, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
             Dim ex As String = String.Empty
             ServerTrace.Always("UNHANDLED EXCEPTION: ", sourceException)
 
@@ -346,7 +346,7 @@ Public Class Server
                 ex = "###########################################################" & Environment.NewLine & sourceException.ToString & Environment.NewLine & sourceException.InnerException?.ToString & Environment.NewLine & sourceException.StackTrace.ToString & Environment.NewLine & sourceException.Source.ToString
             End If
             ServerTrace.Always(ex)
-            VellaTo.EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.GENERAL_ERROR, sourceException.ToString, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
+            VellaTo.EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.UnhandledException, sourceException.ToString, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
         Catch ex As Exception
         End Try
     End Sub
@@ -467,7 +467,7 @@ Public Class Server
                 ServerTrace.Error(ex)
             End Try
 
-            EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.EVENT_STOPPED, ServerVersion.ToString, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
+            EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.Stopping, ServerVersion.ToString, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
             ' The TimerTriggeredActionBlock lambda registered in ConfigureServices rereads this
             ' flag on every call, so it sees the change.
             ServerStopped = True
@@ -504,7 +504,7 @@ Public Class Server
                 LogoffPowerDialer(False)
             Catch ex2 As Exception
             End Try
-            EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.EVENT_STOPPED_FINISHED, ServerVersion.ToString, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
+            EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.StopSuccess, ServerVersion.ToString, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
         End Try
         ' OnStop, OnPause and OnShutdown block on this signal. It must be reached whatever happens
         ' above, which is why every step in the Finally block has its own Try.
@@ -544,8 +544,8 @@ Public Class Server
                 Campaign.Halt()
             Next
 
-            If Not (AdminErrorManager Is Nothing) Then
-                AdminErrorManager.Dispose()
+            If Not (GlobalElements.AdminErrorManager Is Nothing) Then
+                GlobalElements.AdminErrorManager.Dispose()
             End If
         Catch ex As Exception
             ServerTrace.Error(ex)
@@ -615,7 +615,7 @@ Public Class Server
                 ' to the requester taken from ServerDataAdminTasks.
                 FeatureSetRequester.RequestFeatureSet(
                 {
-                    FeatureType.ServerSolutionModule
+                    FeatureType.SERVER_Key
                 })
 
                 StartSignalR()
@@ -669,10 +669,10 @@ Public Class Server
                 OEMSettings.ProjectSpecifics.ProjectConstants.SNMPCustomerID = ServerDataAdminTasks.MCCServerData.SnmpId
                 startSNMP()
                 If Not String.IsNullOrEmpty(ServerDataAdminTasks.MCCServerData.SNMPServer) Then
-                    ServerDataAdminTasks.ServerFeatureSetRequester.RequestAdditionalFeature(FeatureType.SNMP)
+                    ServerDataAdminTasks.ServerFeatureSetRequester.RequestAdditionalFeature(FeatureType.SERVER_SNMP)
                     ' The booked set is checked right after the request. If SNMP is booked later,
                     ' FeatureSetRequester_BookedFeatureSetChanged starts the listener.
-                    If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SNMP) Then
+                    If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_SNMP) Then
                         StartSNMPListener()
                     End If
                 End If
@@ -700,7 +700,7 @@ Public Class Server
                 Dim Message As String
                 ServerTrace.Verbose("Started ", "myContactCenter", " Server Version ", ServerVersion)
                 Message = String.Format("[{0},{1}]", ServerVersion, Localizer.Localize(ServerDataAdminTasks.MCCServerData.ServerType))
-                EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.EVENT_STARTED_FINISHED, Message, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
+                EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.StartSuccess, Message, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
 
                 StartRealtimeStatisticsFillTimer()
                 ' This sums MaxLinesAllowed over open campaigns only. For example, open 30 + open
@@ -716,7 +716,7 @@ Public Class Server
 
                 ReportCorrections.startRequiredStatisticsUpdates()
             Else
-                EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.GENERAL_ERROR, "Check your license module.", VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
+                EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.Licensing, "Check your license module.", VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
             End If
         Catch ex As Exception
             ServerTrace.Error(ex)
@@ -782,7 +782,7 @@ Public Class Server
                 ' SQLCommandTimeout.
                 If (wellevex.ServerTime.Now - Starttime).TotalSeconds > DatabaseConnectTimeoutInSeconds Then
                     ServerTrace.Verbose("Can't reach SQL Database, Stop Service.")
-                    EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.GENERAL_ERROR, "Can't reach SQL Database, Stop Service.", VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
+                    EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.SQLServerFailure, "Can't reach SQL Database, Stop Service.", VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
                     Me.Stop()
                     Return False
                 End If
@@ -954,17 +954,17 @@ Public Class Server
     ''' SNMP feature request.
     ''' </summary>
     Private Sub FeatureSetRequester_BookedFeatureSetChanged(sender As Object, e As BookedFeatureSetChangedEventArgs) Handles FeatureSetRequester.BookedFeatureSetChanged
-        If FeatureSetRequester.BookedFeatures.Contains(FeatureType.ServerSolutionModule) Then
+        If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_Key) Then
             If Not String.IsNullOrEmpty(ServerDataAdminTasks.MCCServerData.SNMPServer) Then
-                ServerDataAdminTasks.ServerFeatureSetRequester.RequestAdditionalFeature(FeatureType.SNMP)
-                If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SNMP) Then
+                ServerDataAdminTasks.ServerFeatureSetRequester.RequestAdditionalFeature(FeatureType.SERVER_SNMP)
+                If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_SNMP) Then
                     StartSNMPListener()
                 Else
                     StopSNMPListeners(UnregisterReason.NO_LICENSE)
                 End If
             Else
                 StopSNMPListeners(UnregisterReason.NO_LICENSE)
-                ServerDataAdminTasks.ServerFeatureSetRequester.TryRemoveFeature(FeatureType.SNMP)
+                ServerDataAdminTasks.ServerFeatureSetRequester.TryRemoveFeature(FeatureType.SERVER_SNMP)
             End If
 
             OpenPorts()

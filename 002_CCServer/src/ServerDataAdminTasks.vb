@@ -464,9 +464,9 @@ Public Module ServerDataAdminTasks
                         .UseSkillWrapupIfConfigured = If(IsDBNull(MCCServerData_Row.Item("UseSkillAfterworkIfConfigured")), False, CBool(MCCServerData_Row.Item("UseSkillAfterworkIfConfigured")))
 
                         ' Stored as seconds in floating point: 2.5 becomes 00:00:02.5.
-                        .AdminSeverityUpdateTime.Error = If(IsDBNull(MCCServerData_Row.Item("AdminSeverityUpdateTimeForError")), AdminSeverityUpdateTime.ErrorDefault, TimeSpan.FromSeconds(CDbl(MCCServerData_Row.Item("AdminSeverityUpdateTimeForError"))))
-                        .AdminSeverityUpdateTime.Warning = If(IsDBNull(MCCServerData_Row.Item("AdminSeverityUpdateTimeForWarning")), AdminSeverityUpdateTime.WarningDefault, TimeSpan.FromSeconds(CDbl(MCCServerData_Row.Item("AdminSeverityUpdateTimeForWarning"))))
-                        .AdminSeverityUpdateTime.Info = If(IsDBNull(MCCServerData_Row.Item("AdminSeverityUpdateTimeForInfo")), AdminSeverityUpdateTime.InfoDefault, TimeSpan.FromSeconds(CDbl(MCCServerData_Row.Item("AdminSeverityUpdateTimeForInfo"))))
+                        .AdminSeverityUpdateTime.Error = If(IsDBNull(MCCServerData_Row.Item("AdminSeverityUpdateTimeForError")), GeneralDefinitions.AdminSeverityUpdateTime.ErrorDefault, TimeSpan.FromSeconds(CDbl(MCCServerData_Row.Item("AdminSeverityUpdateTimeForError"))))
+                        .AdminSeverityUpdateTime.Warning = If(IsDBNull(MCCServerData_Row.Item("AdminSeverityUpdateTimeForWarning")), GeneralDefinitions.AdminSeverityUpdateTime.WarningDefault, TimeSpan.FromSeconds(CDbl(MCCServerData_Row.Item("AdminSeverityUpdateTimeForWarning"))))
+                        .AdminSeverityUpdateTime.Info = If(IsDBNull(MCCServerData_Row.Item("AdminSeverityUpdateTimeForInfo")), GeneralDefinitions.AdminSeverityUpdateTime.InfoDefault, TimeSpan.FromSeconds(CDbl(MCCServerData_Row.Item("AdminSeverityUpdateTimeForInfo"))))
 
                         ' Before the scheduler is replaced or cleared, the handler is detached
                         ' from the old instance. Otherwise a scheduler that is no longer
@@ -560,9 +560,9 @@ Public Module ServerDataAdminTasks
                     .UseManualOpenAsOpen = False
                     .UseSkillWrapupIfConfigured = False
 
-                    .AdminSeverityUpdateTime.Error = AdminSeverityUpdateTime.ErrorDefault
-                    .AdminSeverityUpdateTime.Warning = AdminSeverityUpdateTime.WarningDefault
-                    .AdminSeverityUpdateTime.Info = AdminSeverityUpdateTime.InfoDefault
+                    .AdminSeverityUpdateTime.Error = GeneralDefinitions.AdminSeverityUpdateTime.ErrorDefault
+                    .AdminSeverityUpdateTime.Warning = GeneralDefinitions.AdminSeverityUpdateTime.WarningDefault
+                    .AdminSeverityUpdateTime.Info = GeneralDefinitions.AdminSeverityUpdateTime.InfoDefault
 
                 End With
                 ServerTrace.Info(MCCServerData_Table.Rows.Count, " Default Server Data Created")
@@ -1016,16 +1016,16 @@ Public Module ServerDataAdminTasks
             ' feature is not booked after the request, the listeners are stopped and the request
             ' is withdrawn.
             If Not String.IsNullOrEmpty(MCCServerData.SNMPServer) Then
-                ServerFeatureSetRequester.RequestAdditionalFeature(FeatureType.SNMPTrap)
-                If ServerFeatureSetRequester.BookedFeatures.Contains(FeatureType.SNMPTrap) Then
+                ServerFeatureSetRequester.RequestAdditionalFeature(FeatureType.SERVER_SNMP)
+                If ServerFeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_SNMP) Then
                     StartSNMPListener()
                 Else
                     StopSNMPListeners(UnregisterReason.ConfigurationChanged)
-                    ServerFeatureSetRequester.TryRemoveFeature(FeatureType.SNMPTrap)
+                    ServerFeatureSetRequester.TryRemoveFeature(FeatureType.SERVER_SNMP)
                 End If
             Else
                 StopSNMPListeners(UnregisterReason.ConfigurationChanged)
-                ServerFeatureSetRequester.TryRemoveFeature(FeatureType.SNMPTrap)
+                ServerFeatureSetRequester.TryRemoveFeature(FeatureType.SERVER_SNMP)
             End If
 
 
@@ -1321,20 +1321,20 @@ Public Module ServerDataAdminTasks
                 Select Case State
 
                     Case ServerState.Running
-                        WriteEventLog(LogSources.Server, EventLogID.ServerStart, Environment.MachineName)
+                        WriteEventLog(LogSources.Server, EventLogID.ServerOnline, Environment.MachineName)
 
                         OpenPorts()
                         loadStoredEMails()
 
                     Case ServerState.Maintenance
-                        WriteEventLog(LogSources.Server, EventLogID.ServerStopByMaintenance, Environment.MachineName)
+                        WriteEventLog(LogSources.Server, EventLogID.ServerOffline, Environment.MachineName)
                         ClosePorts(UnregisterReason.Maintenance)
                         unloadCurrentEMails()
 
                     ' Every state other than Running and Maintenance closes the ports with reason
                     ' Shutdown.
                     Case Else
-                        WriteEventLog(LogSources.Server, EventLogID.ServerStopByDefault, Environment.MachineName)
+                        WriteEventLog(LogSources.Server, EventLogID.ServerDown, Environment.MachineName)
                         ClosePorts(UnregisterReason.Shutdown)
                         unloadCurrentEMails()
 

@@ -410,10 +410,10 @@ Module Synchronizing
     Public Sub SyncLicenseLimits()
         Try
             StandbyTrace.Info("Syncing license limits")
-            ' License limits are sent only from a master with a peer and with licensing in Release
+            ' License limits are sent only from a master with a peer and with licensing in pay-per-use
             ' mode. Otherwise nothing is sent and nothing is counted.
             If MCCServerData.ServerType = wellevex.ServerType.Master AndAlso MasterStandby_PeerServer IsNot Nothing AndAlso Licensing IsNot Nothing Then
-                If Licensing.LicensingState.Mode = wellevex.LicensingFramework.Mode.Release Then
+                If Licensing.LicensingState.Mode = wellevex.LicensingFramework.Mode.PayPerUse Then
                     Dim LicenseLimitsMessage = New wellevex.LicensingFramework.Messages.MSG_LicenseLimits()
                     Dim LicenseQuantities = New wellevex.LicensingFramework.LicenseQuantities()
                     ' Every FeatureType value is read. If any read throws, the catch below logs it

@@ -78,7 +78,7 @@ Public Class WebCallBackCall
             AddLanguage(language)
             AttachedData.AddOrUpdate(wellevex.Localization.Localizer.Localize("Name"), customerName)
 
-            Me.QueueContact()
+            Me.QueueContact(String.Empty)
 
 
             ' If queueing left the call in a state it can't be served from, it is unregistered as

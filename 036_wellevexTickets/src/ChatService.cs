@@ -268,7 +268,7 @@ namespace wellevex.Tickets
                     WhereClause = WhereClause.Substring(0, WhereClause.Length - 4);
                 }
 
-                BaseQuery = TicketContext.Chat.FromSql("SELECT * FROM \"Chat\" WHERE (" + WhereClause + ")", Parameters.ToArray());
+                BaseQuery = TicketContext.Chat.FromSqlRaw("SELECT * FROM \"Chat\" WHERE (" + WhereClause + ")", Parameters.ToArray());
 
             }
             else 

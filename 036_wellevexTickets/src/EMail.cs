@@ -127,7 +127,7 @@ namespace wellevex.Tickets
         public SenderType SenderType()
         {
             if(string.IsNullOrEmpty(this.AgentID))
-                return VellaTo.SenderType.Participant;
+                return VellaTo.SenderType.Customer;
             else
                 return VellaTo.SenderType.Agent;
         }

@@ -11,12 +11,10 @@ using MimeKit;
 #region ##### wellevex
 using wellevex.Tracing;
 using wellevex.DependencyInjection;
-using TicketLib.Postgres;
 using VellaTo;
 using VellaTo.GeneralDefinitions;
 using VellaTo.GeneralEnums;
 using wellevex.EMail;
-using wellevex.UtcTolocalDateTimeConverter;
 
 #endregion
 namespace wellevex.Tickets
@@ -368,7 +366,7 @@ namespace wellevex.Tickets
 
                 // The sender values go in as parameters, not as text inside the SQL string. Only
                 // the placeholder numbers are built into the text.
-                result = TicketContext.EMail.FromSql("SELECT * FROM \"EMail\" WHERE (" + where + ")", parameters.ToArray());
+                result = TicketContext.EMail.FromSqlRaw("SELECT * FROM \"EMail\" WHERE (" + where + ")", parameters.ToArray());
             }
             else
             {
@@ -668,14 +666,14 @@ namespace wellevex.Tickets
 
                         String PlainTextView = GetPreviewText(PlainText);
 
-                        // The agent from the last ConversationDrafted entry in the conversation
+                        // The agent from the last Drafted entry in the conversation
                         // history takes precedence. After that comes the current agent, then the
                         // previous agent. If none of these is set, AgentID stays empty and the
                         // stored agent is kept.
-                        if (Conversation.pastStates.Any(ConversationState.ConversationDrafted))
+                        if (Conversation.pastStates.Any(ConversationState.Drafted))
                         {
                             Struct_Agent conversationAgent = null;
-                            conversationAgent = Conversation.pastStates.All(ConversationState.ConversationDrafted).LastOrDefault().Agent;
+                            conversationAgent = Conversation.pastStates.All(ConversationState.Drafted).LastOrDefault().Agent;
 
                             AgentID = conversationAgent.ID.ToString();
                             AgentName = conversationAgent.Name;

@@ -110,9 +110,9 @@ namespace wellevex.Tickets
                                 // For these call types the agent dialled out, so the other party
                                 // is the Recipient. It replaces both Sender and SenderName, and
                                 // any CallerName read above is discarded.
-                                if (conversation.ConversationType == ConversationType.VOIPCLICK2CALLEDTOAGENT ||
-                                    conversation.ConversationType == ConversationType.VOIPCLICK2CALL ||
-                                    conversation.ConversationType == ConversationType.OUTBOUNDAGENT)
+                                if (conversation.ConversationType == ConversationType.WebCallBack ||
+                                    conversation.ConversationType == ConversationType.CallBack ||
+                                    conversation.ConversationType == ConversationType.OutboundCall)
                                 {
 
                                     PhoneCall.Sender = string.IsNullOrEmpty(conversation.Recipient) ?
@@ -368,7 +368,7 @@ namespace wellevex.Tickets
                 }
                 // The later Where clauses are composed on top of this raw SQL query, so all
                 // filters still apply.
-                S_PhoneCalls = TicketContext.PhoneCall.FromSql("SELECT * FROM \"PhoneCall\" WHERE (" + SenderList + ")", SenderParameters.ToArray());
+                S_PhoneCalls = TicketContext.PhoneCall.FromSqlRaw("SELECT * FROM \"PhoneCall\" WHERE (" + SenderList + ")", SenderParameters.ToArray());
             }
             else
             {

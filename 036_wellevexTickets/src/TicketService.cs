@@ -8,6 +8,7 @@ using wellevex.Tracing;
 using wellevex.Versioning;
 using System.Diagnostics;
 using wellevex.DependencyInjection;
+using Trace = wellevex.Tracing.Trace;
 
 namespace wellevex.Tickets
 {
@@ -195,14 +196,14 @@ namespace wellevex.Tickets
                     if (WorkingStates == null || WorkingStates.Contains(WorkingState.Processed))
                     {
                         // recover chats
-                        if (ChannelTypes == null || ChannelTypes.Contains(ChannelType.CHAT))
+                        if (ChannelTypes == null || ChannelTypes.Contains(ChannelType.WebChat))
                         {
                             ChatService ChatsDbObject = this._chatServiceFactory.GetInstance();
                             foundChats = ChatsDbObject.GetChatTickets(TicketIDs, string.Empty, LowerTimeBound, UpperTimeBound, Skills, Languages, agents, Senders).ToList();
                         }
 
                         // recover phone calls
-                        if (ChannelTypes == null || ChannelTypes.Contains(ChannelType.PHONECALL))
+                        if (ChannelTypes == null || ChannelTypes.Contains(ChannelType.PhoneCall))
                         {
                             PhoneCallService PhoneCallsDbObject = this._phoneCallServiceFactory.GetInstance();
                             foundPhoneCalls = PhoneCallsDbObject.GetPhonecalls(TicketIDs, string.Empty, LowerTimeBound, UpperTimeBound, Senders, agents, Skills, Languages).ToList();
@@ -210,7 +211,7 @@ namespace wellevex.Tickets
                     }
 
                     // recover emails abnd sms
-                    if (ChannelTypes == null || ChannelTypes.Contains(ChannelType.EMAIL) || ChannelTypes.Contains(ChannelType.SMS))
+                    if (ChannelTypes == null || ChannelTypes.Contains(ChannelType.EMail) || ChannelTypes.Contains(ChannelType.Fax))
                     {
                         MailFaxService EMailDbObject = this._mailFaxServiceFactory.GetInstance();
                         foundTicketEMails = EMailDbObject.GetTicketMessages(TicketIDs, string.Empty, ChannelTypes, Skills, Languages, agents, LowerTimeBound, UpperTimeBound, Senders, WorkingStates).ToList();
@@ -293,8 +294,8 @@ namespace wellevex.Tickets
 
                     foreach (var Sender in Senders)
                     {
-                        foundTicketEMails.AddRange(EMailDbObject.GetTicketMessages(DateTime.MinValue, DateTime.MinValue, Sender, ChannelType.EMAIL).ToList());
-                        foundTicketEMails.AddRange(EMailDbObject.GetTicketMessages(DateTime.MinValue, DateTime.MinValue, Sender, ChannelType.SMS).ToList());
+                        foundTicketEMails.AddRange(EMailDbObject.GetTicketMessages(DateTime.MinValue, DateTime.MinValue, Sender, ChannelType.EMail).ToList());
+                        foundTicketEMails.AddRange(EMailDbObject.GetTicketMessages(DateTime.MinValue, DateTime.MinValue, Sender, ChannelType.Fax).ToList());
                     }
 
                     List<int> FoundTicketIDs = new List<int>();

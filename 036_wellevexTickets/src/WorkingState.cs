@@ -20,6 +20,14 @@ namespace wellevex.Tickets
     Park = 2,  
     Review = 3,
     WaitForAnswere = 4,
-    Processed = 5
+    Processed = 5,
+    // The names the server, the clients and the find messages use for the same states.
+    Unknown = -1,
+    Arrived = Incoming,
+    Drafted = Draft,
+    Parked = Park,
+    Reviewed = Review,
+    ReadyToSend = WaitForAnswere,
+    Closed = Processed
   }
 }

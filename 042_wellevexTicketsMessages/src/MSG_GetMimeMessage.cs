@@ -1,5 +1,5 @@
 using wellevex.Messaging;
-using wellevex.Tickets.Util.Tickets;
+using wellevex.Tickets;
 using VellaTo;
 using MimeKit;
 using ProtoBuf;

@@ -37,4 +37,17 @@ Public Module KnowledgeLevel
         Return If(IsWorse(levelA, levelB), levelA, levelB)
     End Function
 
+    ''' <summary>
+    ''' The best qualified level among the entries; Integer.MaxValue when none is qualified.
+    ''' </summary>
+    Public Function GetBest(Of T)(entries As IEnumerable(Of T), level As Func(Of T, Integer)) As Integer
+        Dim best As Integer = Integer.MaxValue
+        If entries Is Nothing Then Return best
+        For Each entry As T In entries
+            Dim value As Integer = level(entry)
+            If IsQualified(value, Integer.MaxValue) AndAlso IsBetter(value, best) Then best = value
+        Next
+        Return best
+    End Function
+
 End Module

@@ -15,7 +15,7 @@ namespace wellevex.Tickets.Migrations
             modelBuilder
                 .HasAnnotation("ProductVersion", "1.1.2")
                 .HasAnnotation("SqlServer:ValueGenerationStrategy", Microsoft.EntityFrameworkCore.Metadata.SqlServerValueGenerationStrategy.IdentityColumn)
-                .HasAnnotation("Npgsql:ValueGenerationStrategy", Microsoft.EntityFrameworkCore.Metadata.NpgsqlValueGenerationStrategy.SerialColumn);
+                .HasAnnotation("Npgsql:ValueGenerationStrategy", Npgsql.EntityFrameworkCore.PostgreSQL.Metadata.NpgsqlValueGenerationStrategy.SerialColumn);
 
             modelBuilder.Entity("wellevex.Tickets.Chat", b =>
                 {

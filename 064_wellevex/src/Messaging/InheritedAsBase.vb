@@ -50,7 +50,7 @@ Namespace Messaging
 
         ''' <summary>
         ''' Makes type a sub-type of the base it is written as, unless it has no contract base or
-        ''' the model already knows it.
+        ''' the model already has it as a sub-type.
         ''' </summary>
         Public Sub RegisterType(type As Type)
             SyncLock RegisterLock
@@ -59,7 +59,7 @@ Namespace Messaging
                 Dim Base As Type = SerializedAs(type)
                 If Base Is Nothing Then Return
                 Dim Model As RuntimeTypeModel = RuntimeTypeModel.Default
-                If Model.IsDefined(type) Then Return
+                If Model.IsDefined(type) AndAlso Model(type).BaseType IsNot Nothing Then Return
                 Model.Add(type, False)
                 Model(Base).AddSubType(SubTypeTag(Model(Base), type), type)
             End SyncLock

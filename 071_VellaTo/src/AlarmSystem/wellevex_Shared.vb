@@ -191,6 +191,7 @@ Namespace AlarmSystem
 
     End Class
 
+    <ProtoBuf.ProtoContract()>
     Public Class Severity
         Implements IHasStringKey
 

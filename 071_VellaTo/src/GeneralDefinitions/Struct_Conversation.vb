@@ -112,6 +112,15 @@ Public Class Struct_Conversation
             Name = value
         End Set
     End Property
+    ''' <summary>Another name of Name, the conversation's GUID, as the server and the clients read it.</summary>
+    Public Property ID As String
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
     ''' <summary>
     ''' Name doubles as the key, and the = operator compares conversations by it.
     ''' </summary>

@@ -8,6 +8,7 @@ Namespace GeneralDefinitions
     ''' </summary>
     <ProtoContract()>
     Public Class Struct_Report
+        Implements wellevex.IHasStringKey
         <ProtoMember(1)> Public Property ID As Integer
         <ProtoMember(2)> Public Property Name As String
         <ProtoMember(3)> Public Property Description As String
@@ -28,6 +29,11 @@ Namespace GeneralDefinitions
         Public Overrides Function GetHashCode() As Integer
             Return Me.ID.GetHashCode
         End Function
+        Public ReadOnly Property Key As String Implements wellevex.IHasStringKey.Key
+            Get
+                Return CStr(ID)
+            End Get
+        End Property
     End Class
 
     ''' <summary>
@@ -35,11 +41,17 @@ Namespace GeneralDefinitions
     ''' </summary>
     <ProtoContract()>
     Public Class Struct_ReportDesign
+        Implements wellevex.IHasStringKey
         <ProtoMember(1)> Public Property ID As Integer
         <ProtoMember(2)> Public Property Name As String
         <ProtoMember(3)> Public Property Description As String
         <ProtoMember(4)> Public Property Design As Byte()
         <ProtoMember(5)> Public Property Owner As Long?
+        Public ReadOnly Property Key As String Implements wellevex.IHasStringKey.Key
+            Get
+                Return CStr(ID)
+            End Get
+        End Property
     End Class
 
     ''' <summary>
@@ -47,6 +59,7 @@ Namespace GeneralDefinitions
     ''' </summary>
     <ProtoContract()>
     Public Class Struct_CrystalReport
+        Implements wellevex.IHasStringKey
         <ProtoMember(1)> Public Property ID As Integer
         <ProtoMember(2)> Public Property Name As String
         <ProtoMember(3)> Public Property Description As String
@@ -57,6 +70,12 @@ Namespace GeneralDefinitions
         <ProtoMember(8)> Public Property Culture As String
         ''' <summary>When and how the server renders and mails the report; Nothing for none.</summary>
         <ProtoMember(9)> Public WithEvents RenderCalendar As RentaRen.RentaRen(Of Struct_CrystalReport_AutoRenderConfig)
+
+        Public ReadOnly Property Key As String Implements wellevex.IHasStringKey.Key
+            Get
+                Return CStr(ID)
+            End Get
+        End Property
     End Class
 
     ''' <summary>

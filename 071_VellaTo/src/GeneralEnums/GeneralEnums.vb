@@ -136,6 +136,7 @@ Namespace GeneralEnums
         PBXPick
         PBXPush
         CCPick
+        Drafted
     End Enum
 
     Public Enum SpecialActivity
@@ -245,6 +246,7 @@ Namespace GeneralEnums
     Public Enum ContactDatasourceType
         [ODBC]
         [Nipo]
+        [None]
     End Enum
 
     Public Enum ServerStateChangeSource
