@@ -14,7 +14,7 @@ using VellaTo.GeneralDefinitions;
 using VellaTo.GeneralEnums;
 using VellaTo.HotKeys;
 using VellaTo.MetaData;
-using VellaTo.Permissions.Base;
+using static VellaTo.Permissions.Base;
 using VellaTo.SNMP;
 using VellaTo.SwyxWareRelated;
 using MimeKit;
@@ -738,14 +738,14 @@ namespace wellevex.Localization
         }
 
         /// <summary>
-        /// OCTET_STRING shows as a fixed SNMP type declaration. Every other member shows its own
+        /// OCTETTSTRING shows as a fixed SNMP type declaration. Every other member shows its own
         /// name.
         /// </summary>
         public static string Localize(this SNMPObjectType value)
         {
             string cacheValue;
             cacheValue = LookupTranslation(value, GeneralFunctions.CurrentCulture);
-            if (string.IsNullOrEmpty(cacheValue)) if (value == SNMPObjectType.OCTET_STRING) cacheValue = "OCTET STRING (SIZE(0..1024))"; else cacheValue = value.ToString();
+            if (string.IsNullOrEmpty(cacheValue)) if (value == SNMPObjectType.OCTETTSTRING) cacheValue = "OCTET STRING (SIZE(0..1024))"; else cacheValue = value.ToString();
             AddOrUpdateTranslation(value, cacheValue);
             return cacheValue;
         }
