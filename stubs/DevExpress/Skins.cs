@@ -4,7 +4,7 @@ using System.Reflection;
 
 namespace DevExpress.Skins
 {
-    public class SkinManager
+    public partial class SkinManager
     {
         public static SkinManager Default { get; } = new SkinManager();
         public static bool FormSkinsEnabled { get; private set; }

@@ -8,14 +8,14 @@ using DevExpress.XtraEditors.Repository;
 
 namespace DevExpress.XtraEditors
 {
-    public class XtraForm : Form { }
-    public class XtraUserControl : UserControl { }
-    public class XtraScrollableControl : ScrollableControl { }
-    public class SimpleButton : Button { }
+    public partial class XtraForm : Form { }
+    public partial class XtraUserControl : UserControl { }
+    public partial class XtraScrollableControl : ScrollableControl { }
+    public partial class SimpleButton : Button { }
 
     public enum LabelAutoSizeMode { Default, None, Horizontal, Vertical }
 
-    public class LabelControl : Label
+    public partial class LabelControl : Label
     {
         LabelAutoSizeMode autoSizeMode;
         public LabelControl() { AutoSize = true; }
@@ -27,25 +27,25 @@ namespace DevExpress.XtraEditors
         }
     }
 
-    public class TextEdit : TextBox
+    public partial class TextEdit : TextBox
     {
         public TextEdit() { Properties = new RepositoryItemTextEdit(this); }
         public RepositoryItemTextEdit Properties { get; }
     }
 
-    public class ComboBoxEdit : ComboBox
+    public partial class ComboBoxEdit : ComboBox
     {
         public ComboBoxEdit() { Properties = new RepositoryItemComboBox(this); }
         public RepositoryItemComboBox Properties { get; }
     }
 
-    public class CheckEdit : CheckBox
+    public partial class CheckEdit : CheckBox
     {
         public CheckEdit() { Properties = new RepositoryItemCheckEdit(this); }
         public RepositoryItemCheckEdit Properties { get; }
     }
 
-    public class ListBoxControl : ListBox, ISupportInitialize
+    public partial class ListBoxControl : ListBox, ISupportInitialize
     {
         SortOrder sortOrder;
         /// <summary>Ascending sorts the items; WinForms' list box knows no descending order, which leaves them unsorted.</summary>
@@ -59,7 +59,7 @@ namespace DevExpress.XtraEditors
 namespace DevExpress.XtraEditors.Repository
 {
     /// <summary>The settings of an editor; they act on the control that owns them.</summary>
-    public class RepositoryItem : ISupportInitialize
+    public partial class RepositoryItem : ISupportInitialize
     {
         public RepositoryItem(Control owner) { OwnerEdit = owner; }
         public Control OwnerEdit { get; }
@@ -67,17 +67,17 @@ namespace DevExpress.XtraEditors.Repository
         public void EndInit() => OwnerEdit.ResumeLayout();
     }
 
-    public class RepositoryItemTextEdit : RepositoryItem { public RepositoryItemTextEdit(Control owner) : base(owner) { } }
+    public partial class RepositoryItemTextEdit : RepositoryItem { public RepositoryItemTextEdit(Control owner) : base(owner) { } }
 
-    public class RepositoryItemButtonEdit : RepositoryItemTextEdit
+    public partial class RepositoryItemButtonEdit : RepositoryItemTextEdit
     {
         public RepositoryItemButtonEdit(Control owner) : base(owner) { }
         public EditorButtonCollection Buttons { get; } = new EditorButtonCollection();
     }
 
-    public class RepositoryItemComboBox : RepositoryItemButtonEdit { public RepositoryItemComboBox(Control owner) : base(owner) { } }
+    public partial class RepositoryItemComboBox : RepositoryItemButtonEdit { public RepositoryItemComboBox(Control owner) : base(owner) { } }
 
-    public class RepositoryItemCheckEdit : RepositoryItem
+    public partial class RepositoryItemCheckEdit : RepositoryItem
     {
         public RepositoryItemCheckEdit(CheckBox owner) : base(owner) { }
         /// <summary>The text beside the box, the same as the editor's Text.</summary>
@@ -90,13 +90,13 @@ namespace DevExpress.XtraEditors.Controls
 {
     public enum ButtonPredefines { Glyph, Combo, Ellipsis }
 
-    public class EditorButton
+    public partial class EditorButton
     {
         public EditorButton(ButtonPredefines kind) { Kind = kind; }
         public ButtonPredefines Kind { get; set; }
     }
 
-    public class EditorButtonCollection : Collection<EditorButton>
+    public partial class EditorButtonCollection : Collection<EditorButton>
     {
         public void AddRange(EditorButton[] buttons) { foreach (var b in buttons) Add(b); }
     }

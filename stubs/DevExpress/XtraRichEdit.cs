@@ -5,7 +5,7 @@ using System.Text.RegularExpressions;
 
 namespace DevExpress.XtraRichEdit
 {
-    public class RichEditDocumentServer : IDisposable
+    public partial class RichEditDocumentServer : IDisposable
     {
         private static readonly Regex Hidden = new Regex(@"<(head|script|style|title)\b[^>]*>.*?</\1\s*>", RegexOptions.IgnoreCase | RegexOptions.Singleline);
         private static readonly Regex Breaks = new Regex(@"<br\s*/?>|</(p|div|li|tr|h[1-6]|blockquote|pre|table)\s*>", RegexOptions.IgnoreCase);

@@ -19,31 +19,31 @@ namespace DevExpress.XtraScheduler
         WeekendDays = Sunday | Saturday, WorkDays = Monday | Tuesday | Wednesday | Thursday | Friday, EveryDay = 127
     }
 
-    public class TimeInterval
+    public partial class TimeInterval
     {
         public TimeInterval(DateTime start, DateTime end) { Start = start; End = end < start ? start : end; }
         public DateTime Start { get; }
         public DateTime End { get; }
     }
 
-    public class PersistentObjectsEventArgs : EventArgs
+    public partial class PersistentObjectsEventArgs : EventArgs
     {
         public PersistentObjectsEventArgs(IList<Appointment> objects) { Objects = new ReadOnlyCollection<Appointment>(objects); }
         public ReadOnlyCollection<Appointment> Objects { get; }
     }
     public delegate void PersistentObjectsEventHandler(object sender, PersistentObjectsEventArgs e);
 
-    public class AppointmentCustomFieldMapping
+    public partial class AppointmentCustomFieldMapping
     {
         public AppointmentCustomFieldMapping(string name, string member, FieldValueType valueType) { Name = name; Member = member; ValueType = valueType; }
         public string Name { get; }
         public string Member { get; }
         public FieldValueType ValueType { get; }
     }
-    public class AppointmentCustomFieldMappingCollection : Collection<AppointmentCustomFieldMapping> { }
+    public partial class AppointmentCustomFieldMappingCollection : Collection<AppointmentCustomFieldMapping> { }
 
     /// <summary>Named values of one appointment; a name never set reads as null.</summary>
-    public class CustomFieldCollection
+    public partial class CustomFieldCollection
     {
         readonly Dictionary<string, object> values = new Dictionary<string, object>();
         public object this[string name]
@@ -54,13 +54,13 @@ namespace DevExpress.XtraScheduler
         public int Count => values.Count;
     }
 
-    public class AppointmentBaseCollection : List<Appointment>
+    public partial class AppointmentBaseCollection : List<Appointment>
     {
         public AppointmentBaseCollection() { }
         public AppointmentBaseCollection(IEnumerable<Appointment> items) : base(items) { }
     }
 
-    public class RecurrenceInfo
+    public partial class RecurrenceInfo
     {
         public RecurrenceType Type { get; set; } = RecurrenceType.Daily;
         public int Periodicity { get; set; } = 1;
@@ -127,7 +127,7 @@ namespace DevExpress.XtraScheduler
         }
     }
 
-    public class Appointment
+    public partial class Appointment
     {
         DateTime start;
         TimeSpan duration = TimeSpan.FromMinutes(30);
@@ -193,7 +193,7 @@ namespace DevExpress.XtraScheduler
         }
     }
 
-    public class AppointmentStorage
+    public partial class AppointmentStorage
     {
         readonly SchedulerStorageBase owner;
         internal AppointmentStorage(SchedulerStorageBase owner) { this.owner = owner; }
@@ -221,7 +221,7 @@ namespace DevExpress.XtraScheduler
         }
     }
 
-    public class SchedulerStorageBase : Component
+    public partial class SchedulerStorageBase : Component
     {
         internal PersistentObjectsEventHandler appointmentsInserted, appointmentsDeleted, appointmentsChanged;
 
@@ -264,5 +264,5 @@ namespace DevExpress.XtraScheduler
         }
     }
 
-    public class SchedulerStorage : SchedulerStorageBase { }
+    public partial class SchedulerStorage : SchedulerStorageBase { }
 }

@@ -10,7 +10,7 @@ using DevExpress.XtraScheduler.iCalendar.Components;
 
 namespace DevExpress.XtraScheduler.iCalendar.Components
 {
-    public class CustomProperty
+    public partial class CustomProperty
     {
         readonly string value;
         public CustomProperty(string name, string value) { Name = name; this.value = value; }
@@ -18,10 +18,10 @@ namespace DevExpress.XtraScheduler.iCalendar.Components
         public object GetValue() => value;
     }
 
-    public class iCalendarPropertyCollection : Collection<CustomProperty> { }
+    public partial class iCalendarPropertyCollection : Collection<CustomProperty> { }
 
     /// <summary>One VEVENT as read: its standard properties by name, and the others in <see cref="CustomProperties"/>.</summary>
-    public class VEvent
+    public partial class VEvent
     {
         internal readonly Dictionary<string, (string Params, string Value)> Standard = new Dictionary<string, (string, string)>(StringComparer.OrdinalIgnoreCase);
         public iCalendarPropertyCollection CustomProperties { get; } = new iCalendarPropertyCollection();
@@ -31,7 +31,7 @@ namespace DevExpress.XtraScheduler.iCalendar.Components
 namespace DevExpress.XtraScheduler.iCalendar.Native
 {
     /// <summary>Names the iCalendar properties that carry custom fields: X-&lt;identifier&gt;-&lt;field&gt;.</summary>
-    public class iCalendarCustomFieldExchangeHelper
+    public partial class iCalendarCustomFieldExchangeHelper
     {
         readonly string identifier;
         public iCalendarCustomFieldExchangeHelper(string propertyNameIdentifier) { identifier = propertyNameIdentifier; }
@@ -99,7 +99,7 @@ namespace DevExpress.XtraScheduler.iCalendar
         }
     }
 
-    public class iCalendarExporter
+    public partial class iCalendarExporter
     {
         readonly SchedulerStorageBase storage;
         readonly AppointmentBaseCollection appointments;
@@ -140,7 +140,7 @@ namespace DevExpress.XtraScheduler.iCalendar
         protected virtual void InitEventCustomFields(iCalendarPropertyCollection customProperties, CustomFieldCollection fields) { }
     }
 
-    public class iCalendarImporter
+    public partial class iCalendarImporter
     {
         readonly SchedulerStorageBase storage;
         public iCalendarImporter(SchedulerStorageBase storage) { this.storage = storage ?? throw new ArgumentNullException(nameof(storage)); }
