@@ -370,7 +370,7 @@ Public Class ConversationListViewSnapin
                             Dim _Unqualified As New List(Of Struct_Agent)
                             For Each Agent As Struct_Agent In AdminAPI.Agents
                                 If Agent.ConversationCanBeDispatchedToAgent(Conversation) AndAlso Agent.CTIState = CTIState.NotSet Or Agent.CTIState = CTIState.AFTERCALLWORK Then
-                                    If Agent.Login = True And Agent.EffectiveLineState = ChannelState.idle Then
+                                    If Agent.Login = True And Agent.EffectiveLineState = ChannelState.Inactive Then
                                         Try
                                             If Agent.HasLanguageQualification(conversation.Language, Integer.MaxValue) = True Then
                                                 If Agent.HasSkillQualification(conversation, Integer.MaxValue) Then

@@ -74,8 +74,8 @@ Public Class ACD
                                                                                           ' Only these parked states are released.
                                                                                           ' Conversations in other states, for example already
                                                                                           ' connected ones, are left untouched.
-                                                                                          If (inboundconversation.State = GeneralEnums.ConversationState.StateBusinessHours Or
-                                                                                              inboundconversation.State = GeneralEnums.ConversationState.StateHoliday Or
+                                                                                          If (inboundconversation.State = GeneralEnums.ConversationState.CalendarClosed Or
+                                                                                              inboundconversation.State = GeneralEnums.ConversationState.HolidayClosed Or
                                                                                               inboundconversation.State = GeneralEnums.ConversationState.StateConstraint Or
                                                                                               inboundconversation.State = GeneralEnums.ConversationState.StateInWaiting Or
                                                                                               inboundconversation.State = GeneralEnums.ConversationState.StateDeadline Or
@@ -86,14 +86,14 @@ Public Class ACD
                                                                                               If inboundconversation.ConversationType = ConversationType.Callback Then
                                                                                                   inboundconversation.SetState(GeneralEnums.ConversationState.StateInCallbackWaiting, ServerTime.Now)
                                                                                               Else
-                                                                                                  inboundconversation.SetState(GeneralEnums.ConversationState.StateEntered, ServerTime.Now)
+                                                                                                  inboundconversation.SetState(GeneralEnums.ConversationState.Waiting, ServerTime.Now)
                                                                                               End If
                                                                                           End If
                                                                                       Catch ex As Exception
                                                                                           ACDTrace.[Error](ex)
                                                                                       End Try
                                                                                   End Sub)
-                    ACDTrace.Verbose("Servertime.Now in Init:", Conversations.Where(Function(C) C.Value.State = GeneralEnums.ConversationState.StateEntered).Count())
+                    ACDTrace.Verbose("Servertime.Now in Init:", Conversations.Where(Function(C) C.Value.State = GeneralEnums.ConversationState.Waiting).Count())
                     InboundConversationDistribution.DistributeConversations()
                 Else
                     ' When closed, every queued conversation, whatever its state, is handed to
@@ -463,11 +463,11 @@ Public Class ACD
             Dim removelist As New List(Of GeneralDefinitions.Struct_Conversation)
             For Each LastCall As GeneralDefinitions.Struct_Conversation In LastConversations.Values
                 Select Case LastCall.ConversationType
-                    Case ConversationType.Fax
+                    Case ConversationType.InboundFax
                         If (ServerTime.Now - LastCall.StartTime).TotalSeconds >= Fax_KnownAgentSearchTimespan Then
                             removelist.Add(LastCall)
                         End If
-                    Case ConversationType.Mail
+                    Case ConversationType.InboundEMail
                         If (ServerTime.Now - LastCall.StartTime).TotalSeconds >= EMail_KnownAgentSearchTimespan Then
                             removelist.Add(LastCall)
                         End If
@@ -675,11 +675,11 @@ Public Class ACD
             Dim removelist As New List(Of GeneralDefinitions.Struct_Conversation)
             For Each LastCall As GeneralDefinitions.Struct_Conversation In LastConversations.Values
                 Select Case LastCall.ConversationType
-                    Case ConversationType.Fax
+                    Case ConversationType.InboundFax
                         If LastCall.StartTime < ServerTime.Now.AddSeconds(-Fax_KnownAgentSearchTimespan) Then
                             removelist.Add(LastCall)
                         End If
-                    Case ConversationType.Mail, ConversationType.ReplyMail
+                    Case ConversationType.InboundEMail, ConversationType.OutboundEMail
                         If LastCall.StartTime < ServerTime.Now.AddSeconds(-EMail_KnownAgentSearchTimespan) Then
                             removelist.Add(LastCall)
                         End If

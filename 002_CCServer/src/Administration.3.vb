@@ -369,7 +369,7 @@ Partial Public Class Administration
                     ' Only the dispatch to an agent passes a pick mode, and here it is always
                     ' PickMode.Global.
                     Case GetType(VellaTo.ConversationMessaging.MSG_Conversation_DispatchToAgent)
-                        GlobalElements.HandleMessage(CType(Message, VellaTo.ConversationMessaging.MSG_Conversation_DispatchToAgent), PickMode.Global)
+                        GlobalElements.HandleMessage(CType(Message, VellaTo.ConversationMessaging.MSG_Conversation_DispatchToAgent), PickMode.ManagerDispatch)
                     ' Closing and listing alarms are called without localOnly.
                     Case GetType(VellaTo.AlarmMessaging.MSG_Alarm_Close)
                         HandleMessage(CType(Message, VellaTo.AlarmMessaging.MSG_Alarm_Close))

@@ -416,7 +416,7 @@ Partial Public Class Administration
                 ' name therefore changes nothing on the server or the database.
                 FileName = GetBackupFilePath(FileName)
 
-                ClosePorts(UnregisterReason.RestoreBacup)
+                ClosePorts(UnregisterReason.RestoringBackup)
 
                 ' No limit, for the same reason as the backup: a restore can take longer than the
                 ' default 30 seconds.

@@ -126,7 +126,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
         Try
             Dim adm As Struct_Administrator = AdministrationAdminTasks.GetAdminData(adminName, adminDomain)
             If adm Is Nothing OrElse adm.ID <= 0 Then
-                Response_Register(False, LoginResult.WrongUsernameOrPassword, TCPConnection.RemoteEndPoint.ToString)
+                Response_Register(False, LoginResult.WrongUserOrPassword, TCPConnection.RemoteEndPoint.ToString)
             Else
                 AdminTrace.Verbose(TraceHead, "Try register administrator: ", adminName, " with version ", Version)
                 _providedPassword = adminPassword
@@ -143,7 +143,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
                     mStr.InfoType = mStr.InfoText
                     mStr.InfoHead = mStr.InfoText
                     SendMessage(mStr)
-                    Response_Register(False, LoginResult.WrongVersion, TCPConnection.RemoteEndPoint.ToString)
+                    Response_Register(False, LoginResult.NotAllowed, TCPConnection.RemoteEndPoint.ToString)
                     Return
                 End If
 
@@ -160,7 +160,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
                         ' search for an admin to unregister due to missing license
                         For Each ad As Administration In AdministrationAdminTasks.LoggedinAdmins.Values
                             If Not ad.IsRootAdmin Then
-                                ad.Unregister(UnregisterReason.MissingLicense, Name)
+                                ad.Unregister(UnregisterReason.UsedByRootAdmin, Name)
                                 Exit For
                             End If
                         Next
@@ -187,7 +187,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
 
                             SendMessage(GlobalElements.Get_Server_SystemConfigAndStatus)
                             GlobalMessageHandlers.SendRealtimeStatistics(TCPConnection)
-                            Response_Register(True, LoginResult.OK, TCPConnection.RemoteEndPoint.ToString)
+                            Response_Register(True, LoginResult.LoginOK, TCPConnection.RemoteEndPoint.ToString)
 
                             For Each mStr As wellevex.Messaging.MessageBase In GlobalElements.AdminLogonMessages
                                 For Each ad As Administration In AdministrationAdminTasks.LoggedinAdmins.Values
@@ -213,11 +213,11 @@ Partial Public Class Administration : Inherits Struct_Administrator
 
                             GlobalElements.SendOrStoreAdminMessage(New MSG_Admin_SetUpdatingFlag With {.isUpdating = ReportCorrections.isUpdating, .UpdatingStartTime = ReportCorrections.updateStartTime})
                         Else
-                            Response_Register(False, LoginResult.WrongUsernameOrPassword, TCPConnection.RemoteEndPoint.ToString)
+                            Response_Register(False, LoginResult.WrongUserOrPassword, TCPConnection.RemoteEndPoint.ToString)
                         End If
                     Else
                         If Not IsLoginAllowed Then
-                            Response_Register(False, LoginResult.WrongVersion, TCPConnection.RemoteEndPoint.ToString)
+                            Response_Register(False, LoginResult.NotAllowed, TCPConnection.RemoteEndPoint.ToString)
                         Else
                             Response_Register(False, LoginResult.Restricted, TCPConnection.RemoteEndPoint.ToString)
                         End If
@@ -226,7 +226,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
                 Else
 
                     Dim StrRemoteEndpoint As String = AdministrationAdminTasks.LoggedinAdmins(ID).TCPConnection.RemoteEndPoint.ToString()
-                    Response_Register(False, LoginResult.PassivAdmin, StrRemoteEndpoint)
+                    Response_Register(False, LoginResult.SecondaryLogin, StrRemoteEndpoint)
                     RemoveAtUnregister = False
 
                 End If
@@ -271,7 +271,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
             AdminTrace.Error(TraceHead, ex)
         Finally
             Try
-                If Reason <> UnregisterReason.MissingLicense Then
+                If Reason <> UnregisterReason.UsedByRootAdmin Then
                     StopListening()
                 End If
             Catch ex As Exception
@@ -300,7 +300,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
 
     Sub ConnectionLost() Handles TCPConnection.ConnectionLostEvent
         Try
-            EnqueueUnregister(UnregisterReason.ConnectionlossEvent)
+            EnqueueUnregister(UnregisterReason.ConnectionLost)
         Catch ex As Exception
             AdminTrace.Error(TraceHead, ex)
         End Try

@@ -354,7 +354,7 @@ Partial Public Class Administration
 			' A successful login is announced to every administrator and every agent. A
 			' refused login goes only to this connection, so other clients never see failed
 			' attempts.
-			If loginReason = LoginResult.OK Then
+			If loginReason = LoginResult.LoginOK Then
 				SendMessagesToAll.Admin_SendAll(sendRegister)
 				SendMessagesToAll.Agent_SendAll(sendRegister)
 			Else

@@ -247,7 +247,7 @@ Partial Public Class Agent
         If ConversationAdminTasks.Conversations.ContainsKey(Message.GUID) Then
             Dim conv As Struct_Conversation = ConversationAdminTasks.Conversations.Item(Message.GUID)
             Select Case conv.ConversationType
-                Case ConversationType.Classification, ConversationType.Fax, ConversationType.Exchange, ConversationType.OutboundEMail
+                Case ConversationType.InboundEMail, ConversationType.OutboundFax, ConversationType.InboundFax, ConversationType.OutboundEMail
                     Dim mail As EMailBase = InboundConversationAdminTasks.GetEMailBaseWithGUID(Message.GUID)
                     If mail IsNot Nothing Then
                         SendMessage(New MSG_Conversation_DefaultTemplate With {.GUID = Message.GUID, .Template = mail.GetDefaultTemplate()})
@@ -378,7 +378,7 @@ Partial Public Class Agent
 
     Public Sub HandleMessage(message As MSG_Agent_TryCreateManualConversation)
         Select Case message.ConversationType
-            Case ConversationType.Fax, ConversationType.OutboundEMail
+            Case ConversationType.OutboundFax, ConversationType.OutboundEMail
                 Dim Result As ManualCreateResult
                 Dim m As MimeKit.MimeMessage = Nothing
                 If message.BaseMessage IsNot Nothing Then
@@ -423,11 +423,11 @@ Partial Public Class Agent
                 End If
             Case ConversationType.OutboundCall
                 TryCreateManualOutboundCall(message.ConversationID, message.ChannelID, message.Skill, message.Language, message.Recipient)
-            Case ConversationType.Inbound
+            Case ConversationType.InboundCall
                 TryCreateManualInboundCall(message.ConversationID, message.ChannelID, message.Skill, message.Language, message.Sender, message.Recipient)
 
-            Case ConversationType.Classification
-            Case ConversationType.Exchange
+            Case ConversationType.InboundEMail
+            Case ConversationType.InboundFax
         End Select
     End Sub
 

@@ -280,7 +280,7 @@ Partial Public Class Agent
 
     Public Sub Response_Agent_Warn_HandlingTime(conversation As Struct_Conversation, remainingTime As Integer)
         Try
-            If Not ((conversation.State = ConversationState.InConversation) Or (conversation.State = ConversationState.InConsult)) Then Exit Sub
+            If Not ((conversation.State = ConversationState.Connected) Or (conversation.State = ConversationState.InConsult)) Then Exit Sub
             Dim result As New MSG_Agent_WarnHandlingTime With {
                 .GUID = conversation.ID,
                 .RemainingTime = remainingTime,
@@ -311,7 +311,7 @@ Partial Public Class Agent
 
     Public Sub Response_Agent_Max_HandlingTime(conversation As Struct_Conversation)
         Try
-            If Not ((conversation.State = ConversationState.InConversation) Or (conversation.State = ConversationState.InConsult)) Then Exit Sub
+            If Not ((conversation.State = ConversationState.Connected) Or (conversation.State = ConversationState.InConsult)) Then Exit Sub
             Dim result As New MSG_Agent_MaxHandlingTime With {
                 .GUID = conversation.ID,
                 .AgentID = ID
@@ -347,7 +347,7 @@ Partial Public Class Agent
     Public Sub HandleMessage(Message As MSG_Agent_Request_Logoff_Permission)
         For Each loggedInAgent In AgentAdminTasks.GetLoggedInAgents
             If loggedInAgent.ID = Message.Agent.ID Then
-                loggedInAgent.Response_UnregisterPermitted(Message.ConstraintReason, wellevex.UnregisterReason.AdminLogoff, VellaTo.GeneralEnums.ActionActivator.Supervisor)
+                loggedInAgent.Response_UnregisterPermitted(Message.ConstraintReason, wellevex.UnregisterReason.RequestBySuperVisor, VellaTo.GeneralEnums.ActionActivator.Supervisor)
                 Exit For
             End If
         Next
@@ -369,7 +369,7 @@ Partial Public Class Agent
     Public Sub HandleMessage(Message As MSG_Agent_Logoff_Permission)
         For Each loggedInAgent In AgentAdminTasks.GetLoggedInAgents
             If loggedInAgent.ID = Message.Agent.ID Then
-                loggedInAgent.Response_UnregisterPermitted(Message.ConstraintReason, wellevex.UnregisterReason.NormalLogoff, VellaTo.GeneralEnums.ActionActivator.Agent)
+                loggedInAgent.Response_UnregisterPermitted(Message.ConstraintReason, wellevex.UnregisterReason.RequestByClient, VellaTo.GeneralEnums.ActionActivator.Agent)
                 Exit For
             End If
         Next

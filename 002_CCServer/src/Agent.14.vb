@@ -514,14 +514,14 @@ Partial Public Class Agent
                                                   .Agent = conversation.Agent,
                                                   .State = lineState,
                                                   .ConversationType = conversation.ConversationType,
-                                                  .ChannelType = ChannelType.System,
+                                                  .ChannelType = ChannelType.PhoneCall,
                                                   .Activator = ActionActivator.System,
                                                   .DisconnectByCaller = False,
                                                   .StartTime = startTime,
                                                   .StopTime = wellevex.ServerTime.Now}
                 ' Target name and pick mode are recorded only for established lines. Other line
                 ' states leave them unset.
-                If lineState = ChannelState.Established Then
+                If lineState = ChannelState.Active Then
                     CA.TargetName = targetName
                     CA.PickMode = Me.PickMode
                     ApplyMCCPick(CA.PickMode, CA.TargetName)

@@ -103,7 +103,7 @@ Partial Public Class Agent
     ''' </summary>
     Public Function Useable(campaign As Struct_Campaign) As Boolean
         Try
-            Return HasSkillQualification(campaign.ID, SkillQualificationType.MinNumberOfRequiredSkills, campaign.EscalationConfiguration.MinSkillQualification) AndAlso HasLanguageQualification(campaign.Language, campaign.EscalationConfiguration.MinLanguageQualification)
+            Return HasSkillQualification(campaign.ID, SkillQualificationType.PredictiveCall, campaign.EscalationConfiguration.MinSkillQualification) AndAlso HasLanguageQualification(campaign.Language, campaign.EscalationConfiguration.MinLanguageQualification)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -130,7 +130,7 @@ Partial Public Class Agent
                 End If
                 ' Free on the phone channel now means certain availability, with no statistics
                 ' consulted.
-                If Availability(ChannelType.Phone) > 0 Then
+                If Availability(ChannelType.PhoneCall) > 0 Then
                     Trace.Info("Available for phonecalls")
                     Return 1
                 End If
@@ -271,7 +271,7 @@ Partial Public Class Agent
                 conversation.TicketID = TicketAdminTasks.MailFaxTicketService.Add(conversation, message, Nothing)
                 InboundConversationAdminTasks.InboundConversations.Add(conversation)
                 conversation.Register()
-                If conversation.ConversationType = ConversationType.Fax Then
+                If conversation.ConversationType = ConversationType.InboundFax Then
                     CType(conversation, Conversation).AttachedData.AddOrUpdate("FAXNUMBER", recipient)
                 End If
                 CType(conversation, Conversation).QueueTime = CType(conversation, Conversation).StartTime
@@ -439,13 +439,13 @@ Partial Public Class Agent
         If Lines.ContainsKey(channelID) Then
             CType(Lines.TryGetValue(channelID), AgentLine).Conversation = conversation
             Select Case CType(Lines.TryGetValue(channelID), AgentLine).Linestate
-                Case ChannelState.DROP
+                Case ChannelState.Terminated
                     CType(conversation, InboundConversation).SetState(ConversationState.ClosedByMother, startDateTimeConversation)
                 Case ChannelState.ACTIVE
                     CType(conversation, InboundConversation).SetState(ConversationState.Offered, startDateTimeConversation)
                 Case ChannelState.RINGING
                     CType(conversation, InboundConversation).SetState(ConversationState.Registered, startDateTimeConversation)
-                Case ChannelState.IDLE
+                Case ChannelState.Inactive
                     CType(conversation, InboundConversation).SetState(ConversationState.Registered, startDateTimeConversation)
             End Select
         Else
@@ -484,7 +484,7 @@ Partial Public Class Agent
         Try
             Trace.Info("Max Activity Time Reached Timer Elapsed")
             If ServerDataAdminTasks.MCCServerData.UseAgentLogoutAtPauseToLong Then
-                Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.Allow}, wellevex.UnregisterReason.PauseTooLong, GeneralEnums.ActionActivator.Server)
+                Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.Allow}, wellevex.UnregisterReason.MaxActivityReached, GeneralEnums.ActionActivator.Server)
             End If
             If ServerDataAdminTasks.MCCServerData.BreakReactivate Then
                 StopActivity(GeneralEnums.ActionActivator.Server, ServerTime.Now())
@@ -635,10 +635,10 @@ Partial Public Class Agent
                 End If
             Else
                 If unregisterReason = wellevex.UnregisterReason.ForcedLogout Then
-                    Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.UnregisterWithConversation}, wellevex.UnregisterReason.UserLogout, GeneralEnums.ActionActivator.AgentClient)
+                    Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.UnregisterWithConversation}, wellevex.UnregisterReason.RequestByClient, GeneralEnums.ActionActivator.AgentClient)
                 Else
                     If TotalNumberOfChannels = 0 Then
-                        Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.Allow}, wellevex.UnregisterReason.UserLogout, GeneralEnums.ActionActivator.AgentClient)
+                        Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.Allow}, wellevex.UnregisterReason.RequestByClient, GeneralEnums.ActionActivator.AgentClient)
                     Else
                         Trace.Info("TryLogoff ", actionActivator.ToString, ". Can NOT log out busy agent using ", TotalNumberOfChannels, " channels.")
                     End If

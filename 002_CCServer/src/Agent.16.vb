@@ -86,7 +86,7 @@ Partial Public Class Agent
                                     ' RealtimeConversationStatistics without any reference to
                                     ' A. Every qualifying ACD compares the same figure and
                                     ' only the threshold differs.
-                                    If A.Constraint.LogoutDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.Telephone_Call) > A.Constraint.LogoutDenyCallRateThreshold Then
+                                    If A.Constraint.LogoutDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > A.Constraint.LogoutDenyCallRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -99,7 +99,7 @@ Partial Public Class Agent
                                     ' telephone calls, compared strictly. With a threshold of
                                     ' 00:02:00, an average of exactly two minutes passes and
                                     ' two minutes one second denies.
-                                    If A.Constraint.LogoutDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.Telephone_Call) > A.Constraint.LogoutDenyAVGCallWaitTimeThreshold Then
+                                    If A.Constraint.LogoutDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundCall) > A.Constraint.LogoutDenyAVGCallWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -128,7 +128,7 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'EMail
-                                    If A.Constraint.LogoutDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.Email) > A.Constraint.LogoutDenyEMailRateThreshold Then
+                                    If A.Constraint.LogoutDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > A.Constraint.LogoutDenyEMailRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -136,7 +136,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.EMailRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If A.Constraint.LogoutDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.Email) > A.Constraint.LogoutDenyAVGEMailWaitTimeThreshold Then
+                                    If A.Constraint.LogoutDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundEMail) > A.Constraint.LogoutDenyAVGEMailWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -145,7 +145,7 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Fax
-                                    If A.Constraint.LogoutDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.FAX) > A.Constraint.LogoutDenyFaxRateThreshold Then
+                                    If A.Constraint.LogoutDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > A.Constraint.LogoutDenyFaxRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -153,7 +153,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.FaxRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If A.Constraint.LogoutDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.FAX) > A.Constraint.LogoutDenyAVGFaxWaitTimeThreshold Then
+                                    If A.Constraint.LogoutDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundFax) > A.Constraint.LogoutDenyAVGFaxWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -184,7 +184,7 @@ Partial Public Class Agent
                                         ' into a Deny.
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If A.Constraint.LogoutWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.Telephone_Call) > A.Constraint.LogoutWarningCallRateThreshold Then
+                                    If A.Constraint.LogoutWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > A.Constraint.LogoutWarningCallRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -192,7 +192,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.CallRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If A.Constraint.LogoutWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.Telephone_Call) > A.Constraint.LogoutWarningAVGCallWaitTimeThreshold Then
+                                    If A.Constraint.LogoutWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundCall) > A.Constraint.LogoutWarningAVGCallWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -218,7 +218,7 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Fax
-                                    If A.Constraint.LogoutWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.FAX) > A.Constraint.LogoutWarningFaxRateThreshold Then
+                                    If A.Constraint.LogoutWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > A.Constraint.LogoutWarningFaxRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -226,7 +226,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.FaxRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If A.Constraint.LogoutWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.FAX) > A.Constraint.LogoutWarningAVGFaxWaitTimeThreshold Then
+                                    If A.Constraint.LogoutWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundFax) > A.Constraint.LogoutWarningAVGFaxWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -235,7 +235,7 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'EMail
-                                    If A.Constraint.LogoutWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.Email) > A.Constraint.LogoutWarningEMailRateThreshold Then
+                                    If A.Constraint.LogoutWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > A.Constraint.LogoutWarningEMailRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -243,7 +243,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.EMailRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If A.Constraint.LogoutWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.Email) > A.Constraint.LogoutWarningAVGEMailWaitTimeThreshold Then
+                                    If A.Constraint.LogoutWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundEMail) > A.Constraint.LogoutWarningAVGEMailWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = True
                                         R.Skill = A.Skill
@@ -268,7 +268,7 @@ Partial Public Class Agent
                     If C IsNot Nothing AndAlso C.Open Then
                         'Check skills
                         If HasAnyLanguageQualification(C.EscalationConfiguration.MinLanguageQualification) AndAlso
-                            HasSkillQualification(C.ID, SkillQualificationType.Campaign, C.EscalationConfiguration.MinSkillQualification) AndAlso
+                            HasSkillQualification(C.ID, SkillQualificationType.PredictiveCall, C.EscalationConfiguration.MinSkillQualification) AndAlso
                             C.Constraint IsNot Nothing Then
 
                             ' ConstraintOpen gates the campaign limits as the active
@@ -295,7 +295,7 @@ Partial Public Class Agent
                                     ' As in the ACD loop, the rate and wait figures are read
                                     ' without reference to C. Only the thresholds come from
                                     ' the campaign's constraint.
-                                    If C.Constraint.LogoutDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.Telephone_Call) > C.Constraint.LogoutDenyCallRateThreshold Then
+                                    If C.Constraint.LogoutDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > C.Constraint.LogoutDenyCallRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -303,7 +303,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.CallRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If C.Constraint.LogoutDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.Telephone_Call) > C.Constraint.LogoutDenyAVGCallWaitTimeThreshold Then
+                                    If C.Constraint.LogoutDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundCall) > C.Constraint.LogoutDenyAVGCallWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -329,7 +329,7 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'EMail
-                                    If C.Constraint.LogoutDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.Email) > C.Constraint.LogoutDenyEMailRateThreshold Then
+                                    If C.Constraint.LogoutDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > C.Constraint.LogoutDenyEMailRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -337,7 +337,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.EMailRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If C.Constraint.LogoutDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.Email) > C.Constraint.LogoutDenyAVGEMailWaitTimeThreshold Then
+                                    If C.Constraint.LogoutDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundEMail) > C.Constraint.LogoutDenyAVGEMailWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -346,7 +346,7 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Fax
-                                    If C.Constraint.LogoutDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.FAX) > C.Constraint.LogoutDenyFaxRateThreshold Then
+                                    If C.Constraint.LogoutDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > C.Constraint.LogoutDenyFaxRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -354,7 +354,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.FaxRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If C.Constraint.LogoutDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.FAX) > C.Constraint.LogoutDenyAVGFaxWaitTimeThreshold Then
+                                    If C.Constraint.LogoutDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundFax) > C.Constraint.LogoutDenyAVGFaxWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Deny)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -376,7 +376,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.Agents
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If C.Constraint.LogoutWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.Telephone_Call) > C.Constraint.LogoutWarningCallRateThreshold Then
+                                    If C.Constraint.LogoutWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > C.Constraint.LogoutWarningCallRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -384,7 +384,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.CallRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If C.Constraint.LogoutWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.Telephone_Call) > C.Constraint.LogoutWarningAVGCallWaitTimeThreshold Then
+                                    If C.Constraint.LogoutWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundCall) > C.Constraint.LogoutWarningAVGCallWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -410,7 +410,7 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Fax
-                                    If C.Constraint.LogoutWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.FAX) > C.Constraint.LogoutWarningFaxRateThreshold Then
+                                    If C.Constraint.LogoutWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > C.Constraint.LogoutWarningFaxRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -418,7 +418,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.FaxRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If C.Constraint.LogoutWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.FAX) > C.Constraint.LogoutWarningAVGFaxWaitTimeThreshold Then
+                                    If C.Constraint.LogoutWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundFax) > C.Constraint.LogoutWarningAVGFaxWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -427,7 +427,7 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'EMail
-                                    If C.Constraint.LogoutWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.Email) > C.Constraint.LogoutWarningEMailRateThreshold Then
+                                    If C.Constraint.LogoutWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > C.Constraint.LogoutWarningEMailRateThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = False
                                         R.Skill = C.Skill
@@ -435,7 +435,7 @@ Partial Public Class Agent
                                         R.ThresholdType = ThresholdType.EMailRate
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
-                                    If C.Constraint.LogoutWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.Email) > C.Constraint.LogoutWarningAVGEMailWaitTimeThreshold Then
+                                    If C.Constraint.LogoutWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundEMail) > C.Constraint.LogoutWarningAVGEMailWaitTimeThreshold Then
                                         R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
                                         R.ForACD = False
                                         R.Skill = C.Skill

@@ -45,7 +45,7 @@ Partial Public Class Agent
                 Exit Sub
             End If
 
-            CreateManualPhoneCall(ConversationType.Call, conversationID, channelID, skill, language, sender, recipient)
+            CreateManualPhoneCall(ConversationType.InboundCall, conversationID, channelID, skill, language, sender, recipient)
         Catch ex As Exception
             Trace.[Error](ex)
         End Try
@@ -258,7 +258,7 @@ Partial Public Class Agent
                 ' realtime statistics below.
                 If AgentFeatureSetRequester.BookedFeatures.Count = 0 Then
                     Trace.Info("No USER license available")
-                    Response_Agent_Unregister(Me, UnregisterReason.NoUserLicense, ActionActivator.Server)
+                    Response_Agent_Unregister(Me, UnregisterReason.NoLicenseAvailable, ActionActivator.Server)
                     Exit Sub 'no feature available, no-one can access this user, exit
                 End If
 
@@ -278,7 +278,7 @@ Partial Public Class Agent
                 If Not HasAnySkillQualification(Integer.MaxValue) OrElse Not HasAnyLanguageQualification(Integer.MaxValue) Then
                     'The CFT will be empty, if the agent has been deleted from campaign. SR 4.00.011
                     'no skill qualifications and client allows no lang qualification, automatically log off user
-                    If ServerDataAdminTasks.MCCServerData.UseForceAgentLogoutAtNoActivity Then Response_Agent_Logoff_All(UnregisterReason.UnRegKilledByServer, ActionActivator.Server)
+                    If ServerDataAdminTasks.MCCServerData.UseForceAgentLogoutAtNoActivity Then Response_Agent_Logoff_All(UnregisterReason.NoActivityPossible, ActionActivator.Server)
                 End If
             End SyncLock
 

@@ -51,7 +51,7 @@ Partial Class Agent
 				' Login is cleared before Unregister runs. That way the dispatch checks already
 				' refuse this agent while unregistering is in progress.
 				Login = False
-				Unregister(UnregisterReason.ForcedAgentLogoutAfterNoPick, ActionActivator.CCSystem)
+				Unregister(UnregisterReason.NoCallPick, ActionActivator.CCSystem)
 			End If
 		Catch ex As Exception
 			Trace.Error(ex)
@@ -117,7 +117,7 @@ Partial Class Agent
 
 	Public Function IsAvailableForAtLeastOneChannelType() As Boolean
 		Try
-			Dim isAvailable As Boolean = Me.StateAllowsAgentAsContactDistributionTarget AndAlso (Me.ChannelAvailability(ChannelType.Voice) > 0 OrElse Me.ChannelAvailability(ChannelType.EMail) > 0 OrElse Me.ChannelAvailability(ChannelType.Chat) > 0 OrElse Me.ChannelAvailability(ChannelType.Ticket) > 0)
+			Dim isAvailable As Boolean = Me.StateAllowsAgentAsContactDistributionTarget AndAlso (Me.ChannelAvailability(ChannelType.PhoneCall) > 0 OrElse Me.ChannelAvailability(ChannelType.EMail) > 0 OrElse Me.ChannelAvailability(ChannelType.WebChat) > 0 OrElse Me.ChannelAvailability(ChannelType.Fax) > 0)
 
 			If TraceSwitches.AgentTraceSwitch.Level = TraceLevel.Verbose Then
 				Trace.Verbose(GetAvailabilityTraceString)
@@ -183,7 +183,7 @@ Partial Class Agent
 	Public Function ChannelAvailability(ByVal channelType As ChannelType) As Integer
 		Try
 
-			If channelType = ChannelType.Voice Then
+			If channelType = ChannelType.PhoneCall Then
 				' The Voice branch checks line and CTI state but never MaxChannels. Only the total
 				' limit applies to voice.
 				If CInt(EffectiveLineState) <> 0 OrElse (CInt(Me.CTIState) <> CTIState.Available AndAlso CInt(Me.CTIState) <> CTIState.NotAvailableDirectAgentHostDown) Then Return 0
@@ -199,11 +199,11 @@ Partial Class Agent
 
 			' A busy line blocks every channel type, not only Voice. An agent on a phone call gets
 			' 0 for e-mail, chat and ticket as well.
-			If lines.Any(Function(l) l.Linestate = ChannelState.Pending OrElse l.Linestate = ChannelState.WaitForRelease OrElse l.Linestate = ChannelState.WaitForHold OrElse l.Linestate = ChannelState.Connected OrElse l.Linestate = ChannelState.Held OrElse l.Linestate = ChannelState.Conference OrElse l.Linestate = ChannelState.HeldInConference) Then Return 0
+			If lines.Any(Function(l) l.Linestate = ChannelState.Pending OrElse l.Linestate = ChannelState.WaitingForDisconnect OrElse l.Linestate = ChannelState.WaitingForOnHold OrElse l.Linestate = ChannelState.Active OrElse l.Linestate = ChannelState.OnHold OrElse l.Linestate = ChannelState.ConferenceActive OrElse l.Linestate = ChannelState.ConferenceOnHold) Then Return 0
 
 			Dim channels = Me.Channels.Values
 
-			If channels.Any(Function(c) c.State = ChannelState.Connected OrElse c.State = ChannelState.Held) Then Return 0
+			If channels.Any(Function(c) c.State = ChannelState.Active OrElse c.State = ChannelState.OnHold) Then Return 0
 
 			Dim numberOfChannels As Integer = Me.TotalNumberOfChannels
 
@@ -286,7 +286,7 @@ Partial Class Agent
 					' messages and redistribution that follow.
 					If Not HasAnySkillQualification(Int32.MaxValue) Then
 						If ServerDataAdminTasks.MCCServerData.UseForceAgentLogoutAtNoActivity Then
-							Response_Agent_Logoff_All(UnregisterReason.ForcedAgentLogoutAfterNoActivity, ActionActivator.CCSystem)
+							Response_Agent_Logoff_All(UnregisterReason.NoActivityPossible, ActionActivator.CCSystem)
 						End If
 					End If
 					If responsabilityChanged Then
@@ -322,7 +322,7 @@ Partial Class Agent
 					' When the forced logoff happens, no agent message or redistribution is sent
 					' from here. Languages are stored as given, without a licensing filter.
 					If Not HasAnyLanguageQualification(Int32.MaxValue) AndAlso ServerDataAdminTasks.MCCServerData.UseForceAgentLogoutAtNoActivity Then
-						Response_Agent_Logoff_All(UnregisterReason.ForcedAgentLogoutAfterNoActivity, ActionActivator.CCSystem)
+						Response_Agent_Logoff_All(UnregisterReason.NoActivityPossible, ActionActivator.CCSystem)
 					Else
 						If responsabilityChanged Then
 							SendMessagesToAll.Agent_SendAll(New MSG_Agent() With {.Agent = Me})
@@ -365,57 +365,57 @@ Partial Class Agent
 							' Each monitoring qualification first requests its feature, then
 							' checks BookedFeatures. If the feature was not booked, the level is
 							' set to -1.
-							If e.IsQualified(SkillQualificationType.acd_Max_importance) Then
+							If e.IsQualified(SkillQualificationType.InboundCall) Then
 								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCEnterpriseAgentLevelImportanceMonitoring)
 
 								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCEnterpriseAgentLevelImportanceMonitoring) Then
-									Trace.Info("Agent reconfigure ", SkillQualificationType.acd_Max_importance, " for ACD ", acd.Name, " to Level to -1")
-									e.Qualification.KnowledgeLevel(SkillQualificationType.acd_Max_importance) = -1
+									Trace.Info("Agent reconfigure ", SkillQualificationType.InboundCall, " for ACD ", acd.Name, " to Level to -1")
+									e.Qualification.KnowledgeLevel(SkillQualificationType.InboundCall) = -1
 								End If
 							End If
 
-							If e.IsQualified(SkillQualificationType.acd_Wait_Time) Then
+							If e.IsQualified(SkillQualificationType.VirtualCall) Then
 								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCAgentLevelAllSkillMonitoring)
 
 								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCAgentLevelAllSkillMonitoring) Then
-									Trace.Info("Agent reconfigure ", SkillQualificationType.acd_Wait_Time, " for ACD ", acd.Name, " to Level to -1")
-									e.Qualification.KnowledgeLevel(SkillQualificationType.acd_Wait_Time) = -1
+									Trace.Info("Agent reconfigure ", SkillQualificationType.VirtualCall, " for ACD ", acd.Name, " to Level to -1")
+									e.Qualification.KnowledgeLevel(SkillQualificationType.VirtualCall) = -1
 								End If
 							End If
 
-							If e.IsQualified(SkillQualificationType.acd_Expected_Wait_Time) Then
+							If e.IsQualified(SkillQualificationType.Fax) Then
 								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCRealtimeSensitiveDistributionAndMonitoring)
 
 								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCRealtimeSensitiveDistributionAndMonitoring) Then
-									Trace.Info("Agent reconfigure ", SkillQualificationType.acd_Expected_Wait_Time, " for ACD ", acd.Name, " to Level to -1")
-									e.Qualification.KnowledgeLevel(SkillQualificationType.acd_Expected_Wait_Time) = -1
+									Trace.Info("Agent reconfigure ", SkillQualificationType.Fax, " for ACD ", acd.Name, " to Level to -1")
+									e.Qualification.KnowledgeLevel(SkillQualificationType.Fax) = -1
 								End If
 							End If
 
-							If e.IsQualified(SkillQualificationType.acd_In_Queue) Then
+							If e.IsQualified(SkillQualificationType.EMail) Then
 								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCAgentLevelQueueMonitoring)
 
 								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCAgentLevelQueueMonitoring) Then
-									Trace.Info("Agent reconfigure ", SkillQualificationType.acd_In_Queue, " for ACD ", acd.Name, " to Level to -1")
-									e.Qualification.KnowledgeLevel(SkillQualificationType.acd_In_Queue) = -1
+									Trace.Info("Agent reconfigure ", SkillQualificationType.EMail, " for ACD ", acd.Name, " to Level to -1")
+									e.Qualification.KnowledgeLevel(SkillQualificationType.EMail) = -1
 								End If
 							End If
 
-							If e.IsQualified(SkillQualificationType.acd_In_Progress) Then
+							If e.IsQualified(SkillQualificationType.WebChat) Then
 								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCAgentLevelProgressMonitoring)
 
 								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCAgentLevelProgressMonitoring) Then
-									Trace.Info("Agent reconfigure ", SkillQualificationType.acd_In_Progress, " for ACD ", acd.Name, " to Level to -1")
-									e.Qualification.KnowledgeLevel(SkillQualificationType.acd_In_Progress) = -1
+									Trace.Info("Agent reconfigure ", SkillQualificationType.WebChat, " for ACD ", acd.Name, " to Level to -1")
+									e.Qualification.KnowledgeLevel(SkillQualificationType.WebChat) = -1
 								End If
 							End If
 
-							If e.IsQualified(SkillQualificationType.acd_In_Parking) Then
+							If e.IsQualified(SkillQualificationType.WebCallback) Then
 								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCAgentLevelParkingMonitoring)
 
 								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCAgentLevelParkingMonitoring) Then
-									Trace.Info("Agent reconfigure ", SkillQualificationType.acd_In_Parking, " for ACD ", acd.Name, " to Level to -1")
-									e.Qualification.KnowledgeLevel(SkillQualificationType.acd_In_Parking) = -1
+									Trace.Info("Agent reconfigure ", SkillQualificationType.WebCallback, " for ACD ", acd.Name, " to Level to -1")
+									e.Qualification.KnowledgeLevel(SkillQualificationType.WebCallback) = -1
 								End If
 							End If
 
@@ -438,21 +438,21 @@ Partial Class Agent
 							Continue For
 						End If
 
-						If e.IsQualified(SkillQualificationType.camp_Left_to_Call) Then
+						If e.IsQualified(SkillQualificationType.PreviewCall) Then
 							AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCOutboundPerformanceMonitoring)
 
 							If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCOutboundPerformanceMonitoring) Then
-								Trace.Info("Agent reconfigure ", SkillQualificationType.camp_Left_to_Call, " for Campaign ", acd.Name, " to Level to -1")
-								e.Qualification.KnowledgeLevel(SkillQualificationType.camp_Left_to_Call) = -1
+								Trace.Info("Agent reconfigure ", SkillQualificationType.PreviewCall, " for Campaign ", acd.Name, " to Level to -1")
+								e.Qualification.KnowledgeLevel(SkillQualificationType.PreviewCall) = -1
 							End If
 						End If
 
-						If e.IsQualified(SkillQualificationType.camp_DialerStatus) Then
+						If e.IsQualified(SkillQualificationType.PredictiveCall) Then
 							AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCOutboundDialerStatusMonitoring)
 
 							If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCOutboundDialerStatusMonitoring) Then
-								Trace.Info("Agent reconfigure ", SkillQualificationType.camp_DialerStatus, " for Campaign ", acd.Name, " to Level to -1")
-								e.Qualification.KnowledgeLevel(SkillQualificationType.camp_DialerStatus) = -1
+								Trace.Info("Agent reconfigure ", SkillQualificationType.PredictiveCall, " for Campaign ", acd.Name, " to Level to -1")
+								e.Qualification.KnowledgeLevel(SkillQualificationType.PredictiveCall) = -1
 							End If
 						End If
 

@@ -51,7 +51,7 @@ Partial Public Class Agent
                     Return
                 End If
                 'UseVoiceChat UseVoiceChat
-                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.VoiceC)) Then
+                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.PreviewCall)) Then
                     AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseVoiceChat)
                 End If
                 'UseVoiceCall UseVoiceCall
@@ -67,7 +67,7 @@ Partial Public Class Agent
                     AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_EMailAnswering)
                 End If
                 'UseSMS UseSMS
-                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.SMS)) Then
+                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.PredictiveCall)) Then
                     AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseSMS)
                 End If
                 'UseFax UseFax
@@ -75,11 +75,11 @@ Partial Public Class Agent
                     AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_FaxAnswering)
                 End If
                 'UseBlog UseBlog
-                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.Blog)) Then
+                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.VirtualCall)) Then
                     AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseBlog)
                 End If
                 'UseVoiceM UseVoiceM
-                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.VoiceM)) Then
+                If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.WebCallback)) Then
                     AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseVoiceM)
                 End If
             End SyncLock

@@ -74,7 +74,7 @@ Partial Public Class Agent
                                         ' The rate comes from the centre-wide statistics and takes
                                         ' no ACD argument. Every qualified ACD therefore compares
                                         ' the same figure, and only the threshold differs per ACD.
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.call) > ACD.Constraint.PauseDenyCallRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > ACD.Constraint.PauseDenyCallRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -89,7 +89,7 @@ Partial Public Class Agent
                                         ' The average queued duration is also centre-wide for the
                                         ' channel and is not limited to this ACD's queue. Only the
                                         ' configured limit belongs to the ACD.
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.call) > ACD.Constraint.PauseDenyAVGCallWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundCall) > ACD.Constraint.PauseDenyAVGCallWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -124,7 +124,7 @@ Partial Public Class Agent
                                         ' The WebChat wait is compared the same way as the call
                                         ' wait. Only the queued-state average is used, not
                                         ' handling time.
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.WebChat) > ACD.Constraint.PauseDenyAVGWebChatWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebChat) > ACD.Constraint.PauseDenyAVGWebChatWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -141,7 +141,7 @@ Partial Public Class Agent
                                         ' Email rate follows the same pattern. This check is
                                         ' reached only when all earlier enabled denial checks of
                                         ' this ACD passed.
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.EMail) > ACD.Constraint.PauseDenyEMailRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > ACD.Constraint.PauseDenyEMailRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -153,7 +153,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If ACD.Constraint.PauseDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.EMail) > ACD.Constraint.PauseDenyAVGEMailWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundEMail) > ACD.Constraint.PauseDenyAVGEMailWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -168,7 +168,7 @@ Partial Public Class Agent
                                     If ACD.Constraint.PauseDenyFaxRateThreshold > 0 Then
                                         ' Fax is the last denial channel for an ACD. Passing it
                                         ' lets the ACD's warnings run.
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.Fax) > ACD.Constraint.PauseDenyFaxRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > ACD.Constraint.PauseDenyFaxRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -180,7 +180,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If ACD.Constraint.PauseDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.Fax) > ACD.Constraint.PauseDenyAVGFaxWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundFax) > ACD.Constraint.PauseDenyAVGFaxWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -226,7 +226,7 @@ Partial Public Class Agent
                                     ' denied and returned. The same relation holds for each
                                     ' wait-time pair.
                                     If ACD.Constraint.PauseWarningCallRateThreshold > 0 Then
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.call) > ACD.Constraint.PauseWarningCallRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > ACD.Constraint.PauseWarningCallRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -238,7 +238,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If ACD.Constraint.PauseWarningAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.call) > ACD.Constraint.PauseWarningAVGCallWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundCall) > ACD.Constraint.PauseWarningAVGCallWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -264,7 +264,7 @@ Partial Public Class Agent
                                     End If
                                     '//WEBCHAT 130709 PAUSEWARNING
                                     If ACD.Constraint.PauseWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.WebChat) > ACD.Constraint.PauseWarningAVGWebChatWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebChat) > ACD.Constraint.PauseWarningAVGWebChatWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -283,7 +283,7 @@ Partial Public Class Agent
                                         ' warning wins and the first denial returns, swapping
                                         ' either order changes which channel is reported when
                                         ' several fire.
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.Fax) > ACD.Constraint.PauseWarningFaxRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > ACD.Constraint.PauseWarningFaxRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -295,7 +295,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If ACD.Constraint.PauseWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.Fax) > ACD.Constraint.PauseWarningAVGFaxWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundFax) > ACD.Constraint.PauseWarningAVGFaxWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -308,7 +308,7 @@ Partial Public Class Agent
                                     End If
 
                                     If ACD.Constraint.PauseWarningEMailRateThreshold > 0 Then
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.EMail) > ACD.Constraint.PauseWarningEMailRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > ACD.Constraint.PauseWarningEMailRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -320,7 +320,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If ACD.Constraint.PauseWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.EMail) > ACD.Constraint.PauseWarningAVGEMailWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundEMail) > ACD.Constraint.PauseWarningAVGEMailWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
@@ -348,7 +348,7 @@ Partial Public Class Agent
                         ' Campaign skill is checked with HasSkillQualification for this campaign
                         ' ID and SkillQualificationType.campaign, not with the ACD test. The
                         ' language rule is the same as for ACDs.
-                        If HasAnyLanguageQualification(c.EscalationConfiguration.MinLanguageQualification) AndAlso HasSkillQualification(c.ID, SkillQualificationType.campaign, c.EscalationConfiguration.MinSkillQualification) Then
+                        If HasAnyLanguageQualification(c.EscalationConfiguration.MinLanguageQualification) AndAlso HasSkillQualification(c.ID, SkillQualificationType.PredictiveCall, c.EscalationConfiguration.MinSkillQualification) Then
                             ' Campaigns are gated by ConstraintOpen instead of the appointment
                             ' check used for ACDs. A campaign without a Constraint object never
                             ' limits the pause.
@@ -377,7 +377,7 @@ Partial Public Class Agent
                                         ' compared with every ACD limit. A campaign can deny here
                                         ' even when all ACD call-rate limits passed, because its
                                         ' threshold may be lower.
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.call) > c.Constraint.PauseDenyCallRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > c.Constraint.PauseDenyCallRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -392,7 +392,7 @@ Partial Public Class Agent
                                         ' As for ACDs, the wait time is the centre-wide average
                                         ' for the channel. Only the threshold comes from the
                                         ' campaign.
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.call) > c.Constraint.PauseDenyAVGCallWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundCall) > c.Constraint.PauseDenyAVGCallWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -420,7 +420,7 @@ Partial Public Class Agent
                                     End If
                                     '//WEBCHAT 130709 PAUSEDENY
                                     If c.Constraint.PauseDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.WebChat) > c.Constraint.PauseDenyAVGWebChatWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebChat) > c.Constraint.PauseDenyAVGWebChatWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -434,7 +434,7 @@ Partial Public Class Agent
                                     '//WEBCHAT 130709 PAUSEDENY
 
                                     If c.Constraint.PauseDenyEMailRateThreshold > 0 Then
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.EMail) > c.Constraint.PauseDenyEMailRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > c.Constraint.PauseDenyEMailRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -446,7 +446,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If c.Constraint.PauseDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.EMail) > c.Constraint.PauseDenyAVGEMailWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundEMail) > c.Constraint.PauseDenyAVGEMailWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -459,7 +459,7 @@ Partial Public Class Agent
                                     End If
 
                                     If c.Constraint.PauseDenyFaxRateThreshold > 0 Then
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.Fax) > c.Constraint.PauseDenyFaxRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > c.Constraint.PauseDenyFaxRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -471,7 +471,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If c.Constraint.PauseDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.Fax) > c.Constraint.PauseDenyAVGFaxWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundFax) > c.Constraint.PauseDenyAVGFaxWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -507,7 +507,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If c.Constraint.PauseWarningCallRateThreshold > 0 Then
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.call) > c.Constraint.PauseWarningCallRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > c.Constraint.PauseWarningCallRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -519,7 +519,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If c.Constraint.PauseWarningAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.call) > c.Constraint.PauseWarningAVGCallWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundCall) > c.Constraint.PauseWarningAVGCallWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -545,7 +545,7 @@ Partial Public Class Agent
                                     End If
                                     '//WEBCHAT 130709 PAUSEWARNING
                                     If c.Constraint.PauseWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.WebChat) > c.Constraint.PauseWarningAVGWebChatWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebChat) > c.Constraint.PauseWarningAVGWebChatWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -559,7 +559,7 @@ Partial Public Class Agent
                                     '//WEBCHAT 130709 PAUSEWARNING
 
                                     If c.Constraint.PauseWarningFaxRateThreshold > 0 Then
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.Fax) > c.Constraint.PauseWarningFaxRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > c.Constraint.PauseWarningFaxRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -571,7 +571,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If c.Constraint.PauseWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.Fax) > c.Constraint.PauseWarningAVGFaxWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundFax) > c.Constraint.PauseWarningAVGFaxWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -584,7 +584,7 @@ Partial Public Class Agent
                                     End If
 
                                     If c.Constraint.PauseWarningEMailRateThreshold > 0 Then
-                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.EMail) > c.Constraint.PauseWarningEMailRateThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > c.Constraint.PauseWarningEMailRateThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = False
                                             r.Skill = c.Skill
@@ -596,7 +596,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If c.Constraint.PauseWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.queued, ConversationType.EMail) > c.Constraint.PauseWarningAVGEMailWaitTimeThreshold Then
+                                        If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundEMail) > c.Constraint.PauseWarningAVGEMailWaitTimeThreshold Then
                                             r.Permission = HarderLimit(r.Permission, ConstraintPermission.Warning)
                                             r.ForACD = False
                                             r.Skill = c.Skill

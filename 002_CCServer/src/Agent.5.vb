@@ -93,7 +93,7 @@ Partial Public Class Agent
                             ' call-rate threshold of 5, a rate of exactly 5 passes. The statistic
                             ' is read by conversation type only, so every queue and campaign
                             ' compares the same figure against its own threshold.
-                            If currentAcd.Constraint.WrapupDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.PHONE) > currentAcd.Constraint.WrapupDenyCallRateThreshold Then
+                            If currentAcd.Constraint.WrapupDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > currentAcd.Constraint.WrapupDenyCallRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -103,7 +103,7 @@ Partial Public Class Agent
                             End If
                             ' TimeSpan.Zero disables the wait-time checks, as 0 does for the
                             ' rates.
-                            If currentAcd.Constraint.WrapupDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.PHONE) > currentAcd.Constraint.WrapupDenyAVGCallWaitTimeThreshold Then
+                            If currentAcd.Constraint.WrapupDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > currentAcd.Constraint.WrapupDenyAVGCallWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -129,7 +129,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AVGWEBCHATWAITTIME
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If currentAcd.Constraint.WrapupDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.EMAIL) > currentAcd.Constraint.WrapupDenyEMailRateThreshold Then
+                            If currentAcd.Constraint.WrapupDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > currentAcd.Constraint.WrapupDenyEMailRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -137,7 +137,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.EMAILRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If currentAcd.Constraint.WrapupDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.EMAIL) > currentAcd.Constraint.WrapupDenyAVGEMailWaitTimeThreshold Then
+                            If currentAcd.Constraint.WrapupDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > currentAcd.Constraint.WrapupDenyAVGEMailWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -145,7 +145,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AVGEMAILWAITTIME
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If currentAcd.Constraint.WrapupDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.FAX) > currentAcd.Constraint.WrapupDenyFaxRateThreshold Then
+                            If currentAcd.Constraint.WrapupDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > currentAcd.Constraint.WrapupDenyFaxRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -153,7 +153,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.FAXRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If currentAcd.Constraint.WrapupDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.FAX) > currentAcd.Constraint.WrapupDenyAVGFaxWaitTimeThreshold Then
+                            If currentAcd.Constraint.WrapupDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > currentAcd.Constraint.WrapupDenyAVGFaxWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -178,7 +178,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AGENTS
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If currentAcd.Constraint.WrapupWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.PHONE) > currentAcd.Constraint.WrapupWarningCallRateThreshold Then
+                            If currentAcd.Constraint.WrapupWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > currentAcd.Constraint.WrapupWarningCallRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -186,7 +186,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.CALLRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If currentAcd.Constraint.WrapupWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.PHONE) > currentAcd.Constraint.WrapupWarningAVGCallWaitTimeThreshold Then
+                            If currentAcd.Constraint.WrapupWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > currentAcd.Constraint.WrapupWarningAVGCallWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -212,7 +212,7 @@ Partial Public Class Agent
                             End If
                             ' In this block fax is checked before e-mail, the reverse of the deny
                             ' block. When both match, the e-mail limit is the one reported.
-                            If currentAcd.Constraint.WrapupWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.FAX) > currentAcd.Constraint.WrapupWarningFaxRateThreshold Then
+                            If currentAcd.Constraint.WrapupWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > currentAcd.Constraint.WrapupWarningFaxRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -220,7 +220,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.FAXRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If currentAcd.Constraint.WrapupWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.FAX) > currentAcd.Constraint.WrapupWarningAVGFaxWaitTimeThreshold Then
+                            If currentAcd.Constraint.WrapupWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > currentAcd.Constraint.WrapupWarningAVGFaxWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -228,7 +228,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AVGFAXWAITTIME
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If currentAcd.Constraint.WrapupWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.EMAIL) > currentAcd.Constraint.WrapupWarningEMailRateThreshold Then
+                            If currentAcd.Constraint.WrapupWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > currentAcd.Constraint.WrapupWarningEMailRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -236,7 +236,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.EMAILRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If currentAcd.Constraint.WrapupWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.EMAIL) > currentAcd.Constraint.WrapupWarningAVGEMailWaitTimeThreshold Then
+                            If currentAcd.Constraint.WrapupWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > currentAcd.Constraint.WrapupWarningAVGEMailWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
@@ -255,7 +255,7 @@ Partial Public Class Agent
                     ' test, ConstraintOpen replaces the appointment check, and skill qualification
                     ' is checked with SkillQualificationType.Campaign. Constraint must be tested
                     ' for Nothing before any threshold below is read.
-                    If Not ccampaign Is Nothing AndAlso ccampaign.Open AndAlso HasAnyLanguageQualification(ccampaign.EscalationConfiguration.MinLanguageQualification) AndAlso HasSkillQualification(ccampaign.ID, SkillQualificationType.Campaign, ccampaign.EscalationConfiguration.MinSkillQualification) AndAlso Not ccampaign.Constraint Is Nothing AndAlso ccampaign.ConstraintOpen Then
+                    If Not ccampaign Is Nothing AndAlso ccampaign.Open AndAlso HasAnyLanguageQualification(ccampaign.EscalationConfiguration.MinLanguageQualification) AndAlso HasSkillQualification(ccampaign.ID, SkillQualificationType.PredictiveCall, ccampaign.EscalationConfiguration.MinSkillQualification) AndAlso Not ccampaign.Constraint Is Nothing AndAlso ccampaign.ConstraintOpen Then
                         If ccampaign.Constraint.UseWrapupDeny Then
                             ' The agent count comes from GetCampaignAvailableAgents. The same
                             ' rules apply as for queues: 0 disables the check, and it triggers at
@@ -270,7 +270,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AGENTS
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.PHONE) > ccampaign.Constraint.WrapupDenyCallRateThreshold Then
+                            If ccampaign.Constraint.WrapupDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > ccampaign.Constraint.WrapupDenyCallRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -278,7 +278,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.CALLRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.PHONE) > ccampaign.Constraint.WrapupDenyAVGCallWaitTimeThreshold Then
+                            If ccampaign.Constraint.WrapupDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > ccampaign.Constraint.WrapupDenyAVGCallWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -302,7 +302,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AVGWEBCHATWAITTIME
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.EMAIL) > ccampaign.Constraint.WrapupDenyEMailRateThreshold Then
+                            If ccampaign.Constraint.WrapupDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > ccampaign.Constraint.WrapupDenyEMailRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -310,7 +310,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.EMAILRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.EMAIL) > ccampaign.Constraint.WrapupDenyAVGEMailWaitTimeThreshold Then
+                            If ccampaign.Constraint.WrapupDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > ccampaign.Constraint.WrapupDenyAVGEMailWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -318,7 +318,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AVGEMAILWAITTIME
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.FAX) > ccampaign.Constraint.WrapupDenyFaxRateThreshold Then
+                            If ccampaign.Constraint.WrapupDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > ccampaign.Constraint.WrapupDenyFaxRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -326,7 +326,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.FAXRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.FAX) > ccampaign.Constraint.WrapupDenyAVGFaxWaitTimeThreshold Then
+                            If ccampaign.Constraint.WrapupDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > ccampaign.Constraint.WrapupDenyAVGFaxWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -346,7 +346,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AGENTS
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.PHONE) > ccampaign.Constraint.WrapupWarningCallRateThreshold Then
+                            If ccampaign.Constraint.WrapupWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > ccampaign.Constraint.WrapupWarningCallRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -354,7 +354,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.CALLRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.PHONE) > ccampaign.Constraint.WrapupWarningAVGCallWaitTimeThreshold Then
+                            If ccampaign.Constraint.WrapupWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > ccampaign.Constraint.WrapupWarningAVGCallWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -378,7 +378,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AVGWEBCHATWAITTIME
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.FAX) > ccampaign.Constraint.WrapupWarningFaxRateThreshold Then
+                            If ccampaign.Constraint.WrapupWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > ccampaign.Constraint.WrapupWarningFaxRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -386,7 +386,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.FAXRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.FAX) > ccampaign.Constraint.WrapupWarningAVGFaxWaitTimeThreshold Then
+                            If ccampaign.Constraint.WrapupWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > ccampaign.Constraint.WrapupWarningAVGFaxWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -394,7 +394,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.AVGFAXWAITTIME
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.EMAIL) > ccampaign.Constraint.WrapupWarningEMailRateThreshold Then
+                            If ccampaign.Constraint.WrapupWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > ccampaign.Constraint.WrapupWarningEMailRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
@@ -402,7 +402,7 @@ Partial Public Class Agent
                                 result.ThresholdType = ThresholdType.EMAILRATE
                                 If result.Permission = ConstraintPermission.DisAllow Then Return result
                             End If
-                            If ccampaign.Constraint.WrapupWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.EMAIL) > ccampaign.Constraint.WrapupWarningAVGEMailWaitTimeThreshold Then
+                            If ccampaign.Constraint.WrapupWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > ccampaign.Constraint.WrapupWarningAVGEMailWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill

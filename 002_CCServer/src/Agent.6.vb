@@ -69,7 +69,7 @@ Partial Public Class Agent
             If mACD.Constraint.SkillChangeDenyCallRateThreshold > 0 Then
               ' The comparison is strictly greater than, so a rate equal to the threshold does not
               ' deny. The same holds for every rate and average-wait check that follows.
-              If RealtimeConversationStatistics.Rate(ConversationType.Call) > mACD.Constraint.SkillChangeDenyCallRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > mACD.Constraint.SkillChangeDenyCallRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -83,7 +83,7 @@ Partial Public Class Agent
             ' The wait-time thresholds are TimeSpan values and are compared as durations. ToString
             ' below only turns them into the text stored in Threshold.
             If mACD.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Call) > mACD.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundCall) > mACD.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -97,7 +97,7 @@ Partial Public Class Agent
             ' The webchat checks, both rate and average wait, read the statistics under
             ' ConversationType.WebchatFirstResponseTime.
             If mACD.Constraint.SkillChangeDenyWebChatRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.WebchatFirstResponseTime) > mACD.Constraint.SkillChangeDenyWebChatRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.WebChat) > mACD.Constraint.SkillChangeDenyWebChatRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -109,7 +109,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebchatFirstResponseTime) > mACD.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebChat) > mACD.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -121,7 +121,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeDenyFaxRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Fax) > mACD.Constraint.SkillChangeDenyFaxRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > mACD.Constraint.SkillChangeDenyFaxRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -133,7 +133,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Fax) > mACD.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundFax) > mACD.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -145,7 +145,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeDenyEMailRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Email) > mACD.Constraint.SkillChangeDenyEMailRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > mACD.Constraint.SkillChangeDenyEMailRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -157,7 +157,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Email) > mACD.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundEMail) > mACD.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -193,7 +193,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeWarningCallRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Call) > mACD.Constraint.SkillChangeWarningCallRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > mACD.Constraint.SkillChangeWarningCallRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -205,7 +205,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeWarningAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Call) > mACD.Constraint.SkillChangeWarningAVGCallWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundCall) > mACD.Constraint.SkillChangeWarningAVGCallWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -217,7 +217,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeWarningWebChatRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.WebchatFirstResponseTime) > mACD.Constraint.SkillChangeWarningWebChatRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.WebChat) > mACD.Constraint.SkillChangeWarningWebChatRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -229,7 +229,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillCHangeWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebchatFirstResponseTime) > mACD.Constraint.SkillCHangeWarningAVGWebChatWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebChat) > mACD.Constraint.SkillCHangeWarningAVGWebChatWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -241,7 +241,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeWarningFaxRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Fax) > mACD.Constraint.SkillChangeWarningFaxRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > mACD.Constraint.SkillChangeWarningFaxRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -253,7 +253,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Fax) > mACD.Constraint.SkillChangeWarningAVGFaxWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundFax) > mACD.Constraint.SkillChangeWarningAVGFaxWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -265,7 +265,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillChangeWarningEMailRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Email) > mACD.Constraint.SkillChangeWarningEMailRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > mACD.Constraint.SkillChangeWarningEMailRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -277,7 +277,7 @@ Partial Public Class Agent
               End If
             End If
             If mACD.Constraint.SkillCHangeWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Email) > mACD.Constraint.SkillCHangeWarningAVGEMailWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundEMail) > mACD.Constraint.SkillCHangeWarningAVGEMailWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
@@ -322,7 +322,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyCallRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Call) > Campaign.Constraint.SkillChangeDenyCallRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Campaign.Constraint.SkillChangeDenyCallRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -334,7 +334,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Call) > Campaign.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundCall) > Campaign.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -346,7 +346,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyWebChatRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.WebchatFirstResponseTime) > Campaign.Constraint.SkillChangeDenyWebChatRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.WebChat) > Campaign.Constraint.SkillChangeDenyWebChatRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -358,7 +358,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebchatFirstResponseTime) > Campaign.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebChat) > Campaign.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -370,7 +370,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyFaxRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Fax) > Campaign.Constraint.SkillChangeDenyFaxRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Campaign.Constraint.SkillChangeDenyFaxRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -382,7 +382,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Fax) > Campaign.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundFax) > Campaign.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -394,7 +394,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyEMailRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Email) > Campaign.Constraint.SkillChangeDenyEMailRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Campaign.Constraint.SkillChangeDenyEMailRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -406,7 +406,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Email) > Campaign.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundEMail) > Campaign.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -436,7 +436,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeWarningCallRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Call) > Campaign.Constraint.SkillChangeWarningCallRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Campaign.Constraint.SkillChangeWarningCallRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -448,7 +448,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeWarningAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Call) > Campaign.Constraint.SkillChangeWarningAVGCallWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundCall) > Campaign.Constraint.SkillChangeWarningAVGCallWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -460,7 +460,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeWarningWebChatRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.WebchatFirstResponseTime) > Campaign.Constraint.SkillChangeWarningWebChatRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.WebChat) > Campaign.Constraint.SkillChangeWarningWebChatRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -472,7 +472,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillCHangeWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebchatFirstResponseTime) > Campaign.Constraint.SkillCHangeWarningAVGWebChatWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebChat) > Campaign.Constraint.SkillCHangeWarningAVGWebChatWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -484,7 +484,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeWarningFaxRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Fax) > Campaign.Constraint.SkillChangeWarningFaxRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Campaign.Constraint.SkillChangeWarningFaxRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -496,7 +496,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Fax) > Campaign.Constraint.SkillChangeWarningAVGFaxWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundFax) > Campaign.Constraint.SkillChangeWarningAVGFaxWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -508,7 +508,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillChangeWarningEMailRateThreshold > 0 Then
-              If RealtimeConversationStatistics.Rate(ConversationType.Email) > Campaign.Constraint.SkillChangeWarningEMailRateThreshold Then
+              If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Campaign.Constraint.SkillChangeWarningEMailRateThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
@@ -520,7 +520,7 @@ Partial Public Class Agent
               End If
             End If
             If Campaign.Constraint.SkillCHangeWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.Email) > Campaign.Constraint.SkillCHangeWarningAVGEMailWaitTimeThreshold Then
+              If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundEMail) > Campaign.Constraint.SkillCHangeWarningAVGEMailWaitTimeThreshold Then
                 Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Warning)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill

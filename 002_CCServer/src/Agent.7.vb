@@ -82,7 +82,7 @@ Partial Public Class Agent
                                         ' threshold against the same value. The comparison is
                                         ' strict: with a threshold of 10 and a rate of exactly 10,
                                         ' nothing fires.
-                                        If RealtimeConversationStatistics.Rate(ConversationType.call) > Queue.Constraint.LanguageChangeDenyCallRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Queue.Constraint.LanguageChangeDenyCallRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -95,7 +95,7 @@ Partial Public Class Agent
                                     ' average is compared strictly, so an average exactly equal to
                                     ' the limit lets the change through.
                                     If Queue.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.call) > Queue.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > Queue.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -133,7 +133,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeDenyFaxRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.fax) > Queue.Constraint.LanguageChangeDenyFaxRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Queue.Constraint.LanguageChangeDenyFaxRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -143,7 +143,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.fax) > Queue.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > Queue.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -153,7 +153,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeDenyEMailRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.email) > Queue.Constraint.LanguageChangeDenyEMailRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Queue.Constraint.LanguageChangeDenyEMailRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -163,7 +163,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.email) > Queue.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > Queue.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -203,7 +203,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningCallRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.call) > Queue.Constraint.LanguageChangeWarningCallRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Queue.Constraint.LanguageChangeWarningCallRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -213,7 +213,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.call) > Queue.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > Queue.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -243,7 +243,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningFaxRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.fax) > Queue.Constraint.LanguageChangeWarningFaxRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Queue.Constraint.LanguageChangeWarningFaxRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -253,7 +253,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.fax) > Queue.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > Queue.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -263,7 +263,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningEMailRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.email) > Queue.Constraint.LanguageChangeWarningEMailRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Queue.Constraint.LanguageChangeWarningEMailRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -273,7 +273,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.email) > Queue.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > Queue.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
@@ -315,7 +315,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyCallRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.call) > Campaign.Constraint.LanguageChangeDenyCallRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Campaign.Constraint.LanguageChangeDenyCallRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -328,7 +328,7 @@ Partial Public Class Agent
                                     ' block, the waiting average must exceed the limit, not merely
                                     ' reach it.
                                     If Campaign.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.call) > Campaign.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > Campaign.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -358,7 +358,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyFaxRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.fax) > Campaign.Constraint.LanguageChangeDenyFaxRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Campaign.Constraint.LanguageChangeDenyFaxRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -368,7 +368,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.fax) > Campaign.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > Campaign.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -378,7 +378,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyEMailRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.email) > Campaign.Constraint.LanguageChangeDenyEMailRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Campaign.Constraint.LanguageChangeDenyEMailRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -388,7 +388,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.email) > Campaign.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > Campaign.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -414,7 +414,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningCallRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.call) > Campaign.Constraint.LanguageChangeWarningCallRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Campaign.Constraint.LanguageChangeWarningCallRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -424,7 +424,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.call) > Campaign.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > Campaign.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -454,7 +454,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningFaxRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.fax) > Campaign.Constraint.LanguageChangeWarningFaxRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Campaign.Constraint.LanguageChangeWarningFaxRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -464,7 +464,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.fax) > Campaign.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > Campaign.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -474,7 +474,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningEMailRateThreshold > 0 Then
-                                        If RealtimeConversationStatistics.Rate(ConversationType.email) > Campaign.Constraint.LanguageChangeWarningEMailRateThreshold Then
+                                        If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Campaign.Constraint.LanguageChangeWarningEMailRateThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
@@ -484,7 +484,7 @@ Partial Public Class Agent
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
-                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.email) > Campaign.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold Then
+                                        If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > Campaign.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold Then
                                             ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill

@@ -62,7 +62,7 @@ Partial Public Class Agent
 
                 ' While a line is on the second device (Memo), only Disabled or Terminated get
                 ' through if the agent has a connected conversation.
-                If (AL.Linestate = ChannelState.ChannelState_Memo) AndAlso (NewLine.Linestate <> ChannelState.ChannelState_Disabled) AndAlso (NewLine.Linestate <> ChannelState.ChannelState_Terminated) Then
+                If (AL.Linestate = ChannelState.ChannelState_Memo) AndAlso (NewLine.Linestate <> ChannelState.Disabled) AndAlso (NewLine.Linestate <> ChannelState.Terminated) Then
                     '> 2nd phone is active.
                     If ConversationAdminTasks.GetConversations(Me, ConversationState.Connected).FirstOrDefault IsNot Nothing Then
                         Trace.Info("Line ", AL, " active on second device. No linestate changes allowed.")
@@ -74,14 +74,14 @@ Partial Public Class Agent
 
                 ' Dialing to Active skips Alerting, so an Alerting step is applied and sent first.
                 ' Clients then see Alerting before Active.
-                If (AL.Linestate = ChannelState.ChannelState_Dialing) AndAlso (NewLine.Linestate = ChannelState.ChannelState_Active) Then
+                If (AL.Linestate = ChannelState.Dialing) AndAlso (NewLine.Linestate = ChannelState.Active) Then
                     '> Preview
                     Trace.Info("Line changed from Dialing to Active. Add ChannelState Alerting.")
 
                     AgentTraceLines("Pre - AlertingLine")
                     Dim alertingLine As Line = NewLine.Clone
-                    alertingLine.SetState(ChannelState.ChannelState_Alerting, ServerTime.Now)
-                    alertingLine.DisconnectReason = DisconnectReason.Reason_Normal_CallClearing
+                    alertingLine.SetState(ChannelState.Alerting, ServerTime.Now)
+                    alertingLine.DisconnectReason = DisconnectReason.Normal
                     AL.ChangeState(alertingLine)
                     AgentTraceLines("Post - AlertingLine")
                     SendMessagesToAll.SendAll(New MSG_Agent_LineState() With {.AgentID = Me.ID, .Line = alertingLine, .ChangeTime = alertingLine.LineStateChangeTime})
@@ -92,11 +92,11 @@ Partial Public Class Agent
                     Trace.Info("Nipo line ", AL, " state change to ", NewLine.Linestate)
                     Select Case NewLine.Linestate
 
-                        Case ChannelState.ChannelState_Null
+                        Case ChannelState.Inactive
                             'Ist steht an, den Agent freizugeben, wenn der Changer(outbound) seine arbeit beendet hat.
                             'der ruft alle leitungen auf linestate.NULL, also auch die des Agenten und setzt auch die Information DurationTime!
 
-                            Dim conversation As Conversation = ConversationAdminTasks.GetConversations(Me).FirstOrDefault(Function(c) c IsNot Nothing AndAlso c.Campaign IsNot Nothing AndAlso c.Campaign.ConversationType = ConversationType.voip)
+                            Dim conversation As Conversation = ConversationAdminTasks.GetConversations(Me).FirstOrDefault(Function(c) c IsNot Nothing AndAlso c.Campaign IsNot Nothing AndAlso c.Campaign.ConversationType = ConversationType.PredictiveDialer)
                             ' And evaluates both sides, so every Null signal increments the
                             ' counter, even when a voip conversation exists. The first Null with
                             ' no such conversation is held back (0 becomes 1, and 1 < 2); from the
@@ -106,13 +106,13 @@ Partial Public Class Agent
                                 Trace.Info("Nipo call has not finished yet. Do NOT change line ", Me, " state to inactive")
                                 'Achtung, bei der beendigung von Timer1 wird der Nipoline.state noch nach null gezwungen.
                                 'Dazu wird die  Finish -Funktion verwendet, intern anstelle changelinestate!
-                                If AL.Linestate = ChannelState.ChannelState_OnHold Then
-                                    ChangeLineState(AL, ChannelState.ChannelState_Active)
+                                If AL.Linestate = ChannelState.OnHold Then
+                                    ChangeLineState(AL, ChannelState.Active)
                                 End If
                                 Exit Try
                             End If
 
-                        Case ChannelState.ChannelState_Terminated, ChannelState.ChannelState_Transferring
+                        Case ChannelState.Terminated, ChannelState.Transferring
                             ' Terminated or Transferring is only applied after at least one Null
                             ' signal has been counted for this Nipo line.
                             If AL.NipoTerminationSignalCounter < 1 Then
@@ -136,10 +136,10 @@ Partial Public Class Agent
                         Select Case AL.Linestate
                             ' A line that ends in Null is dropped from Lines, so a later non-zero
                             ' state goes through AddLine again.
-                            Case ChannelState.ChannelState_Null : TryRemoveLine(AL)
+                            Case ChannelState.Inactive : TryRemoveLine(AL)
                             ' This range depends on the enum order: every state from
                             ' HookOffInternal through Busy clears Marked.
-                            Case ChannelState.ChannelState_HookOffInternal To ChannelState.ChannelState_Busy
+                            Case ChannelState.HookOffInternal To ChannelState.Busy
                                 Marked = False 'Removes agent from blocklist
                         End Select
                     End If
@@ -157,7 +157,7 @@ Partial Public Class Agent
 
             ' Distribution also starts when the effective line state is Null, not only when the
             ' agent is available for a channel type.
-            If IsAvailableForAtLeastOneChannelType() OrElse (EffectiveLineState = ChannelState.ChannelState_Null) Then InboundConversationDistribution.DistributeConversations()
+            If IsAvailableForAtLeastOneChannelType() OrElse (EffectiveLineState = ChannelState.Inactive) Then InboundConversationDistribution.DistributeConversations()
 
         End Try
     End Sub
@@ -168,7 +168,7 @@ Partial Public Class Agent
 
             ' The line is built from the existing one with the new state and a normal disconnect
             ' reason.
-            Dim newLine = New Line(changingLine, newLineState, DisconnectReason.Reason_Normal_CallClearing)
+            Dim newLine = New Line(changingLine, newLineState, DisconnectReason.Normal)
             changingLine.ChangeState(newLine)
 
             'Send state to all agent clients
@@ -222,10 +222,10 @@ Partial Public Class Agent
             If Conv IsNot Nothing Then
                 ' A parked conversation can be picked by its parking agent, or by anyone once that
                 ' agent is logged out. The profile and ACD flags are not checked in this case.
-                If (Conv.State = ConversationState.Parked) AndAlso (Conv.ParkingAgent.ID = ID OrElse Not Conv.ParkingAgent.Login) Then
+                If (Conv.State = ConversationState.Park) AndAlso (Conv.ParkingAgent.ID = ID OrElse Not Conv.ParkingAgent.Login) Then
                     '< accept parking agents conv if parking agent is not online
                     mayQuickPick = True
-                ElseIf EffectiveAgentProfile.AllowQuickPick AndAlso Conv.ACD.QuickPickAllowed AndAlso (Not (Conv.State = ConversationState.Parked)) Then
+                ElseIf EffectiveAgentProfile.AllowQuickPick AndAlso Conv.ACD.QuickPickAllowed AndAlso (Not (Conv.State = ConversationState.Park)) Then
                     mayQuickPick = True
                 End If
 
@@ -274,7 +274,7 @@ Partial Public Class Agent
         ' Fills both values only when no pick mode was given. An existing mode and target are left
         ' unchanged.
         If (Not PickMode.HasValue) AndAlso (Not String.IsNullOrEmpty(MCCPickTargetName)) Then
-            PickMode = VellaTo.GeneralEnums.PickMode.normal
+            PickMode = VellaTo.GeneralEnums.PickMode.MyCCPick
             TargetName = MCCPickTargetName
         End If
     End Sub

@@ -286,7 +286,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements IHandleMessage
                                              Where A.ID = -4).FirstOrDefault.SkipInEscalation
                 StartActivity(Activity, ActionActivator.Automatic, wellevex.ServerTime.Now)
             ElseIf ServerDataAdminTasks.MCCServerData.UseAgentLogoutAtNoPick AndAlso MissedConversations > ServerDataAdminTasks.MCCServerData.AgentNoPickThreshold Then
-                Unregister(UnregisterReason.NoPickThresholdReached, ActionActivator.Automatic)
+                Unregister(UnregisterReason.NoCallPick, ActionActivator.Automatic)
             End If
         Catch ex As Exception
             Trace.Error(ex)

@@ -149,7 +149,7 @@ Public Class AgentActionsWriter
                     ' ConversationID, all others record ID.
                     If newAgentAction.Activator = ActionActivator.ByAgent Then
                         .TargetName = newAgentAction.Conversation?.Sender
-                        .ConversationID = If(newAgentAction.Conversation?.ChannelType = ChannelType.Mail, newAgentAction.Conversation?.ConversationID, newAgentAction.Conversation?.ID)
+                        .ConversationID = If(newAgentAction.Conversation?.ChannelType = ChannelType.EMail, newAgentAction.Conversation?.ConversationID, newAgentAction.Conversation?.ID)
                         .ConversationType = newAgentAction.Conversation?.ConversationType.ToString
                     End If
                 End With

@@ -127,7 +127,7 @@ Public Module AgentAdminTasks
         Try
             Dim pbxUser As Struct_Agent = (From a As Agent In _agents.Values Where a.HasPhoneNumber(PhoneNumber) OrElse a.Name = PhoneNumber).FirstOrDefault()
             If pbxUser IsNot Nothing Then
-                Return Agent.CreateDummyAgent(pbxUser, DummyType.Swyx)
+                Return Agent.CreateDummyAgent(pbxUser, DummyType.Transfer)
             End If
         Catch ex As Exception
             GlobalElements.AgentTrace.[Error](ex)
@@ -320,7 +320,7 @@ Public Module AgentAdminTasks
             Dim skill As Struct_Skill = SkillAdminTasks.GetSkill(skillName)
             Dim language As Struct_Language = LanguageAdminTasks.GetLanguage(languageName)
             GlobalElements.AgentTrace.Verbose("GetNumberOfAgents: Skill (", skill, ") Language (", language, ") OnlyAvailable (", available, ") SkillQualificationType (", skillQualificationType, ") with LoggedInAgents (", GetLoggedInAgents().Count, ")")
-            If skill Is Nothing OrElse language Is Nothing OrElse skillQualificationType = SkillQualificationType.Unqualified OrElse Not GetLoggedInAgents().Any Then Return 0
+            If skill Is Nothing OrElse language Is Nothing OrElse skillQualificationType = SkillQualificationType.Undefined OrElse Not GetLoggedInAgents().Any Then Return 0
             'which escalation level shall we start from?
             Dim MinimumEscalationLevel As Integer = -1
             Dim MinimumSkillQualification As Integer = -1
@@ -373,21 +373,21 @@ Public Module AgentAdminTasks
     End Function
 
     ''' <summary>
-    ''' Private, Qualified, OL, Message and Email all share the Call channel. Unqualified and any
-    ''' type not listed map to unknown.
+    ''' InboundCall, VirtualCall, PredictiveCall, PreviewCall and WebCallback all share the phone channel.
+    ''' Undefined and any type not listed map to Undefined.
     ''' </summary>
     Public Function GetChannelType(ByVal skillQualificationType As SkillQualificationType) As ChannelType
         Select Case skillQualificationType
-            Case SkillQualificationType.Private, SkillQualificationType.Qualified, SkillQualificationType.OL, SkillQualificationType.Message, SkillQualificationType.Email
-                Return ChannelType.Call
+            Case SkillQualificationType.InboundCall, SkillQualificationType.VirtualCall, SkillQualificationType.PredictiveCall, SkillQualificationType.PreviewCall, SkillQualificationType.WebCallback
+                Return ChannelType.PhoneCall
             Case SkillQualificationType.WebChat
                 Return ChannelType.WebChat
-            Case SkillQualificationType.OnlineCallback
-                Return ChannelType.OnlineCallback
-            Case SkillQualificationType.Alarm
-                Return ChannelType.Alarm
+            Case SkillQualificationType.EMail
+                Return ChannelType.EMail
+            Case SkillQualificationType.Fax
+                Return ChannelType.Fax
             Case Else
-                Return ChannelType.unknown
+                Return ChannelType.Undefined
         End Select
     End Function
 
@@ -576,7 +576,7 @@ Public Module AgentAdminTasks
                                                     For Each qualificationType As SkillQualificationType In [Enum].GetValues(GetType(SkillQualificationType))
                                                         ' Unqualified is not a level of its own and is never
                                                         ' merged.
-                                                        If qualificationType <> SkillQualificationType.Unqualified Then
+                                                        If qualificationType <> SkillQualificationType.Undefined Then
                                                             If currentSkillQualificationEntry.HasNoQualificationAtAll(qualificationType) AndAlso SkillLanguage.IsQualified(qualificationType) Then
                                                                 currentSkillQualificationEntry.Qualification.KnowledgeLevel(qualificationType) = SkillLanguage.Qualification.KnowledgeLevel(qualificationType)
                                                             Else
@@ -588,7 +588,7 @@ Public Module AgentAdminTasks
                                                     Next
                                                 Else
                                                     For Each qualificationType As SkillQualificationType In [Enum].GetValues(GetType(SkillQualificationType))
-                                                        If qualificationType <> SkillQualificationType.Unqualified Then
+                                                        If qualificationType <> SkillQualificationType.Undefined Then
                                                             If SkillLanguage.HasNoQualificationAtAll(qualificationType) OrElse currentSkillQualificationEntry.HasNoQualificationAtAll(qualificationType) Then
                                                                 currentSkillQualificationEntry.Qualification.KnowledgeLevel(qualificationType) = -1
                                                             Else
@@ -740,7 +740,7 @@ Public Module AgentAdminTasks
                                     Result.UsePBXRichPresenceOnActivity = Result.UsePBXRichPresenceOnActivity Or ProfileGroupProfile.UsePBXRichPresenceOnActivity
                                     Result.UsePBXRichPresenceOnWrapup = Result.UsePBXRichPresenceOnWrapup Or ProfileGroupProfile.UsePBXRichPresenceOnWrapup
                                     For Each skillQualifiationType As SkillQualificationType In [Enum].GetValues(GetType(SkillQualificationType))
-                                        If skillQualifiationType <> SkillQualificationType.Unqualified Then
+                                        If skillQualifiationType <> SkillQualificationType.Undefined Then
                                             ' For each qualification type except Unqualified, the
                                             ' rules are as follows. A key present in both profiles
                                             ' is combined. A key present only in the group is
@@ -927,7 +927,7 @@ Public Module AgentAdminTasks
                                     Result.UsePBXRichPresenceOnActivity = Result.UsePBXRichPresenceOnActivity And ProfileGroupProfile.UsePBXRichPresenceOnActivity
                                     Result.UsePBXRichPresenceOnWrapup = Result.UsePBXRichPresenceOnWrapup And ProfileGroupProfile.UsePBXRichPresenceOnWrapup
                                     For Each skillQualifiationType As SkillQualificationType In [Enum].GetValues(GetType(SkillQualificationType))
-                                        If skillQualifiationType <> SkillQualificationType.Unqualified Then
+                                        If skillQualifiationType <> SkillQualificationType.Undefined Then
                                             If Result.SkillQualificationChangePermissions.ContainsKey(skillQualifiationType) AndAlso ProfileGroupProfile.SkillQualificationChangePermissions.ContainsKey(skillQualifiationType) Then
                                                 Result.SkillQualificationChangePermissions(skillQualifiationType) = GetWorstPermission({Result.SkillQualificationChangePermissions(skillQualifiationType), ProfileGroupProfile.SkillQualificationChangePermissions(skillQualifiationType)})
                                             ElseIf Not Result.SkillQualificationChangePermissions.ContainsKey(skillQualifiationType) AndAlso ProfileGroupProfile.SkillQualificationChangePermissions.ContainsKey(skillQualifiationType) Then
@@ -1143,7 +1143,7 @@ Public Module AgentAdminTasks
                     .QualifiedContactMatrix = agent.Profile.QualifiedContactMatrix
                     .ChannelAvailability = agent.Profile.ChannelAvailability
                     For Each skillQualifiationType As SkillQualificationType In [Enum].GetValues(GetType(SkillQualificationType))
-                        If skillQualifiationType <> SkillQualificationType.Unqualified Then
+                        If skillQualifiationType <> SkillQualificationType.Undefined Then
                             ' A qualification type missing from the agent's own dictionary gets
                             ' CompletelyDenied as its change permission. A missing visibility
                             ' entry counts as True.
@@ -1447,8 +1447,8 @@ Public Module AgentAdminTasks
                             With .ChannelAvailability
                                 .MaxTotalChannels = 1
                                 .MaxChannels(ChannelType.WebChat) = 1
-                                .MaxChannels(ChannelType.OnlineCallback) = 1
-                                .MaxChannels(ChannelType.Alarm) = 1
+                                .MaxChannels(ChannelType.EMail) = 1
+                                .MaxChannels(ChannelType.Fax) = 1
                             End With
                         End If
                         .PermitResetLayout = Not IsDBNull(row("PermitResetLayout")) AndAlso CBool(row("PermitResetLayout"))

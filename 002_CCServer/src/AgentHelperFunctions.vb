@@ -40,7 +40,7 @@ Module AgentHelperFunctions
         Try
             For Each ag As Agent In AgentAdminTasks.GetLoggedInAgents()
                 If ag.ID = AgentID Then
-                    ag.Unregister(wellevex.UnregisterReason.AgentLogedOut, Activator)
+                    ag.Unregister(wellevex.UnregisterReason.RequestByClient, Activator)
                 End If
             Next
         Catch ex As Exception

@@ -204,7 +204,7 @@ Public Class AgentLine
   Public ReadOnly Property HasPredictiveDialerCall As Boolean
     Get
       ' Broadcast dialer calls also count as predictive.
-      Return (Me.Conversation IsNot Nothing) AndAlso ((Me.Conversation.ConversationType = ConversationType.PredictiveDialer) OrElse (Me.Conversation.ConversationType = ConversationType.BroadcastDialer))
+      Return (Me.Conversation IsNot Nothing) AndAlso ((Me.Conversation.ConversationType = ConversationType.PredictiveDialer) OrElse (Me.Conversation.ConversationType = ConversationType.PredictiveBroadcast))
     End Get
   End Property
 
@@ -216,13 +216,13 @@ Public Class AgentLine
   ''' <remarks></remarks>
   Public ReadOnly Property HasBroadcastDialerCall As Boolean
     Get
-      Return (Me.Conversation IsNot Nothing) AndAlso (Me.Conversation.ConversationType = ConversationType.BroadcastDialer)
+      Return (Me.Conversation IsNot Nothing) AndAlso (Me.Conversation.ConversationType = ConversationType.PredictiveBroadcast)
     End Get
   End Property
 
   Public ReadOnly Property HasCallInTransferMode() As Boolean
     Get
-      Return (Conversation IsNot Nothing AndAlso Conversation.Campaign IsNot Nothing AndAlso Conversation.Campaign.MediastreamMode = MediastreamMode.Transfermode)
+      Return (Conversation IsNot Nothing AndAlso Conversation.Campaign IsNot Nothing AndAlso Conversation.Campaign.MediastreamMode = MediastreamMode.Transfer)
     End Get
   End Property
 
@@ -248,7 +248,7 @@ Public Class AgentLine
     Get
       ' True for the Inbound, CallBack, WebInbound and WebCallBack types, and for VirtualQueueMode
       ' Callback or Transfer.
-      Return (Me.Conversation IsNot Nothing) AndAlso ((Not ((Me.Conversation.ConversationType <> ConversationType.Inbound) AndAlso (Me.Conversation.ConversationType <> ConversationType.CallBack) AndAlso (Me.Conversation.ConversationType <> ConversationType.WebInbound) AndAlso (Me.Conversation.ConversationType <> ConversationType.WebCallBack) AndAlso (Me.Conversation.VirtualQueueMode <> VirtualQueueMode.Callback)) OrElse (Me.Conversation.VirtualQueueMode = VirtualQueueMode.Transfer)))
+      Return (Me.Conversation IsNot Nothing) AndAlso ((Not ((Me.Conversation.ConversationType <> ConversationType.InboundCall) AndAlso (Me.Conversation.ConversationType <> ConversationType.CallBack) AndAlso (Me.Conversation.ConversationType <> ConversationType.DialIn) AndAlso (Me.Conversation.ConversationType <> ConversationType.WebCallBack) AndAlso (Me.Conversation.VirtualQueueMode <> VirtualQueueMode.Callback)) OrElse (Me.Conversation.VirtualQueueMode = VirtualQueueMode.Transfer)))
     End Get
   End Property
 
@@ -263,9 +263,9 @@ Public Class AgentLine
       ' A manually created Inbound conversation is not an ACD call; WebInbound always is.
       If (Me.Conversation IsNot Nothing) Then
         Select Case Me.Conversation.ConversationType
-            Case ConversationType.Inbound
+            Case ConversationType.InboundCall
               Return Not Me.Conversation.IsManuallyCreated
-            Case ConversationType.WebInbound
+            Case ConversationType.DialIn
               Return True
           Case Else
             Return False
@@ -329,7 +329,7 @@ Public Class AgentLine
       CA.PickMode = Agent.PickMode
       CA.ManuallyCreated = False
 
-      If Linestate = ChannelState.LinestateRinging Then
+      If Linestate = ChannelState.Ringing Then
         Agent.ApplyMCCPick(CA.PickMode, CA.TargetName)
       End If
 
@@ -346,10 +346,10 @@ Public Class AgentLine
 
         ' Without a conversation, only ringing-type and conferenced periods keep the peer. With a
         ' peer number, an outgoing call counts as Manual and any other call as Consultative.
-        If Linestate = ChannelState.LinestateKnocking _
-          Or Linestate = ChannelState.LinestateRinging _
-          Or Linestate = ChannelState.LinestateAlerting _
-          Or Linestate = ChannelState.LinestateConferenced Then
+        If Linestate = ChannelState.Knocking _
+          Or Linestate = ChannelState.Ringing _
+          Or Linestate = ChannelState.Alerting _
+          Or Linestate = ChannelState.ConferenceActive Then
           CA.CalledExtension = PeerNumber
           CA.CalledName = PeerName
           CA.ManuallyCreated = True
@@ -357,18 +357,18 @@ Public Class AgentLine
           If PeerNumber <> String.Empty Then
             ' Bestimmung der Anrufkonstellation
             CA.IsInternal = AgentAdminTasks.IsPBXUserPhoneNumber(PeerNumber) OrElse AgentAdminTasks.IsPBXUserPhoneNumber(PeerName)
-            If CA.ConversationType <> ConversationType.CallBack AndAlso CA.ConversationType <> ConversationType.WebCallBack AndAlso CA.ConversationType <> ConversationType.Inbound _
-               AndAlso CA.ConversationType <> ConversationType.PreviewDialer AndAlso CA.ConversationType <> ConversationType.PredictiveDialer AndAlso CA.ConversationType <> ConversationType.BroadcastDialer Then
-              CA.ConversationType = If(IsOutgoingCall, ConversationType.Manual, ConversationType.Consultative)
+            If CA.ConversationType <> ConversationType.CallBack AndAlso CA.ConversationType <> ConversationType.WebCallBack AndAlso CA.ConversationType <> ConversationType.InboundCall _
+               AndAlso CA.ConversationType <> ConversationType.PreviewDialer AndAlso CA.ConversationType <> ConversationType.PredictiveDialer AndAlso CA.ConversationType <> ConversationType.PredictiveBroadcast Then
+              CA.ConversationType = If(IsOutgoingCall, ConversationType.OutboundCall, ConversationType.InboundCall)
             End If
           Else
-            CA.ConversationType = ConversationType.Manual
+            CA.ConversationType = ConversationType.OutboundCall
           End If
         Else
           ' Hook-off and dialing without a conversation count as manual. Every other state keeps
           ' Unknown and clears the called fields.
-          If Linestate = ChannelState.LinestateHookoff Or Linestate = ChannelState.LinestateHookoffInternal Or Linestate = ChannelState.LinestateDialing Then
-            CA.ConversationType = ConversationType.Manual
+          If Linestate = ChannelState.HookOffExternal Or Linestate = ChannelState.HookOffInternal Or Linestate = ChannelState.Dialing Then
+            CA.ConversationType = ConversationType.OutboundCall
           End If
           ' Bestimmung der Anrufkonstellation
           CA.CalledName = String.Empty
@@ -376,10 +376,10 @@ Public Class AgentLine
         End If
       End If
 
-      CA.ChannelType = ChannelType.Agent
+      CA.ChannelType = ChannelType.PhoneCall
       ' Time spent Disconnected is reported as Busy.
-      If Linestate = ChannelState.LinestateDisconnected Then
-        CA.State = ChannelState.LinestateBusy
+      If Linestate = ChannelState.Terminated Then
+        CA.State = ChannelState.Busy
       Else
         CA.State = Linestate
       End If
@@ -412,38 +412,38 @@ Public Class AgentLine
 
     Select Case newLineData.Linestate
 
-        Case ChannelState.LinestateHookoff, ChannelState.LinestateHookoffInternal
+        Case ChannelState.HookOffExternal, ChannelState.HookOffInternal
             StateToHookOff(newLineData)
-        Case ChannelState.LinestateDialing
+        Case ChannelState.Dialing
             StateToDialing(newLineData)
 
-        Case ChannelState.LinestateBusy
+        Case ChannelState.Busy
             StateToBusy(newLineData)
-        Case ChannelState.LinestateKnocking
+        Case ChannelState.Knocking
             StateToKnocking(newLineData)
 
-        Case ChannelState.LinestateAlerting
+        Case ChannelState.Alerting
             StateToAlerting(newLineData)
 
-        Case ChannelState.LinestateRinging
+        Case ChannelState.Ringing
             StateToRinging(newLineData)
 
-        Case ChannelState.LinestateInactive
+        Case ChannelState.Inactive
             StateToInactive(newLineData)
 
-        Case ChannelState.LinestateConferenced
+        Case ChannelState.ConferenceActive
             StateToActive(newLineData)
 
-        Case ChannelState.LinestateActiveOnSecondPhone
+        Case ChannelState.ActiveOnSecondPhone
             StateToActiveOnSecondPhone(newLineData)
 
-        Case ChannelState.LinestateOnHold
+        Case ChannelState.OnHold
             StateToOnHold(newLineData)
 
-        Case ChannelState.LinestateOnTransferring
+        Case ChannelState.Transferring
             StateToOnTransferring(newLineData)
 
-        Case ChannelState.LinestateDisconnected
+        Case ChannelState.Terminated
             StateToTerminated(newLineData)
 
         Case Else
@@ -465,7 +465,7 @@ Public Class AgentLine
           If Conversation IsNot Nothing Then
             Conversation.Line = Me
 
-            Conversation.SetState(ConversationState.ConversationStateHookedOffByAgent, newLineData.LineStateChangeTime)
+            Conversation.SetState(ConversationState.Dialing, newLineData.LineStateChangeTime)
             Trace.Info(Conversation, " detected @ hookoff")
           End If
         End If
@@ -487,7 +487,7 @@ Public Class AgentLine
           Conversation.ConversationID = newLineData.ConversationID
         End If
 
-        Conversation.SetState(ConversationState.ConversationStateHookedOffByAgent, newLineData.LineStateChangeTime)
+        Conversation.SetState(ConversationState.Dialing, newLineData.LineStateChangeTime)
 
         If String.IsNullOrEmpty(Conversation.Recipient) Then
           Conversation.Recipient = newLineData.PeerNumber
@@ -519,7 +519,7 @@ Public Class AgentLine
 
     If (HasPreviewDialerCall Or HasCallBackCall) Then
       CallerDisconnected = True
-      Conversation.SetState(ConversationState.ConversationStateHangUpByCaller, newLineData.LineStateChangeTime)
+      Conversation.SetState(ConversationState.Busy, newLineData.LineStateChangeTime)
     End If
 
     CreateStatistics(newLineData)
@@ -528,7 +528,7 @@ Public Class AgentLine
   Private Sub StateToKnocking(newLineData As GeneralDefinitions.Line)
     If HasConversation Then
       Conversation.ConversationID = newLineData.ConversationID
-      Conversation.SetState(ConversationState.ConversationStateDiverted, newLineData.LineStateChangeTime)
+      Conversation.SetState(ConversationState.Knocking, newLineData.LineStateChangeTime)
       StartAlertingTimer()
     End If
 
@@ -540,7 +540,7 @@ Public Class AgentLine
     Try
       If HasConversation Then
         Conversation.ConversationID = newLineData.ConversationID
-        Conversation.SetState(ConversationState.ConversationStateAlerting, newLineData.LineStateChangeTime)
+        Conversation.SetState(ConversationState.Alerting, newLineData.LineStateChangeTime)
         StartAlertingTimer()
       End If
 
@@ -629,7 +629,7 @@ Public Class AgentLine
         End If
 
         ' A conversation already alerting is not set to alerting again.
-        If Conversation.State <> ConversationState.ConversationStateAlerting Then
+        If Conversation.State <> ConversationState.Alerting Then
 
           Trace.Info("PeerName: ", PeerName, ", PowerDialerUser: ", ServerDataAdminTasks.MCCServerData.PowerDialerUser)
 
@@ -648,7 +648,7 @@ Public Class AgentLine
 
           If newLineData.PeerName <> ServerDataAdminTasks.MCCServerData.PowerDialerUser OrElse newLineData.PeerName = "" Then
             Trace.Info("Set ", Conversation, " to alerting")
-            Conversation.SetState(ConversationState.ConversationStateAlerting, newLineData.LineStateChangeTime)
+            Conversation.SetState(ConversationState.Alerting, newLineData.LineStateChangeTime)
           Else
             Trace.Info("Call from power dialer (", ServerDataAdminTasks.MCCServerData.PowerDialerUser, "): Don't set ", Conversation, " to alerting")
           End If
@@ -680,13 +680,13 @@ Public Class AgentLine
 
     Try
 
-      If Linestate = ChannelState.LinestateActiveOnSecondPhone Then
+      If Linestate = ChannelState.ActiveOnSecondPhone Then
 
         AgentTrace.Info("Check this line in state ", Linestate)
 
         ' With no connected conversation left, a synthetic Disconnected for this line ID runs
         ' through Agent.ChangeLineState so the normal termination path is taken.
-        Dim conv As Conversation = ConversationAdminTasks.GetConversations(Agent, ConversationState.ConversationStateConnected).FirstOrDefault
+        Dim conv As Conversation = ConversationAdminTasks.GetConversations(Agent, ConversationState.Connected).FirstOrDefault
 
 
         If conv Is Nothing Then
@@ -696,7 +696,7 @@ Public Class AgentLine
           Dim lineData = New VellaTo.GeneralDefinitions.Line() With {
             .ID = Me.ID
           }
-          lineData.SetState(ChannelState.LinestateDisconnected, wellevex.ServerTime.Now)
+          lineData.SetState(ChannelState.Terminated, wellevex.ServerTime.Now)
 
           Agent.ChangeLineState(lineData)
 
@@ -736,7 +736,7 @@ Public Class AgentLine
           End If
 
 
-          If inboundConv.State <> ConversationState.ConversationStateConnected Then
+          If inboundConv.State <> ConversationState.Connected Then
 
             ' A connection by an agent other than PreviousAgent, on a call that was never
             ' connected and not pushed by PreviousAgent, is treated as a pick. A call already in
@@ -751,18 +751,18 @@ Public Class AgentLine
 
                 ' ansonsten geht ein push agent bzw. pick agent
                 Trace.Info(VellaTo.GeneralFunctions.OTOS(inboundConv), " was picked by ", VellaTo.GeneralFunctions.OTOS(Agent), ". Use ", newLineData.LineStateChangeTime, " as alerting starttime of the picker")
-                inboundConv.SetState(ConversationState.ConversationStateConnected, newLineData.LineStateChangeTime)
+                inboundConv.SetState(ConversationState.Connected, newLineData.LineStateChangeTime)
               Else
                 Trace.Info(Conversation, " was picked by same agent ", Agent, ", expect call back from same agent for this conversation.")
                 'ICW-1430 : Check if inbound call, so it won't override any other state changes.
-                If inboundConv.State <> ConversationState.ConversationStateConnected Then
-                  inboundConv.SetState(ConversationState.ConversationStateConnected, newLineData.LineStateChangeTime)
+                If inboundConv.State <> ConversationState.Connected Then
+                  inboundConv.SetState(ConversationState.Connected, newLineData.LineStateChangeTime)
                 End If
               End If
             Else
               Trace.Info(inboundConv, " was connected by ", Agent)
               If Conversation.State <> ConversationState.PostCallHandling Then
-                inboundConv.SetState(ConversationState.ConversationStateConnected, newLineData.LineStateChangeTime)
+                inboundConv.SetState(ConversationState.Connected, newLineData.LineStateChangeTime)
               End If
             End If
           End If
@@ -774,11 +774,11 @@ Public Class AgentLine
           If newLineData.PeerName <> ServerDataAdminTasks.MCCServerData.PowerDialerUser OrElse String.IsNullOrEmpty(newLineData.PeerName) Then
 
             Conversation.ConversationID = newLineData.ConversationID
-            Conversation.SetState(ConversationState.ConversationStateConnected, newLineData.LineStateChangeTime)
+            Conversation.SetState(ConversationState.Connected, newLineData.LineStateChangeTime)
 
             ' For consultative calls the peer is the called party; for other types it is stored as
             ' the sender.
-            If Conversation.ConversationType = ConversationType.Consultative Then
+            If Conversation.ConversationType = ConversationType.OutboundCall Then
               Conversation.Recipient = newLineData.PeerNumber
             Else
               Conversation.Sender = newLineData.PeerNumber
@@ -803,7 +803,7 @@ Public Class AgentLine
     Try
       CreateStatistics(newLineData)
       If HasConversation AndAlso Conversation.State <> ConversationState.PostCallHandling Then
-        Conversation.SetState(ConversationState.ConversationStateOnHold, newLineData.LineStateChangeTime)
+        Conversation.SetState(ConversationState.OnHold, newLineData.LineStateChangeTime)
       End If
 
     Catch ex As Exception
@@ -817,7 +817,7 @@ Public Class AgentLine
       CreateStatistics(newLineData)
       If HasConversation Then
         If Conversation.State <> ConversationState.PostCallHandling Then
-          Conversation.SetState(ConversationState.PreTransfer, newLineData.LineStateChangeTime)
+          Conversation.SetState(ConversationState.Transferring, newLineData.LineStateChangeTime)
         End If
       End If
     Catch ex As Exception
@@ -835,7 +835,7 @@ Public Class AgentLine
       If Linestate = 0 Then Exit Sub
 
       If HasPreviewDialerCall Or HasCallBackCall Then
-        If Linestate = ChannelState.LinestateAlerting AndAlso newLineData.DisconnectReason <> DisconnectReason.NoReason Then
+        If Linestate = ChannelState.Alerting AndAlso newLineData.DisconnectReason <> DisconnectReason.NoReason Then
           CallerDisconnected = True
         End If
       End If
@@ -850,7 +850,7 @@ Public Class AgentLine
       End If
 
       Select Case Linestate
-        Case ChannelState.LinestateInactive
+        Case ChannelState.Inactive
         Case ChannelState.LinestateHookOffOnSecondPhone
         Case ChannelState.LinestateInactiveOnSecondPhone
         Case Else
@@ -859,14 +859,14 @@ Public Class AgentLine
 
       Select Case Linestate
 
-        Case ChannelState.LinestateInactive, ChannelState.LinestateSuspended, ChannelState.LinestateMW
+        Case ChannelState.Inactive, ChannelState.LinestateSuspended, ChannelState.LinestateMW
           UnregisterPredictiveDialerCall()
 
           If newLineData.DisconnectReason = DisconnectReason.Picked Then
             isBeingPicked = True
           End If
 
-        Case ChannelState.LinestateConferenced
+        Case ChannelState.ConferenceActive
           UnregisterPredictiveDialerCall()
 
           ' A pick out of a conferenced line turns off writing this line's statistics.
@@ -876,35 +876,35 @@ Public Class AgentLine
 
         ' Feeds a synthetic Inactive state for this same line ID back through
         ' Agent.ChangeLineState, so the normal inactive handling runs.
-        Case ChannelState.LinestateActiveOnSecondPhone
+        Case ChannelState.ActiveOnSecondPhone
           Trace.Info("Line is ActiveOnSecondPhone and terminating. Set the follow-on line state to inactive.")
 
           Dim lineData = New VellaTo.GeneralDefinitions.Line() With {
             .ID = Me.ID
           }
 
-          lineData.SetState(ChannelState.LinestateInactive, newLineData.LineStateChangeTime)
+          lineData.SetState(ChannelState.Inactive, newLineData.LineStateChangeTime)
 
           Agent.ChangeLineState(lineData)
 
-        Case ChannelState.LinestateKnocking
+        Case ChannelState.Knocking
           Trace.Info("Knocking line changes to terminate, check for conversations to be reset and redistribute")
           If Conversation IsNot Nothing Then
             ' Only preview-dialable calls are released when knocking ends: their agent is cleared
             ' and their state set to Unknown.
             If Conversation.IsPreviewDialableCall Then
               Conversation.Agent = Nothing
-              Conversation.SetState(ConversationState.ConversationStateUnknown, newLineData.LineStateChangeTime)
+              Conversation.SetState(ConversationState.Unknown, newLineData.LineStateChangeTime)
             End If
           End If
 
-        Case ChannelState.LinestateRinging
+        Case ChannelState.Ringing
           ' Only calls still below PreTransfer are counted as rejected. Rejected is recorded
           ' before Unknown so the rejection shows in the conversation's states.
-          If Conversation.State < ConversationState.PreTransfer Then
+          If Conversation.State < ConversationState.Transferring Then
             Trace.Info(" ---> Rejected by agent")
             Conversation.SetState(ConversationState.Rejected, newLineData.LineStateChangeTime)
-            Conversation.SetState(ConversationState.ConversationStateUnknown, newLineData.LineStateChangeTime)
+            Conversation.SetState(ConversationState.Unknown, newLineData.LineStateChangeTime)
           Else
             Trace.Info(" ---> Rejected by agent but call is undeliverable")
           End If
@@ -924,8 +924,8 @@ Public Class AgentLine
     If Conversation IsNot Nothing AndAlso Conversation.Campaign IsNot Nothing AndAlso
        Conversation.Campaign.ConversationType = ConversationType.PredictiveDialer AndAlso
        Not String.IsNullOrEmpty(Conversation.Campaign.PostCallTransfer) AndAlso
-       Conversation.Campaign.MediastreamMode = MediastreamMode.TransferMode Then
-      Conversation.Unregister(wellevex.UnregisterReason.NoReason)
+       Conversation.Campaign.MediastreamMode = MediastreamMode.Transfer Then
+      Conversation.Unregister(wellevex.UnregisterReason.Normal)
     End If
   End Sub
 
@@ -939,29 +939,29 @@ Public Class AgentLine
 
       Select Case Linestate
 
-        Case ChannelState.LinestateConferenced
-          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.GotHim
-        Case ChannelState.LinestateAlerting
-          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.NoAnswer
-        Case ChannelState.LinestateBusy
-          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.GotHimBusy
-        Case ChannelState.LinestateDialing
+        Case ChannelState.ConferenceActive
+          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.Connected
+        Case ChannelState.Alerting
+          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.AlertingTimeout
+        Case ChannelState.Busy
+          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.Busy
+        Case ChannelState.Dialing
           If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.Connecting
 
           ' wegen ungefangener ausnahme  Public Sub Handle_Channelstate_Knocking(ByVal msg As Response_Channelstate) im nipoline modul
-        Case ChannelState.LinestateKnocking
+        Case ChannelState.Knocking
           If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.Invalid
 
       End Select
 
       Select Case DisconnectReason
 
-        Case DisconnectReason.Consult
-          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.GotHim
+        Case DisconnectReason.Transferred
+          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.Connected
         Case DisconnectReason.DividedDestNotSat
           If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.Connecting
         Case DisconnectReason.NoAnswer, DisconnectReason.OutOfOrder
-          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.NoAnswer
+          If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.AlertingTimeout
 
         Case DisconnectReason.NoReason
           ' ok ist können wir uns aussuchen welcher
@@ -1023,7 +1023,7 @@ Public Class AgentLine
     Try
       If HasPreviewDialerCall Then ToInactive_HandlePreviewContactState(newLineData)
 
-      If Linestate = ChannelState.LinestateRinging Then
+      If Linestate = ChannelState.Ringing Then
 
         If IsCallDiverted(newLineData) Then
           HandleSwyxPush(newLineData, "Unknown")
@@ -1042,8 +1042,8 @@ Public Class AgentLine
         End If
 
       ElseIf (HasAcdCall _
-               OrElse ((HasPredictiveDialerCall OrElse HasBroadcastDialerCall) AndAlso (Conversation.Campaign IsNot Nothing AndAlso Conversation.Campaign.MediastreamMode = MediastreamMode.Listenin))) _
-               AndAlso (newLineData.DisconnectReason = DisconnectReason.Consult OrElse newLineData.DisconnectReason = 1000) Then
+               OrElse ((HasPredictiveDialerCall OrElse HasBroadcastDialerCall) AndAlso (Conversation.Campaign IsNot Nothing AndAlso Conversation.Campaign.MediastreamMode = MediastreamMode.Mediastream))) _
+               AndAlso (newLineData.DisconnectReason = DisconnectReason.Transferred OrElse newLineData.DisconnectReason = 1000) Then
 
         If Conversation.Agent = Agent Then
           If Conversation.State <> ConversationState.PostCallHandling Then
@@ -1065,9 +1065,9 @@ Public Class AgentLine
 
         CreateStatistics(newLineData)
 
-      ElseIf (Conversation IsNot Nothing AndAlso Conversation.Campaign Is Nothing) AndAlso (Conversation.ConversationType = ConversationType.PredictiveDialer Or Conversation.ConversationType = ConversationType.BroadcastDialer) Then
-        Conversation.Unregister(wellevex.UnregisterReason.ConversationClosed)
-      ElseIf HasConversation AndAlso (newLineData.DisconnectReason = DisconnectReason.Consult OrElse newLineData.DisconnectReason = 1000) Then
+      ElseIf (Conversation IsNot Nothing AndAlso Conversation.Campaign Is Nothing) AndAlso (Conversation.ConversationType = ConversationType.PredictiveDialer Or Conversation.ConversationType = ConversationType.PredictiveBroadcast) Then
+        Conversation.Unregister(wellevex.UnregisterReason.Normal)
+      ElseIf HasConversation AndAlso (newLineData.DisconnectReason = DisconnectReason.Transferred OrElse newLineData.DisconnectReason = 1000) Then
 
         If Conversation.State <> ConversationState.PostCallHandling Then
           If Not CallTransferToACD(newLineData) Then
@@ -1109,8 +1109,8 @@ Public Class AgentLine
                 'state eines Calls bestimmt, wie das Calldepth später angezeigt und ausgewertet wird.
                 'Dies darf nicht der UnregisterState sein und nur ausnahmsweise ein weiterer state.
                 'Hier zum Beispiel wird der "State Transferred" unterdrückt...
-                If newLineData.DisconnectReason = DisconnectReason.Consult Then Conversation.SetState(ConversationState.ConversationStateTransferred, newLineData.LineStateChangeTime)
-                Conversation.Unregister(wellevex.UnregisterReason.NoReason)
+                If newLineData.DisconnectReason = DisconnectReason.Transferred Then Conversation.SetState(ConversationState.Transferred, newLineData.LineStateChangeTime)
+                Conversation.Unregister(wellevex.UnregisterReason.Normal)
               End If
             End If
           End If
@@ -1118,7 +1118,7 @@ Public Class AgentLine
 
         If Conversation IsNot Nothing AndAlso Not Conversation.UnregisterTaskStarted AndAlso Conversation.State = ConversationState.PostCallHandling Then
           Trace.Info("Call is in state PostCallHandling. Unregister call.")
-          Conversation.Unregister(wellevex.UnregisterReason.NoReason)
+          Conversation.Unregister(wellevex.UnregisterReason.Normal)
         End If
 
         CreateStatistics(newLineData)
@@ -1129,12 +1129,12 @@ Public Class AgentLine
 
       ' Record wrap time
       If (HasInboundCall OrElse HasPreviewDialerCall OrElse HasPredictiveDialerCall OrElse HasCallBackCall) AndAlso _
-         Conversation IsNot Nothing AndAlso Conversation.WasConnected AndAlso newLineData.DisconnectReason <> DisconnectReason.Consult Then
+         Conversation IsNot Nothing AndAlso Conversation.WasConnected AndAlso newLineData.DisconnectReason <> DisconnectReason.Transferred Then
         Agent.SetWrapOrBreak(Conversation)
       Else
         ' ICW-107 Wrap time for power dialer
-        If Conversation IsNot Nothing AndAlso Conversation.WasConnected AndAlso newLineData.DisconnectReason <> DisconnectReason.Consult AndAlso (Conversation.ConversationType = ConversationType.Consultative _
-            OrElse Conversation.ConversationType = ConversationType.Manual OrElse Conversation.ConversationType = ConversationType.ManualDial) Then
+        If Conversation IsNot Nothing AndAlso Conversation.WasConnected AndAlso newLineData.DisconnectReason <> DisconnectReason.Transferred AndAlso (Conversation.ConversationType = ConversationType.InboundCall _
+            OrElse Conversation.ConversationType = ConversationType.OutboundCall OrElse Conversation.ConversationType = ConversationType.OutboundCall) Then
           Agent.SetWrapOrBreak(Conversation)
         End If
       End If
@@ -1143,9 +1143,9 @@ Public Class AgentLine
       ' Facebook needs the DisconnectReason to unregister the conversation
       Select Case newLineData.DisconnectReason
         Case DisconnectReason.Picked
-        Case DisconnectReason.UnknownDestination
+        Case DisconnectReason.WrongNumber
           If Conversation IsNot Nothing Then
-            Conversation.Unregister(wellevex.UnregisterReason.UnknownDestination)
+            Conversation.Unregister(wellevex.UnregisterReason.WrongNumber)
           End If
 
         Case Else
@@ -1174,7 +1174,7 @@ Public Class AgentLine
 
       Dim inconvCollection As ICollection(Of InboundConversation) = InboundConversationAdminTasks.InboundConversations.Values
       For Each inconv In inconvCollection.Where(Function(C) C.GetType Is GetType(Inboundcall) _
-                                              AndAlso C.ConversationType = ConversationType.Inbound _
+                                              AndAlso C.ConversationType = ConversationType.InboundCall _
                                               AndAlso C.IsManuallyCreated = False)
 
         If inconv IsNot Nothing Then
@@ -1189,14 +1189,14 @@ Public Class AgentLine
 
 
               inconv.AgentDetectedAsSender = True
-              Conversation.SetState(ConversationState.ConversationStateTransferred, newLineData.LineStateChangeTime)
+              Conversation.SetState(ConversationState.Transferred, newLineData.LineStateChangeTime)
               Conversation.TransferID2 = inconv.ID
               Conversation.IsTransferred = True
               Conversation.Agent = Agent.CreateDummyAgent(inconv.ACD.Name, DummyType.ACD)
 
               CreateStatistics(newLineData)
 
-              Conversation.Unregister(wellevex.UnregisterReason.ConversationClosed)
+              Conversation.Unregister(wellevex.UnregisterReason.Normal)
               Return True
             End If
           End If
@@ -1219,19 +1219,19 @@ Public Class AgentLine
 
       If otherManualCall IsNot Nothing _
           AndAlso inboundConv IsNot Nothing _
-          AndAlso inboundConv.ConversationType = ConversationType.Inbound Then
+          AndAlso inboundConv.ConversationType = ConversationType.InboundCall Then
 
         ' The manual call's tracking entries are not written. Its recipient, language, skills and
         ' type move onto the inbound call, which then goes through Transferred, Alerting and
         ' Connected.
         otherManualCall.TrackingWriter.WriteEntriesToDatabase = False
 
-        Dim dummyAgent = Agent.CreateDummyAgent(otherManualCall.Recipient, otherManualCall.Recipient, DummyType.PBXUser)
+        Dim dummyAgent = Agent.CreateDummyAgent(otherManualCall.Recipient, otherManualCall.Recipient, DummyType.Transfer)
 
         Trace.Info("Transfer of manual outbound call ", otherManualCall, " with ", dummyAgent)
 
-        inboundConv.SetState(ConversationState.ConversationStateTransferred, newLineData.LineStateChangeTime)
-        inboundConv.SetState(ConversationState.ConversationStateAlerting, newLineData.LineStateChangeTime)
+        inboundConv.SetState(ConversationState.Transferred, newLineData.LineStateChangeTime)
+        inboundConv.SetState(ConversationState.Alerting, newLineData.LineStateChangeTime)
 
         If otherManualCall.Language IsNot Nothing Then
           inboundConv.Language = otherManualCall.Language
@@ -1246,7 +1246,7 @@ Public Class AgentLine
         inboundConv.Recipient = otherManualCall.Recipient
         inboundConv.Agent = dummyAgent
         inboundConv.IsTransferred = True
-        inboundConv.SetState(ConversationState.ConversationStateConnected, newLineData.LineStateChangeTime)
+        inboundConv.SetState(ConversationState.Connected, newLineData.LineStateChangeTime)
 
         Return True
       End If
@@ -1317,7 +1317,7 @@ Public Class AgentLine
   Private Function GetOtherInboundCallWithSameAgent() As Conversation
     Try
       For Each otherCall As InboundConversation In InboundConversationAdminTasks.InboundConversations.Values
-        If otherCall.Agent = Me.Agent AndAlso otherCall IsNot Conversation AndAlso otherCall.ConversationType = ConversationType.Inbound AndAlso otherCall.IsManuallyCreated = False Then
+        If otherCall.Agent = Me.Agent AndAlso otherCall IsNot Conversation AndAlso otherCall.ConversationType = ConversationType.InboundCall AndAlso otherCall.IsManuallyCreated = False Then
           Return otherCall
         End If
       Next
@@ -1347,15 +1347,15 @@ Public Class AgentLine
       If destinationAgent IsNot Nothing AndAlso destinationLineData IsNot Nothing Then
         Dim destinationAgentLine As AgentLine = destinationAgent.Lines.TryGetValue(destinationLineData.ID)
 
-        Conversation.SetState(ConversationState.ConversationStateTransferred, newLineData.LineStateChangeTime)
+        Conversation.SetState(ConversationState.Transferred, newLineData.LineStateChangeTime)
         ' Marks the destination line so later transfer searches skip it.
         destinationAgentLine.HasTransferredCall = True
 
-        Conversation.SetState(ConversationState.ConversationStateAlerting, newLineData.LineStateChangeTime)
+        Conversation.SetState(ConversationState.Alerting, newLineData.LineStateChangeTime)
 
         Conversation.Agent = destinationAgent
         Conversation.Line = destinationAgentLine
-        Conversation.SetState(ConversationState.ConversationStateConnected, newLineData.LineStateChangeTime)
+        Conversation.SetState(ConversationState.Connected, newLineData.LineStateChangeTime)
         Conversation.IsTransferred = True
 
         CType(destinationAgent.Lines.TryGetValue(destinationLineData.ID), AgentLine).Conversation = Conversation
@@ -1387,17 +1387,17 @@ Public Class AgentLine
         End If
       Next
 
-      Dim destinationAgent = Agent.CreateDummyAgent(destination_pbxuser, destination_pbxuser, DummyType.PBXUser)
+      Dim destinationAgent = Agent.CreateDummyAgent(destination_pbxuser, destination_pbxuser, DummyType.Transfer)
 
       Trace.Info("Transfer call to PBX user ", destinationAgent)
 
-      Conversation.SetState(ConversationState.ConversationStateTransferred, newLineData.LineStateChangeTime)
-      Conversation.SetState(ConversationState.ConversationStateAlerting, newLineData.LineStateChangeTime)
+      Conversation.SetState(ConversationState.Transferred, newLineData.LineStateChangeTime)
+      Conversation.SetState(ConversationState.Alerting, newLineData.LineStateChangeTime)
 
       Conversation.Agent = destinationAgent
       Conversation.IsTransferred = True
 
-      Conversation.SetState(ConversationState.ConversationStateConnected, newLineData.LineStateChangeTime)
+      Conversation.SetState(ConversationState.Connected, newLineData.LineStateChangeTime)
 
     Catch ex As Exception
       Trace.Error(ex)
@@ -1408,19 +1408,19 @@ Public Class AgentLine
   Private Sub HandleSwyxPush(newLineData As GeneralDefinitions.Line, targetName As String)
     'Push call, set also here the pick mode like in SwyxPick
     'At here the important setting for the statistic is to set the picking agents PickMode to Push, set also the targetName (the original called number)
-    Conversation.Agent.PickMode = PickMode.Push
+    Conversation.Agent.PickMode = PickMode.PBXPush
     Agent.TargetName = targetName
     CreateStatistics(newLineData)
 
     If HasConversation Then
       Trace.Info("SwyxPush detected, call with ", Conversation.Info)
 
-      Conversation.SetState(ConversationState.ConversationStateSwyxPush, newLineData.LineStateChangeTime)
+      Conversation.SetState(ConversationState.PBXPush, newLineData.LineStateChangeTime)
 
       Conversation.PushingAgent = Agent
 
       ' Dispatchmode als push kennzeichnen
-      Conversation.DispatchMode = PickMode.Push
+      Conversation.DispatchMode = PickMode.PBXPush
 
       ' Weil unklar ob Puhser oder Angepushter agent dieses statechange ausgelöt hat
       ' bestimmen wir nach wem der Anruf geht. Dies ist nur der Gepushte!
@@ -1433,17 +1433,17 @@ Public Class AgentLine
   'Call pick from agent to agent 
   Private Sub HandleSwyxPick(newLineData As GeneralDefinitions.Line)
     Agent.TargetName = Conversation.Agent.Name
-    Conversation.Agent.PickMode = PickMode.Pick
+    Conversation.Agent.PickMode = PickMode.PBXPick
     CreateStatistics(newLineData)
 
     If Conversation IsNot Nothing Then
       Trace.Info("SwyxPick detected, call with ", Conversation.Info)
 
-      Conversation.DispatchMode = PickMode.Pick
+      Conversation.DispatchMode = PickMode.PBXPick
 
-      Conversation.SetState(ConversationState.ConversationStatePick, newLineData.LineStateChangeTime)
+      Conversation.SetState(ConversationState.PBXPick, newLineData.LineStateChangeTime)
 
-      Conversation.SetState(ConversationState.ConversationStateConnected, newLineData.LineStateChangeTime)
+      Conversation.SetState(ConversationState.Connected, newLineData.LineStateChangeTime)
     Else
       Trace.Info("SwyxPick, No Call")
     End If
@@ -1466,7 +1466,7 @@ Public Class AgentLine
         CreateStatistics(newLineData)
 
         Conversation.SetState(ConversationState.Rejected, newLineData.LineStateChangeTime)
-        Conversation.SetState(ConversationState.ConversationStateUnknown, newLineData.LineStateChangeTime)
+        Conversation.SetState(ConversationState.Unknown, newLineData.LineStateChangeTime)
         CallUnregisterAllowed = True
       Else
         Trace.Info(" ---> Wait for CallTransferStateChangedEvent to be signaled ")
@@ -1483,7 +1483,7 @@ Public Class AgentLine
           ' Can be: Transfer from one agent to other agent
           'or Transfer from agent to queue
           Select Case ringingCall.PBXCallTransferState
-            Case TransferState.Success
+            Case TransferState.PBXSuccess
               If Conversation.Agent Is Agent Then
                 CreateStatistics(newLineData)
                 If Not Conversation.isUnregistered Then
@@ -1500,7 +1500,7 @@ Public Class AgentLine
                   Dim lineData = New VellaTo.GeneralDefinitions.Line() With {
                     .ID = lineID
                   }
-                  lineData.SetState(ChannelState.LinestateActiveOnSecondPhone, newLineData.LineStateChangeTime)
+                  lineData.SetState(ChannelState.ActiveOnSecondPhone, newLineData.LineStateChangeTime)
                   Agent.ChangeLineState(lineData)
                 End If
               Else
@@ -1523,7 +1523,7 @@ Public Class AgentLine
           CreateStatistics(newLineData)
 
           Conversation.SetState(ConversationState.Rejected, newLineData.LineStateChangeTime)
-          Conversation.SetState(ConversationState.ConversationStateUnknown, newLineData.LineStateChangeTime)
+          Conversation.SetState(ConversationState.Unknown, newLineData.LineStateChangeTime)
           CallUnregisterAllowed = True
         End If
       End If
@@ -1534,7 +1534,7 @@ Public Class AgentLine
     Try
 
       If Agent IsNot Nothing AndAlso Agent.DialerCall IsNot Nothing Then
-        If Agent.DialerCall.ConversationType = ConversationType.PredictiveDialer OrElse Agent.DialerCall.ConversationType = ConversationType.BroadcastDialer Then
+        If Agent.DialerCall.ConversationType = ConversationType.PredictiveDialer OrElse Agent.DialerCall.ConversationType = ConversationType.PredictiveBroadcast Then
           Conversation = Agent.DialerCall
         End If
       End If
@@ -1575,7 +1575,7 @@ Public Class AgentLine
 
       ' When the new state is ActiveOnSecondPhone, the conversation stays on this line and nothing
       ' is unregistered. For every other state the line drops its conversation.
-      If newLineData.Linestate <> ChannelState.LinestateActiveOnSecondPhone Then
+      If newLineData.Linestate <> ChannelState.ActiveOnSecondPhone Then
         If (HasPredictiveDialerCallInTransferMode OrElse HasPreviewDialerCall) AndAlso HasManualConversation = False Then
           If Agent Is Conversation.Agent AndAlso (Conversation.State <> ConversationState.PostCallHandling AndAlso Not Conversation.UnregisterTaskStarted) Then
             Trace.Info("Unregister ", Conversation)
@@ -1586,9 +1586,9 @@ Public Class AgentLine
           Conversation.Unregister(wellevex.UnregisterReason.Normal)
         ElseIf HasCallBackCall Then
           Select Case newLineData.DisconnectReason
-            Case DisconnectReason.UnknownDestination
+            Case DisconnectReason.WrongNumber
               If Conversation IsNot Nothing Then
-                Conversation.Unregister(wellevex.UnregisterReason.UnknownDestination)
+                Conversation.Unregister(wellevex.UnregisterReason.WrongNumber)
               End If
             Case DisconnectReason.SeizeQueueExpired, DisconnectReason.NoInternalRoute,
                  DisconnectReason.NoConfiguredES,
@@ -1632,7 +1632,7 @@ Public Class AgentLine
                           ' again after CallBack_AttemptIdleTimeSpan.
                           If callBackCall.DispatchToAgentCount >= callBackCall.ACD.CallBack_Attempts Then
                             Trace.Info("Unregister ", Conversation, ", CallBack Call with too many attempts")
-                            callBackCall.Unregister(wellevex.UnregisterReason.CallbackFatal)
+                            callBackCall.Unregister(wellevex.UnregisterReason.TooManyAttempts)
                           Else
                             callBackCall.ConversationID = String.Empty
                             callBackCall.SetState(ConversationState.WebCallback_OnHook, newLineData.LineStateChangeTime)
@@ -1645,7 +1645,7 @@ Public Class AgentLine
                           ' ConversationID and state are left as they are.
                           If callBackCall.DispatchToAgentCount >= callBackCall.ACD.WebCallBack_Attempts Then
                             Trace.Info("Unregister ", Conversation, ", WebCallBack Call with too many attempts")
-                            callBackCall.Unregister(wellevex.UnregisterReason.CallbackFatal)
+                            callBackCall.Unregister(wellevex.UnregisterReason.TooManyAttempts)
                           Else
                             ' Set start time of next DispatchToAgent attempt
                             callBackCall.CallBackStartTime = newLineData.LineStateChangeTime + callBackCall.ACD.WebCallBack_AttemptIdleTimeSpan
@@ -1671,7 +1671,7 @@ Public Class AgentLine
                         Case ConversationType.CallBack
                           If callBackCall.DispatchToAgentCount >= callBackCall.ACD.CallBack_Attempts Then
                             Trace.Info("Unregister ", Conversation, ", CallBack Call with too many attempts")
-                            callBackCall.Unregister(wellevex.UnregisterReason.CallbackFatal)
+                            callBackCall.Unregister(wellevex.UnregisterReason.TooManyAttempts)
                           Else
                             callBackCall.ConversationID = String.Empty
                             callBackCall.SetState(ConversationState.WebCallback_OnHook, newLineData.LineStateChangeTime)
@@ -1682,7 +1682,7 @@ Public Class AgentLine
                         Case ConversationType.WebCallBack
                           If callBackCall.DispatchToAgentCount >= callBackCall.ACD.WebCallBack_Attempts Then
                             Trace.Info("Unregister ", Conversation, ", WebCallBack Call with too many attempts")
-                            callBackCall.Unregister(wellevex.UnregisterReason.CallbackFatal)
+                            callBackCall.Unregister(wellevex.UnregisterReason.TooManyAttempts)
                           Else
                             ' Set start time of next DispatchToAgent attempt
                             callBackCall.CallBackStartTime = newLineData.LineStateChangeTime + callBackCall.ACD.WebCallBack_AttemptIdleTimeSpan
@@ -1725,9 +1725,9 @@ Public Class AgentLine
 
       ' When a conferenced entry exists, the first ringing entry takes its skill and language and
       ' is moved to the end of the list, so both are reported under the same skill.
-      If ChannelActions.Any(Function(CA) CA.State = ChannelState.LinestateConferenced) Then
-        Dim ca_transfer = ChannelActions.Where(Function(CA) CA.State = ChannelState.LinestateConferenced).FirstOrDefault
-        Dim ca_transferred = ChannelActions.Where(Function(CA) CA.State = ChannelState.LinestateRinging).FirstOrDefault
+      If ChannelActions.Any(Function(CA) CA.State = ChannelState.ConferenceActive) Then
+        Dim ca_transfer = ChannelActions.Where(Function(CA) CA.State = ChannelState.ConferenceActive).FirstOrDefault
+        Dim ca_transferred = ChannelActions.Where(Function(CA) CA.State = ChannelState.Ringing).FirstOrDefault
         ChannelActions.Remove(ca_transferred)
         ca_transferred.SkillID = ca_transfer.SkillID
         ca_transferred.LanguageID = ca_transfer.LanguageID
@@ -1754,7 +1754,7 @@ Public Class AgentLine
         For Each cnv As InboundConversation In InboundConversationAdminTasks.InboundConversations.Values
           If (cnv IsNot Nothing) AndAlso
               (cnv.GetType Is GetType(Inboundcall)) AndAlso
-              (cnv.State = ConversationState.PresentedAtAgent) AndAlso
+              (cnv.State = ConversationState.Presenting) AndAlso
               (cnv.Agent IsNot Nothing) AndAlso
               (cnv.Agent.ID = lineAgent.ID) Then
 
@@ -1892,8 +1892,8 @@ Public Class AgentLine
   Private Sub AlertingTimer_Elapsed(sender As Object, e As Timers.ElapsedEventArgs) Handles AlertingTimer.Elapsed
     Try
 
-      If (HasPredictiveDialerCall AndAlso Linestate = ChannelState.LinestateRinging) _
-          OrElse (HasPreviewDialerCall AndAlso (Linestate = ChannelState.LinestateAlerting Or Linestate = ChannelState.LinestateKnocking)) Then
+      If (HasPredictiveDialerCall AndAlso Linestate = ChannelState.Ringing) _
+          OrElse (HasPreviewDialerCall AndAlso (Linestate = ChannelState.Alerting Or Linestate = ChannelState.Knocking)) Then
 
         Trace.Info("Predictive/PreviewCall - AlertingTimer elapsed, hook on line.")
         Agent.Response_Agent_HookOn(Me)
@@ -1902,8 +1902,8 @@ Public Class AgentLine
       End If
 
       If HasCallBackCall Then
-        If Linestate = ChannelState.LinestateAlerting OrElse Linestate = ChannelState.LinestateKnocking OrElse
-            Linestate = ChannelState.LinestateBusy Then
+        If Linestate = ChannelState.Alerting OrElse Linestate = ChannelState.Knocking OrElse
+            Linestate = ChannelState.Busy Then
           Trace.Info("CallBack - AlertingTimer elapsed, hook on line.")
           Agent.Response_Agent_HookOn(Me)
           AlertingTimerElapsed = True

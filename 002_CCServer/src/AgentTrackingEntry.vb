@@ -252,7 +252,7 @@ Public Class AgentTrackingEntry
         ' name exactly, including case.
         returnString &= "isPBXPick: " & (PickMode = VellaTo.GeneralEnums.PickMode.PBXPick.ToString) & vbNewLine
         returnString &= "isPBXPush: " & (PickMode = VellaTo.GeneralEnums.PickMode.PBXPush.ToString) & vbNewLine
-        returnString &= "isQuickPick: " & (PickMode = VellaTo.GeneralEnums.PickMode.QuickPick.ToString) & vbNewLine
+        returnString &= "isQuickPick: " & (PickMode = VellaTo.GeneralEnums.PickMode.MyCCPick.ToString) & vbNewLine
         returnString &= "isTransferredConversation: " & isTransferredConversation & vbNewLine
         returnString &= "OnHoldDuration: " & OnHoldDuration & vbNewLine
         returnString &= "PresentingDuration: " & PresentingDuration & vbNewLine

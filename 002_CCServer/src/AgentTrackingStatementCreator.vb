@@ -445,9 +445,9 @@ Public Class AgentTrackingStatementCreator
                     statement.Add("isReviewedConversation", If(Entry.isReviewedConversation, 1, 0))
                     ' PickMode is compared with the enum member names, so at most one of these
                     ' three flags is 1, and all are 0 for any other value.
-                    statement.Add("isPBXPick", If(Entry.PickMode = GeneralEnums.PickMode.pickmode_pbxpick.ToString, 1, 0))
-                    statement.Add("isPBXPush", If(Entry.PickMode = GeneralEnums.PickMode.pickmode_pbxpush.ToString, 1, 0))
-                    statement.Add("isQuickPick", If(Entry.PickMode = GeneralEnums.PickMode.pickmode_quick.ToString, 1, 0))
+                    statement.Add("isPBXPick", If(Entry.PickMode = GeneralEnums.PickMode.PBXPick.ToString, 1, 0))
+                    statement.Add("isPBXPush", If(Entry.PickMode = GeneralEnums.PickMode.PBXPush.ToString, 1, 0))
+                    statement.Add("isQuickPick", If(Entry.PickMode = GeneralEnums.PickMode.MyCCPick.ToString, 1, 0))
                     statement.Add("isTransferredConversation", If(Entry.isTransferredConversation, 1, 0))
                     statement.Add("OnHoldDuration", Entry.OnHoldDuration)
                     statement.Add("PresentingDuration", Entry.PresentingDuration)

@@ -81,10 +81,10 @@ Friend Module WallboardDisplaysAdminTasks
                         With .Filter
                             .ShowUnconfiguredUsers = (Not IsDBNull(_Row.Item("ShowUnconfiguredUsers"))) AndAlso DirectCast(_Row.Item("ShowUnconfiguredUsers"), Boolean)
 
-                            .ShowConversations(ChannelType.ENUM_Phone) = (Not IsDBNull(_Row.Item("ShowPhoneCalls"))) AndAlso DirectCast(_Row.Item("ShowPhoneCalls"), Boolean)
-                            .ShowConversations(ChannelType.ENUM_Email) = (Not IsDBNull(_Row.Item("ShowEMails"))) AndAlso DirectCast(_Row.Item("ShowEMails"), Boolean)
-                            .ShowConversations(ChannelType.ENUM_Fax) = (Not IsDBNull(_Row.Item("ShowFaxes"))) AndAlso DirectCast(_Row.Item("ShowFaxes"), Boolean)
-                            .ShowConversations(ChannelType.ENUM_WebChat) = (Not IsDBNull(_Row.Item("ShowWebChats"))) AndAlso DirectCast(_Row.Item("ShowWebChats"), Boolean)
+                            .ShowConversations(ChannelType.PhoneCall) = (Not IsDBNull(_Row.Item("ShowPhoneCalls"))) AndAlso DirectCast(_Row.Item("ShowPhoneCalls"), Boolean)
+                            .ShowConversations(ChannelType.EMail) = (Not IsDBNull(_Row.Item("ShowEMails"))) AndAlso DirectCast(_Row.Item("ShowEMails"), Boolean)
+                            .ShowConversations(ChannelType.Fax) = (Not IsDBNull(_Row.Item("ShowFaxes"))) AndAlso DirectCast(_Row.Item("ShowFaxes"), Boolean)
+                            .ShowConversations(ChannelType.WebChat) = (Not IsDBNull(_Row.Item("ShowWebChats"))) AndAlso DirectCast(_Row.Item("ShowWebChats"), Boolean)
 
                             ' Unlike the flags above, which read NULL as False, these flags
                             ' read NULL as True.
@@ -118,17 +118,17 @@ Friend Module WallboardDisplaysAdminTasks
                             ' A NULL level reads as -1.
                             .MaxLanguageQualification = If(IsDBNull(_Row.Item("MaxLanguageLevel")), -1, CInt(_Row.Item("MaxLanguageLevel")))
 
-                            ' Column and enum names differ: Inbound maps to ENUM_Telephone,
-                            ' Outbound to ENUM_Callback, VirtualQueuedCalls to
-                            ' ENUM_VirtualCallback. Save uses the same pairs.
-                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_Telephone) = If(IsDBNull(_Row.Item("MaxSkillLevelInbound")), -1, CInt(_Row.Item("MaxSkillLevelInbound")))
-                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_Callback) = If(IsDBNull(_Row.Item("MaxSkillLevelOutbound")), -1, CInt(_Row.Item("MaxSkillLevelOutbound")))
-                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_Fax) = If(IsDBNull(_Row.Item("MaxSkillLevelFax")), -1, CInt(_Row.Item("MaxSkillLevelFax")))
-                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_Email) = If(IsDBNull(_Row.Item("MaxSkillLevelEMail")), -1, CInt(_Row.Item("MaxSkillLevelEMail")))
-                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_PreviewCall) = If(IsDBNull(_Row.Item("MaxSkillLevelPreviewCall")), -1, CInt(_Row.Item("MaxSkillLevelPreviewCall")))
-                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_WebChat) = If(IsDBNull(_Row.Item("MaxSkillLevelWebChat")), -1, CInt(_Row.Item("MaxSkillLevelWebChat")))
-                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_WebCallback) = If(IsDBNull(_Row.Item("MaxSkillLevelWebCallback")), -1, CInt(_Row.Item("MaxSkillLevelWebCallback")))
-                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_VirtualCallback) = If(IsDBNull(_Row.Item("MaxSkillLevelVirtualQueuedCalls")), -1, CInt(_Row.Item("MaxSkillLevelVirtualQueuedCalls")))
+                            ' Column and enum names differ: Inbound maps to InboundCall,
+                            ' Outbound to PredictiveCall, VirtualQueuedCalls to
+                            ' VirtualCall. Save uses the same pairs.
+                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.InboundCall) = If(IsDBNull(_Row.Item("MaxSkillLevelInbound")), -1, CInt(_Row.Item("MaxSkillLevelInbound")))
+                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.PredictiveCall) = If(IsDBNull(_Row.Item("MaxSkillLevelOutbound")), -1, CInt(_Row.Item("MaxSkillLevelOutbound")))
+                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.Fax) = If(IsDBNull(_Row.Item("MaxSkillLevelFax")), -1, CInt(_Row.Item("MaxSkillLevelFax")))
+                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.EMail) = If(IsDBNull(_Row.Item("MaxSkillLevelEMail")), -1, CInt(_Row.Item("MaxSkillLevelEMail")))
+                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.PreviewCall) = If(IsDBNull(_Row.Item("MaxSkillLevelPreviewCall")), -1, CInt(_Row.Item("MaxSkillLevelPreviewCall")))
+                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.WebChat) = If(IsDBNull(_Row.Item("MaxSkillLevelWebChat")), -1, CInt(_Row.Item("MaxSkillLevelWebChat")))
+                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.WebCallback) = If(IsDBNull(_Row.Item("MaxSkillLevelWebCallback")), -1, CInt(_Row.Item("MaxSkillLevelWebCallback")))
+                            .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.VirtualCall) = If(IsDBNull(_Row.Item("MaxSkillLevelVirtualQueuedCalls")), -1, CInt(_Row.Item("MaxSkillLevelVirtualQueuedCalls")))
 
                             .TimeSpan = New System.TimeSpan(0, 0, If(IsDBNull(_Row.Item("TimeSpan")), 0, CInt(_Row.Item("TimeSpan"))))
                         End With
@@ -211,20 +211,20 @@ Friend Module WallboardDisplaysAdminTasks
                         _Row.Item("FirstDataTime") = .FirstDataTime.TotalSeconds
                         _Row.Item("LastDataTime") = .LastDataTime.TotalSeconds
                         _Row.Item("MaxLanguageLevel") = .MaxLanguageQualification
-                        _Row.Item("MaxSkillLevelInbound") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_Telephone)
-                        _Row.Item("MaxSkillLevelOutbound") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_Callback)
-                        _Row.Item("MaxSkillLevelFax") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_Fax)
-                        _Row.Item("MaxSkillLevelEMail") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_Email)
-                        _Row.Item("MaxSkillLevelPreviewCall") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_PreviewCall)
-                        _Row.Item("MaxSkillLevelWebChat") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_WebChat)
-                        _Row.Item("MaxSkillLevelWebCallback") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_WebCallback)
-                        _Row.Item("MaxSkillLevelVirtualQueuedCalls") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.ENUM_VirtualCallback)
+                        _Row.Item("MaxSkillLevelInbound") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.InboundCall)
+                        _Row.Item("MaxSkillLevelOutbound") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.PredictiveCall)
+                        _Row.Item("MaxSkillLevelFax") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.Fax)
+                        _Row.Item("MaxSkillLevelEMail") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.EMail)
+                        _Row.Item("MaxSkillLevelPreviewCall") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.PreviewCall)
+                        _Row.Item("MaxSkillLevelWebChat") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.WebChat)
+                        _Row.Item("MaxSkillLevelWebCallback") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.WebCallback)
+                        _Row.Item("MaxSkillLevelVirtualQueuedCalls") = .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.VirtualCall)
                         _Row.Item("TimeSpan") = .TimeSpan.TotalSeconds
                         _Row.Item("ShowUnconfiguredUsers") = .ShowUnconfiguredUsers
-                        _Row.Item("ShowPhoneCalls") = .ShowConversations(ChannelType.ENUM_Phone)
-                        _Row.Item("ShowEMails") = .ShowConversations(ChannelType.ENUM_Email)
-                        _Row.Item("ShowFaxes") = .ShowConversations(ChannelType.ENUM_Fax)
-                        _Row.Item("ShowWebChats") = .ShowConversations(ChannelType.ENUM_WebChat)
+                        _Row.Item("ShowPhoneCalls") = .ShowConversations(ChannelType.PhoneCall)
+                        _Row.Item("ShowEMails") = .ShowConversations(ChannelType.EMail)
+                        _Row.Item("ShowFaxes") = .ShowConversations(ChannelType.Fax)
+                        _Row.Item("ShowWebChats") = .ShowConversations(ChannelType.WebChat)
                         _Row.Item("ShowManuallyClosedAlarms") = .ShowManuallyClosedAlarms
                         _Row.Item("ShowPrivateConversations") = .ShowPrivateConversations
                         _Row.Item("ShowQualifiedConversations") = .ShowQualifiedConversations

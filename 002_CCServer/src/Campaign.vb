@@ -238,10 +238,10 @@ Public Class Campaign
             End If
 
             ' If the campaign is open, but has no agents, pause cache filling and processing
-            If Open And (_agents.Count > 0 Or ConversationType = VellaTo.ConversationType.PowerDialer_broadcast) Then
+            If Open And (_agents.Count > 0 Or ConversationType = VellaTo.ConversationType.PredictiveBroadcast) Then
                 ' Campaign open
-                If (ConversationType = VellaTo.ConversationType.PowerDialer_agent_extension _
-                    OrElse ConversationType = VellaTo.ConversationType.PowerDialer_broadcast) _
+                If (ConversationType = VellaTo.ConversationType.PredictiveDialer _
+                    OrElse ConversationType = VellaTo.ConversationType.PredictiveBroadcast) _
                     AndAlso Not (PowerDialerGeneral.DialerLines Is Nothing OrElse PowerDialerGeneral.DialerLines.Count() <= 0) _
                     OrElse ConversationType = VellaTo.ConversationType.PreviewDialer Then
 
@@ -311,7 +311,7 @@ Public Class Campaign
                     ' Line setup for agent extension mode, one step per tick: log the dialer on,
                     ' create the line pool, then book lines. Sessions are created only once lines
                     ' exist.
-                    If ConversationType = VellaTo.ConversationType.PowerDialer_agent_extension Then
+                    If ConversationType = VellaTo.ConversationType.PredictiveDialer Then
 
                         If Not PowerDialerGeneral.PowerDialerPhoneLoggedOn Then
                             Trace.Info("Dialer not logged on")
@@ -485,16 +485,16 @@ Public Class Campaign
 
             ' Only the server in Superordinate_Server state creates calls, and only while at least
             ' one assigned agent has the skill and language qualification.
-            If ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Superordinate_Server AndAlso
+            If ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Active AndAlso
                _agents.Values.Where(Function(agent)
-                                        Return agent.HasSkillAndLanguageQualification(ID, If(Language IsNot Nothing, Language.ID, 0), EscalationConfiguration.MinSkillQualification, EscalationConfiguration.MinLanguageQualification, IIf(ConversationType = VellaTo.ConversationType.PreviewDialer, GeneralEnums.SkillQualificationType.Preview_campaign_qualification, GeneralEnums.SkillQualificationType.Predictive_campaign_qualification))
+                                        Return agent.HasSkillAndLanguageQualification(ID, If(Language IsNot Nothing, Language.ID, 0), EscalationConfiguration.MinSkillQualification, EscalationConfiguration.MinLanguageQualification, IIf(ConversationType = VellaTo.ConversationType.PreviewDialer, GeneralEnums.SkillQualificationType.PreviewCall, GeneralEnums.SkillQualificationType.PredictiveCall))
                                     End Function).Count > 0 Then
                 ' No need to make a call if no agent is logged in
                 ' usable agents are evaluated in CreatePredictiveDialerSession  and in CreatePreviewDialerSessions
 
                 secondsSinceLastTrigger = (wellevex.ServerTime.Now - LastTriggerTime).TotalSeconds
 
-                If ConversationType = VellaTo.ConversationType.PowerDialer_agent_extension OrElse ConversationType = VellaTo.ConversationType.PowerDialer_broadcast Then
+                If ConversationType = VellaTo.ConversationType.PredictiveDialer OrElse ConversationType = VellaTo.ConversationType.PredictiveBroadcast Then
                     CallsGenerated = CreatePredictiveDialerSession(secondsSinceLastTrigger)
                 ElseIf ConversationType = VellaTo.ConversationType.PreviewDialer Then
                     CallsGenerated = CreatePreviewDialerSessions(secondsSinceLastTrigger)
@@ -563,7 +563,7 @@ Public Class Campaign
 
             ' A "#" DTMF action or fixed target sends callers to an agent, so a broadcast campaign
             ' using it creates no calls without agents.
-            If ConversationType = VellaTo.ConversationType.PowerDialer_broadcast Then
+            If ConversationType = VellaTo.ConversationType.PredictiveBroadcast Then
 
                 If targetConstraint AndAlso _agents.Count = 0 Then
                     Trace.Verbose("-dlr- Campaign ", Name, " in ", ConversationType, " mode having a DTMF # entry. No calls are generated as agents are required for the # DTMF selection but non is logged into this campaign")
@@ -578,11 +578,11 @@ Public Class Campaign
 
             Dim numberOfNewCallsToCreate As Integer
 
-            If Me.ConversationType = VellaTo.ConversationType.PowerDialer_agent_extension Then
+            If Me.ConversationType = VellaTo.ConversationType.PredictiveDialer Then
 
                 numberOfNewCallsToCreate = GetNumberOfCallsToCreate()
 
-            ElseIf Me.ConversationType = VellaTo.ConversationType.PowerDialer_broadcast Then
+            ElseIf Me.ConversationType = VellaTo.ConversationType.PredictiveBroadcast Then
 
                 ' Broadcast mode fills every free line up to MaxLinesAllowed, as long as licensed
                 ' broadcast lines remain.
@@ -619,7 +619,7 @@ Public Class Campaign
                     NumberOfCalls = ConversationAdminTasks.Conversations.Values.Where(Function(C) C.Campaign Is Me AndAlso Not C.IsTransferred).Count()
 
 
-                    If NumberOfCalls >= MaxLinesAllowed OrElse ConversationType = VellaTo.ConversationType.PowerDialer_broadcast And PowerDialerSessions.Count >= GlobalElements.MaxLicensedBroadcastLines Then
+                    If NumberOfCalls >= MaxLinesAllowed OrElse ConversationType = VellaTo.ConversationType.PredictiveBroadcast And PowerDialerSessions.Count >= GlobalElements.MaxLicensedBroadcastLines Then
                         Trace.Info("-dlr- Maximum line number (", Me.MaxLinesAllowed, ") reached")
                         MaxLinesReached = True
                         Exit For
@@ -676,7 +676,7 @@ Public Class Campaign
 
             Dim usableAgents = GetUsableAgents()
             ' Preview mode asks for one call per agent currently available on the phone channel.
-            Dim numberOfAgentAvailable As Integer = usableAgents.Where(Function(a) a.Availability(GeneralEnums.ChannelType.Phone) > 0).Count() ' # available agents
+            Dim numberOfAgentAvailable As Integer = usableAgents.Where(Function(a) a.Availability(GeneralEnums.ChannelType.PhoneCall) > 0).Count() ' # available agents
             Dim numberOfCalls As Integer = PreviewDialerSessions.Count ' # calls 
             Trace.Verbose("-dlr- Number of calls: ", numberOfCalls)
 
@@ -729,7 +729,7 @@ Public Class Campaign
                                     _contactManager.UpdateContact(startContactData)
                             End Select
                         Else
-                            startContactData.LastState = GeneralEnums.OutboundContactState.NoAgentAvailable
+                            startContactData.LastState = GeneralEnums.OutboundContactState.NoAgent
                             ' No agent was available, so the attempt is not counted. The contact
                             ' is retried after RedialTimeAtNoAgent seconds.
                             startContactData.NumberOfContacts -= 1
@@ -773,7 +773,7 @@ Public Class Campaign
                             ' logged in but busy, the contact is held back even when pinning is
                             ' off.
                             If String.Compare(a.Name, customerData.LastAgent) = 0 Then
-                                If a.Availability(GeneralEnums.ChannelType.Phone) > 0 Then
+                                If a.Availability(GeneralEnums.ChannelType.PhoneCall) > 0 Then
                                     ' kNown agent logged on and usable
                                     GlobalElements.PreviewDialerTrace.Info("Last agent ", customerData.LastAgent, " is kNown agent ", a)
                                     peerAgent = a
@@ -1002,12 +1002,12 @@ Public Class Campaign
                         Select Case .PhoneCall.State
                             Case GeneralEnums.ConversationState.NotAssigned
                                 PAgentsGen1.Fill(Function(j As Integer) FrequencyDistributions.CombindedProbability(Me, .ConversationClass.OutDialingTimeOfCustomerConnected, .ConversationClass.OutDialingTimeOfCustomerUnreached, .ConversationClass.OutAlertingTimeOfCustomerConnected, 0, PredictionBaseWidth * (j + 1) + SumNumberOfCustomerConnect, 1))
-                            Case GeneralEnums.ConversationState.WaitingOnCustomerConnectToAgent
-                                SumPCustomerConnect = Math.Truncate((queryTime - .PhoneCall.StateStartTime(GeneralEnums.ConversationState.WaitingOnCustomerConnectToAgent)).TotalSeconds) + 1
+                            Case GeneralEnums.ConversationState.CustomerConnected
+                                SumPCustomerConnect = Math.Truncate((queryTime - .PhoneCall.StateStartTime(GeneralEnums.ConversationState.CustomerConnected)).TotalSeconds) + 1
                                 PAgentsGen1.Fill(Function(j As Integer) FrequencyDistributions.CombindedProbability(Me, .ConversationClass.OutDialingTimeOfCustomerConnected, .ConversationClass.OutDialingTimeOfCustomerUnreached, .ConversationClass.OutAlertingTimeOfCustomerConnected, SumPCustomerConnect, PredictionBaseWidth * (j + 1) + SumNumberOfCustomerConnect, 1))
                                 PAgentsGen2.Fill(Function(j As Integer) FrequencyDistributions.CombindedProbability(Me, .ConversationClass.OutDialingTimeOfCustomerConnected, .ConversationClass.OutDialingTimeOfCustomerUnreached, .ConversationClass.OutAlertingAndCustomerConversationTimeOfAgentConnected, SumPCustomerConnect, PredictionBaseWidth * (j + 1), 0) * CustomerRecordedRatio)
                             Case GeneralEnums.ConversationState.Connected
-                                SumPCustomerConnect = Math.Truncate((queryTime - .PhoneCall.StateStartTime(GeneralEnums.ConversationState.WaitingOnCustomerConnectToAgent)).TotalSeconds) + 1
+                                SumPCustomerConnect = Math.Truncate((queryTime - .PhoneCall.StateStartTime(GeneralEnums.ConversationState.CustomerConnected)).TotalSeconds) + 1
                                 PAgentsGen1.Fill(Function(j As Integer) FrequencyDistributions.ProbabilityOfPositives(Me, .ConversationClass.OutAlertingTimeOfCustomerConnected, .ConversationClass.OutAlertingTimeOfCustomerUnreached, SumPCustomerConnect, PredictionBaseWidth * (j + 1) + SumNumberOfCustomerConnect, 1))
                                 PAgentsGen2.Fill(Function(j As Integer) FrequencyDistributions.CombindedProbability(Me, .ConversationClass.OutAlertingTimeOfAgentConnected, .ConversationClass.OutAlertingTimeOfAgentUnreached, .ConversationClass.OutConversationTime, SumPCustomerConnect, PredictionBaseWidth * (j + 1), 0) * CustomerRecordedRatio)
                             Case GeneralEnums.ConversationState.Alerting
@@ -1508,8 +1508,8 @@ Public Class Campaign
         GetUsableAgents = New List(Of Agent)
         Try
             Dim sqt As GeneralEnums.SkillQualificationType
-            sqt = If(ConversationType = VellaTo.ConversationType.PreviewDialer, GeneralEnums.SkillQualificationType.Preview_campaign_qualification,
-                                                                                    GeneralEnums.SkillQualificationType.Predictive_campaign_qualification)
+            sqt = If(ConversationType = VellaTo.ConversationType.PreviewDialer, GeneralEnums.SkillQualificationType.PreviewCall,
+                                                                                    GeneralEnums.SkillQualificationType.PredictiveCall)
             For Each a As Agent In _agents.Values
                 Try
 

@@ -857,7 +857,7 @@ Public Module CampaignAdminTasks
                     Next
                     .FixedActionTarget = If(IsDBNull(Campaign_Row("FixedActionTarget")), String.Empty, Campaign_Row("FixedActionTarget"))
 
-                    .MediastreamMode = If(IsDBNull(Campaign_Row("MediastreamMode")), MediastreamMode.LOCAL_MEDIASTREAMS, CType(Campaign_Row("MediastreamMode"), MediastreamMode))
+                    .MediastreamMode = If(IsDBNull(Campaign_Row("MediastreamMode")), MediastreamMode.Mediastream, CType(Campaign_Row("MediastreamMode"), MediastreamMode))
                     ' The column holds whole seconds, e.g. 45 gives 00:00:45.
                     .ClassificationForceTime = If(IsDBNull(Campaign_Row("ClassificationForceTime")), TimeSpan.Zero, New TimeSpan(0, 0, CInt(Campaign_Row("ClassificationForceTime"))))
                     .Call_UseClassification = If(IsDBNull(Campaign_Row("UseClassification")), False, CBool(Campaign_Row("UseClassification")))
@@ -1577,7 +1577,7 @@ Public Module CampaignAdminTasks
     Public Function HasActivePredictiveCampaign() As Boolean
         Try
             For Each campaign As Campaign In AllCampaigns.Values
-                If (campaign.ConversationType = VellaTo.ConversationType.PredictiveDialer Or campaign.ConversationType = VellaTo.ConversationType.PowerDialer) And campaign.ManualOpen And campaign.CalendarOpen Then Return True
+                If (campaign.ConversationType = VellaTo.ConversationType.PredictiveDialer Or campaign.ConversationType = VellaTo.ConversationType.PredictiveDialer) And campaign.ManualOpen And campaign.CalendarOpen Then Return True
             Next
         Catch ex As Exception
             ACDTrace.Error(ex)
@@ -1592,7 +1592,7 @@ Public Module CampaignAdminTasks
     Public Function GetPowerDialerSessionFromConversation(Conversation As Struct_Conversation) As PowerDialerSession
         Try
             For Each campaign As Campaign In AllCampaigns.Values
-                If (campaign.ConversationType = VellaTo.ConversationType.PowerDialer) Then
+                If (campaign.ConversationType = VellaTo.ConversationType.PredictiveDialer) Then
                     For Each sess As PowerDialerSession In campaign.PowerDialerSessions.Values
                         If (sess.PhoneCall Is Conversation) Then
                             Return sess

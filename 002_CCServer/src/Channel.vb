@@ -24,10 +24,10 @@ Public Class Channel
     Public Sub New(agent As Agent, conversationType As ConversationType)
         Select Case conversationType
             Case ConversationType.OutboundCall, ConversationType.InboundCall
-                InitChannel(agent, GeneralEnums.ChannelType.Voice)
+                InitChannel(agent, GeneralEnums.ChannelType.PhoneCall)
             Case ConversationType.OutboundEMail, ConversationType.InboundEMail
                 InitChannel(agent, GeneralEnums.ChannelType.EMail)
-            Case ConversationType.FaxConversation
+            Case ConversationType.InboundFax
                 InitChannel(agent, GeneralEnums.ChannelType.Fax)
         End Select
     End Sub
@@ -103,28 +103,28 @@ Public Class Channel
                                 AlertingTimer.Interval = Conversation.SignalingTime * 1000
                                 AlertingTimer.Start()
 
-                                Conversation.SetState(ConversationState.OfferingConversation, changeTime)
+                                Conversation.SetState(ConversationState.Alerting, changeTime)
 
-                            Case ChannelState.HangUp
+                            Case ChannelState.Terminated
                                 Conversation.SetState(ConversationState.ReleasingConversation, changeTime)
 
-                            Case ChannelState.Connected
-                                Conversation.SetState(ConversationState.ConversationStateTalking, changeTime)
+                            Case ChannelState.Active
+                                Conversation.SetState(ConversationState.Connected, changeTime)
                                 If WasConnected = False Then WasConnected = True
 
-                            Case ChannelState.Hold
-                                Conversation.SetState(ConversationState.Hold, changeTime)
+                            Case ChannelState.OnHold
+                                Conversation.SetState(ConversationState.OnHold, changeTime)
 
                             Case ChannelState.RoutingOnServer
                                 Conversation.SetState(ConversationState.RoutingOnServer, changeTime)
                                 If WasConnected = False Then WasConnected = True
 
                             Case ChannelState.QueuedOnServer
-                                Conversation.SetState(ConversationState.ConversationStateQueuing, changeTime)
+                                Conversation.SetState(ConversationState.Waiting, changeTime)
                                 If WasConnected = False Then WasConnected = True
 
                             Case ChannelState.CTIReady
-                                Conversation.SetState(ConversationState.WrapUp, changeTime)
+                                Conversation.SetState(ConversationState.PostCallHandling, changeTime)
 
                             Case ChannelState.Inactive
                                 ' MyBase.State is still the old state here, because the base
@@ -154,7 +154,7 @@ Public Class Channel
                     Agent.Channels.Remove(ID)
                 End If
 
-                If State = ChannelState.Hold Then _wasHold = True
+                If State = ChannelState.OnHold Then _wasHold = True
 
             End SyncLock
 
@@ -198,33 +198,33 @@ Public Class Channel
             If Agent.Login AndAlso Conversation IsNot Nothing Then
 
                 Select Case ChannelType
-                    Case GeneralEnums.ChannelType.Voice, GeneralEnums.ChannelType.EMail
+                    Case GeneralEnums.ChannelType.PhoneCall, GeneralEnums.ChannelType.EMail
                         ' A conversation held on an external connection keeps its state. From
                         ' HangUp the releasing state is kept; otherwise it returns to Initial.
                         If Conversation.State = ConversationState.HoldConnectedExternal Then
 
-                        ElseIf oldState <> ChannelState.HangUp Then
-                            Conversation.SetState(ConversationState.Initial, changeTime)
+                        ElseIf oldState <> ChannelState.Terminated Then
+                            Conversation.SetState(ConversationState.Initialized, changeTime)
                         End If
 
                         ' Only a channel that was actually in a call sets wrap or break. An
                         ' offer that timed out from Ringing sets none.
-                        If oldState = ChannelState.HangUp OrElse oldState = ChannelState.Connected OrElse oldState = ChannelState.Hold Then
+                        If oldState = ChannelState.Terminated OrElse oldState = ChannelState.Active OrElse oldState = ChannelState.OnHold Then
                             AgentSetWrapOrBreak()
                         End If
 
                     Case GeneralEnums.ChannelType.Fax
-                        If oldState = ChannelState.Connected OrElse oldState = ChannelState.Hold Then
+                        If oldState = ChannelState.Active OrElse oldState = ChannelState.OnHold Then
                             AgentSetWrapOrBreak()
 
                             ' This runs on the thread pool, so SetState does not wait for it.
                             ' Conversation is read when the task runs, not when it is queued.
                             Task.Factory.StartNew(Sub()
-                                                      Conversation.Unregister(wellevex.UnregisterReason.Initial)
+                                                      Conversation.Unregister(wellevex.UnregisterReason.Normal)
                                                   End Sub)
 
                         Else
-                            Conversation.SetState(ConversationState.Initial, changeTime)
+                            Conversation.SetState(ConversationState.Initialized, changeTime)
                         End If
                 End Select
 
@@ -259,7 +259,7 @@ Public Class Channel
         chActivity.StartTime = startTime
         chActivity.StopTime = stopTime
         chActivity.Activator = VellaTo.GeneralEnums.ActionActivator.Server
-        chActivity.ConversationType = If(Me.Conversation IsNot Nothing, Me.Conversation.ConversationType, ConversationType.EmptyConversation)
+        chActivity.ConversationType = If(Me.Conversation IsNot Nothing, Me.Conversation.ConversationType, ConversationType.Undefined)
         chActivity.ChannelType = Me.ChannelType
         chActivity.TargetName = String.Empty
         chActivity.PickMode = Nothing

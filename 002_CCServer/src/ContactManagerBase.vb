@@ -73,12 +73,12 @@ Public MustInherit Class ContactManagerBase
       Return 0
     End If
 
-    Dim isDialerConversation As Boolean = Campaign.ConversationType = ConversationType.Outgoing OrElse Campaign.ConversationType = ConversationType.WebCallback
+    Dim isDialerConversation As Boolean = Campaign.ConversationType = ConversationType.PredictiveDialer OrElse Campaign.ConversationType = ConversationType.WebCallback
     Dim dialerLinesAvailable As Boolean = PowerDialerGeneral.DialerLines IsNot Nothing AndAlso PowerDialerGeneral.DialerLines.Count() > 0
 
     ' Incoming passes without dialer lines, Outgoing and WebCallback need at least one line, and
     ' every other type gets 0.
-    If (Not isDialerConversation OrElse Not dialerLinesAvailable) AndAlso Not Campaign.ConversationType = ConversationType.Incoming Then
+    If (Not isDialerConversation OrElse Not dialerLinesAvailable) AndAlso Not Campaign.ConversationType = ConversationType.PreviewDialer Then
       Trace.Verbose("Dialer is not ready. Will refill 0 contacts.")
       Return 0
     End If
@@ -91,7 +91,7 @@ Public MustInherit Class ContactManagerBase
       Return cacheCapacity
     End If
 
-    If Campaign.ConversationType = ConversationType.Outgoing Or Campaign.ConversationType = ConversationType.Incoming Then
+    If Campaign.ConversationType = ConversationType.PredictiveDialer Or Campaign.ConversationType = ConversationType.PreviewDialer Then
       ' For example, with 3 agents the cache refills while it holds 30 or fewer contacts.
       If Not CachedContacts.Count > (Campaign.AgentCount * 10) Then
         Trace.Verbose("Ratio of contacts in cache to available agents is too low. Will refill ", cacheCapacity, " contacts")

@@ -122,10 +122,10 @@ Public MustInherit Class Conversation
                 If Not (PrioChangedOnTheFly) Then
                     If ACD IsNot Nothing Then
                         Select Case ConversationType
-                            Case VellaTo.ConversationType.FAX
+                            Case VellaTo.ConversationType.InboundFax
                                 result = ACD.Fax_Priority
                                 Return result
-                            Case VellaTo.ConversationType.EMail
+                            Case VellaTo.ConversationType.InboundEMail
                                 result = ACD.EMail_Priority
                                 Return result
                             Case VellaTo.ConversationType.WebChat
@@ -162,9 +162,9 @@ Public MustInherit Class Conversation
         Get
             Try
                 Select Case ConversationType
-                    Case VellaTo.ConversationType.FAX
+                    Case VellaTo.ConversationType.InboundFax
                         Return CInt((ACD.Fax_PriorityIncreaseTime.TotalSeconds))
-                    Case VellaTo.ConversationType.EMail
+                    Case VellaTo.ConversationType.InboundEMail
                         Return CInt((ACD.EMail_PriorityIncreaseTime.TotalSeconds))
                     Case VellaTo.ConversationType.WebChat
                         Return CInt((ACD.WebChat_PriorityIncreaseTime.TotalSeconds))
@@ -184,9 +184,9 @@ Public MustInherit Class Conversation
         Get
             Try
                 Select Case ConversationType
-                    Case VellaTo.ConversationType.FAX
+                    Case VellaTo.ConversationType.InboundFax
                         Return ACD.Fax_VIPReplaceTime
-                    Case VellaTo.ConversationType.EMail
+                    Case VellaTo.ConversationType.InboundEMail
                         Return ACD.EMail_VIPReplaceTime
                     Case VellaTo.ConversationType.WebChat
                         Return ACD.WebChat_VIPReplaceTime
@@ -784,19 +784,19 @@ Public MustInherit Class Conversation
         Get
             Try
                 Select Case SkillQualificationType
-                    Case SkillQualificationType.Idle, SkillQualificationType.Connected, SkillQualificationType.Message_Idle
+                    Case SkillQualificationType.InboundCall, SkillQualificationType.VirtualCall, SkillQualificationType.WebCallback
                         If ACD IsNot Nothing AndAlso ACD.Call_UseClassification Then Return ACD.ClassificationForceTime
                         Exit Select
-                    Case SkillQualificationType.Customer_Rating, SkillQualificationType.AHT
+                    Case SkillQualificationType.PredictiveCall, SkillQualificationType.PreviewCall
                         If Campaign IsNot Nothing AndAlso Campaign.Call_UseClassification Then Return Campaign.ClassificationForceTime
                         Exit Select
-                    Case SkillQualificationType.Fax_Idle
+                    Case SkillQualificationType.Fax
                         If ACD IsNot Nothing AndAlso ACD.Fax_UseClassification Then Return ACD.ClassificationForceTime
                         Exit Select
-                    Case SkillQualificationType.EMail_Idle
+                    Case SkillQualificationType.EMail
                         If ACD IsNot Nothing AndAlso ACD.EMail_UseClassification Then Return ACD.ClassificationForceTime
                         Exit Select
-                    Case SkillQualificationType.WebChat_Idle
+                    Case SkillQualificationType.WebChat
                         If ACD IsNot Nothing AndAlso ACD.WebChat_UseClassification Then Return ACD.ClassificationForceTime
                         Exit Select
                 End Select
@@ -894,7 +894,7 @@ Public MustInherit Class Conversation
             End If
             ' For CallExt and AssistDM in a campaign using NipoWithFile, the agent must be marked
             ' available for exactly this campaign.
-            If (ConversationType = VellaTo.ConversationType.CallExt OrElse ConversationType = VellaTo.ConversationType.AssistDM) AndAlso Campaign IsNot Nothing AndAlso Campaign.ContactDatasourceType = ContactDatasourceType.NipoWithFile Then
+            If (ConversationType = VellaTo.ConversationType.PredictiveDialer OrElse ConversationType = VellaTo.ConversationType.PreviewDialer) AndAlso Campaign IsNot Nothing AndAlso Campaign.ContactDatasourceType = ContactDatasourceType.NipoWithFile Then
                 If agent.AvailableForNipoCampaign IsNot Nothing AndAlso agent.AvailableForNipoCampaign.ID = Campaign.ID Then
                     Trace.Info("Agent selection: ", agent, ", is nipo available")
                 Else
@@ -903,10 +903,10 @@ Public MustInherit Class Conversation
                 End If
             End If
             Dim HasSkillQualification As Boolean = agent.HasSkillQualification(Me, AgentSelectionMinSkillQualification)
-            If ACD IsNot Nothing AndAlso (ConversationType = VellaTo.ConversationType.CallExt Or ConversationType = VellaTo.ConversationType.AssistDM) Then
+            If ACD IsNot Nothing AndAlso (ConversationType = VellaTo.ConversationType.PredictiveDialer Or ConversationType = VellaTo.ConversationType.PreviewDialer) Then
                 ' For CallExt and AssistDM, an Idle skill qualification of the ACD under the
                 ' Integer.MaxValue limit also counts as skill-qualified.
-                If agent.HasSkillQualification(ACD.ID, SkillQualificationType.Idle, Integer.MaxValue) Then HasSkillQualification = True
+                If agent.HasSkillQualification(ACD.ID, SkillQualificationType.InboundCall, Integer.MaxValue) Then HasSkillQualification = True
             End If
             Dim HasLanguageQualification As Boolean = agent.HasLanguageQualification(Me, AgentSelectionMinLanguageQualification)
             result = (HasSkillQualification AndAlso HasLanguageQualification)
@@ -1098,11 +1098,11 @@ Public MustInherit Class Conversation
     ''' </summary>
     Protected Sub CreateStatistics(ByVal StateStopTime As DateTime)
         Try
-            If State = ConversationState.Unregistered Then
+            If State = ConversationState.Finalized Then
                 If writeStatistics Then
                     ' Message and CallBack skip the final update of the buffered entries, but
                     ' their entries are still written below.
-                    If (Me.ConversationType <> VellaTo.ConversationType.Message) AndAlso (Me.ConversationType <> VellaTo.ConversationType.CallBack) Then
+                    If (Me.ConversationType <> VellaTo.ConversationType.DialIn) AndAlso (Me.ConversationType <> VellaTo.ConversationType.CallBack) Then
 
                         If TypeOf Me Is Inboundcall Then
                             ' An inbound call that was turned into a virtual call is never counted
@@ -1279,9 +1279,9 @@ Public MustInherit Class Conversation
                     WaitTimePastStates = WaitTimePastStates.Add(Duration)
                 Case ConversationState.Alerting
                     AlertingTimePastStates = AlertingTimePastStates.Add(Duration)
-                Case ConversationState.Active
+                Case ConversationState.Connected
                     ActiveTimePastStates = ActiveTimePastStates.Add(Duration)
-                Case ConversationState.Hold
+                Case ConversationState.OnHold
                     HoldTimePastStates = HoldTimePastStates.Add(Duration)
             End Select
         Catch ex As Exception
@@ -1365,14 +1365,14 @@ Public MustInherit Class Conversation
                 ' Unregistering runs on a separate task, so this method returns before the
                 ' conversation is unregistered.
                 Task.Run(Sub() Unregister(wellevex.UnregisterReason.AgentDisconnect))
-            ElseIf ConversationType = VellaTo.ConversationType.Call OrElse ConversationType = VellaTo.ConversationType.Message Then
+            ElseIf ConversationType = VellaTo.ConversationType.InboundCall OrElse ConversationType = VellaTo.ConversationType.DialIn Then
                 ' A call or message that is still waiting or alerting keeps its agent. An active
                 ' one is handed to an ExAgent dummy and kept Active.
                 If State = ConversationState.Waiting OrElse State = ConversationState.AlertingIn OrElse State = ConversationState.Alerting Then Return
                 Agent = Agent.CreateDummyAgent(Agent, DummyType.ExAgent)
-                SetState(ConversationState.Active, UnregisterTime)
-            ElseIf ConversationType = VellaTo.ConversationType.EMail OrElse ConversationType = VellaTo.ConversationType.FAX Then
-                If State = ConversationState.Retrieving OrElse State = ConversationState.TransferRetrieve OrElse State = ConversationState.InQueue OrElse State = ConversationState.Queued OrElse State = ConversationState.Unregistered Then Return
+                SetState(ConversationState.Connected, UnregisterTime)
+            ElseIf ConversationType = VellaTo.ConversationType.InboundEMail OrElse ConversationType = VellaTo.ConversationType.InboundFax Then
+                If State = ConversationState.Retrieving OrElse State = ConversationState.TransferRetrieve OrElse State = ConversationState.InQueue OrElse State = ConversationState.Waiting OrElse State = ConversationState.Finalized Then Return
                 Trace.Info("Redistribute conversation")
                 ' The preparation flag is cleared before the state returns to Waiting, so
                 ' redistribution does not see a stale preparation.
@@ -1380,7 +1380,7 @@ Public MustInherit Class Conversation
                 SetState(ConversationState.Waiting, UnregisterTime)
                 Call InboundConversationDistribution.DistributeConversations()
             ElseIf ConversationType = VellaTo.ConversationType.WebChat Then
-                If State = ConversationState.Unregistered Then Return
+                If State = ConversationState.Finalized Then Return
                 Trace.Info("Redistribute conversation")
                 InPreparation = False
                 ' This cast assumes that every conversation of type WebChat is a WebChat instance.
@@ -1448,7 +1448,7 @@ Public MustInherit Class Conversation
             Trace.Info("Max Conversation Time reached. Stop session and send Message")
             If MaxHandlingTimeAdditionalTime = 0 Then
                 ' The agent is notified only while the conversation is Active or on Hold.
-                If Agent IsNot Nothing And (State = ConversationState.Active Or State = ConversationState.Hold) Then
+                If Agent IsNot Nothing And (State = ConversationState.Connected Or State = ConversationState.OnHold) Then
                     Agent.Response_Agent_Max_HandlingTime(Me)
                 End If
             Else
@@ -1464,7 +1464,7 @@ Public MustInherit Class Conversation
     Private Sub WarnConversationTimeReached_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs) Handles WarnHandlingTimeReached.Elapsed
         Try
             Trace.Info("Warn Conversation Time reached. Send Message")
-            If Agent IsNot Nothing And (State = ConversationState.Active Or State = ConversationState.Hold) Then
+            If Agent IsNot Nothing And (State = ConversationState.Connected Or State = ConversationState.OnHold) Then
                 Agent.Response_Agent_Warn_HandlingTime(Me, MaxWarnDiff)
             End If
         Catch ex As Exception
@@ -1485,13 +1485,13 @@ Public MustInherit Class Conversation
     Private Function GetCurrentStrategy() As StrategyType
         Try
             Select Case ConversationType
-                Case VellaTo.ConversationType.Call, VellaTo.ConversationType.CallBack, VellaTo.ConversationType.Message, VellaTo.ConversationType.WebCallBack
+                Case VellaTo.ConversationType.InboundCall, VellaTo.ConversationType.CallBack, VellaTo.ConversationType.DialIn, VellaTo.ConversationType.WebCallBack
                     Return StrategyType.Voice
-                Case VellaTo.ConversationType.EMail, VellaTo.ConversationType.Feedback
+                Case VellaTo.ConversationType.InboundEMail, VellaTo.ConversationType.OutboundEMail
                     Return StrategyType.Back_Office
-                Case VellaTo.ConversationType.FAX, VellaTo.ConversationType.ServiceNumber
+                Case VellaTo.ConversationType.InboundFax, VellaTo.ConversationType.OutboundFax
                     Return StrategyType.QA
-                Case VellaTo.ConversationType.AssistDM, VellaTo.ConversationType.CallExt, VellaTo.ConversationType.Consult, VellaTo.ConversationType.Supervisor
+                Case VellaTo.ConversationType.PreviewDialer, VellaTo.ConversationType.PredictiveDialer, VellaTo.ConversationType.PredictiveBroadcast, VellaTo.ConversationType.OutboundCall
                     Return StrategyType.Outbound
                 Case VellaTo.ConversationType.WebChat
                     Return StrategyType.Multimedia

@@ -171,7 +171,7 @@ Public Module ConversationAdminTasks
     ''' </summary>
     Public Function GetAVGWaitTime() As TimeSpan
         ' Wait time is the average time spent in the Ringing state.
-        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Ringing)
+        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Alerting)
     End Function
 
     ''' <summary>
@@ -181,7 +181,7 @@ Public Module ConversationAdminTasks
         ' An unknown skill name yields Nothing, which is passed on to AverageDuration. If two
         ' skills share a name, the first one found in dictionary order is used.
         Dim skill = SkillAdminTasks.Skills.Values.Where(Function(SK) SK.Name = skillName).FirstOrDefault
-        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Ringing, skill)
+        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Alerting, skill)
     End Function
 
     ''' <summary>
@@ -191,7 +191,7 @@ Public Module ConversationAdminTasks
         Dim skill = SkillAdminTasks.Skills.Values.Where(Function(SK) SK.Name = skillName).FirstOrDefault
         ' Same lookup rule as for the skill. An unknown language name passes Nothing on.
         Dim language = LanguageAdminTasks.Languages.Values.Where(Function(LG) LG.Name = languageName).FirstOrDefault
-        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Ringing, skill, language)
+        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Alerting, skill, language)
     End Function
 
     ''' <summary>
@@ -200,7 +200,7 @@ Public Module ConversationAdminTasks
     Public Function GetAVGWaitTime(skillName As String, languageName As String, conversationType As ConversationType) As TimeSpan
         Dim skill = SkillAdminTasks.Skills.Values.Where(Function(SK) SK.Name = skillName).FirstOrDefault
         Dim language = LanguageAdminTasks.Languages.Values.Where(Function(LG) LG.Name = languageName).FirstOrDefault
-        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Ringing, conversationType, skill, language)
+        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Alerting, conversationType, skill, language)
     End Function
 
     ''' <summary>
@@ -208,7 +208,7 @@ Public Module ConversationAdminTasks
     ''' </summary>
     Public Function GetAVGConnectTime() As TimeSpan
         ' Connect time is the average time spent in the Conversation state.
-        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Conversation)
+        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Connected)
     End Function
 
     ''' <summary>
@@ -216,7 +216,7 @@ Public Module ConversationAdminTasks
     ''' </summary>
     Public Function GetAVGConnectTime(skillName As String) As TimeSpan
         Dim skill = SkillAdminTasks.Skills.Values.Where(Function(SK) SK.Name = skillName).FirstOrDefault
-        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Conversation, skill)
+        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, skill)
     End Function
 
     ''' <summary>
@@ -225,7 +225,7 @@ Public Module ConversationAdminTasks
     Public Function GetAVGConnectTime(skillName As String, languageName As String) As TimeSpan
         Dim skill = SkillAdminTasks.Skills.Values.Where(Function(SK) SK.Name = skillName).FirstOrDefault
         Dim language = LanguageAdminTasks.Languages.Values.Where(Function(LG) LG.Name = languageName).FirstOrDefault
-        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Conversation, skill, language)
+        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, skill, language)
     End Function
 
     ''' <summary>
@@ -234,7 +234,7 @@ Public Module ConversationAdminTasks
     Public Function GetAVGConnectTime(skillName As String, languageName As String, conversationType As ConversationType) As TimeSpan
         Dim skill = SkillAdminTasks.Skills.Values.Where(Function(SK) SK.Name = skillName).FirstOrDefault
         Dim language = LanguageAdminTasks.Languages.Values.Where(Function(LG) LG.Name = languageName).FirstOrDefault
-        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Conversation, conversationType, skill, language)
+        Return RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, conversationType, skill, language)
     End Function
 
     ''' <summary>

@@ -38,7 +38,7 @@ Public Module ConversationDispatching
             If c IsNot Nothing Then
                 DefaultTrace.Info("Dispatch ", c, ", Target: ", target, ", Mode: ", pickMode)
                 Select Case c.ConversationType
-                    Case VellaTo.ConversationType.eMail, ConversationType.Letters
+                    Case VellaTo.ConversationType.InboundEMail, ConversationType.InboundFax
                         ' Mail and letters are re-parsed from their stored raw data before being
                         ' sent on.
                         Dim eMail = CType(c, EMailBase)
@@ -50,7 +50,7 @@ Public Module ConversationDispatching
                                 eMail.DispatchToTarget(eMailFormatter.EMail, target, pickMode)
                             End Using
                         End Using
-                    Case VellaTo.ConversationType.Call, VellaTo.ConversationType.Telefax
+                    Case VellaTo.ConversationType.InboundCall, VellaTo.ConversationType.CallBack
                         Dim inboundCall = CType(c, Inboundcall)
                         ' Calls and faxes always route by skill, whatever pickMode was passed.
                         inboundCall.TryDispatchToTarget(target, VellaTo.GeneralEnums.PickMode.WithSkill)

@@ -70,11 +70,11 @@ Public Class ConversationTrackingDatabaseEntry
     ''' </summary>
     Public ReadOnly Property isInternalConversation As Boolean
         Get
-            If ConversationType = VellaTo.ConversationType.eCall AndAlso isInternalNumber(Sender) Then Return True
-            If ConversationType = VellaTo.ConversationType.eIncomingChat AndAlso isInternalNumber(Target) Then Return True
-            If ConversationType = VellaTo.ConversationType.eOutboundCall AndAlso isInternalNumber(Target) Then Return True
-            If ConversationType = VellaTo.ConversationType.eOutgoingEMail AndAlso isInternalNumber(Target) Then Return True
-            If ConversationType = VellaTo.ConversationType.eOutgoingSMS AndAlso isInternalNumber(Target) Then Return True
+            If ConversationType = VellaTo.ConversationType.InboundCall AndAlso isInternalNumber(Sender) Then Return True
+            If ConversationType = VellaTo.ConversationType.WebChat AndAlso isInternalNumber(Target) Then Return True
+            If ConversationType = VellaTo.ConversationType.OutboundCall AndAlso isInternalNumber(Target) Then Return True
+            If ConversationType = VellaTo.ConversationType.OutboundEMail AndAlso isInternalNumber(Target) Then Return True
+            If ConversationType = VellaTo.ConversationType.OutboundFax AndAlso isInternalNumber(Target) Then Return True
             If ConversationType = VellaTo.ConversationType.eSocialMedia AndAlso isInternalNumber(Target) Then Return True
             If ConversationType = VellaTo.ConversationType.eVideoCall AndAlso isInternalNumber(Target) Then Return True
             Return False
@@ -82,17 +82,17 @@ Public Class ConversationTrackingDatabaseEntry
     End Property
     Public ReadOnly Property isInternalTransfer As Boolean
         Get
-            Return Action = VellaTo.GeneralEnums.ConversationState.eTransfered_Internal.ToString
+            Return Action = VellaTo.GeneralEnums.ConversationState.TransferInternal.ToString
         End Get
     End Property
     Public ReadOnly Property isExternalTransfer As Boolean
         Get
-            Return Action = VellaTo.GeneralEnums.ConversationState.eTransfered_External.ToString
+            Return Action = VellaTo.GeneralEnums.ConversationState.TransferExternal.ToString
         End Get
     End Property
     Public ReadOnly Property isWaitForInformation As Boolean
         Get
-            Return Action = VellaTo.GeneralEnums.ConversationState.eWaitForInformation.ToString
+            Return Action = VellaTo.GeneralEnums.ConversationState.WaitForInformation.ToString
         End Get
     End Property
     ''' <summary>
@@ -148,7 +148,7 @@ Public Class ConversationTrackingDatabaseEntry
             ConversationStartTime = getDateTime(Reader("PhoneCallStart"))
             ' DBNull is checked first because CStr throws on DBNull.
             If IsDBNull(Reader("Mode")) Then
-                ConversationType = VellaTo.ConversationType.None
+                ConversationType = VellaTo.ConversationType.Undefined
             Else
                 ConversationType = getConversationType(CStr(Reader("Mode")))
             End If
@@ -190,7 +190,7 @@ Public Class ConversationTrackingDatabaseEntry
         For Each item As VellaTo.ConversationType In [Enum].GetValues(GetType(VellaTo.ConversationType))
             If item.ToString = Type Then Return item
         Next
-        Return VellaTo.ConversationType.None
+        Return VellaTo.ConversationType.Undefined
     End Function
 
     ''' <summary>

@@ -193,11 +193,11 @@ Public Class ConversationTrackingStatementCreator
                                     ' Action is that of the latest event-start row, so
                                     ' continuation rows count under the action they belong to.
                                     Select Case Action
-                                        Case ConversationState.UnAnswered.ToString
+                                        Case ConversationState.Waiting.ToString
                                             If Not isParked Then
                                                 isParked = True
                                             End If
-                                        Case ConversationState.HasAnnouncement.ToString
+                                        Case ConversationState.Announcement.ToString
                                             If Not hasAnnouncement Then
                                                 hasAnnouncement = True
                                             End If
@@ -205,7 +205,7 @@ Public Class ConversationTrackingStatementCreator
                                             If Not isConnected Then
                                                 isConnected = True
                                             End If
-                                        Case ConversationState.HasVoiceMail.ToString
+                                        Case ConversationState.Voicemail.ToString
                                             If Not hasVoicemail Then
                                                 hasVoicemail = True
                                             End If
@@ -311,7 +311,7 @@ Public Class ConversationTrackingStatementCreator
                 ' Only Started entries with ID 0 inherit the conversation's skill and
                 ' language. Other entries with ID 0 get the private IDs. Negative IDs are
                 ' written unchanged.
-                If oCTDE.Action = ConversationState.Started.ToString Then
+                If oCTDE.Action = ConversationState.Initialized.ToString Then
                     If oCTDE.SkillID = 0 Then oCTDE.SkillID = ConversationSkillID
                     If oCTDE.LanguageID = 0 Then oCTDE.LanguageID = ConversationLanguageID
                 Else
@@ -481,7 +481,7 @@ Public Class ConversationTrackingStatementCreator
                         Entry.WaitForInformationCount += 1
                         Entry.TotalWaitForInformationDuration += oCTDE.Duration
                         If Not Entry.isWaitForInformation Then Entry.isWaitForInformation = True
-                    Case ConversationState.Parked.ToString
+                    Case ConversationState.Park.ToString
                         Entry.ParkCount += 1
                         Entry.TotalParkDuration += oCTDE.Duration
                         If Not Entry.isParked Then Entry.isParked = True
@@ -501,14 +501,14 @@ Public Class ConversationTrackingStatementCreator
                         End If
                         Entry.TransferCount += 1
                         Entry.TotalTransferDuration += oCTDE.Duration
-                    Case ConversationState.TransferredInternally.ToString
+                    Case ConversationState.TransferInternal.ToString
                         If Not Entry.isTransferredInternally Then
                             Entry.isTransferredInternally = True
                             Entry.TransferType = State
                         End If
                         Entry.TransferredInternallyCount += 1
                         Entry.TotalTransferredInternallyDuration += oCTDE.Duration
-                    Case ConversationState.TransferredExternally.ToString
+                    Case ConversationState.TransferExternal.ToString
                         If Not Entry.isTransferredExternally Then
                             Entry.isTransferredExternally = True
                             Entry.TransferType = State
@@ -524,10 +524,10 @@ Public Class ConversationTrackingStatementCreator
                     ' TimeUntilConnect. Example: Started 5 s, UnAnswered 20 s, Presenting 8 s
                     ' and Connected 60 s give TimeUntilConnect 28, TotalTimeUntilConnect 33
                     ' and TotalConnectDuration 60.
-                    Case ConversationState.Started.ToString
+                    Case ConversationState.Initialized.ToString
                         Entry.TotalTimeUntilConnect += oCTDE.Duration
                         Entry.TotalInitDuration += oCTDE.Duration
-                    Case ConversationState.UnAnswered.ToString
+                    Case ConversationState.Waiting.ToString
                         Entry.TotalWaitDuration += oCTDE.Duration
                         Entry.WaitCount += 1
                         Entry.TimeUntilConnect += oCTDE.Duration
@@ -560,7 +560,7 @@ Public Class ConversationTrackingStatementCreator
                             Entry.UnHandleReason = State
                         End If
                         If Not Entry.isUnDelivered Then Entry.isUnDelivered = True
-                    Case ConversationState.HasVoiceMail.ToString
+                    Case ConversationState.Voicemail.ToString
                         If Not Entry.hasVoiceMail Then Entry.hasVoiceMail = True
                         Entry.TotalVoiceMailDuration += oCTDE.Duration
                         If Not Entry.isUnhandled Then
@@ -568,7 +568,7 @@ Public Class ConversationTrackingStatementCreator
                             Entry.UnHandleReason = State
                         End If
                         If Not Entry.isUnDelivered Then Entry.isUnDelivered = True
-                    Case ConversationState.HasAnnouncement.ToString
+                    Case ConversationState.Announcement.ToString
                         If Not Entry.hasAnnouncement Then Entry.hasAnnouncement = True
                         If Not Entry.isUnhandled Then
                             Entry.isUnhandled = True
@@ -576,11 +576,11 @@ Public Class ConversationTrackingStatementCreator
                         End If
                         Entry.TotalAnnouncementDuration += oCTDE.Duration
                         If Not Entry.isUnDelivered Then Entry.isUnDelivered = True
-                    Case ConversationState.Reviewed.ToString
+                    Case ConversationState.Reviewing.ToString
                         If Not Entry.isReviewed Then Entry.isReviewed = True
                         Entry.ReviewCount += 1
                         Entry.TotalReviewDuration += oCTDE.Duration
-                    Case ConversationState.Corrected.ToString
+                    Case ConversationState.Correcting.ToString
                         If Not Entry.isCorrected Then Entry.isCorrected = True
                         Entry.CorrectionCount += 1
                         Entry.TotalCorrectionDuration += oCTDE.Duration

@@ -224,7 +224,7 @@ Public Class CrystalPrecalculator
 
                     .Parameters("@PickedBy").Value = ReportData("PickedBy")
 
-                    .Parameters("@ChannelType").Value = GeneralEnums.ChannelType.Phone.ToString
+                    .Parameters("@ChannelType").Value = GeneralEnums.ChannelType.PhoneCall.ToString
 
                     .Parameters("@ManuallyCreated").Value = False
 

@@ -41,7 +41,7 @@ Public Class CrystalReport
         Try
             If RenderCalendar.HasActiveAppointment AndAlso RenderCalendar.CurrentAppointmentData IsNot Nothing Then
                 Select Case MCCServerData.State
-                    Case ServerState.Primary
+                    Case ServerState.Active
                         Dim t = New Thread(Sub()
                                 Try
                                     RenderReport()
@@ -52,9 +52,9 @@ Public Class CrystalReport
                         t.Priority = ThreadPriority.Lowest
                         t.Start()
 
-                    Case ServerState.Rendering_Node_Snapshot
+                    Case ServerState.Passive
                     Case ServerState.Rendering_Node_Backlog
-                    Case ServerState.Standby_Synchronization
+                    Case ServerState.Synchronisation
                 End Select
             End If
         Catch ex As Exception

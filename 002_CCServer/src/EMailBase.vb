@@ -84,7 +84,7 @@ Public MustInherit Class EMailBase
             ' Until the first timed retry stores its own time, the wait is measured from when the
             ' conversation entered SendPendingAnswerOut.
             If _sendPendingAnswerOutTimestamp = DateTime.MinValue Then
-                Return StateStartTime(ConversationState.SendPendingAnswerOut)
+                Return StateStartTime(ConversationState.SendingAnswerPending)
             Else
                 Return _sendPendingAnswerOutTimestamp
             End If
@@ -163,7 +163,7 @@ Public MustInherit Class EMailBase
             ' open setting is applied.
             If Me.SenderIsBanned Then
                 Me.SetState(ConversationState.Delete, ServerTime.Now)
-                Me.Unregister(UnregisterReason.SenderIsBanned)
+                Me.Unregister(UnregisterReason.Banned)
                 Return
             End If
 
@@ -186,10 +186,10 @@ Public MustInherit Class EMailBase
                 End Try
                 Me.Trace.Info("Contact transferred OK")
                 Select Case Me.ConversationType
-                    Case ConversationType.MailOutbound, ConversationType.MailInbound
+                    Case ConversationType.OutboundEMail, ConversationType.InboundEMail
                         Me.MaxConversationTime = CInt(Me.ACD.EMail_MaxHandlingTime.TotalSeconds)
                         Me.WarnConversationTime = CInt(Me.ACD.EMail_WarnHandlingTime.TotalSeconds)
-                    Case ConversationType.FaxOutbound, ConversationType.FaxInbound
+                    Case ConversationType.OutboundFax, ConversationType.InboundFax
                         Me.MaxConversationTime = CInt(Me.ACD.Fax_MaxHandlingTime.TotalSeconds)
                         Me.WarnConversationTime = CInt(Me.ACD.Fax_WarnHandlingTime.TotalSeconds)
                     ' Other conversation types use the ACD's phone call handling times.
@@ -305,7 +305,7 @@ Public MustInherit Class EMailBase
             If Not Me.AutoAnswerSent AndAlso newConversationState <> ConversationState.Unknown Then
                 Dim AnswerBody As String = String.Empty
                 Select Case newConversationState
-                    Case ConversationState.OutOfBusiness
+                    Case ConversationState.CalendarClosed
                         AnswerBody = GetOutOfBusinessTemplate()
                     Case ConversationState.HolidayClosed
                         ' The holiday tag's boilerplate replaces the holiday template only if
@@ -344,19 +344,19 @@ Public MustInherit Class EMailBase
                 AutoAnswerSent = True
             End If
 
-            If newConversationState = ConversationState.Queued Then
+            If newConversationState = ConversationState.Waiting Then
                 Dim maxConversationSeconds As Double = 0
                 Dim warnConversationSeconds As Double = 0
 
                 If Me.ACD IsNot Nothing Then
                     Select Case Me.ConversationType
-                        Case ConversationType.MailOutbound, ConversationType.MailInbound
+                        Case ConversationType.OutboundEMail, ConversationType.InboundEMail
                             ' Math.Max against 0 turns negative configured spans into 0, and a
                             ' span of 0 leaves its timer unstarted. Types other than mail and fax
                             ' keep both values at 0.
                             maxConversationSeconds = Math.Max(Me.ACD.EMail_MaxHandlingTime.TotalSeconds, maxConversationSeconds)
                             warnConversationSeconds = Math.Max(Me.ACD.EMail_WarnHandlingTime.TotalSeconds, warnConversationSeconds)
-                        Case ConversationType.FaxOutbound, ConversationType.FaxInbound
+                        Case ConversationType.OutboundFax, ConversationType.InboundFax
                             maxConversationSeconds = Math.Max(Me.ACD.Fax_MaxHandlingTime.TotalSeconds, maxConversationSeconds)
                             warnConversationSeconds = Math.Max(Me.ACD.Fax_WarnHandlingTime.TotalSeconds, warnConversationSeconds)
                     End Select
@@ -388,7 +388,7 @@ Public MustInherit Class EMailBase
 
     Private Sub UpdateTimer_Elapsed() Handles UpdateTimer.Elapsed
         Try
-            If Me.IsRegistered AndAlso Me.State = ConversationState.SendPendingAnswerOut Then
+            If Me.IsRegistered AndAlso Me.State = ConversationState.SendingAnswerPending Then
                 ' Retries a stalled answer at most once a minute. Math.Abs keeps this working if
                 ' the server clock is set back; a timestamp 90 seconds in the future still counts
                 ' as 1.5 minutes and triggers a send.
@@ -772,7 +772,7 @@ Public MustInherit Class EMailBase
                 If answerRecipient Is Nothing Then
                     Me.Trace.Info("Can't send answer. No Recipient.")
                     'conversationsmanagement has no solution to handle this conversation, so unregister it
-                    MyBase.Unregister(UnregisterReason.NoValidRecipientAvailable)
+                    MyBase.Unregister(UnregisterReason.NoRecipient)
                     Return
                 End If
 
@@ -806,7 +806,7 @@ Public MustInherit Class EMailBase
         SyncLock RetrySendAnswerLock
             ' Only an answer that failed with invalid recipients can be retried, and only through
             ' its existing transfer client.
-            If Me.State <> ConversationState.InvalidReceiver Then
+            If Me.State <> ConversationState.InvalidRecipients Then
                 Me.Trace.Info("Can't retry send answer, because conversation state is NOT InvalidReceiver.")
                 Return
             ElseIf Me.AnswerTransferClient Is Nothing Then
@@ -840,13 +840,13 @@ Public MustInherit Class EMailBase
                 Me.AnswerTransferClient.SendMessage(SMTPConfig)
             Else
                 Me.Trace.Info("No message. MailTranferClient: -")
-                Me.SetState(ConversationState.SendPendingAnswerOut, SendTime)
+                Me.SetState(ConversationState.SendingAnswerPending, SendTime)
             End If
             ' The agent's channel is freed as soon as the send is started, without waiting for its
             ' result events.
             Dim Channel As Channel = Me.Agent.GetChannelWithInboundConversation(Me)
             If Channel IsNot Nothing Then
-                Channel.SetState(ChannelState.Free, SendTime)
+                Channel.SetState(ChannelState.Inactive, SendTime)
             End If
         Catch exc As Exception
             Me.Trace.Error(exc)
@@ -880,11 +880,11 @@ Public MustInherit Class EMailBase
             ' then the server-wide fax receivers, then the sender. Other types and empty lists
             ' give Nothing.
             Select Case Me.ConversationType
-                Case ConversationType.MailInbound
+                Case ConversationType.InboundEMail
                     If Me.SenderMailAddress IsNot Nothing AndAlso Me.SenderMailAddress.Count > 0 Then
                         Return Me.SenderMailAddress
                     End If
-                Case ConversationType.FaxOutbound
+                Case ConversationType.OutboundFax
                     If Me.ACD IsNot Nothing AndAlso Me.ACD.Fax_Configuration IsNot Nothing AndAlso Me.ACD.Fax_Configuration.SMTPServer IsNot Nothing AndAlso MimeExtensions.GetInternetAddressList(Me.ACD.Fax_Configuration.SMTPServer.Receivers).Count > 0 Then
                         Return MimeExtensions.GetInternetAddressList(Me.ACD.Fax_Configuration.SMTPServer.Receivers)
                     ElseIf ServerDataAdminTasks.MCCServerData.FaxConfiguration IsNot Nothing AndAlso ServerDataAdminTasks.MCCServerData.FaxConfiguration.SMTPServer IsNot Nothing AndAlso MimeExtensions.GetInternetAddressList(ServerDataAdminTasks.MCCServerData.FaxConfiguration.SMTPServer.Receivers).Count > 0 Then
@@ -904,7 +904,7 @@ Public MustInherit Class EMailBase
         Try
             ' This stays in SendPendingAnswerOut, so the minute timer resends with the same
             ' transfer client.
-            Me.SetState(ConversationState.SendPendingAnswerOut, ServerTime.Now)
+            Me.SetState(ConversationState.SendingAnswerPending, ServerTime.Now)
             Me.InformAdminAboutError([String].Format(Localizer.Localize("SEND-ERROR-WRONG-SMTP-SETTINGS"), System.Environment.MachineName, Localizer.Localize(Me.ConversationType)))
             Me.Trace.Info("No valid SMTP Configuration")
         Catch exc As Exception
@@ -916,7 +916,7 @@ Public MustInherit Class EMailBase
         Try
             ' A temporary SMTP outage only sets the pending state. Unlike configuration or sender
             ' problems, it sends no admin message.
-            Me.SetState(ConversationState.SendPendingAnswerOut, ServerTime.Now)
+            Me.SetState(ConversationState.SendingAnswerPending, ServerTime.Now)
             Me.Trace.Info("SMTP currently not available")
         Catch exc As Exception
             Me.Trace.Error(exc)
@@ -925,7 +925,7 @@ Public MustInherit Class EMailBase
 
     Private Sub AnswerTransferClient_ReceiverFound() Handles AnswerTransferClient.ReceiverFound
         Try
-            Me.SetState(ConversationState.PendingAnswerOut, ServerTime.Now)
+            Me.SetState(ConversationState.SendingAnswer, ServerTime.Now)
             Me.Trace.Info("Valid receiver found.")
         Catch exc As Exception
             Me.Trace.Error(exc)
@@ -934,7 +934,7 @@ Public MustInherit Class EMailBase
 
     Private Sub AnswerTransferClient_SenderMissing(messageString As String) Handles AnswerTransferClient.SenderMissing
         Try
-            Me.SetState(ConversationState.SendPendingAnswerOut, ServerTime.Now)
+            Me.SetState(ConversationState.SendingAnswerPending, ServerTime.Now)
             Me.InformAdminAboutError([String].Format("{0} - {1}: {2}", System.Environment.MachineName, Localizer.Localize(Me.ConversationType), messageString))
             If String.IsNullOrEmpty(messageString) Then
                 Me.Trace.[Error]("Contact has no AnswerSender")
@@ -960,7 +960,7 @@ Public MustInherit Class EMailBase
         Try
             ' The minute timer does not retry InvalidReceiver. The agent is told, and
             ' RetrySendAnswer resumes with new recipients.
-            Me.SetState(ConversationState.InvalidReceiver, ServerTime.Now)
+            Me.SetState(ConversationState.InvalidRecipients, ServerTime.Now)
             Me.InformAgentAboutInvalidMailFaxRecipients()
             Me.Trace.[Error]("Failed to send EMail/Fax. ", messageString)
         Catch exc As Exception
@@ -970,7 +970,7 @@ Public MustInherit Class EMailBase
 
     Private Sub AnswerTransferClient_MailFaxAdminProblem(ByVal messageString As String) Handles AnswerTransferClient.MailFaxAdminProblem
         Try
-            Me.SetState(ConversationState.SendPendingAnswerOut, ServerTime.Now)
+            Me.SetState(ConversationState.SendingAnswerPending, ServerTime.Now)
             Me.InformAdminAboutError([String].Format("{0} - {1}: {2}", Environment.MachineName, Localizer.Localize(Me.ConversationType), messageString))
             Me.Trace.[Error]("Failed to send EMail/Fax and/or SMTP administration problem: ", messageString)
         Catch exc As Exception
@@ -981,7 +981,7 @@ Public MustInherit Class EMailBase
     Private Sub AnswerTransferClient_MailFaxSendFailOrAdminProblem(ByVal messageString As String) Handles AnswerTransferClient.MailFaxSendFailOrAdminProblem
         Try
             ' For the agent this is handled like invalid recipients. The admin is told as well.
-            Me.SetState(ConversationState.InvalidReceiver, ServerTime.Now)
+            Me.SetState(ConversationState.InvalidRecipients, ServerTime.Now)
             Me.InformAgentAboutInvalidMailFaxRecipients()
             Me.InformAdminAboutError([String].Format("{0} - {1}: {2}", Environment.MachineName, Localizer.Localize(Me.ConversationType), messageString))
             Me.Trace.[Error]("SMTP administration problem: ", messageString)
@@ -1181,7 +1181,7 @@ Public MustInherit Class EMailBase
                 Dim Channel As Channel = Me.Agent.GetChannelWithConversation(Me)
                 ' The agent's channel is freed before the state change.
                 If Channel IsNot Nothing Then
-                    Channel.SetState(ChannelState.Free, DraftTime)
+                    Channel.SetState(ChannelState.Inactive, DraftTime)
                 End If
             End If
             Me.SetState(ConversationState.Drafted, DraftTime)
@@ -1226,7 +1226,7 @@ Public MustInherit Class EMailBase
             If Me.Agent IsNot Nothing Then
                 Dim Channel As Channel = Me.Agent.GetChannelWithConversation(Me)
                 If Channel IsNot Nothing Then
-                    Channel.SetState(ChannelState.Free, ReviewTime)
+                    Channel.SetState(ChannelState.Inactive, ReviewTime)
                 End If
             End If
             ' Review uses the Drafted state too. InSupervisorReview True is what sets it apart
@@ -1249,9 +1249,9 @@ Public MustInherit Class EMailBase
     Public Shared Function CreateNew(conversationType As ConversationType) As EMailBase
         Try
             ' Only outbound mail and fax are created here. Any other type returns Nothing.
-            If conversationType = ConversationType.MailOutbound Then
+            If conversationType = ConversationType.OutboundEMail Then
                 Return New OutboundEMail()
-            ElseIf conversationType = ConversationType.FaxOutbound Then
+            ElseIf conversationType = ConversationType.OutboundFax Then
                 Return New OutboundFax()
             End If
         Catch exc As Exception

@@ -360,7 +360,7 @@ End Class
 Public Class FaxRetriever : Inherits EMailRetrieverBase(Of InboundFax)
 
     Sub New()
-        ContactType = ConversationType.Fax
+        ContactType = ConversationType.InboundFax
         ' The lambdas read the configuration on every call, so changes take effect at the next
         ' poll without recreating the retriever.
         GlobalMailConfiguration = Function() ServerDataAdminTasks.MCCServerData.FaxConfiguration

@@ -51,7 +51,7 @@ Module GeneralAdminTasks
         If Skill IsNot Nothing Then
             ' PhoneCallback skill IDs are looked up as campaign IDs. Every other type is
             ' looked up as an ACD ID.
-            If skillQualificationType = SkillQualificationType.PhoneCallback Then
+            If skillQualificationType = SkillQualificationType.PredictiveCall Then
                 Dim currentCampaign As Campaign = Nothing
                 If CampaignAdminTasks.AllCampaigns.TryGetValue(Skill.ID, currentCampaign) Then
                     minLanguageQualification = currentCampaign.EscalationConfiguration.MinLanguageQualification

@@ -19,7 +19,7 @@ Module GeneralFunctions
     End Sub
 
     Public Sub tryBookBroadcastChannelLicenses()
-        BroadcastChannelFeatureSetRequester.RequestLicenses(CampaignAdminTasks.AllCampaigns.Values.Sum(Function(C As Campaign) If(C.Open AndAlso C.ConversationType = ConversationType.BroadcastChannel, C.MaxLinesAllowed, 0)))
+        BroadcastChannelFeatureSetRequester.RequestLicenses(CampaignAdminTasks.AllCampaigns.Values.Sum(Function(C As Campaign) If(C.Open AndAlso C.ConversationType = ConversationType.PredictiveBroadcast, C.MaxLinesAllowed, 0)))
     End Sub
 
     Public Function GetTemplate(Conversation As InboundConversation, templateType As TemplateType) As String
@@ -56,7 +56,7 @@ Module GeneralFunctions
                 template = template.Replace("%AGENTNAME%", If(conversation.Agent IsNot Nothing, conversation.Agent.Name, "")).Replace("%AGENTEXTENSION%", If(conversation.Agent IsNot Nothing, conversation.Agent.Extension, "")).Replace("%SKILL%", If(conversation.ACD IsNot Nothing, conversation.ACD.Name, "")).Replace("%CALLID%", conversation.ConversationID).Replace("%TIME%", If(conversation.StartTime <> Nothing, conversation.StartTime.ToString, wellevex.ServerTime.Now.ToString)).Replace("%LANGUAGE%", If(conversation.Language IsNot Nothing, conversation.Language.Name, "")).Replace("%DESTINATIONNUMBER%", If(conversation.Recipient IsNot Nothing, conversation.Recipient, "")).Replace("%RECIPIENT%", If(conversation.Recipient IsNot Nothing, conversation.Recipient, "")).Replace("%CALLERNUMBER%", If(conversation.Sender IsNot Nothing, conversation.Sender, "")).Replace("%SENDER%", If(conversation.Sender IsNot Nothing, conversation.Sender, "")).Replace("%FAXNUMBER%", If(conversation.Recipient IsNot Nothing, conversation.Recipient, "")).Replace("%MODE%", If(conversation.Campaign IsNot Nothing, conversation.Campaign.ConversationType.ToString, "")).Replace("%NEXTBUSINESSDAY%", If(conversation.ACD IsNot Nothing, Localizer.Localize(conversation.ACD.NextOpenTime(wellevex.ServerTime.Now, 0)), ""))
 
                 If conversation.ChannelType > 1 Then
-                    If conversation.State = ConversationState.Holiday Then
+                    If conversation.State = ConversationState.HolidayClosed Then
                         If Not conversation.ACD Is Nothing AndAlso Not conversation.ACD.HolidayTag Is Nothing AndAlso Not conversation.ACD.HolidayTag.HolidayName Is Nothing AndAlso conversation.ACD.HolidayTag.HolidayName.ContainsKey(conversation.Language) Then
                             If Not String.IsNullOrEmpty(conversation.ACD.HolidayTag.HolidayName(conversation.Language)) Then
                                 template = template.Replace("%HOLIDAYNAME%", conversation.ACD.HolidayTag.HolidayName(conversation.Language))

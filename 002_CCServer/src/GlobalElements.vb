@@ -295,7 +295,7 @@ Public Module GlobalElements
             ' scheduling.
             Task.Factory.StartNew(Sub()
                                       Try
-                                          ConversationDispatching.DispatchToArbitraryTarget(Message.GUID, Message.Target, PickMode.Forward)
+                                          ConversationDispatching.DispatchToArbitraryTarget(Message.GUID, Message.Target, PickMode.ManagerDispatch)
                                       Catch ex As Exception
                                           AdminTrace.Error(ex)
                                       End Try
@@ -386,9 +386,9 @@ Public Module GlobalElements
             ' An agent is listed only with free outgoing capacity and the required qualifications
             ' for outbound phone work.
             For Each candidate As Agent In agents.Values
-                If candidate.Availability(ChannelType.OutgoingConversation) > 0 Then
+                If candidate.Availability(ChannelType.PhoneCall) > 0 Then
                     Try
-                        If candidate.HasSkillAndLanguageQualification(skillID, languageID, skillQualification, languageQualification, Struct_Conversation.GetSkillQualificationType(ConversationType.OutboundPhone)) Then
+                        If candidate.HasSkillAndLanguageQualification(skillID, languageID, skillQualification, languageQualification, Struct_Conversation.GetSkillQualificationType(ConversationType.OutboundCall)) Then
                             ' Agents are keyed by ID, so a duplicate entry in the source list is
                             ' added once.
                             If Not AvailableAgents.ContainsKey(candidate.ID) Then
@@ -488,12 +488,12 @@ Public Module GlobalElements
                                     ' Wrapup to Idle at the same instant, so the agent is free for
                                     ' new work at once. Calls keep their channel state.
                                     Channel.SetState(ChannelState.Wrapup, StartTime)
-                                    Channel.SetState(ChannelState.Idle, StartTime)
+                                    Channel.SetState(ChannelState.Inactive, StartTime)
                                 End If
                             End If
                         End If
                     End With
-                    AktInboundConversation.SetState(ConversationState.Queued, StartTime)
+                    AktInboundConversation.SetState(ConversationState.Waiting, StartTime)
                     ' Only a non-zero SkillID clears the ACD. A language-only dispatch keeps the
                     ' current ACD.
                     If DoSkillupdate And SkillID <> 0 Then
@@ -653,7 +653,7 @@ Public Module GlobalElements
         Try
             ' Outside the Running state nothing is fetched, but the timer keeps rescheduling
             ' itself.
-            If ServerDataAdminTasks.MCCServerData.State = ServerState.Running Then
+            If ServerDataAdminTasks.MCCServerData.State = ServerState.Active Then
                 ServerTrace.Info("EmailRetrieverTimer elapsed")
                 MailRetriever.RetrieveMail()
                 FaxRetriever.RetrieveMail()
@@ -1626,42 +1626,42 @@ Public Module GlobalElements
                 Dim ForgetConversations As New Generic.List(Of Conversation)
 
                 For Each contact As Conversation In ConversationAdminTasks.Conversations.Values
-                    If contact.State = ConversationState.UnDefined Then
+                    If contact.State = ConversationState.Finalized Then
                         ' A conversation is removed only after more than 10 seconds in UnDefined.
                         ' This gives normal finalization time to remove it first.
-                        If (Now - contact.StateStartTime(ConversationState.UnDefined)).TotalSeconds > 10 Then
+                        If (Now - contact.StateStartTime(ConversationState.Finalized)).TotalSeconds > 10 Then
                             ForgetConversations.Add(contact)
                         End If
                     End If
                 Next
                 For Each Conversation As Conversation In ForgetConversations
                     ServerTrace.Info("CHECK: Remove finalized Conversation ", Conversation)
-                    Conversation.SetState(ConversationState.UnDefined, ThisMoment)
+                    Conversation.SetState(ConversationState.Finalized, ThisMoment)
                     ' Clients get the final state before the unregister message, and the server
                     ' copy is removed last.
                     SendMessagesToAll.SendAll(New MSG_Conversation_State() With {
                         .GUID = Conversation.GUID,
                         .ChangeTime = ThisMoment,
-                        .State = ConversationState.UnDefined
+                        .State = ConversationState.Finalized
                         })
                     SendMessagesToAll.Response_Contact_Unregister_All(Conversation, ThisMoment)
                     ConversationAdminTasks.RemoveContact(Conversation)
                 Next
                 Dim ForgetInboundConversations As New Generic.List(Of InboundConversation)
                 For Each contact As InboundConversation In InboundConversationAdminTasks.InboundConversations.Values
-                    If contact.State = ConversationState.UnDefined Then
-                        If (ThisMoment - contact.StateStartTime(ConversationState.UnDefined)).TotalSeconds > 10 Then
+                    If contact.State = ConversationState.Finalized Then
+                        If (ThisMoment - contact.StateStartTime(ConversationState.Finalized)).TotalSeconds > 10 Then
                             ForgetInboundConversations.Add(contact)
                         End If
                     End If
                 Next
                 For Each InboundConversation As InboundConversation In ForgetInboundConversations
                     ServerTrace.Info("CHECK: Remove finalized Inbound Conversation ", InboundConversation)
-                    InboundConversation.SetState(ConversationState.UnDefined, ThisMoment)
+                    InboundConversation.SetState(ConversationState.Finalized, ThisMoment)
                     SendMessagesToAll.SendAll(New MSG_Conversation_State() With {
                         .GUID = InboundConversation.GUID,
                         .ChangeTime = ThisMoment,
-                        .State = ConversationState.UnDefined
+                        .State = ConversationState.Finalized
                         })
                     SendMessagesToAll.Response_Contact_Unregister_All(InboundConversation, ThisMoment)
                     InboundConversationAdminTasks.RemoveInboundContact(InboundConversation)

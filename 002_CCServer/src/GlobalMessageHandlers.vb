@@ -69,7 +69,7 @@ Public Module GlobalMessageHandlers
                 If AgentAdminTasks.GetAgentIDs.Contains(Message.To) Then agentto = AgentAdminTasks.GetAgent(Message.To)
 
                 ' Campaign is tested first, so a campaign call never reaches the call branch.
-                If foundConversation.ConversationType = ConversationType.Campaign AndAlso foundConversation.Campaign IsNot Nothing Then
+                If foundConversation.ConversationType = ConversationType.PredictiveDialer AndAlso foundConversation.Campaign IsNot Nothing Then
                     If agentfrom IsNot Nothing Then
                         Dim _pds As PowerDialerSession = CampaignAdminTasks.GetPowerDialerSessionFromConversation(foundConversation)
                         _pds.TransferCustomerTo(agentfrom, Message.Target, Message.ToSkill, Message.ToLanguage)
@@ -116,12 +116,12 @@ Public Module GlobalMessageHandlers
                 ' This switches on the channel in the message, not the conversation's. A mismatch
                 ' makes the cast throw, and the catch logs it.
                 Select Case message.ChannelType
-                    Case ChannelType.Telephony
+                    Case ChannelType.PhoneCall
                         ' Campaign transfers send no echo; preview and inbound transfers do.
-                        If foundConversation.ConversationType = ConversationType.Campaign Then
+                        If foundConversation.ConversationType = ConversationType.PredictiveDialer Then
                             Dim _pds As PowerDialerSession = CampaignAdminTasks.GetPowerDialerSessionFromConversation(foundConversation)
                             _pds.TransferCustomerToSkillLanguage(AgentAdminTasks.GetAgent(message.From), message.To, message.ToSkill, message.ToLanguage)
-                        ElseIf foundConversation.ConversationType = ConversationType.Preview Then
+                        ElseIf foundConversation.ConversationType = ConversationType.PreviewDialer Then
                             DirectCast(foundConversation, PreviewDialerCall).TransferCustomerToSkillLanguage(AgentAdminTasks.GetAgent(message.From), message.To, message.ToSkill, message.ToLanguage)
                             tcpConnection.SendMessage(message)
                         Else
@@ -134,7 +134,7 @@ Public Module GlobalMessageHandlers
                         ' Mail and chat transfers start a distribution run instead of echoing the
                         ' message.
                         InboundConversationDistribution.DistributeConversations()
-                    Case ChannelType.Chat
+                    Case ChannelType.WebChat
                         DirectCast(foundConversation, WebChat).Transfer(AgentAdminTasks.GetAgent(message.From), message.To, message.ToSkill, message.ToLanguage)
                         InboundConversationDistribution.DistributeConversations()
                 End Select

@@ -790,7 +790,7 @@ Public MustInherit Class InboundConversation
             InboundConversationAdminTasks.RemoveInboundContact(Me)
             InvokeClassifier()
             ' In Unregistered, CreateStatistics writes the tracking entries and the attached data.
-            SetState(ConversationState.Unregistered, unregisterTime)
+            SetState(ConversationState.Finalized, unregisterTime)
             CreateStatistics(unregisterTime)
             SendMessagesToAll.Response_Contact_Unregister_All(Me, unregisterTime)
             ConversationAdminTasks.RemoveContact(Me)

@@ -167,7 +167,7 @@ Friend Module InboundConversationDistribution
                             AndAlso C.IsRegistered() _
                             AndAlso C.ChannelType = channelType _
                             AndAlso C.IsManuallyCreated = False _
-                            AndAlso Not C.ConversationType = ConversationType.ExternalCall Then 'Outbound & HandoverExtern
+                            AndAlso Not C.ConversationType = ConversationType.DialIn Then 'Outbound & HandoverExtern
                             ' An error on one item is traced and that item is skipped without
                             ' restarting the count.
                             Try
@@ -208,7 +208,7 @@ Friend Module InboundConversationDistribution
                             AndAlso C.IsRegistered() _
                             AndAlso C.ChannelType = channelType _
                             AndAlso C.IsManuallyCreated = False _
-                            AndAlso Not C.ConversationType = ConversationType.ExternalCall Then 'Outbound & HandoverExtern
+                            AndAlso Not C.ConversationType = ConversationType.DialIn Then 'Outbound & HandoverExtern
                             Try
                                 If C IsNot Nothing _
                                     AndAlso C.ACD IsNot Nothing _
@@ -252,7 +252,7 @@ Friend Module InboundConversationDistribution
                             AndAlso C.IsRegistered() _
                             AndAlso C.ChannelType = channelType _
                             AndAlso C.IsManuallyCreated = False _
-                            AndAlso Not C.ConversationType = ConversationType.ExternalCall Then 'Outbound & HandoverExtern
+                            AndAlso Not C.ConversationType = ConversationType.DialIn Then 'Outbound & HandoverExtern
                             Try
                                 If C IsNot Nothing _
                                     AndAlso C.ACD IsNot Nothing _
@@ -360,7 +360,7 @@ Friend Module InboundConversationDistribution
 
                         Try
                             If IC.HasACDOpen Then
-                                If (IC.ConversationType = ConversationType.Transfer OrElse IC.ConversationType = ConversationType.Handover) AndAlso
+                                If (IC.ConversationType = ConversationType.CallBack OrElse IC.ConversationType = ConversationType.DialIn) AndAlso
                                         IC.ResponsibleAgents.Count = 0 AndAlso
                                         IC.IsForDistribution = True Then
                                     ' Transfers and handovers with no responsible agents get their
@@ -388,7 +388,7 @@ Friend Module InboundConversationDistribution
                                     ACDTrace.Info(TraceHead, "No responsible agent available")
                                     ' Conversation types not listed here keep their current state.
                                     Select Case IC.ConversationType
-                                        Case ConversationType.eMail, ConversationType.PhoneCall, ConversationType.ChatSlaveContact, ConversationType.FileTransfer, ConversationType.WebCallback, ConversationType.SocialMedia
+                                        Case ConversationType.InboundEMail, ConversationType.InboundCall, ConversationType.WebChat, ConversationType.InboundFax, ConversationType.WebCallback, ConversationType.OutboundEMail
                                             If IC.IsSupervised Then
                                                 IC.SetState(ConversationState.WaitingSuperwised, conversationDistributionStartTime)
                                             Else
@@ -400,7 +400,7 @@ Friend Module InboundConversationDistribution
                                                     IC.SetState(ConversationState.DistributionFailure, conversationDistributionStartTime)
                                                 End If
                                             End If
-                                        Case ConversationType.ExternalCall, ConversationType.Handover
+                                        Case ConversationType.DialIn, ConversationType.CallBack
                                             IC.SetState(ConversationState.Waiting, conversationDistributionStartTime)
                                     End Select
                                 End If
@@ -538,7 +538,7 @@ Friend Module InboundConversationDistribution
                 InboundConversation.State <> ConversationState.Unknown And
                 InboundConversation.State <> ConversationState.WaitingPAR And
                 InboundConversation.State <> ConversationState.WaitingSuperwised And
-                InboundConversation.State <> ConversationState.Holding
+                InboundConversation.State <> ConversationState.OnHold
     End Function
 
 
@@ -626,7 +626,7 @@ Friend Module InboundConversationDistribution
     ''' </summary>
     Private Function isVirtualConversation(inboundConversation As InboundConversation, externalParty As String, skill As Struct_Skill, language As Struct_Language) As Boolean
         Try
-            If inboundConversation.ConversationType = ConversationType.ExternalCall Then
+            If inboundConversation.ConversationType = ConversationType.DialIn Then
                 If inboundConversation.Sender = externalParty Then
                     If skill IsNot Nothing AndAlso language IsNot Nothing Then
                         Return inboundConversation.Skill Is skill AndAlso inboundConversation.Language Is language
@@ -634,7 +634,7 @@ Friend Module InboundConversationDistribution
                         Return True
                     End If
                 End If
-            ElseIf inboundConversation.ConversationType = ConversationType.Transfer Then
+            ElseIf inboundConversation.ConversationType = ConversationType.CallBack Then
                 If inboundConversation.Recipient = externalParty Then
                     If skill IsNot Nothing AndAlso language IsNot Nothing Then
                         Return inboundConversation.Skill Is skill AndAlso inboundConversation.Language Is language

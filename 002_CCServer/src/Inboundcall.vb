@@ -67,13 +67,13 @@ Public Class Inboundcall
 							If oldConversationState = ConversationState.Connected Then
 								CallBackStartTime = curTime.Add(ACD.CallBack_AttemptIdleTimeSpan)
 
-								MyBase.SetState(ConversationState.WaitingForCallBackAttempt, curTime)
+								MyBase.SetState(ConversationState.VirtualCallBack, curTime)
 							End If
 						Case VellaTo.ConversationType.WebCallBack
 							If oldConversationState = ConversationState.Connected Then
 								CallBackStartTime = curTime.Add(ACD.WebCallBack_AttemptIdleTimeSpan)
 
-								MyBase.SetState(ConversationState.WaitingForCallBackAttempt, curTime)
+								MyBase.SetState(ConversationState.VirtualCallBack, curTime)
 							End If
 					End Select
 				Case GeneralEnums.ConversationState.Connected
@@ -339,7 +339,7 @@ Public Class Inboundcall
 				VirtualContact = InboundConversationDistribution.FindVirtualConversation(sender, Skill, Language)
 
 				If VirtualContact IsNot Nothing Then
-					RegState = RegistrationState.IsVirtuelyQueued
+					RegState = RegistrationState.VirtualQueued
 				Else
 					RegState = TryRegisterAwaiter()
 				End If
@@ -354,7 +354,7 @@ Public Class Inboundcall
 		Finally
 			' Runs in the outer Finally, so a private-queue registration triggers distribution
 			' even if later steps threw. The register handler also distributes for QueuePrivate.
-			If RegState = RegistrationState.QueuePrivate Then
+			If RegState = RegistrationState.PrivateQueue Then
 				InboundConversationDistribution.DistributeConversations()
 			End If
 		End Try
@@ -366,7 +366,7 @@ Public Class Inboundcall
 	''' no agent or no awaiter the result stays Fail.
 	''' </summary>
 	Private Function TryRegisterAwaiter() As RegistrationState
-		Dim RegState As RegistrationState = RegistrationState.Fail
+		Dim RegState As RegistrationState = RegistrationState.UnKnown
 
 		Dim queueingAgent As Agent = AgentAdminTasks.GetLoggedinAgentWithPhoneNumber(Sender)
 
@@ -393,7 +393,7 @@ Public Class Inboundcall
 		End If
 		' Skill and language may have changed through the awaiter, so the agent list is rebuilt
 		' for the new combination.
-		If RegState = RegistrationState.QueueSkillLanguage Then
+		If RegState = RegistrationState.SkillLanguageTransfer Then
 			UpdateAgentList()
 		End If
 
@@ -462,7 +462,7 @@ Public Class Inboundcall
 				waitingConversation = ConversationAdminTasks.Conversations(Awaiter.GUID)
 			End If
 			If waitingConversation IsNot Nothing Then
-				If Not waitingConversation.ConversationType = ConversationType.Outbound Then
+				If Not waitingConversation.ConversationType = ConversationType.OutboundCall Then
 					waitingConversation.SetState(ConversationState.Finished, ServerTime.Now)
 					waitingConversation.ResponsibleAgents.Clear()
 					waitingConversation.Unregister(UnregisterReason.ResponsibleAgentsEmpty)
@@ -505,12 +505,12 @@ Public Class Inboundcall
 				' AgentlistCreated is left True, so a later QueueContact call does nothing and
 				' cannot replace the single responsible agent.
 				AgentlistCreated = True
-				Return RegistrationState.QueuePrivate
+				Return RegistrationState.PrivateQueue
 			Else
 				WasConnected = False
 				UpdateAgentList()
 				PositionInboundContact(Me, True)
-				Return RegistrationState.QueuePrivate
+				Return RegistrationState.PrivateQueue
 
 			End If
 
@@ -527,7 +527,7 @@ Public Class Inboundcall
 			' value.
 			If Awaiter.Skill IsNot Nothing OrElse Awaiter.Language IsNot Nothing Then
 				' Update Agentlist and retest possible
-				regState = RegistrationState.QueueSkillLanguage
+				regState = RegistrationState.SkillLanguageTransfer
 			End If
 			WasConnected = False
 			UpdateAgentList()
@@ -805,12 +805,12 @@ Public Class Inboundcall
 
 			Dim res As RegistrationState = Register(Message.Sender, Message.PBXOffset, Message.Skill, Message.Language)
 			Select Case res
-				Case RegistrationState.IsVirtuelyQueued
+				Case RegistrationState.VirtualQueued
 					Trace.Verbose("RESPONSE: IsRegistered: True, RegistrationState = ", res)
 					' A virtually queued call is queued first and answered afterwards.
 					QueueContact(FirstExtensions, VirtualContact)
-					SendMessage(New MSG_InboundCall_IsRegistered() With {.Registered = True, .RegistrationState = RegistrationState.IsVirtuelyQueued})
-				Case RegistrationState.QueuePrivate, RegistrationState.QueueSkillLanguage
+					SendMessage(New MSG_InboundCall_IsRegistered() With {.Registered = True, .RegistrationState = RegistrationState.VirtualQueued})
+				Case RegistrationState.PrivateQueue, RegistrationState.SkillLanguageTransfer
 					Trace.Verbose("RESPONSE: IsRegistered: True, RegistrationState = ", res)
 					' The reply goes out before distribution starts.
 					QueueTime = ServerTime.Now
@@ -939,12 +939,12 @@ Public Class Inboundcall
 					If currentACD.Name.ToUpper = Message.Skill.ToUpper Then
 						.NumberOfCalls = (From Conversation As InboundConversation In InboundConversationAdminTasks.InboundConversations
 										  Where Conversation.ConversationType = VellaTo.ConversationType.InboundCall OrElse
-												Conversation.ConversationType = VellaTo.ConversationType.ManualDial OrElse
+												Conversation.ConversationType = VellaTo.ConversationType.CallBack OrElse
 												Conversation.ConversationType = VellaTo.ConversationType.DialIn).Count
 						.NumberOfFaxes = (From Conversation As InboundConversation In InboundConversationAdminTasks.InboundConversations
-										  Where Conversation.ConversationType = VellaTo.ConversationType.Fax).Count
+										  Where Conversation.ConversationType = VellaTo.ConversationType.InboundFax).Count
 						.NumberOfEMails = (From Conversation As InboundConversation In InboundConversationAdminTasks.InboundConversations
-										  Where Conversation.ConversationType = VellaTo.ConversationType.EMail).Count
+										  Where Conversation.ConversationType = VellaTo.ConversationType.InboundEMail).Count
 						.NumberOfWebChats = (From Conversation As InboundConversation In InboundConversationAdminTasks.InboundConversations
 											 Where Conversation.ConversationType = VellaTo.ConversationType.WebChat).Count
 						Exit For
@@ -1081,7 +1081,7 @@ Public Class Inboundcall
 		With response
 			.Extension = Message.Extension
 			If queriedAgent IsNot Nothing Then
-				.AgentIsAvaiable = queriedAgent.Availability(ChannelType.Call) > 0
+				.AgentIsAvaiable = queriedAgent.Availability(ChannelType.PhoneCall) > 0
 			Else
 				.AgentIsAvaiable = False
 			End If
@@ -1106,7 +1106,7 @@ Public Class Inboundcall
 				End If
 			Next
 			For Each sk As Struct_Skill In SkillAdminTasks.GetSkillDict.Values
-				If Not sk.Deleted AndAlso sk.Name.ToUpper = Message.Skill.ToUpper AndAlso queriedAgent.HasSkillQualification(sk.ID, SkillQualificationType.Communication, [Integer].MaxValue) Then
+				If Not sk.Deleted AndAlso sk.Name.ToUpper = Message.Skill.ToUpper AndAlso queriedAgent.HasSkillQualification(sk.ID, SkillQualificationType.InboundCall, [Integer].MaxValue) Then
 					hasSkill = True
 					Exit For
 				End If
@@ -1200,8 +1200,8 @@ Public Class Inboundcall
 																								   ConversationType.InboundCall,
 																								   Skill).TotalSeconds)
 
-			.AVGFaxWaitTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.Fax, Skill).TotalSeconds)
-			.AVGEMailWaitTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.EMail, Skill).TotalSeconds)
+			.AVGFaxWaitTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundFax, Skill).TotalSeconds)
+			.AVGEMailWaitTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundEMail, Skill).TotalSeconds)
 			.AVGWebChatWaitTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebChat, Skill).TotalSeconds)
 
 			.Skill = Message.Skill
@@ -1219,8 +1219,8 @@ Public Class Inboundcall
 																									   ConversationType.InboundCall,
 																									   Skill).TotalSeconds)
 
-			.AVGFaxConnectTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.Fax, Skill).TotalSeconds)
-			.AVGEMailConnectTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.EMail, Skill).TotalSeconds)
+			.AVGFaxConnectTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.InboundFax, Skill).TotalSeconds)
+			.AVGEMailConnectTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.InboundEMail, Skill).TotalSeconds)
 			.AVGWebChatConnectTime = CInt(Struct_Conversation.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.WebChat, Skill).TotalSeconds)
 			.Skill = Message.Skill
 		End With
@@ -1260,18 +1260,18 @@ Public Class Inboundcall
 					SetCallTransferStateChangedEvent(StateMessage.State)
 				' The state is not changed here. The agent is released only if still alerting, and
 				' distribution runs again.
-				Case GeneralEnums.TransferState.ConnectionCleared, GeneralEnums.TransferState.ConnectionClearedInitiator
+				Case GeneralEnums.TransferState.PBXCallTermNormalCallClearing, GeneralEnums.TransferState.PBXCallTermOriginatorDisconnected
 					SetCallTransferStateChangedEvent(StateMessage.State)
 					If State = ConversationState.Alerting Then
 						UnmarkAgent()
 					End If
 					InboundConversationDistribution.DistributeConversations()
-				Case GeneralEnums.TransferState.PartyRejected
+				Case GeneralEnums.TransferState.PBXCallTermReject
 					' A rejection counts against the agent, but the agent is not unmarked.
 					If Agent IsNot Nothing Then Agent.RejectedConversations += 1
 					SetCallTransferStateChangedEvent(StateMessage.State)
 					MyBase.SetState(ConversationState.Waiting, curTime)
-				Case GeneralEnums.TransferState.PartyBusy, GeneralEnums.TransferState.PartyNotReachable
+				Case GeneralEnums.TransferState.PBXCallTermDestinationBusy, GeneralEnums.TransferState.PBXCallTermDestinationUnreachable
 					' The busy or unreachable agent is skipped for the configured number of
 					' seconds; 30 gives now + 30 s.
 					If Agent IsNot Nothing Then Agent.UnavailableForPhoneCallUntil = curTime.AddSeconds(UnavailableForPhoneCallWhenDestinationBusyTimeSpan)
@@ -1280,7 +1280,7 @@ Public Class Inboundcall
 						UnmarkAgent()
 					End If
 					MyBase.SetState(ConversationState.Waiting, curTime)
-				Case GeneralEnums.TransferState.CallTransferred
+				Case GeneralEnums.TransferState.PBXCallTermTransferred
 					' A transfer report for a call that is already connected is only traced.
 					If State = ConversationState.Connected Then
 						Trace.Verbose("Connected conversation found in ", CType(StateMessage.State, Object))
@@ -1316,7 +1316,7 @@ Public Class Inboundcall
 					MyBase.SetState(ConversationState.Waiting, curTime)
 				' The unknown target is dropped. The call ends only when no responsible agent is
 				' left; otherwise it waits for the others.
-				Case GeneralEnums.TransferState.PartyUnknown
+				Case GeneralEnums.TransferState.PBXCallTermWrongNumber
 
 					TryRemoveResponsibleAgent(Agent)
 					UnmarkAgent()
@@ -1405,7 +1405,7 @@ Public Class Inboundcall
 			' Statistics are written only for an existing dummy agent, not for an external-party
 			' dummy created just now.
 			If Agent IsNot Nothing AndAlso Agent.IsDummy AndAlso Not newDummy Then
-				Agent.CreateStatisticsEntriesForSwyxUser(Me, SwyxWareRelated.ChannelState.Connected, StateStartTime(ConversationState.Connected), Nothing)
+				Agent.CreateStatisticsEntriesForSwyxUser(Me, SwyxWareRelated.ChannelState.Active, StateStartTime(ConversationState.Connected), Nothing)
 			End If
 		Catch ex As Exception
 			Trace.Error(ex)
@@ -1426,7 +1426,7 @@ Public Class Inboundcall
 				Trace.Info("Closing socket of inbound call with callid ", OTOS(ConversationID))
 				' Only the call's own connection unregisters it, but the base handler is called
 				' for every sender.
-				Unregister(UnregisterReason.SocketClosed)
+				Unregister(UnregisterReason.ConnectionLost)
 			Else
 				Trace.Warning("Socket closed for the other connection")
 			End If
@@ -1503,7 +1503,7 @@ Public Class Inboundcall
 					ConversationID = String.Empty
 
 					If mode = VirtualQueueMode.CallBack Then
-						.SetState(ConversationState.WaitingForCallBackAttempt, curTime)
+						.SetState(ConversationState.VirtualCallBack, curTime)
 						.ConversationType = VellaTo.ConversationType.CallBack
 						.Recipient = phoneNumber
 						' Nothing for a DateTime is DateTime.MinValue. Any requested start time
@@ -1514,7 +1514,7 @@ Public Class Inboundcall
 							.CallBackStartTime = ServerTime.Now
 						End If
 					ElseIf mode = VirtualQueueMode.DialIn Then
-						.SetState(ConversationState.WaitingForDialInAttempt, curTime)
+						.SetState(ConversationState.VirtualDialIn, curTime)
 						.ConversationType = VellaTo.ConversationType.DialIn
 						If Not ACD.DialInTimeSpan = TimeSpan.Zero Then
 							' Dial-in deadline = now + (average connected duration for FirstSkill
@@ -1586,7 +1586,7 @@ Public Class Inboundcall
 				isMadeVirtualCall = True
 				SendAll(New MSG_Conversation_IsMadeVirtual() With {.GUID = GUID,
 							.IsMadeVirtual = isMadeVirtualCall})
-				Unregister(UnregisterReason.MadeVirtualCall)
+				Unregister(UnregisterReason.ConvertedToVirtual)
 				If co IsNot Nothing Then
 					co.IsRegistered = True
 					co.ACD.AddQueuedContact(co)

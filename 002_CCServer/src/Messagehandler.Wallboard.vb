@@ -119,7 +119,7 @@ Public Class Wallboard
     End Sub
 
     Public Sub HandleMessage(Message As VellaTo.WallboardMessaging.MSG_Wallboard_Unregister)
-        Unregister(UnregisterReason.UserLogout)
+        Unregister(UnregisterReason.RequestByClient)
     End Sub
 
     Public Sub HandleMessage(Message As VellaTo.GeneralMessaging.MSG_Request_Server_Time)
@@ -139,7 +139,7 @@ Public Class Wallboard
         If Version < New VersionNumber(8, 0, 0, 0) Then
             Trace.Verbose("REQUEST: Register: Not Supported Version ", Version)
             Trace.Verbose("Rejected: ", Name)
-            Unregister(UnregisterReason.NotSupportedVersion)
+            Unregister(UnregisterReason.VersionNotSupported)
             Return
         End If
 
@@ -149,7 +149,7 @@ Public Class Wallboard
             ' es loggt sich einer ein den wir schon kennen
 
             Trace.Info("Wallboard ", Name, " is already logged in")
-            Unregister(UnregisterReason.AlreadyLoggedIn)
+            Unregister(UnregisterReason.SecondLogin)
             Return
         End If
 
@@ -352,7 +352,7 @@ Public Class Wallboard
                         .Reason = reason
                         })
 
-            If reason <> UnregisterReason.AlreadyLoggedIn Then
+            If reason <> UnregisterReason.SecondLogin Then
                 'Dem LicenseServer sagen, dass die Clientleitungen nicht mehr gebraucht werden
                 WallboardFeatureSetRequester.RequestFeatureSet(New FeatureType() {})
                 WallboardAdminTasks.LoggedinWallboards.TryRemove(Name, Nothing)

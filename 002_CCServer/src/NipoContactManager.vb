@@ -128,7 +128,7 @@ Public Class NipoContactManager
                 .ID = numberId.ToString,
                 .Phone = receivedNumber,
                 .AlternativeNumberToPresent = receivedAlternativeNumber,
-                .ConversationSuccessful = OutboundConversationSuccessState.Unspecified_yet
+                .ConversationSuccessful = OutboundConversationSuccessState.NotUsed
             }
 
             _cachedContacts.Add(contactToCache)
@@ -166,7 +166,7 @@ Public Class NipoContactManager
             Trace.Info("Update ", contact)
 
             'Do not send successful conversations back 
-            If contact.ConversationSuccessful = OutboundConversationSuccessState.SUCCESS Then
+            If contact.ConversationSuccessful = OutboundConversationSuccessState.Successful Then
                 Trace.Info("Do not send contact with ID ", contact.ID, " back")
                 Exit Sub
             End If
@@ -176,11 +176,11 @@ Public Class NipoContactManager
             ' Each final call state maps to the reason code reported to the master. Any unlisted
             ' state reports OtherReason.
             Select Case contact.LastState
-                Case OutboundContactState.Letze_Worter_Tape_Voice
+                Case OutboundContactState.AnsweringMaschine
                     sendingBackReason = NipoSendingNumberBackReason.NumberSendingLimitCampaignCallsCounterReached
                 Case OutboundContactState.AUFGELEGT__unterbrochen, OutboundContactState.UNBEKANNT_NICHT_GEHALTEN
                     sendingBackReason = NipoSendingNumberBackReason.NumberDialed
-                Case OutboundContactState.KEIN_ANSCHLUSS_UNTER_DIESER_NUMMER
+                Case OutboundContactState.WrongNumber
                     sendingBackReason = NipoSendingNumberBackReason.NumberHasNoConnection
                 Case OutboundContactState.KEIN_ANRUF_MAZ
                     sendingBackReason = NipoSendingNumberBackReason.NumberIsOverlimt

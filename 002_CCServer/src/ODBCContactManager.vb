@@ -602,7 +602,7 @@ Public Class ODBCContactManager
                 ' so that RedialTime can stay the last item.
                 stm &= """" & .ContactSuccessfulField & """" & " = ? ,"
                 parameter = New OdbcParameter("@" & .ContactSuccessfulField, DataTypes.Item(.ContactSuccessfulField))
-                parameter.Value = OutboundConversationSuccessState.Unset
+                parameter.Value = OutboundConversationSuccessState.NotUsed
                 OdbcCMD.Parameters.Add(parameter)
 
                 stm &= """" & .RedialTimeField & """" & " = ? "
@@ -656,7 +656,7 @@ Public Class ODBCContactManager
 
                 stm &= """" & .ContactSuccessfulField & """" & " = ? ,"
                 parameter = New OdbcParameter("@" & .ContactSuccessfulField, DataTypes.Item(.ContactSuccessfulField))
-                parameter.Value = OutboundConversationSuccessState.Unset
+                parameter.Value = OutboundConversationSuccessState.NotUsed
                 OdbcCMD.Parameters.Add(parameter)
 
                 stm &= """" & .RedialTimeField & """" & " = ? "
@@ -776,7 +776,7 @@ Public Class ODBCContactManager
 
                 Stm = Stm & """" & .ContactSuccessfulField & """" & " = ? "
                 parameter = New OdbcParameter("@" & .ContactSuccessfulField, DataTypes.Item(.ContactSuccessfulField))
-                parameter.Value = OutboundConversationSuccessState.InUse
+                parameter.Value = OutboundConversationSuccessState.MarkedForDialing
                 OdbcCMD.Parameters.Add(parameter)
 
                 ' The SET part ends in "= ? ", and only its trailing space is cut before the where
@@ -838,7 +838,7 @@ Public Class ODBCContactManager
 
                 Stm = Stm & """" & .ContactSuccessfulField & """" & " = ? "
                 parameter = New OdbcParameter("@" & .ContactSuccessfulField, DataTypes.Item(.ContactSuccessfulField))
-                parameter.Value = OutboundConversationSuccessState.InUse
+                parameter.Value = OutboundConversationSuccessState.MarkedForDialing
                 OdbcCMD.Parameters.Add(parameter)
 
                 Stm = Mid(Stm, 1, Stm.Length - 1)
@@ -1440,7 +1440,7 @@ Public Class ODBCContactManager
                                     ToReturn = ToReturn &
                                                " """ & CCC.CampaignNameField & """ = '" & EscapeLiteral(CCC.Name) & "' and (( """ &
                                                CCC.ContactSuccessfulField & """ = " &
-                                               CType(OutboundConversationSuccessState.Unset, Integer) &
+                                               CType(OutboundConversationSuccessState.NotUsed, Integer) &
                                                ") or  (IsNull(""" & CCC.ContactSuccessfulField & """)))"
                                 Else
                                     If String.IsNullOrEmpty(CCC.CampaignNameField) Then
@@ -1497,10 +1497,10 @@ Public Class ODBCContactManager
                                     ToReturn = ToReturn &
                                                " """ & CCC.CampaignNameField & """ = '" & EscapeLiteral(CCC.Name) & "' and (( """ &
                                                CCC.ContactSuccessfulField & """ = " &
-                                               CType(OutboundConversationSuccessState.Unset, Integer) &
+                                               CType(OutboundConversationSuccessState.NotUsed, Integer) &
                                                ") or  (IsNull(""" & CCC.ContactSuccessfulField & """," &
-                                               CType(OutboundConversationSuccessState.Unset, Integer) & ") = " &
-                                               CType(OutboundConversationSuccessState.Unset, Integer) & "))"
+                                               CType(OutboundConversationSuccessState.NotUsed, Integer) & ") = " &
+                                               CType(OutboundConversationSuccessState.NotUsed, Integer) & "))"
                                 Else
                                     If String.IsNullOrEmpty(CCC.CampaignNameField) Then
                                         If TraceSwitches.CampaignTraceSwitch.TraceVerbose Then Trace.Verbose("No field for CampaignName")
@@ -1557,10 +1557,10 @@ Public Class ODBCContactManager
                                     ToReturn = ToReturn &
                                                " """ & CCC.CampaignNameField & """ = '" & EscapeLiteral(CCC.Name) & "' and (( """ &
                                                CCC.ContactSuccessfulField & """ = " &
-                                               CType(OutboundConversationSuccessState.Unset, Integer) &
+                                               CType(OutboundConversationSuccessState.NotUsed, Integer) &
                                                ") or  (IsNull(""" & CCC.ContactSuccessfulField & """," &
-                                               CType(OutboundConversationSuccessState.Unset, Integer) & ") = " &
-                                               CType(OutboundConversationSuccessState.Unset, Integer) & "))"
+                                               CType(OutboundConversationSuccessState.NotUsed, Integer) & ") = " &
+                                               CType(OutboundConversationSuccessState.NotUsed, Integer) & "))"
                                 Else
                                     If String.IsNullOrEmpty(CCC.CampaignNameField) Then
                                         If TraceSwitches.CampaignTraceSwitch.TraceVerbose Then Trace.Verbose("No field for CampaignName")
@@ -1578,7 +1578,7 @@ Public Class ODBCContactManager
                                                CCC.ContactSuccessfulField & """ = " &
                                                CType(OutboundConversationSuccessState.Partial, Integer) &
                                                ") or  (IsNull(""" & CCC.ContactSuccessfulField & """," &
-                                               CType(OutboundConversationSuccessState.Unset, Integer) & ") = " &
+                                               CType(OutboundConversationSuccessState.NotUsed, Integer) & ") = " &
                                                CType(OutboundConversationSuccessState.Partial, Integer) & "))"
                                     ' A NULL RedialTime is replaced by now, so in this branch such
                                     ' rows always pass the time test.
@@ -1686,12 +1686,12 @@ Public Class ODBCContactManager
                 ' is reset to Unset, including rows another campaign on the same table has
                 ' fetched.
                 OdbcStm = "UPDATE " & """" & .TableName & """" & " set " & """" & .ContactSuccessfulField _
-                          & """" & " = " & CType(OutboundConversationSuccessState.Unset, Integer) & _
+                          & """" & " = " & CType(OutboundConversationSuccessState.NotUsed, Integer) & _
                           " where """ & .ContactSuccessfulField & """ = ?"
 
                 If (Not String.IsNullOrEmpty(.ContactSuccessfulField)) Then
                     par = New OdbcParameter("@" & .ContactSuccessfulField, DataTypes.Item(.ContactSuccessfulField))
-                    par.Value = OutboundConversationSuccessState.InUse
+                    par.Value = OutboundConversationSuccessState.MarkedForDialing
                 End If
                 Using OdbcCon As OdbcConnection = New OdbcConnection(Campaign.DataSource & ";")
                     OdbcCon.Open()
@@ -1723,12 +1723,12 @@ Public Class ODBCContactManager
             Dim OdbcStm As String
             With Campaign
                 OdbcStm = "UPDATE " & """" & .TableName & """" & " set " & """" & .ContactSuccessfulField _
-                          & """" & " = " & CType(OutboundConversationSuccessState.Unset, Integer) & _
+                          & """" & " = " & CType(OutboundConversationSuccessState.NotUsed, Integer) & _
                           " where """ & .ContactSuccessfulField & """ = ?"
 
                 If (Not String.IsNullOrEmpty(.ContactSuccessfulField)) Then
                     par = New OdbcParameter("@" & .ContactSuccessfulField, DataTypes.Item(.ContactSuccessfulField))
-                    par.Value = OutboundConversationSuccessState.InUse
+                    par.Value = OutboundConversationSuccessState.MarkedForDialing
                 End If
                 Using OdbcCon As OdbcConnection = New OdbcConnection(Campaign.DataSource & ";")
                     OdbcCon.Open()

@@ -148,10 +148,10 @@ Public MustInherit Class OutboundCall
 						' entry from the start of InConversation, so StandAlone gets both.
 						If Agent.IsDummy Then
               If Agent.DummyType = GeneralEnums.DummyType.StandAlone Then
-                Agent.CreateStatisticsEntriesForSwyxUser(Me, SwyxWareRelated.ChannelState.Idle, mystopwatch, Nothing)
+                Agent.CreateStatisticsEntriesForSwyxUser(Me, SwyxWareRelated.ChannelState.Inactive, mystopwatch, Nothing)
               End If
               If Agent.DummyType <> GeneralEnums.DummyType.EmailAgent Then
-                Agent.CreateStatisticsEntriesForSwyxUser(Me, SwyxWareRelated.ChannelState.Busy, StateStartTime(GeneralEnums.ConversationState.InConversation), Nothing)
+                Agent.CreateStatisticsEntriesForSwyxUser(Me, SwyxWareRelated.ChannelState.Busy, StateStartTime(GeneralEnums.ConversationState.Connected), Nothing)
               End If
             End If
           End If
@@ -160,12 +160,12 @@ Public MustInherit Class OutboundCall
 				' SetState also calls CreateStatistics and, for Undefined, InvokeClassifier.
 				' Because State is then Undefined, the SetState in FinalizeMe returns early and
 				' does nothing.
-				SetState(GeneralEnums.ConversationState.Undefined, mystopwatch)
+				SetState(GeneralEnums.ConversationState.Finalized, mystopwatch)
 				CreateStatistics(mystopwatch)
 
         SendMessagesToAll.SendAll(New MSG_Conversation_State() With {.GUID = GUID,
                                                                      .ChangeTime = mystopwatch,
-                                                                     .State = GeneralEnums.ConversationState.Undefined})
+                                                                     .State = GeneralEnums.ConversationState.Finalized})
 
         SendMessagesToAll.Response_Contact_Unregister_All(Me, mystopwatch)
       Catch ex As Exception
@@ -270,9 +270,9 @@ Public MustInherit Class OutboundCall
 
       Trace.Info("FINALIZER")
 
-      SetState(GeneralEnums.ConversationState.Undefined, ServerTime.Now)
+      SetState(GeneralEnums.ConversationState.Finalized, ServerTime.Now)
 
-      If ConversationType = ConversationType.Fax Then
+      If ConversationType = ConversationType.OutboundFax Then
 
         TrackingWriter.WriteEntries(Classification)
       End If
@@ -316,31 +316,31 @@ Public MustInherit Class OutboundCall
           Trace.Info("Phonecall in Busy(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Connected)).TotalSeconds, ",", Campaign.MaxAlertingTime, ")")
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Connected)).TotalSeconds > Campaign.MaxAlertingTime Then
             Trace.Info("Phonecall too long in Busy(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Connected)).TotalSeconds, ",", Campaign.MaxAlertingTime, "), Unregister Servertime.Now")
-            Unregister(UnregisterReason.MaxQAlertingReached)
+            Unregister(UnregisterReason.TooLongBusy)
             Exit Sub
           End If
         Case GeneralEnums.ConversationState.Initialized
           Trace.Info("Phonecall in Initialized(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Initialized)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Initialized)).TotalSeconds > Campaign.MaxTransferTimeToAgent Then
             Trace.Info("Phonecall too long in Initialized(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Initialized)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, "), Unregister Servertime.Now")
-            Unregister(UnregisterReason.MaxInitializedTimeReacehd)
+            Unregister(UnregisterReason.TooLongInitialized)
             Exit Sub
           End If
-        Case GeneralEnums.ConversationState.DialerNumberbusy
-          Trace.Info("Phonecall in Dialing(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DialerNumberbusy)).TotalSeconds, ",", Campaign.MaxAlertingTime, ")")
-          If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DialerNumberbusy)).TotalSeconds > Campaign.MaxAlertingTime Then
-            Trace.Info("Phonecall too long in Dialing(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DialerNumberbusy)).TotalSeconds, ",", Campaign.MaxAlertingTime, "), Unregister Servertime.Now")
+        Case GeneralEnums.ConversationState.Dialing
+          Trace.Info("Phonecall in Dialing(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Dialing)).TotalSeconds, ",", Campaign.MaxAlertingTime, ")")
+          If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Dialing)).TotalSeconds > Campaign.MaxAlertingTime Then
+            Trace.Info("Phonecall too long in Dialing(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Dialing)).TotalSeconds, ",", Campaign.MaxAlertingTime, "), Unregister Servertime.Now")
             ' This is stored before Unregister runs, which writes the end-of-call statistics.
-            CustomerLine_DialTime = ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DialerNumberbusy)
-            Unregister(UnregisterReason.DialerNumberbusy)
+            CustomerLine_DialTime = ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Dialing)
+            Unregister(UnregisterReason.TooLongDialing)
             Exit Sub
           End If
-        Case GeneralEnums.ConversationState.CustomerRinging
-          Trace.Info("Phonecall in Alerting(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.CustomerRinging)).TotalSeconds, ",", Campaign.MaxAlertingTime, ")")
-          If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.CustomerRinging)).TotalSeconds > Campaign.MaxAlertingTime Then
-            Trace.Info("Phonecall too long in Alerting(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.CustomerRinging)).TotalSeconds, ",", Campaign.MaxAlertingTime, "), Unregister Servertime.Now")
-            CustomerLine_AlertingTime = ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.CustomerRinging)
-            Unregister(UnregisterReason.CustomerNoAnswer)
+        Case GeneralEnums.ConversationState.Alerting
+          Trace.Info("Phonecall in Alerting(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Alerting)).TotalSeconds, ",", Campaign.MaxAlertingTime, ")")
+          If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Alerting)).TotalSeconds > Campaign.MaxAlertingTime Then
+            Trace.Info("Phonecall too long in Alerting(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Alerting)).TotalSeconds, ",", Campaign.MaxAlertingTime, "), Unregister Servertime.Now")
+            CustomerLine_AlertingTime = ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Alerting)
+            Unregister(UnregisterReason.TooLongAlerting)
             Exit Sub
           End If
         Case GeneralEnums.ConversationState.AgentSearching
@@ -349,69 +349,69 @@ Public MustInherit Class OutboundCall
           ' Initialized, AgentDialing and AgentRinging get none.
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds > Campaign.MaxTransferTimeToAgent + 5 Then
             Trace.Info("Phonecall too long in AgentSearching(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent + 5, "), Unregister Servertime.Now")
-            Unregister(UnregisterReason.SearchingAgentTimeReached)
+            Unregister(UnregisterReason.TooLongAgentSearching)
             Exit Sub
           End If
         Case GeneralEnums.ConversationState.DataAccepted
           Trace.Info("Phonecall in DataAccepted(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DataAccepted)).TotalSeconds > Campaign.MaxTransferTimeToAgent + 5 Then
             Trace.Info("Phonecall too long in DataAccepted(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent + 5, "), Unregister Servertime.Now")
-            Unregister(UnregisterReason.DataAcceptedTimeReached)
+            Unregister(UnregisterReason.TooLongDataAccepted)
             Exit Sub
           End If
         Case GeneralEnums.ConversationState.DataSent
           Trace.Info("Phonecall in DataSent(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DataSent)).TotalSeconds > Campaign.MaxTransferTimeToAgent + 5 Then
             Trace.Info("Phonecall too long in DataSent(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent + 5, "), Unregister Servertime.Now")
-            Unregister(UnregisterReason.DataSentTimeReached)
+            Unregister(UnregisterReason.TooLongDataSent)
             Exit Sub
           End If
         Case GeneralEnums.ConversationState.CustomerConnected
           Trace.Info("Phonecall in CustomerConnected(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.CustomerConnected)).TotalSeconds, ",", Campaign.MaxAlertingTime, ")")
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.CustomerConnected)).TotalSeconds > Campaign.MaxAlertingTime Then
             Trace.Info("Phonecall too long in CustomerConnected(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.CustomerConnected)).TotalSeconds, ",", Campaign.MaxAlertingTime, "), Unregister Servertime.Now")
-            Unregister(UnregisterReason.CustomerConnectedTimeReached)
+            Unregister(UnregisterReason.TooLongCustomerConnected)
           End If
         Case GeneralEnums.ConversationState.DialPending
           Trace.Info("Phonecall in DialPending(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DialPending)).TotalSeconds, ",", Campaign.MaxAlertingTime, ")")
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DialPending)).TotalSeconds > Campaign.MaxAlertingTime Then
             Trace.Info("Phonecall too long in DialPending(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DialPending)).TotalSeconds, ",", Campaign.MaxAlertingTime, "), Unregister Servertime.Now")
-            Unregister(UnregisterReason.DialPendingTimeReached)
+            Unregister(UnregisterReason.TooLongDialPending)
           End If
         Case GeneralEnums.ConversationState.AgentDialing
           Trace.Info("Phonecall in AgentDialing(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentDialing)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentDialing)).TotalSeconds > Campaign.MaxTransferTimeToAgent Then
             Trace.Info("Phonecall too long in AgentDialing(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentDialing)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, "), Unregister Servertime.Now")
-            Unregister(UnregisterReason.AgentDialTimeReached)
+            Unregister(UnregisterReason.TooLongAgentDialing)
             Exit Sub
           End If
-        Case GeneralEnums.ConversationState.AgentRinging
-          Trace.Info("Phonecall in AgentAlerting(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentRinging)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
-          If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentRinging)).TotalSeconds > Campaign.MaxTransferTimeToAgent Then
-            Trace.Info("Phonecall too long in AgentAlerting(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentRinging)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, "), Unregister Servertime.Now")
-            Unregister(UnregisterReason.AgentAlertingTimeReached)
+        Case GeneralEnums.ConversationState.AgentAlerting
+          Trace.Info("Phonecall in AgentAlerting(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentAlerting)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
+          If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentAlerting)).TotalSeconds > Campaign.MaxTransferTimeToAgent Then
+            Trace.Info("Phonecall too long in AgentAlerting(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentAlerting)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, "), Unregister Servertime.Now")
+            Unregister(UnregisterReason.TooLongAgentAlerting)
             Exit Sub
           End If
         ' These states have no time limit.
         Case GeneralEnums.ConversationState.OutOfService
-        Case GeneralEnums.ConversationState.AgentConnect
+        Case GeneralEnums.ConversationState.AgentConnected
         Case GeneralEnums.ConversationState.Conference
         Case GeneralEnums.ConversationState.Consultation
         Case GeneralEnums.ConversationState.Chat
         Case GeneralEnums.ConversationState.OnHold
-        Case GeneralEnums.ConversationState.CustomerDisconnected
-        Case GeneralEnums.ConversationState.Wrapup
+        Case GeneralEnums.ConversationState.Disconnected
+        Case GeneralEnums.ConversationState.PostCallHandling
       End Select
 
       If Agent IsNot Nothing Then
-        If State = GeneralEnums.ConversationState.InConversation Then
+        If State = GeneralEnums.ConversationState.Connected Then
           ' A non-dummy agent on an answered call whose line is in none of Busy, Ringing, Calling
           ' or Idle counts as having dropped it. Dummy agents are never checked here.
           If Not Agent.IsDummy AndAlso
              Agent.EffectiveLineState <> SwyxWareRelated.ChannelState.Busy AndAlso
              Agent.EffectiveLineState <> SwyxWareRelated.ChannelState.Ringing AndAlso
              Agent.EffectiveLineState <> SwyxWareRelated.ChannelState.Calling AndAlso
-             Not Agent.EffectiveLineState = SwyxWareRelated.ChannelState.Idle Then
+             Not Agent.EffectiveLineState = SwyxWareRelated.ChannelState.Inactive Then
             Trace.Info("Phonecall connected but ", Agent, " has dummy state ", Agent.IsDummy, " and has linestate ", Agent.EffectiveLineState, ": Unregister call.")
             Unregister(UnregisterReason.AgentDroppedCall)
           End If
@@ -502,9 +502,9 @@ Public MustInherit Class OutboundCall
 		UpdateTraceHead()
 
 		Select Case (State)
-			Case GeneralEnums.ConversationState.Undefined, GeneralEnums.ConversationState.DialerError
+			Case GeneralEnums.ConversationState.Finalized, GeneralEnums.ConversationState.DialerError
 				InvokeClassifier()
-			Case GeneralEnums.ConversationState.InConversation
+			Case GeneralEnums.ConversationState.Connected
         ' PickTime is set only on the first entry to InConversation, measured from StartTime. A
         ' call that starts and is answered 12 s later gets PickTime = 12 s. Coming back from hold
         ' does not change it.
@@ -521,7 +521,7 @@ Public MustInherit Class OutboundCall
 			Case GeneralEnums.ConversationState.AgentDisconnected
 				Agent = Nothing
 			Case GeneralEnums.ConversationState.Initialized
-			Case GeneralEnums.ConversationState.CustomerRinging
+			Case GeneralEnums.ConversationState.Alerting
 			Case GeneralEnums.ConversationState.Conference,
 			     GeneralEnums.ConversationState.Consultation,
 			     GeneralEnums.ConversationState.Chat,
@@ -531,7 +531,7 @@ Public MustInherit Class OutboundCall
 		End Select
 
     Try
-      If State = GeneralEnums.ConversationState.InConversation Then
+      If State = GeneralEnums.ConversationState.Connected Then
         If MaxConversationTimeReached IsNot Nothing AndAlso
            Campaign.MaxConversationTime > 0 Then
           ' Campaign times are in seconds and the timers take milliseconds: 300 becomes 300000. A
@@ -563,15 +563,15 @@ Public MustInherit Class OutboundCall
 		' A fax reaching Initialized is ended at once. This happens after the Initialized state
 		' message has already gone out.
 		If value = GeneralEnums.ConversationState.Initialized Then
-		  If Campaign.ConversationType = ConversationType.Fax Then
+		  If Campaign.ConversationType = ConversationType.OutboundFax Then
         Unregister(UnregisterReason.FaxErrorNoAgentConnection)
       End If
-    ElseIf value = GeneralEnums.ConversationState.InConversation Then
+    ElseIf value = GeneralEnums.ConversationState.Connected Then
 		  ' Automatic recording starts only when the call arrives here from ringing or agent
 		  ' connect. Returning from hold, consultation or conference does not start it again.
-		  If lastState = GeneralEnums.ConversationState.AgentConnect OrElse
-         lastState = GeneralEnums.ConversationState.AgentRinging OrElse
-         lastState = GeneralEnums.ConversationState.CustomerRinging Then
+		  If lastState = GeneralEnums.ConversationState.AgentConnected OrElse
+         lastState = GeneralEnums.ConversationState.AgentAlerting OrElse
+         lastState = GeneralEnums.ConversationState.Alerting Then
 		    If HasAutomaticRecording Then
 		      StartRecording()
         End If

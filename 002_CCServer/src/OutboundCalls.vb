@@ -12,7 +12,7 @@ Public Class PreviewDialerCall
     Protected _SessionHandler As PreviewDialerSession
 
     Public Sub New(ByVal PhoneCallID As String, ByVal Mode As ConversationType, ByVal MyGUID As String, ByVal MyCampaign As Campaign, ByVal MyLanguage As Struct_Language, ByVal CallerData As Struct_Contact)
-        MyBase.New(PhoneCallID, Mode, MyGUID, MyCampaign, MyLanguage, GeneralEnums.ConversationState.Queued)
+        MyBase.New(PhoneCallID, Mode, MyGUID, MyCampaign, MyLanguage, GeneralEnums.ConversationState.Waiting)
 
         ' The type becomes PreviewDialer only when contact data is given. Otherwise it keeps the
         ' Mode passed to the base constructor.
@@ -70,8 +70,8 @@ Public Class PreviewDialerCall
 
                 If SessionHandler IsNot Nothing Then SessionHandler.UpdateContact()
 
-                SetState(GeneralEnums.ConversationState.UnSet, UnregisterTime)
-                SendAll(New MSG_Conversation_State With {.GUID = Me.GUID, .ChangeTime = UnregisterTime, .State = GeneralEnums.ConversationState.UnSet})
+                SetState(GeneralEnums.ConversationState.Finalized, UnregisterTime)
+                SendAll(New MSG_Conversation_State With {.GUID = Me.GUID, .ChangeTime = UnregisterTime, .State = GeneralEnums.ConversationState.Finalized})
                 Response_Contact_Unregister_All(Me, UnregisterTime)
             Catch ex As Exception
                 Trace.Error(ex)

@@ -534,7 +534,7 @@ Module PowerDialerGeneral
                             If PowerDialerTraceSwitch.TraceVerbose Then PowerDialerTrace.Verbose("Received Power dialer line Manager with Message: ", Message, " Parameter is: ", LineMessage.param)
                             Select Case Message
                                 ' Message von der Swyxware
-                                Case VellaTo.SwyxWareRelated.LineMessage.CLMGRMSG_PLAY_FINISHED
+                                Case VellaTo.SwyxWareRelated.LineMessage.WaveFilePlayed
                                     ' Message 31 Wave File gespielt, nur interessant für Power dialer
                                     Dim Line As Integer = LineMessage.param
                                     If PowerDialerTraceSwitch.TraceVerbose Then PowerDialerTrace.Verbose("Power dialer line Manager with Message: ", Message, " on Line: ", Line)
@@ -547,20 +547,20 @@ Module PowerDialerGeneral
                                         End If
                                     Next
                                     ' Message 30 Line change normal Phone (bis Revision 19)
-                                Case VellaTo.SwyxWareRelated.LineMessage.CLMGRMSG_X_QUEUEVISIBLE
+                                Case VellaTo.SwyxWareRelated.LineMessage.SIPRegistrationStateChanged
                                     '
                                     ' Message 30 Statuswechsel Agentphone (ab Revision 20)
                                     '
                                     If PowerDialerTraceSwitch.TraceVerbose Then PowerDialerTrace.Verbose("Power dialer line Manager with Message: ", Message, " Parameter is: ", LineMessage.param)
                                     ' Message 11 From PBX Logoff
-                                Case VellaTo.SwyxWareRelated.LineMessage.CLMGRMSG_X_FROMPBXLOGOFF
+                                Case VellaTo.SwyxWareRelated.LineMessage.ClientShutDownRequest
                                     If PowerDialerTraceSwitch.TraceVerbose Then PowerDialerTrace.Verbose("Power dialer line Manager with Message: ", Message, " Parameter is: ", LineMessage.param)
                                     If PowerDialerTraceSwitch.TraceInfo Then PowerDialerTrace.Info("Power dialer Logged Off from PBX, start new Login")
                                     ' LogonPowerDialer re-registers only if the line manager no
                                     ' longer reports a logged-on user.
                                     LogonPowerDialer()
                                     ' Message 5 PBX Up oder Down
-                                Case VellaTo.SwyxWareRelated.LineMessage.CLMGRMSG_PBXUP
+                                Case VellaTo.SwyxWareRelated.LineMessage.ServerDownMessage
                                     If PowerDialerTraceSwitch.TraceVerbose Then PowerDialerTrace.Verbose("Power dialer line Manager with Message: ", Message, " Parameter is: ", LineMessage.param)
                                     ' PBX Server ist abgestürzt, die Verbindung vom CCServer abklemmen
                                     LogoffPowerDialer()
@@ -574,12 +574,12 @@ Module PowerDialerGeneral
                                     Next
 
                                     ' Message 6 PBX Up
-                                Case VellaTo.SwyxWareRelated.LineMessage.CLMGRMSG_PBXUP_FROMDOWN ' Message 6 PBX Up Wiederanmeldung
+                                Case VellaTo.SwyxWareRelated.LineMessage.ServerUpMessage ' Message 6 PBX Up Wiederanmeldung
                                     If PowerDialerTraceSwitch.TraceVerbose Then PowerDialerTrace.Verbose("Power dialer line Manager with Message: ", Message, " Parameter is: ", LineMessage.param)
                                     LogonPowerDialer()
                                     ' Message 0 Line change
 #Disable Warning BC42016 ' Konvertieren von "UInteger" in "Integer".
-                                Case VellaTo.SwyxWareRelated.LineMessage.CLMGRMSG_LINE_CHANGE
+                                Case VellaTo.SwyxWareRelated.LineMessage.LineStateChangedMessage
 #Enable Warning BC42016 ' Konvertieren von "UInteger" in "Integer".
                                     ' Before 6.20, param carries only the line number and no
                                     ' state, so state 0 is passed on.
@@ -594,7 +594,7 @@ Module PowerDialerGeneral
                                         Next
                                     End If
                                     ' Message 28 Line and State
-                                Case VellaTo.SwyxWareRelated.LineMessage.CLMGRMSG_X_LINE_AND_STATE
+                                Case VellaTo.SwyxWareRelated.LineMessage.LineStateChangedMessageEx
                                     If (LineManagerVersion.dwMajorVersion = 6 And LineManagerVersion.dwMinorVersion >= 20) Then
                                         Dim Line As Integer = LowByte(LineMessage.param)
                                         Dim LineState As ChannelState = HighByte(LineMessage.param)
@@ -606,7 +606,7 @@ Module PowerDialerGeneral
                                         Next
                                     End If
                                     ' Neue Nachricht Taste und Richtung
-                                Case VellaTo.SwyxWareRelated.LineMessage.CLMGRMSG_X_LINE_AND_STATE7
+                                Case VellaTo.SwyxWareRelated.LineMessage.LineStateChangedMessageEx2
                                     ' From version 7 the line number has 10 bits and the state has
                                     ' 6; see LowByte7 and HighByte7.
                                     If (LineManagerVersion.dwMajorVersion >= 7) Then
@@ -620,7 +620,7 @@ Module PowerDialerGeneral
                                         Next
                                     End If
                                     ' Message 2 DTMF received
-                                Case VellaTo.SwyxWareRelated.LineMessage.CLMGRMSG_DTMF
+                                Case VellaTo.SwyxWareRelated.LineMessage.LineDetailsChangedMessage
                                     Dim Line As Integer = LineMessage.param
                                     If PowerDialerTraceSwitch.TraceVerbose Then PowerDialerTrace.Verbose("Power dialer line Manager with Message: ", Message, " on Line: ", Line, " Parameter is: ", LineMessage.param)
                                     ' For DTMF, param is the line number. The digits themselves
@@ -669,7 +669,7 @@ Module PowerDialerGeneral
                 DialerLines.RemoveLineChangeHandler(Handler)
                 PowerDialerTrace.Info("Powerdialer Session terminated, Handler removed")
                 If (Not Session.PhoneCall Is Nothing) Then
-                    Session.PhoneCall.Unregister(wellevex.UnregisterReason.None)
+                    Session.PhoneCall.Unregister(wellevex.UnregisterReason.Normal)
                     PowerDialerTrace.Info("Powerdialer Session terminated, attached call unregistered")
                 End If
                 Return False
@@ -692,21 +692,21 @@ Module PowerDialerGeneral
                 If (LineManagerVersion.dwMajorVersion = 6 And (LineManagerVersion.dwMinorVersion < 20)) Then
                     Dim linenumber As Integer = 0
                     For Each Handler In DialerLines.HandlerList.Values
-                        Handler.LineStateChange(LineMessage.CLMGRMSG_LINE_CHANGE, 0, linenumber, 0)
+                        Handler.LineStateChange(SwyxWareRelated.LineMessage.LineStateChangedMessage, 0, linenumber, 0)
                         linenumber += 1
                     Next
                 End If
                 If (LineManagerVersion.dwMajorVersion = 6 And (LineManagerVersion.dwMinorVersion >= 20)) Then
                     Dim linenumber As Integer = 0
                     For Each Handler In DialerLines.HandlerList.Values
-                        Handler.LineStateChange(LineMessage.CLMGRMSG_X_LINE_AND_STATE, 0, linenumber, 0)
+                        Handler.LineStateChange(SwyxWareRelated.LineMessage.LineStateChangedMessageEx, 0, linenumber, 0)
                         linenumber += 1
                     Next
                 End If
                 If (LineManagerVersion.dwMajorVersion >= 7) Then
                     Dim linenumber As Integer = 0
                     For Each Handler In DialerLines.HandlerList.Values
-                        Handler.LineStateChange(LineMessage.CLMGRMSG_X_LINE_AND_STATE7, 0, linenumber, 0)
+                        Handler.LineStateChange(SwyxWareRelated.LineMessage.LineStateChangedMessageEx2, 0, linenumber, 0)
                         linenumber += 1
                     Next
                 End If

@@ -48,7 +48,7 @@ Public Class PowerDialerSession
             ' is passed in. The trace shows the requested value, not the stored one.
             ' ConversationType must be set before this property, as the constructor does, or the
             ' override tests the old type.
-            Me._mediastreamMode = If(Me.ConversationType = ConversationType.PredictiveBroadcast, MediastreamMode.AudioFromFileNoMediastreaming, value)
+            Me._mediastreamMode = If(Me.ConversationType = ConversationType.PredictiveBroadcast, MediastreamMode.Transfer, value)
             Trace.Info("MediastreamMode set to -> ", value)
         End Set
     End Property
@@ -110,9 +110,9 @@ Public Class PowerDialerSession
     Friend AgentLineState As ChannelState = ChannelState.Inactive
     Private LastHelperLineState As ChannelState = ChannelState.Inactive
     Private CustomerLineLastState As ChannelState = ChannelState.Inactive
-    Private HelperLineLastDisconnectReason As DisconnectReason = DisconnectReason.NotDisconnected
-    Private CustomerLineLastDisconnectReason As DisconnectReason = DisconnectReason.NotDisconnected
-    Private AgentLineDisconnectReason As DisconnectReason = DisconnectReason.NotDisconnected
+    Private HelperLineLastDisconnectReason As DisconnectReason = DisconnectReason.Normal
+    Private CustomerLineLastDisconnectReason As DisconnectReason = DisconnectReason.Normal
+    Private AgentLineDisconnectReason As DisconnectReason = DisconnectReason.Normal
 #End Region
 
     Public StartSearch As Boolean = False
@@ -226,7 +226,7 @@ Public Class PowerDialerSession
             Me.CustomerData = ContactToDial
             Me.LineManager = PowerDialerGeneral.Dialer
             If Me.PhoneCall Is Nothing Then
-                Me.PhoneCall = New PredictiveDialerCall(Me.MyGUID.ToString, Me.ConversationType, Me.MyGUID, Me.Campaign, Me.Campaign.Language, ConversationState.Started, Me)
+                Me.PhoneCall = New PredictiveDialerCall(Me.MyGUID.ToString, Me.ConversationType, Me.MyGUID, Me.Campaign, Me.Campaign.Language, ConversationState.Initialized, Me)
                 Dim NipoHandler As NipoCallStateChangedHandler
                 If (Me.Campaign.ContactDatasourceType = ContactDatasourceType.NIPO_SQL_Server) Then
                     ' ContactToDial.ID must parse as an integer for NIPO campaigns.
@@ -253,7 +253,7 @@ Public Class PowerDialerSession
                 Me.PhoneCall.SetState(ConversationState.Banned, wellevex.ServerTime.Now)
                 Me.UnregisterPhonecall()
             Else
-                If ConversationType = ConversationType.PredictiveDialer Or ConversationType = ConversationType.PredictivePreview Then
+                If ConversationType = ConversationType.PredictiveDialer Or ConversationType = ConversationType.PreviewDialer Then
                     PhoneCall.CreateAgentList()
                 ElseIf ConversationType = ConversationType.PredictiveBroadcast And NeedsAgentList Then
                     PhoneCall.CreateAgentList()
@@ -521,7 +521,7 @@ Public Class PowerDialerSession
                             End If
                             ' With any disconnect reason at this point, all lines are hung up
                             ' instead of dialing.
-                            If DiscReason = DisconnectReason.NotDisconnected Then
+                            If DiscReason = DisconnectReason.Normal Then
                                 Trace.Info("Dial CustomerLine")
                                 Task.Factory.StartNew(
                                     Sub()
@@ -545,7 +545,7 @@ Public Class PowerDialerSession
                                     End If
                                 End If
                                 Me.CustomerLine_DialStartTime = timeNow
-                                Me.PhoneCall.SetState(ConversationState.CustomerDialing, timeNow)
+                                Me.PhoneCall.SetState(ConversationState.Dialing, timeNow)
                             End If
                         Case ChannelState.Alerting
                             If Not Me.PhoneCall Is Nothing Then
@@ -561,7 +561,7 @@ Public Class PowerDialerSession
                                         Me.CustomerLine_DialStartTime = System.DateTime.MinValue
                                     End If
                                 End If
-                                Me.PhoneCall.SetState(ConversationState.Ringing, timeNow)
+                                Me.PhoneCall.SetState(ConversationState.Alerting, timeNow)
                             End If
                             Me.CustomerLine_AlertingStartTime = timeNow
                         ' When the line jumps from Connecting straight to Active, the handler
@@ -640,7 +640,7 @@ Public Class PowerDialerSession
                                 End If
                             End If
                         Case ChannelState.Busy
-                            If Not Me.PhoneCall Is Nothing Then Me.PhoneCall.SetState(ConversationState.Blocked, timeNow)
+                            If Not Me.PhoneCall Is Nothing Then Me.PhoneCall.SetState(ConversationState.Busy, timeNow)
                             ' State and reason are recorded before UnregisterPhonecall here, not
                             ' only at the end of the method.
                             Me.CustomerLineLastState = newState
@@ -676,19 +676,19 @@ Public Class PowerDialerSession
                                 ' Maps the disconnect reason onto the call state. NotDisconnected
                                 ' leaves the state unchanged.
                                 Select Case DiscReason
-                                    Case DisconnectReason.CallrejectedBusy
-                                        Me.PhoneCall.SetState(ConversationState.Blocked, timeNow)
-                                    Case DisconnectReason.NotDisconnected
+                                    Case DisconnectReason.Busy
+                                        Me.PhoneCall.SetState(ConversationState.Busy, timeNow)
+                                    Case DisconnectReason.Normal
                                         'nop
-                                    Case DisconnectReason.RingingTimeoutNoanswer
+                                    Case DisconnectReason.NoAnswer
                                         If ((Not String.IsNullOrEmpty(Me.DTMFTarget)) Or (Not String.IsNullOrEmpty(Me.Campaign.FixedActionTarget))) Then
-                                            If Not Me.PhoneCall Is Nothing AndAlso Me.PhoneCall.ConversationType = ConversationType.PredictiveBroadcast AndAlso Me.MediastreamMode = MediastreamMode.AudioFromFileWithMediastreaming Then
+                                            If Not Me.PhoneCall Is Nothing AndAlso Me.PhoneCall.ConversationType = ConversationType.PredictiveBroadcast AndAlso Me.MediastreamMode = MediastreamMode.Mediastream Then
                                                 Trace.Info("Unregister PredictiveBroadcast call ", Me.PhoneCall)
                                                 If Not Me.PhoneCall Is Nothing Then Me.PhoneCall.Unregister(CType(53, wellevex.UnregisterReason))
                                             End If
                                         End If
                                     Case Else
-                                        Me.PhoneCall.SetState(ConversationState.CustomerHangup, timeNow)
+                                        Me.PhoneCall.SetState(ConversationState.Disconnected, timeNow)
 
                                 End Select
                             End If
@@ -771,7 +771,7 @@ Public Class PowerDialerSession
                             Me.CustomerData.LastAgent = Me.Agent.Name
                             If Not Me.CustomerLineLastState = ChannelState.Inactive Then
 
-                                If DiscReason = DisconnectReason.NotDisconnected Then
+                                If DiscReason = DisconnectReason.Normal Then
                                     Trace.Info("Dial AgentLine to ", Me.Agent.Extension)
                                     Task.Factory.StartNew(
                                         Sub()
@@ -799,7 +799,7 @@ Public Class PowerDialerSession
                             Me.CustomerData.LastAgent = ""
                             If Not String.IsNullOrEmpty(Me.DTMFTarget) Then
                                 If Not Me.CustomerLineLastState = ChannelState.Inactive Then
-                                    If DiscReason = DisconnectReason.NotDisconnected Then
+                                    If DiscReason = DisconnectReason.Normal Then
                                         Trace.Info("Dial TargetLine to ", Me.DTMFTarget)
                                         Task.Factory.StartNew(
                                             Sub()
@@ -818,7 +818,7 @@ Public Class PowerDialerSession
                             Else
                                 If Not String.IsNullOrEmpty(Me.Campaign.FixedActionTarget) Then
                                     If Not Me.CustomerLineLastState = ChannelState.Inactive Then
-                                        If DiscReason = DisconnectReason.NotDisconnected Then
+                                        If DiscReason = DisconnectReason.Normal Then
                                             Trace.Info("Dial TargetLine to ", Me.Campaign.FixedActionTarget)
                                             Task.Factory.StartNew(
                                                 Sub()
@@ -888,7 +888,7 @@ Public Class PowerDialerSession
                         End If
                         Me.AgentLine_AlertingStartTime = timeNow
                         Me.CallIDToAgent = Me.AgentLine.DispCallId.ToString()
-                        If Not Me.PhoneCall Is Nothing Then Me.PhoneCall.SetState(ConversationState.AgentRinging, timeNow)
+                        If Not Me.PhoneCall Is Nothing Then Me.PhoneCall.SetState(ConversationState.AgentAlerting, timeNow)
                         If Not Me.Agent Is Nothing Then
                             If Not Me.PhoneCall Is Nothing Then
                                 Me.Agent.SendAgentConversationMessage(Me.PhoneCall)
@@ -949,8 +949,8 @@ Public Class PowerDialerSession
                         ' the helper line goes off-hook and HelperLineStateChanged dials
                         ' PostCallTransfer.
                         Select Case DiscReason
-                            Case DisconnectReason.NotDisconnected, DisconnectReason.RingingTimeoutNoanswer, CType(-1, DisconnectReason)
-                                If (Me.Campaign.ConversationType = ConversationType.PredictiveDialer OrElse Me.Campaign.ConversationType = ConversationType.PredictiveBroadcast) AndAlso Me.MediastreamMode = MediastreamMode.AudioFromFileNoMediastreaming Then
+                            Case DisconnectReason.Normal, DisconnectReason.NoAnswer, CType(-1, DisconnectReason)
+                                If (Me.Campaign.ConversationType = ConversationType.PredictiveDialer OrElse Me.Campaign.ConversationType = ConversationType.PredictiveBroadcast) AndAlso Me.MediastreamMode = MediastreamMode.Transfer Then
                                     If String.IsNullOrEmpty(Me.Campaign.PostCallTransfer) AndAlso (Me.PhoneCall Is Nothing OrElse Not Me.PhoneCall.Line.IsNipoLine) Then
                                         Me.UnregisterPhonecall()
                                     Else
@@ -1113,7 +1113,7 @@ Public Class PowerDialerSession
                     ' Without a transfer, an active helper line means the post-call transfer took
                     ' over: the call is marked AgentLeft and detached from the agent.
                     If Me.InTransfer = False Then
-                        Me.PhoneCall.SetState(ConversationState.AgentLeft, wellevex.ServerTime.Now)
+                        Me.PhoneCall.SetState(ConversationState.AgentDisconnected, wellevex.ServerTime.Now)
                         Me.PhoneCall.Agent = Nothing
                     Else
                         Me.CustomerLine.DispTransferCall(Me.HelperLine)
@@ -1173,7 +1173,7 @@ Public Class PowerDialerSession
     ''' </summary>
     Private Sub TransferLine()
         Try
-            If Me.CustomerLineState = ChannelState.Active AndAlso Me.AgentLineState = ChannelState.Active AndAlso Me.MediastreamMode = MediastreamMode.AudioFromFileWithMediastreaming Then
+            If Me.CustomerLineState = ChannelState.Active AndAlso Me.AgentLineState = ChannelState.Active AndAlso Me.MediastreamMode = MediastreamMode.Mediastream Then
                 Try
                     Trace.Info("Transfer customer line to agent line.")
                     Me.CustomerLine.DispTransferCall(Me.AgentLine)
@@ -1190,7 +1190,7 @@ Public Class PowerDialerSession
     ''' </summary>
     Private Sub StopPlaySoundFile()
         Try
-            If Me.CustomerLineState = ChannelState.Active AndAlso Me.AgentLineState = ChannelState.Active AndAlso Me.MediastreamMode = MediastreamMode.AudioFromFileNoMediastreaming AndAlso Me.Campaign.ConversationType = ConversationType.PredictiveBroadcast Then
+            If Me.CustomerLineState = ChannelState.Active AndAlso Me.AgentLineState = ChannelState.Active AndAlso Me.MediastreamMode = MediastreamMode.Transfer AndAlso Me.Campaign.ConversationType = ConversationType.PredictiveBroadcast Then
                 Me.CustomerLine.DispStopPlaySoundFile()
             End If
         Catch ex As Exception
@@ -1222,7 +1222,7 @@ Public Class PowerDialerSession
 
                 End If
 
-                If Me.MediastreamMode = MediastreamMode.AudioFromFileNoMediastreaming Or Me.ConversationType = ConversationType.PredictiveBroadcast Then
+                If Me.MediastreamMode = MediastreamMode.Transfer Or Me.ConversationType = ConversationType.PredictiveBroadcast Then
                     ' AgentAudioPlaying is set first and never cleared, so the agent beep plays at
                     ' most once per session.
                     If Me.AgentLineState = ChannelState.Active And Not Me.CustomerLineLastState = ChannelState.Active And Not Me.CustomerLineLastState = ChannelState.OnHold And Not Me.AgentAudioPlaying Then
@@ -1308,8 +1308,8 @@ Public Class PowerDialerSession
                 Try
                     If Me.UnexpectedSeen = False AndAlso Me.Agent Is Nothing Then
                         Trace.Info("Get Agent")
-                        If Not Me.PhoneCall.State = ConversationState.SearchForAgent Then
-                            Me.PhoneCall.SetState(ConversationState.SearchForAgent, AgentSearchTime)
+                        If Not Me.PhoneCall.State = ConversationState.AgentSearching Then
+                            Me.PhoneCall.SetState(ConversationState.AgentSearching, AgentSearchTime)
                         End If
                         Try
                             Me.Agent = Me.GetNextAgent(AgentSearchTime)
@@ -1472,7 +1472,7 @@ Public Class PowerDialerSession
         Try
 
             If Me.CustomerLineLastState <> ChannelState.Inactive Then Exit Sub
-            If Not Me.AgentConnected OrElse Me.MediastreamMode = MediastreamMode.AudioFromFileNoMediastreaming Then
+            If Not Me.AgentConnected OrElse Me.MediastreamMode = MediastreamMode.Transfer Then
                 Me.UnregisterPhonecall()
             End If
         Catch ex As Exception
@@ -1576,20 +1576,20 @@ Public Class PowerDialerSession
                             Me.DetectAbandoned()
                             ' The agent's reservation is released only if it still points at this
                             ' call and the call never got past searching or dialing the agent.
-                            If Not Me.Agent Is Nothing AndAlso Me.Agent.Marked AndAlso Not Me.Agent.DialerCall Is Nothing AndAlso Me.Agent.DialerCall Is Me.PhoneCall AndAlso (Me.PhoneCall.State = ConversationState.SearchForAgent OrElse Me.PhoneCall.State = ConversationState.AgentDialing) Then Me.Agent.Marked = False
+                            If Not Me.Agent Is Nothing AndAlso Me.Agent.Marked AndAlso Not Me.Agent.DialerCall Is Nothing AndAlso Me.Agent.DialerCall Is Me.PhoneCall AndAlso (Me.PhoneCall.State = ConversationState.AgentSearching OrElse Me.PhoneCall.State = ConversationState.AgentDialing) Then Me.Agent.Marked = False
                             ' These three unregister reasons are recorded as Resetted.
                             ' UpdateContact then stores Rejected and leaves NumberOfContacts
                             ' unchanged.
                             If reason = CType(40, wellevex.UnregisterReason) Or reason = CType(39, wellevex.UnregisterReason) Or reason = CType(46, wellevex.UnregisterReason) Then Me.CustomerLineLastDisconnectReason = DisconnectReason.Resetted
                             Me.UpdateContact()
                             Me.PhoneCall.CreateDialerStatistics(Me.ConversationClass)
-                            Dim CountAsCall As Boolean = Me.CustomerData.LastState = OutboundContactState.Reached OrElse
+                            Dim CountAsCall As Boolean = Me.CustomerData.LastState = OutboundContactState.Connected OrElse
                                 Me.CustomerData.LastState = OutboundContactState.Unreachable OrElse
-                                Me.CustomerData.LastState = OutboundContactState.Dropped OrElse
+                                Me.CustomerData.LastState = OutboundContactState.Abandoned OrElse
                                 Me.CustomerData.LastState = OutboundContactState.Callback OrElse
                                 Me.CustomerData.LastState = OutboundContactState.Appointment OrElse
                                 Me.CustomerData.LastState = OutboundContactState.NoDialing OrElse
-                                Me.CustomerData.LastState = OutboundContactState.NoAnswer OrElse
+                                Me.CustomerData.LastState = OutboundContactState.AlertingTimeout OrElse
                                 Me.CustomerData.LastState = OutboundContactState.Abandoned OrElse
                                 Me.CustomerData.LastState = OutboundContactState.LostConnection
                             Dim IsAbandoned As Boolean = Me.CustomerData.LastState = OutboundContactState.Abandoned
@@ -1721,7 +1721,7 @@ Public Class PowerDialerSession
     Private Sub UpdateContact()
         Try
             Trace.Info("UpdateContact ", Me.CustomerData.SurName, ", LastCustomerLineState ", Me.CustomerLineLastState, " (", Me.CustomerLineLastDisconnectReason, ")", ", AgentLineState ", Me.AgentLineState, " (", Me.AgentLineDisconnectReason, ")", ", PhoneCall State ", If(Me.PhoneCall Is Nothing, "--", Me.PhoneCall.State.ToString))
-            Me.CustomerData.ConversationSuccessful = OutboundConversationSuccessState.NotSuccessful
+            Me.CustomerData.ConversationSuccessful = OutboundConversationSuccessState.NoSuccess
             Me.CustomerData.NumberOfContacts += 1
             If Me.FaxDetected = True Then
                 Me.CustomerData.LastState = OutboundContactState.Fax
@@ -1738,7 +1738,7 @@ Public Class PowerDialerSession
                 ' A broadcast counts as reached as soon as the customer answered, even without an
                 ' agent.
                 If Me.AgentConnected Or Me.ConversationType = ConversationType.PredictiveBroadcast Then 'Connected with Customer
-                    Me.CustomerData.LastState = OutboundContactState.Reached
+                    Me.CustomerData.LastState = OutboundContactState.Connected
                     Me.CustomerData.ConversationSuccessful = OutboundConversationSuccessState.Successful
                 Else 'no agent available or assiged,  abandoned
                     Me.CustomerData.LastState = OutboundContactState.Abandoned
@@ -1767,11 +1767,11 @@ Public Class PowerDialerSession
                                     Me.CustomerData.NumberOfContacts -= 1
                                     Me.CustomerData.LastState = OutboundContactState.Incorrect
                                     Me.CustomerData.ConversationSuccessful = CType(-1, OutboundConversationSuccessState)
-                                Case DisconnectReason.ErrorNotReachable
+                                Case DisconnectReason.Unreachable
                                     Me.CustomerData.NumberOfContacts -= 1
-                                    Me.CustomerData.LastState = OutboundContactState.ErrorOnCall
+                                    Me.CustomerData.LastState = OutboundContactState.ErrorOccurred
                                     Me.CustomerData.ConversationSuccessful = CType(-1, OutboundConversationSuccessState)
-                                Case DisconnectReason.NotDisconnected
+                                Case DisconnectReason.Normal
                                     Me.CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
                                     If Me.AlertingTimeoutReached Then
                                         Me.CustomerData.LastState = OutboundContactState.NoDialing
@@ -1782,7 +1782,7 @@ Public Class PowerDialerSession
                                 Case DisconnectReason.ErrorNotAllowed
                                     Me.CustomerData.LastState = OutboundContactState.Unreachable
                                     Me.CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
-                                Case DisconnectReason.NumberInvalid
+                                Case DisconnectReason.WrongNumber
                                     Me.CustomerData.NumberOfContacts -= 1
                                     Me.CustomerData.LastState = OutboundContactState.Incorrect
                                     Me.CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
@@ -1790,7 +1790,7 @@ Public Class PowerDialerSession
                                     Me.CustomerData.NumberOfContacts -= 1
                                     Me.CustomerData.LastState = OutboundContactState.Rejected
                                     Me.CustomerData.ConversationSuccessful = CType(-1, OutboundConversationSuccessState)
-                                Case DisconnectReason.CallrejectedBusy
+                                Case DisconnectReason.Busy
                                     Me.CustomerData.LastState = OutboundContactState.Busy
                                     Me.CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtBusy)
                                 Case DisconnectReason.ErrorNoConnection
@@ -1802,7 +1802,7 @@ Public Class PowerDialerSession
                                     If Me.AlertingTimeoutReached Then
                                         Me.CustomerData.LastState = OutboundContactState.NoDialing
                                     Else
-                                        Me.CustomerData.LastState = OutboundContactState.NotReached
+                                        Me.CustomerData.LastState = OutboundContactState.Unreachable
                                     End If
                             End Select
                     End Select
@@ -1815,7 +1815,7 @@ Public Class PowerDialerSession
                     " NumberOfContacts:" & Me.CustomerData.NumberOfContacts &
                     " Dropped:" & Me.ContactDropped.ToString)
                 If Me.ContactDropped Then
-                    Me.CustomerData.LastState = OutboundContactState.Dropped
+                    Me.CustomerData.LastState = OutboundContactState.Abandoned
                 End If
             End If
             Try
@@ -1827,7 +1827,7 @@ Public Class PowerDialerSession
                     Dim PreviewDict As Dictionary(Of Integer, Struct_Campaign) = CampaignAdminTasks.Get_Campaign_Dict(False)
                     If Not PreviewDict Is Nothing AndAlso PreviewDict.ContainsKey(Me.Campaign.SwitchToPreview) Then
                         CampaignPreview = PreviewDict(Me.Campaign.SwitchToPreview)
-                        If Not CampaignPreview Is Nothing AndAlso CampaignPreview.ConversationType = ConversationType.PredictivePreview Then
+                        If Not CampaignPreview Is Nothing AndAlso CampaignPreview.ConversationType = ConversationType.PreviewDialer Then
                             Me.ContactManager.MoveContactToCampaign(Me.CustomerData, CampaignPreview.Name)
                         End If
                     End If
@@ -1897,7 +1897,7 @@ Public Class PowerDialerSession
                         End If
                     End If
                     Select Case msg
-                        Case SwyxWareRelated.LineMessage.ChannelState
+                        Case SwyxWareRelated.LineMessage.LineStateChangedMessage
                             ' With line manager 6.x below minor version 20 (for example 6.10), the
                             ' line number arrives in param, and the state is read back from the
                             ' line itself rather than taken from the event.
@@ -2007,7 +2007,7 @@ Public Class PowerDialerSession
     ''' </summary>
     Private Sub PrepareBroadcastAgentTransfer()
         Try
-            If (Me.MediastreamMode = MediastreamMode.AudioFromFileNoMediastreaming) Then Me.CreateMediaStreamLink()
+            If (Me.MediastreamMode = MediastreamMode.Transfer) Then Me.CreateMediaStreamLink()
             BroadcastTransferToAgent = True
         Catch ex As Exception
             Trace.Error(ex)

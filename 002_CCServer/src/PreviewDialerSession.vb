@@ -92,7 +92,7 @@ Public Class PreviewDialerSession
         End Try
         ' This runs even if the checks above threw, because their exception is only traced.
         Trace.Info("Start Agent Search, loop")
-        PhoneCall.SetState(GeneralEnums.ConversationState.FindingAgent, LoopStart)
+        PhoneCall.SetState(GeneralEnums.ConversationState.AgentSearching, LoopStart)
         Try
             ' GetNextAgent may return Nothing; the dispatch then does nothing and the call stays
             ' in FindingAgent.
@@ -138,7 +138,7 @@ Public Class PreviewDialerSession
 
 
                         SendMessagesToAll.SendAll(New CallMessaging.MSG_Conversation_PBX() With {.PBXClusterMember = PhoneCall.PBXClusterMember, .GUID = PhoneCall.ID})
-                        PhoneCall.SetState(GeneralEnums.ConversationState.AgentConnectedWithCustomer, wellevex.ServerTime.Now)
+                        PhoneCall.SetState(GeneralEnums.ConversationState.Connected, wellevex.ServerTime.Now)
                     End If
                 End SyncLock
             End If
@@ -164,8 +164,8 @@ Public Class PreviewDialerSession
             If Not IsBannedNumber() Then
                 SelectAgent(wellevex.ServerTime.Now)
             Else
-                PhoneCall.SetState(GeneralEnums.ConversationState.BannedCustomer, wellevex.ServerTime.Now)
-                PhoneCall.Unregister(wellevex.UnregisterReason.BannedCustomer)
+                PhoneCall.SetState(GeneralEnums.ConversationState.Banned, wellevex.ServerTime.Now)
+                PhoneCall.Unregister(wellevex.UnregisterReason.Banned)
             End If
 
         Catch ex As Exception
@@ -185,7 +185,7 @@ Public Class PreviewDialerSession
             ' Counts the attempt up front. Cases below subtract it again when the attempt should
             ' not count. For example, 3 contacts becomes 4, then back to 3 for NotAvailable.
             CustomerData.NumberOfContacts += 1 ' This will be the last Contact in the CampaignDatabase if it is not modified here
-            CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.UnsuccessfulConversation
+            CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.NoSuccess
             CustomerData.LastState = GeneralEnums.OutboundContactState.Free
             ' Default redial after RedialTimeAtUnreachable seconds. Cases that set no redial time,
             ' and a missing PhoneCall, keep this.
@@ -196,7 +196,7 @@ Public Class PreviewDialerSession
                 Trace.Info("Update Contact , Last State of PhoneCall: ", VellaTo.GeneralFunctions.OTOS(PhoneCall.State))
                 ' A banned call keeps the counted attempt and the default redial time, but is
                 ' marked Rescheduled5 with an unknown outcome.
-                If PhoneCall.State <> VellaTo.GeneralEnums.ConversationState.BannedCustomer Then
+                If PhoneCall.State <> VellaTo.GeneralEnums.ConversationState.Banned Then
 
                     ' With a line, the outcome comes from its disconnect reason. Without one, it
                     ' comes from the call state.
@@ -255,13 +255,13 @@ Public Class PreviewDialerSession
                                 ' Any other reason is judged by whether the call was ever
                                 ' connected. A connected call is finished and gets no redial time.
                                 If PhoneCall.WasConnected Then
-                                    CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.SuccessfulConversation
+                                    CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.Successful
                                     CustomerData.LastState = GeneralEnums.OutboundContactState.FinishedByStandardProcess
                                     CustomerData.RedialTime = Nothing
                                 Else
                                     CustomerData.LastState = GeneralEnums.OutboundContactState.NotInterrested
                                     CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
-                                    CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.UnsuccessfulConversation
+                                    CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.NoSuccess
                                 End If
                         End Select
                         'U008 End
@@ -270,36 +270,36 @@ Public Class PreviewDialerSession
                         ' Free, redial when unreachable.
                         Select Case PhoneCall.State
                             Case GeneralEnums.ConversationState.NotAnsweredByCustomer
-                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.SuccessfulConversation
+                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.Successful
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.FinishedByStandardProcess
 
                             Case GeneralEnums.ConversationState.AgentDisconnected
-                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.UnsuccessfulConversation
+                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.NoSuccess
                                 If PhoneCall.Line.CallerDisconnected Then
                                     CustomerData.LastState = GeneralEnums.OutboundContactState.NotInterrested
                                 Else
                                     CustomerData.NumberOfContacts -= 1
-                                    CustomerData.LastState = GeneralEnums.OutboundContactState.FaultyNumber
+                                    CustomerData.LastState = GeneralEnums.OutboundContactState.WrongNumber
                                 End If
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
-                            Case GeneralEnums.ConversationState.CustomerBusy
-                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.UnsuccessfulConversation
+                            Case GeneralEnums.ConversationState.Busy
+                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.NoSuccess
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.Busy
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtBusy)
                             Case GeneralEnums.ConversationState.SecondCallNicht
-                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.UnsuccessfulConversation
+                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.NoSuccess
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.NotAvailableNow
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtSecondaryCall)
                             ' These states mean no conversation took place, so the attempt is not
                             ' counted and the contact is freed for a redial.
                             Case GeneralEnums.ConversationState.CustomerDidNotAnswer, GeneralEnums.ConversationState.CustomerInvalidNumber,
-                            GeneralEnums.ConversationState.FindingAgent, GeneralEnums.ConversationState.AgentConnectedWithCustomer
+                            GeneralEnums.ConversationState.AgentSearching, GeneralEnums.ConversationState.Connected
                                 CustomerData.NumberOfContacts -= 1
-                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.UnsuccessfulConversation
+                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.NoSuccess
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.Free
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
                             Case GeneralEnums.ConversationState.RedirectedToAgent
-                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.UnsuccessfulConversation
+                                CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.NoSuccess
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.BackCall
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
                         End Select

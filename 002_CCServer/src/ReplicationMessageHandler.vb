@@ -141,7 +141,7 @@ Public Class ReplicationMessageHandler
     Public Sub HandleMessage(Message As MSG_Sync_Config_Start)
         Try
             If ServerDataAdminTasks.MCCServerData.ServerType = wellevex.ServerType.Standby Then
-                UpdateServerStateViaDispatcher(GeneralEnums.ServerState.Syncing, GeneralEnums.ServerStateChangeSource.StandbyServer)
+                UpdateServerStateViaDispatcher(GeneralEnums.ServerState.Synchronisation, GeneralEnums.ServerStateChangeSource.Replication)
             End If
         Catch ex As Exception
             StandbyTrace.Error(ex)
@@ -151,7 +151,7 @@ Public Class ReplicationMessageHandler
     Public Sub HandleMessage(Message As MSG_Sync_Config_Complete)
         Try
             If ServerDataAdminTasks.MCCServerData.ServerType = wellevex.ServerType.Standby Then
-                UpdateServerStateViaDispatcher(GeneralEnums.ServerState.Connected, GeneralEnums.ServerStateChangeSource.StandbyServer)
+                UpdateServerStateViaDispatcher(GeneralEnums.ServerState.Passive, GeneralEnums.ServerStateChangeSource.Replication)
                 SendMessagesToAll.Admin_SendAll(Message)
             End If
         Catch ex As Exception
@@ -162,7 +162,7 @@ Public Class ReplicationMessageHandler
     Public Sub HandleMessage(Message As MSG_Sync_Tracking_Start)
         Try
             If ServerDataAdminTasks.MCCServerData.ServerType = wellevex.ServerType.Standby Then
-                UpdateServerStateViaDispatcher(GeneralEnums.ServerState.Syncing, GeneralEnums.ServerStateChangeSource.StandbyServer)
+                UpdateServerStateViaDispatcher(GeneralEnums.ServerState.Synchronisation, GeneralEnums.ServerStateChangeSource.Replication)
             End If
             Task.Factory.StartNew(Sub()
                                       Try
@@ -192,7 +192,7 @@ Public Class ReplicationMessageHandler
         Try
             TCPConnection.SendMessage(Message)
             If ServerDataAdminTasks.MCCServerData.ServerType = wellevex.ServerType.Standby Then
-                UpdateServerStateViaDispatcher(GeneralEnums.ServerState.Connected, GeneralEnums.ServerStateChangeSource.StandbyServer)
+                UpdateServerStateViaDispatcher(GeneralEnums.ServerState.Passive, GeneralEnums.ServerStateChangeSource.Replication)
             End If
         Catch ex As Exception
             StandbyTrace.Error(ex)

@@ -77,7 +77,7 @@ Public Class Report
 	Private Sub OnRenderCalendar_Changed(sender As Object, e As GeneralDefinitions.Struct_Report_AutoRenderConfig) Handles AutoRunCalendar.OnAppointmentDataChanged
 		Try
 			If Me.AutoRunCalendar.HasActiveAppointment AndAlso Not Me.AutoRunCalendar.CurrentAppointmentData Is Nothing Then
-				If ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Running Then
+				If ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Active Then
 					Dim worker = New Thread(CType(Sub()
 													  Try
 														  RenderReport(e.Clone)

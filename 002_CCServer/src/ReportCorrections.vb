@@ -661,7 +661,7 @@ Module ReportCorrections
                 sqlConnection.Open()
                 Using sqlCommand As New SqlCommand
                     sqlCommand.Connection = sqlConnection
-                    If Action = ChannelState.Connected.ToString() Then
+                    If Action = ChannelState.Active.ToString() Then
                         ' Besides isFirstOccurrance, each known action also clears its own
                         ' per-conversation counter flag on the repeated rows. This keeps a
                         ' conversation from being counted more than once for that state.

@@ -444,12 +444,12 @@ Public Class Server
             Try
                 ' All unregister calls share one Try, so an exception in one skips the ones after
                 ' it.
-                CloseListeners(UnregisterReason.SERVER_STOP)
-                UnregisterAllContacts(UnregisterReason.SERVER_STOP)
-                UnregisterAllAgents(UnregisterReason.SERVER_STOP)
-                UnregisterAllAdmins(UnregisterReason.SERVER_STOP)
-                UnregisterAllWallboards(UnregisterReason.SERVER_STOP)
-                UnregisterAllGeneralMessageHandlers(UnregisterReason.SERVER_STOP)
+                CloseListeners(UnregisterReason.ServerStopped)
+                UnregisterAllContacts(UnregisterReason.ServerStopped)
+                UnregisterAllAgents(UnregisterReason.ServerStopped)
+                UnregisterAllAdmins(UnregisterReason.ServerStopped)
+                UnregisterAllWallboards(UnregisterReason.ServerStopped)
+                UnregisterAllGeneralMessageHandlers(UnregisterReason.ServerStopped)
             Catch ex As Exception
                 ServerTrace.Error(ex)
             End Try
@@ -687,7 +687,7 @@ Public Class Server
                     UpdateTraceHeads()
                     ' Running is set only if UpdateServerType and UpdateTraceHeads succeed.
                     ' Otherwise the state stays as it was.
-                    ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Running
+                    ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Active
                     _UpdateServerTimeDiffTimer.Start()
                     StartIndicatorEvaluateTimer()
                     Dim Msg As New Struct_ServerConfiguration
@@ -960,17 +960,17 @@ Public Class Server
                 If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_SNMP) Then
                     StartSNMPListener()
                 Else
-                    StopSNMPListeners(UnregisterReason.NO_LICENSE)
+                    StopSNMPListeners(UnregisterReason.NoLicenseAvailable)
                 End If
             Else
-                StopSNMPListeners(UnregisterReason.NO_LICENSE)
+                StopSNMPListeners(UnregisterReason.NoLicenseAvailable)
                 ServerDataAdminTasks.ServerFeatureSetRequester.TryRemoveFeature(FeatureType.SERVER_SNMP)
             End If
 
             OpenPorts()
         Else
-            ClosePorts(UnregisterReason.NO_LICENSE)
-            StopSNMPListeners(UnregisterReason.NO_LICENSE)
+            ClosePorts(UnregisterReason.NoLicenseAvailable)
+            StopSNMPListeners(UnregisterReason.NoLicenseAvailable)
         End If
 
     End Sub

@@ -69,7 +69,7 @@ Public Module ServerDataAdminTasks
 
         wellevex.Tracing.Trace.ServerType = MCCServerData.ServerType
         UpdateTraceHeads()
-        UpdateServerStateViaDispatcher(MCCServerData.State, ServerStateChangeSource.Administrator)
+        UpdateServerStateViaDispatcher(MCCServerData.State, ServerStateChangeSource.RequestByAdmin)
 
         If MasterStandby_PeerServer IsNot Nothing Then
             Dim msg As New MSG_Save_ServerConfiguration With {.ServerData = MCCServerData}
@@ -996,7 +996,7 @@ Public Module ServerDataAdminTasks
                 ' The cluster members are saved inside the lock, after the server row.
                 PBXClusterMemberAdminTasks.Save_PBXClusterMembers(ServerData.PBXClusterMembers)
 
-                UpdateServerStateViaDispatcher(FormerState, ServerStateChangeSource.Administrator) 'To update the states in Maintainer and Wallboard and others.
+                UpdateServerStateViaDispatcher(FormerState, ServerStateChangeSource.RequestByAdmin) 'To update the states in Maintainer and Wallboard and others.
             End SyncLock
 
             ' Replication happens outside the lock and only when localOnly is False. A save with
@@ -1320,29 +1320,29 @@ Public Module ServerDataAdminTasks
 
                 Select Case State
 
-                    Case ServerState.Running
+                    Case ServerState.Active
                         WriteEventLog(LogSources.Server, EventLogID.ServerOnline, Environment.MachineName)
 
                         OpenPorts()
                         loadStoredEMails()
 
-                    Case ServerState.Maintenance
+                    Case ServerState.Synchronisation
                         WriteEventLog(LogSources.Server, EventLogID.ServerOffline, Environment.MachineName)
-                        ClosePorts(UnregisterReason.Maintenance)
+                        ClosePorts(UnregisterReason.InSynchronisation)
                         unloadCurrentEMails()
 
                     ' Every state other than Running and Maintenance closes the ports with reason
                     ' Shutdown.
                     Case Else
                         WriteEventLog(LogSources.Server, EventLogID.ServerDown, Environment.MachineName)
-                        ClosePorts(UnregisterReason.Shutdown)
+                        ClosePorts(UnregisterReason.Failover)
                         unloadCurrentEMails()
 
                 End Select
 
                 ' The send buffer is capped at 3000 messages, except during ShutDownInitiated,
                 ' when it has no limit.
-                If State <> ServerState.ShutDownInitiated Then
+                If State <> ServerState.Passive Then
                     TCPConnection.MaxMessagesInSendBuffer = 3000
                 Else
                     TCPConnection.MaxMessagesInSendBuffer = Integer.MaxValue
@@ -1368,7 +1368,7 @@ Public Module ServerDataAdminTasks
     ''' </summary>
     Private Sub unloadCurrentEMails()
         For Each currConv As Conversation In Conversations.Values
-            Dim UnregisterConversation As New MSG_Conversation_Unregister With {.GUID = currConv.GUID, .ConversationID = currConv.ConversationID, .Reason = UnregisterReason.Maintenance}
+            Dim UnregisterConversation As New MSG_Conversation_Unregister With {.GUID = currConv.GUID, .ConversationID = currConv.ConversationID, .Reason = UnregisterReason.InSynchronisation}
             SendAll(UnregisterConversation)
         Next
         InboundConversations.Clear()

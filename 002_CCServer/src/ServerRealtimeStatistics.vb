@@ -38,14 +38,14 @@ Public Class ServerRealtimeAgentStatistics
         ' Forwarding happens only when a peer exists and this server is Main. A standby server
         ' records entries but never sends them on.
         If GlobalElements.MasterStandby_PeerServer IsNot Nothing AndAlso
-                ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Main Then
+                ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Active Then
             GlobalElements.MasterStandby_PeerServer.Send_Message(New MSG_Sync_RealtimeAgentActivityStatisticsData With {.StatisticsData = data}, True)
         End If
     End Sub
     Public Overrides Sub OnRealtimeAgentConversationStatisticsDataAdded(Data As RealtimeAgentConversationStatisticsData)
 
         If GlobalElements.MasterStandby_PeerServer IsNot Nothing AndAlso
-                ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Main Then
+                ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Active Then
 
             GlobalElements.MasterStandby_PeerServer.Send_Message(New MSG_Sync_RealtimeAgentConversationStatisticsData With {.StatisticsData = Data}, True)
         End If
@@ -59,7 +59,7 @@ Public Class ServerRealtimeAgentStatistics
     End Sub
     Public Overrides Sub OnRealtimeAgentWrapupStatisticsDataAdded(data As RealtimeAgentActionStatisticsData)
         If GlobalElements.MasterStandby_PeerServer IsNot Nothing AndAlso
-                ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Main Then
+                ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Active Then
             GlobalElements.MasterStandby_PeerServer.Send_Message(New MSG_Sync_RealtimeAgentWrapupStatisticsData With {.StatisticsData = data}, True)
         End If
     End Sub
@@ -87,7 +87,7 @@ Public Class ServerRealtimeConversationStatistics
         ' Send_Message reaches the caller that added the data.
         Try
             If (GlobalElements.MasterStandby_PeerServer IsNot Nothing AndAlso
-                    ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Main) Then
+                    ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Active) Then
 
 
                 GlobalElements.MasterStandby_PeerServer.Send_Message(New MSG_Sync_RealtimeConversationStateStatisticsData With {.StatisticsData = Data}, True)
@@ -101,7 +101,7 @@ Public Class ServerRealtimeConversationStatistics
 
 
         If (GlobalElements.MasterStandby_PeerServer IsNot Nothing AndAlso
-                    ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Main) Then
+                    ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Active) Then
 
 
             ' Same rule as above: only a Main server with a peer forwards the entry.

@@ -401,14 +401,14 @@ Public Module SkillAdminTasks
                             .ID = CInt(skRow("ID"))
                             .SkillID = CInt(skRow("SkillID"))
                             ' A NULL level becomes SkillQualification.Unknown.
-                            .Qualification.KnowledgeLevel(SkillQualificationType.AudioChannelQualification) = If(IsDBNull(skRow("SkillLevel")), SkillQualification.Unknown, CInt(skRow("SkillLevel")))
-                            .Qualification.KnowledgeLevel(SkillQualificationType.VQCQualification) = If(IsDBNull(skRow("SkillLevelVirtualQueuedCalls")), SkillQualification.Unknown, CInt(skRow("SkillLevelVirtualQueuedCalls")))
-                            .Qualification.KnowledgeLevel(SkillQualificationType.PreviewCallQualification) = If(IsDBNull(skRow("SkillLevelPreviewCall")), SkillQualification.Unknown, CInt(skRow("SkillLevelPreviewCall")))
-                            .Qualification.KnowledgeLevel(SkillQualificationType.WebCallbackQualification) = If(IsDBNull(skRow("SkillLevelWebCallback")), SkillQualification.Unknown, CInt(skRow("SkillLevelWebCallback")))
-                            .Qualification.KnowledgeLevel(SkillQualificationType.OutboundCallQualification) = If(IsDBNull(skRow("SkillLevelOutbound")), SkillQualification.Unknown, CInt(skRow("SkillLevelOutbound")))
-                            .Qualification.KnowledgeLevel(SkillQualificationType.EMailChannelQualification) = If(IsDBNull(skRow("SkillLevelEMail")), SkillQualification.Unknown, CInt(skRow("SkillLevelEMail")))
-                            .Qualification.KnowledgeLevel(SkillQualificationType.FaxChannelQualification) = If(IsDBNull(skRow("SkillLevelFax")), SkillQualification.Unknown, CInt(skRow("SkillLevelFax")))
-                            .Qualification.KnowledgeLevel(SkillQualificationType.ChatChannelQualification) = If(IsDBNull(skRow("SkillLevelChat")), SkillQualification.Unknown, CInt(skRow("SkillLevelChat")))
+                            .Qualification.KnowledgeLevel(SkillQualificationType.InboundCall) = If(IsDBNull(skRow("SkillLevel")), SkillQualification.Unknown, CInt(skRow("SkillLevel")))
+                            .Qualification.KnowledgeLevel(SkillQualificationType.VirtualCall) = If(IsDBNull(skRow("SkillLevelVirtualQueuedCalls")), SkillQualification.Unknown, CInt(skRow("SkillLevelVirtualQueuedCalls")))
+                            .Qualification.KnowledgeLevel(SkillQualificationType.PreviewCall) = If(IsDBNull(skRow("SkillLevelPreviewCall")), SkillQualification.Unknown, CInt(skRow("SkillLevelPreviewCall")))
+                            .Qualification.KnowledgeLevel(SkillQualificationType.WebCallback) = If(IsDBNull(skRow("SkillLevelWebCallback")), SkillQualification.Unknown, CInt(skRow("SkillLevelWebCallback")))
+                            .Qualification.KnowledgeLevel(SkillQualificationType.PredictiveCall) = If(IsDBNull(skRow("SkillLevelOutbound")), SkillQualification.Unknown, CInt(skRow("SkillLevelOutbound")))
+                            .Qualification.KnowledgeLevel(SkillQualificationType.EMail) = If(IsDBNull(skRow("SkillLevelEMail")), SkillQualification.Unknown, CInt(skRow("SkillLevelEMail")))
+                            .Qualification.KnowledgeLevel(SkillQualificationType.Fax) = If(IsDBNull(skRow("SkillLevelFax")), SkillQualification.Unknown, CInt(skRow("SkillLevelFax")))
+                            .Qualification.KnowledgeLevel(SkillQualificationType.WebChat) = If(IsDBNull(skRow("SkillLevelChat")), SkillQualification.Unknown, CInt(skRow("SkillLevelChat")))
                         End With
                         If Not agentSkillDict.ContainsKey(newSkill.SkillID) Then
                             agentSkillDict.Add(newSkill.SkillID, newSkill)
@@ -442,14 +442,14 @@ Public Module SkillAdminTasks
                 With Skill
                     row("AgentID") = AgentID
                     row("SkillID") = .SkillID
-                    row("SkillLevelEMail") = .Qualification.KnowledgeLevel(SkillQualificationType.EMailChannelQualification)
-                    row("SkillLevelFax") = .Qualification.KnowledgeLevel(SkillQualificationType.FaxChannelQualification)
-                    row("SkillLevel") = .Qualification.KnowledgeLevel(SkillQualificationType.AudioChannelQualification)
-                    row("SkillLevelOutbound") = .Qualification.KnowledgeLevel(SkillQualificationType.OutboundCallQualification)
-                    row("SkillLevelPreviewCall") = .Qualification.KnowledgeLevel(SkillQualificationType.PreviewCallQualification)
-                    row("SkillLevelVirtualQueuedCalls") = .Qualification.KnowledgeLevel(SkillQualificationType.VQCQualification)
-                    row("SkillLevelWebCallback") = .Qualification.KnowledgeLevel(SkillQualificationType.WebCallbackQualification)
-                    row("SkillLevelChat") = .Qualification.KnowledgeLevel(SkillQualificationType.ChatChannelQualification)
+                    row("SkillLevelEMail") = .Qualification.KnowledgeLevel(SkillQualificationType.EMail)
+                    row("SkillLevelFax") = .Qualification.KnowledgeLevel(SkillQualificationType.Fax)
+                    row("SkillLevel") = .Qualification.KnowledgeLevel(SkillQualificationType.InboundCall)
+                    row("SkillLevelOutbound") = .Qualification.KnowledgeLevel(SkillQualificationType.PredictiveCall)
+                    row("SkillLevelPreviewCall") = .Qualification.KnowledgeLevel(SkillQualificationType.PreviewCall)
+                    row("SkillLevelVirtualQueuedCalls") = .Qualification.KnowledgeLevel(SkillQualificationType.VirtualCall)
+                    row("SkillLevelWebCallback") = .Qualification.KnowledgeLevel(SkillQualificationType.WebCallback)
+                    row("SkillLevelChat") = .Qualification.KnowledgeLevel(SkillQualificationType.WebChat)
                     If (localOnly) Then row("ID") = row("ID")
                 End With
                 If NewEntry Then

@@ -370,7 +370,7 @@ Public Module SkillGroupAdminTasks
                 For Each Appointment In SkillGroup.Calendar.AllAppointments
                     For Each item In CType(Appointment.CustomFields("DataTag"), Dictionary(Of Integer, Struct_SkillQualificationEntry)).Values
                         For Each entry As GeneralEnums.SkillQualificationType In System.Enum.GetValues(GetType(GeneralEnums.SkillQualificationType))
-                            If entry <> GeneralEnums.SkillQualificationType.Unknown Then
+                            If entry <> GeneralEnums.SkillQualificationType.Undefined Then
                                 item.Qualification.KnowledgeLevel(entry) = SkillQualificationAdminTasks.mapSkillQualification(item.Qualification.KnowledgeLevel(entry), DeletedLevel)
                             End If
                         Next

@@ -59,7 +59,7 @@ Public Class StandbyDispatcherClient
             ' current server state through SendConfig.
             SendMessage(New VellaTo.DispatcherMessaging.MSG_Dispatcher_TraceSettings With {.Sysloghost = ServerDataAdminTasks.MCCServerData.TraceSettings.SyslogHost, .TraceSettings = ServerDataAdminTasks.MCCServerData.TraceSettings.Dispatcher})
             SendMessage(New VellaTo.DispatcherMessaging.MSG_Dispatcher_PBXOffset With {.Offset = Me.PBXOffset})
-            Me.SendConfig(VellaTo.GeneralEnums.ServerStateChangeSource.DispatcherConnect)
+            Me.SendConfig(VellaTo.GeneralEnums.ServerStateChangeSource.Dispatcher)
         Catch ex As Exception
             StandbyTrace.Error(ex)
         End Try
@@ -147,7 +147,7 @@ Public Class StandbyDispatcherClient
                     End If
 
                 Case GetType(VellaTo.DispatcherMessaging.MSG_Dispatcher_Get_ServerState)
-                    SendConfig(VellaTo.GeneralEnums.ServerStateChangeSource.GetServerState)
+                    SendConfig(VellaTo.GeneralEnums.ServerStateChangeSource.Dispatcher)
 
 
                 Case Else

@@ -56,7 +56,7 @@ Public Class WebCallBackCall
             UpdateTraceHead()
 
             StartTime = wellevex.ServerTime.Now
-            SetState(GeneralEnums.ConversationState.Ringing, StartTime)
+            SetState(GeneralEnums.ConversationState.Alerting, StartTime)
 
             ManualOpenOverrule = TriState.UseDefault
             CalendarOpenOverrule = TriState.UseDefault
@@ -83,7 +83,7 @@ Public Class WebCallBackCall
 
             ' If queueing left the call in a state it can't be served from, it is unregistered as
             ' aborted.
-            If State = GeneralEnums.ConversationState.Hangup OrElse State = GeneralEnums.ConversationState.Unregistered OrElse State = GeneralEnums.ConversationState.Error OrElse State = GeneralEnums.ConversationState.OutboundQueued OrElse State = GeneralEnums.ConversationState.Unknown OrElse State = GeneralEnums.ConversationState.Closed Then
+            If State = GeneralEnums.ConversationState.Hangup OrElse State = GeneralEnums.ConversationState.Finalized OrElse State = GeneralEnums.ConversationState.Error OrElse State = GeneralEnums.ConversationState.OutboundQueued OrElse State = GeneralEnums.ConversationState.Unknown OrElse State = GeneralEnums.ConversationState.Closed Then
                 Unregister(wellevex.UnregisterReason.AbortedWhileQueued)
             ElseIf callBackTime > StartTime Then
                 CallBackStartTime = callBackTime

@@ -84,7 +84,7 @@ Partial Public Class Agent
 		If API.Agent.EffectiveAgentProfile.TrayNotifyOn Then
 			' A balloon is shown for queued or held conversations, for alerting ones that are not
 			' preview-dialable, and for presenting ones that are.
-			If (Conversation.State = ConversationState.Alerting AndAlso Not Conversation.IsPreviewDialableCall) Or Conversation.State = ConversationState.Hold Or (Conversation.State = ConversationState.Presenting And Conversation.IsPreviewDialableCall) Or Conversation.State = ConversationState.Queued Then
+			If (Conversation.State = ConversationState.Alerting AndAlso Not Conversation.IsPreviewDialableCall) Or Conversation.State = ConversationState.OnHold Or (Conversation.State = ConversationState.Presenting And Conversation.IsPreviewDialableCall) Or Conversation.State = ConversationState.Waiting Then
 				Me.InvokeIfRequired(Sub()
 				End Sub)
 			End If
@@ -253,7 +253,7 @@ Partial Public Class Agent
 
 			Return shouldShowPopupOrSignalInAlertingState(conversation) OrElse
 					shouldShowPopupOrSignalPresentingState(conversation) OrElse
-					(conversation.State = ConversationState.Queued)
+					(conversation.State = ConversationState.Waiting)
 		Else
 			Return False
 		End If

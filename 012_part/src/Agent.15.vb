@@ -202,7 +202,7 @@ Partial Public Class Agent
             ' Or evaluates both comparisons. The info popup form is closed once the conversation
             ' has finished or has no defined state.
             If CCevent.Conversation.State = ConversationState.Finished Or
-          CCevent.Conversation.State = ConversationState.Undefined Then
+          CCevent.Conversation.State = ConversationState.Finalized Then
                 InfoPopupForm.Close()
             End If
 

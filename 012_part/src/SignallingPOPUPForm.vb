@@ -259,7 +259,7 @@ Public Class SignallingPOPUPForm
                                     Me.Close()
 
                                 End Sub)
-        ElseIf e.State = GeneralEnums.ConversationState.Active Then
+        ElseIf e.State = GeneralEnums.ConversationState.Connected Then
             Me.InvokeIfRequired(Sub()
 
                                     ' DialogResult is set before Close so the caller can tell that

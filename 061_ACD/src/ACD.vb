@@ -749,7 +749,7 @@ Public Class ACD
             ' Only these four states may be set from the script; any other is traced and dropped.
             ' The local state is not changed here; it changes only through the State setter, for
             ' example from MSG_Conversation_State.
-            If conversationState = ConversationState.Wrapup Or conversationState = ConversationState.Paused Or conversationState = ConversationState.PostCall Or conversationState = ConversationState.PreCall Then
+            If conversationState = ConversationState.PostCallHandling Or conversationState = ConversationState.Paused Or conversationState = ConversationState.PostCall Or conversationState = ConversationState.PreCall Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, "Set state: ", conversationState)
                 Me.SendMessage(New VellaTo.ConversationMessaging.MSG_Conversation_State With {.GUID = Me.MyCall.ID, .State = conversationState, .ChangeTime = changeTime})
             Else
@@ -1062,7 +1062,7 @@ Public Class ACD
                 Select Case Me.State
                     Case ConversationState.Error
                         Reason = UnregisterReason.ErrorFromPBX
-                    Case ConversationState.Connected, ConversationState.Dialing, ConversationState.Connecting, ConversationState.ManualClosed, ConversationState.WaitingRoutingQueue, ConversationState.Queued, ConversationState.NoCallback
+                    Case ConversationState.Connected, ConversationState.Dialing, ConversationState.Connecting, ConversationState.ManualClosed, ConversationState.WaitingRoutingQueue, ConversationState.Waiting, ConversationState.NoCallback
                         Reason = UnregisterReason.NormalUnregisterPBX
                     Case ConversationState.Conferencing
                         Reason = UnregisterReason.NormalUnregisterConference

@@ -84,9 +84,12 @@ Public Enum ConstraintPermission
 End Enum
 
 Public Enum PerformanceIndicatorState
-    CompileSuccess
-    CompileFailure
-    NoLicense
+    Initialized
+    Invalid
+    NotLicensed
+    Stopped
+    ' A compiled and licensed indicator is the one the evaluators run.
+    Active = Initialized
 End Enum
 
 Public Enum AutoRunState
@@ -414,6 +417,26 @@ Public Enum ChannelState
     WaitingForOnHoldTransfer = 24
     ActiveAlerting = 25
     ActiveAlertingDirectCall = 26
+    Activating = 27
+    Calling = 28
+    ChannelState_Memo = 29
+    Connecting = 30
+    CorrectedIncoming = 31
+    CTIReady = 32
+    Dialed = 33
+    Dialing1 = 34
+    LinestateHookOffOnSecondPhone = 35
+    LinestateInactiveOnSecondPhone = 36
+    LinestateMW = 37
+    LinestateSuspended = 38
+    Pending = 39
+    PreCall = 40
+    QueuedOnServer = 41
+    ReviewedOutgoing = 42
+    RoutingOnServer = 43
+    Transferred = 44
+    Unused = 45
+    Wrapup = 46
 
     ''' <summary>
     ''' These codes are fixed by value, not by position, so a new member can go anywhere as long

@@ -95,6 +95,116 @@ Namespace GeneralEnums
         AgentConnected
 
         NoAgentAvailable
+        Abandoned_by_Agent
+        AbandonedByCaller
+        Aborted
+        AlertingConsult
+        AlertingIn
+        Broadcasting
+        Call_Alerting
+        Call_Destroy
+        Call_Destroy_NoAnswer
+        Call_Initiating_Callback_AgentClicksYes
+        Call_Initiating_Callback_UserConfirmation
+        Call_Queue_Callback_AgentDontAnswer
+        Call_Queue_Callback_NoAnswer
+        Call_Removed
+        Call_Ringing_Agent
+        Call_UnknownDialingEvent
+        Call_Unregistered
+        CallbackReminder
+        Chat
+        ClosedByMother
+        Completed
+        Conference
+        Connecting
+        Connection_Terminated_by_Agent
+        Connection_Terminated_by_Caller
+        Connection_Terminated_by_Supervisor
+        Consultation
+        ConsultFailed
+        ConsultRejected
+        ConversationAborted
+        CustomerDidNotAnswer
+        CustomerInvalidNumber
+        DelayForIVR
+        Delete
+        DialerError
+        DirectConnected
+        Disconnect
+        Disconnecting
+        DistributionFailure
+        DistributorConnect
+        [End]
+        [Error]
+        Failed
+        FaxRedirect
+        Finished
+        FinishedByAgent
+        GetNewNumberFromDistributor
+        GUIAbandoned
+        Hangup
+        HoldConnectedExternal
+        IncomingCallWaiting
+        InConsult
+        InQueue
+        Interruption
+        IVR_Complete
+        IVR_Connection_Terminated_by_IVR
+        Monitoring
+        NoAgentResponded
+        NoAnswer
+        NotAnsweredByCustomer
+        NotAssigned
+        NotOfferedConversation
+        NoVideoSupport
+        Offered
+        Open
+        Outbound
+        OutboundQueued
+        OutOfService
+        Paused
+        Predictive_Call_Initiating
+        PresentedAtAgent_Outbound
+        QuickPickActive
+        ReAcceptedAndQueued
+        Recording
+        RedirectedToAgent
+        Registered
+        ReleasingConversation
+        RemovedFromAgent
+        RequestForClassification
+        Rerouting
+        Retrieving
+        RingingAtAgent_Outbound
+        Routing
+        RoutingOnServer
+        Scheduled
+        SecondCallNicht
+        ServerAborted
+        SkillNotFound
+        StateConstraint
+        StateDeadline
+        StateInCallbackWaiting
+        StateInWaiting
+        StateOriginator
+        SupervisorScrapped
+        Terminated
+        TerminatedBecausePartyUnknown
+        Transfered_to_Mailbox
+        TransferRetrieve
+        UnexpectedBehavior
+        Unhandled
+        UnrecoverableError
+        WaitForBefehl
+        WaitingForAgent
+        WaitingPAR
+        Waitingroom
+        WaitingSuperwised
+        WaitOrganizeConsult
+        WebCallback_OnHook
+        AgentDisconnected
+        Unknown
 
         ''' <summary>
         ''' Explicit values start new bands, which leaves room for the implicit run below 1000 to
@@ -320,6 +430,30 @@ Namespace GeneralEnums
         Abandoned
         Rejected
         Transferred
+        Appointment
+        AUFGELEGT__unterbrochen
+        AUSSERHALB_ZYKLUS_MAZ
+        BackCall
+        Callback
+        CloseCampaign
+        Connecting
+        ContactAlreadyCalled
+        Corrupted
+        FinishedByStandardProcess
+        Free
+        Hungup
+        Incorrect
+        Interruption
+        Invalid
+        KEIN_ANRUF_MAZ
+        LostConnection
+        NoDialing
+        NonOperatingNumber
+        NotAvailableNow
+        NotInterrested
+        NotSolicited
+        Rescheduled5
+        UNBEKANNT_NICHT_GEHALTEN
         Banned = 1000
     End Enum
 
@@ -329,6 +463,9 @@ Namespace GeneralEnums
         Successful = 1
         NoSuccess = 2
         MarkedForDialing = 3
+        NoAgentAvailable = 4
+        [Partial] = 5
+        UnknownConversation = 6
     End Enum
 
     Public Enum AgentErrorType
@@ -389,6 +526,13 @@ Namespace GeneralEnums
         PBXDestinationScriptStarted
         PBXCallTermDeflected
         PBXCallTermPermissionDenied
+        AutoDialInitiationError
+        CalledAgentLocalApplicationDisconnected
+        PartyAlerting
+        PartyDisconnected
+        PrepareFailure
+        WaitClientTransfer
+        WaitServerFurther
 
         'Problems with Installation
         PBXCallTermNoAnswerMapped = 1009
