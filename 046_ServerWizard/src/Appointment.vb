@@ -265,6 +265,14 @@ Public Class Appointment(Of T)
         BaseExceptions.Remove(Appointment.ExceptionIndex)
     End Sub
     ''' <summary>
+    ''' True when TestTime is an occurrence of this appointment, as Calendar tests its slots.
+    ''' </summary>
+    Public ReadOnly Property Item(TestTime As Date) As Boolean
+        Get
+            Return IsOccurance(TestTime)
+        End Get
+    End Property
+    ''' <summary>
     ''' The main procedure to check if a given date is an occurence of this appointmenmt
     ''' </summary>
     ''' <param name="TestTime">The <see cref="DateTime"/> to test</param>

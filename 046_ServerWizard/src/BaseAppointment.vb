@@ -183,7 +183,7 @@ Public MustInherit Class BaseAppointment
     ''' Returns the number of days in which this <see cref="Appointment"/> occurs according to the <see cref="Weekdays"/> setting
     ''' </summary>
     Public Function WeekDaySum() As Integer
-        ' Only the seven single-day bits count; WeekDay, WeekendDay and EveryDay add nothing, so
+        ' Only the seven single-day bits count; WorkDays, WeekendDays and EveryDay add nothing, so
         ' Weekdays = EveryDay gives 0.
         Dim Sum As Integer
         If (Weekdays And Enumerators.AppointmentWeekdays.Monday) <> 0 Then Sum += 1
@@ -203,7 +203,7 @@ Public MustInherit Class BaseAppointment
         ' 7.
         Dim Factor1 As Integer = 1
         If (Weekdays And AppointmentWeekdays.EveryDay) <> 0 Then Factor1 = 7
-        If (Weekdays And AppointmentWeekdays.WeekDay) <> 0 Then Factor1 = 5
+        If (Weekdays And AppointmentWeekdays.WorkDays) <> 0 Then Factor1 = 5
         Return 7 \ Factor1
     End Function
     ''' <summary>
@@ -218,7 +218,7 @@ Public MustInherit Class BaseAppointment
             Dim UnitCount As Integer
             'Check for daily recurrence and Weekdayflags
             If (RecurrenceType And AppointmentRecurrenceType.Daily) <> 0 Then
-                If Weekdays = AppointmentWeekdays.WeekDay Then
+                If Weekdays = AppointmentWeekdays.WorkDays Then
                     For Each Day As DayOfWeek In [Enum].GetValues(GetType(DayOfWeek))
                         ' DayOfWeek numbers Sunday as 0, so Monday to Friday is the range 1 to 5.
                         If Day >= DayOfWeek.Monday And Day <= DayOfWeek.Friday Then
@@ -239,13 +239,13 @@ Public MustInherit Class BaseAppointment
                 Dim Index As Integer
                 ' And binds tighter than Or, so this is true when the single-day bit, WeekDay or
                 ' EveryDay is set; the nonzero Integer converts to True.
-                If (Weekdays And AppointmentWeekdays.Monday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Monday, TestTime)
-                If (Weekdays And AppointmentWeekdays.Tuesday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Tuesday, TestTime)
-                If (Weekdays And AppointmentWeekdays.Wednesday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Wednesday, TestTime)
-                If (Weekdays And AppointmentWeekdays.Thursday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Thursday, TestTime)
-                If (Weekdays And AppointmentWeekdays.Friday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Friday, TestTime)
-                If (Weekdays And AppointmentWeekdays.Saturday Or Weekdays And AppointmentWeekdays.WeekendDay Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Saturday, TestTime)
-                If (Weekdays And AppointmentWeekdays.Sunday Or Weekdays And AppointmentWeekdays.WeekendDay Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Sunday, TestTime)
+                If (Weekdays And AppointmentWeekdays.Monday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Monday, TestTime)
+                If (Weekdays And AppointmentWeekdays.Tuesday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Tuesday, TestTime)
+                If (Weekdays And AppointmentWeekdays.Wednesday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Wednesday, TestTime)
+                If (Weekdays And AppointmentWeekdays.Thursday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Thursday, TestTime)
+                If (Weekdays And AppointmentWeekdays.Friday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Friday, TestTime)
+                If (Weekdays And AppointmentWeekdays.Saturday Or Weekdays And AppointmentWeekdays.WeekendDays Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Saturday, TestTime)
+                If (Weekdays And AppointmentWeekdays.Sunday Or Weekdays And AppointmentWeekdays.WeekendDays Or Weekdays And AppointmentWeekdays.EveryDay) Then Index += GetElapsedDays(DayOfWeek.Sunday, TestTime)
                 ' Not divided here: GetElapsedDays already divides weeks by Periodicity for the
                 ' Weekly type.
                 Return Index
@@ -338,7 +338,7 @@ Public MustInherit Class BaseAppointment
         Dim blnResult As Boolean = False
         Dim ElapsedDays As Integer
         ' Only exactly EveryDay or exactly WeekDay; combinations and single days throw.
-        If Not Weekdays = AppointmentWeekdays.EveryDay And Not Weekdays = AppointmentWeekdays.WeekDay Then
+        If Not Weekdays = AppointmentWeekdays.EveryDay And Not Weekdays = AppointmentWeekdays.WorkDays Then
             Throw New NotSupportedException(String.Format("{0} not supported in Recurrence Type {1}", Weekdays, RecurrenceType))
         Else
             If (Weekdays And AppointmentWeekdays.EveryDay) <> 0 Then
@@ -346,7 +346,7 @@ Public MustInherit Class BaseAppointment
                 ElapsedDays = (TestTime.Date - StartDate).TotalDays
                 If ElapsedDays Mod Periodicity = 0 Then blnResult = CheckTime(TestTime)
             End If
-            If (Weekdays And AppointmentWeekdays.WeekDay) <> 0 Then
+            If (Weekdays And AppointmentWeekdays.WorkDays) <> 0 Then
                 ' DayOfWeek counts Sunday as 0, so this steps back to the Sunday on or before
                 ' StartDate.
                 Dim LastMonday As Date = StartDate.AddDays(-StartDate.DayOfWeek)
@@ -375,25 +375,25 @@ Public MustInherit Class BaseAppointment
         Dim ElapsedWeeks As Integer = ElapsedDays \ 7
         If ElapsedWeeks Mod Periodicity = 0 Then
             ' Only one weekday can equal TestTime's, so the order of these checks does not matter.
-            If (Weekdays And AppointmentWeekdays.Monday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then
+            If (Weekdays And AppointmentWeekdays.Monday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then
                 If TestTime.DayOfWeek = DayOfWeek.Monday Then Return CheckTime(TestTime)
             End If
-            If (Weekdays And AppointmentWeekdays.Tuesday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then
+            If (Weekdays And AppointmentWeekdays.Tuesday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then
                 If TestTime.DayOfWeek = DayOfWeek.Tuesday Then Return CheckTime(TestTime)
             End If
-            If (Weekdays And AppointmentWeekdays.Wednesday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then
+            If (Weekdays And AppointmentWeekdays.Wednesday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then
                 If TestTime.DayOfWeek = DayOfWeek.Wednesday Then Return CheckTime(TestTime)
             End If
-            If (Weekdays And AppointmentWeekdays.Thursday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then
+            If (Weekdays And AppointmentWeekdays.Thursday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then
                 If TestTime.DayOfWeek = DayOfWeek.Thursday Then Return CheckTime(TestTime)
             End If
-            If (Weekdays And AppointmentWeekdays.Friday Or Weekdays And AppointmentWeekdays.WeekDay Or Weekdays And AppointmentWeekdays.EveryDay) Then
+            If (Weekdays And AppointmentWeekdays.Friday Or Weekdays And AppointmentWeekdays.WorkDays Or Weekdays And AppointmentWeekdays.EveryDay) Then
                 If TestTime.DayOfWeek = DayOfWeek.Friday Then Return CheckTime(TestTime)
             End If
-            If (Weekdays And AppointmentWeekdays.Saturday Or Weekdays And AppointmentWeekdays.WeekendDay Or Weekdays And AppointmentWeekdays.EveryDay) Then
+            If (Weekdays And AppointmentWeekdays.Saturday Or Weekdays And AppointmentWeekdays.WeekendDays Or Weekdays And AppointmentWeekdays.EveryDay) Then
                 If TestTime.DayOfWeek = DayOfWeek.Saturday Then Return CheckTime(TestTime)
             End If
-            If (Weekdays And AppointmentWeekdays.Sunday Or Weekdays And AppointmentWeekdays.WeekendDay Or Weekdays And AppointmentWeekdays.EveryDay) Then
+            If (Weekdays And AppointmentWeekdays.Sunday Or Weekdays And AppointmentWeekdays.WeekendDays Or Weekdays And AppointmentWeekdays.EveryDay) Then
                 If TestTime.DayOfWeek = DayOfWeek.Sunday Then Return CheckTime(TestTime)
             End If
         End If
@@ -432,25 +432,25 @@ Public MustInherit Class BaseAppointment
                 If TestTime.Day = DayInMonth Then Return CheckTime(TestTime) Else Return False
             End If
             ' EveryDay is not part of these tests; it is handled above.
-            If (Weekdays And AppointmentWeekdays.Monday Or Weekdays And AppointmentWeekdays.WeekDay) Then
+            If (Weekdays And AppointmentWeekdays.Monday Or Weekdays And AppointmentWeekdays.WorkDays) Then
                 If TestDay(TestTime, RecurrencePattern, DayOfWeek.Monday) Then Return True
             End If
-            If (Weekdays And AppointmentWeekdays.Tuesday Or Weekdays And AppointmentWeekdays.WeekDay) Then
+            If (Weekdays And AppointmentWeekdays.Tuesday Or Weekdays And AppointmentWeekdays.WorkDays) Then
                 If TestDay(TestTime, RecurrencePattern, DayOfWeek.Tuesday) Then Return True
             End If
-            If (Weekdays And AppointmentWeekdays.Wednesday Or Weekdays And AppointmentWeekdays.WeekDay) Then
+            If (Weekdays And AppointmentWeekdays.Wednesday Or Weekdays And AppointmentWeekdays.WorkDays) Then
                 If TestDay(TestTime, RecurrencePattern, DayOfWeek.Wednesday) Then Return True
             End If
-            If (Weekdays And AppointmentWeekdays.Thursday Or Weekdays And AppointmentWeekdays.WeekDay) Then
+            If (Weekdays And AppointmentWeekdays.Thursday Or Weekdays And AppointmentWeekdays.WorkDays) Then
                 If TestDay(TestTime, RecurrencePattern, DayOfWeek.Thursday) Then Return True
             End If
-            If (Weekdays And AppointmentWeekdays.Friday Or Weekdays And AppointmentWeekdays.WeekDay) Then
+            If (Weekdays And AppointmentWeekdays.Friday Or Weekdays And AppointmentWeekdays.WorkDays) Then
                 If TestDay(TestTime, RecurrencePattern, DayOfWeek.Friday) Then Return True
             End If
-            If (Weekdays And AppointmentWeekdays.Saturday Or Weekdays And AppointmentWeekdays.WeekendDay) Then
+            If (Weekdays And AppointmentWeekdays.Saturday Or Weekdays And AppointmentWeekdays.WeekendDays) Then
                 If TestDay(TestTime, RecurrencePattern, DayOfWeek.Saturday) Then Return True
             End If
-            If (Weekdays And AppointmentWeekdays.Sunday Or Weekdays And AppointmentWeekdays.WeekendDay) Then
+            If (Weekdays And AppointmentWeekdays.Sunday Or Weekdays And AppointmentWeekdays.WeekendDays) Then
                 If TestDay(TestTime, RecurrencePattern, DayOfWeek.Sunday) Then Return True
             End If
         End If
@@ -483,11 +483,11 @@ Public MustInherit Class BaseAppointment
             FirstDay = Date.DaysInMonth(TestTime.Year, TestTime.Month) - 6
             LastDay = Date.DaysInMonth(TestTime.Year, TestTime.Month)
         End If
-        ' Selects on the whole Weekdays value, so only exactly WeekDay or WeekendDay get the
+        ' Selects on the whole Weekdays value, so only exactly WorkDays or WeekendDays get the
         ' special rules. The parameter shares its type's name, so DayOfWeek.Monday still means the
         ' enum member.
         Select Case Weekdays
-            Case AppointmentWeekdays.WeekDay
+            Case AppointmentWeekdays.WorkDays
                 ' First weekday of the range: FirstDay itself if Monday to Friday, else the Monday
                 ' after it, e.g. range 8 to 14 with the 8th a Saturday matches Monday the 10th (14
                 ' - 4).
@@ -498,7 +498,7 @@ Public MustInherit Class BaseAppointment
                     Dim OccurDate As Date = TestTime.AddDays(-1)
                     If OccurDate.DayOfWeek = DayOfWeek.Sunday Then Return CheckTime(TestTime)
                 End If
-            Case AppointmentWeekdays.WeekendDay
+            Case AppointmentWeekdays.WeekendDays
                 ' First weekend day: FirstDay itself if Saturday or Sunday, else the Saturday
                 ' after it, e.g. range 1 to 7 with the 1st a Wednesday matches the 4th.
                 If TestTime.DayOfWeek = DayOfWeek.Saturday Or TestTime.DayOfWeek = DayOfWeek.Sunday Then
@@ -526,7 +526,7 @@ Public MustInherit Class BaseAppointment
             Case Else
                 If TestTime.Month = YearlyOccurrenceMonth Then
                     ' Throws only for dates in the occurrence month.
-                    If Weekdays = AppointmentWeekdays.WeekDay Then Throw New NotSupportedException(String.Format("{0} not supported in Recurrence Type {1}", Weekdays, RecurrenceType))
+                    If Weekdays = AppointmentWeekdays.WorkDays Then Throw New NotSupportedException(String.Format("{0} not supported in Recurrence Type {1}", Weekdays, RecurrenceType))
                     ' The ordinal and weekday rules come from CheckMonthly, including its test of
                     ' elapsed months against Periodicity.
                     If CheckMonthly(TestTime) Then Return True

@@ -222,7 +222,7 @@ Public Module Helpers
 
             Dim LicensingStateRow = New LicensingData With {
                 .ID = LicensingStateID,
-                .Data = New ObjectEncryptor().Encrypt(New LicensingState(ServerType.CCSERVER, Mode.Serial))
+                .Data = New ObjectEncryptor().Encrypt(New LicensingState(LicensingFramework.ServerType.CCSERVER, Mode.KeyUsage))
             }
             ldc.LicensingData.Add(LicensingStateRow)
 
@@ -314,17 +314,17 @@ Public Module Helpers
     End Function
 
     ''' <summary>
-    ''' Only Ready releases the waiting installer; any other state leaves it waiting until the
+    ''' Only Online releases the waiting installer; any other state leaves it waiting until the
     ''' timeout.
     ''' </summary>
     Private Sub Licensing_DatabaseStateChanged(sender As Object, e As DatabaseStateChangeEventArgs) Handles Licensing.DatabaseStateChanged
-        If e.State = DatabaseState.Ready Then
+        If e.State = DatabaseState.Online Then
             _WaitForLicensingEvent.Set()
         End If
     End Sub
 
     ''' <summary>
-    ''' Assigning the WithEvents field attaches Licensing_DatabaseStateChanged, so the Ready event
+    ''' Assigning the WithEvents field attaches Licensing_DatabaseStateChanged, so the Online event
     ''' can reach the wait below. The wait lasts at most 300000 ms, that is 5 minutes.
     ''' </summary>
     Public Sub AddInstallationEvaluationKeys()

@@ -9,7 +9,7 @@ Public Class MonitoringDataBaseConfigurator
   ''' </summary>
   Public ReadOnly Property DatabaseType As DatabaseType
     Get
-      Return VellaTo.DatabaseTypes.DatabaseType
+      Return DatabaseTypes.DatabaseType
     End Get
   End Property
 
@@ -29,14 +29,14 @@ Public Class MonitoringDataBaseConfigurator
       General.monitoringMsSqlServerSetupData.UsedSqlDatabase = UsedSqlDatabase
       General.monitoringMsSqlServerSetupData.UsedSqlDatabaseServer = UsedSqlDatabaseServer
       PanelControl1.Controls.Add(General.monitoringMsSqlServerSetupData)
-      VellaTo.DatabaseTypes.DatabaseType = DatabaseType.MSSql
+      DatabaseTypes.DatabaseType = DatabaseType.MSSql
     ElseIf DatabaseTypeRadioButton.SelectedIndex = 1 Then
       General.monitoringPostgreServerSetupData = New PostgresServerSetupData
       General.monitoringPostgreServerSetupData.Header.Text = wellevex.Localization.Localizer.Localize("MonitoringDatabaseDescription")
 
       General.monitoringPostgreServerSetupData.Dock = DockStyle.Fill
       PanelControl1.Controls.Add(General.monitoringPostgreServerSetupData)
-      VellaTo.DatabaseTypes.DatabaseType = DatabaseType.PostgreSql
+      DatabaseTypes.DatabaseType = DatabaseType.PostgreSql
 
     Else
       Dim un As String = wellevex.Localization.Localizer.Localize("InNextVersion")

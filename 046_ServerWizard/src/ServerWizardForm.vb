@@ -162,7 +162,7 @@ Public Class ServerWizardForm
                         HostPanel.Controls.Clear()
                         HostPanel.Controls.Add(MyUsers)
                     End If
-                ElseIf MonitoringDataBaseConfigurator.DatabaseType = DatabaseType.Postgre Then
+                ElseIf MonitoringDataBaseConfigurator.DatabaseType = DatabaseType.PostgreSql Then
                     monitoringPostgreServerSetupData.PostgreSqlServersComboBoxEdit.ErrorText = ""
                     If CheckPostgreSQLMonitoringLogin() = True Then
                         ShowButtons(ButtonState.Both)
@@ -679,7 +679,7 @@ Public Class ServerWizardForm
         Try
             General.WriteInfo("-----> Set RegPerm [Software\wellevex Limited\myContactCenter\Server\]")
             Dim RegKey As RegistryKey = Nothing
-            RegKey = Registry.LocalMachine.OpenSubKey("Software\wellevex Limited\myContactCenter\Server\", True)
+            RegKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\wellevex Limited\myContactCenter\Server\", True)
 
             Dim RegSec As RegistrySecurity = RegKey.GetAccessControl
             ' ContainerInherit with InheritOnly puts the rule on subkeys only; the key itself
@@ -732,7 +732,7 @@ Public Class ServerWizardForm
         Try
             ' CreateSubKey opens each level if it is present and creates it if it is missing,
             ' so this also works when the key tree does not exist yet.
-            Dim OptionsKey As RegistryKey = Registry.LocalMachine.CreateSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("wellevex Limited", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("myContactCenter", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Server", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Current", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
+            Dim OptionsKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("wellevex Limited", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("myContactCenter", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Server", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Current", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
 
             OptionsKey.SetValue("ConnectionString", ConStr)
             OptionsKey.Close()
@@ -744,7 +744,7 @@ Public Class ServerWizardForm
 
     Public Sub SetMonitoringConnectionString(ConStr As String, type As DatabaseType)
         Try
-            Dim OptionsKey As RegistryKey = Registry.LocalMachine.CreateSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("wellevex Limited", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("myContactCenter", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Server", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Current", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
+            Dim OptionsKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("wellevex Limited", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("myContactCenter", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Server", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Current", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
 
             OptionsKey.SetValue("MonitoringConnectionString", ConStr)
             ' The database type is stored as the DWORD value of the enum.
@@ -1389,7 +1389,7 @@ Public Class ServerWizardForm
 
             ' Only database and host are written; the user and password entered on the page
             ' are not stored in the registry.
-            SetMonitoringConnectionString($"Database={monitoringPostgreServerSetupData.Database};Host={monitoringPostgreServerSetupData.Server}", DatabaseType.Postgre)
+            SetMonitoringConnectionString($"Database={monitoringPostgreServerSetupData.Database};Host={monitoringPostgreServerSetupData.Server}", DatabaseType.PostgreSql)
 
         Catch ex As Exception
             WriteInfo(ex.ToString)
@@ -1792,7 +1792,7 @@ Public Class ServerWizardForm
         Try
             Dim S As String = Application.StartupPath
             If _Path = String.Empty Or ReRead = True Then
-                Dim OptionsKey As RegistryKey = Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Server").OpenSubKey("Current").OpenSubKey("Options")
+                Dim OptionsKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Server").OpenSubKey("Current").OpenSubKey("Options")
                 S = CStr(OptionsKey.GetValue("Path"))
                 OptionsKey.Close()
                 OptionsKey = Nothing

@@ -89,7 +89,7 @@ Public Class UserSelector
                 End If
 
                 InvokeIfRequired(Me, Sub()
-                                         UserLBL.Text = Localize("User").Replace("%D%", _SelectedDomain)
+                                         UserLBL.Text = Localizer.Localize("User").Replace("%D%", _SelectedDomain)
                                      End Sub)
 
                 Dim UserCol As DirectoryServices.SearchResultCollection = GetDomainUsers(_Domain)
@@ -128,7 +128,7 @@ Public Class UserSelector
 
                 _SelectedDomain = System.Environment.MachineName
                 InvokeIfRequired(Me, Sub()
-                                         UserLBL.Text = Localize("User").Replace("%D%", _SelectedDomain)
+                                         UserLBL.Text = Localizer.Localize("User").Replace("%D%", _SelectedDomain)
                                      End Sub)
 
                 For Each __user As DirectoryServices.DirectoryEntry In GetLocalUsers()

@@ -296,7 +296,7 @@ Public Class AgentsListViewControl
                 Dim usr As Struct_Agent = API.Agents.TryGetValue(ExpressionTable.Rows(ListViewControl.GetDataSourceRowIndex(row)).Item("ID"))
                 API.SendMessage(New MSG_Agent_Logoff With {
                     .AgentID = usr.ID,
-                    .Activator = ActionActivator.Supervisor,
+                    .Activator = ActionActivator.BySuperVisor,
                     .Reason = wellevex.UnregisterReason.NotSet
                     })
             Next

@@ -36,22 +36,22 @@ Public Class AutoAnswerBoilerPlateConfigurator
             ' Call and Chat get no rows, so Mapping is then an empty dictionary.
             Case ChannelType.Call, ChannelType.Chat
             Case ChannelType.eMail, ChannelType.Fax
-                rv.Add(TemplateType.Email_ACD)
-                rv.Add(TemplateType.Email_QueueFull)
-                rv.Add(TemplateType.Email_QueueTimeExceed)
-                rv.Add(TemplateType.Email_MaxActiveExceed)
-                rv.Add(TemplateType.Email_OK)
+                rv.Add(TemplateType.[Default])
+                rv.Add(TemplateType.OutOfBusiness)
+                rv.Add(TemplateType.HolidayClosed)
+                rv.Add(TemplateType.ManualClosed)
+                rv.Add(TemplateType.Acknowledge)
             Case ChannelType.SMS
-                rv.Add(TemplateType.Email_ACD)
-                rv.Add(TemplateType.Email_QueueFull)
-                rv.Add(TemplateType.Email_QueueTimeExceed)
-                rv.Add(TemplateType.Email_MaxActiveExceed)
-                rv.Add(TemplateType.Email_OK)
-                rv.Add(TemplateType.Timeout)
-                rv.Add(TemplateType.Offline)
-                rv.Add(TemplateType.DoubleClose)
-                rv.Add(TemplateType.ConsecutiveOfflineMessages)
-                rv.Add(TemplateType.NotAvaliable)
+                rv.Add(TemplateType.[Default])
+                rv.Add(TemplateType.OutOfBusiness)
+                rv.Add(TemplateType.HolidayClosed)
+                rv.Add(TemplateType.ManualClosed)
+                rv.Add(TemplateType.Acknowledge)
+                rv.Add(TemplateType.TimeoutReached)
+                rv.Add(TemplateType.TooLongWaiting)
+                rv.Add(TemplateType.WebChatBye)
+                rv.Add(TemplateType.TooManyWaiting)
+                rv.Add(TemplateType.NoAgent)
         End Select
 
         Return rv

@@ -103,8 +103,8 @@ Public Class ConversationListViewControl
                         ' wrap-up get monitoring and terminate. DestinationSelected gets terminate
                         ' only. Any other state leaves the cleared menu empty.
                         Case ConversationState.Routing,
-                             ConversationState.Queued,
-                             ConversationState.Ringing,
+                             ConversationState.Waiting,
+                             ConversationState.Alerting,
                              ConversationState.Pickup,
                              ConversationState.Dialing
                             ' This call adds its submenus straight to e.Menu and always returns
@@ -124,7 +124,7 @@ Public Class ConversationListViewControl
                                 If TransferTargetMenu IsNot Nothing Then e.Menu.Items.Add(TransferTargetMenu)
                             End If
                             CreateTerminateMenu(Conversation, e.Menu)
-                        Case ConversationState.IdleConnected, ConversationState.WrapUp
+                        Case ConversationState.IdleConnected, ConversationState.PostCallHandling
                             Dim MonitoringMenu = CreateConversationMonitorMenu(View, Conversation.ID)
                             If MonitoringMenu IsNot Nothing Then e.Menu.Items.Add(MonitoringMenu)
                             CreateTerminateMenu(Conversation, e.Menu)
@@ -209,7 +209,7 @@ Public Class ConversationListViewControl
                             e.Appearance.Options.UseForeColor = True
                             e.Appearance.Options.UseTextOptions = True
                         ElseIf (Conversation.ParkingAgent IsNot Nothing) AndAlso Conversation.ParkingAgent.ID = API.Agent.ID _
-                                AndAlso (Conversation.State = ConversationState.Parked) Then
+                                AndAlso (Conversation.State = ConversationState.Park) Then
                             ' Our Parked WindowText
                             e.Appearance.ForeColor = ListViewControl.Appearance.FocusedCell.ForeColor
                             e.Appearance.BackColor = Color.LightSeaGreen
@@ -546,7 +546,7 @@ Public Class ConversationListViewControl
             If Conversation IsNot Nothing Then
 
                 Dim MonitorSubMenu As New DXSubMenuItem(Localizer.Localize(Conversation.ChannelType) & " " & Localizer.Localize("Monitoring"))
-                MonitorSubMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Idle, IconSize.Small)
+                MonitorSubMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Inactive, IconSize.Small)
 
                 If API.Agent.EffectiveAgentProfile.IsSupervisor Then
                     Dim Agent = Conversation.Agent

@@ -61,7 +61,7 @@ Partial Public Class LastConnectedAgentsListBoxControl
             ' one.
             If Conversation IsNot Nothing AndAlso Conversation Is e.Conversation Then
                 ' Only Connected and WrapUp keep the list; every other state empties it.
-                If Conversation.State = GeneralEnums.ConversationState.Connected Or Conversation.State = GeneralEnums.ConversationState.WrapUp Then
+                If Conversation.State = GeneralEnums.ConversationState.Connected Or Conversation.State = GeneralEnums.ConversationState.PostCallHandling Then
                     UpdatePreviousConnectedAgentList()
                 Else
                     ResetPreviousConnectedAgentList()

@@ -195,7 +195,7 @@ Friend Class SwitchBoardControl
                                             ' Tiles appear only for a conversation owned by this
                                             ' agent, compared by reference with _API.Agent, and
                                             ' only while it is Active or OutgoingOnhold.
-                                            If CurrentConversation IsNot Nothing AndAlso CurrentConversation.Agent IsNot Nothing AndAlso (CurrentConversation.State = GeneralEnums.ConversationState.Active Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold) AndAlso CurrentConversation.Agent Is _API.Agent Then
+                                            If CurrentConversation IsNot Nothing AndAlso CurrentConversation.Agent IsNot Nothing AndAlso (CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold) AndAlso CurrentConversation.Agent Is _API.Agent Then
                                                 ' Columns come from the panel width and the tile
                                                 ' width, e.g. 650 / 200 = 3.25 gives 3. Math.Round
                                                 ' rounds halves to even, so 500 / 200 = 2.5 gives 2.
@@ -209,13 +209,13 @@ Friend Class SwitchBoardControl
                                                     UsedPanel.AutoScroll = True
                                                     Select Case CurrentChannelType
                                                         Case GeneralEnums.ChannelType.Voice
-                                                            If CurrentConversation.State = GeneralEnums.ConversationState.Active Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold Then
+                                                            If CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold Then
                                                                 UsedPanel.Visible = True
                                                             Else
                                                                 UsedPanel.Visible = False
                                                             End If
                                                         Case GeneralEnums.ChannelType.eMail, GeneralEnums.ChannelType.Fax, GeneralEnums.ChannelType.Webchat
-                                                            If CurrentConversation.State = GeneralEnums.ConversationState.Active Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold Then
+                                                            If CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold Then
                                                                 UsedPanel.Visible = True
                                                             Else
                                                                 UsedPanel.Visible = False
@@ -427,7 +427,7 @@ Friend Class SwitchBoardControl
     Private Sub ContactStateChanged(sender As Object, e As VellaTo.ValueEventArgs(Of VellaTo.GeneralDefinitions.Struct_Conversation))
         ' Only an event for the current conversation in the Active state keeps the existing
         ' panels. Any other event clears them before the rebuild.
-        Dim Relevant As Boolean = CurrentConversation IsNot Nothing AndAlso e IsNot Nothing AndAlso e.Value IsNot Nothing AndAlso e.Value.ID = CurrentConversation.ID AndAlso e.Value.State = GeneralEnums.ConversationState.Active
+        Dim Relevant As Boolean = CurrentConversation IsNot Nothing AndAlso e IsNot Nothing AndAlso e.Value IsNot Nothing AndAlso e.Value.ID = CurrentConversation.ID AndAlso e.Value.State = GeneralEnums.ConversationState.Connected
 
         If Relevant Then
             UpdateSwitchBoard()

@@ -212,7 +212,7 @@ Partial Public Class WebChatClientForm
 
     Private Sub BoilerPlates_OnItemSelected(BoilerPlate As Struct_BoilerPlate) Handles BoilerPlates.ItemSelected
         Try
-            If WebChat.State = ConversationState.Active Then
+            If WebChat.State = ConversationState.Connected Then
                 If BoilerPlate IsNot Nothing Then
                     If BoilerPlate.Content IsNot Nothing Then
                         ' Content is stored per language. If the chat language is missing, the
@@ -309,7 +309,7 @@ Partial Public Class WebChatClientForm
         Try
             ' Only active chats accept a drop, matching the insert rule in
             ' BoilerPlates_OnItemSelected.
-            If WebChat IsNot Nothing AndAlso WebChat.State = ConversationState.Active Then
+            If WebChat IsNot Nothing AndAlso WebChat.State = ConversationState.Connected Then
                 ' GetPositionFromPoint works in document units, so screen pixels are converted
                 ' using the editor's DPI.
                 Dim ClientPoint As Point = Units.PixelsToDocuments(RichEditMyText.PointToClient(MousePosition), RichEditMyText.DpiX, RichEditMyText.DpiY)

@@ -83,7 +83,7 @@ Partial Public Class WebChatClientForm
             Me.Customer_BarText.Caption = String.Format("{0}: {1}", Localize("Name"), WebChat.Sender)
             Me.Language_BarText.Caption = String.Format("{0}: {1}", Localize("Language"), WebChat.Language.Name)
             Me.Skill_BarText.Caption = String.Format("{0}: {1}", Localize("Skill"), WebChat.SkillName)
-            Me.BTN_IncreaseIntrusionMode.Image = FormHelper.IconsManager.GetImage(WebChat.ChannelType, VellaTo.SwyxWareRelated.ChannelState.Idle, IconManager.IconSize.Small)
+            Me.BTN_IncreaseIntrusionMode.Image = FormHelper.IconsManager.GetImage(WebChat.ChannelType, VellaTo.SwyxWareRelated.ChannelState.Inactive, IconManager.IconSize.Small)
             Me.LastConnectedAgentsListBoxControl.SetConversation(WebChat)
 
             ' The intrusion button stays visible only when the conversation belongs to another
@@ -265,7 +265,7 @@ Partial Public Class WebChatClientForm
                 ' that had not ended. This happens last, after comments, intrusion end and handler
                 ' removal.
                 If Not terminationChannel Is Nothing Then
-                    terminationChannel.RequestChannelStateChange(VellaTo.SwyxWareRelated.ChannelState.Idle)
+                    terminationChannel.RequestChannelStateChange(VellaTo.SwyxWareRelated.ChannelState.Inactive)
                 End If
 
             Else
@@ -409,7 +409,7 @@ Partial Public Class WebChatClientForm
                                                              VellaTo.GeneralEnums.ConversationState.Rejected
                                                             Me.WebChat.State = e.ConversationState
 
-                                                        Case VellaTo.GeneralEnums.ConversationState.WrapUp,
+                                                        Case VellaTo.GeneralEnums.ConversationState.PostCallHandling,
                                                              VellaTo.GeneralEnums.ConversationState.WrapUp_Offline
 
                                                             Me.WebChat.State = e.ConversationState

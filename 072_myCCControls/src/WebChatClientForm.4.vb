@@ -25,7 +25,6 @@ Partial Public Class WebChatClientForm
     Inherits DevExpress.XtraEditors.XtraForm
     Implements IUITranslation
 
-    Private WithEvents API As wellevex.Agent.AgentAPI
 
     Private Sub CreateTable()
         With Me.RichEditFeed.Document
@@ -275,7 +274,7 @@ Partial Public Class WebChatClientForm
                 For Each channel In Me.API.Agent.Channels.Values
                     If TypeOf channel Is wellevex.Agent.ClientChannel Then
                         If CType(channel, wellevex.Agent.ClientChannel).Conversation IsNot Nothing AndAlso CType(channel, wellevex.Agent.ClientChannel).Conversation.ID = Me.GUID Then
-                            DirectCast(channel, wellevex.Agent.ClientChannel).RequestChannelStateChange(ChannelState.Hold)
+                            DirectCast(channel, wellevex.Agent.ClientChannel).RequestChannelStateChange(ChannelState.OnHold)
                         End If
                     End If
                 Next
@@ -304,7 +303,7 @@ Partial Public Class WebChatClientForm
         Me.BoilerPlates_OnItemSelected(Me.BoilerPlates.SelectedBoilerPlate)
     End Sub
 
-    Private Sub _API_my_AgentConfigChanged(ByVal sender As Object, ByVal e As AgentEventArgs) Handles API.my_AgentConfigChanged
+    Private Sub _API_my_AgentConfigChanged(ByVal sender As Object, ByVal e As AgentEventArgs) Handles _API.my_AgentConfigChanged
         Try
             setButtonVisibility()
         Catch exn As Exception
@@ -329,7 +328,7 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub _Api_TicketsReceived(sender As System.Object, e As TicketReceiveEventArgs) Handles API.TicketsReceived
+    Private Sub _Api_TicketsReceived(sender As System.Object, e As TicketReceiveEventArgs) Handles _API.TicketsReceived
         Try
             If Me.WebChat IsNot Nothing Then
                 If (e.RequestID = Me.RequestID Or e.RequestID = Me.WebChat.GUID) And e.Tickets IsNot Nothing Then
@@ -366,7 +365,7 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub _API_ConversationIntrusionModeChanged(ByVal sender As Object, ByVal e As ConversationIntrusionModeEventArgs) Handles API.ConversationIntrusionModeChanged
+    Private Sub _API_ConversationIntrusionModeChanged(ByVal sender As Object, ByVal e As ConversationIntrusionModeEventArgs) Handles _API.ConversationIntrusionModeChanged
         Me.InvokeIfRequired(Sub()
                                 Me.RichEditFeed.Document.HtmlText.Insert(0, e.Timestamp & vbTab & e.Conversation.Sender & vbTab & e.Mode.ToString & vbTab & e.Message.ToString & vbCrLf)
                                 Me.RichEditFeed.ScrollToCaret()
@@ -421,10 +420,10 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub _API_my_ConversationStateChanged(sender As Object, e As wellevex.Client.ConversationStateChangedEventArgs) Handles API.my_ConversationStateChanged
+    Private Sub _API_my_ConversationStateChanged(sender As Object, e As wellevex.Client.ConversationStateChangedEventArgs) Handles _API.my_ConversationStateChanged
         Try
             If e.Conversation.ID = Me.GUID Then
-                If e.State <> ConversationState.Ringing AndAlso
+                If e.State <> ConversationState.Alerting AndAlso
                     e.State <> ConversationState.Connecting AndAlso
                     e.State <> ConversationState.PendingAgent Then
                     Me.InvokeIfRequired(
@@ -439,7 +438,7 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub _API_my_ConversationAgentChanged(ByVal sender As System.Object, ByVal e As wellevex.Client.ConversationAgentEventArgs) Handles API.my_ConversationAgentChanged
+    Private Sub _API_my_ConversationAgentChanged(ByVal sender As System.Object, ByVal e As wellevex.Client.ConversationAgentEventArgs) Handles _API.my_ConversationAgentChanged
         Try
             If e.Conversation.ID = Me.GUID Then
                 If e.Agent IsNot API.Agent Then

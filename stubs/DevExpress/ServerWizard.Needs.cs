@@ -1,0 +1,79 @@
+// Stands in for DevExpress: the RadioGroup editor the server wizard (046) uses, as radio buttons on a panel.
+using System;
+using System.Collections.ObjectModel;
+using System.Drawing;
+using System.Windows.Forms;
+using DevExpress.XtraEditors.Controls;
+using DevExpress.XtraEditors.Repository;
+
+namespace DevExpress.XtraEditors
+{
+    /// <summary>One radio button per item, side by side; SelectedIndex is the checked one, -1 before any is chosen.</summary>
+    public class RadioGroup : Panel
+    {
+        int selectedIndex = -1;
+
+        public RadioGroup() { Properties = new RepositoryItemRadioGroup(this); }
+        public RepositoryItemRadioGroup Properties { get; }
+        public event EventHandler SelectedIndexChanged;
+
+        public int SelectedIndex
+        {
+            get { return selectedIndex; }
+            set
+            {
+                if (value == selectedIndex) return;
+                selectedIndex = value;
+                for (int i = 0; i < Controls.Count; i++) ((RadioButton)Controls[i]).Checked = i == value;
+                SelectedIndexChanged?.Invoke(this, EventArgs.Empty);
+            }
+        }
+
+        /// <summary>The value of the checked item.</summary>
+        public object EditValue => selectedIndex < 0 ? null : Properties.Items[selectedIndex].Value;
+
+        internal void ShowItems()
+        {
+            Controls.Clear();
+            int x = 0;
+            for (int i = 0; i < Properties.Items.Count; i++)
+            {
+                int index = i;
+                var button = new RadioButton { Text = Properties.Items[i].Description, AutoSize = true, Location = new Point(x, 2), Checked = i == selectedIndex };
+                button.CheckedChanged += (s, e) => { if (button.Checked) SelectedIndex = index; };
+                Controls.Add(button);
+                x += button.PreferredSize.Width + 12;
+            }
+        }
+    }
+}
+
+namespace DevExpress.XtraEditors.Repository
+{
+    public class RepositoryItemRadioGroup : RepositoryItem
+    {
+        public RepositoryItemRadioGroup(RadioGroup owner) : base(owner) { Items = new RadioGroupItemCollection(owner); }
+        public RadioGroupItemCollection Items { get; }
+    }
+}
+
+namespace DevExpress.XtraEditors.Controls
+{
+    public class RadioGroupItem
+    {
+        public RadioGroupItem(object value, string description) { Value = value; Description = description; }
+        public object Value { get; set; }
+        public string Description { get; set; }
+    }
+
+    /// <summary>The items of a RadioGroup; each change shows them again.</summary>
+    public class RadioGroupItemCollection : Collection<RadioGroupItem>
+    {
+        readonly RadioGroup owner;
+        internal RadioGroupItemCollection(RadioGroup owner) { this.owner = owner; }
+        public void AddRange(RadioGroupItem[] items) { foreach (var item in items) Add(item); }
+        protected override void InsertItem(int index, RadioGroupItem item) { base.InsertItem(index, item); owner.ShowItems(); }
+        protected override void RemoveItem(int index) { base.RemoveItem(index); owner.ShowItems(); }
+        protected override void ClearItems() { base.ClearItems(); owner.ShowItems(); }
+    }
+}
