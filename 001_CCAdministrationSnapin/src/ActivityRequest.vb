@@ -42,7 +42,7 @@ Public Class ActivityRequest
     Private Sub BTNOK_Click(sender As Object, e As EventArgs) Handles BTN_OK.Click
         Try
             Dim _M As New MSG_Agent_Request_Activity_Permission With {
-                .Agent = Agent, .Activity = Activity, .ConstraintReason = New VellaTo.ConstraintReason With {.Permission = VellaTo.ConstraintPermission.Granted}}
+                .Agent = Agent, .Activity = Activity, .ConstraintReason = New VellaTo.ConstraintReason With {.Permission = VellaTo.ConstraintPermission.Permitted}}
             ' If sending throws, the error is only logged and Close is skipped.
             Server.SendMessage(_M)
             Me.Close()
@@ -58,7 +58,7 @@ Public Class ActivityRequest
     Private Sub BTNCANCEL_Click(sender As Object, e As EventArgs) Handles BTN_CANCEL.Click
         Try
             Dim _M As New MSG_Agent_Request_Activity_Permission With {
-                .Agent = Agent, .Activity = Activity, .ConstraintReason = New VellaTo.ConstraintReason With {.Permission = VellaTo.ConstraintPermission.Denied}}
+                .Agent = Agent, .Activity = Activity, .ConstraintReason = New VellaTo.ConstraintReason With {.Permission = VellaTo.ConstraintPermission.Deny}}
             Server.SendMessage(_M)
             Me.Close()
         Catch ex As Exception

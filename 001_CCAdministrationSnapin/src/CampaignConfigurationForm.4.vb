@@ -267,14 +267,14 @@ Partial Public Class CampaignConfigurationForm
 
 
     ''' <summary>
-    ''' For DSN sources the data-source controls are locked and the ODBC source list is requested
+    ''' For ODBC sources the data-source controls are locked and the ODBC source list is requested
     ''' when the handle is created.
     ''' </summary>
     Private Sub CampaignConfigurationForm_HandleCreated(sender As Object, e As EventArgs) Handles Me.HandleCreated
         Try
             ' HandleCreated can fire again if the handle is recreated, which repeats the lock and
             ' the request.
-            If lastDataSourceType = GeneralEnums.ContactDatasourceType.DSN Then
+            If lastDataSourceType = GeneralEnums.ContactDatasourceType.ODBC Then
                 DsnCB.Enabled = False
                 TablesCB.Enabled = False
                 SourceFields.Enabled = False

@@ -82,7 +82,7 @@ Partial Public Class CampaignConfigurationForm
                 ' above.
                 ContactDatasourceTypeComboBoxEdit.Properties.Items.Clear()
                 ContactDatasourceTypeComboBoxEdit.Properties.Items.Add(GeneralEnums.ContactDatasourceType.ODBC)
-                ContactDatasourceTypeComboBoxEdit.Properties.Items.Add(GeneralEnums.ContactDatasourceType.EXTERNALSERVICE)
+                ContactDatasourceTypeComboBoxEdit.Properties.Items.Add(GeneralEnums.ContactDatasourceType.Nipo)
                 ' The selection comes from lastDataSourceType, not from CampaignConfiguration.
                 ' That field must be set before this method runs.
                 ContactDatasourceTypeComboBoxEdit.SelectedItem = lastDataSourceType

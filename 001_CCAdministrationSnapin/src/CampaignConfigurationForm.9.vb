@@ -515,10 +515,10 @@ Partial Public Class CampaignConfigurationForm
             ' Stored before EnableNeededUIElements, which reads it.
             lastDataSourceType = CInt(ContactDatasourceTypeComboBoxEdit.SelectedItem)
             EnableNeededUIElements()
-            If lastDataSourceType = ContactDatasourceType.CCStudio Then
+            If lastDataSourceType = ContactDatasourceType.Nipo Then
                 DialerModeCB.Enabled = False
                 MediastreamModeCB.Enabled = False
-                ' For CCStudio the dialer and media stream modes are fixed, so the handle-created
+                ' For Nipo the dialer and media stream modes are fixed, so the handle-created
                 ' setup is rerun to reload them.
                 CampaignConfigurationForm_HandleCreated(Nothing, Nothing)
             Else

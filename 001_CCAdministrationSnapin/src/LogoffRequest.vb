@@ -41,7 +41,7 @@ Public Class LogoffRequest
             Permission_Logoff = New MSG_Agent_Logoff_Permission
             Permission_Logoff.Agent = Agent
             Permission_Logoff.AgentID = Agent.ID
-            Permission_Logoff.ConstraintReason = New ConstraintReason With {.Permission = ConstraintPermission.Granted}
+            Permission_Logoff.ConstraintReason = New ConstraintReason With {.Permission = ConstraintPermission.Permitted}
             ' If sending throws, Close is skipped and the dialog stays open, so the supervisor can
             ' try again.
             Server.SendMessage(Permission_Logoff)
@@ -57,8 +57,8 @@ Public Class LogoffRequest
             Permission_Logoff = New MSG_Agent_Logoff_Permission
             Permission_Logoff.Agent = Agent
             Permission_Logoff.AgentID = Agent.ID
-            ' The only difference from the OK handler is Denied instead of Granted.
-            Permission_Logoff.ConstraintReason = New ConstraintReason With {.Permission = ConstraintPermission.Denied}
+            ' The only difference from the OK handler is Deny instead of Permitted.
+            Permission_Logoff.ConstraintReason = New ConstraintReason With {.Permission = ConstraintPermission.Deny}
             Server.SendMessage(Permission_Logoff)
             Close()
         Catch ex As Exception

@@ -46,7 +46,7 @@ Public Class WrapupRequest
             Dim newMessage As New MSG_Agent_Wrapup_Permission With {
                 .AgentID = Me.Agent.ID,
                 .ConstraintReason = New ConstraintReason With {
-                    .Permission = ConstraintPermission.enum_Permitted
+                    .Permission = ConstraintPermission.Permitted
                     }
                     }
             Me.AdminServer.SendMessage(newMessage)
@@ -66,7 +66,7 @@ Public Class WrapupRequest
             Dim newMessage As New MSG_Agent_Wrapup_Permission With {
                 .AgentID = Me.Agent.ID,
                 .ConstraintReason = New ConstraintReason With {
-                    .Permission = ConstraintPermission.enum_PermissionRevoked
+                    .Permission = ConstraintPermission.Deny
                     }
                     }
             Me.AdminServer.SendMessage(newMessage)

@@ -466,9 +466,9 @@ Partial Public Class Administration
                 ' When ActivityState is False the current activity is stopped and ActivityType is
                 ' not read.
                 If Message.ActivityState = True Then
-                    activeAgent.StartActivity(Message.ActivityType, VellaTo.GeneralEnums.ActionActivator.Admin, wellevex.ServerTime.Now)
+                    activeAgent.StartActivity(Message.ActivityType, VellaTo.GeneralEnums.ActionActivator.ByManager, wellevex.ServerTime.Now)
                 Else
-                    activeAgent.StopActivity(VellaTo.GeneralEnums.ActionActivator.Admin, wellevex.ServerTime.Now)
+                    activeAgent.StopActivity(VellaTo.GeneralEnums.ActionActivator.ByManager, wellevex.ServerTime.Now)
                 End If
             End If
         Catch Ex As Exception
@@ -480,7 +480,7 @@ Partial Public Class Administration
             GlobalElements.AdminTrace.Verbose(TraceHead, "REQUEST: AgentWrapup: ", Message.AgentID)
             ' Wrap-up is set through AgentHelperFunctions with Admin as the activator. This
             ' handler does no agent lookup of its own.
-            AgentHelperFunctions.SetAgentWrapup(Message.AgentID, Message.WrapupState, VellaTo.GeneralEnums.ActionActivator.Admin)
+            AgentHelperFunctions.SetAgentWrapup(Message.AgentID, Message.WrapupState, VellaTo.GeneralEnums.ActionActivator.ByManager)
         Catch Ex As Exception
             GlobalElements.AdminTrace.Error(TraceHead, Ex)
         End Try
@@ -494,7 +494,7 @@ Partial Public Class Administration
             Dim logoffAgent As Agent = (From A In AgentAdminTasks.GetLoggedInAgents Where A.ID = agentID).FirstOrDefault()
 
             If logoffAgent IsNot Nothing Then
-                logoffAgent.TryLogoff(unregisterReason, VellaTo.GeneralEnums.ActionActivator.Admin)
+                logoffAgent.TryLogoff(unregisterReason, VellaTo.GeneralEnums.ActionActivator.ByManager)
             End If
         Catch Ex As Exception
             GlobalElements.AdminTrace.Error(TraceHead, Ex)

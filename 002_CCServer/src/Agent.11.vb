@@ -257,7 +257,7 @@ Partial Public Class Agent
                     If chat IsNot Nothing Then
                         Dim reply As New MSG_Conversation_DefaultTemplate
                         reply.GUID = Message.GUID
-                        reply.Template = GeneralFunctions.GetTemplate(chat, TemplateType.Standard)
+                        reply.Template = GeneralFunctions.GetTemplate(chat, TemplateType.[Default])
                         SendMessage(reply)
                     End If
             End Select

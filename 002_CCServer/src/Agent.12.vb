@@ -162,12 +162,12 @@ Partial Public Class Agent
         End If
         If message.AgentID <> 0 Then
             Dim targetAgent As Agent = AgentAdminTasks.GetLoggedinAgent(message.AgentID)
-            Dim activator As ActionActivator = ActionActivator.None
+            Dim activator As ActionActivator = ActionActivator.Unknown
             If message.AgentID = ID Then
                 targetAgent = Me
-                activator = ActionActivator.Agent
+                activator = ActionActivator.ByAgent
             ElseIf Not targetAgent Is Nothing Then
-                activator = ActionActivator.Supervisor
+                activator = ActionActivator.BySuperVisor
             End If
 
             If targetAgent IsNot Nothing Then
@@ -245,13 +245,13 @@ Partial Public Class Agent
         Trace.Verbose("Handling Message Wrapup: ", Message.WrapupState)
         If Not (Message.AgentID = ID) Then
             If (AgentAdminTasks.GetLoggedInAgentIDs.Contains(Message.AgentID)) Then
-                If Not (AgentAdminTasks.GetLoggedinAgent(Message.AgentID)(ActionActivator.Agent) = Message.WrapupState) Then
-                    AgentAdminTasks.GetLoggedinAgent(Message.AgentID)(ActionActivator.Agent) = Message.WrapupState
+                If Not (AgentAdminTasks.GetLoggedinAgent(Message.AgentID)(ActionActivator.ByAgent) = Message.WrapupState) Then
+                    AgentAdminTasks.GetLoggedinAgent(Message.AgentID)(ActionActivator.ByAgent) = Message.WrapupState
                 End If
             End If
         Else
-            If Not (Message.WrapupState = Me(ActionActivator.Agent)) Then
-                AgentHelperFunctions.SetAgentWrapup(Message.AgentID, Message.WrapupState, ActionActivator.Agent)
+            If Not (Message.WrapupState = Me(ActionActivator.ByAgent)) Then
+                AgentHelperFunctions.SetAgentWrapup(Message.AgentID, Message.WrapupState, ActionActivator.ByAgent)
             End If
 
         End If
@@ -347,7 +347,7 @@ Partial Public Class Agent
     Public Sub HandleMessage(Message As MSG_Agent_Request_Logoff_Permission)
         For Each loggedInAgent In AgentAdminTasks.GetLoggedInAgents
             If loggedInAgent.ID = Message.Agent.ID Then
-                loggedInAgent.Response_UnregisterPermitted(Message.ConstraintReason, wellevex.UnregisterReason.RequestBySuperVisor, VellaTo.GeneralEnums.ActionActivator.Supervisor)
+                loggedInAgent.Response_UnregisterPermitted(Message.ConstraintReason, wellevex.UnregisterReason.RequestBySuperVisor, VellaTo.GeneralEnums.ActionActivator.BySuperVisor)
                 Exit For
             End If
         Next
@@ -369,7 +369,7 @@ Partial Public Class Agent
     Public Sub HandleMessage(Message As MSG_Agent_Logoff_Permission)
         For Each loggedInAgent In AgentAdminTasks.GetLoggedInAgents
             If loggedInAgent.ID = Message.Agent.ID Then
-                loggedInAgent.Response_UnregisterPermitted(Message.ConstraintReason, wellevex.UnregisterReason.RequestByClient, VellaTo.GeneralEnums.ActionActivator.Agent)
+                loggedInAgent.Response_UnregisterPermitted(Message.ConstraintReason, wellevex.UnregisterReason.RequestByClient, VellaTo.GeneralEnums.ActionActivator.ByAgent)
                 Exit For
             End If
         Next

@@ -90,7 +90,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
         Dim inboundConversation As Conversation = Nothing
         If ConversationAdminTasks.Conversations.TryGetValue(guid, inboundConversation) Then
             Trace.Verbose("Conversation exists ", inboundConversation)
-            If inboundConversation.IsCampaignConversation AndAlso inboundConversation.Campaign.ContactDatasourceType = ContactDatasourceType.NiposanTicketSystem Then
+            If inboundConversation.IsCampaignConversation AndAlso inboundConversation.Campaign.ContactDatasourceType = ContactDatasourceType.Nipo Then
                 Trace.Verbose(inboundConversation, " is a Nipo conversation")
                 Return True
             End If

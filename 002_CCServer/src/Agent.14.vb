@@ -425,12 +425,12 @@ Partial Public Class Agent
                 ' than left unchanged.
                 Dim AgentTraceSwitchCache As New Dictionary(Of Agent_TraceKeys, TraceLevel) From
                 {
-                    {Agent_TraceKeys.Activities, TraceLevel.Off},
-                    {Agent_TraceKeys.Enrichment, TraceLevel.Off},
-                    {Agent_TraceKeys.Enrichment_Details, TraceLevel.Off},
-                    {Agent_TraceKeys.Inbound, TraceLevel.Off},
-                    {Agent_TraceKeys.Outbound, TraceLevel.Off},
-                    {Agent_TraceKeys.PBX, TraceLevel.Off}
+                    {Agent_TraceKeys.Agent, TraceLevel.Off},
+                    {Agent_TraceKeys.Data, TraceLevel.Off},
+                    {Agent_TraceKeys.Line, TraceLevel.Off},
+                    {Agent_TraceKeys.Messaging, TraceLevel.Off},
+                    {Agent_TraceKeys.Script, TraceLevel.Off},
+                    {Agent_TraceKeys.Reporting, TraceLevel.Off}
                 }
                 SendMessage(New MSG_Agent_TraceSettings With {.Sysloghost = ServerDataAdminTasks.MccServerData.TraceSettings.SyslogHost, .TraceSettings = AgentTraceSwitchCache})
             End If
@@ -515,7 +515,7 @@ Partial Public Class Agent
                                                   .State = lineState,
                                                   .ConversationType = conversation.ConversationType,
                                                   .ChannelType = ChannelType.PhoneCall,
-                                                  .Activator = ActionActivator.System,
+                                                  .Activator = ActionActivator.ByServer,
                                                   .DisconnectByCaller = False,
                                                   .StartTime = startTime,
                                                   .StopTime = wellevex.ServerTime.Now}

@@ -120,11 +120,11 @@ Partial Public Class Agent
                 Trace.Info("Useable for campaign: ", campaign)
                 ' The AgentClient flag is the one MaxManualWrapupTimer clears. While it is
                 ' set, the agent is never counted.
-                If Me(ActionActivator.AgentClient) OrElse InActivityWithCallsDisallowed() OrElse Not Login Then
+                If Me(ActionActivator.ByAgent) OrElse InActivityWithCallsDisallowed() OrElse Not Login Then
                     Trace.Info("Not Loggedin or in Wrapup or InActivityWithCallsDisallowed")
                     Return 0
                 End If
-                If campaign.ContactDatasourceType = ContactDatasourceType.NIPODialerCampaign AndAlso (AvailableForNipoCampaign Is Nothing OrElse Not AvailableForNipoCampaign.ID = campaign.ID) Then
+                If campaign.ContactDatasourceType = ContactDatasourceType.Nipo AndAlso (AvailableForNipoCampaign Is Nothing OrElse Not AvailableForNipoCampaign.ID = campaign.ID) Then
                     Trace.Info("Available for this Nipo campaign: ", campaign)
                     Return 0
                 End If
@@ -484,10 +484,10 @@ Partial Public Class Agent
         Try
             Trace.Info("Max Activity Time Reached Timer Elapsed")
             If ServerDataAdminTasks.MCCServerData.UseAgentLogoutAtPauseToLong Then
-                Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.Allow}, wellevex.UnregisterReason.MaxActivityReached, GeneralEnums.ActionActivator.Server)
+                Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.Permitted}, wellevex.UnregisterReason.MaxActivityReached, GeneralEnums.ActionActivator.ByServer)
             End If
             If ServerDataAdminTasks.MCCServerData.BreakReactivate Then
-                StopActivity(GeneralEnums.ActionActivator.Server, ServerTime.Now())
+                StopActivity(GeneralEnums.ActionActivator.ByServer, ServerTime.Now())
             End If
         Catch ex As Exception
             Trace.Error(ex)
@@ -588,8 +588,8 @@ Partial Public Class Agent
             MaxManualWrapupTimer.Stop()
             ' Clearing the AgentClient flag makes the agent count again in
             ' AvailabilityProbabilityForPredictiveDialer.
-            If Me(ActionActivator.AgentClient) Then
-                Me(ActionActivator.AgentClient) = False
+            If Me(ActionActivator.ByAgent) Then
+                Me(ActionActivator.ByAgent) = False
             End If
         Catch ex As Exception
             Trace.Error(ex)
@@ -612,7 +612,7 @@ Partial Public Class Agent
             Else
                 Trace.Error("Connection lost is unexpected for ", Me)
             End If
-            Unregister(wellevex.UnregisterReason.Connectionlost, ActionActivator.AgentClient)
+            Unregister(wellevex.UnregisterReason.Connectionlost, ActionActivator.ByAgent)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -627,7 +627,7 @@ Partial Public Class Agent
         ' channels. From the agent client, ForcedLogout unregisters even with conversations,
         ' and it is reported as UserLogout.
         Try
-            If actionActivator = GeneralEnums.ActionActivator.Supervisor Or actionActivator = GeneralEnums.ActionActivator.Management Then
+            If actionActivator = GeneralEnums.ActionActivator.BySuperVisor Or actionActivator = GeneralEnums.ActionActivator.ByManager Then
                 If TotalNumberOfChannels = 0 Then
                     Unregister(unregisterReason, actionActivator)
                 Else
@@ -635,10 +635,10 @@ Partial Public Class Agent
                 End If
             Else
                 If unregisterReason = wellevex.UnregisterReason.ForcedLogout Then
-                    Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.UnregisterWithConversation}, wellevex.UnregisterReason.RequestByClient, GeneralEnums.ActionActivator.AgentClient)
+                    Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.Permitted}, wellevex.UnregisterReason.RequestByClient, GeneralEnums.ActionActivator.ByAgent)
                 Else
                     If TotalNumberOfChannels = 0 Then
-                        Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.Allow}, wellevex.UnregisterReason.RequestByClient, GeneralEnums.ActionActivator.AgentClient)
+                        Response_UnregisterPermitted(New ConstraintReason With {.Permission = ConstraintPermission.Permitted}, wellevex.UnregisterReason.RequestByClient, GeneralEnums.ActionActivator.ByAgent)
                     Else
                         Trace.Info("TryLogoff ", actionActivator.ToString, ". Can NOT log out busy agent using ", TotalNumberOfChannels, " channels.")
                     End If

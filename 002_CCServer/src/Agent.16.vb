@@ -73,7 +73,7 @@ Partial Public Class Agent
                                         ' measured value, so the result names the limit that
                                         ' was crossed.
                                         R.Threshold = A.Constraint.LogoutDenyThreshold
-                                        R.ThresholdType = ThresholdType.Agents
+                                        R.ThresholdType = ThresholdType.AvailableAgents
                                         ' Every assignment to Permission is followed by this
                                         ' test. A Deny therefore leaves the function at once,
                                         ' and no later limit, ACD or campaign is examined. The
@@ -107,7 +107,7 @@ Partial Public Class Agent
                                         ' counts and rates are assigned as numbers. A 90
                                         ' second threshold is reported as "00:01:30".
                                         R.Threshold = A.Constraint.LogoutDenyAVGCallWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.CallWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageCallWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Webchat
@@ -124,7 +124,7 @@ Partial Public Class Agent
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutDenyAVGWebChatWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.WebChatWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageWebChatWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'EMail
@@ -141,7 +141,7 @@ Partial Public Class Agent
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutDenyAVGEMailWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.EMailWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageEMailWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Fax
@@ -158,7 +158,7 @@ Partial Public Class Agent
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutDenyAVGFaxWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.FaxWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageFaxWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                 End If
@@ -173,11 +173,11 @@ Partial Public Class Agent
                                         ' same. The warning reported is therefore the last one
                                         ' matched across all ACDs and campaigns, and a
                                         ' campaign warning replaces an ACD warning.
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutWarningThreshold
-                                        R.ThresholdType = ThresholdType.Agents
+                                        R.ThresholdType = ThresholdType.AvailableAgents
                                         ' Permission is never Deny when the warning checks are
                                         ' reached, because every Deny has already returned.
                                         ' This return fires only if HarderLimit turns a Warn
@@ -185,7 +185,7 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If A.Constraint.LogoutWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > A.Constraint.LogoutWarningCallRateThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutWarningCallRateThreshold
@@ -193,16 +193,16 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If A.Constraint.LogoutWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundCall) > A.Constraint.LogoutWarningAVGCallWaitTimeThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutWarningAVGCallWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.CallWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageCallWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Webchat
                                     If A.Constraint.LogoutWarningWebChatRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.WebChat) > A.Constraint.LogoutWarningWebChatRateThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutWarningWebChatRateThreshold
@@ -210,16 +210,16 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If A.Constraint.LogoutWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.WebChat) > A.Constraint.LogoutWarningAVGWebChatWaitTimeThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutWarningAVGWebChatWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.WebChatWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageWebChatWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Fax
                                     If A.Constraint.LogoutWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > A.Constraint.LogoutWarningFaxRateThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutWarningFaxRateThreshold
@@ -227,16 +227,16 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If A.Constraint.LogoutWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundFax) > A.Constraint.LogoutWarningAVGFaxWaitTimeThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutWarningAVGFaxWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.FaxWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageFaxWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'EMail
                                     If A.Constraint.LogoutWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > A.Constraint.LogoutWarningEMailRateThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutWarningEMailRateThreshold
@@ -244,11 +244,11 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If A.Constraint.LogoutWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundEMail) > A.Constraint.LogoutWarningAVGEMailWaitTimeThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = True
                                         R.Skill = A.Skill
                                         R.Threshold = A.Constraint.LogoutWarningAVGEMailWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.EMailWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageEMailWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                 End If
@@ -289,7 +289,7 @@ Partial Public Class Agent
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutDenyThreshold
-                                        R.ThresholdType = ThresholdType.Agents
+                                        R.ThresholdType = ThresholdType.AvailableAgents
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     ' As in the ACD loop, the rate and wait figures are read
@@ -308,7 +308,7 @@ Partial Public Class Agent
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutDenyAVGCallWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.CallWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageCallWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Webchat
@@ -325,7 +325,7 @@ Partial Public Class Agent
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutDenyAVGWebChatWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.WebChatWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageWebChatWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'EMail
@@ -342,7 +342,7 @@ Partial Public Class Agent
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutDenyAVGEMailWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.EMailWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageEMailWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Fax
@@ -359,7 +359,7 @@ Partial Public Class Agent
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutDenyAVGFaxWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.FaxWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageFaxWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                 End If
@@ -369,15 +369,15 @@ Partial Public Class Agent
                                     ' deny limits. A match records the warning and lets the
                                     ' scan continue to the next campaign.
                                     If C.Constraint.LogoutWarningThreshold > 0 AndAlso GetCampaignAvailableAgents(C) <= C.Constraint.LogoutWarningThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutWarningThreshold
-                                        R.ThresholdType = ThresholdType.Agents
+                                        R.ThresholdType = ThresholdType.AvailableAgents
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If C.Constraint.LogoutWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > C.Constraint.LogoutWarningCallRateThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutWarningCallRateThreshold
@@ -385,16 +385,16 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If C.Constraint.LogoutWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundCall) > C.Constraint.LogoutWarningAVGCallWaitTimeThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutWarningAVGCallWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.CallWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageCallWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Webchat
                                     If C.Constraint.LogoutWarningWebChatRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.WebChat) > C.Constraint.LogoutWarningWebChatRateThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutWarningWebChatRateThreshold
@@ -402,16 +402,16 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If C.Constraint.LogoutWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.WebChat) > C.Constraint.LogoutWarningAVGWebChatWaitTimeThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutWarningAVGWebChatWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.WebChatWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageWebChatWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'Fax
                                     If C.Constraint.LogoutWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > C.Constraint.LogoutWarningFaxRateThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutWarningFaxRateThreshold
@@ -419,16 +419,16 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If C.Constraint.LogoutWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundFax) > C.Constraint.LogoutWarningAVGFaxWaitTimeThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutWarningAVGFaxWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.FaxWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageFaxWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     'EMail
                                     If C.Constraint.LogoutWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > C.Constraint.LogoutWarningEMailRateThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutWarningEMailRateThreshold
@@ -436,11 +436,11 @@ Partial Public Class Agent
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                     If C.Constraint.LogoutWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.OnHold, ConversationType.InboundEMail) > C.Constraint.LogoutWarningAVGEMailWaitTimeThreshold Then
-                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warn)
+                                        R.Permission = HarderLimit(R.Permission, ConstraintPermission.Warning)
                                         R.ForACD = False
                                         R.Skill = C.Skill
                                         R.Threshold = C.Constraint.LogoutWarningAVGEMailWaitTimeThreshold.ToString()
-                                        R.ThresholdType = ThresholdType.EMailWaitAverage
+                                        R.ThresholdType = ThresholdType.AverageEMailWaitTime
                                         If R.Permission = ConstraintPermission.Deny Then Return R
                                     End If
                                 End If

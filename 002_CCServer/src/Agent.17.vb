@@ -79,12 +79,12 @@ Partial Public Class Agent
 
             ' Any other error type leaves Name and ErrorType unset.
             Select Case errorType
-                Case AgentErrorType.NoSuchExtension
+                Case AgentErrorType.WrongExtension
                     activity.Name = "Wrong Extension"
-                    activity.ErrorType = AgentErrorType.NoSuchExtension
-                Case AgentErrorType.OtherError
+                    activity.ErrorType = AgentErrorType.WrongExtension
+                Case AgentErrorType.Unspecific
                     activity.Name = "Error"
-                    activity.ErrorType = AgentErrorType.OtherError
+                    activity.ErrorType = AgentErrorType.Unspecific
             End Select
 
             Return activity
@@ -216,19 +216,19 @@ Partial Public Class Agent
                 ' This runs after Login is set, so the idle check and broadcast see the agent as
                 ' logged in.
                 CheckAndSetIdleState()
-                GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.LoggedOn, ActionActivator.Client, LoginTime, LoginTime))
+                GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.Logon, ActionActivator.ByAgent, LoginTime, LoginTime))
                 Response_Agent_Logon_All()
 
                 If GlobalElements.LogonWrapupState Then
                     ' The client flag takes the configured logon wrap-up value before the activity
                     ' is stopped.
-                    Me(ActionActivator.Client) = GlobalElements.LogonWrapupState
-                    StopActivity(ActionActivator.Client, SDQMLAst)
+                    Me(ActionActivator.ByAgent) = GlobalElements.LogonWrapupState
+                    StopActivity(ActionActivator.ByAgent, SDQMLAst)
                 ElseIf GlobalElements.LogonToActivity IsNot Nothing Then
-                    StartActivity(GlobalElements.LogonToActivity(), ActionActivator.Client, ServerTime.Now)
+                    StartActivity(GlobalElements.LogonToActivity(), ActionActivator.ByAgent, ServerTime.Now)
                 Else
-                    Me(ActionActivator.Client) = False
-                    StopActivity(ActionActivator.Client, SDQMLAst)
+                    Me(ActionActivator.ByAgent) = False
+                    StopActivity(ActionActivator.ByAgent, SDQMLAst)
                 End If
 
                 Response_ServerData()
@@ -258,7 +258,7 @@ Partial Public Class Agent
                 ' realtime statistics below.
                 If AgentFeatureSetRequester.BookedFeatures.Count = 0 Then
                     Trace.Info("No USER license available")
-                    Response_Agent_Unregister(Me, UnregisterReason.NoLicenseAvailable, ActionActivator.Server)
+                    Response_Agent_Unregister(Me, UnregisterReason.NoLicenseAvailable, ActionActivator.ByServer)
                     Exit Sub 'no feature available, no-one can access this user, exit
                 End If
 
@@ -278,7 +278,7 @@ Partial Public Class Agent
                 If Not HasAnySkillQualification(Integer.MaxValue) OrElse Not HasAnyLanguageQualification(Integer.MaxValue) Then
                     'The CFT will be empty, if the agent has been deleted from campaign. SR 4.00.011
                     'no skill qualifications and client allows no lang qualification, automatically log off user
-                    If ServerDataAdminTasks.MCCServerData.UseForceAgentLogoutAtNoActivity Then Response_Agent_Logoff_All(UnregisterReason.NoActivityPossible, ActionActivator.Server)
+                    If ServerDataAdminTasks.MCCServerData.UseForceAgentLogoutAtNoActivity Then Response_Agent_Logoff_All(UnregisterReason.NoActivityPossible, ActionActivator.ByServer)
                 End If
             End SyncLock
 
@@ -311,13 +311,13 @@ Partial Public Class Agent
 
             ' An agent becomes idle only if not blocked by the client, not in an activity, past
             ' wrap-up, and available on at least one channel type.
-            If Not Me(ActionActivator.Client) AndAlso Not Activity AndAlso WrapupUntil < ServerTime.Now AndAlso IsAvailableForAtLeastOneChannelType() Then
+            If Not Me(ActionActivator.ByAgent) AndAlso Not Activity AndAlso WrapupUntil < ServerTime.Now AndAlso IsAvailableForAtLeastOneChannelType() Then
                 Trace.Info("Agent becomes idle and can receive contacts")
                 SetIdle(True, SDIST)
             ElseIf Idle Then
                 ' The idle period from IdleStartTime to now is recorded before the agent leaves
                 ' idle.
-                GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.Idle, ActionActivator.Client, IdleStartTime, SDIST))
+                GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.Idle, ActionActivator.ByAgent, IdleStartTime, SDIST))
                 Trace.Info("Agent becomes busy and can not receive contacts")
                 SetIdle(False, SDIST)
             End If

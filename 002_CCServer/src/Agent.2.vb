@@ -46,12 +46,12 @@ Partial Class Agent
 				' FirstOrDefault returns Nothing and reading SkipInEscalation throws. The catch
 				' only traces, so the agent is not paused.
 				Dim PauseActivity As New Struct_Activity With {.AllowCalls = False, .Duration = 0, .ErrorType = AgentErrorType.None, .IsBusyTime = False, .ID = -4, .SkipInEscalation = (From activity In ServerDataAdminTasks.MCCServerData.SpecialActivitiesHandling.Keys Where activity.ID = -4).FirstOrDefault().SkipInEscalation}
-				StartActivity(PauseActivity, ActionActivator.CCSystem, ServerTime.Now)
+				StartActivity(PauseActivity, ActionActivator.ByServer, ServerTime.Now)
 			ElseIf ServerDataAdminTasks.MCCServerData.UseAgentLogoutAtNoPick AndAlso Me.RejectedConversations > ServerDataAdminTasks.MCCServerData.AgentNoPickThreshold Then
 				' Login is cleared before Unregister runs. That way the dispatch checks already
 				' refuse this agent while unregistering is in progress.
 				Login = False
-				Unregister(UnregisterReason.NoCallPick, ActionActivator.CCSystem)
+				Unregister(UnregisterReason.NoCallPick, ActionActivator.ByServer)
 			End If
 		Catch ex As Exception
 			Trace.Error(ex)
@@ -286,7 +286,7 @@ Partial Class Agent
 					' messages and redistribution that follow.
 					If Not HasAnySkillQualification(Int32.MaxValue) Then
 						If ServerDataAdminTasks.MCCServerData.UseForceAgentLogoutAtNoActivity Then
-							Response_Agent_Logoff_All(UnregisterReason.NoActivityPossible, ActionActivator.CCSystem)
+							Response_Agent_Logoff_All(UnregisterReason.NoActivityPossible, ActionActivator.ByServer)
 						End If
 					End If
 					If responsabilityChanged Then
@@ -322,7 +322,7 @@ Partial Class Agent
 					' When the forced logoff happens, no agent message or redistribution is sent
 					' from here. Languages are stored as given, without a licensing filter.
 					If Not HasAnyLanguageQualification(Int32.MaxValue) AndAlso ServerDataAdminTasks.MCCServerData.UseForceAgentLogoutAtNoActivity Then
-						Response_Agent_Logoff_All(UnregisterReason.NoActivityPossible, ActionActivator.CCSystem)
+						Response_Agent_Logoff_All(UnregisterReason.NoActivityPossible, ActionActivator.ByServer)
 					Else
 						If responsabilityChanged Then
 							SendMessagesToAll.Agent_SendAll(New MSG_Agent() With {.Agent = Me})

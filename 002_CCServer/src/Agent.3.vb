@@ -224,26 +224,26 @@ Partial Public Class Agent
     End Property
 
     ''' <summary>
-    ''' Returns the stricter limit, ranking mustnot above willprefer above willconsider. For
-    ''' example, willprefer with mustnot gives mustnot, and willconsider with willprefer gives
-    ''' willprefer.
+    ''' Returns the stricter limit, ranking Deny above Warning above Permitted. For
+    ''' example, Warning with Deny gives Deny, and Permitted with Warning gives
+    ''' Warning.
     ''' </summary>
     Private Function HarderLimit(LimitA As ConstraintPermission, LimitB As ConstraintPermission) As ConstraintPermission
         Try
             Select Case LimitA
-                Case ConstraintPermission.mustnot
-                    Return ConstraintPermission.mustnot
-                Case ConstraintPermission.willprefer
-                    Return If(LimitB = ConstraintPermission.mustnot, ConstraintPermission.mustnot, ConstraintPermission.willprefer)
-                Case ConstraintPermission.willconsider
-                    ' With willconsider, LimitB is passed through unchanged.
+                Case ConstraintPermission.Deny
+                    Return ConstraintPermission.Deny
+                Case ConstraintPermission.Warning
+                    Return If(LimitB = ConstraintPermission.Deny, ConstraintPermission.Deny, ConstraintPermission.Warning)
+                Case ConstraintPermission.Permitted
+                    ' With Permitted, LimitB is passed through unchanged.
                     Return LimitB
             End Select
         Catch ex As Exception
             Trace.Error(ex)
         End Try
         ' Reached for any other LimitA value or after an error.
-        Return ConstraintPermission.willconsider
+        Return ConstraintPermission.Permitted
     End Function
 
     Private Shared Function GetAcdAvailableAgents(targetAcd As ACD) As Integer

@@ -50,20 +50,20 @@ Partial Public Class Agent
                                             ' The denial is only combined through HarderLimit with
                                             ' any warning already recorded. The reason fields are
                                             ' then set to this limit so the caller can name it.
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             ' ForACD = True marks that Skill holds the ACD's
                                             ' skill. Campaign results set it to False and carry
                                             ' the campaign's skill instead.
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'ggf muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseDenyThreshold
-                                            r.ThresholdType = VellaTo.ThresholdType.Agents
+                                            r.ThresholdType = VellaTo.ThresholdType.AvailableAgents
                                         End If
                                         ' Returns as soon as a denial is recorded. Later channels,
                                         ' ACDs and campaigns are then never examined, and a denial
                                         ' is never replaced by another reason. The order of these
                                         ' checks decides which limit is named.
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -75,13 +75,13 @@ Partial Public Class Agent
                                         ' no ACD argument. Every qualified ACD therefore compares
                                         ' the same figure, and only the threshold differs per ACD.
                                         If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > ACD.Constraint.PauseDenyCallRateThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseDenyCallRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.CallRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -90,16 +90,16 @@ Partial Public Class Agent
                                         ' channel and is not limited to this ACD's queue. Only the
                                         ' configured limit belongs to the ACD.
                                         If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundCall) > ACD.Constraint.PauseDenyAVGCallWaitTimeThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             ' Wait-time thresholds are stored as TimeSpan text,
                                             ' e.g. 90 seconds becomes "00:01:30". Agent-count and
                                             ' rate thresholds are assigned as numbers.
                                             r.Threshold = ACD.Constraint.PauseDenyAVGCallWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageCallWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -109,13 +109,13 @@ Partial Public Class Agent
                                         ' A zero or negative threshold leaves this channel
                                         ' unchecked.
                                         If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.WebChat) > ACD.Constraint.PauseDenyWebChatRateThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseDenyWebChatRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.WebChatRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -125,13 +125,13 @@ Partial Public Class Agent
                                         ' wait. Only the queued-state average is used, not
                                         ' handling time.
                                         If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebChat) > ACD.Constraint.PauseDenyAVGWebChatWaitTimeThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseDenyAVGWebChatWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGWebChatWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageWebChatWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -142,25 +142,25 @@ Partial Public Class Agent
                                         ' reached only when all earlier enabled denial checks of
                                         ' this ACD passed.
                                         If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > ACD.Constraint.PauseDenyEMailRateThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseDenyEMailRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.EMailRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
                                     If ACD.Constraint.PauseDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
                                         If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundEMail) > ACD.Constraint.PauseDenyAVGEMailWaitTimeThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseDenyAVGEMailWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGEMailWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageEMailWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -169,25 +169,25 @@ Partial Public Class Agent
                                         ' Fax is the last denial channel for an ACD. Passing it
                                         ' lets the ACD's warnings run.
                                         If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > ACD.Constraint.PauseDenyFaxRateThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseDenyFaxRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.FaxRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
                                     If ACD.Constraint.PauseDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
                                         If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundFax) > ACD.Constraint.PauseDenyAVGFaxWaitTimeThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseDenyAVGFaxWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGFaxWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageFaxWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -215,9 +215,9 @@ Partial Public Class Agent
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg: muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseWarningThreshold
-                                            r.ThresholdType = VellaTo.ThresholdType.Agents
+                                            r.ThresholdType = VellaTo.ThresholdType.AvailableAgents
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -233,7 +233,7 @@ Partial Public Class Agent
                                             r.Threshold = ACD.Constraint.PauseWarningCallRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.CallRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -243,9 +243,9 @@ Partial Public Class Agent
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseWarningAVGCallWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageCallWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -258,7 +258,7 @@ Partial Public Class Agent
                                             r.Threshold = ACD.Constraint.PauseWarningWebChatRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.WebChatRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -269,9 +269,9 @@ Partial Public Class Agent
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseWarningAVGWebChatWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGWebChatWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageWebChatWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -290,7 +290,7 @@ Partial Public Class Agent
                                             r.Threshold = ACD.Constraint.PauseWarningFaxRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.FaxRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -300,9 +300,9 @@ Partial Public Class Agent
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseWarningAVGFaxWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGFaxWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageFaxWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -315,7 +315,7 @@ Partial Public Class Agent
                                             r.Threshold = ACD.Constraint.PauseWarningEMailRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.EMailRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -325,9 +325,9 @@ Partial Public Class Agent
                                             r.ForACD = True
                                             r.Skill = ACD.Skill 'gg muss hier noch eine Wandlung des Skills am ACD erfolgen? gehe aus ACD steht wirklich der konkrete Skill des ACD drin
                                             r.Threshold = ACD.Constraint.PauseWarningAVGEMailWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGEMailWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageEMailWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -360,15 +360,15 @@ Partial Public Class Agent
                                         ' the same <= rule. A threshold of 1 denies when one or no
                                         ' agent is available.
                                         If GetCampaignAvailableAgents(c) <= c.Constraint.PauseDenyThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             ' False marks the reason as coming from a campaign, so
                                             ' Skill holds the campaign's skill.
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseDenyThreshold
-                                            r.ThresholdType = VellaTo.ThresholdType.Agents
+                                            r.ThresholdType = VellaTo.ThresholdType.AvailableAgents
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -378,13 +378,13 @@ Partial Public Class Agent
                                         ' even when all ACD call-rate limits passed, because its
                                         ' threshold may be lower.
                                         If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > c.Constraint.PauseDenyCallRateThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseDenyCallRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.CallRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -393,41 +393,41 @@ Partial Public Class Agent
                                         ' for the channel. Only the threshold comes from the
                                         ' campaign.
                                         If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundCall) > c.Constraint.PauseDenyAVGCallWaitTimeThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             ' Stored as TimeSpan text in the same format as the
                                             ' ACD wait-time thresholds.
                                             r.Threshold = c.Constraint.PauseDenyAVGCallWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageCallWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
                                     '//WEBCHAT 130709 PAUSEDENY
                                     If c.Constraint.PauseDenyWebChatRateThreshold > 0 Then
                                         If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.WebChat) > c.Constraint.PauseDenyWebChatRateThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseDenyWebChatRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.WebChatRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
                                     '//WEBCHAT 130709 PAUSEDENY
                                     If c.Constraint.PauseDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
                                         If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebChat) > c.Constraint.PauseDenyAVGWebChatWaitTimeThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseDenyAVGWebChatWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGWebChatWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageWebChatWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -435,50 +435,50 @@ Partial Public Class Agent
 
                                     If c.Constraint.PauseDenyEMailRateThreshold > 0 Then
                                         If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > c.Constraint.PauseDenyEMailRateThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseDenyEMailRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.EMailRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
                                     If c.Constraint.PauseDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
                                         If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundEMail) > c.Constraint.PauseDenyAVGEMailWaitTimeThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseDenyAVGEMailWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGEMailWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageEMailWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
 
                                     If c.Constraint.PauseDenyFaxRateThreshold > 0 Then
                                         If GlobalElements.RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > c.Constraint.PauseDenyFaxRateThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseDenyFaxRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.FaxRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
                                     If c.Constraint.PauseDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
                                         If GlobalElements.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundFax) > c.Constraint.PauseDenyAVGFaxWaitTimeThreshold Then
-                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Denied)
+                                            r.Permission = HarderLimit(r.Permission, ConstraintPermission.Deny)
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseDenyAVGFaxWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGFaxWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageFaxWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -500,9 +500,9 @@ Partial Public Class Agent
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseWarningThreshold
-                                            r.ThresholdType = VellaTo.ThresholdType.Agents
+                                            r.ThresholdType = VellaTo.ThresholdType.AvailableAgents
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -514,7 +514,7 @@ Partial Public Class Agent
                                             r.Threshold = c.Constraint.PauseWarningCallRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.CallRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -524,9 +524,9 @@ Partial Public Class Agent
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseWarningAVGCallWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageCallWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -539,7 +539,7 @@ Partial Public Class Agent
                                             r.Threshold = c.Constraint.PauseWarningWebChatRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.WebChatRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -550,9 +550,9 @@ Partial Public Class Agent
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseWarningAVGWebChatWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGWebChatWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageWebChatWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -566,7 +566,7 @@ Partial Public Class Agent
                                             r.Threshold = c.Constraint.PauseWarningFaxRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.FaxRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -576,9 +576,9 @@ Partial Public Class Agent
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseWarningAVGFaxWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGFaxWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageFaxWaitTime
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -591,7 +591,7 @@ Partial Public Class Agent
                                             r.Threshold = c.Constraint.PauseWarningEMailRateThreshold
                                             r.ThresholdType = VellaTo.ThresholdType.EMailRate
                                         End If
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If
@@ -601,12 +601,12 @@ Partial Public Class Agent
                                             r.ForACD = False
                                             r.Skill = c.Skill
                                             r.Threshold = c.Constraint.PauseWarningAVGEMailWaitTimeThreshold.ToString()
-                                            r.ThresholdType = VellaTo.ThresholdType.AVGEMailWaitTime
+                                            r.ThresholdType = VellaTo.ThresholdType.AverageEMailWaitTime
                                         End If
                                         ' Last warning check for a campaign. The scan then moves
                                         ' to the next campaign, and any warning recorded stays in
                                         ' r.
-                                        If r.Permission = ConstraintPermission.Denied Then
+                                        If r.Permission = ConstraintPermission.Deny Then
                                             Return r
                                         End If
                                     End If

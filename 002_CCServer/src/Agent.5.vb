@@ -78,88 +78,88 @@ Partial Public Class Agent
                             ' at or below the limit: with a threshold of 2, two available agents
                             ' deny and three do not.
                             If currentAcd.Constraint.WrapupDenyThreshold > 0 AndAlso GetAcdAvailableAgents(currentAcd) <= currentAcd.Constraint.WrapupDenyThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 ' Threshold is kept as text so numeric and time limits share one
                                 ' field. CStr of 2 gives "2".
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupDenyThreshold)
-                                result.ThresholdType = ThresholdType.AGENTS
+                                result.ThresholdType = ThresholdType.AvailableAgents
                                 ' Returning on the first deny keeps Skill, Threshold and
                                 ' ThresholdType describing the limit that caused it.
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             ' Rates and waits trigger only when strictly above the limit: with a
                             ' call-rate threshold of 5, a rate of exactly 5 passes. The statistic
                             ' is read by conversation type only, so every queue and campaign
                             ' compares the same figure against its own threshold.
                             If currentAcd.Constraint.WrapupDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > currentAcd.Constraint.WrapupDenyCallRateThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupDenyCallRateThreshold)
                                 result.ThresholdType = ThresholdType.CALLRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             ' TimeSpan.Zero disables the wait-time checks, as 0 does for the
                             ' rates.
                             If currentAcd.Constraint.WrapupDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > currentAcd.Constraint.WrapupDenyAVGCallWaitTimeThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 ' TimeSpan.ToString uses the constant format, so a limit of 90
                                 ' seconds is reported as "00:01:30".
                                 result.Threshold = currentAcd.Constraint.WrapupDenyAVGCallWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGCALLWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageCallWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupDenyWebChatRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.WEBCHAT) > currentAcd.Constraint.WrapupDenyWebChatRateThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupDenyWebChatRateThreshold)
                                 result.ThresholdType = ThresholdType.WEBCHATRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.WEBCHAT) > currentAcd.Constraint.WrapupDenyAVGWebChatWaitTimeThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = currentAcd.Constraint.WrapupDenyAVGWebChatWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGWEBCHATWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > currentAcd.Constraint.WrapupDenyEMailRateThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupDenyEMailRateThreshold)
                                 result.ThresholdType = ThresholdType.EMAILRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > currentAcd.Constraint.WrapupDenyAVGEMailWaitTimeThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = currentAcd.Constraint.WrapupDenyAVGEMailWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGEMAILWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageEMailWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > currentAcd.Constraint.WrapupDenyFaxRateThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupDenyFaxRateThreshold)
                                 result.ThresholdType = ThresholdType.FAXRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > currentAcd.Constraint.WrapupDenyAVGFaxWaitTimeThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = currentAcd.Constraint.WrapupDenyAVGFaxWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGFAXWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageFaxWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                         End If
                         ' Reached only when no deny matched for this queue. A warning match does
@@ -175,8 +175,8 @@ Partial Public Class Agent
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupWarningThreshold)
-                                result.ThresholdType = ThresholdType.AGENTS
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AvailableAgents
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > currentAcd.Constraint.WrapupWarningCallRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
@@ -184,15 +184,15 @@ Partial Public Class Agent
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupWarningCallRateThreshold)
                                 result.ThresholdType = ThresholdType.CALLRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > currentAcd.Constraint.WrapupWarningAVGCallWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = currentAcd.Constraint.WrapupWarningAVGCallWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGCALLWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageCallWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupWarningWebChatRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.WEBCHAT) > currentAcd.Constraint.WrapupWarningWebChatRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
@@ -200,15 +200,15 @@ Partial Public Class Agent
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupWarningWebChatRateThreshold)
                                 result.ThresholdType = ThresholdType.WEBCHATRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.WEBCHAT) > currentAcd.Constraint.WrapupWarningAVGWebChatWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = currentAcd.Constraint.WrapupWarningAVGWebChatWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGWEBCHATWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             ' In this block fax is checked before e-mail, the reverse of the deny
                             ' block. When both match, the e-mail limit is the one reported.
@@ -218,15 +218,15 @@ Partial Public Class Agent
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupWarningFaxRateThreshold)
                                 result.ThresholdType = ThresholdType.FAXRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > currentAcd.Constraint.WrapupWarningAVGFaxWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = currentAcd.Constraint.WrapupWarningAVGFaxWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGFAXWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageFaxWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > currentAcd.Constraint.WrapupWarningEMailRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
@@ -234,15 +234,15 @@ Partial Public Class Agent
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = CStr(currentAcd.Constraint.WrapupWarningEMailRateThreshold)
                                 result.ThresholdType = ThresholdType.EMAILRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If currentAcd.Constraint.WrapupWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > currentAcd.Constraint.WrapupWarningAVGEMailWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = True
                                 result.Skill = currentAcd.Skill
                                 result.Threshold = currentAcd.Constraint.WrapupWarningAVGEMailWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGEMAILWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageEMailWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                         End If
                     End If
@@ -261,78 +261,78 @@ Partial Public Class Agent
                             ' rules apply as for queues: 0 disables the check, and it triggers at
                             ' or below the limit.
                             If ccampaign.Constraint.WrapupDenyThreshold > 0 AndAlso GetCampaignAvailableAgents(ccampaign) <= ccampaign.Constraint.WrapupDenyThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 ' ForACD False marks the reason as coming from a campaign, and
                                 ' Skill then holds the campaign's skill.
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupDenyThreshold)
-                                result.ThresholdType = ThresholdType.AGENTS
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AvailableAgents
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupDenyCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > ccampaign.Constraint.WrapupDenyCallRateThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupDenyCallRateThreshold)
                                 result.ThresholdType = ThresholdType.CALLRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupDenyAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > ccampaign.Constraint.WrapupDenyAVGCallWaitTimeThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = ccampaign.Constraint.WrapupDenyAVGCallWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGCALLWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageCallWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupDenyWebChatRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.WEBCHAT) > ccampaign.Constraint.WrapupDenyWebChatRateThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupDenyWebChatRateThreshold)
                                 result.ThresholdType = ThresholdType.WEBCHATRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.WEBCHAT) > ccampaign.Constraint.WrapupDenyAVGWebChatWaitTimeThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = ccampaign.Constraint.WrapupDenyAVGWebChatWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGWEBCHATWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupDenyEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > ccampaign.Constraint.WrapupDenyEMailRateThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupDenyEMailRateThreshold)
                                 result.ThresholdType = ThresholdType.EMAILRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > ccampaign.Constraint.WrapupDenyAVGEMailWaitTimeThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = ccampaign.Constraint.WrapupDenyAVGEMailWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGEMAILWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageEMailWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupDenyFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > ccampaign.Constraint.WrapupDenyFaxRateThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupDenyFaxRateThreshold)
                                 result.ThresholdType = ThresholdType.FAXRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > ccampaign.Constraint.WrapupDenyAVGFaxWaitTimeThreshold Then
-                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.DisAllow)
+                                result.Permission = HarderLimit(result.Permission, ConstraintPermission.Deny)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = ccampaign.Constraint.WrapupDenyAVGFaxWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGFAXWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageFaxWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                         End If
                         ' Campaign warnings keep the same order as queue warnings, fax before
@@ -343,8 +343,8 @@ Partial Public Class Agent
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupWarningThreshold)
-                                result.ThresholdType = ThresholdType.AGENTS
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AvailableAgents
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupWarningCallRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > ccampaign.Constraint.WrapupWarningCallRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
@@ -352,15 +352,15 @@ Partial Public Class Agent
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupWarningCallRateThreshold)
                                 result.ThresholdType = ThresholdType.CALLRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupWarningAVGCallWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > ccampaign.Constraint.WrapupWarningAVGCallWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = ccampaign.Constraint.WrapupWarningAVGCallWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGCALLWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageCallWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupWarningWebChatRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.WEBCHAT) > ccampaign.Constraint.WrapupWarningWebChatRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
@@ -368,15 +368,15 @@ Partial Public Class Agent
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupWarningWebChatRateThreshold)
                                 result.ThresholdType = ThresholdType.WEBCHATRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.WEBCHAT) > ccampaign.Constraint.WrapupWarningAVGWebChatWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = ccampaign.Constraint.WrapupWarningAVGWebChatWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGWEBCHATWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupWarningFaxRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > ccampaign.Constraint.WrapupWarningFaxRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
@@ -384,15 +384,15 @@ Partial Public Class Agent
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupWarningFaxRateThreshold)
                                 result.ThresholdType = ThresholdType.FAXRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > ccampaign.Constraint.WrapupWarningAVGFaxWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = ccampaign.Constraint.WrapupWarningAVGFaxWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGFAXWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageFaxWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupWarningEMailRateThreshold > 0 AndAlso RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > ccampaign.Constraint.WrapupWarningEMailRateThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
@@ -400,15 +400,15 @@ Partial Public Class Agent
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = CStr(ccampaign.Constraint.WrapupWarningEMailRateThreshold)
                                 result.ThresholdType = ThresholdType.EMAILRATE
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                             If ccampaign.Constraint.WrapupWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero AndAlso RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > ccampaign.Constraint.WrapupWarningAVGEMailWaitTimeThreshold Then
                                 result.Permission = HarderLimit(result.Permission, ConstraintPermission.Warning)
                                 result.ForACD = False
                                 result.Skill = ccampaign.Skill
                                 result.Threshold = ccampaign.Constraint.WrapupWarningAVGEMailWaitTimeThreshold.ToString
-                                result.ThresholdType = ThresholdType.AVGEMAILWAITTIME
-                                If result.Permission = ConstraintPermission.DisAllow Then Return result
+                                result.ThresholdType = ThresholdType.AverageEMailWaitTime
+                                If result.Permission = ConstraintPermission.Deny Then Return result
                             End If
                         End If
                     End If

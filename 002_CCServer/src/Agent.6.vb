@@ -50,7 +50,7 @@ Partial Public Class Agent
               ' agents are at or below the threshold. With a threshold of 3, 3 available agents
               ' deny and 4 do not.
               If GetAcdAvailableAgents(mACD) > mACD.Constraint.SkillChangeDenyThreshold = False Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyThreshold
@@ -58,7 +58,7 @@ Partial Public Class Agent
                 ' A Restricted result ends the whole method here. The remaining checks, ACDs and
                 ' campaigns are not evaluated, so the returned Skill and Threshold always belong
                 ' to the check that denied.
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -70,12 +70,12 @@ Partial Public Class Agent
               ' The comparison is strictly greater than, so a rate equal to the threshold does not
               ' deny. The same holds for every rate and average-wait check that follows.
               If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > mACD.Constraint.SkillChangeDenyCallRateThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyCallRateThreshold
                 Reason.ThresholdType = ThresholdType.CallRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -84,12 +84,12 @@ Partial Public Class Agent
             ' below only turns them into the text stored in Threshold.
             If mACD.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold > TimeSpan.Zero Then
               If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundCall) > mACD.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGCallWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageCallWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -98,72 +98,72 @@ Partial Public Class Agent
             ' ConversationType.WebchatFirstResponseTime.
             If mACD.Constraint.SkillChangeDenyWebChatRateThreshold > 0 Then
               If RealtimeConversationStatistics.Rate(ConversationType.WebChat) > mACD.Constraint.SkillChangeDenyWebChatRateThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyWebChatRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.WebChatRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If mACD.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
               If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebChat) > mACD.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGWebChatWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If mACD.Constraint.SkillChangeDenyFaxRateThreshold > 0 Then
               If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > mACD.Constraint.SkillChangeDenyFaxRateThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyFaxRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.FaxRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If mACD.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
               If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundFax) > mACD.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGFaxWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageFaxWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If mACD.Constraint.SkillChangeDenyEMailRateThreshold > 0 Then
               If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > mACD.Constraint.SkillChangeDenyEMailRateThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyEMailRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.EMailRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If mACD.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
               If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundEMail) > mACD.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGEMailWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageEMailWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -187,7 +187,7 @@ Partial Public Class Agent
                 Reason.ThresholdType = ThresholdType.AvailableAgents
                 ' A warning on its own goes on to the next check, so later checks on this queue,
                 ' later queues and all campaigns can still turn the result into a deny.
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -199,7 +199,7 @@ Partial Public Class Agent
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeWarningCallRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.CallRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -210,8 +210,8 @@ Partial Public Class Agent
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeWarningAVGCallWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGCallWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageCallWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -223,7 +223,7 @@ Partial Public Class Agent
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeWarningWebChatRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.WebChatRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -234,8 +234,8 @@ Partial Public Class Agent
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillCHangeWarningAVGWebChatWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGWebChatWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -247,7 +247,7 @@ Partial Public Class Agent
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeWarningFaxRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.FaxRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -258,8 +258,8 @@ Partial Public Class Agent
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeWarningAVGFaxWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGFaxWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageFaxWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -271,7 +271,7 @@ Partial Public Class Agent
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeWarningEMailRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.EMailRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -282,8 +282,8 @@ Partial Public Class Agent
                 Reason.ForACD = True
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillCHangeWarningAVGEMailWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGEMailWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageEMailWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -309,110 +309,110 @@ Partial Public Class Agent
               ' This uses the same at-or-below rule as for ACDs, but the count comes from
               ' GetCampaignAvailableAgents.
               If GetCampaignAvailableAgents(Campaign) > Campaign.Constraint.SkillChangeDenyThreshold = False Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 ' ForACD set to False tells the consumer that Skill is a campaign skill, not a
                 ' queue skill.
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeDenyThreshold
                 Reason.ThresholdType = ThresholdType.AvailableAgents
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyCallRateThreshold > 0 Then
               If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Campaign.Constraint.SkillChangeDenyCallRateThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeDenyCallRateThreshold
                 Reason.ThresholdType = ThresholdType.CallRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold > TimeSpan.Zero Then
               If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundCall) > Campaign.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeDenyAVGCallWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGCallWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageCallWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyWebChatRateThreshold > 0 Then
               If RealtimeConversationStatistics.Rate(ConversationType.WebChat) > Campaign.Constraint.SkillChangeDenyWebChatRateThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeDenyWebChatRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.WebChatRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
               If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.WebChat) > Campaign.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeDenyAVGWebChatWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGWebChatWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyFaxRateThreshold > 0 Then
               If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Campaign.Constraint.SkillChangeDenyFaxRateThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeDenyFaxRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.FaxRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
               If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundFax) > Campaign.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeDenyAVGFaxWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGFaxWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageFaxWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyEMailRateThreshold > 0 Then
               If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Campaign.Constraint.SkillChangeDenyEMailRateThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeDenyEMailRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.EMailRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
             End If
             If Campaign.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
               If RealtimeConversationStatistics.AverageDuration(GeneralEnums.ConversationState.Waiting, ConversationType.InboundEMail) > Campaign.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold Then
-                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Restricted)
+                Reason.Permission = HarderLimit(Reason.Permission, ConstraintPermission.Deny)
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeDenyAVGEMailWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGEMailWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageEMailWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -430,7 +430,7 @@ Partial Public Class Agent
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeWarningThreshold.ToString
                 Reason.ThresholdType = ThresholdType.AvailableAgents
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -442,7 +442,7 @@ Partial Public Class Agent
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeWarningCallRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.CallRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -453,8 +453,8 @@ Partial Public Class Agent
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeWarningAVGCallWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGCallWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageCallWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -466,7 +466,7 @@ Partial Public Class Agent
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeWarningWebChatRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.WebChatRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -477,8 +477,8 @@ Partial Public Class Agent
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillCHangeWarningAVGWebChatWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGWebChatWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -490,7 +490,7 @@ Partial Public Class Agent
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeWarningFaxRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.FaxRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -501,8 +501,8 @@ Partial Public Class Agent
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeWarningAVGFaxWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGFaxWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageFaxWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -514,7 +514,7 @@ Partial Public Class Agent
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillChangeWarningEMailRateThreshold.ToString
                 Reason.ThresholdType = ThresholdType.EMailRate
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If
@@ -525,8 +525,8 @@ Partial Public Class Agent
                 Reason.ForACD = False
                 Reason.Skill = Campaign.Skill
                 Reason.Threshold = Campaign.Constraint.SkillCHangeWarningAVGEMailWaitTimeThreshold.ToString
-                Reason.ThresholdType = ThresholdType.AVGEMailWaitTime
-                If Reason.Permission = ConstraintPermission.Restricted Then
+                Reason.ThresholdType = ThresholdType.AverageEMailWaitTime
+                If Reason.Permission = ConstraintPermission.Deny Then
                   Return Reason
                 End If
               End If

@@ -59,21 +59,21 @@ Partial Public Class Agent
                                         ' usable threshold, 1, fires when one agent or none is
                                         ' available.
                                         If GetAcdAvailableAgents(Queue) <= Queue.Constraint.LanguageChangeDenyThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ' ForACD True marks the source as a queue. Skill and
                                             ' Threshold tell the caller which queue and which
                                             ' limit fired.
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeDenyThreshold
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableAgent
+                                            ReturnValue.ThresholdType = ThresholdType.AvailableAgents
                                             ' Every deny hit returns at once, so the first denial
                                             ' found keeps its details and nothing after it is
                                             ' checked. The order is: deny checks before warning
                                             ' checks within each queue, and all queues before any
                                             ' campaign. Moving blocks around changes which limit
                                             ' is reported.
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeDenyCallRateThreshold > 0 Then
@@ -83,12 +83,12 @@ Partial Public Class Agent
                                         ' strict: with a threshold of 10 and a rate of exactly 10,
                                         ' nothing fires.
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Queue.Constraint.LanguageChangeDenyCallRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeDenyCallRateThreshold
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableCallRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.CallRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     ' A zero or negative span disables this limit. The waiting
@@ -96,14 +96,14 @@ Partial Public Class Agent
                                     ' the limit lets the change through.
                                     If Queue.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > Queue.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ' Time thresholds are reported as TimeSpan.ToString
                                             ' text, so a 90-second limit arrives as "00:01:30".
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.QueueTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageCallWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     ' Web chat, fax and email follow the call pattern. A positive
@@ -111,12 +111,12 @@ Partial Public Class Agent
                                     ' current rate is strictly above it.
                                     If Queue.Constraint.LanguageChangeDenyWebChatRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.webchat) > Queue.Constraint.LanguageChangeDenyWebChatRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeDenyWebChatRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableChatRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.WebChatRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     ' The waiting averages per conversation type are read
@@ -124,52 +124,52 @@ Partial Public Class Agent
                                     ' chat check.
                                     If Queue.Constraint.LanguageChangeDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.webchat) > Queue.Constraint.LanguageChangeDenyAVGWebChatWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeDenyAVGWebChatWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.ChatTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeDenyFaxRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Queue.Constraint.LanguageChangeDenyFaxRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeDenyFaxRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableFaxRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.FaxRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > Queue.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.FaxTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageFaxWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeDenyEMailRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Queue.Constraint.LanguageChangeDenyEMailRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeDenyEMailRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableEMailRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.EMailRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > Queue.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.EMailTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageEMailWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                 End If
@@ -190,96 +190,96 @@ Partial Public Class Agent
                                             ' across queues and campaigns, the returned details
                                             ' describe the last limit that matched, not
                                             ' necessarily the first.
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeWarningThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableAgent
+                                            ReturnValue.ThresholdType = ThresholdType.AvailableAgents
                                             ' The same test as in the deny block. It returns only
-                                            ' if the merged permission has become DenyAll;
+                                            ' if the merged permission has become Deny;
                                             ' otherwise scanning continues, so a later entry can
                                             ' still turn the warning into a denial.
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningCallRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Queue.Constraint.LanguageChangeWarningCallRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeWarningCallRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableCallRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.CallRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > Queue.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.QueueTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageCallWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningWebChatRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.webchat) > Queue.Constraint.LanguageChangeWarningWebChatRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeWarningWebChatRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableChatRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.WebChatRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.webchat) > Queue.Constraint.LanguageChangeWarningAVGWebChatWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeWarningAVGWebChatWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.ChatTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningFaxRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Queue.Constraint.LanguageChangeWarningFaxRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeWarningFaxRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableFaxRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.FaxRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > Queue.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.FaxTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageFaxWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningEMailRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Queue.Constraint.LanguageChangeWarningEMailRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeWarningEMailRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableEMailRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.EMailRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Queue.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > Queue.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = True
                                             ReturnValue.Skill = Queue.Skill
                                             ReturnValue.Threshold = Queue.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.EMailTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageEMailWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                 End If
@@ -304,24 +304,24 @@ Partial Public Class Agent
                                         ' checks below read the same statistics as the queue
                                         ' checks, not figures tied to this campaign.
                                         If GetCampaignAvailableAgents(Campaign) <= Campaign.Constraint.LanguageChangeDenyThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ' ForACD False marks the reason as coming from a
                                             ' campaign; Skill then holds the campaign's skill.
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeDenyThreshold
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableAgent
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AvailableAgents
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyCallRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Campaign.Constraint.LanguageChangeDenyCallRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeDenyCallRateThreshold
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableCallRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.CallRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     ' A zero or negative span disables this limit. As in the queue
@@ -329,72 +329,72 @@ Partial Public Class Agent
                                     ' reach it.
                                     If Campaign.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > Campaign.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeDenyAVGCallWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.QueueTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageCallWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyWebChatRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.webchat) > Campaign.Constraint.LanguageChangeDenyWebChatRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeDenyWebChatRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableChatRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.WebChatRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.webchat) > Campaign.Constraint.LanguageChangeDenyAVGWebChatWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeDenyAVGWebChatWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.ChatTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyFaxRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Campaign.Constraint.LanguageChangeDenyFaxRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeDenyFaxRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableFaxRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.FaxRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > Campaign.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeDenyAVGFaxWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.FaxTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageFaxWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyEMailRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Campaign.Constraint.LanguageChangeDenyEMailRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeDenyEMailRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableEMailRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.EMailRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > Campaign.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.DenyAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Deny)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeDenyAVGEMailWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.EMailTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageEMailWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                 End If
@@ -405,92 +405,92 @@ Partial Public Class Agent
                                 If Campaign.Constraint.UseLanguageChangeWarning = True Then
                                     If Campaign.Constraint.LanguageChangeWarningThreshold > 0 Then
                                         If GetCampaignAvailableAgents(Campaign) <= Campaign.Constraint.LanguageChangeWarningThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeWarningThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableAgent
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AvailableAgents
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningCallRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundCall) > Campaign.Constraint.LanguageChangeWarningCallRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeWarningCallRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableCallRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.CallRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundCall) > Campaign.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeWarningAVGCallWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.QueueTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageCallWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningWebChatRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.webchat) > Campaign.Constraint.LanguageChangeWarningWebChatRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeWarningWebChatRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableChatRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.WebChatRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningAVGWebChatWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.webchat) > Campaign.Constraint.LanguageChangeWarningAVGWebChatWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeWarningAVGWebChatWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.ChatTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageWebChatWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningFaxRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundFax) > Campaign.Constraint.LanguageChangeWarningFaxRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeWarningFaxRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableFaxRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.FaxRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundFax) > Campaign.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeWarningAVGFaxWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.FaxTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageFaxWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningEMailRateThreshold > 0 Then
                                         If RealtimeConversationStatistics.Rate(ConversationType.InboundEMail) > Campaign.Constraint.LanguageChangeWarningEMailRateThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeWarningEMailRateThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.AvailableEMailRate
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.EMailRate
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                     If Campaign.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold > TimeSpan.Zero Then
                                         If RealtimeConversationStatistics.AverageDuration(ConversationState.waiting, ConversationType.InboundEMail) > Campaign.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold Then
-                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.WarningAll)
+                                            ReturnValue.Permission = HarderLimit(ReturnValue.Permission, ConstraintPermission.Warning)
                                             ReturnValue.ForACD = False
                                             ReturnValue.Skill = Campaign.Skill
                                             ReturnValue.Threshold = Campaign.Constraint.LanguageChangeWarningAVGEMailWaitTimeThreshold.ToString
-                                            ReturnValue.ThresholdType = ThresholdType.EMailTime
-                                            If ReturnValue.Permission = ConstraintPermission.DenyAll Then Return ReturnValue
+                                            ReturnValue.ThresholdType = ThresholdType.AverageEMailWaitTime
+                                            If ReturnValue.Permission = ConstraintPermission.Deny Then Return ReturnValue
                                         End If
                                     End If
                                 End If

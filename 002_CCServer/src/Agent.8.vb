@@ -56,7 +56,7 @@ Partial Public Class Agent
          ' wrapup never both stay set. This runs even when the start was skipped.
          If (Me.Activity) Then
             TerminateDynamicWrapup(changeTime)
-            If (Me.Wrapup(GeneralEnums.ActionActivator.OWNER)) Then
+            If (Me.Wrapup(GeneralEnums.ActionActivator.ByAgent)) Then
                SetWrapup(False, changeTime, activator, Nothing)
             End If
          End If
@@ -125,7 +125,7 @@ Partial Public Class Agent
                ' An activity not started by the owner is recorded with its original activator and
                ' linked to the last missed conversation. An owner-started activity is recorded
                ' with whoever stops it.
-               If (_activityActivator <> GeneralEnums.ActionActivator.OWNER) Then
+               If (_activityActivator <> GeneralEnums.ActionActivator.ByAgent) Then
                   ' Statistics are written before the state is cleared and read ActivityStartTime
                   ' of the activity being stopped.
                   writeActivityStatistics(_activityActivator, activityStopTime, LastMissedConversation)
@@ -191,7 +191,7 @@ Partial Public Class Agent
                End If
                ' The manual wrapup limit applies only when the owner sets wrapup. Other activators
                ' get 0. The value is in seconds, so 120 becomes 120000 ms below.
-               Dim maxManualWrapupTime = If((activator = GeneralEnums.ActionActivator.OWNER AndAlso ServerDataAdminTasks.MCCServerData.MaxManualWrapupTime > 0), ServerDataAdminTasks.MCCServerData.MaxManualWrapupTime, 0)
+               Dim maxManualWrapupTime = If((activator = GeneralEnums.ActionActivator.ByAgent AndAlso ServerDataAdminTasks.MCCServerData.MaxManualWrapupTime > 0), ServerDataAdminTasks.MCCServerData.MaxManualWrapupTime, 0)
 
                If (state) Then
                   ' Wrapup is entered again: the running manual record is closed at changeTime, so
@@ -341,8 +341,8 @@ Partial Public Class Agent
 
    Private Sub SetDynamicWrapupAction(conversation As Conversation)
       Try
-         ' A dynamic wrapup is always recorded with the CUSTOMER activator.
-         DynamicWrapupAction = New AgentAction(Me, GeneralEnums.AgentActionType.WRAPUP, GeneralEnums.ActionActivator.CUSTOMER, conversation)
+         ' A dynamic wrapup is always recorded with the ByServer activator.
+         DynamicWrapupAction = New AgentAction(Me, GeneralEnums.AgentActionType.WRAPUP, GeneralEnums.ActionActivator.ByServer, conversation)
       Catch ex As Exception
          Trace.Error(ex)
       End Try
@@ -388,7 +388,7 @@ Partial Public Class Agent
       Try
          SyncLock writeActivityStatisticsLock
             Dim action As New AgentAction(Me,
-                                          GeneralEnums.AgentActionType.ACTIVITY,
+                                          GeneralEnums.AgentActionType.Pause,
                                           activator,
                                           Me.ActivityStartTime,
                                           activityStopTime)
@@ -405,7 +405,7 @@ Partial Public Class Agent
       Try
          SyncLock writeActivityStatisticsLock
             Dim action As New AgentAction(Me,
-                                          GeneralEnums.AgentActionType.ACTIVITY,
+                                          GeneralEnums.AgentActionType.Pause,
                                           activator,
                                           Me.ActivityStartTime,
                                           activityStopTime,

@@ -279,14 +279,14 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements IHandleMessage
             If ServerDataAdminTasks.MCCServerData.UseAgentPauseAtNoPick AndAlso MissedConversations > ServerDataAdminTasks.MCCServerData.AgentNoPickThreshold Then
                 ' ID -4 marks the special no-pick pause activity. It blocks calls and has no fixed
                 ' duration.
-                Dim Activity As New Struct_Activity With {.AllowCalls = False, .Duration = 0, .ErrorType = AgentErrorType.NonError, .IsBusyTime = False, .ID = -4}
+                Dim Activity As New Struct_Activity With {.AllowCalls = False, .Duration = 0, .ErrorType = AgentErrorType.None, .IsBusyTime = False, .ID = -4}
                 ' Needs an entry with ID -4 in SpecialActivitiesHandling; without one, the access
                 ' throws, the exception is traced below, and no pause starts.
                 Activity.SkipInEscalation = (From A In ServerDataAdminTasks.MCCServerData.SpecialActivitiesHandling.Keys
                                              Where A.ID = -4).FirstOrDefault.SkipInEscalation
-                StartActivity(Activity, ActionActivator.Automatic, wellevex.ServerTime.Now)
+                StartActivity(Activity, ActionActivator.ByServer, wellevex.ServerTime.Now)
             ElseIf ServerDataAdminTasks.MCCServerData.UseAgentLogoutAtNoPick AndAlso MissedConversations > ServerDataAdminTasks.MCCServerData.AgentNoPickThreshold Then
-                Unregister(UnregisterReason.NoCallPick, ActionActivator.Automatic)
+                Unregister(UnregisterReason.NoCallPick, ActionActivator.ByServer)
             End If
         Catch ex As Exception
             Trace.Error(ex)

@@ -74,17 +74,17 @@ Public Class AgentAction
         ' The activator is stored as Unknown for a System login without an activity, but the
         ' Reason below still switches on the argument, so that case gets Unknown with
         ' "MANAGEMENT".
-        Me.Activator = If(Me.Action = GeneralEnums.AgentActionType.Login AndAlso Me.Agent.ActivityType Is Nothing AndAlso activator = GeneralEnums.ActionActivator.System, GeneralEnums.ActionActivator.Unknown, activator)
+        Me.Activator = If(Me.Action = GeneralEnums.AgentActionType.Logon AndAlso Me.Agent.ActivityType Is Nothing AndAlso activator = GeneralEnums.ActionActivator.ByServer, GeneralEnums.ActionActivator.Unknown, activator)
 
         Select Case Me.Action
-            Case GeneralEnums.AgentActionType.Login
+            Case GeneralEnums.AgentActionType.Logon
                 If Me.Agent.ActivityType Is Nothing Then
                     Select Case activator
-                        Case GeneralEnums.ActionActivator.System
+                        Case GeneralEnums.ActionActivator.ByServer
                             Me.Reason = "MANAGEMENT"
                         Case GeneralEnums.ActionActivator.Unknown
                             Me.Reason = "FAILED"
-                        Case GeneralEnums.ActionActivator.User
+                        Case GeneralEnums.ActionActivator.ByAgent
                             ' Any other activator leaves Reason as Nothing.
                             Me.Reason = "NOREASON"
                     End Select
@@ -93,9 +93,9 @@ Public Class AgentAction
                     Me.RequestedDuration = Me.Agent.ActivityType.Duration
                     Me.PauseIsBusyTime = Me.Agent.ActivityType.IsBusyTime
                 End If
-            Case GeneralEnums.AgentActionType.Break
-            Case GeneralEnums.AgentActionType.Logout
-            Case GeneralEnums.AgentActionType.BusyCall
+            Case GeneralEnums.AgentActionType.Pause
+            Case GeneralEnums.AgentActionType.Idle
+            Case GeneralEnums.AgentActionType.Wrapup
             ' Any action type other than these four makes every constructor throw.
             Case Else
                 Throw New NotImplementedException

@@ -57,7 +57,7 @@ Public Module AgentAdminTasks
             ' with.
             For Each loggedInAgent In GetLoggedInAgents()
                 Try
-                    loggedInAgent.Unregister(Reason, ActionActivator.Server)
+                    loggedInAgent.Unregister(Reason, ActionActivator.ByServer)
                     If loggedInAgent.TCPConnection IsNot Nothing Then loggedInAgent.TCPConnection.Close(_Closed.OK)
                 Catch ex As Exception
                     GlobalElements.AgentTrace.[Error](ex)

@@ -89,14 +89,14 @@ Partial Class Agent
                 If Activity Then
                     StopActivity(activator, timeOfLogoff)
                 End If
-                If Me(ActionActivator.Agent, Nothing) Then
+                If Me(ActionActivator.ByAgent, Nothing) Then
                     Me(activator, Nothing) = False
                 End If
                 ' Only a system logoff records the last missed conversation with the action.
-                If activator = ActionActivator.System Then
-                    GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.Logoff, activator, Me.LoginTime, timeOfLogoff, LastMissedConversation))
+                If activator = ActionActivator.ByServer Then
+                    GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.Logon, activator, Me.LoginTime, timeOfLogoff, LastMissedConversation))
                 Else
-                    GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.Logoff, activator, Me.LoginTime, timeOfLogoff))
+                    GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.Logon, activator, Me.LoginTime, timeOfLogoff))
                 End If
 
                 RemoveMeAsResponsibleAgentFromInboundConversations()

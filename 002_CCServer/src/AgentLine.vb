@@ -317,7 +317,7 @@ Public Class AgentLine
       ' True when PastChannelStates holds at most one entry for this state.
       CA.IsFirstOccurrance = PastChannelStates.Where(Function(CS) CS.State = Linestate).Count <= 1
       CA.Agent = Agent
-      CA.Activator = ActionActivator.Swyxware
+      CA.Activator = ActionActivator.ByServer
       CA.StartTime = Me.LineStateChangeTime
       CA.StopTime = newLineData.LineStateChangeTime
       CA.DisconnectByCaller = CallerDisconnected
@@ -974,7 +974,7 @@ Public Class AgentLine
           activity.ID = -2
           ' SkipInEscalation is copied from the SpecialActivitiesHandling key with the same ID.
           activity.SkipInEscalation = ServerDataAdminTasks.MCCServerData.SpecialActivitiesHandling.Keys.Where(Function(A) A.ID = activity.ID).FirstOrDefault.SkipInEscalation
-          Agent.StartActivity(activity, ActionActivator.Swyxware, wellevex.ServerTime.Now)
+          Agent.StartActivity(activity, ActionActivator.ByServer, wellevex.ServerTime.Now)
 
         Case DisconnectReason.CallerCancel
           Dim activity As New GeneralDefinitions.Struct_Activity() With {.ErrorType = GeneralEnums.AgentErrorType.CallerCanceled}
@@ -982,7 +982,7 @@ Public Class AgentLine
           activity.ID = -2
           activity.SkipInEscalation = ServerDataAdminTasks.MCCServerData.SpecialActivitiesHandling.Keys.Where(Function(A) A.ID = activity.ID).FirstOrDefault.SkipInEscalation
 
-          Agent.StartActivity(activity, ActionActivator.Swyxware, wellevex.ServerTime.Now)
+          Agent.StartActivity(activity, ActionActivator.ByServer, wellevex.ServerTime.Now)
 
         Case DisconnectReason.SeizeQueueExpired
           If previewCall IsNot Nothing Then

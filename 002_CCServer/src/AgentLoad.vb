@@ -96,27 +96,27 @@ Public Class AgentLoad
            Dim foundStrategy As Boolean = False
            For Each acd In acds
                If acd.StrategyComposition.ContainsKey(conversationType) Then
-                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.InboundCallStrategy) = VellaTo.GeneralEnums.StrategyTypeF.InboundCallStrategy Then
+                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.Inbound) = VellaTo.GeneralEnums.StrategyType.Inbound Then
                        foundStrategy = True
                        CalculateLoad(acd.Skill, acd.InboundCallStrategy, conversationType)
                    End If
 
-                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.OutboundCallStrategy) = VellaTo.GeneralEnums.StrategyTypeF.OutboundCallStrategy Then
+                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.Outbound) = VellaTo.GeneralEnums.StrategyType.Outbound Then
                        foundStrategy = True
                        CalculateLoad(acd.Skill, acd.OutboundCallStrategy, conversationType)
                    End If
 
-                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.FaxStrategy) = VellaTo.GeneralEnums.StrategyTypeF.FaxStrategy Then
+                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.Fax) = VellaTo.GeneralEnums.StrategyType.Fax Then
                        foundStrategy = True
                        CalculateLoad(acd.Skill, acd.Fax_Strategy, conversationType)
                    End If
 
-                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.EmailStrategy) = VellaTo.GeneralEnums.StrategyTypeF.EmailStrategy Then
+                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.EMail) = VellaTo.GeneralEnums.StrategyType.EMail Then
                        foundStrategy = True
                        CalculateLoad(acd.Skill, acd.EMail_Strategy, conversationType)
                    End If
 
-                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.WebChatStrategy) = VellaTo.GeneralEnums.StrategyTypeF.WebChatStrategy Then
+                   If (acd.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.WebChat) = VellaTo.GeneralEnums.StrategyType.WebChat Then
                        foundStrategy = True
                        CalculateLoad(acd.Skill, acd.WebChat_Strategy, conversationType)
                    End If
@@ -124,20 +124,20 @@ Public Class AgentLoad
                    If Not _loadValues.ContainsKey(conversationType) Then _loadValues.Add(conversationType, 0)
                End If
 
-               If acd.AgentActivityStrategyComposition <> VellaTo.GeneralEnums.StrategyTypeF.None Then
-                   If (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.InboundCallStrategy) = VellaTo.GeneralEnums.StrategyTypeF.InboundCallStrategy Then
+               If acd.AgentActivityStrategyComposition <> VellaTo.GeneralEnums.StrategyType.NotUsed Then
+                   If (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.Inbound) = VellaTo.GeneralEnums.StrategyType.Inbound Then
                        foundStrategy = True
                        CalculateActivityLoad(acd)
-                   ElseIf (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.OutboundCallStrategy) = VellaTo.GeneralEnums.StrategyTypeF.OutboundCallStrategy Then
+                   ElseIf (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.Outbound) = VellaTo.GeneralEnums.StrategyType.Outbound Then
                        foundStrategy = True
                        CalculateActivityLoad(acd)
-                   ElseIf (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.FaxStrategy) = VellaTo.GeneralEnums.StrategyTypeF.FaxStrategy Then
+                   ElseIf (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.Fax) = VellaTo.GeneralEnums.StrategyType.Fax Then
                        foundStrategy = True
                        CalculateActivityLoad(acd)
-                   ElseIf (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.EmailStrategy) = VellaTo.GeneralEnums.StrategyTypeF.EmailStrategy Then
+                   ElseIf (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.EMail) = VellaTo.GeneralEnums.StrategyType.EMail Then
                        foundStrategy = True
                        CalculateActivityLoad(acd)
-                   ElseIf (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.WebChatStrategy) = VellaTo.GeneralEnums.StrategyTypeF.WebChatStrategy Then
+                   ElseIf (acd.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.WebChat) = VellaTo.GeneralEnums.StrategyType.WebChat Then
                        foundStrategy = True
                        CalculateActivityLoad(acd)
                    End If
@@ -157,43 +157,43 @@ Public Class AgentLoad
            Dim foundStrategy As Boolean = False
            For Each campaign In campaigns
                If campaign.StrategyComposition.ContainsKey(conversationType) Then
-                   If campaign.StrategyComposition(conversationType) <> VellaTo.GeneralEnums.StrategyTypeF.None Then
-                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.InboundCallStrategy) = VellaTo.GeneralEnums.StrategyTypeF.InboundCallStrategy Then
+                   If campaign.StrategyComposition(conversationType) <> VellaTo.GeneralEnums.StrategyType.NotUsed Then
+                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.Inbound) = VellaTo.GeneralEnums.StrategyType.Inbound Then
                            foundStrategy = True
                            CalculateLoad(campaign.Skill, campaign.InboundCallStrategy, conversationType)
                        End If
-                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.OutboundCallStrategy) = VellaTo.GeneralEnums.StrategyTypeF.OutboundCallStrategy Then
+                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.Outbound) = VellaTo.GeneralEnums.StrategyType.Outbound Then
                            foundStrategy = True
                            CalculateLoad(campaign.Skill, campaign.OutboundCallStrategy, conversationType)
                        End If
-                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.FaxStrategy) = VellaTo.GeneralEnums.StrategyTypeF.FaxStrategy Then
+                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.Fax) = VellaTo.GeneralEnums.StrategyType.Fax Then
                            foundStrategy = True
                            CalculateLoad(campaign.Skill, campaign.FaxStrategy, conversationType)
                        End If
-                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.EmailStrategy) = VellaTo.GeneralEnums.StrategyTypeF.EmailStrategy Then
+                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.EMail) = VellaTo.GeneralEnums.StrategyType.EMail Then
                            foundStrategy = True
                            CalculateLoad(campaign.Skill, campaign.EMailStrategy, conversationType)
                        End If
-                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyTypeF.WebChatStrategy) = VellaTo.GeneralEnums.StrategyTypeF.WebChatStrategy Then
+                       If (campaign.StrategyComposition(conversationType) And VellaTo.GeneralEnums.StrategyType.WebChat) = VellaTo.GeneralEnums.StrategyType.WebChat Then
                            foundStrategy = True
                            CalculateLoad(campaign.Skill, campaign.WebChatStrategy, conversationType)
                        End If
                    End If
                End If
-               If campaign.AgentActivityStrategyComposition <> VellaTo.GeneralEnums.StrategyTypeF.None Then
-                   If (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.InboundCallStrategy) = VellaTo.GeneralEnums.StrategyTypeF.InboundCallStrategy Then
+               If campaign.AgentActivityStrategyComposition <> VellaTo.GeneralEnums.StrategyType.NotUsed Then
+                   If (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.Inbound) = VellaTo.GeneralEnums.StrategyType.Inbound Then
                        foundStrategy = True
                        CalculateActivityLoad(campaign)
-                   ElseIf (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.OutboundCallStrategy) = VellaTo.GeneralEnums.StrategyTypeF.OutboundCallStrategy Then
+                   ElseIf (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.Outbound) = VellaTo.GeneralEnums.StrategyType.Outbound Then
                        foundStrategy = True
                        CalculateActivityLoad(campaign)
-                   ElseIf (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.FaxStrategy) = VellaTo.GeneralEnums.StrategyTypeF.FaxStrategy Then
+                   ElseIf (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.Fax) = VellaTo.GeneralEnums.StrategyType.Fax Then
                        foundStrategy = True
                        CalculateActivityLoad(campaign)
-                   ElseIf (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.EmailStrategy) = VellaTo.GeneralEnums.StrategyTypeF.EmailStrategy Then
+                   ElseIf (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.EMail) = VellaTo.GeneralEnums.StrategyType.EMail Then
                        foundStrategy = True
                        CalculateActivityLoad(campaign)
-                   ElseIf (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyTypeF.WebChatStrategy) = VellaTo.GeneralEnums.StrategyTypeF.WebChatStrategy Then
+                   ElseIf (campaign.AgentActivityStrategyComposition And VellaTo.GeneralEnums.StrategyType.WebChat) = VellaTo.GeneralEnums.StrategyType.WebChat Then
                        foundStrategy = True
                        CalculateActivityLoad(campaign)
                    End If

@@ -120,7 +120,7 @@ Public Class AgentLogonHandler
             Dim logoffMessage As New MSG_Agent_Logoff With {
                     .AgentID = agentId,
                     .Reason = reason,
-                    .Activator = VellaTo.GeneralEnums.ActionActivator.Server}
+                    .Activator = VellaTo.GeneralEnums.ActionActivator.ByServer}
             Trace.Info("Send ", logoffMessage)
             _connection.SendMessage(logoffMessage)
         Catch ex As Exception

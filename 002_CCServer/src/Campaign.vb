@@ -1514,9 +1514,9 @@ Public Class Campaign
                 Try
 
                     ' Agents are skipped when missing, logged out, or busy through Activity or
-                    ' their NewJobs entry, or when they lack the campaign's skill or language
+                    ' their wrapup, or when they lack the campaign's skill or language
                     ' qualification.
-                    If a Is Nothing OrElse (a.Activity OrElse a(GeneralEnums.ActionActivator.NewJobs, Nothing)) OrElse Not a.Login Then
+                    If a Is Nothing OrElse (a.Activity OrElse a(GeneralEnums.ActionActivator.ByAgent, Nothing)) OrElse Not a.Login Then
 
                         ' skip agent
                         Continue For

@@ -1007,7 +1007,7 @@ Public Module CampaignAdminTasks
                     .CacheRefreshTimeSpan = If(IsDBNull(Campaign_Row("CacheRefreshTimeSpan")), New TimeSpan(0, 10, 0), New TimeSpan(0, 0, Campaign_Row("CacheRefreshTimeSpan")))
                     .CacheSizeIsAbsoluteValue = If(IsDBNull(Campaign_Row("CacheSizeIsAbsoluteValue")), True, CBool(Campaign_Row("CacheSizeIsAbsoluteValue")))
                     .CloseOnPBXError = If(IsDBNull(Campaign_Row("CloseOnPBXError")), True, CBool(Campaign_Row("CloseOnPBXError")))
-                    .ContactDatasourceType = If(IsDBNull(Campaign_Row("ContactDatasourceType")), ContactDatasourceType.InternalCache, CType(Campaign_Row("ContactDatasourceType"), ContactDatasourceType))
+                    .ContactDatasourceType = If(IsDBNull(Campaign_Row("ContactDatasourceType")), ContactDatasourceType.ODBC, CType(Campaign_Row("ContactDatasourceType"), ContactDatasourceType))
                     .CountryField = If(IsDBNull(Campaign_Row("CountryField")), "", Campaign_Row("CountryField"))
                     .PhoneField = If(IsDBNull(Campaign_Row("PhoneField")), "", Campaign_Row("PhoneField"))
                     .Phone2Field = If(IsDBNull(Campaign_Row("Phone2Field")), "", Campaign_Row("Phone2Field"))

@@ -258,7 +258,7 @@ Public Class Channel
         chActivity.State = channelState
         chActivity.StartTime = startTime
         chActivity.StopTime = stopTime
-        chActivity.Activator = VellaTo.GeneralEnums.ActionActivator.Server
+        chActivity.Activator = VellaTo.GeneralEnums.ActionActivator.ByServer
         chActivity.ConversationType = If(Me.Conversation IsNot Nothing, Me.Conversation.ConversationType, ConversationType.Undefined)
         chActivity.ChannelType = Me.ChannelType
         chActivity.TargetName = String.Empty

@@ -892,9 +892,9 @@ Public MustInherit Class Conversation
                 Trace.Info("Agent selection: ", "Agent: -", ", IsSelectable: false")
                 Return False
             End If
-            ' For CallExt and AssistDM in a campaign using NipoWithFile, the agent must be marked
+            ' For CallExt and AssistDM in a Nipo campaign, the agent must be marked
             ' available for exactly this campaign.
-            If (ConversationType = VellaTo.ConversationType.PredictiveDialer OrElse ConversationType = VellaTo.ConversationType.PreviewDialer) AndAlso Campaign IsNot Nothing AndAlso Campaign.ContactDatasourceType = ContactDatasourceType.NipoWithFile Then
+            If (ConversationType = VellaTo.ConversationType.PredictiveDialer OrElse ConversationType = VellaTo.ConversationType.PreviewDialer) AndAlso Campaign IsNot Nothing AndAlso Campaign.ContactDatasourceType = ContactDatasourceType.Nipo Then
                 If agent.AvailableForNipoCampaign IsNot Nothing AndAlso agent.AvailableForNipoCampaign.ID = Campaign.ID Then
                     Trace.Info("Agent selection: ", agent, ", is nipo available")
                 Else

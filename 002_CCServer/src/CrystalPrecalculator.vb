@@ -175,7 +175,7 @@ Public Class CrystalPrecalculator
                     ' For these seven statuses, skill, language and both levels are written as 0.
                     ' For all other actions, a null or zero SkillID or LanguageID falls back to
                     ' the private ID, and the levels take the minimum qualifications.
-                    If ReportData("Action") <> GeneralEnums.AgentStatus.HookOffInternal.ToString And ReportData("Action") <> GeneralEnums.AgentStatus.HookOffExternal.ToString And ReportData("Action") <> GeneralEnums.AgentStatus.Inactive.ToString And ReportData("Action") <> GeneralEnums.AgentStatus.Terminated.ToString And ReportData("Action") <> GeneralEnums.AgentStatus.Pause.ToString And ReportData("Action") <> GeneralEnums.AgentStatus.Wrapup.ToString And ReportData("Action") <> GeneralEnums.AgentStatus.Logon.ToString Then
+                    If ReportData("Action") <> SwyxWareRelated.ChannelState.HookOffInternal.ToString And ReportData("Action") <> SwyxWareRelated.ChannelState.HookOffExternal.ToString And ReportData("Action") <> SwyxWareRelated.ChannelState.Inactive.ToString And ReportData("Action") <> SwyxWareRelated.ChannelState.Terminated.ToString And ReportData("Action") <> GeneralEnums.AgentActionType.Pause.ToString And ReportData("Action") <> GeneralEnums.AgentActionType.Wrapup.ToString And ReportData("Action") <> GeneralEnums.AgentActionType.Logon.ToString Then
                         Dim TempSkillID As Integer = SkillAdminTasks.PrivateSkillID
                         If Not IsDBNull(ReportData("SkillID")) AndAlso CInt(ReportData("SkillID")) <> 0 Then TempSkillID = CInt(ReportData("SkillID"))
                         .Parameters("@SkillID").Value = TempSkillID

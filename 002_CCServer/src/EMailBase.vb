@@ -609,19 +609,19 @@ Public MustInherit Class EMailBase
     End Sub
 
     Public Function GetDefaultTemplate() As String
-        Return GeneralFunctions.GetTemplate(Me, TemplateType.DefaultTemplate)
+        Return GeneralFunctions.GetTemplate(Me, TemplateType.[Default])
     End Function
 
     Public Function GetOutOfBusinessTemplate() As String
-        Return GeneralFunctions.GetTemplate(Me, TemplateType.OutOfBusinessTemplate)
+        Return GeneralFunctions.GetTemplate(Me, TemplateType.OutOfBusiness)
     End Function
 
     Public Function GetHolidayClosedTemplate() As String
-        Return GeneralFunctions.GetTemplate(Me, TemplateType.HolidayTemplate)
+        Return GeneralFunctions.GetTemplate(Me, TemplateType.HolidayClosed)
     End Function
 
     Public Function GetManualClosedTemplate() As String
-        Return GeneralFunctions.GetTemplate(Me, TemplateType.ManualClosedTemplate)
+        Return GeneralFunctions.GetTemplate(Me, TemplateType.ManualClosed)
     End Function
 
     Public Function GetAcknowledgeTemplate() As String

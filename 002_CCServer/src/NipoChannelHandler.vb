@@ -92,7 +92,7 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
         Try
             Dim c = (From conv In ConversationAdminTasks.Conversations.Values.OfType(Of PredictiveDialerCall)()
                     Where conv.Campaign IsNot Nothing AndAlso
-                    conv.Campaign.ContactDatasourceType = ContactDatasourceType.PredictiveDialer AndAlso
+                    conv.Campaign.ContactDatasourceType = ContactDatasourceType.Nipo AndAlso
                     conv.Agent IsNot Nothing AndAlso conv.Agent.ID = agentId).FirstOrDefault()
 
             If c IsNot Nothing Then
@@ -115,7 +115,7 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
             ' match wins, and Nothing is returned when none is found.
             c = (From cc In CampaignAdminTasks.AllCampaigns.Values
                 Where cc.ExternalCampaignName IsNot Nothing AndAlso cc.ExternalCampaignName.Equals(externalName) AndAlso
-                cc.ContactDatasourceType = ContactDatasourceType.PredictiveDialer).FirstOrDefault()
+                cc.ContactDatasourceType = ContactDatasourceType.Nipo).FirstOrDefault()
 
             Trace.Info("Nipo campaign with external name ", externalName, ": ", c)
         Catch e As Exception
@@ -288,7 +288,7 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
             ' False for names not logged on through this handler.
             c = agent IsNot Nothing AndAlso (From conv In ConversationAdminTasks.Conversations.Values.OfType(Of PredictiveDialerCall)()
                                              Where conv.Campaign IsNot Nothing AndAlso
-                                             conv.Campaign.ContactDatasourceType = ContactDatasourceType.PredictiveDialer AndAlso
+                                             conv.Campaign.ContactDatasourceType = ContactDatasourceType.Nipo AndAlso
                                              conv.Agent IsNot Nothing AndAlso conv.Agent.ID = agent.ID).Any()
             Trace.Info(nipoAgentName, " (", agent, ") used in a pending predictive dialer call: ", c)
 
@@ -619,7 +619,7 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
 
             'last ops for new pre dial session, otw MCC dial works the same way here (same functions called)
             If Not agent Is Nothing Then
-                AgentHelperFunctions.SetAgentWrapup(agent.ID, False, ActionActivator.Unassigned)
+                AgentHelperFunctions.SetAgentWrapup(agent.ID, False, ActionActivator.ByServer)
                 agent.SetActivity(False, wellevex.ServerTime.Now, Nothing)
                 Dim contact = New Struct_Contact()
                 With contact

@@ -174,20 +174,20 @@ Public Class NipoContactManager
             Dim sendingBackReason As NipoSendingNumberBackReason
 
             ' Each final call state maps to the reason code reported to the master. Any unlisted
-            ' state reports OtherReason.
+            ' state reports OtherReasons.
             Select Case contact.LastState
                 Case OutboundContactState.AnsweringMaschine
-                    sendingBackReason = NipoSendingNumberBackReason.NumberSendingLimitCampaignCallsCounterReached
+                    sendingBackReason = NipoSendingNumberBackReason.AnswerDevice
                 Case OutboundContactState.AUFGELEGT__unterbrochen, OutboundContactState.UNBEKANNT_NICHT_GEHALTEN
-                    sendingBackReason = NipoSendingNumberBackReason.NumberDialed
+                    sendingBackReason = NipoSendingNumberBackReason.AbandonedCall
                 Case OutboundContactState.WrongNumber
-                    sendingBackReason = NipoSendingNumberBackReason.NumberHasNoConnection
+                    sendingBackReason = NipoSendingNumberBackReason.WrongNumber
                 Case OutboundContactState.KEIN_ANRUF_MAZ
-                    sendingBackReason = NipoSendingNumberBackReason.NumberIsOverlimt
+                    sendingBackReason = NipoSendingNumberBackReason.OtherReasons
                 Case OutboundContactState.AUSSERHALB_ZYKLUS_MAZ
-                    sendingBackReason = NipoSendingNumberBackReason.NumberIsOutsideCycle
+                    sendingBackReason = NipoSendingNumberBackReason.OtherReasons
                 Case Else
-                    sendingBackReason = NipoSendingNumberBackReason.OtherReason
+                    sendingBackReason = NipoSendingNumberBackReason.OtherReasons
             End Select
 
             ' A non-numeric ID throws here. The exception is logged and nothing is sent back.
@@ -224,7 +224,7 @@ Public Class NipoContactManager
         ' stay in the cache.
         Do While CachedContacts.TryDequeue(contact)
             Await _nipoChannelHandler.SendMessageAsync(
-                New SendBackTelephoneNumberNipoMessage(Campaign.ExternalCampaignName, Int32.Parse(contact.ID), NipoSendingNumberBackReason.ReachTheEndOfTheCampaign)
+                New SendBackTelephoneNumberNipoMessage(Campaign.ExternalCampaignName, Int32.Parse(contact.ID), NipoSendingNumberBackReason.NumberNotUsed)
             )
         Loop
 

@@ -62,7 +62,7 @@ Public Class NipoTelephoneNumberMessageHandler
                               "(", message.CampaignName, " is not existed).")
                 Return
             Else
-                If campaign.ContactDatasourceType <> GeneralEnums.ContactDatasourceType.NipoDataSource Then
+                If campaign.ContactDatasourceType <> GeneralEnums.ContactDatasourceType.Nipo Then
                     Trace.Verbose("Nipo master sent telephonenumber to campaign with non-Nipo contact data source via a Nipo message ",
                                   "(", message.CampaignName, " has non-Nipo data source).")
                     Return

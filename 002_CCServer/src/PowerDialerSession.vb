@@ -228,7 +228,7 @@ Public Class PowerDialerSession
             If Me.PhoneCall Is Nothing Then
                 Me.PhoneCall = New PredictiveDialerCall(Me.MyGUID.ToString, Me.ConversationType, Me.MyGUID, Me.Campaign, Me.Campaign.Language, ConversationState.Initialized, Me)
                 Dim NipoHandler As NipoCallStateChangedHandler
-                If (Me.Campaign.ContactDatasourceType = ContactDatasourceType.NIPO_SQL_Server) Then
+                If (Me.Campaign.ContactDatasourceType = ContactDatasourceType.Nipo) Then
                     ' ContactToDial.ID must parse as an integer for NIPO campaigns.
                     NipoHandler = New NipoCallStateChangedHandler(Me.PhoneCall, AddressOf Me.NipoChannelHandler, Integer.Parse(ContactToDial.ID))
                 End If
@@ -971,7 +971,7 @@ Public Class PowerDialerSession
                                 ' before the new state is stored.
                                 Dim SpecialActivity As New Struct_Activity() With {.ID = -2, .ErrorType = AgentErrorType.TargetLineBlocked}
                                 SpecialActivity.SkipInEscalation = (From Activity In ServerDataAdminTasks.MCCServerData.SpecialActivitiesHandling.Keys Where Activity.ID = SpecialActivity.ID).FirstOrDefault.SkipInEscalation
-                                Me.Agent.StartActivity(SpecialActivity, ActionActivator.System, wellevex.ServerTime.Now)
+                                Me.Agent.StartActivity(SpecialActivity, ActionActivator.ByServer, wellevex.ServerTime.Now)
                                 Me.Agent = Nothing
                                 Me.SelectAgent()
                             ' Any other reason, except ErrorNoConnection, counts as a rejection by

@@ -41,7 +41,7 @@ Public Class PreviewDialerSession
             If PhoneCall Is Nothing Then
                 PhoneCall = New PreviewDialerCall(MyGUID, SessionDialMode, MyGUID, campaign, campaign.Language, callerData)
 
-                If Me.Campaign.ContactDatasourceType = GeneralEnums.ContactDatasourceType.Vodafone_Nipo Then
+                If Me.Campaign.ContactDatasourceType = GeneralEnums.ContactDatasourceType.Nipo Then
                     'U007
                     Dim OneRegistrator As New NipoCallStateChangedHandler(PhoneCall, Me.Campaign.NipoChannelHandler, Integer.Parse(callerData.ID))
                 End If

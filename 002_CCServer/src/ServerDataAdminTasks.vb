@@ -1228,12 +1228,12 @@ Public Module ServerDataAdminTasks
                 Dim AgentNullSetting As New Dictionary(Of wellevex.Tracing.Agent_TraceKeys, TraceLevel)
 
                 With AgentNullSetting
-                    .Add(wellevex.Tracing.Agent_TraceKeys.Main, TraceLevel.Off)
-                    .Add(wellevex.Tracing.Agent_TraceKeys.TAPI, TraceLevel.Off)
-                    .Add(wellevex.Tracing.Agent_TraceKeys.TCP, TraceLevel.Off)
-                    .Add(wellevex.Tracing.Agent_TraceKeys.P3, TraceLevel.Off)
-                    .Add(wellevex.Tracing.Agent_TraceKeys.Messages, TraceLevel.Off)
-                    .Add(wellevex.Tracing.Agent_TraceKeys.ProtoBuf, TraceLevel.Off)
+                    .Add(wellevex.Tracing.Agent_TraceKeys.Agent, TraceLevel.Off)
+                    .Add(wellevex.Tracing.Agent_TraceKeys.Data, TraceLevel.Off)
+                    .Add(wellevex.Tracing.Agent_TraceKeys.Line, TraceLevel.Off)
+                    .Add(wellevex.Tracing.Agent_TraceKeys.Messaging, TraceLevel.Off)
+                    .Add(wellevex.Tracing.Agent_TraceKeys.Script, TraceLevel.Off)
+                    .Add(wellevex.Tracing.Agent_TraceKeys.Reporting, TraceLevel.Off)
                 End With
 
                 ' Agent

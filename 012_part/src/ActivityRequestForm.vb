@@ -56,7 +56,7 @@ Public Class ActivityRequestForm
             Dim ACR As New MSG_Agent_Request_Activity_Permission With {
                .Agent = Me.Agent,
                .Activity = Me.Activity,
-               .ConstraintReason = New ConstraintReason With {.Permission = ConstraintPermission.Permission}
+               .ConstraintReason = New ConstraintReason With {.Permission = ConstraintPermission.Permitted}
             }
             ' If sending throws, the error is only traced and Close below is skipped.
             API.SendMessage(ACR)
@@ -73,7 +73,7 @@ Public Class ActivityRequestForm
             Dim ACR As New MSG_Agent_Request_Activity_Permission With {
                 .Agent = Me.Agent,
                .Activity = Me.Activity,
-               .ConstraintReason = New ConstraintReason With {.Permission = ConstraintPermission.Request}
+               .ConstraintReason = New ConstraintReason With {.Permission = ConstraintPermission.Deny}
             }
             API.SendMessage(ACR)
 

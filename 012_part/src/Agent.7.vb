@@ -47,7 +47,7 @@ Partial Public Class Agent
           ' Only logoffs started by the agent, a supervisor or an unknown activator run
           ' StartLogoff here; any other activator only shows the reason list and does not call
           ' StartLogoff from this handler.
-          If e.Activator = ActionActivator.Agent Or e.Activator = ActionActivator.Supervisor Or e.Activator = ActionActivator.Unknown Then
+          If e.Activator = ActionActivator.ByAgent Or e.Activator = ActionActivator.BySuperVisor Or e.Activator = ActionActivator.Unknown Then
             Icons_UpdaterEvent.Set()
             StartLogoff()
           Else
@@ -424,20 +424,20 @@ Partial Public Class Agent
 #Region "AgentLogoffAllowed"
 
   Private Sub API_AgentLogoffAllowed(sender As Object, e As AgentLogoffPermissionEventArgs) Handles API.my_AgentLogoffPermissionReceived
-    ' Permitted logs off at once. ConfirmBox hands StartLogoff, wrapped in a new Thread, to the
-    ' confirmation buttons instead of calling it. WarningBox and any other result only show the
+    ' Permitted logs off at once. Warning hands StartLogoff, wrapped in a new Thread, to the
+    ' confirmation buttons instead of calling it. Deny and any other result only show the
     ' message and start no logoff.
     Select Case e.ConstraintReason.Permission
       Case ConstraintPermission.Permitted
         StartLogoff()
-      Case ConstraintPermission.ConfirmBox
+      Case ConstraintPermission.Warning
         Me.InvokeIfRequired(
           Sub()
             Dim m As New MessageBoxController(Me, e.ConstraintReason.Text, Agent.MessageBoxHeadline.ConfirmationMessage)
             m.AddHeader(e.ConstraintReason.Reason).AddConfirmationButtons(New Thread(AddressOf StartLogoff))
             m.Show()
           End Sub)
-      Case ConstraintPermission.WarningBox
+      Case ConstraintPermission.Deny
         Me.InvokeIfRequired(
           Sub()
             Dim m As New MessageBoxController(Me, e.ConstraintReason.Text, Agent.MessageBoxHeadline.WarningMessage)
@@ -499,11 +499,11 @@ Partial Public Class Agent
 
   Private Sub API_OnActivityAllowed(sender As Object, e As AgentActivityPermissionEventArgs) Handles API.my_AgentActivityPermissionReceived
     ' Same scheme as the logoff permission: Permitted requests the activity at once, and
-    ' ConfirmBox passes StartActivityChange to the confirmation buttons.
+    ' Warning passes StartActivityChange to the confirmation buttons.
     Select Case e.ConstraintReason.Permission
       Case ConstraintPermission.Permitted
         API.Request_Activity(True, e.ActivityType)
-      Case ConstraintPermission.ConfirmBox
+      Case ConstraintPermission.Warning
         Me.InvokeIfRequired(
           Sub()
             Dim m As New MessageBoxController(Me, e.ConstraintReason.Text, Agent.MessageBoxHeadline.ConfirmationMessage)
@@ -512,7 +512,7 @@ Partial Public Class Agent
 
             m.Show()
           End Sub)
-      Case ConstraintPermission.WarningBox
+      Case ConstraintPermission.Deny
         Me.InvokeIfRequired(
           Sub()
             Dim m As New MessageBoxController(Me, e.ConstraintReason.Text, Agent.MessageBoxHeadline.WarningMessage)

@@ -41,14 +41,14 @@ Partial Public Class Agent
     ''' to reflect the real language Conditions
     ''' </summary>
     Private Sub API_my_AgentLanguageChangePermissionReceived(sender As Object, e As ConstraintReason) Handles API.my_AgentLanguageChangePermissionReceived
-        ' Allowed sends the entries currently in the selector; the other cases show a notice and
+        ' Permitted sends the entries currently in the selector; the other cases show a notice and
         ' may put the selector back to API.Agent.EffectiveLanguages.
         Try
             Select Case e.Permission
-                Case ConstraintPermission.Allowed
+                Case ConstraintPermission.Permitted
                     API.ChangeLanguages(LanguageSettingsControl.GetLanguageQualificationEntries())
 
-                Case ConstraintPermission.Controllable
+                Case ConstraintPermission.Warning
                     Me.InvokeIfRequired(Sub()
                                             Using New CenterWinDialog(Me)
                                                 ' e.Reject() is an argument to OrMax, so it runs
@@ -62,9 +62,9 @@ Partial Public Class Agent
                                             End Using
                                         End Sub)
 
-                Case ConstraintPermission.Denied
+                Case ConstraintPermission.Deny
                     Me.InvokeIfRequired(Sub()
-                                            ' Unlike the Controllable case, the selector is always
+                                            ' Unlike the Warning case, the selector is always
                                             ' reset here, after the notice is shown.
                                             My.Application.Information(Me).OrMax(Function() Localize.GetSubstitution(Of String)(Forms.AgentStrings.GUI_RejectController_LanguageAssignmentsRejectedFromController),
                                                                                  Function() Localize.GetSubstitution(Of String)(Forms.AgentStrings.GUI_RejectController_LanguageAssignmentsRejectedFromControllerLong), e.Reject())
@@ -94,10 +94,10 @@ Partial Public Class Agent
         ' Same flow as the language handler, with skill entries and API.Agent.EffectiveSkills.
         Try
             Select Case e.Permission
-                Case ConstraintPermission.Allowed
+                Case ConstraintPermission.Permitted
                     API.ChangeSkills(SkillSettingsControl.GetSkillQualificationEntries())
 
-                Case ConstraintPermission.Controllable
+                Case ConstraintPermission.Warning
                     Me.InvokeIfRequired(Sub()
                                             Using New CenterWinDialog(Me)
                                                 ' e.Reject is passed as an argument, so it is
@@ -111,7 +111,7 @@ Partial Public Class Agent
                                             End Using
                                         End Sub)
 
-                Case ConstraintPermission.Denied
+                Case ConstraintPermission.Deny
                     Me.InvokeIfRequired(Sub()
                                             ' The selector is reset on every denial, whether or
                                             ' not the notice is read.
@@ -133,10 +133,10 @@ Partial Public Class Agent
     ''' </summary>
     Private Sub API_OnWrapupAllowed(sender As Object, e As AgentWrapupPermissionEventArgs) Handles API.my_AgentWrapupPermissionReceived
         Select Case e.ConstraintReason.Permission
-            Case ConstraintPermission.Allowed
+            Case ConstraintPermission.Permitted
                 API.Request_Wrapup()
 
-            Case ConstraintPermission.Controllable
+            Case ConstraintPermission.Warning
                 Me.InvokeIfRequired(Sub()
                                         Using myCCControls.CenterWin32Dialog.Show(Me)
                                             If My.Application.Question.OrMax(Function() AgentStrings.GUI_RejectController_WrapupRejected,
@@ -147,13 +147,13 @@ Partial Public Class Agent
                                         End Using
                                     End Sub)
 
-            Case ConstraintPermission.Denied
+            Case ConstraintPermission.Deny
                 Me.InvokeIfRequired(Sub()
                                         My.Application.Information.OrMax(Function() AgentStrings.GUI_RejectController_WrapupRejectedLong,
                                                                          Function() AgentStrings.GUI_RejectController_WrapupRejected)
                                     End Sub)
 
-            ' Any permission value not listed above gets the same notice as Denied.
+            ' Any permission value not listed above gets the same notice as Deny.
             Case Else
                 Me.InvokeIfRequired(Sub()
                                         My.Application.Information.OrMax(Function() AgentStrings.GUI_RejectController_WrapupRejectedLong,

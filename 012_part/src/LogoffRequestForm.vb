@@ -37,10 +37,10 @@ Public Class LogoffRequestForm
             Dim Message As New MSG_Agent_Request_Logoff_Permission With {
                 .Agent = Agent,
                 .ConstraintReason = New ConstraintReason With {
-                    .Permission = ConstraintPermission.Allow
+                    .Permission = ConstraintPermission.Permitted
                 }
             }
-            ' Yes sends Allow and No sends DontAllow; closing from the title bar sends no answer
+            ' Yes sends Permitted and No sends Deny; closing from the title bar sends no answer
             ' at all.
             API.SendMessage(Message)
             Me.Close()
@@ -54,7 +54,7 @@ Public Class LogoffRequestForm
             Dim Message As New MSG_Agent_Request_Logoff_Permission With {
                 .Agent = Agent,
                 .ConstraintReason = New ConstraintReason With {
-                    .Permission = ConstraintPermission.DontAllow
+                    .Permission = ConstraintPermission.Deny
                 }
             }
             API.SendMessage(Message)

@@ -94,12 +94,12 @@ Public Class PermissionAnswerForm
                     Me.Text = String.Format("{0} {1}", Localizer.Localize("Permission"), Localizer.Localize("Wrapup"))
             End Select
 
-            ' Only DontAllow and Ask have their own text; Allow and any other value show
+            ' Only Deny and Warning have their own text; Permitted and any other value show
             ' UnknownPermission.
             Select Case _constraintReason.Permission
-                Case ConstraintPermission.DontAllow
+                Case ConstraintPermission.Deny
                     InfoLabel.Text = Localizer.Localize("NoPermissionForAction")
-                Case ConstraintPermission.Ask
+                Case ConstraintPermission.Warning
                     InfoLabel.Text = Localizer.Localize("PermissionForActionIsAsk")
                 Case Else
                     InfoLabel.Text = Localizer.Localize("UnknownPermission")

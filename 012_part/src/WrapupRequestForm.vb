@@ -5,7 +5,7 @@ Imports wellevex.Localization
 Imports VellaTo
 
 ''' <summary>
-''' Dialog through which a supervisor answers an agent's wrap-up request: Yes sends Permit and No
+''' Dialog through which a supervisor answers an agent's wrap-up request: Yes sends Permitted and No
 ''' sends Deny, both for the agent in Agent.
 ''' </summary>
 Public Class WrapupRequestForm
@@ -35,13 +35,13 @@ Public Class WrapupRequestForm
     End Sub
 
     ''' <summary>
-    ''' BTN_OK is the AcceptButton, so Enter also sends Permit.
+    ''' BTN_OK is the AcceptButton, so Enter also sends Permitted.
     ''' </summary>
     Private Sub BTNOK_Click(sender As Object, e As EventArgs) Handles BTN_OK.Click
         Try
             Dim msg As MSG_Agent_Request_Wrapup_Permission = New MSG_Agent_Request_Wrapup_Permission With {
             .Agent = Agent,
-            .ConstraintReason = New VellaTo.ConstraintReason With {.Permission = VellaTo.ConstraintPermission.Permit}
+            .ConstraintReason = New VellaTo.ConstraintReason With {.Permission = VellaTo.ConstraintPermission.Permitted}
         }
             API.SendMessage(msg)
             Me.Close()

@@ -145,13 +145,13 @@ Public Class Permissions(Of T)
     Public Property PermissionSet As VellaTo.Permissions.PermissionSet(Of T)
         Get
             For Each myPermCont In _PermissionSet.PermissionElements
-                ' Change wins over See: a checked Change box stores Change whatever See shows.
+                ' Change wins over See: a checked Change box stores Full whatever See shows.
                 Dim ChangeControl As DevExpress.XtraEditors.CheckEdit = Me.Controls(myPermCont.ToString & "Change")
                 Dim SeeControl As DevExpress.XtraEditors.CheckEdit = Me.Controls(myPermCont.ToString & "See")
                 If ChangeControl.Checked Then
-                    _PermissionSet.Permission(myPermCont).Permission = VellaTo.Permissions.Base.Permission.Change
+                    _PermissionSet.Permission(myPermCont).Permission = VellaTo.Permissions.Base.Permission.Full
                 ElseIf SeeControl.Checked Then
-                    _PermissionSet.Permission(myPermCont).Permission = VellaTo.Permissions.Base.Permission.See
+                    _PermissionSet.Permission(myPermCont).Permission = VellaTo.Permissions.Base.Permission.Read
                 Else
                     _PermissionSet.Permission(myPermCont).Permission = VellaTo.Permissions.Base.Permission.None
                 End If
@@ -171,12 +171,12 @@ Public Class Permissions(Of T)
                 Dim ChangeControl As DevExpress.XtraEditors.CheckEdit = Me.Controls(myPermCont.ToString & "Change")
                 Dim SeeControl As DevExpress.XtraEditors.CheckEdit = Me.Controls(myPermCont.ToString & "See")
                 Select Case _PermissionSet.Permission(myPermCont).Permission
-                    Case VellaTo.Permissions.Base.Permission.Change
+                    Case VellaTo.Permissions.Base.Permission.Full
                         ' Setting Change raises SetCorrespondingSee, which checks and disables
                         ' See. Setting it to False re-enables See before See is set.
                         ChangeControl.Checked = True
                         SeeControl.Checked = True
-                    Case VellaTo.Permissions.Base.Permission.See
+                    Case VellaTo.Permissions.Base.Permission.Read
                         ChangeControl.Checked = False
                         SeeControl.Checked = True
                     Case VellaTo.Permissions.Base.Permission.None

@@ -41,7 +41,7 @@ Partial Public Class AdminAPI
                 Dim Message As New VellaTo.AgentMessaging.MSG_Agent_Logoff
                 With Message
                     .AgentID = Agent.ID
-                    .Activator = VellaTo.GeneralEnums.ActionActivator.Agent
+                    .Activator = VellaTo.GeneralEnums.ActionActivator.ByAgent
                     .Reason = UnregisterReason.Agent
                 End With
                 Me.SendMessage(Message)
@@ -49,7 +49,7 @@ Partial Public Class AdminAPI
                 Dim Message As New VellaTo.AgentMessaging.MSG_Agent_Logoff
                 With Message
                     .AgentID = Agent.ID
-                    .Activator = VellaTo.GeneralEnums.ActionActivator.Agent
+                    .Activator = VellaTo.GeneralEnums.ActionActivator.ByAgent
                     .Reason = UnregisterReason.AdminLogoff
                 End With
                 Me.SendMessage(Message)

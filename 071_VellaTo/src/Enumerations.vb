@@ -174,6 +174,11 @@ Public Enum ChannelTransferResult
     DirectTransfer
     DirectTransferFinalizer
     PrivateQueueTransfer
+    Failed
+    Successfull
+    NotCompleted
+    TransferDialing
+    IsInProgress
 End Enum
 
 Public Enum OverlayIconType
@@ -237,6 +242,15 @@ Public Enum ConversationType
     DialIn
     WebCallBack
     WebChat
+    Facebook
+    InternalSMS
+    InternalTicketComment
+    PreviewCallCallback
+    SMS
+    TWITTER
+    VoiceMail
+    WhatsApp
+    YouTubeComment
 End Enum
 
 
@@ -437,6 +451,19 @@ Public Enum ChannelState
     Transferred = 44
     Unused = 45
     Wrapup = 46
+    Accepted = 47
+    Consulting = 48
+    Invalid = 49
+    Muted = 50
+    PARTNER_AVAILABLE = 51
+    PendingSupervisionReady = 52
+    Preview = 53
+    ready = 54
+    Released = 55
+    SignalledInSupervisionGroup = 56
+    SupervisionReadyBusy = 57
+    SupervisorActive = 58
+    SupervisorIncoming = 59
 
     ''' <summary>
     ''' These codes are fixed by value, not by position, so a new member can go anywhere as long
@@ -448,6 +475,36 @@ Public Enum ChannelState
     RejectTooBig = 3001
     ActiveReviewing = 3100
     ActiveCorrecting = 3101
+    EmailHandled = 5000
+    ContactClosedByAgent = 5001
+    ContactClosedByMCC = 5002
+    EmailInProcess = 5003
+    Offering = 5004
+    EmailOrdered = 5005
+    IncommingEmailBlockedByBusinessHours = 5006
+    ContactSeen = 5007
+    EmailRevoked = 5008
+    ContactTransderedAsFax = 5009
+    EmailLostAndRemovedFromMCC = 5010
+    EmailError_SwyxServerReturnError = 5011
+    FaxHandled = 5012
+    FaxInProcess = 5013
+    FaxOrdered = 5014
+    IncommingFaxBlockedByBusinessHours = 5015
+    FaxRevoked = 5016
+    FaxLostAndRemovedFromMCC = 5017
+    FaxError_SwyxServerReturnedError = 5018
+    SMSHandled = 5019
+    SMSInProcess = 5020
+    SMSOrdered = 5021
+    SMSError_SwyxServerReturnedError = 5022
+    BusyTone = 5023
+    CallRingXTimesToAgent = 5024
+    RingingBack = 5025
+    SuperVisorListen = 5026
+    SuperVisorWhisper = 5027
+    SuperVisorBarge = 5028
+    NoErreichbar_Ziel = 5029
 End Enum
 
 ''' <summary>
@@ -480,6 +537,7 @@ Public Enum DisconnectReason
     PostCallHandling = 1000
 
     DatabaseError = &H7D0 ' 2000
+    RELEASEDBYMANAGER
 End Enum
 
 Public Enum CTIPairingState

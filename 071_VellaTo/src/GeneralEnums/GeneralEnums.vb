@@ -35,6 +35,8 @@ Namespace GeneralEnums
     Public Enum MediastreamMode
         Mediastream
         Transfer
+        CustomerDevice
+        MEDIASTREAM_DIAL_PREVIEW
     End Enum
 
     Public Enum MediaTypes
@@ -205,6 +207,12 @@ Namespace GeneralEnums
         WebCallback_OnHook
         AgentDisconnected
         Unknown
+        Accepted
+        ActionClosed
+        WaitForAgent_Reserved
+        Setup
+        ScheduledRingback
+        InConnection
 
         ''' <summary>
         ''' Explicit values start new bands, which leaves room for the implicit run below 1000 to
@@ -247,6 +255,10 @@ Namespace GeneralEnums
         PBXPush
         CCPick
         Drafted
+        CONVERSATION_STATE_CANCELED
+        IntrusionAndConsultation
+        Originated
+        Preview
     End Enum
 
     Public Enum SpecialActivity
@@ -322,6 +334,7 @@ Namespace GeneralEnums
         EMail
         Fax
         WebChat
+        MAPI
     End Enum
 
     Public Enum RejectReason
@@ -334,6 +347,8 @@ Namespace GeneralEnums
         CloseAsAnswered
         PrivateNotProcessed
         OutboundNotProcessed
+        PreviewTimeout
+        Telephone
     End Enum
 
     Public Enum AdminErrorType
@@ -357,6 +372,7 @@ Namespace GeneralEnums
         [ODBC]
         [Nipo]
         [None]
+        PhoneLine
     End Enum
 
     Public Enum ServerStateChangeSource
@@ -384,6 +400,7 @@ Namespace GeneralEnums
         ByAgent = 1
         ByManager = 2
         BySuperVisor = 3
+        Unknown = 4
     End Enum
 
     Public Enum PermissionType
@@ -404,6 +421,8 @@ Namespace GeneralEnums
         WebCallback
         PredictiveCall
         PreviewCall
+        CustomerServiceAssociation
+        CustomerServiceAssociationFuture
     End Enum
 
     Public Enum OutboundContactState
@@ -476,6 +495,13 @@ Namespace GeneralEnums
         NoNumberMapping
         Unreachable
         NoChannelAvailable
+        SwyxControlOutboundCallFailure
+        SwyxControlFatal
+        EAgent
+        CouldNotConnectInbound
+        TargetLineBlocked
+        CallerCanceled
+        AfterCallWork
     End Enum
 
     Public Enum TableType
@@ -674,5 +700,10 @@ Namespace GeneralEnums
         RFC2833
     End Enum
 
+
+    Public Enum MCCChatType
+        OneOnOne
+        Supervised
+    End Enum
 
 End Namespace
