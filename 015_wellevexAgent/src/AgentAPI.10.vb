@@ -18,7 +18,7 @@ Imports wellevex.Localization
 Partial Public Class AgentAPI
   Inherits ClientAPI
 
-  Public Sub HandleMessage(ByVal Message As MSG_Agent_Activity)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Agent_Activity)
     MyBase.HandleMessage(Message)
 
     ' The base handler processes messages for every agent. Events and presence changes happen
@@ -42,7 +42,7 @@ Partial Public Class AgentAPI
             If Me.Agent.ActivityType.AllowCalls Then
               PhoneManager.SetRichPresence(RichPresenceState.Available, Me.Agent.ActivityType.Name, Me.Agent.ActivityType.DurationTimeSpan)
             Else
-              PhoneManager.SetRichPresence(RichPresenceState.UnAvailable, Me.Agent.ActivityType.Name, Me.Agent.ActivityType.DurationTimeSpan)
+              PhoneManager.SetRichPresence(RichPresenceState.Away, Me.Agent.ActivityType.Name, Me.Agent.ActivityType.DurationTimeSpan)
             End If
           ElseIf Me.Agent.ActivityType Is Nothing Then
             PhoneManager.SetRichPresence(RichPresenceState.Available, Localizer.Localize("Activity"), TimeSpan.Zero)
@@ -51,7 +51,7 @@ Partial Public Class AgentAPI
           ' When a break ends during wrap-up, the wrap-up presence stays. The wrap-up handler
           ' clears presence only when no activity is running.
           If Not Me.Agent.Wrapup Then
-            PhoneManager.SetRichPresence(RichPresenceState.NotInUse, String.Empty, TimeSpan.Zero)
+            PhoneManager.SetRichPresence(RichPresenceState.Available, String.Empty, TimeSpan.Zero)
           End If
         End If
       End If
@@ -80,7 +80,7 @@ Partial Public Class AgentAPI
     End Try
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Agent_Request_Activity_Permission)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Agent_Request_Activity_Permission)
     Try
       RaiseEvent ActivityPermissionRequested(Me, New ActivityPermissionRequestEventArgs With {.Agent = Message.Agent, .Activity = Message.Activity})
     Catch ex As Exception
@@ -88,7 +88,7 @@ Partial Public Class AgentAPI
     End Try
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Agent_Wrapup)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Agent_Wrapup)
     MyBase.HandleMessage(Message)
 
     If Message.AgentID = ID Then
@@ -101,9 +101,9 @@ Partial Public Class AgentAPI
 
       If Me.Agent.EffectiveAgentProfile.UsePBXRichPresenceOnWrapup Then
         If Me.Agent.Wrapup Then
-          PhoneManager.SetRichPresence(RichPresenceState.UnAvailable, Localizer.Localize("Wrapup"), TimeSpan.Zero)
+          PhoneManager.SetRichPresence(RichPresenceState.Away, Localizer.Localize("Wrapup"), TimeSpan.Zero)
         ElseIf Not Me.Agent.Activity Then
-          PhoneManager.SetRichPresence(RichPresenceState.NotInUse, String.Empty, TimeSpan.Zero)
+          PhoneManager.SetRichPresence(RichPresenceState.Available, String.Empty, TimeSpan.Zero)
         End If
       End If
     End If
@@ -120,7 +120,7 @@ Partial Public Class AgentAPI
     End Try
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Agent_WrapupDuration)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Agent_WrapupDuration)
     MyBase.HandleMessage(Message)
 
     If Message.AgentID = ID Then
@@ -141,7 +141,7 @@ Partial Public Class AgentAPI
     End If
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Agent_Request_Wrapup_Permission)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Agent_Request_Wrapup_Permission)
     Try
       RaiseEvent WrapupPermissionRequested(Me, New WrapupPermissionRequestEventArgs With {.Agent = Message.Agent})
     Catch ex As Exception
@@ -149,7 +149,7 @@ Partial Public Class AgentAPI
     End Try
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Agent_TerminateDynamicWrapup)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Agent_TerminateDynamicWrapup)
     MyBase.HandleMessage(Message)
 
     If Message.AgentID = ID Then
@@ -161,7 +161,7 @@ Partial Public Class AgentAPI
     End If
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Agent_UnavailableForPhoneCallDuration)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Agent_UnavailableForPhoneCallDuration)
     MyBase.HandleMessage(Message)
 
     If Message.AgentID = ID Then
@@ -210,7 +210,7 @@ Partial Public Class AgentAPI
     MyBase.SendMessage(msgChat)
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Conversation_IsSupervised)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_IsSupervised)
     MyBase.HandleMessage(Message)
 
     Dim conversation As Struct_Conversation = Conversations.TryGetValue(Message.GUID)
@@ -226,7 +226,7 @@ Partial Public Class AgentAPI
     End If
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Conversation_InSupervisorReview)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_InSupervisorReview)
     MyBase.HandleMessage(Message)
 
     Dim conversation As Struct_Conversation = Conversations.TryGetValue(Message.GUID)
@@ -242,7 +242,7 @@ Partial Public Class AgentAPI
     End If
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Conversation_RecordingState)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_RecordingState)
     MyBase.HandleMessage(Message)
 
     Dim Con As Struct_Conversation = Conversations.TryGetValue(Message.GUID)
@@ -257,13 +257,13 @@ Partial Public Class AgentAPI
     End If
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Conversation_Register)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_Register)
     ' The older register message is converted to the Register2 form so both message forms are
     ' handled in one place.
     HandleMessage(New MSG_Conversation_Register2 With {.Conversation = Message.GetStructConversation})
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_InboundCall_Recording_Permission)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_InboundCall_Recording_Permission)
     MyBase.HandleMessage(Message)
 
     Dim Con As Struct_Conversation = Conversations.TryGetValue(Message.GUID)
@@ -278,7 +278,7 @@ Partial Public Class AgentAPI
     End If
   End Sub
 
-  Public Sub HandleMessage(ByVal Message As MSG_Conversation_Skill)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_Skill)
     ' Look up the conversation and record its current skill before MyBase.HandleMessage changes
     ' it. If the order were swapped, PreviousSkill would already hold the new skill.
     Dim Con As Struct_Conversation = Conversations.TryGetValue(Message.GUID)
@@ -320,7 +320,7 @@ Partial Public Class AgentAPI
       Trace.Error(ex)
     End Try
   End Sub
-  Public Sub HandleMessage(ByVal Message As MSG_CloseChat)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_CloseChat)
     ' For MSG_CloseChat the peer is taken from Manager. For a supervisor close it is taken from
     ' Sender.
     Try
@@ -329,21 +329,21 @@ Partial Public Class AgentAPI
       Trace.Error(ex)
     End Try
   End Sub
-  Public Sub HandleMessage(ByVal Message As MSG_CloseManagerChat)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_CloseManagerChat)
     Try
       RaiseEvent my_AgentInternalChatClosed(Me, New AgentInternalChatCloseEventArgs With {.Agent = Agent, .Peer = Message.Manager})
     Catch ex As Exception
       Trace.Error(ex)
     End Try
   End Sub
-  Public Sub HandleMessage(ByVal Message As MSG_CloseSupervisorChat)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_CloseSupervisorChat)
     Try
       RaiseEvent my_AgentInternalChatClosed(Me, New AgentInternalChatCloseEventArgs With {.Agent = Agent, .Peer = Message.Sender})
     Catch ex As Exception
       Trace.Error(ex)
     End Try
   End Sub
-  Public Sub HandleMessage(ByVal Message As MSG_SendManagerChatMessage)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_SendManagerChatMessage)
     Try
       RaiseEvent my_AgentInternalChatMessageReceived(Me, New AgentInternalChatMessageEventArgs With {.Agent = Agent, .Message = Message.Message, .Peer = Message.Sender})
     Catch ex As Exception
@@ -353,7 +353,7 @@ Partial Public Class AgentAPI
   End Sub
 
 
-  Public Sub HandleMessage(ByVal Message As MSG_Conversation_Language)
+  Public Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_Language)
     MyBase.HandleMessage(Message)
     ' The filter is updated after the base handler stores the new language.
     Update_Conversation_Filter(Conversations.TryGetValue(Message.GUID))

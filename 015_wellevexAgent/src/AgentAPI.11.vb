@@ -29,7 +29,7 @@ Partial Public Class AgentAPI
     End Sub
 
 #Region " Handle Incoming Messages "
-    Public Sub HandleMessage(ByVal Message As MSG_Agent_Activity_Permission)
+    Public Overloads Sub HandleMessage(ByVal Message As MSG_Agent_Activity_Permission)
         Try
             ' Raised before activityRequested is changed, so handlers still see the old flag
             ' value.
@@ -46,7 +46,7 @@ Partial Public Class AgentAPI
     ''' Each shadowing handler calls the base first, so the conversation it reads already
     ''' reflects the message. Events are raised only for conversations assigned to this agent.
     ''' </summary>
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_AddConversationAttachedData)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_AddConversationAttachedData)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing OrElse Not (C.Agent = Agent) Then
@@ -65,7 +65,7 @@ Partial Public Class AgentAPI
     ''' it. Elem stays Nothing when the conversation is unknown, has no attached data or lacks
     ''' the key.
     ''' </summary>
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_ConversationAttachedData_RemoveKey)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_ConversationAttachedData_RemoveKey)
         Dim Conversation = Conversations.TryGetValue(Message.GUID)
 
         Dim Elem As ContactDataElement = Nothing
@@ -81,7 +81,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Change_ConversationID)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Change_ConversationID)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
@@ -98,7 +98,7 @@ Partial Public Class AgentAPI
     ''' is built only when the conversation exists, so it is never Nothing past the null check
     ''' below.
     ''' </summary>
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_PBX)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_PBX)
         Dim Conversation = Conversations.TryGetValue(Message.GUID)
         Dim E As ConversationPBXClusterMemberEventArgs = Nothing
         If Not Conversation Is Nothing Then
@@ -119,7 +119,7 @@ Partial Public Class AgentAPI
     ''' The previous type is captured before the base handler runs. The new type is filled in
     ''' afterwards, as with the PBX cluster member.
     ''' </summary>
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_ConversationType)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_ConversationType)
         Dim Conversation = Conversations.TryGetValue(Message.GUID)
         Dim E As ConversationTypeEventArgs = Nothing
         If Not Conversation Is Nothing Then
@@ -136,7 +136,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_StartTime)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_StartTime)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
@@ -147,7 +147,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_QueueTime)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_QueueTime)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
@@ -158,7 +158,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Public Sub HandleMessage(ByVal Message As MSG_SendSupervisorChatMessage)
+    Public Overloads Sub HandleMessage(ByVal Message As MSG_SendSupervisorChatMessage)
         Try
             ' The sender is passed to subscribers as a string.
             RaiseEvent my_AgentInternalChatMessageReceived(Me, New AgentInternalChatMessageEventArgs() With {.Agent = Agent, .Message = Message.Message, .Peer = CStr(Message.Sender)})
@@ -166,7 +166,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_Position)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_Position)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
@@ -177,7 +177,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_ConversationClass)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_ConversationClass)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
@@ -188,7 +188,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_Agent)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_Agent)
         Dim C As Struct_Conversation
 
         ' This is checked against the incoming AgentID before the base handler runs. The
@@ -210,7 +210,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_VIPClass)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_VIPClass)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
@@ -221,7 +221,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_Sender)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_Sender)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
@@ -232,7 +232,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_Recipient)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_Recipient)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
@@ -244,7 +244,7 @@ Partial Public Class AgentAPI
         End Try
     End Sub
 
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_Unregister)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_Unregister)
         ' A message with an empty GUID is ignored entirely, including by the base handler.
         If Not String.IsNullOrEmpty(Message.GUID) Then
 
@@ -264,7 +264,7 @@ Partial Public Class AgentAPI
 
         End If
     End Sub
-    Shadows Sub HandleMessage(ByVal Message As MSG_Conversation_PickedBy)
+    Overloads Sub HandleMessage(ByVal Message As MSG_Conversation_PickedBy)
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
@@ -277,7 +277,7 @@ Partial Public Class AgentAPI
             Trace.[Error](ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal message As MSG_Conversation_Register2)
+    Overloads Sub HandleMessage(ByVal message As MSG_Conversation_Register2)
         MyBase.HandleMessage(message)
         Dim conversation = Conversations.TryGetValue(message.Conversation.ID)
         If Not conversation Is Nothing Then
@@ -307,7 +307,7 @@ Partial Public Class AgentAPI
         Try
             If (Not conversation Is Nothing AndAlso conversation.IsPreviewDialableCall) Then
                 Select Case conversation.State
-                    Case ConversationState.Ringing
+                    Case ConversationState.Alerting
                         Dim line = PhoneManager.GetLinesInState(ChannelState.Busy).FirstOrDefault
                         If Not line Is Nothing Then
                             line.HookOnLine()
@@ -319,7 +319,7 @@ Partial Public Class AgentAPI
             Trace.Error(ex)
         End Try
     End Sub
-    Shadows Sub HandleMessage(ByVal message As MSG_Conversation_State)
+    Overloads Sub HandleMessage(ByVal message As MSG_Conversation_State)
         ' The outer Try also covers the lookup and the base handler. The inner one covers only
         ' this agent's reactions.
         Try 'CR24853 - we make a test, if there are more exceptions.
@@ -342,7 +342,7 @@ Partial Public Class AgentAPI
                 OnConversationStateChanged(Conversation)
                 RaiseEvent my_ConversationStateChanged(Me, New ConversationStateChangedEventArgs() With {.Conversation = Conversation, .PreviousState = Conversation.PreviousState, .State = Conversation.State})
                 ' Visibility is recomputed only on Alerted, not on other state changes.
-                If Conversation.State = ConversationState.Alerted Then Conversation.MatchesLocalVisibilityFilter = ShowConversation(Conversation)
+                If Conversation.State = ConversationState.Alerting Then Conversation.MatchesLocalVisibilityFilter = ShowConversation(Conversation)
             Catch ex As Exception
                 Trace.Error(ex)
             End Try

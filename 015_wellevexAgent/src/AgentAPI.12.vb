@@ -20,7 +20,7 @@ Imports ReportMessaging = VellaTo.ReportMessaging
 Partial Public Class AgentAPI
   Inherits ClientAPI
 
-  Public Sub HandleMessage(Message As MSG_Conversation_ConversationAttachedData)
+  Public Overloads Sub HandleMessage(Message As MSG_Conversation_ConversationAttachedData)
     MyBase.HandleMessage(Message)
     Dim conv = Conversations.TryGetValue(Message.GUID)
     ' The base handler runs first. The event is raised only for a known conversation that
@@ -35,7 +35,7 @@ Partial Public Class AgentAPI
     End Try
   End Sub
 
-  Public Sub HandleMessage(message As MSG_Conversation_InvalidMailFaxRecipients)
+  Public Overloads Sub HandleMessage(message As MSG_Conversation_InvalidMailFaxRecipients)
     Try
       Dim conv = Conversations.TryGetValue(message.ID)
       ' This filters on the agent ID carried in the message, not on the conversation's agent.
@@ -77,7 +77,7 @@ Partial Public Class AgentAPI
     Request_Wrapup_Permission(Agent)
   End Sub
 
-  Public Sub HandleMessage(message As MSG_Conversation_MailFaxRecipients)
+  Public Overloads Sub HandleMessage(message As MSG_Conversation_MailFaxRecipients)
     Try
       Dim conv = Conversations.TryGetValue(message.ID)
       ' Any known conversation raises the event, with no agent check. Unknown IDs are dropped.
@@ -127,14 +127,14 @@ Partial Public Class AgentAPI
     Request_TerminateDynamicWrapup(Agent)
   End Sub
 
-  Public Sub HandleMessage(Message As MSG_Agent_GreetingFiles)
+  Public Overloads Sub HandleMessage(Message As MSG_Agent_GreetingFiles)
     Try
       ' The assignment runs on a worker task so this handler returns at once. The outer Try only
       ' covers starting the task, so the inner Try is what logs a failure of the assignment
       ' itself.
       Task.Factory.StartNew(Sub()
                               Try
-                                GreetingFiles = Message.Data
+                                GreetingFiles = Message.InboundGreetingAudioFiles
                               Catch ex As Exception
                                 Trace.Error(ex)
                               End Try
@@ -190,6 +190,46 @@ Partial Public Class AgentAPI
   Public Sub Request_Reports()
     Dim Request_Reports_Message As New ReportMessaging.MSG_Reports
     SendMessage(Request_Reports_Message)
+  End Sub
+
+  Public Sub Request_Agents()
+    SendMessage(New MSG_Agents)
+  End Sub
+
+  Public Sub Request_BoilerPlatesWithoutContents()
+    SendMessage(New BoilerPlateMessages.MSG_BoilerPlates_WithoutContents)
+  End Sub
+
+  Public Sub Request_GetBoilerPlate(ID As Integer)
+    SendMessage(New BoilerPlateMessages.MSG_BoilerPlate_By_ID With {.ID = ID})
+  End Sub
+
+  ''' <summary>
+  ''' Sends one message on its own connection to the general port 6007; if that fails it goes
+  ''' over the agent connection.
+  ''' </summary>
+  Public Sub SendSingleMessage(Message As MessageBase)
+    Try
+      Dim MessageSender As New SingleMessageSender(ClientServerConnection.HostName, 6007, "MSG-CL-Ag-G:", Trace.Switch, Trace.Head, Message, MessageDispatcher,
+                                             Sub(m As MessageBase)
+                                               Trace.Info("Send message ", m, " (fallback,", ClientServerConnection.HostName, ":", PortToUse, ")")
+                                               SendMessage(m)
+                                             End Sub)
+      AddHandler MessageSender.AnswerHandled, AddressOf SingleMessageSenderAnswerHandled
+    Catch ex As Exception
+      Trace.Error(ex)
+    End Try
+  End Sub
+
+  Public Sub ClearSpellCheckerDictionaries()
+    SpellCheckerDictionaries.Clear()
+  End Sub
+
+  ''' <summary>
+  ''' Asks the server for the spell checker dictionaries without their contents.
+  ''' </summary>
+  Public Sub Request_SpellCheckerDictionariesWithoutContents()
+    SendMessage(New SpellCheckerDictionaryMessages.MSG_SpellCheckerDictionaries_WithoutContents)
   End Sub
 
   Public Sub Request_ReportDesigns()
@@ -317,7 +357,7 @@ Partial Public Class AgentAPI
     channel.RequestCorrections_MimeMessage(EMail.ToByteArray, comments)
   End Sub
 
-  Public Sub HandleMessage(message As MSG_CorrespondingMailFaxContent)
+  Public Overloads Sub HandleMessage(message As MSG_CorrespondingMailFaxContent)
     Try
       Dim commentedMimeMessage = New CommentedMimeMessage(message.Data.Data) With {.Comments = message.Comments}
       ' Only the newest content per GUID is kept, because a later message replaces the earlier
@@ -329,7 +369,7 @@ Partial Public Class AgentAPI
     End Try
   End Sub
 
-  Public Sub HandleMessage(Message As MSG_EMail_MimeMessage)
+  Public Overloads Sub HandleMessage(Message As MSG_EMail_MimeMessage)
     Try
       ' This message is not cached, unlike the original one. Only the event carries it.
       Dim NewCommentedMessage = New CommentedMimeMessage(Message.SerializedMessage)
@@ -339,7 +379,7 @@ Partial Public Class AgentAPI
     End Try
   End Sub
 
-  Public Sub HandleMessage(Message As MSG_EMail_GetOriginal_MimeMessage)
+  Public Overloads Sub HandleMessage(Message As MSG_EMail_GetOriginal_MimeMessage)
     Try
       Dim NewCommentedMessage = New CommentedMimeMessage(Message.SerializedMessage) With {.Comments = Message.Comments}
       ' The cache is updated before the event is raised, so subscribers already find this
@@ -351,7 +391,7 @@ Partial Public Class AgentAPI
     End Try
   End Sub
 
-  Public Sub HandleMessage(Message As MSG_GetMimeMessage)
+  Public Overloads Sub HandleMessage(Message As MSG_GetMimeMessage)
     Try
       ' If ToMimeMessage fails, the error is logged and no event is raised.
       RaiseEvent my_AgentMimeMessageByMessageIDReceived(Me, New AgentGetMimeMessageEventArgs With {.Agent = Agent, .MimeMessage = Message.SerializedMimeMessage.ToMimeMessage})
@@ -360,7 +400,7 @@ Partial Public Class AgentAPI
     End Try
   End Sub
 
-  Public Sub HandleMessage(Message As MSG_Agent_CreateManualConversationResult)
+  Public Overloads Sub HandleMessage(Message As MSG_Agent_CreateManualConversationResult)
     Try
       RaiseEvent my_AgentManualCreateResultReceived(Me, New ManualCreateConversationResultReceivedEventArgs With {.Agent = Agent,
                                                  .Recipient = Message.Recipient,
@@ -397,14 +437,14 @@ Partial Public Class AgentAPI
       ' stays set.
       If Not logoffRequested Then
         logoffRequested = True
-        SendMessage(New MSG_Agent_Logoff_Permission With {.Agent = Agent, .AgentID = ID, .Activator = ActionActivator.Agent, .Reason = UnregisterReason.LogOff})
+        SendMessage(New MSG_Agent_Logoff_Permission With {.Agent = Agent, .AgentID = ID, .Activator = ActionActivator.ByAgent, .Reason = UnregisterReason.RequestByClient})
       End If
     Catch ex As Exception
       Trace.Error(ex)
     End Try
   End Sub
 
-  Public Sub HandleMessage(Message As SkillLanguageTargetsClass.Messages.MSG_Agent_SkillLanguageTargets)
+  Public Overloads Sub HandleMessage(Message As SkillLanguageTargetsClass.Messages.MSG_Agent_SkillLanguageTargets)
     ' Targets are stored outside the Try, so they are kept even if a subscriber throws. A
     ' failure in this assignment is not caught here.
     SkillLanguageTargets = Message.SkillLanguageTargets

@@ -14,7 +14,7 @@ Partial Public Class AgentAPI
 
 #Region " Public skill"
 
-    Public Sub HandleMessage(ByVal Message As SkillLanguageTargetsClass.Messages.MSG_Agent_SkillLanguageTargetUpdate)
+    Public Overloads Sub HandleMessage(ByVal Message As SkillLanguageTargetsClass.Messages.MSG_Agent_SkillLanguageTargetUpdate)
 
         ' Skill und Language updaten nicht die Message selbst
         Dim Skill As Struct_Skill = Skills.TryGetValue(CStr(Message.SkillID))
@@ -59,12 +59,12 @@ Partial Public Class AgentAPI
     Public Function ConnectedAgents() As Integer
         ' An agent counts as connected if any channel is connected or the effective line state
         ' is.
-        Return (From AG In Agents.Values Where AG.MatchesLocalVisibilityFilter AndAlso ((From Channel In AG.Channels.Values Where Channel.State = ChannelState.Connected).Count > 0 OrElse AG.EffectiveLineState = ChannelState.Connected)).Count
+        Return (From AG In Agents.Values Where AG.MatchesLocalVisibilityFilter AndAlso ((From Channel In AG.Channels.Values Where Channel.State = ChannelState.Active).Count > 0 OrElse AG.EffectiveLineState = ChannelState.Active)).Count
     End Function
 
     Public Function PresentedAgents() As Integer
         ' Dialling or ringing on any channel, or on the effective line state.
-        Return (From AG In Agents.Values Where AG.MatchesLocalVisibilityFilter AndAlso (((From Channel In AG.Channels.Values Where (Channel.State = ChannelState.Dialling Or Channel.State = ChannelState.Ringing)).Count > 0 OrElse AG.EffectiveLineState = ChannelState.Ringing) Or AG.EffectiveLineState = ChannelState.Dialling)).Count
+        Return (From AG In Agents.Values Where AG.MatchesLocalVisibilityFilter AndAlso (((From Channel In AG.Channels.Values Where (Channel.State = ChannelState.Dialing Or Channel.State = ChannelState.Ringing)).Count > 0 OrElse AG.EffectiveLineState = ChannelState.Ringing) Or AG.EffectiveLineState = ChannelState.Dialing)).Count
     End Function
 
     Private Function ShowAgent(ByVal AG As Struct_Agent) As Boolean
@@ -126,7 +126,7 @@ Partial Public Class AgentAPI
         Try
             ' Returns Nothing when no conversation has this call ID. If several match, the
             ' first one enumerated wins.
-            Return (From Conversation In Conversations.Values Where Conversation.UniqueCallData.CallId = CallID).FirstOrDefault
+            Return (From Conversation In Conversations.Values Where Conversation.CallIDAgentLine = CallID).FirstOrDefault
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -157,19 +157,19 @@ Partial Public Class AgentAPI
     End Property
     Public ReadOnly Property WaitingConversations() As Integer
         Get
-            Return (From conversation In Conversations.Values Where conversation.State = ConversationState.Queued AndAlso conversation.MatchesLocalVisibilityFilter).Count
+            Return (From conversation In Conversations.Values Where conversation.State = ConversationState.Waiting AndAlso conversation.MatchesLocalVisibilityFilter).Count
         End Get
     End Property
 
     Public ReadOnly Property ConnectedConversations() As Integer
         Get
             ' Held, holding and conferencing conversations count as connected.
-            Return (From conversation In Conversations.Values Where (conversation.State = ConversationState.Connected OrElse conversation.State = ConversationState.Held OrElse conversation.State = ConversationState.Holding OrElse conversation.State = ConversationState.Conferencing) AndAlso conversation.MatchesLocalVisibilityFilter).Count
+            Return (From conversation In Conversations.Values Where (conversation.State = ConversationState.Connected OrElse conversation.State = ConversationState.OnHold OrElse conversation.State = ConversationState.OnHold OrElse conversation.State = ConversationState.Conference) AndAlso conversation.MatchesLocalVisibilityFilter).Count
         End Get
     End Property
     Public ReadOnly Property SignalledConversations() As Integer
         Get
-            Return (From conversation In Conversations.Values Where (conversation.State = ConversationState.Presented OrElse conversation.State = ConversationState.Offering OrElse conversation.State = ConversationState.Originated) AndAlso conversation.MatchesLocalVisibilityFilter).Count
+            Return (From conversation In Conversations.Values Where (conversation.State = ConversationState.Presenting OrElse conversation.State = ConversationState.Offered OrElse conversation.State = ConversationState.Originated) AndAlso conversation.MatchesLocalVisibilityFilter).Count
         End Get
     End Property
 
@@ -179,7 +179,7 @@ Partial Public Class AgentAPI
                 Dim ts As TimeSpan = TimeSpan.Zero
                 ' Only visible conversations still waiting for an agent are considered. Zero
                 ' is returned when none exist or on error.
-                For Each Conv In (From T In Conversations.Values Where (T.MatchesLocalVisibilityFilter AndAlso (T.State = ConversationState.Queued Or T.State = ConversationState.Incoming Or T.State = ConversationState.Offering Or T.State = ConversationState.Presented)))
+                For Each Conv In (From T In Conversations.Values Where (T.MatchesLocalVisibilityFilter AndAlso (T.State = ConversationState.Waiting Or T.State = ConversationState.AlertingIn Or T.State = ConversationState.Offered Or T.State = ConversationState.Presenting)))
                     ' Keeps the largest age. For example, starts 90 s and 30 s ago give 90 s.
                     If ((ServerTime.Now) - Conv.StartTime) > ts Then ts = ((ServerTime.Now) - Conv.StartTime)
                 Next
@@ -233,7 +233,7 @@ Partial Public Class AgentAPI
     Private Function UsableCallForMe(ByVal conversation As Struct_Conversation) As Boolean
         Try
             Select Case conversation.ConversationType
-                Case ConversationType.Voice, ConversationType.EMail, ConversationType.FAX, ConversationType.InternalSMS, ConversationType.InternalTicketComment, ConversationType.TWITTER, ConversationType.Facebook, ConversationType.YouTubeComment, ConversationType.WhatsApp
+                Case ConversationType.InboundCall, ConversationType.InboundEMail, ConversationType.InboundFax, ConversationType.InternalSMS, ConversationType.InternalTicketComment, ConversationType.TWITTER, ConversationType.Facebook, ConversationType.YouTubeComment, ConversationType.WhatsApp
                     Return Agent.ConversationCanBeDispatchedToAgent(conversation)
             End Select
             ' Only the listed types are checked against dispatch rules. Every other type
@@ -264,7 +264,7 @@ Partial Public Class AgentAPI
                 ' decide, not the qualified-visibility settings.
                 If CanSeeSkill = False Then
                     Select Case conversation.SkillQualificationType
-                        Case SkillQualificationType.None
+                        Case SkillQualificationType.Undefined
                             CanSeeSkill = False
 
                             VisibilitySettingIsRelevant = True
@@ -300,7 +300,7 @@ Partial Public Class AgentAPI
                         ' On this path the profile keys are not compared. One enabled
                         ' private-visibility entry, together with a private conversation type,
                         ' is enough.
-                        return Agent.EffectiveAgentProfile.PrivateConversationsVisibility.Any(Function(P) P.Value AndAlso UserProfile.IsPrivateType(conversation.ConversationType))
+                        return Agent.EffectiveAgentProfile.PrivateConversationsVisibility.Any(Function(P) P.Value AndAlso conversation.IsPrivate)
                     Else
                         ' Own conversations skip the qualified-visibility profile check, but
                         ' they still had to pass the skill and language checks above.

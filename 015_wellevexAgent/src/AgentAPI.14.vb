@@ -106,8 +106,8 @@ Partial Public Class AgentAPI
     ''' </summary>
     Public Function GetChannelWithConversation(ContactGUID As String) As ClientChannel
         Try
-            Dim chan As Struct_Channel = Agent.Channels.Values.Where(
-                Function(c) c.Conversation IsNot Nothing AndAlso c.Conversation.ContactGUID = ContactGUID
+            Dim chan As Struct_Channel = Agent.Channels.Values.OfType(Of ClientChannel).Where(
+                Function(c) c.Conversation IsNot Nothing AndAlso c.Conversation.GUID = ContactGUID
             ).FirstOrDefault()
             Return chan
         Catch ex As Exception
@@ -126,7 +126,7 @@ Partial Public Class AgentAPI
             If conversation Is Nothing Then
                 Return Nothing
             End If
-            Dim chan As Struct_Channel = Agent.Channels.Values.Where(
+            Dim chan As Struct_Channel = Agent.Channels.Values.OfType(Of ClientChannel).Where(
                 Function(c) c.Conversation Is conversation
             ).FirstOrDefault()
             Return chan
@@ -147,25 +147,25 @@ Partial Public Class AgentAPI
                         ' explicitly. The other reasons are listed only to make clear they
                         ' need no action.
                         Case DisconnectReason.BUSY,
-                            DisconnectReason.CONGESTION,
-                            DisconnectReason.NOROUTE,
-                            DisconnectReason.DESTINATIONOOO,
+                            DisconnectReason.NetworkCongestion,
+                            DisconnectReason.CallRoutingFailed,
+                            DisconnectReason.Unreachable,
                             DisconnectReason.INCOMPATIBLEDESTINATION,
-                            DisconnectReason.PROHIBITED,
-                            DisconnectReason.NEWNUMBER
+                            DisconnectReason.PermissionDenied,
+                            DisconnectReason.NumberChanged
                             Trace.Verbose("Hookon line due to unhandlable call. Outcome is: ", e.DisconnectReason)
                             e.HookOnLine()
                         Case DisconnectReason.RELEASEDBYMANAGER
-                        Case DisconnectReason.RINGTIMEOUT
+                        Case DisconnectReason.NoAnswer
                         Case DisconnectReason.NOANSWER
-                        Case DisconnectReason.DISCONNECTED
+                        Case DisconnectReason.Normal
                     End Select
                 Case ChannelState.Invalid
                     Try
                         ' A completed call may still need its post-call transfer. The
                         ' recording is then reported as stopped whether or not a transfer was
                         ' issued.
-                        If e.DisconnectReason = DisconnectReason.COMPLETED Then
+                        If e.DisconnectReason = DisconnectReason.Normal Then
                             If issuePostCallTransferIfRequired() Then
                                 Trace.Info("Post call transfer executed")
                             End If
@@ -209,7 +209,7 @@ Partial Public Class AgentAPI
                         End If
                     End If
 
-                Case ChannelState.connected
+                Case ChannelState.Active
                     ' The return value is ignored here. The check runs again on COMPLETED in
                     ' the Invalid state.
                     issuePostCallTransferIfRequired()
@@ -229,8 +229,8 @@ Partial Public Class AgentAPI
                 Function(findConversation)
                     Return findConversation.Agent IsNot Nothing AndAlso
                         findConversation.Agent.ID = ID AndAlso
-                        (findConversation.State = ConversationState.CONVERSATION_STATE_WRAPUP Or
-                        findConversation.State = ConversationState.CONVERSATION_STATE_CONNECTED)
+                        (findConversation.State = ConversationState.PostCallHandling Or
+                        findConversation.State = ConversationState.Connected)
                 End Function
             ).FirstOrDefault()
 
@@ -247,7 +247,7 @@ Partial Public Class AgentAPI
                  Not String.IsNullOrEmpty(conv.Campaign.PostCallTransfer) Then
                     'Campaign PostCallTransfer is configured
                     'check type of campaign
-                    If conv.Campaign.ConversationType = VellaTo.ConversationType.OutboundCampaign AndAlso conv.Campaign.MediastreamMode = MediastreamMode.MEDIASTREAM_DIAL_PREVIEW Then
+                    If conv.Campaign.ConversationType = VellaTo.ConversationType.PreviewDialer AndAlso conv.Campaign.MediastreamMode = MediastreamMode.MEDIASTREAM_DIAL_PREVIEW Then
                         'for dial preview agents are expected to use the complete or similar button
                         'present the call result (incl. COMPLETE) to the agent for him to decide by which action he will end the call. 
                         'since the activity isnt still set properly, execution of postcalltransfer would cause issues
@@ -295,7 +295,7 @@ Partial Public Class AgentAPI
             ' line. With several phone conversations, only the first one found is reported.
             Dim conv As Struct_Conversation = Conversations.Values.Where(Function(Conversation As Struct_Conversation)
                                                                              Return Conversation.Agent Is Me.Agent AndAlso
-                                                                            Conversation.ChannelType = ChannelType.PHONE
+                                                                            Conversation.ChannelType = ChannelType.PhoneCall
                                                                          End Function).FirstOrDefault
             If conv IsNot Nothing Then
                 Dim stateMessage As New MSG_Conversation_RecordingState With {
@@ -315,7 +315,7 @@ Partial Public Class AgentAPI
             ' agent.
             Dim conv As Struct_Conversation = Conversations.Values.Where(Function(Conversation As Struct_Conversation)
                                                                              Return Conversation.Agent Is Me.Agent AndAlso
-                                                                            Conversation.ChannelType = ChannelType.PHONE
+                                                                            Conversation.ChannelType = ChannelType.PhoneCall
                                                                          End Function).FirstOrDefault
             If conv IsNot Nothing Then
                 Dim stateMessage As New MSG_Conversation_RecordingState With {
@@ -436,12 +436,12 @@ Partial Public Class AgentAPI
                 Case RichPresenceState.Away
                     If Me.Agent.EffectiveAgentProfile.UseAway Then
                         ' Only change to away if the Agent is IDLE or in special activities
-                        If Not Me.Agent.Wrapup AndAlso (Not Me.Agent.Activity OrElse Me.Agent.ActivityTypeIsRichPresenceSpecialActivity() AndAlso Not Me.Agent.ActivityType.ID = VellaTo.SpecialActivities.SysActivityIDs.OnlineAway) Then
+                        If Not Me.Agent.Wrapup AndAlso (Not Me.Agent.Activity OrElse Me.Agent.ActivityTypeIsRichPresenceSpecialActivity() AndAlso Not Me.Agent.ActivityType.ID = SpecialActivity.RichPresence_Away) Then
                             ' The activity blocks calls and counts as busy time.
                             SendMessage(New MSG_Agent_Activity With {
                                 .ActivityState = True, .ActivityType = New Struct_Activity With {
                                     .AllowCalls = False,
-                                    .ID = VellaTo.SpecialActivities.SysActivityIDs.OnlineAway,
+                                    .ID = SpecialActivity.RichPresence_Away,
                                     .IsBusyTime = True
                                 },
                                 .AgentID = Me.ID
@@ -454,11 +454,11 @@ Partial Public Class AgentAPI
                 Case RichPresenceState.DoNotDisturb
                     If Me.Agent.EffectiveAgentProfile.UseDoNotDisturb Then
                         ' Only change to do not disturb if the Agent is IDLE or in special activities
-                        If Not Me.Agent.Wrapup AndAlso (Not Me.Agent.Activity OrElse Me.Agent.ActivityTypeIsRichPresenceSpecialActivity() AndAlso Not Me.Agent.ActivityType.ID = VellaTo.SpecialActivities.SysActivityIDs.OnlineDND) Then
+                        If Not Me.Agent.Wrapup AndAlso (Not Me.Agent.Activity OrElse Me.Agent.ActivityTypeIsRichPresenceSpecialActivity() AndAlso Not Me.Agent.ActivityType.ID = SpecialActivity.RichPresence_DoNotDisturb) Then
                             SendMessage(New MSG_Agent_Activity With {
                                     .ActivityState = True, .ActivityType = New Struct_Activity With {
                                     .AllowCalls = False,
-                                    .ID = VellaTo.SpecialActivities.SysActivityIDs.OnlineDND,
+                                    .ID = SpecialActivity.RichPresence_DoNotDisturb,
                                     .IsBusyTime = True
                                 },
                                     .AgentID = Me.ID

@@ -23,7 +23,7 @@ Partial Public Class AgentAPI
 	''' </summary>
 	Private Sub PhoneManager_PBXUserConfigChanged(sender As Object, e As UserDataChangedEventArgs) Handles _PhoneManager.PBXUserConfigChanged
 		Select Case e.Activity
-			Case Is = UserChangedState.none
+			Case Is = SpecialActivity.Default
 				If Me.Agent IsNot Nothing Then
 					If Me.Agent.ActivityType IsNot Nothing Then
 						' Clearing forwarding ends the current activity only if it is one of
@@ -41,7 +41,7 @@ Partial Public Class AgentAPI
 					End If
 				End If
 
-			Case Is = UserChangedState.busy_forward
+			Case Is = SpecialActivity.ForwardOnBusy
 				If Me.Agent Is Nothing Then
 					'do nothing
 				Else
@@ -76,7 +76,7 @@ Partial Public Class AgentAPI
 					End If
 				End If
 
-			Case Is = UserChangedState.no_answer_forward
+			Case Is = SpecialActivity.ForwardOnNoAnswer
 				If Me.Agent Is Nothing Then
 					'do nothing
 				Else
@@ -104,7 +104,7 @@ Partial Public Class AgentAPI
 						End If
 					End If
 				End If
-			Case Is = UserChangedState.always_forward
+			Case Is = SpecialActivity.DefaultForward
 				If Me.Agent Is Nothing Then
 					'do nothing
 				Else
@@ -158,9 +158,9 @@ Partial Public Class AgentAPI
 		' Priority order: alerting calls are accepted first, then active or held calls are
 		' ended or transferred, and only then is a supervision-group or consulting line
 		' dropped.
-		If Me.PhoneManager.HasLineInState(ChannelState.Signalling) Then
+		If Me.PhoneManager.HasLineInState(ChannelState.Alerting) Then
 			AcceptAlertingPhoneCall()
-		ElseIf Me.PhoneManager.HasLineInState(ChannelState.Active) Or Me.PhoneManager.HasLineInState(ChannelState.Hold) Then
+		ElseIf Me.PhoneManager.HasLineInState(ChannelState.Active) Or Me.PhoneManager.HasLineInState(ChannelState.OnHold) Then
 			TerminateOrPostCallActivePhoneCall()
 		ElseIf Me.PhoneManager.HasLineInState(ChannelState.SignalledInSupervisionGroup) Or Me.PhoneManager.HasLineInState(ChannelState.Consulting) Then
 			Dim _Line As BasePhoneManagerLine
@@ -180,7 +180,7 @@ Partial Public Class AgentAPI
 
 
 	Private Sub AcceptAlertingPhoneCall()
-		If Me.PhoneManager.HasLineInState(ChannelState.Signalling) Then
+		If Me.PhoneManager.HasLineInState(ChannelState.Alerting) Then
 			Me.PhoneManager.AcceptSignalledLine()
 		End If
 	End Sub
@@ -193,7 +193,7 @@ Partial Public Class AgentAPI
 			Dim _phoneLine As BasePhoneManagerLine
 			_phoneLine = Me.PhoneManager.PhoneLines.TryGetValue(_Line.PBXLineID)
 			If _phoneLine IsNot Nothing Then
-				If _phoneLine.ChannelState = ChannelState.Signalling Then
+				If _phoneLine.ChannelState = ChannelState.Alerting Then
 					_phoneLine.HookOffLine()
 				End If
 			End If
@@ -205,14 +205,14 @@ Partial Public Class AgentAPI
 		' no post-call transfer is done.
 		Dim _conv As Struct_Conversation = Conversations.Values.Where(Function(findConversation) findConversation.Agent IsNot Nothing _
 																	   AndAlso findConversation.Agent.ID = Me.ID _
-																	   AndAlso findConversation.State = ConversationState.Active).FirstOrDefault
+																	   AndAlso findConversation.State = ConversationState.Connected).FirstOrDefault
 		TerminateOrPostCallActivePhoneCall(_conv)
 	End Sub
 
 
 	Private Sub TerminateOrPostCallActivePhoneCall(Conversation As Struct_Conversation)
 		'aquire posttransfer
-		If Me.PhoneManager.HasLineInState(ChannelState.Active) Or Me.PhoneManager.HasLineInState(ChannelState.Hold) Then
+		If Me.PhoneManager.HasLineInState(ChannelState.Active) Or Me.PhoneManager.HasLineInState(ChannelState.OnHold) Then
 			Dim _posttrans As String = String.Empty
 			If Conversation IsNot Nothing Then
 				' An ACD post-call transfer takes precedence over a campaign one.
@@ -222,7 +222,7 @@ Partial Public Class AgentAPI
 				ElseIf Conversation.Campaign IsNot Nothing _
 				AndAlso (Not String.IsNullOrEmpty(Conversation.Campaign.PostCallTransfer)) Then
 					' Outbound campaigns in CustomerDevice mode never transfer after the call.
-					If Conversation.Campaign.ConversationType = ConversationType.Outbound _
+					If Conversation.Campaign.ConversationType = ConversationType.OutboundCall _
 					AndAlso Conversation.Campaign.MediastreamMode = MediastreamMode.CustomerDevice Then
 						_posttrans = String.Empty
 					Else
@@ -245,7 +245,7 @@ Partial Public Class AgentAPI
 					If Line IsNot Nothing Then
 						Line.HookOnLine()
 					Else
-						If Conversation.State = ConversationState.Active Then
+						If Conversation.State = ConversationState.Connected Then
 							Me.PhoneManager.HookOnActiveLine()
 						ElseIf Conversation.State = ConversationState.IntrusionAndConsultation Then
 							Me.PhoneManager.HookOnOnHoldLine()
@@ -254,7 +254,7 @@ Partial Public Class AgentAPI
 				End If
 			Else
 				' With no conversation found, the held line is dropped before the active one.
-				If Me.PhoneManager.HasLineInState(ChannelState.Hold) Then
+				If Me.PhoneManager.HasLineInState(ChannelState.OnHold) Then
 					Me.PhoneManager.HookOnOnHoldLine()
 				ElseIf Me.PhoneManager.HasLineInState(ChannelState.Active) Then
 					Me.PhoneManager.HookOnActiveLine()
@@ -265,7 +265,7 @@ Partial Public Class AgentAPI
 	End Sub
 
 
-	Sub HandleMessage(Message As MSG_Agent_Script)
+	Overloads Sub HandleMessage(Message As MSG_Agent_Script)
 		If ScriptHandler Is Nothing Then
 			ScriptHandler = New ScriptHandler(Me)
 		End If
@@ -287,11 +287,11 @@ Partial Public Class AgentAPI
 		Try
 			If Conversation IsNot Nothing Then
 				Select Case Conversation.ChannelType
-					Case ChannelType.Phone
+					Case ChannelType.PhoneCall
 						Dim Line As BasePhoneManagerLine
 						' Phone conversations are matched to a line through
-						' CTIOnlyConversation.ID.
-						Line = Me.PhoneManager.PhoneLines.Where(Function(findLine) findLine.CTIOnlyConversation IsNot Nothing AndAlso findLine.CTIOnlyConversation.ID = Conversation.ID).FirstOrDefault
+						' ConversationID.
+						Line = Me.PhoneManager.PhoneLines.Where(Function(findLine) findLine.ConversationID = Conversation.ID).FirstOrDefault
 						Line.HookOffLine()
 					Case Else
 						Dim Channel As ClientChannel
@@ -314,13 +314,13 @@ Partial Public Class AgentAPI
 		Try
 			If Conversation IsNot Nothing Then
 				Select Case Conversation.ChannelType
-					Case ChannelType.Phone
+					Case ChannelType.PhoneCall
 						Dim Line As BasePhoneManagerLine
-						Line = Me.PhoneManager.PhoneLines.Where(Function(findLine) findLine.CTIOnlyConversation IsNot Nothing AndAlso findLine.CTIOnlyConversation.ID = Conversation.ID).FirstOrDefault
+						Line = Me.PhoneManager.PhoneLines.Where(Function(findLine) findLine.ConversationID = Conversation.ID).FirstOrDefault
 						If Line IsNot Nothing Then
 							Line.HookOnLine()
 						Else
-							If Conversation.State = ConversationState.Active Then
+							If Conversation.State = ConversationState.Connected Then
 								Me.PhoneManager.HookOnActiveLine()
 							ElseIf Conversation.State = ConversationState.IntrusionAndConsultation Then
 								Me.PhoneManager.HookOnOnHoldLine()
@@ -332,7 +332,7 @@ Partial Public Class AgentAPI
 						Dim Message As New VellaTo.AgentMessaging.MSG_Agent_Channelstate
 						Message.AgentID = Me.ID
 						Message.ChannelID = Channel.ID
-						Message.ChannelState = ChannelState.Idle
+						Message.ChannelState = ChannelState.Inactive
 						Me.SendMessage(Message)
 				End Select
 			End If
@@ -359,19 +359,19 @@ Partial Public Class AgentAPI
 	Sub RejectSignalledConversation(Conversation As Struct_Conversation)
 		Try
 			'Preview phone call in preview dialable state
-			If Conversation.ConversationType = ConversationType.PreviewCall _
+			If Conversation.ConversationType = ConversationType.PreviewDialer _
 			OrElse Conversation.ConversationType = ConversationType.PreviewCallCallback _
 			OrElse Conversation.ConversationType = ConversationType.CallBack Then
 				RejectPreviewCall()
 			Else
 				'Audio Call over Phone - Channel type phone
 				Select Case Conversation.ChannelType
-					Case ChannelType.Phone
+					Case ChannelType.PhoneCall
 						' All alerting lines are rejected, not only this conversation's.
 						' Supervision-group lines are rejected only when no line is alerting
 						' directly.
-						If Me.PhoneManager.HasLineInState(ChannelState.Signalling) Then
-							For Each _Line As BasePhoneManagerLine In Me.PhoneManager.GetLinesInState(ChannelState.Signalling)
+						If Me.PhoneManager.HasLineInState(ChannelState.Alerting) Then
+							For Each _Line As BasePhoneManagerLine In Me.PhoneManager.GetLinesInState(ChannelState.Alerting)
 								_Line.Reject()
 							Next
 						ElseIf Me.PhoneManager.HasLineInState(ChannelState.SignalledInSupervisionGroup) Then
@@ -396,7 +396,7 @@ Partial Public Class AgentAPI
 				DialPreviewCall()
 			Else
 				'Audio Call over Phone - Channel type phone
-				If Conversation.ChannelType = ChannelType.Phone Then
+				If Conversation.ChannelType = ChannelType.PhoneCall Then
 					'accept the first line in alerting
 					HandleNextPhoneCallState()
 				Else
@@ -413,10 +413,10 @@ Partial Public Class AgentAPI
 			' Every alerting text channel is accepted, not only the one for a given
 			' conversation.
 			For Each Channel As Struct_Channel In Me.Agent.Channels.Values
-				If Channel.State = ChannelState.Signalling _
+				If Channel.State = ChannelState.Alerting _
 				Or Channel.State = ChannelState.SignalledInSupervisionGroup Then
 					Dim Conversation As Struct_Conversation
-					Conversation = Me.Conversations.Values.Where(Function(findConversation) findConversation.LastOrCurrentChannel IsNot Nothing AndAlso findConversation.LastOrCurrentChannel.ID = Channel.ID).FirstOrDefault
+					Conversation = TryCast(Channel, ClientChannel)?.Conversation
 					If Conversation IsNot Nothing Then
 						' Supervised conversations move to a supervision state instead of
 						' Active: PendingSupervisionReady while in supervisor review,

@@ -31,7 +31,7 @@ Partial Public Class AgentAPI
     Private Sub MaxWrapupTimeTimer_Elapsed() Handles MaxWrapupTimeTimer.Elapsed
         Try
             Agent.SetDynamicWrapupUntil(ServerTime.Now, ServerTime.Now)
-            RaiseEvent AgentMaxWrapupTimeElapsed(Me, New AgentMaxWrapupTimeElapsedEventArgs)
+            RaiseEvent my_AgentMaxWrapupTimeElapsed(Me, New AgentMaxWrapupTimeElapsedEventArgs)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -60,7 +60,7 @@ Partial Public Class AgentAPI
     Private Sub UnavailableForPhoneCallTimer_Elapsed() Handles UnavailableForPhoneCallTimer.Elapsed
         Try
             Trace.Info("UnavailableForPhoneCallTimer elapsed")
-            RaiseEvent AgentUnavailableForPhoneCallTimeElapsed(Me, New AgentUnavailableForPhoneCallTimeElapsedEventArgs)
+            RaiseEvent my_AgentUnavailableForPhoneCallTimeElapsed(Me, New AgentUnavailableForPhoneCallTimeElapsedEventArgs)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -129,16 +129,16 @@ Partial Public Class AgentAPI
             If Not CurrentSettings Is settings Then
                 ' load values into trace switches
                 If Not settings.TraceSettings Is Nothing Then
-                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.DefaultTraceSwitch, settings.TraceSettings(Agent_TraceKeys.TraceLevel))
-                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.AgentTraceSwitch, settings.TraceSettings(Agent_TraceKeys.TraceLevel))
-                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.DataTraceSwitch, settings.TraceSettings(Agent_TraceKeys.DataTraceLevel))
+                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.DefaultTraceSwitch, settings.TraceSettings(Agent_TraceKeys.Agent))
+                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.AgentTraceSwitch, settings.TraceSettings(Agent_TraceKeys.Agent))
+                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.DataTraceSwitch, settings.TraceSettings(Agent_TraceKeys.Data))
                     ' LineTraceLevel drives both the line switch and the softphone switch, and
                     ' TraceLevel drives both the default and the agent switch.
-                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.LineTraceSwitch, settings.TraceSettings(Agent_TraceKeys.LineTraceLevel))
-                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.ScriptTraceSwitch, settings.TraceSettings(Agent_TraceKeys.ScriptTraceLevel))
-                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.AgentMessagingTraceSwitch, settings.TraceSettings(Agent_TraceKeys.AgentMessagingTraceLevel))
-                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.SoftPhoneTraceSwitch, settings.TraceSettings(Agent_TraceKeys.LineTraceLevel))
-                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.ReportingTraceSwitch, settings.TraceSettings(Agent_TraceKeys.ReportingTraceLevel))
+                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.LineTraceSwitch, settings.TraceSettings(Agent_TraceKeys.Line))
+                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.ScriptTraceSwitch, settings.TraceSettings(Agent_TraceKeys.Script))
+                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.AgentMessagingTraceSwitch, settings.TraceSettings(Agent_TraceKeys.Messaging))
+                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.SoftPhoneTraceSwitch, settings.TraceSettings(Agent_TraceKeys.Line))
+                    VellaTo.Registry.UpdateTraceLevel(TraceSwitches.ReportingTraceSwitch, settings.TraceSettings(Agent_TraceKeys.Reporting))
 
                     ' Host names are compared without regard to case, and the writer
                     ' reconnects only when the host really changes. It is closed before Host
@@ -207,6 +207,33 @@ Partial Public Class AgentAPI
         Trace.Info("SaveRecording, Conversation ", conversation, ", FileName ", fileName, ", ForceStoreInFile ", forceStoreInFile)
         Task.Factory.StartNew(Function() SaveRecordingAsync(conversation, fileName, forceStoreInFile))
     End Sub
+
+    ''' <summary>
+    ''' Reads the wave file the phone manager recorded into (RecordingPath\fileName) and sends it.
+    ''' The recorded length comes from the byte rate in the RIFF/WAVE header (bytes 28 to 31) and
+    ''' the data after the 44-byte header.
+    ''' </summary>
+    Private Async Function SaveRecordingAsync(conversation As Struct_Conversation, fileName As String, forceStoreInFile As Boolean) As Task
+        Try
+            Dim data As Byte()
+            Using stream As New IO.FileStream(IO.Path.Combine(PhoneManager.RecordingPath, fileName), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite, 4096, True)
+                data = New Byte(CInt(stream.Length) - 1) {}
+                Dim read As Integer = 0
+                Do While read < data.Length
+                    Dim count As Integer = Await stream.ReadAsync(data, read, data.Length - read)
+                    If count = 0 Then Exit Do
+                    read += count
+                Loop
+            End Using
+            Dim recordedLength As TimeSpan = TimeSpan.Zero
+            If data.Length > 44 AndAlso BitConverter.ToInt32(data, 28) > 0 Then
+                recordedLength = TimeSpan.FromSeconds((data.Length - 44) / BitConverter.ToInt32(data, 28))
+            End If
+            SendSaveRecordingMessage(conversation, fileName, recordedLength, data, forceStoreInFile)
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Function
 
     Private Sub SendSaveRecordingMessage(conversation As Struct_Conversation, fileName As String, recordedLength As TimeSpan, AudioFileData() As Byte, forceStoreInFile As Boolean)
         Dim storeInFile = ShouldStoreRecordingInFile(conversation, fileName, forceStoreInFile)

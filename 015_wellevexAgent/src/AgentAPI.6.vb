@@ -271,7 +271,7 @@ Partial Public Class AgentAPI
         MyBase.New()
         ' This gives MyDocuments\<OEMPath>\Greetings, built with a backslash separator.
         Me.GreetingFilesPath = String.Concat(System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments), "\", OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath, "\Greetings")
-        Me.Reg = New VellaTo.RegistryManager(Microsoft.Win32.Registry.CurrentUser, VellaTo.RegistryPath.OEM)
+        Me.Reg = New VellaTo.RegistryManager(Microsoft.Win32.Registry.CurrentUser, VellaTo.RegistryPath.Agent)
         Me.MaxWrapupTimeTimer = New System.Timers.Timer
         Me.UnavailableForPhoneCallTimer = New System.Timers.Timer
         Me.LogWriter = LogWriter.GetLogWriter(AgentTracingRegKey)

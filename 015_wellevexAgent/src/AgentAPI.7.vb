@@ -95,11 +95,11 @@ Partial Public Class AgentAPI
                 ' that are flagged force feed, parked by this agent or quick-picked by this agent
                 ' are taken.
                 If Agent.EffectiveAgentProfile.ForceFeed Then
-                    If AgentChannel.State = ChannelState.Incoming Then
+                    If AgentChannel.State = ChannelState.Alerting Then
                         DoForceFeed = True
                     End If
                 Else
-                    If AgentChannel.State = ChannelState.Incoming Then
+                    If AgentChannel.State = ChannelState.Alerting Then
                         If AgentChannel.Conversation IsNot Nothing AndAlso AgentChannel.Conversation.ForceFeed Then
                             DoForceFeed = True
                         ElseIf AgentChannel.Conversation IsNot Nothing AndAlso AgentChannel.Conversation.ParkingAgent Is Agent Then
@@ -112,7 +112,7 @@ Partial Public Class AgentAPI
 
                 If DoForceFeed Then
                     Select Case AgentChannel.ChannelType
-                        Case ChannelType.Chat, ChannelType.EMail
+                        Case ChannelType.WebChat, ChannelType.EMail
                             With AgentChannel.Conversation
                                 ' On a supervised chat or mail, a supervisor who is not the
                                 ' answering agent joins as SupervisorIncoming.
@@ -139,7 +139,7 @@ Partial Public Class AgentAPI
 
                 ' An idle channel is removed from the agent and reported as removed, not as a
                 ' state change.
-                If Channel.State = ChannelState.Idle Then
+                If Channel.State = ChannelState.Inactive Then
                     Agent.Channels.Remove(Channel.ID)
 
                     Try
@@ -191,7 +191,7 @@ Partial Public Class AgentAPI
         ' for transfer data.
         Trace.Info("Blind Transfer of current conversation to same queue, -> private queued call with Target: ", Message.Target)
         Select Case Message.ChannelType
-            Case ChannelType.Phone
+            Case ChannelType.PhoneCall
                 PhoneManager.Transfer(Message.Target)
             Case Else
                 RaiseEvent OnTransferDataRequest(Me, New TransferDataRequestedEventArgs With {.Conversation = Conversations.TryGetValue(Message.ConversationID)})
@@ -244,7 +244,7 @@ Partial Public Class AgentAPI
 
             Request_RegisterCompleted()
 
-            If PhoneManager.PresenceState <> RichPresenceState.rsDND Then
+            If PhoneManager.PresenceState <> RichPresenceState.DoNotDisturb Then
                 ' Replays the current presence as a change from -1, flagged as not being the
                 ' answer to a state change request.
                 PhoneManager_OnRichPresenceChanged(Me, New wellevex.PhoneManager.RichPresenceStateChangeEventArgs() With {.State = PhoneManager.PresenceState, .PreviousState = CType(-1, RichPresenceState), .IsStateChangeRequestAnswere = False})
@@ -338,8 +338,8 @@ Partial Public Class AgentAPI
         ' Runs on a separate task, so AgentTraceSettingsReceived handlers are not called on the
         ' thread that delivered the message.
         Task.Factory.StartNew(Sub()
-                                  Trace.TraceSettings = Message.TraceSettings
-                                  RaiseEvent AgentTraceSettingsReceived(Me, New AgentTraceSettingsEventArgs With {.Client = Me.Client, .Agent = Me.Agent, .Configuration = Message.TraceSettings})
+                                  Update_TraceLevels(Message)
+                                  RaiseEvent AgentTraceSettingsReceived(Me, New AgentTraceSettingsEventArgs With {.Client = Me, .Agent = Me.Agent, .Configuration = Message.TraceSettings})
                               End Sub)
     End Sub
 
@@ -447,7 +447,7 @@ Partial Public Class AgentAPI
             ' change.
             Dim Line As VellaTo.GeneralDefinitions.Line = Nothing
 
-            If Message.Line.Linestate = ChannelState.Idle Then
+            If Message.Line.Linestate = ChannelState.Inactive Then
                 Line = Agent.Lines.TryGetValue(Message.Line.ID)
             End If
 
@@ -460,7 +460,7 @@ Partial Public Class AgentAPI
 
                 If Not myLine.PreviousLinestate = myLine.Linestate Then     'Haben wir im Base LineState schon gesetzt
                     Select Case myLine.Linestate
-                        Case ChannelState.Incoming
+                        Case ChannelState.Alerting
                             ' An incoming call is not accepted automatically while another line is
                             ' active or muted.
                             If Agent.Lines.Any(Function(f As VellaTo.GeneralDefinitions.Line) f.Linestate = ChannelState.Active OrElse
@@ -471,10 +471,11 @@ Partial Public Class AgentAPI
                                 ' whose phone channel is either missing or on another line and
                                 ' held or alerting.
                                 Dim RelevantConversation As Struct_Conversation = (From C As Struct_Conversation In Conversations.Values
-                                     Where (C.ConversationRole = ChannelType.Phone AndAlso C.CallBackDueTime = Date.MinValue AndAlso
-                                     (C.ChannelWithType(ChannelType.Phone) Is Nothing OrElse C.ChannelWithType(ChannelType.Phone).PhoneLine IsNot myLine AndAlso
-                                                                           (C.ChannelWithType(ChannelType.Phone).State = ChannelState.Held OrElse
-                                                                           C.ChannelWithType(ChannelType.Phone).State = ChannelState.Alerting)))).FirstOrDefault
+                                     Where (C.ChannelType = ChannelType.PhoneCall AndAlso C.CallBackStartTime = Date.MinValue AndAlso
+                                     (Not Agent.Lines.Any(Function(L As VellaTo.GeneralDefinitions.Line) L.ConversationID = C.ConversationID) OrElse
+                                      Agent.Lines.Any(Function(L As VellaTo.GeneralDefinitions.Line) L.ConversationID = C.ConversationID AndAlso L IsNot myLine AndAlso
+                                                                           (L.Linestate = ChannelState.OnHold OrElse
+                                                                           L.Linestate = ChannelState.Alerting))))).FirstOrDefault
                                 If RelevantConversation IsNot Nothing Then
                                     ' The call is accepted if the conversation, its ACD or the
                                     ' agent profile is set to force feed, or if this agent

@@ -18,7 +18,7 @@ Partial Public Class AgentAPI
     Inherits ClientAPI
 
 
-    Public Sub HandleMessage(Message As VellaTo.AgentMessaging.MSG_Agent_TransferConversationToSkillLanguage)
+    Public Overloads Sub HandleMessage(Message As VellaTo.AgentMessaging.MSG_Agent_TransferConversationToSkillLanguage)
         Try
             RaiseEvent my_AgentFinishTransferConversationToSkillLanguage(Me, New AgentTransferConversationEventArgs() With {.Agent = Agent, .TransferData = Message})
         Catch ex As Exception
@@ -26,11 +26,11 @@ Partial Public Class AgentAPI
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Server_RejectOutboundCallOnPreviewTimeout)
+    Public Overloads Sub HandleMessage(Message As MSG_Server_RejectOutboundCallOnPreviewTimeout)
         RejectOutboundCallOnPreviewTimeout = Message.State
     End Sub
 
-    Public Shadows Sub HandleMessage(message As MSG_RealtimeStatistics)
+    Public Overloads Sub HandleMessage(message As MSG_RealtimeStatistics)
         MyBase.HandleMessage(message)
 
         If message.RealtimeAgentStatistics IsNot Nothing Then
@@ -52,7 +52,7 @@ Partial Public Class AgentAPI
         End If
     End Sub
 
-    Public Shadows Sub HandleMessage(message As MSG_Server_Data)
+    Public Overloads Sub HandleMessage(message As MSG_Server_Data)
         ' The base handler runs first so the filters below work on the newly received server data.
         MyBase.HandleMessage(message)
 
@@ -84,7 +84,7 @@ Partial Public Class AgentAPI
                               End Sub)
     End Sub
 
-    Public Shadows Sub HandleMessage(Message As VellaTo.AgentMessaging.MSG_Agent_ControlLayouts)
+    Public Overloads Sub HandleMessage(Message As VellaTo.AgentMessaging.MSG_Agent_ControlLayouts)
         MyBase.HandleMessage(Message)
         ' Layouts for other agents reach only the base handler.
         If Message.AgentID = ID Then
@@ -96,7 +96,7 @@ Partial Public Class AgentAPI
         End If
     End Sub
 
-    Public Shadows Sub HandleMessage(Message As VellaTo.AgentMessaging.MSG_Agent_Logoff)
+    Public Overloads Sub HandleMessage(Message As VellaTo.AgentMessaging.MSG_Agent_Logoff)
         MyBase.HandleMessage(Message)
 
         ' The filter is updated for any agent that logs off. The event is raised only when this
@@ -112,7 +112,7 @@ Partial Public Class AgentAPI
         End If
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_Request_Logoff_Permission)
+    Public Overloads Sub HandleMessage(Message As MSG_Agent_Request_Logoff_Permission)
         Try
             RaiseEvent LogoffPermissionRequested(Me, New LogoffPermissionRequestEventArgs() With {.Agent = Message.Agent})
         Catch ex As Exception
@@ -120,7 +120,7 @@ Partial Public Class AgentAPI
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_Logoff_Permission)
+    Public Overloads Sub HandleMessage(Message As MSG_Agent_Logoff_Permission)
         If Message.AgentID = ID Then
             Try
                 RaiseEvent my_AgentLogoffPermissionReceived(Me, New AgentLogoffPermissionEventArgs() With {.Agent = Agent, .ConstraintReason = Message.ConstraintReason})
@@ -161,14 +161,14 @@ Partial Public Class AgentAPI
         End Try
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_StartCallRecording)
+    Public Overloads Sub HandleMessage(Message As MSG_Agent_StartCallRecording)
         ' The file name and GUID must be on the lines before the event, so handlers see the
         ' current recording data.
         UpdateRecordingData(Message.GUID, Message.FileName)
         RaiseStartRecordingEvent(message.GUID)
     End Sub
 
-    Public Sub HandleMessage(Message As MSG_Agent_StopCallRecording)
+    Public Overloads Sub HandleMessage(Message As MSG_Agent_StopCallRecording)
         RaiseStopRecordingEvent()
     End Sub
 
@@ -195,7 +195,7 @@ Partial Public Class AgentAPI
             ' Both checks are repeated for each recording line. A line is stopped only if both the
             ' recording permission and the stop permission hold.
             For Each line As BasePhoneManagerLine In PhoneManager.PhoneLines.Values.Where(Function(l) l.IsRecording)
-                If GetRecordingPermission() = RecordingState.CanRecord AndAlso CanStopCallRecording() Then
+                If GetRecordingPermission() = RecordingState.RecordingPossible AndAlso CanStopCallRecording() Then
                     line.StopRecording()
                 End If
             Next
@@ -208,7 +208,7 @@ Partial Public Class AgentAPI
         Try
             ' Only the first line that is connected or has a partner available is used; with no
             ' such line the campaign branch below falls back to the campaign settings.
-            Dim activeLine As BasePhoneManagerLine = PhoneManager.PhoneLines.Where(Function(l) l.ChannelState = SwyxWareRelated.ChannelState.PARTNER_AVAILABLE Or l.ChannelState = SwyxWareRelated.ChannelState.CONNECTED).FirstOrDefault
+            Dim activeLine As BasePhoneManagerLine = PhoneManager.PhoneLines.Where(Function(l) l.ChannelState = SwyxWareRelated.ChannelState.PARTNER_AVAILABLE Or l.ChannelState = SwyxWareRelated.ChannelState.Active).FirstOrDefault
             Trace.Verbose("Get recording permission for active line: ", activeLine?.ID)
 
             ' Only the first active conversation decides: the loop returns on its first pass. No
@@ -233,22 +233,22 @@ Partial Public Class AgentAPI
                 End If
                 If canRecord Then
                     Trace.Verbose("Recording: possible")
-                    Return RecordingState.CanRecord
+                    Return RecordingState.RecordingPossible
                 Else
                     Trace.Verbose("Recording: impossible")
-                    Return RecordingState.CanNotRecord
+                    Return RecordingState.RecordingImpossible
                 End If
             Next
         Catch ex As Exception
             Trace.Error(ex)
         End Try
-        Return RecordingState.CanNotRecord
+        Return RecordingState.RecordingImpossible
     End Function
 
     Public Function GetRecordingState() As RecordingState
         Try
             ' Same selection of the active line as in GetRecordingPermission.
-            Dim activeLine As BasePhoneManagerLine = PhoneManager.PhoneLines.Where(Function(l) l.ChannelState = SwyxWareRelated.ChannelState.PARTNER_AVAILABLE Or l.ChannelState = SwyxWareRelated.ChannelState.CONNECTED).FirstOrDefault
+            Dim activeLine As BasePhoneManagerLine = PhoneManager.PhoneLines.Where(Function(l) l.ChannelState = SwyxWareRelated.ChannelState.PARTNER_AVAILABLE Or l.ChannelState = SwyxWareRelated.ChannelState.Active).FirstOrDefault
             Trace.Verbose("Get recording state for Active line ", activeLine?.ConversationGuid)
             For Each conv As Struct_Conversation In GetAgentActiveConversations()
                 ' A conversation already recording reports IsRecording before any permission
@@ -258,7 +258,7 @@ Partial Public Class AgentAPI
                     Trace.Verbose("Conversation is being recorded")
                     Return RecordingState.IsRecording
                 ElseIf activeLine Is Nothing Then
-                    Return RecordingState.CanNotRecord
+                    Return RecordingState.RecordingImpossible
                 Else
                     Dim canRecord As Boolean = False
                     If conv.ACD IsNot Nothing Then
@@ -281,10 +281,10 @@ Partial Public Class AgentAPI
                     End If
                     If canRecord Then
                         Trace.Verbose("Recording: Possible")
-                        Return RecordingState.CanRecord
+                        Return RecordingState.RecordingPossible
                     Else
                         Trace.Verbose("Recording: Impossible")
-                        Return RecordingState.CanNotRecord
+                        Return RecordingState.RecordingImpossible
                     End If
                 End If
             Next
@@ -292,7 +292,7 @@ Partial Public Class AgentAPI
         Catch ex As Exception
             Trace.Error(ex)
         End Try
-        Return RecordingState.CanNotRecord
+        Return RecordingState.RecordingImpossible
     End Function
 
     Private Sub RaiseStopRecordingEvent()
@@ -365,9 +365,9 @@ Partial Public Class AgentAPI
         Trace.Info("Start recording on PhoneLine")
         ' Only connected lines or lines with a partner available are started. A file name already
         ' set, e.g. by UpdateRecordingData, is kept.
-        For Each line In PhoneManager.PhoneLines.Values.Where(Function(phoneline) phoneline.ChannelState = SwyxWareRelated.ChannelState.CONNECTED OrElse phoneline.ChannelState = SwyxWareRelated.ChannelState.PARTNER_AVAILABLE)
+        For Each line In PhoneManager.PhoneLines.Values.Where(Function(phoneline) phoneline.ChannelState = SwyxWareRelated.ChannelState.Active OrElse phoneline.ChannelState = SwyxWareRelated.ChannelState.PARTNER_AVAILABLE)
             If String.IsNullOrEmpty(line.RecordingFileName) Then
-                Dim conv As Struct_Conversation = Conversations.Values.Where(Function(c) c.ChannelID = line.ChannelID).FirstOrDefault
+                Dim conv As Struct_Conversation = Conversations.Values.Where(Function(c) c.ConversationID = line.ConversationID).FirstOrDefault
                 line.ConversationGuid = conv.GUID
                 line.RecordingFileName = GetRecordingFileName(conv)
             End If
@@ -395,7 +395,7 @@ Partial Public Class AgentAPI
                 End If
 
             ElseIf conv.Campaign IsNot Nothing Then
-                If conv.ConversationType = ConversationType.OutboundCall AndAlso conv.Campaign.ContactDatasourceType = ContactDatasourceType.PhoneLine Then
+                If conv.ConversationType = ConversationType.OutboundCall AndAlso conv.Campaign.ContactDatasourceType = ContactDatasourceType.Nipo Then
                     canStop = Agent.EffectiveAgentProfile.AllowCallRecording
                 Else
                     canStop = conv.Campaign.AllowManualRecordings AndAlso Agent.EffectiveAgentProfile.AllowCallRecording

@@ -70,7 +70,7 @@ Partial Public Class AgentAPI
                             Function(conversation As Struct_Conversation) _
                             conversation.Agent IsNot Nothing AndAlso conversation.Agent Is Agent _
                             AndAlso conversation.Agent.ID = ID AndAlso
-                            conversation.ChannelType = ChannelType.Call AndAlso
+                            conversation.ChannelType = ChannelType.PhoneCall AndAlso
                             (conversation.State = ConversationState.Connected Or
                             conversation.State = ConversationState.Preview)
                         )
@@ -178,7 +178,7 @@ Partial Public Class AgentAPI
                 Case ConversationType.WebCallback
                     executePreviewDial(previewConversation.ACD.WebCallBack_PreviewTimeSpan.TotalMilliseconds, previewConversation)
             End Select
-        ElseIf previewConversation.Campaign IsNot Nothing AndAlso previewConversation.ConversationType = ConversationType.Campaign Then
+        ElseIf previewConversation.Campaign IsNot Nothing AndAlso previewConversation.ConversationType = ConversationType.PreviewDialer Then
             ' MaxTransferTimeToAgent is multiplied by 1000 to get milliseconds, so 15 gives a
             ' 15000 ms preview timer.
             executePreviewDial(previewConversation.Campaign.MaxTransferTimeToAgent * 1000, previewConversation)
@@ -239,12 +239,12 @@ Partial Public Class AgentAPI
 
             'Now work on specific actions for conversation types:
             Select Case currentConversation.ConversationType
-                Case ConversationType.Call,
-                     ConversationType.Campaign,
+                Case ConversationType.InboundCall,
+                     ConversationType.PreviewDialer,
                      ConversationType.Callback,
                      ConversationType.WebCallback,
-                     ConversationType.Email,
-                     ConversationType.Fax,
+                     ConversationType.InboundEMail,
+                     ConversationType.InboundFax,
                      ConversationType.WebChat,
                      ConversationType.SMS
                     ' Conversations of these types are dispatched only when assigned to this
@@ -314,7 +314,7 @@ Partial Public Class AgentAPI
         Try
             SendMessage(
                 New MSG_Agent_Logoff() With {
-                        .Activator = ActionActivator.User,
+                        .Activator = ActionActivator.ByAgent,
                         .AgentID = ID,
                         .Reason = Reason
                     }
@@ -396,7 +396,7 @@ Partial Public Class AgentAPI
         If convers IsNot Nothing Then
             If convers.ACD IsNot Nothing Then
                 Select Case convers.ChannelType
-                    Case ChannelType.Call
+                    Case ChannelType.PhoneCall
                         ' Max minus warn gives the time left after the warning. TimeSpan values
                         ' are turned into whole seconds by CInt, which rounds. For example, a 10
                         ' min maximum and an 8 min warning give 120.

@@ -88,6 +88,8 @@ Partial Public Class AgentAPI
 
     Public Event my_AgentConversationDispatched As EventHandler(Of Client.ConversationEventArgs)
 
+    Public Event AgentTraceSettingsReceived As EventHandler(Of AgentTraceSettingsEventArgs)
+
     Public Event my_AgentIsEMailSupervisedChanged As EventHandler(Of Client.AgentIsEMailSupervisedEventArgs)
     Public Event my_AgentManualCreateResultReceived As EventHandler(Of ManualCreateConversationResultReceivedEventArgs)
 #End Region
@@ -208,5 +210,39 @@ Private logoffRequested As Boolean
 
     Private TraceSettingsHandler As VellaTo.TraceSettingsStore(Of VellaTo.AgentMessaging.MSG_Agent_TraceSettings)
     Private CurrentSettings As VellaTo.AgentMessaging.MSG_Agent_TraceSettings
+
+    ''' <summary>
+    ''' Whether the connection to the server is up: UseDefault while no connection was made yet.
+    ''' </summary>
+    Public ReadOnly Property IsMCCConnected As TriState
+        Get
+            If ClientServerConnection Is Nothing Then Return TriState.UseDefault
+            Return If(IsConnected, TriState.True, TriState.False)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The dispatcher of the server connection; single message senders (port 6007) hand their
+    ''' answers to it. Nothing while no connection exists.
+    ''' </summary>
+    Public ReadOnly Property MessageDispatcher As wellevex.Messaging.MessageDispatcher
+        Get
+            Return ClientServerConnection?.MessageDispatcher
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The agent's greeting audio files as the server sent them; setting them stores them on the
+    ''' agent and writes them below GreetingFilesPath.
+    ''' </summary>
+    Private Property GreetingFiles As List(Of VellaTo.GeneralDefinitions.AudioFile)
+        Get
+            Return Agent.GreetingAudioFiles
+        End Get
+        Set(value As List(Of VellaTo.GeneralDefinitions.AudioFile))
+            Agent.GreetingAudioFiles = value
+            CreateAudioFiles()
+        End Set
+    End Property
 
 End Class

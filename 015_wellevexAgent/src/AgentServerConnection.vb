@@ -153,7 +153,7 @@ Public Class AgentServerConnection
         Try
             Trace.Info("Connection lost with MCCServer")
             IsRegistered = False
-            RaiseDisconnectedEvent(UnregisterReason.LostConnection)
+            RaiseDisconnectedEvent(UnregisterReason.ConnectionLost)
             If TCPConnection IsNot Nothing Then
                 RemoveHandler TCPConnection.ConnectedEvent, AddressOf TCPConnection_ConnectedEvent
                 RemoveHandler TCPConnection.ConnectionClosedEvent, AddressOf TCPConnection_ConnectionClosedEvent

@@ -6,9 +6,9 @@ Public Class BrowsToCustomerInfo
     Public Overrides Sub my_ConversationStateChanged(Conversation As GeneralDefinitions.Struct_Conversation, PreviousState As GeneralEnums.ConversationState, State As GeneralEnums.ConversationState)
         trace.info("BrowseToCustomerInfo: Conversation type ", Conversation.ConversationType)
 
-        If Conversation.ConversationType = ConversationType.PhoneCall Then
+        If Conversation.ConversationType = ConversationType.InboundCall Then
             trace.info("BrowseToCustomerInfo: Conversation state ", State)
-            If State = GeneralEnums.ConversationState.Offering Then
+            If State = GeneralEnums.ConversationState.Offered Then
 
                 Dim attachedData = Conversation.AttachedData
                 trace.info("BrowseToCustomerInfo: Conversation attached data ", attachedData)

@@ -44,7 +44,7 @@ Public Class ClientChannel
 
                 ' Leaving a conversation drops it and closes any mail sender still held. The
                 ' next Send, Park, Review or Corrections call then starts with a new sender.
-                If newState = ChannelState.UNASSIGNED Then
+                If newState = ChannelState.Inactive Then
                     Conversation = Nothing
 
                     If MimeMessageSender IsNot Nothing Then

@@ -240,7 +240,7 @@ Public Class ClientLine
                     prefix = ACD.NumberPrefix
                 End If
                 ' DialMode is keyed by the line ID, so it has to be set after ID is assigned.
-                Api.PhoneManager.DialMode(ID) = ConversationType.Voice
+                Api.PhoneManager.DialMode(ID) = ConversationType.OutboundCall
                 SetupCall(Target, prefix, presentedNumber)
             Else
                 If _Conversation.ACD IsNot Nothing Then
@@ -367,14 +367,14 @@ Public Class ClientLine
                 Api.Request_ConversationIDChange(_Conversation, _Conversation.ConversationID)
             End If
             ' A connected line, or a move from Offering to Accepted, counts as answered.
-            If (ChangedLine.Linestate = ChannelState.Connected OrElse
+            If (ChangedLine.Linestate = ChannelState.Active OrElse
                  (ChangedLine.PreviousLinestate = ChannelState.Offering AndAlso ChangedLine.Linestate = ChannelState.Accepted)) Then
 
                 ' While intrusion mode is active, no manual conversation is registered.
-                If Api.PhoneManager.IntrusionMode <> GeneralEnums.IntrusionMode.Disabled Then Exit Sub
+                If Api.PhoneManager.IntrusionMode <> GeneralEnums.IntrusionMode.None Then Exit Sub
                 ' Uses the dialed target when the PBX supplies no peer number.
                 TryCreateManualOutboundCall(ChangedLine, If(String.IsNullOrEmpty(ChangedLine.PeerNumber), Target, ChangedLine.PeerNumber))
-            ElseIf ChangedLine.Linestate = ChannelState.Free Then
+            ElseIf ChangedLine.Linestate = ChannelState.Inactive Then
                 ' Rules for answering a free line automatically. Without a conversation, the agent
                 ' profile's ForceFeed decides. Only callback conversations are answered. Campaign
                 ' callbacks are always answered. ACD callbacks are answered when the
@@ -393,7 +393,7 @@ Public Class ClientLine
                         End If
                     End If
                 End If
-            ElseIf ChangedLine.Linestate = ChannelState.Idle Then
+            ElseIf ChangedLine.Linestate = ChannelState.Inactive Then
                 ' A missing softphone line counts as no recording.
                 If SoftPhoneLine?.AgentStartedRecording Then Api.SaveRecording(Conversation, SoftPhoneLine.RecordingFileName, SoftPhoneLine.StoreInFile)
                 ' Clearing the WithEvents field unhooks this handler, so no further changes are
@@ -420,10 +420,10 @@ Public Class ClientLine
     ''' </summary>
     Private Sub TryCreateManualOutboundCall(Line As Line, Recipient As String)
         If ACD Is Nothing OrElse Language Is Nothing Then
-            TryCreateCall(ConversationType.Voice, Line, Nothing, Recipient, (From Skill In Api.Skills.Values Where Skill.IsPrivate).FirstOrDefault, (From Language In Api.Languages.Values Where Language.IsPrivate).FirstOrDefault)
+            TryCreateCall(ConversationType.OutboundCall, Line, Nothing, Recipient, (From Skill In Api.Skills.Values Where Skill.IsPrivate).FirstOrDefault, (From Language In Api.Languages.Values Where Language.IsPrivate).FirstOrDefault)
             Exit Sub
         End If
-        TryCreateCall(ConversationType.Voice, Line, Nothing, Recipient, Api.Skills.TryGetValue(ACD.ID), Me.Language)
+        TryCreateCall(ConversationType.OutboundCall, Line, Nothing, Recipient, Api.Skills.TryGetValue(ACD.ID), Me.Language)
     End Sub
 
     Private Sub TryCreateCall(ContactType As ConversationType, Line As Line, Sender As String, Recipient As String, Skill As GeneralDefinitions.Struct_Skill, Language As GeneralDefinitions.Struct_Language)

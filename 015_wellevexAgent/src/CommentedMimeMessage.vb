@@ -9,6 +9,7 @@ Public Class CommentedMimeMessage
     Inherits MimeMessage
 
     Public Sub New()
+        MyBase.New()
     End Sub
 
     ''' <summary>
@@ -17,6 +18,7 @@ Public Class CommentedMimeMessage
     ''' <param name="SerializedMessage"></param>
     ''' <remarks></remarks>
     Public Sub New(SerializedMessage() As Byte)
+        MyBase.New()
         ' A Nothing byte array leaves an empty message.
         If SerializedMessage Is Nothing Then Exit Sub
         Dim Message As MimeMessage = SerializedMessage.ToMimeMessage()
@@ -29,6 +31,7 @@ Public Class CommentedMimeMessage
     ''' <param name="MimeMessage"></param>
     ''' <remarks></remarks>
     Public Sub New(MimeMessage As MimeMessage)
+        MyBase.New()
         createCommentedMessage(MimeMessage)
     End Sub
 

@@ -533,9 +533,9 @@ Public Class myCCAgentScript
             ' ConversationType is set only for fax and email, the only channel types the
             ' public overloads pass. Any other type would keep the message's default.
             If ChannelType = VellaTo.GeneralEnums.ChannelType.fax Then
-                manualConversation.ConversationType = VellaTo.ConversationType.Fax
+                manualConversation.ConversationType = VellaTo.ConversationType.OutboundFax
             ElseIf ChannelType = VellaTo.GeneralEnums.ChannelType.email Then
-                manualConversation.ConversationType = VellaTo.ConversationType.Email
+                manualConversation.ConversationType = VellaTo.ConversationType.OutboundEMail
             End If
             ' Only sends the request. Nothing is returned or awaited here, so the outcome is
             ' not known when this method ends.

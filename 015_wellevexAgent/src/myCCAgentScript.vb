@@ -62,7 +62,7 @@ Public Class AutoAnswerEmail
         End If
 
         Select Case State
-            Case GeneralEnums.ConversationState.Hanging, GeneralEnums.ConversationState.HungUp
+            Case GeneralEnums.ConversationState.Disconnecting, GeneralEnums.ConversationState.Hangup
                 If Timer IsNot Nothing Then
                     Timer.Stop()
                     Timer.Dispose()
@@ -132,7 +132,7 @@ Public Class MinoTo
         Try
             trace.info("my Conversation Removed: ", Conversation)
 
-            If Conversation.ConversationType = ConversationType.PhoneCall OrElse Conversation.ConversationType = ConversationType.VoiceMail Then
+            If Conversation.ConversationType = ConversationType.InboundCall OrElse Conversation.ConversationType = ConversationType.VoiceMail Then
                 wasOnHold = False
             End If
         Catch ex As Exception
@@ -143,13 +143,13 @@ Public Class MinoTo
     Public Overrides Sub my_ConversationStateChanged(Conversation As GeneralDefinitions.Struct_Conversation, ByVal PreviousState As VellaTo.GeneralEnums.ConversationState, ByVal State As VellaTo.GeneralEnums.ConversationState)
         Try
             trace.info("my Conversation State Changed:", Conversation, " State changed ", PreviousState.ToString, " -> ", State.ToString)
-            If Conversation.ConversationType = ConversationType.PhoneCall OrElse Conversation.ConversationType = ConversationType.VoiceMail Then
+            If Conversation.ConversationType = ConversationType.InboundCall OrElse Conversation.ConversationType = ConversationType.VoiceMail Then
                 Select Case Conversation.State
                     Case GeneralEnums.ConversationState.Connected
 
                         If Not wasOnHold Then MakeIt(Conversation)
 
-                    Case GeneralEnums.ConversationState.OnHeld
+                    Case GeneralEnums.ConversationState.OnHold
                         wasOnHold = True
 
                 End Select

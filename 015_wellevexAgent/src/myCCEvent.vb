@@ -40,6 +40,13 @@ Public Class AgentWrapupPermissionEventArgs
     Inherits AgentEventArgs
     Public ConstraintReason As VellaTo.ConstraintReason
 End Class
+Public Class AgentTraceSettingsEventArgs
+    Inherits EventArgs
+    Public Client As Client.ClientAPI
+    Public Agent As VellaTo.GeneralDefinitions.Struct_Agent
+    Public Configuration As Dictionary(Of Tracing.Agent_TraceKeys, TraceLevel)
+End Class
+
 Public Class AgentErrorEventArgs
     Inherits AgentEventArgs
     Public ErrorType As VellaTo.GeneralEnums.AgentErrorType

@@ -132,7 +132,7 @@ Public Class IconManager
             Case ChannelType.PhoneCall
                 Return GetImage_Call(conversationState, Size)
 
-            Case ChannelType.Chat
+            Case ChannelType.WebChat
                 Return GetImage_Chat(conversationState, Size)
         End Select
         If Size = IconSize.Small Then
@@ -179,7 +179,7 @@ Public Class IconManager
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_blue, My.Resources.Icons32.mail_white)
                 End If
 
-            Case ConversationState.WrapUp
+            Case ConversationState.PostCallHandling
                 If Size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_orange, My.Resources.Icons16.mail_white)
                 ElseIf Size = IconSize.Medium Then
@@ -231,7 +231,7 @@ Public Class IconManager
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_blue, My.Resources.Icons32.print_white)
                 End If
 
-            Case ConversationState.WrapUp
+            Case ConversationState.PostCallHandling
                 If Size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_orange, My.Resources.Icons16.print_white)
                 ElseIf Size = IconSize.Medium Then
@@ -283,14 +283,14 @@ Public Class IconManager
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_yellow, My.Resources.Icons32.phone_white)
                 End If
 
-            Case ConversationState.InConversation, ConversationState.WaitForAgent_Reserved, ConversationState.Setup
+            Case ConversationState.Connected, ConversationState.WaitForAgent_Reserved, ConversationState.Setup
                 If Size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_blue, My.Resources.Icons16.phone_white)
                 ElseIf Size = IconSize.Medium Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_blue, My.Resources.Icons32.phone_white)
                 End If
 
-            Case ConversationState.WrapUp, ConversationState.Hold, ConversationState.Dialing, ConversationState.Transferring
+            Case ConversationState.PostCallHandling, ConversationState.OnHold, ConversationState.Dialing, ConversationState.Transferring
                 If Size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_orange, My.Resources.Icons16.phone_white)
                 ElseIf Size = IconSize.Medium Then
@@ -343,7 +343,7 @@ Public Class IconManager
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_blue, My.Resources.Icons32.sms_white)
                 End If
 
-            Case ConversationState.WrapUp
+            Case ConversationState.PostCallHandling
                 If Size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_orange, My.Resources.Icons16.sms_white)
                 ElseIf Size = IconSize.Medium Then
@@ -386,7 +386,7 @@ Public Class IconManager
                     ResultMark = My.Resources.Icons16.print_white
                 Case GeneralEnums.ChannelType.PhoneCall
                     ResultMark = My.Resources.Icons16.phone_white
-                Case GeneralEnums.ChannelType.Chat
+                Case GeneralEnums.ChannelType.WebChat
                     ResultMark = My.Resources.Icons16.sms_white
                 Case Else
                     ResultMark = My.Resources.Icons16.cloud_white
@@ -408,7 +408,7 @@ Public Class IconManager
                 Case Else
                     ResultBackground = My.Resources.Icons16.back_gray
             End Select
-            Return ImageManipulators.CombineBitmaps(ResultBackground, ResultMark)
+            Return ImageManipulators.CombineImages(ResultBackground, ResultMark)
         ElseIf iconSize = IconSize.Medium Then
             Dim ResultMark As Bitmap = My.Resources.Icons32.user_white
             Dim ResultBackground As Bitmap = My.Resources.Icons32.back_gray
@@ -420,7 +420,7 @@ Public Class IconManager
                     ResultMark = My.Resources.Icons32.print_white
                 Case GeneralEnums.ChannelType.PhoneCall
                     ResultMark = My.Resources.Icons32.phone_white
-                Case GeneralEnums.ChannelType.Chat
+                Case GeneralEnums.ChannelType.WebChat
                     ResultMark = My.Resources.Icons32.sms_white
                 Case Else
                     ResultMark = My.Resources.Icons32.cloud_white
@@ -440,7 +440,7 @@ Public Class IconManager
                 Case Else
                     ResultBackground = My.Resources.Icons32.back_gray
             End Select
-            Return ImageManipulators.CombineBitmaps(ResultBackground, ResultMark)
+            Return ImageManipulators.CombineImages(ResultBackground, ResultMark)
         Else
             Return Nothing
         End If
@@ -646,17 +646,17 @@ Public Class IconManager
                 End If
                 ' The badge comes from the most active channel if there is one. Otherwise it shows
                 ' the line state drawn as a phone call. Otherwise it uses the gray cloud for
-                ' ChannelType.None. All three go through GetImage(ChannelType, ChannelState,
+                ' ChannelType.Undefined. All three go through GetImage(ChannelType, ChannelState,
                 ' Small), which throws only for sizes other than Small or Medium.
                 Dim channel As Struct_Channel = agent.Channels.getMostActiveChannel
                 If Not (channel Is Nothing) Then
                     stateBitmap = GetImage(channel.ChannelType, channel.State, IconSize.Small)
-                ElseIf agent.EffectiveLineState <> ChannelState.None Then
+                ElseIf agent.EffectiveLineState <> ChannelState.Unknown Then
                     ' EffectiveLineState is passed where a ChannelState is expected, so it is
                     ' mapped by the phone-channel rules in GetImage_PhoneCallChannel.
                     stateBitmap = GetImage(ChannelType.PhoneCall, agent.EffectiveLineState, IconSize.Small)
                 Else
-                    stateBitmap = GetImage(ChannelType.None, ChannelState.None, IconSize.Small)
+                    stateBitmap = GetImage(ChannelType.Undefined, ChannelState.Unknown, IconSize.Small)
                 End If
             Else
                 ' A logged-out agent, or Nothing, gets a gray background and no channel badge,
@@ -867,15 +867,15 @@ Public Class IconManager
     ''' </summary>
     Public Function GetImage(PerformanceIndicator As PerformanceIndicator, size As IconSize) As Bitmap
         Select Case PerformanceIndicator.PerformanceIndicatorType
-            Case PerformanceIndicatorType.Channel
+            Case PerformanceIndicatorType.Contact
                 Return If(size = 0, My.Resources.Icons16.diagramm_green, My.Resources.Icons32.diagramm_green)
-            Case PerformanceIndicatorType.Queue
+            Case PerformanceIndicatorType.ACD
                 Return If(size = 0, My.Resources.Icons16.kontakt_verteilung_green, My.Resources.Icons32.kontakt_verteilung_green)
             Case PerformanceIndicatorType.Agent
                 Return If(size = 0, My.Resources.Icons16.agent_green, My.Resources.Icons32.agent_green)
-            Case PerformanceIndicatorType.Outbound
+            Case PerformanceIndicatorType.Campaign
                 Return If(size = 0, My.Resources.Icons16.kampagne_green, My.Resources.Icons32.kampagne_green)
-            Case PerformanceIndicatorType.Group
+            Case PerformanceIndicatorType.General
                 Return If(size = 0, My.Resources.Icons16.gruppendefinitionen_green, My.Resources.Icons32.gruppendefinitionen_green)
             Case Else
                 Return My.Resources.Icons16.x_black
@@ -1094,7 +1094,7 @@ Public Class IconManager
     End Function
 
     ''' <summary>
-    ''' ChannelType.None gives a gray cloud. Any other unlisted type gives a gray background with no
+    ''' ChannelType.Undefined gives a gray cloud. Any other unlisted type gives a gray background with no
     ''' mark. Sizes other than Small or Medium throw here and in every helper.
     ''' </summary>
     Public Function GetImage(Type As VellaTo.GeneralEnums.ChannelType, State As ChannelState, Size As IconSize) As Bitmap
@@ -1108,10 +1108,10 @@ Public Class IconManager
             Case ChannelType.PhoneCall
                 Return GetImage_PhoneCallChannel(State, Size)
 
-            Case ChannelType.Chat
+            Case ChannelType.WebChat
                 Return GetImage_ChatChannel(State, Size)
 
-            Case ChannelType.None
+            Case ChannelType.Undefined
                 If Size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_gray, My.Resources.Icons16.cloud_white)
                 ElseIf Size = IconSize.Medium Then
@@ -1130,7 +1130,7 @@ Public Class IconManager
 
     ''' <summary>
     ''' Unlike the conversation mapping, an unlisted e-mail channel state is yellow, not gray. Only
-    ''' ChannelState.None is gray. Offering and states blocked by business hours show blue.
+    ''' ChannelState.Unknown is gray. Offering and states blocked by business hours show blue.
     ''' </summary>
     Private Function GetImage_EmailChannel(State As ChannelState, size As IconSize) As Bitmap
         Select Case State
@@ -1154,7 +1154,7 @@ Public Class IconManager
                 ElseIf size = IconSize.Medium Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_orange, My.Resources.Icons32.mail_white)
                 End If
-            Case ChannelState.None
+            Case ChannelState.Unknown
                 If size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_gray, My.Resources.Icons16.mail_white)
                 ElseIf size = IconSize.Medium Then
@@ -1202,7 +1202,7 @@ Public Class IconManager
                 ElseIf size = IconSize.Medium Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_orange, My.Resources.Icons32.print_white)
                 End If
-            Case ChannelState.None
+            Case ChannelState.Unknown
                 If size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_gray, My.Resources.Icons16.print_white)
                 ElseIf size = IconSize.Medium Then
@@ -1250,7 +1250,7 @@ Public Class IconManager
                 ElseIf size = IconSize.Medium Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_orange, My.Resources.Icons32.sms_white)
                 End If
-            Case ChannelState.None
+            Case ChannelState.Unknown
                 If size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_gray, My.Resources.Icons16.sms_white)
                 ElseIf size = IconSize.Medium Then
@@ -1285,7 +1285,7 @@ Public Class IconManager
                 ElseIf size = IconSize.Medium Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_green, My.Resources.Icons32.phone_white)
                 End If
-            Case ChannelState.CallRingXTimesToAgent, ChannelState.Offering, ChannelState.RingingBack, ChannelState.Connected
+            Case ChannelState.CallRingXTimesToAgent, ChannelState.Offering, ChannelState.RingingBack, ChannelState.Active
                 If size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_blue, My.Resources.Icons16.phone_white)
                 ElseIf size = IconSize.Medium Then
@@ -1297,7 +1297,7 @@ Public Class IconManager
                 ElseIf size = IconSize.Medium Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons32.back_orange, My.Resources.Icons32.phone_white)
                 End If
-            Case ChannelState.None
+            Case ChannelState.Unknown
                 If size = IconSize.Small Then
                     Return ImageManipulators.CombineImages(My.Resources.Icons16.back_gray, My.Resources.Icons16.phone_white)
                 ElseIf size = IconSize.Medium Then

@@ -27,11 +27,11 @@ Public Class ACDPerformanceIndicator
             If Licensing IsNot Nothing Then
                 ' The requester is built once and reused on later compiles.
                 If FeatureSetRequester Is Nothing Then
-                    FeatureSetRequester = New FeatureSetRequester(UserType.SystemUser, Key, Name, Licensing)
+                    FeatureSetRequester = New FeatureSetRequester(UserType.Server, StringKey, Name, Licensing)
                 End If
-                FeatureSetRequester.RequestFeatureSet({FeatureType.PerformanceIndicators})
+                FeatureSetRequester.RequestFeatureSet({FeatureType.SERVER_Alarms})
 
-                If FeatureSetRequester.BookedFeatures.Contains(FeatureType.PerformanceIndicators) Then
+                If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_Alarms) Then
                     Me.State = PerformanceIndicatorState.Initialized
                 Else
                     Me.State = PerformanceIndicatorState.NotLicensed

@@ -24,13 +24,13 @@ Public Overrides Sub Compile()
     If String.IsNullOrEmpty(Me.Parser.ErrorString) Then
         If Licensing IsNot Nothing Then
             If FeatureSetRequester Is Nothing Then
-                FeatureSetRequester = New FeatureSetRequester(UserType.SystemUser, Key, Name, Licensing)
+                FeatureSetRequester = New FeatureSetRequester(UserType.Server, StringKey, Name, Licensing)
             End If
-            FeatureSetRequester.RequestFeatureSet({FeatureType.PerformanceIndicators})
+            FeatureSetRequester.RequestFeatureSet({FeatureType.SERVER_Alarms})
 
             ' Only a booked PerformanceIndicators feature makes it Initialized. Otherwise it
             ' is NotLicensed.
-            If FeatureSetRequester.BookedFeatures.Contains(FeatureType.PerformanceIndicators) Then
+            If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_Alarms) Then
                 Me.State = PerformanceIndicatorState.Initialized
             Else
                 Me.State = PerformanceIndicatorState.NotLicensed

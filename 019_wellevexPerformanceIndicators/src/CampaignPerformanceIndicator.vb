@@ -24,11 +24,11 @@ Public Overrides Sub Compile()
             ' The requester is kept across compiles. Only the first compile constructs it,
             ' from the Key and Name at that time.
             If FeatureSetRequester Is Nothing Then
-                FeatureSetRequester = New FeatureSetRequester(UserType.SystemUser, Key, Name, Licensing)
+                FeatureSetRequester = New FeatureSetRequester(UserType.Server, StringKey, Name, Licensing)
             End If
-            FeatureSetRequester.RequestFeatureSet({FeatureType.PerformanceIndicators})
+            FeatureSetRequester.RequestFeatureSet({FeatureType.SERVER_Alarms})
 
-            If FeatureSetRequester.BookedFeatures.Contains(FeatureType.PerformanceIndicators) Then
+            If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_Alarms) Then
                 Me.State = PerformanceIndicatorState.Initialized
             Else
                 Me.State = PerformanceIndicatorState.NotLicensed

@@ -12,7 +12,7 @@ Public Class ConversationPerformanceIndicator
     Public Sub New()
         MyBase.New()
 
-        Me.PerformanceIndicatorType = PerformanceIndicatorType.Conversation
+        Me.PerformanceIndicatorType = PerformanceIndicatorType.Contact
     End Sub
 
     ''' <summary>
@@ -24,13 +24,13 @@ Public Class ConversationPerformanceIndicator
         If String.IsNullOrEmpty(Me.Parser.ErrorString) Then
             If Licensing IsNot Nothing Then
                 If FeatureSetRequester Is Nothing Then
-                    FeatureSetRequester = New FeatureSetRequester(UserType.SystemUser, Key, Name, Licensing)
+                    FeatureSetRequester = New FeatureSetRequester(UserType.Server, StringKey, Name, Licensing)
                 End If
                 ' The feature is requested on every compile, even when the requester already
                 ' exists.
-                FeatureSetRequester.RequestFeatureSet({FeatureType.PerformanceIndicators})
+                FeatureSetRequester.RequestFeatureSet({FeatureType.SERVER_Alarms})
 
-                If FeatureSetRequester.BookedFeatures.Contains(FeatureType.PerformanceIndicators) Then
+                If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_Alarms) Then
                     Me.State = PerformanceIndicatorState.Initialized
                 Else
                     Me.State = PerformanceIndicatorState.NotLicensed

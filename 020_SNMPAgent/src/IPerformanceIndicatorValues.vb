@@ -5,4 +5,6 @@ Public Interface IPerformanceIndicatorValues
 
     Function GetValue(ID As Integer) As Object
 
+    ReadOnly Property Count As Integer
+
 End Interface

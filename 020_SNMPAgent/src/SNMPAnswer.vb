@@ -97,7 +97,7 @@ Public Module SNMPAnswer
                             .Pdu.ErrorIndex = 14 'reportGeneralError
                         End If
                     Else
-                        .Pdu.ErrorIndex = 2 'noSuchName
+                        .Pdu.ErrorStatus = 2 'noSuchName
                     End If
                 End If
                 .Pdu.RequestId = RequestID
@@ -211,7 +211,7 @@ Public Module SNMPAnswer
                             .Pdu.ErrorIndex = 14 'reportGeneralError
                         End If
                     Else
-                        .Pdu.ErrorIndex = 2 'noSuchName
+                        .Pdu.ErrorStatus = 2 'noSuchName
                     End If
                 End If
                 .Pdu.RequestId = RequestID
@@ -271,7 +271,7 @@ Public Module SNMPAnswer
                         .Pdu.ErrorIndex = 14 'reportGeneralError
                     End If
                 Else
-                    .Pdu.ErrorIndex = 2 'noSuchName
+                    .Pdu.ErrorStatus = 2 'noSuchName
                 End If
                 .Pdu.RequestId = RequestID
             End With
@@ -289,7 +289,7 @@ Public Module SNMPAnswer
     ''' <param name="OID"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function GetVariableBinding(OID As SnmpSharpNet.Oid, Value As Object) As SnmpSharpNet.VbCollection
+    Friend Function GetVariableBinding(OID As SnmpSharpNet.Oid, Value As Object) As SnmpSharpNet.VbCollection
         Dim vbColl As New SnmpSharpNet.VbCollection
         Try
             If OID IsNot Nothing Then

@@ -40,7 +40,7 @@ Public Class DoubleExpressionParser
             LamdaExpression = Nothing
             ' No parameters are passed, so every identifier in Formula must resolve through
             ' Symbols or the parser throws.
-            Dim ExpressionParser = New DynamicExpressionParser(Nothing, Formula, Symbols)
+            Dim ExpressionParser = New DynamicExpressionParser(Nothing, Formula, New Object() {Symbols})
             ' Parsing against Double makes a formula whose result cannot convert to Double fail
             ' here, not at run time.
             Dim Exp = ExpressionParser.Parse(GetType(Double))

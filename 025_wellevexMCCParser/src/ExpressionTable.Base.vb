@@ -5,7 +5,7 @@ Imports System.Data
 Imports System.Linq.Dynamic
 Imports wellevex.Client
 Imports wellevex.Localization
-Imports wellevex.VellaTo
+Imports VellaTo
 Imports wellevex.Tracing
 
 #Region "ExpressionTable<TEnumerable> Declaration"
@@ -169,7 +169,7 @@ Public Class ExpressionTable(Of TEnumerable)
 		End Try
 	End Sub
 
-	Public Sub AddColumn(Column As ExpressionColumn(Of TEnumerable))
+	Public Overloads Sub AddColumn(Column As ExpressionColumn(Of TEnumerable))
 		Try
 			If Column Is Nothing Then Return
 			Columns.Add(Column)

@@ -81,7 +81,7 @@ Friend Class DynamicExpressionParser
             mb.Name = "First" Then
             Return Expression.Call(GetType(VellaTo.Enumerable), mb.Name, typeArgs, args)
         Else
-            Return Expression.Call(GetType(VellaTo.Enumerable), mb.Name, typeArgs, args)
+            Return Expression.Call(GetType(System.Linq.Enumerable), mb.Name, typeArgs, args)
         End If
     End Function
 

@@ -151,7 +151,7 @@ Public Class MimeMessageCreator
                 Dim part As New MimePart()
                 With part
                     .ContentId = info.ContentId
-                    .ContentObject = New ContentObject(info.Stream, ContentEncoding.[Default])
+                    .Content = New MimeContent(info.Stream, ContentEncoding.[Default])
                     .ContentDisposition = New ContentDisposition(ContentDisposition.Inline)
                     ' Picture bytes are binary, so they are sent Base64 encoded.
                     .ContentTransferEncoding = ContentEncoding.Base64

@@ -183,9 +183,10 @@ namespace wellevex.Client
 		}
 		/// <summary>
 		/// Same contract as RaiseConnectedEvent: the reason is passed to each subscriber as the
-		/// event argument, and subscriber exceptions are traced, not rethrown.
+		/// event argument, and subscriber exceptions are traced, not rethrown. A connection closed
+		/// without a reason reports Normal.
 		/// </summary>
-		protected void RaiseDisconnectedEvent(UnregisterReason UnregisterReason)
+		protected void RaiseDisconnectedEvent(UnregisterReason UnregisterReason = UnregisterReason.Normal)
 		{
 			try
 			{

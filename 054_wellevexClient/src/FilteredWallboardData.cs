@@ -80,7 +80,7 @@ namespace wellevex.Client
             ACDs = new List<DisplayACD>();
             Campaigns = new List<DisplayCampaign>();
             TimeStamps = new List<TimeStamp>();
-            ConversationStates = new List<GeneralEnums.ConversationState>();
+            ConversationStates = new List<VellaTo.GeneralEnums.ConversationState>();
             ConversationTypes = new List<ConversationType>();
             Bins = new List<Bin>();
             SkillQualifications = new List<Struct_SkillQualification>();
@@ -102,16 +102,16 @@ namespace wellevex.Client
                 // for selection and display.
                 foreach (ConversationType t in Enum.GetValues(typeof(ConversationType)))
                 {
-                    if (t != ConversationType.Unknown)
+                    if (t != ConversationType.Undefined)
                     {
                         ConversationTypes.Add(t);
                     }
                 }
 
                 // The unknown state is excluded for the same reason as the Unknown type above.
-                foreach (GeneralEnums.ConversationState s in Enum.GetValues(typeof(GeneralEnums.ConversationState)))
+                foreach (VellaTo.GeneralEnums.ConversationState s in Enum.GetValues(typeof(VellaTo.GeneralEnums.ConversationState)))
                 {
-                    if (s != GeneralEnums.ConversationState.unknown)
+                    if (s != VellaTo.GeneralEnums.ConversationState.Initialized)
                     {
                         ConversationStates.Add(s);
                     }
@@ -138,7 +138,7 @@ namespace wellevex.Client
 
         public List<TimeStamp> TimeStamps { get; set; }
 
-        public List<GeneralEnums.ConversationState> ConversationStates { get; set; }
+        public List<VellaTo.GeneralEnums.ConversationState> ConversationStates { get; set; }
 
         public List<ConversationType> ConversationTypes { get; set; }
 

@@ -59,4 +59,17 @@ Public Enum UnregisterReason
     Transferred
     WrongNumber
     MasterStandbyDetach
+    ResponsibleAgentsEmpty
+    IOException
+    ConfigurationChanged
+    SenderUseless
+    AgentDoesNotExist
+    AgentDroppedCall
+    CampaignNotActive
+    FaxErrorNoAgentConnection
+    ForcedLogout
+    AdminLock
+    AgentDisconnect
+    AbortedWhileQueued
+    DisconnectWithFarewell
 End Enum

@@ -344,10 +344,10 @@ Public MustInherit Class BasePhoneManager
     ''' </summary>
     Default Public Property DialMode(ByVal LineNumber As String) As ConversationType
         Get
-            ' Reading has a side effect: an unknown line number gets a ConversationTypeNotSet
+            ' Reading has a side effect: an unknown line number gets an Undefined
             ' entry. Every line number ever read stays in the dictionary.
             If _DialerMode.ContainsKey(LineNumber) = False Then
-                _DialerMode.Add(LineNumber, ConversationType.ConversationTypeNotSet)
+                _DialerMode.Add(LineNumber, ConversationType.Undefined)
             End If
             Return _DialerMode(LineNumber)
         End Get

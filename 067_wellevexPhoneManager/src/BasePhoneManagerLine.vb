@@ -98,7 +98,7 @@ Public MustInherit Class BasePhoneManagerLine
 
             _ChannelState = value
 
-            If _ChannelState = ChannelState.CFG_CALLSTAT_INACTIVE Then
+            If _ChannelState = ChannelState.Inactive Then
 
                 trace.Verbose("Channel is inactive set is recording False")
 
@@ -149,8 +149,10 @@ Public MustInherit Class BasePhoneManagerLine
     ''' <summary>
     ''' Returns Nothing until ID is assigned.
     ''' </summary>
-    Public Function get_Key() As String Implements IHasStringKey.Key
-        Return ID
-    End Function
+    Public ReadOnly Property Key() As String Implements IHasStringKey.Key
+        Get
+            Return ID
+        End Get
+    End Property
 
 End Class

@@ -18,9 +18,9 @@ Public Module UserManager
   Public ReadOnly Property LoginMode() As PBXLoginMode
     Get
       If String.IsNullOrEmpty(UserName) OrElse String.IsNullOrEmpty(Password) Then
-        Return PBXLoginMode.AutomaticLoginMode
+        Return PBXLoginMode.Windows
       Else
-        Return PBXLoginMode.AppLoginMode
+        Return PBXLoginMode.PBXUser
       End If
     End Get
   End Property

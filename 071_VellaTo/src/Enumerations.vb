@@ -251,6 +251,12 @@ Public Enum ConversationType
     VoiceMail
     WhatsApp
     YouTubeComment
+    InfoAccessProgram
+    Action
+    Undeliverable
+    eSocialMedia
+    eVideoCall
+    ContentProvider
 End Enum
 
 
@@ -538,6 +544,25 @@ Public Enum DisconnectReason
 
     DatabaseError = &H7D0 ' 2000
     RELEASEDBYMANAGER
+    ClientlineBusyBusy
+    VoiceLineBusyBusy
+    RingingTimeoutBusy
+    ErrorNoConnection
+    Resetted
+    TargetlineBlocked
+    Picked
+    DividedDestNotSat
+    SeizeQueueExpired
+    SeizeQueueFull
+    NoInternalRoute
+    NoConfiguredES
+    ConfiguredESUnreachable
+    ESBusyOrOverbooked
+    ESResourceFailure
+    ClientCallFail
+    RemoteMessageError
+    CTIReady
+    SendCommandFailed
 End Enum
 
 Public Enum CTIPairingState

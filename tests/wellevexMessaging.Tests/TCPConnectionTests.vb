@@ -45,8 +45,13 @@ Public Class TCPConnectionTests
         End Sub
     End Class
 
+    ' The serializer takes its mappings once per process, so every test class uses this list.
+    Friend Shared ReadOnly Mappings As New List(Of MessageMapping) From {
+        New MessageMapping(30001, GetType(MSG_Test)),
+        New MessageMapping(30002, GetType(VellaTo.DispatcherMessaging.MSG_Dispatcher_Server))}
+
     Shared Sub New()
-        MessageSerializer.Initalize(New List(Of MessageMapping) From {New MessageMapping(30001, GetType(MSG_Test))})
+        MessageSerializer.Initalize(Mappings)
     End Sub
 
     <Fact>

@@ -80,9 +80,9 @@ namespace wellevex.Client.GeneralDefinitions
             {
                 // Calls are the sum of three conversation types: web callback, virtual queue and
                 // in-call-management calls. The same three types make up every call figure below.
-                return API.RealtimeConversationStatistics.Received(ConversationType.Call_WebCallback, this.Skill)
-                    + API.RealtimeConversationStatistics.Received(ConversationType.Call_Of_VirtualQueue, this.Skill)
-                    + API.RealtimeConversationStatistics.Received(ConversationType.Call_InCallManagement, this.Skill);
+                return API.RealtimeConversationStatistics.Received(ConversationType.WebCallBack, this.Skill)
+                    + API.RealtimeConversationStatistics.Received(ConversationType.InboundCall, this.Skill)
+                    + API.RealtimeConversationStatistics.Received(ConversationType.CallBack, this.Skill);
             }
         }
 
@@ -92,9 +92,9 @@ namespace wellevex.Client.GeneralDefinitions
             {
                 // The rates are multiplied by 3600, which turns a per-second rate into per hour.
                 // For example, 0.002 per second gives 7.2, rounded by Convert.ToInt32 to 7.
-                return Convert.ToInt32((API.RealtimeConversationStatistics.ReceivedRate(ConversationType.Call_WebCallback, this.Skill)
-                    + API.RealtimeConversationStatistics.ReceivedRate(ConversationType.Call_Of_VirtualQueue, this.Skill)
-                    + API.RealtimeConversationStatistics.ReceivedRate(ConversationType.Call_InCallManagement, this.Skill)) * 3600);
+                return Convert.ToInt32((API.RealtimeConversationStatistics.ReceivedRate(ConversationType.WebCallBack, this.Skill)
+                    + API.RealtimeConversationStatistics.ReceivedRate(ConversationType.InboundCall, this.Skill)
+                    + API.RealtimeConversationStatistics.ReceivedRate(ConversationType.CallBack, this.Skill)) * 3600);
             }
         }
 
@@ -102,9 +102,9 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Convert.ToInt32((API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Call_WebCallback, this.Skill)
-                    + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Call_Of_VirtualQueue, this.Skill)
-                    + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Call_InCallManagement, this.Skill)) * 3600);
+                return Convert.ToInt32((API.RealtimeConversationStatistics.AbandonedRate(ConversationType.WebCallBack, this.Skill)
+                    + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.InboundCall, this.Skill)
+                    + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.CallBack, this.Skill)) * 3600);
             }
         }
 
@@ -112,9 +112,9 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Convert.ToInt32((API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Call_WebCallback, this.Skill)
-                    + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Call_Of_VirtualQueue, this.Skill)
-                    + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Call_InCallManagement, this.Skill)) * 3600);
+                return Convert.ToInt32((API.RealtimeConversationStatistics.ConnectedRate(ConversationType.WebCallBack, this.Skill)
+                    + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.InboundCall, this.Skill)
+                    + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.CallBack, this.Skill)) * 3600);
             }
         }
 
@@ -124,9 +124,9 @@ namespace wellevex.Client.GeneralDefinitions
             {
                 // The per-type average waits are added, not averaged. For example, waits of 10 s,
                 // 20 s and 0 s give 30 s rather than 10 s.
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.WaitInQueue, ConversationType.Call_WebCallback, this.Skill)
-                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.WaitInQueue, ConversationType.Call_Of_VirtualQueue, this.Skill)
-                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.WaitInQueue, ConversationType.Call_InCallManagement, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebCallBack, this.Skill)
+                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundCall, this.Skill)
+                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.CallBack, this.Skill);
             }
         }
 
@@ -134,9 +134,9 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Session, ConversationType.Call_WebCallback, this.Skill)
-                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Session, ConversationType.Call_Of_VirtualQueue, this.Skill)
-                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Session, ConversationType.Call_InCallManagement, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.WebCallBack, this.Skill)
+                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.InboundCall, this.Skill)
+                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.CallBack, this.Skill);
             }
         }
 
@@ -144,7 +144,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.Received(ConversationType.Fax, this.Skill);
+                return API.RealtimeConversationStatistics.Received(ConversationType.InboundFax, this.Skill);
             }
         }
 
@@ -153,7 +153,7 @@ namespace wellevex.Client.GeneralDefinitions
             get
             {
                 // Same per-second-to-hourly scaling as the call rates, for fax only.
-                return Convert.ToInt32(API.RealtimeConversationStatistics.ReceivedRate(ConversationType.Fax, this.Skill) * 3600);
+                return Convert.ToInt32(API.RealtimeConversationStatistics.ReceivedRate(ConversationType.InboundFax, this.Skill) * 3600);
             }
         }
 
@@ -161,7 +161,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Convert.ToInt32(API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Fax, this.Skill) * 3600);
+                return Convert.ToInt32(API.RealtimeConversationStatistics.AbandonedRate(ConversationType.InboundFax, this.Skill) * 3600);
             }
         }
 
@@ -169,7 +169,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Convert.ToInt32(API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Fax, this.Skill) * 3600);
+                return Convert.ToInt32(API.RealtimeConversationStatistics.ConnectedRate(ConversationType.InboundFax, this.Skill) * 3600);
             }
         }
 
@@ -177,7 +177,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.WaitInQueue, ConversationType.Fax, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundFax, this.Skill);
             }
         }
 
@@ -185,7 +185,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Session, ConversationType.Fax, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.InboundFax, this.Skill);
             }
         }
 
@@ -193,7 +193,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.Received(ConversationType.EmailInteraction, this.Skill);
+                return API.RealtimeConversationStatistics.Received(ConversationType.InboundEMail, this.Skill);
             }
         }
 
@@ -201,7 +201,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Convert.ToInt32(API.RealtimeConversationStatistics.ReceivedRate(ConversationType.EmailInteraction, this.Skill) * 3600);
+                return Convert.ToInt32(API.RealtimeConversationStatistics.ReceivedRate(ConversationType.InboundEMail, this.Skill) * 3600);
             }
         }
 
@@ -209,7 +209,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Convert.ToInt32(API.RealtimeConversationStatistics.AbandonedRate(ConversationType.EmailInteraction, this.Skill) * 3600);
+                return Convert.ToInt32(API.RealtimeConversationStatistics.AbandonedRate(ConversationType.InboundEMail, this.Skill) * 3600);
             }
         }
 
@@ -217,7 +217,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Convert.ToInt32(API.RealtimeConversationStatistics.ConnectedRate(ConversationType.EmailInteraction, this.Skill) * 3600);
+                return Convert.ToInt32(API.RealtimeConversationStatistics.ConnectedRate(ConversationType.InboundEMail, this.Skill) * 3600);
             }
         }
 
@@ -225,7 +225,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.WaitInQueue, ConversationType.EmailInteraction, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundEMail, this.Skill);
             }
         }
 
@@ -233,7 +233,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Session, ConversationType.EmailInteraction, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.InboundEMail, this.Skill);
             }
         }
 
@@ -273,7 +273,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.WaitInQueue, ConversationType.WebChat, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebChat, this.Skill);
             }
         }
 
@@ -281,7 +281,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Session, ConversationType.WebChat, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.WebChat, this.Skill);
             }
         }
 
@@ -292,9 +292,9 @@ namespace wellevex.Client.GeneralDefinitions
                 // Counts the live conversations held by the API for this queue, compared by ID,
                 // using the same three call types as the received totals.
                 return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID
-                    && (C.ConversationType == ConversationType.Call_Of_VirtualQueue
-                    || C.ConversationType == ConversationType.Call_InCallManagement
-                    || C.ConversationType == ConversationType.Call_WebCallback)).Count());
+                    && (C.ConversationType == ConversationType.InboundCall
+                    || C.ConversationType == ConversationType.CallBack
+                    || C.ConversationType == ConversationType.WebCallBack)).Count());
             }
         }
 
@@ -303,7 +303,7 @@ namespace wellevex.Client.GeneralDefinitions
             get
             {
                 return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID
-                    && C.ConversationType == ConversationType.Fax).Count());
+                    && C.ConversationType == ConversationType.InboundFax).Count());
             }
         }
 
@@ -312,7 +312,7 @@ namespace wellevex.Client.GeneralDefinitions
             get
             {
                 return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID
-                    && C.ConversationType == ConversationType.EmailInteraction).Count());
+                    && C.ConversationType == ConversationType.InboundEMail).Count());
             }
         }
 

@@ -164,7 +164,7 @@ namespace wellevex.Client.GeneralDefinitions
                 if (channel != null)
                     return channel.State;
 
-                return ChannelState.Idle;
+                return ChannelState.Inactive;
             }
         }
 
@@ -175,11 +175,11 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                var channel = this.Channels.getMostActiveChannel(ChannelType.Email);
+                var channel = this.Channels.getMostActiveChannel(ChannelType.EMail);
                 if (channel != null)
                     return channel.State;
 
-                return ChannelState.Idle;
+                return ChannelState.Inactive;
             }
         }
 
@@ -187,11 +187,11 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                var channel = this.Channels.getMostActiveChannel(ChannelType.WebChannel);
+                var channel = this.Channels.getMostActiveChannel(ChannelType.WebChat);
                 if (channel != null)
                     return channel.State;
 
-                return ChannelState.Idle;
+                return ChannelState.Inactive;
             }
         }
 
@@ -341,7 +341,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Membership(SkillQualificationType.ACD);
+                return Membership(SkillQualificationType.InboundCall);
             }
         }
 
@@ -352,7 +352,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Membership(SkillQualificationType.ACDEMail);
+                return Membership(SkillQualificationType.EMail);
             }
         }
 
@@ -363,7 +363,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Membership(SkillQualificationType.ACDFax);
+                return Membership(SkillQualificationType.Fax);
             }
         }
 
@@ -374,7 +374,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Membership(SkillQualificationType.ACDChat);
+                return Membership(SkillQualificationType.WebChat);
             }
         }
 
@@ -385,7 +385,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Membership(SkillQualificationType.VirtualQueuedCall);
+                return Membership(SkillQualificationType.VirtualCall);
             }
         }
 
@@ -396,7 +396,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Membership(SkillQualificationType.ACDCallBackCall);
+                return Membership(SkillQualificationType.WebCallback);
             }
         }
 
@@ -407,7 +407,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Membership(SkillQualificationType.PredictiveCampaign);
+                return Membership(SkillQualificationType.PredictiveCall);
             }
         }
 
@@ -418,7 +418,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Membership(SkillQualificationType.PreviewCampaign);
+                return Membership(SkillQualificationType.PreviewCall);
             }
         }
 
@@ -429,7 +429,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Membership(new[] { SkillQualificationType.PredictiveCampaign, SkillQualificationType.PreviewCampaign });
+                return Membership(new[] { SkillQualificationType.PredictiveCall, SkillQualificationType.PreviewCall });
             }
         }
 
@@ -624,6 +624,29 @@ namespace wellevex.Client.GeneralDefinitions
             }
 
             return false;
+        }
+
+        /// <summary>
+        /// True when the group exists and the agent lists its ID.
+        /// </summary>
+        private bool isMemberOf(Struct_SkillGroup group)
+        {
+            return group != null && ListsGroup(this.SkillGroups, group.Key);
+        }
+
+        private bool isMemberOf(Struct_LanguageGroup group)
+        {
+            return group != null && ListsGroup(this.LanguageGroups, group.Key);
+        }
+
+        private bool isMemberOf(Struct_UserProfileGroup group)
+        {
+            return group != null && ListsGroup(this.ProfileGroups, group.Key);
+        }
+
+        private static bool ListsGroup(string groupIDs, string groupID)
+        {
+            return !string.IsNullOrEmpty(groupIDs) && groupIDs.Split(',').Contains(groupID);
         }
     }
 }

@@ -42,7 +42,7 @@ namespace wellevex.Client.GeneralDefinitions
                 // An agent counts once when logged in with an inbound or an outbound qualification
                 // for this campaign's ID. Passing int.MaxValue as the third argument keeps any
                 // qualification level from being filtered out.
-                return API.Agents.Where(Agent => Agent.Login && (Agent.HasSkillQualification(this.ID, VellaTo.GeneralEnums.SkillQualificationType.Inbound, int.MaxValue) || Agent.HasSkillQualification(this.ID, VellaTo.GeneralEnums.SkillQualificationType.Outbound, int.MaxValue))).Count();
+                return API.Agents.Where(Agent => Agent.Login && (Agent.HasSkillQualification(this.ID, VellaTo.GeneralEnums.SkillQualificationType.PredictiveCall, int.MaxValue) || Agent.HasSkillQualification(this.ID, VellaTo.GeneralEnums.SkillQualificationType.PreviewCall, int.MaxValue))).Count();
             }
         }
 
@@ -101,7 +101,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.Count(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.Count(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.Count(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Preview, this.Skill);
+                return API.RealtimeConversationStatistics.Count(VellaTo.GeneralEnums.ConversationState.Finalized, ConversationType.PredictiveBroadcast, this.Skill) + API.RealtimeConversationStatistics.Count(VellaTo.GeneralEnums.ConversationState.Finalized, ConversationType.PredictiveDialer, this.Skill) + API.RealtimeConversationStatistics.Count(VellaTo.GeneralEnums.ConversationState.Finalized, ConversationType.PreviewDialer, this.Skill);
             }
         }
 
@@ -112,21 +112,21 @@ namespace wellevex.Client.GeneralDefinitions
                 // The three per-type rates are added and multiplied by 3600, which reads them as
                 // per-second rates scaled to an hour. For example, a sum of 0.05 gives 180.
                 // Convert.ToInt32 rounds to the nearest integer, with ties going to the even one.
-                return Convert.ToInt32((API.RealtimeConversationStatistics.Rate(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.Rate(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.Rate(VellaTo.GeneralEnums.ConversationState.Terminated, ConversationType.Preview, this.Skill)) * 3600);
+                return Convert.ToInt32((API.RealtimeConversationStatistics.Rate(VellaTo.GeneralEnums.ConversationState.Finalized, ConversationType.PredictiveBroadcast, this.Skill) + API.RealtimeConversationStatistics.Rate(VellaTo.GeneralEnums.ConversationState.Finalized, ConversationType.PredictiveDialer, this.Skill) + API.RealtimeConversationStatistics.Rate(VellaTo.GeneralEnums.ConversationState.Finalized, ConversationType.PreviewDialer, this.Skill)) * 3600);
             }
         }
         public int CallAbandonedRate
         {
             get
             {
-                return Convert.ToInt32((API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.Preview, this.Skill)) * 3600);
+                return Convert.ToInt32((API.RealtimeConversationStatistics.AbandonedRate(ConversationType.PredictiveBroadcast, this.Skill) + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.PredictiveDialer, this.Skill) + API.RealtimeConversationStatistics.AbandonedRate(ConversationType.PreviewDialer, this.Skill)) * 3600);
             }
         }
         public int CallConnectRate
         {
             get
             {
-                return Convert.ToInt32((API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.Preview, this.Skill)) * 3600);
+                return Convert.ToInt32((API.RealtimeConversationStatistics.ConnectedRate(ConversationType.PredictiveBroadcast, this.Skill) + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.PredictiveDialer, this.Skill) + API.RealtimeConversationStatistics.ConnectedRate(ConversationType.PreviewDialer, this.Skill)) * 3600);
             }
         }
 
@@ -136,7 +136,7 @@ namespace wellevex.Client.GeneralDefinitions
             {
                 // This is the sum of three per-type averages, not an average over all calls. Two
                 // types averaging 10 s each and one averaging 0 give 20 s.
-                return API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.Preview, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.PredictiveBroadcast, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.PredictiveDialer, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.PreviewDialer, this.Skill);
             }
         }
 
@@ -144,7 +144,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connect, ConversationType.Broadcast, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connect, ConversationType.Predictive, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connect, ConversationType.Preview, this.Skill);
+                return API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connected, ConversationType.PredictiveBroadcast, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connected, ConversationType.PredictiveDialer, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connected, ConversationType.PreviewDialer, this.Skill);
             }
         }
 
@@ -155,7 +155,7 @@ namespace wellevex.Client.GeneralDefinitions
                 // Conversations are matched on Skill.ID against the campaign ID, whereas the
                 // statistics above are queried by this.Skill. A conversation with a null Skill
                 // throws here.
-                return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID && C.ConversationType == ConversationType.Broadcast).Count());
+                return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID && C.ConversationType == ConversationType.PredictiveBroadcast).Count());
             }
         }
 
@@ -163,7 +163,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID && C.ConversationType == ConversationType.Predictive).Count());
+                return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID && C.ConversationType == ConversationType.PredictiveDialer).Count());
             }
         }
 
@@ -171,7 +171,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID && C.ConversationType == ConversationType.Preview).Count());
+                return Convert.ToInt32(API.Conversations.Where(C => C.Skill.ID == this.ID && C.ConversationType == ConversationType.PreviewDialer).Count());
             }
         }
     }

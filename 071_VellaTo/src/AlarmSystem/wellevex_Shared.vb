@@ -52,6 +52,11 @@ Namespace AlarmSystem
         ''' </summary>
         <ProtoBuf.ProtoMember(1)>
         Private _ID As String
+        Public ReadOnly Property ID As String
+            Get
+                Return _ID
+            End Get
+        End Property
 
 
 #End Region

@@ -381,6 +381,8 @@ Namespace GeneralEnums
         [ServerStartup]
         [Dispatcher]
         [Replication]
+        [Server]
+        [LicensingRead]
     End Enum
 
     Public Enum AgentActionType
@@ -575,6 +577,11 @@ Namespace GeneralEnums
         Undefined
         ACD
         Transfer
+        StandAlone
+        EmailAgent
+        gRPCAgent
+        ExAgent
+        ExternalParty
     End Enum
 
     ''' <summary>
@@ -704,6 +711,13 @@ Namespace GeneralEnums
     Public Enum MCCChatType
         OneOnOne
         Supervised
+    End Enum
+
+    ''' <summary>
+    ''' Unknown is the level of a skill without qualification, as KnowledgeLevel reads an unset type.
+    ''' </summary>
+    Public Enum SkillQualification
+        Unknown = Integer.MaxValue
     End Enum
 
 End Namespace
