@@ -384,7 +384,7 @@ Public Module ACDAdminTasks
                     .EMail_Configuration.SMTPServer.SenderEmail = If(IsDBNull(RDF("MAILSenderEmail")), "", RDF("MAILSenderEmail"))
                     .EMail_Configuration.SMTPServer.TrustAllCertificates = (IsDBNull(RDF("SMTPEMAILTrustAllCertificates")) = False) AndAlso RDF("SMTPEMAILTrustAllCertificates")
 
-                    If .EMail_Configuration.POPServer Is Nothing Then .EMail_Configuration.POPServer = New Email.MailServerSettings()
+                    If .EMail_Configuration.POPServer Is Nothing Then .EMail_Configuration.POPServer = New VellaTo.EMail.MailServerSettings()
                     .EMail_Configuration.POPServer.Host = If(IsDBNull(RDF("MAILPOPServer")) = True, "", RDF("MAILPOPServer"))
                     .EMail_Configuration.POPServer.User = If(IsDBNull(RDF("MAILPOPUser")) = True, "", RDF("MAILPOPUser"))
                     .EMail_Configuration.POPServer.Password = If(IsDBNull(RDF("MAILPOPPassword")) = True, "", RDF("MAILPOPPassword"))
@@ -438,7 +438,7 @@ Public Module ACDAdminTasks
                     .Fax_Configuration.SMTPServer.SenderEmail = If(IsDBNull(RDF("FAXSenderEmail")), "", RDF("FAXSenderEmail"))
                     .Fax_Configuration.SMTPServer.TrustAllCertificates = (IsDBNull(RDF("SMTPFAXTrustAllCertificates")) = False) AndAlso RDF("SMTPFAXTrustAllCertificates")
 
-                    If .Fax_Configuration.POPServer Is Nothing Then .Fax_Configuration.POPServer = New Email.MailServerSettings()
+                    If .Fax_Configuration.POPServer Is Nothing Then .Fax_Configuration.POPServer = New VellaTo.EMail.MailServerSettings()
                     .Fax_Configuration.POPServer.Host = If(IsDBNull(RDF("FAXPOPServer")) = True, "", RDF("FAXPOPServer"))
                     .Fax_Configuration.POPServer.User = If(IsDBNull(RDF("FAXPOPUser")) = True, "", RDF("FAXPOPUser"))
                     .Fax_Configuration.POPServer.Password = If(IsDBNull(RDF("FAXPOPPassword")) = True, "", RDF("FAXPOPPassword"))
@@ -1262,7 +1262,7 @@ Public Module ACDAdminTasks
             If RemovedACD Is Nothing = False Then
                 ' Evaluator sources are keyed by IDString and removed only when an in-memory ACD
                 ' existed.
-                IndicatorEvaluatorAdminTasks.ACDEvaluators.RemoveSource(RemovedACD.IDString)
+                IndicatorEvaluatorAdminTasks.ACDEvaluators.RemoveSource(RemovedACD.Key)
             End If
         Catch ex As Exception
             SendAdminSQLFailure(ex)
@@ -1299,7 +1299,7 @@ Public Module ACDAdminTasks
             End SyncLock
 
             If RemovedACD Is Nothing = False Then
-                IndicatorEvaluatorAdminTasks.ACDEvaluators.RemoveSource(RemovedACD.IDString)
+                IndicatorEvaluatorAdminTasks.ACDEvaluators.RemoveSource(RemovedACD.Key)
             End If
 
         Catch ex As Exception
@@ -1539,7 +1539,7 @@ Public Module ACDAdminTasks
                 .EMail_Configuration.SMTPServer.SenderEmail = String.Empty
                 .EMail_Configuration.SMTPServer.TrustAllCertificates = False
 
-                If .EMail_Configuration.POPServer Is Nothing Then .EMail_Configuration.POPServer = New Email.MailServerSettings()
+                If .EMail_Configuration.POPServer Is Nothing Then .EMail_Configuration.POPServer = New VellaTo.EMail.MailServerSettings()
                 .EMail_Configuration.POPServer.Host = String.Empty
                 .EMail_Configuration.POPServer.User = String.Empty
                 .EMail_Configuration.POPServer.Password = String.Empty
@@ -1568,7 +1568,7 @@ Public Module ACDAdminTasks
                 .Fax_Configuration.SMTPServer.SenderEmail = String.Empty
                 .Fax_Configuration.SMTPServer.TrustAllCertificates = False
 
-                If .Fax_Configuration.POPServer Is Nothing Then .Fax_Configuration.POPServer = New Email.MailServerSettings()
+                If .Fax_Configuration.POPServer Is Nothing Then .Fax_Configuration.POPServer = New VellaTo.EMail.MailServerSettings()
                 .Fax_Configuration.POPServer.Host = String.Empty
                 .Fax_Configuration.POPServer.User = String.Empty
                 .Fax_Configuration.POPServer.Password = String.Empty

@@ -198,7 +198,7 @@ Partial Public Class Administration
             ' This runs after the response, so a failure to start the replicator listener is only
             ' logged; the requester already has its licensing data. The listener start is
             ' attempted on every licensing request while this server is a master.
-            If ServerDataAdminTasks.MCCServerData.ServerType = ServerType.MasterServer Then TCPListeners.StartReplicatorListener()
+            If ServerDataAdminTasks.MCCServerData.ServerType = wellevex.ServerType.Master Then TCPListeners.StartReplicatorListener()
         Catch ex As Exception
             AdminTrace.Error(TraceHead, ex)
         End Try
@@ -207,7 +207,7 @@ Partial Public Class Administration
     Public Sub HandleMessage(ByVal message As MSG_DeleteLicense)
         Try
             ' Any result other than Success sends nothing back to the requester.
-            If Licensing.DeleteLicenseCode(message.Serial) = DeleteLicenseCodeResult.Success Then
+            If Licensing.DeleteLicenseCode(message.Serial) = DeleteLicenseCodeResult.DeletedSuccessfully Then
                 GlobalElements.UpdateServerType()
                 Response_Licensing()
             End If
@@ -258,7 +258,7 @@ Partial Public Class Administration
             Send_Limits_ALL()
             ' A standby forwards the new limits to its master peer. A master only broadcasts them
             ' to its own admins.
-            If ServerDataAdminTasks.MCCServerData.ServerType = ServerType.StandByServer AndAlso MasterStandby_PeerServer IsNot Nothing Then
+            If ServerDataAdminTasks.MCCServerData.ServerType = wellevex.ServerType.Standby AndAlso MasterStandby_PeerServer IsNot Nothing Then
                 MasterStandby_PeerServer.Send_Message(message, True)
             End If
         Catch ex As Exception
@@ -281,7 +281,7 @@ Partial Public Class Administration
             ' Only a newly added type or code leads to a refresh. Then licensing is sent to all
             ' admins, each logged-in admin's profile relations are resent, and every standby
             ' dispatcher is updated.
-            If message.Result = AddLicenseCodeResult.NewLicenseTypeAdded OrElse message.Result = AddLicenseCodeResult.NewLicenseCodeAdded Then
+            If message.Result = AddLicenseCodeResult.AddedSuccessfully OrElse message.Result = AddLicenseCodeResult.ReAddedSuccessfully Then
                 Response_Licensing_ALL()
                 For Each admin As Administration In AdministrationAdminTasks.LoggedinAdmins.Values
                     admin.Response_AdministratorProfileRelations(admin.Name)
@@ -304,7 +304,7 @@ Partial Public Class Administration
             SendMessage(message)
             ' On a rejected key only the echoed result and the log file head are sent.
             ' Send_Limits_ALL does nothing outside pay-per-use mode.
-            If message.Result = ApplyActivationKeyResult.OK Then
+            If message.Result = ApplyActivationKeyResult.AddedSuccessfully Then
                 Send_Limits_ALL()
                 Response_Licensing_ALL()
             End If
@@ -322,7 +322,7 @@ Partial Public Class Administration
             ' A key-usage request always carries ServerType.Unknown, whatever server type the
             ' client sent.
             If message.Mode = Mode.KeyUsage Then
-                result = Licensing.GetActivationRequestJsonString(message.Customer, message.Reason, message.Mode, message.RequestingUser, ServerType.Unknown)
+                result = Licensing.GetActivationRequestJsonString(message.Customer, message.Reason, message.Mode, message.RequestingUser, wellevex.LicensingFramework.ServerType.Unknown)
             Else
                 result = Licensing.GetActivationRequestJsonString(message.Customer, message.Reason, message.Mode, message.RequestingUser, message.ServerType)
             End If
@@ -447,7 +447,7 @@ Partial Public Class Administration
     ''' There is no Try block here, so an exception from the lookup or the send reaches the caller.
     ''' </summary>
     Public Sub HandleMessage(ByVal Message As MSG_Agent_Activity_Permission)
-        Dim Agent As Agent = (From ag In AgentAdminTasks.GetLoggedInAgents Where ag.ID = Message.Agent Select ag).FirstOrDefault
+        Dim Agent As Agent = (From ag In AgentAdminTasks.GetLoggedInAgents Where ag.ID = Message.AgentID Select ag).FirstOrDefault
         If Agent Is Nothing Then Exit Sub
         Agent.SendMessage(Message)
     End Sub
@@ -480,7 +480,7 @@ Partial Public Class Administration
     End Sub
 
     Public Sub HandleMessage(ByVal Message As MSG_Agent_Wrapup_Permission)
-        Dim Agent As Agent = (From ag In AgentAdminTasks.GetLoggedInAgents Where ag.ID = Message.Agent Select ag).FirstOrDefault
+        Dim Agent As Agent = (From ag In AgentAdminTasks.GetLoggedInAgents Where ag.ID = Message.AgentID Select ag).FirstOrDefault
         If Agent Is Nothing Then Exit Sub
         Agent.SendMessage(Message)
     End Sub
@@ -557,13 +557,13 @@ Partial Public Class Administration
             Dim bIsStandbyServer = HostsEqual(Message.ServerData.StandbyServer, My.Computer.Name) = TriState.True
             ' The role comes from the licensing state, not from the saved data. A master that is
             ' itself named as standby skips the detach check.
-            If Licensing.LicensingState.ServerType = ServerType.MasterServer AndAlso bIsStandbyServer = False Then
+            If Licensing.LicensingState.ServerType = wellevex.ServerType.Master AndAlso bIsStandbyServer = False Then
                 AdminTrace.Info(TraceHead, "Check if standby [", Message.ServerData.StandbyServer, "] must be detached from master [", Message.ServerData.MasterServer, "]")
                 If HostsEqual(Message.ServerData.MasterServer, Message.ServerData.StandbyServer) = TriState.True Then
                     AdminTrace.Always(TraceHead, "Standby [", Message.ServerData.StandbyServer, "] and master [", Message.ServerData.MasterServer, "] are the same. Detach Standby from Master.")
                     DetachMasterStandbySystem()
                 End If
-            ElseIf Licensing.LicensingState.ServerType = ServerType.StandByServer Then
+            ElseIf Licensing.LicensingState.ServerType = wellevex.ServerType.Standby Then
                 ' Equal master and standby hosts mean the pair has been dissolved. The replication
                 ' link is closed and the peer identifier cleared so this server runs standalone.
                 If HostsEqual(Message.ServerData.MasterServer, Message.ServerData.StandbyServer) = TriState.True Then

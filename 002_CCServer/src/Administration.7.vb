@@ -225,7 +225,7 @@ Partial Public Class Administration
             ' which nothing here waits on. Inside the task the broadcast follows the save, so it
             ' reflects the saved profile.
             Task.Factory.StartNew(Sub()
-                                      UserProfileGroupAdminTasks.Save_UserProfileGroup(Message.ID, Message.Name, Message.Description, Message.Partition, Message.QueueMgtPanelAuthorisation, Message.SkillGroupAssignmentsAuthorisation, Message.LicenseMode, Message.SupervisorGroup, Message.AuthorisationSchemeData, Message.AuthorisationData, Message.Configuration, Message.Layout, localOnly)
+                                      UserProfileGroupAdminTasks.Save_UserProfileGroup(Message.Profile, localOnly)
                                       Response_AgentProfiles_All()
                                   End Sub)
         Catch Ex As Exception

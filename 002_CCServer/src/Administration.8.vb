@@ -303,7 +303,7 @@ Partial Public Class Administration
         Try
             ' Runs on a separate task so the handler returns at once. Exceptions inside the task
             ' are not caught by this Try.
-            Task.Factory.StartNew(Sub() Synchronizing.Start_Synchronizing(Message))
+            Task.Factory.StartNew(Sub() Synchronizing.Synchronize(Message))
         Catch ex As Exception
             AdminTrace.Error(TraceHead, ex)
         End Try
@@ -311,11 +311,11 @@ Partial Public Class Administration
 
     Public Sub HandleMessage(Message As MSG_Clean_Database, localOnly As Boolean)
         Try
-            ' Like synchronisation, this runs on a separate task. Panic's failures never reach
+            ' Like synchronisation, this runs on a separate task. CleanDB's failures never reach
             ' this catch.
             Task.Factory.StartNew(
                 Sub()
-                    Panic(localOnly)
+                    CleanDB(Message)
                 End Sub)
         Catch ex As Exception
             AdminTrace.Error(TraceHead, ex)

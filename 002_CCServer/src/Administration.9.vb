@@ -133,7 +133,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
                 _providedName = adminName
                 _providedVersion = adminVersionNumber
                 _version = If(adminVersionNumber Is Nothing, New VersionNumber, adminVersionNumber)
-                AdminFeatureSetRequester = New FeatureSetRequester(wellevex.LicensingFramework.UserType.Administrator, adm.ID.ToString(), adm.Name, MCCLicensingModule.Licensing)
+                AdminFeatureSetRequester = New FeatureSetRequester(wellevex.LicensingFramework.UserType.Admin, adm.ID.ToString(), adm.Name, MCCLicensingModule.Licensing)
                 Registered = True
                 TraceHead = ""
 

@@ -130,7 +130,7 @@ Partial Public Class Agent
                     Case GetType(MSG_Conversation_DispatchToAgent)
                         ' ExplicitPick marks this as a deliberate hand-over to a named agent. No
                         ' other message here passes a PickMode.
-                        GlobalElements.HandleMessage(CType(message, MSG_Conversation_DispatchToAgent), PickMode.ExplicitPick)
+                        GlobalElements.HandleMessage(CType(message, MSG_Conversation_DispatchToAgent), VellaTo.GeneralEnums.PickMode.AgentDispatch)
                     Case GetType(MSG_Conversation_Terminate)
                         Me.HandleMessage(CType(message, MSG_Conversation_Terminate))
                     Case GetType(MSG_Request_Server_Time)
@@ -230,9 +230,9 @@ Partial Public Class Agent
                         ' localOnly. This is the only Case routed there.
                         GlobalMessageHandlers.HandleMessage(CType(message, MSG_Save_ReportDesign), localOnly)
                     Case Else
-                        ' The remaining agent requests are dispatched in Agent.18's HandleMessage,
-                        ' which traces a type it doesn't know either.
-                        HandleMessage(message)
+                        ' An unknown type is traced but is not an error. The method still logs the
+                        ' elapsed time and returns Nothing.
+                        Trace.Info("Unknown Message ", message.GetType)
                 End Select
                 ' The whole message object is written here, not its TraceString as in the opening
                 ' entry.

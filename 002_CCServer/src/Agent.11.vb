@@ -208,6 +208,20 @@ Partial Public Class Agent
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The agent's greeting files. A file the client already holds (same skill, language and size)
+    ''' goes without its audio data; every other file carries it.
+    ''' </summary>
+    Public Function GetRequiredGreetingFiles(existingFiles As List(Of AudioFile)) As MSG_Agent_GreetingFiles
+        Dim Result As New MSG_Agent_GreetingFiles With {.ID = ID}
+        If GreetingAudioFiles Is Nothing Then Return Result
+        For Each AF As AudioFile In GreetingAudioFiles
+            Dim Held = existingFiles IsNot Nothing AndAlso existingFiles.Any(Function(E) E.Skill?.ID = AF.Skill?.ID AndAlso E.Language?.ID = AF.Language?.ID AndAlso E.Size = AF.Size)
+            Result.InboundGreetingAudioFiles.Add(If(Held, AF.CloneWithoutAudioData(), AF))
+        Next
+        Return Result
+    End Function
+
     Public Sub HandleMessage(message As MSG_Agent_GreetingFiles)
         Try
             message.InboundGreetingAudioFiles = GreetingAudioFiles
@@ -445,7 +459,7 @@ Partial Public Class Agent
                                   Dim conv As Struct_Conversation = Nothing
                                   ConversationAdminTasks.Conversations.TryGetValue(Message.GUID, conv)
 
-                                  conv?.ConversationOwner()?.ExtendConversationTime(conv.GUID)
+                                  ExtendMaxCallTime(Message.GUID, Message.ExtendBy)
                               End Sub)
     End Sub
 
@@ -454,7 +468,7 @@ Partial Public Class Agent
                                   Dim conv As Struct_Conversation = Nothing
                                   ConversationAdminTasks.Conversations.TryGetValue(Message.GUID, conv)
 
-                                  conv?.ConversationOwner()?.ClassifyConversationID(conv.GUID)
+                                  SetClassificationOnCall(Message.Classification, Message.GUID)
                               End Sub)
     End Sub
 
@@ -463,7 +477,7 @@ Partial Public Class Agent
                                   Dim conv As Struct_Conversation = Nothing
                                   ConversationAdminTasks.Conversations.TryGetValue(Message.GUID, conv)
 
-                                  conv?.ConversationOwner()?.QuickPick(conv.GUID)
+                                  QuickPick(Message.GUID)
                               End Sub)
     End Sub
 

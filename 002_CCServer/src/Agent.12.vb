@@ -245,12 +245,12 @@ Partial Public Class Agent
         Trace.Verbose("Handling Message Wrapup: ", Message.WrapupState)
         If Not (Message.AgentID = ID) Then
             If (AgentAdminTasks.GetLoggedInAgentIDs.Contains(Message.AgentID)) Then
-                If Not (AgentAdminTasks.GetLoggedinAgent(Message.AgentID)(ActionActivator.ByAgent) = Message.WrapupState) Then
-                    AgentAdminTasks.GetLoggedinAgent(Message.AgentID)(ActionActivator.ByAgent) = Message.WrapupState
+                If Not (AgentAdminTasks.GetLoggedinAgent(Message.AgentID).Wrapup(ActionActivator.ByAgent) = Message.WrapupState) Then
+                    AgentAdminTasks.GetLoggedinAgent(Message.AgentID).Wrapup(ActionActivator.ByAgent) = Message.WrapupState
                 End If
             End If
         Else
-            If Not (Message.WrapupState = Me(ActionActivator.ByAgent)) Then
+            If Not (Message.WrapupState = Me.Wrapup(ActionActivator.ByAgent)) Then
                 AgentHelperFunctions.SetAgentWrapup(Message.AgentID, Message.WrapupState, ActionActivator.ByAgent)
             End If
 

@@ -252,7 +252,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
             admin.SendMessage(Message)
         End If
 
-        Dim agent As Agent = AgentAdminTasks.GetLoggedInAgents.Where(Function(checkAgent) checkAgent.ID = Message.AgentID).FirstOrDefault
+        Dim agent As Agent = AgentAdminTasks.GetLoggedInAgents.Where(Function(checkAgent) checkAgent.ID = Message.Sender).FirstOrDefault
         If agent IsNot Nothing Then
             Trace.Verbose("Response: CloseManagerChat ", agent, " Message: ", Message.Sender)
             agent.SendMessage(Message)
@@ -277,12 +277,12 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
 #Region "Methods"
 
     Public Sub HandleMessage(ByVal Message As MSG_CloseSupervisorChat)
-        Dim agent As Agent = AgentAdminTasks.GetLoggedInAgents.Where(Function(checkAgent) checkAgent.ID = Message.SuperVisorID).FirstOrDefault
+        Dim agent As Agent = AgentAdminTasks.GetLoggedInAgents.Where(Function(checkAgent) checkAgent.ID = Message.Supervisor).FirstOrDefault
         If agent IsNot Nothing Then
             Trace.Verbose("Response: CloseSupervisorChat ", agent, " Message: ", Message.Sender)
             agent.SendMessage(Message)
         End If
-        Dim supagent As Agent = AgentAdminTasks.GetLoggedInAgents.Where(Function(checkAgent) checkAgent.ID = Message.AgentID).FirstOrDefault
+        Dim supagent As Agent = AgentAdminTasks.GetLoggedInAgents.Where(Function(checkAgent) checkAgent.ID = Message.Sender).FirstOrDefault
         If supagent IsNot Nothing Then
             Trace.Verbose("Response: CloseSupervisorChat ", supagent, " Message: ", Message.Sender)
             supagent.SendMessage(Message)
@@ -335,7 +335,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
     End Sub
 
     Public Sub HandleMessage(ByVal Message As MSG_SendSupervisorChatMessage)
-        Dim agent As Agent = AgentAdminTasks.GetLoggedInAgents.Where(Function(checkAgent) checkAgent.ID = Message.SuperVisorID).FirstOrDefault
+        Dim agent As Agent = AgentAdminTasks.GetLoggedInAgents.Where(Function(checkAgent) checkAgent.ID = Message.Supervisor).FirstOrDefault
         If agent IsNot Nothing Then
             Trace.Verbose("Response: SendChatMessageToSuperVisor ", agent, " Message: ", Message.Message)
             agent.SendMessage(Message)

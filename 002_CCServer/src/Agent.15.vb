@@ -120,7 +120,7 @@ Partial Public Class Agent
                 Trace.Info("Useable for campaign: ", campaign)
                 ' The AgentClient flag is the one MaxManualWrapupTimer clears. While it is
                 ' set, the agent is never counted.
-                If Me(ActionActivator.ByAgent) OrElse InActivityWithCallsDisallowed() OrElse Not Login Then
+                If Me.Wrapup(ActionActivator.ByAgent) OrElse InActivityWithCallsDisallowed() OrElse Not Login Then
                     Trace.Info("Not Loggedin or in Wrapup or InActivityWithCallsDisallowed")
                     Return 0
                 End If
@@ -326,7 +326,7 @@ Partial Public Class Agent
 
         Catch ex As Exception
             Trace.Error(ex)
-            Return ManualCreateResult.GeneralError
+            Return ManualCreateResult.ErrorOccurred
         End Try
     End Function
 
@@ -588,8 +588,8 @@ Partial Public Class Agent
             MaxManualWrapupTimer.Stop()
             ' Clearing the AgentClient flag makes the agent count again in
             ' AvailabilityProbabilityForPredictiveDialer.
-            If Me(ActionActivator.ByAgent) Then
-                Me(ActionActivator.ByAgent) = False
+            If Me.Wrapup(ActionActivator.ByAgent) Then
+                Me.Wrapup(ActionActivator.ByAgent) = False
             End If
         Catch ex As Exception
             Trace.Error(ex)

@@ -186,7 +186,7 @@ Partial Public Class Agent
             Next
 
             SyncLock AgentAdminTasks.AgentsLock
-                AgentFeatureSetRequester = New FeatureSetRequester(UserType.Agent, IDString, Name, MCCLicensingModule.Licensing)
+                AgentFeatureSetRequester = New FeatureSetRequester(UserType.Agent, Key, Name, MCCLicensingModule.Licensing)
                 Response_TraceSettings()
                 dtmfMode = dmode
                 Me.Version = version
@@ -222,12 +222,12 @@ Partial Public Class Agent
                 If GlobalElements.LogonWrapupState Then
                     ' The client flag takes the configured logon wrap-up value before the activity
                     ' is stopped.
-                    Me(ActionActivator.ByAgent) = GlobalElements.LogonWrapupState
+                    Me.Wrapup(ActionActivator.ByAgent) = GlobalElements.LogonWrapupState
                     StopActivity(ActionActivator.ByAgent, SDQMLAst)
                 ElseIf GlobalElements.LogonToActivity IsNot Nothing Then
                     StartActivity(GlobalElements.LogonToActivity(), ActionActivator.ByAgent, ServerTime.Now)
                 Else
-                    Me(ActionActivator.ByAgent) = False
+                    Me.Wrapup(ActionActivator.ByAgent) = False
                     StopActivity(ActionActivator.ByAgent, SDQMLAst)
                 End If
 
@@ -311,7 +311,7 @@ Partial Public Class Agent
 
             ' An agent becomes idle only if not blocked by the client, not in an activity, past
             ' wrap-up, and available on at least one channel type.
-            If Not Me(ActionActivator.ByAgent) AndAlso Not Activity AndAlso WrapupUntil < ServerTime.Now AndAlso IsAvailableForAtLeastOneChannelType() Then
+            If Not Me.Wrapup(ActionActivator.ByAgent) AndAlso Not Activity AndAlso WrapupUntil < ServerTime.Now AndAlso IsAvailableForAtLeastOneChannelType() Then
                 Trace.Info("Agent becomes idle and can receive contacts")
                 SetIdle(True, SDIST)
             ElseIf Idle Then

@@ -355,7 +355,7 @@ Partial Class Agent
 
 				' All changes below are made on the result of GeneralFunctions.Clone, not on
 				' skillsSet directly.
-				xSkillsSetA = GeneralFunctions.Clone(skillsSet)
+				xSkillsSetA = VellaTo.GeneralFunctions.Clone(skillsSet)
 
 				For Each e In xSkillsSetA.Values
 					If ACDAdminTasks.AllACDs.ContainsKey(e.SkillID) Then
@@ -366,54 +366,54 @@ Partial Class Agent
 							' checks BookedFeatures. If the feature was not booked, the level is
 							' set to -1.
 							If e.IsQualified(SkillQualificationType.InboundCall) Then
-								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCEnterpriseAgentLevelImportanceMonitoring)
+								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_InboundCallAnswering)
 
-								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCEnterpriseAgentLevelImportanceMonitoring) Then
+								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_InboundCallAnswering) Then
 									Trace.Info("Agent reconfigure ", SkillQualificationType.InboundCall, " for ACD ", acd.Name, " to Level to -1")
 									e.Qualification.KnowledgeLevel(SkillQualificationType.InboundCall) = -1
 								End If
 							End If
 
 							If e.IsQualified(SkillQualificationType.VirtualCall) Then
-								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCAgentLevelAllSkillMonitoring)
+								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_VirtualQueuedCallAnswering)
 
-								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCAgentLevelAllSkillMonitoring) Then
+								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_VirtualQueuedCallAnswering) Then
 									Trace.Info("Agent reconfigure ", SkillQualificationType.VirtualCall, " for ACD ", acd.Name, " to Level to -1")
 									e.Qualification.KnowledgeLevel(SkillQualificationType.VirtualCall) = -1
 								End If
 							End If
 
 							If e.IsQualified(SkillQualificationType.Fax) Then
-								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCRealtimeSensitiveDistributionAndMonitoring)
+								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_FaxAnswering)
 
-								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCRealtimeSensitiveDistributionAndMonitoring) Then
+								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_FaxAnswering) Then
 									Trace.Info("Agent reconfigure ", SkillQualificationType.Fax, " for ACD ", acd.Name, " to Level to -1")
 									e.Qualification.KnowledgeLevel(SkillQualificationType.Fax) = -1
 								End If
 							End If
 
 							If e.IsQualified(SkillQualificationType.EMail) Then
-								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCAgentLevelQueueMonitoring)
+								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_EMailAnswering)
 
-								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCAgentLevelQueueMonitoring) Then
+								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_EMailAnswering) Then
 									Trace.Info("Agent reconfigure ", SkillQualificationType.EMail, " for ACD ", acd.Name, " to Level to -1")
 									e.Qualification.KnowledgeLevel(SkillQualificationType.EMail) = -1
 								End If
 							End If
 
 							If e.IsQualified(SkillQualificationType.WebChat) Then
-								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCAgentLevelProgressMonitoring)
+								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_WebChatAnswering)
 
-								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCAgentLevelProgressMonitoring) Then
+								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_WebChatAnswering) Then
 									Trace.Info("Agent reconfigure ", SkillQualificationType.WebChat, " for ACD ", acd.Name, " to Level to -1")
 									e.Qualification.KnowledgeLevel(SkillQualificationType.WebChat) = -1
 								End If
 							End If
 
 							If e.IsQualified(SkillQualificationType.WebCallback) Then
-								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCAgentLevelParkingMonitoring)
+								AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_WebCallbackAnswering)
 
-								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCAgentLevelParkingMonitoring) Then
+								If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_WebCallbackAnswering) Then
 									Trace.Info("Agent reconfigure ", SkillQualificationType.WebCallback, " for ACD ", acd.Name, " to Level to -1")
 									e.Qualification.KnowledgeLevel(SkillQualificationType.WebCallback) = -1
 								End If
@@ -439,18 +439,18 @@ Partial Class Agent
 						End If
 
 						If e.IsQualified(SkillQualificationType.PreviewCall) Then
-							AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCOutboundPerformanceMonitoring)
+							AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_PreviewCallAnswering)
 
-							If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCOutboundPerformanceMonitoring) Then
+							If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_PreviewCallAnswering) Then
 								Trace.Info("Agent reconfigure ", SkillQualificationType.PreviewCall, " for Campaign ", acd.Name, " to Level to -1")
 								e.Qualification.KnowledgeLevel(SkillQualificationType.PreviewCall) = -1
 							End If
 						End If
 
 						If e.IsQualified(SkillQualificationType.PredictiveCall) Then
-							AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.CCOutboundDialerStatusMonitoring)
+							AgentFeatureSetRequester.RequestAdditionalFeature(FeatureType.AGENT_PredictiveCallAnswering)
 
-							If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.CCOutboundDialerStatusMonitoring) Then
+							If Not AgentFeatureSetRequester.BookedFeatures.Contains(FeatureType.AGENT_PredictiveCallAnswering) Then
 								Trace.Info("Agent reconfigure ", SkillQualificationType.PredictiveCall, " for Campaign ", acd.Name, " to Level to -1")
 								e.Qualification.KnowledgeLevel(SkillQualificationType.PredictiveCall) = -1
 							End If

@@ -52,7 +52,7 @@ Partial Public Class Agent
                 End If
                 'UseVoiceChat UseVoiceChat
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.PreviewCall)) Then
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseVoiceChat)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_PreviewCallAnswering)
                 End If
                 'UseVoiceCall UseVoiceCall
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.InboundCall)) Then
@@ -68,7 +68,7 @@ Partial Public Class Agent
                 End If
                 'UseSMS UseSMS
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.PredictiveCall)) Then
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseSMS)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_PredictiveCallAnswering)
                 End If
                 'UseFax UseFax
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.Fax)) Then
@@ -76,11 +76,11 @@ Partial Public Class Agent
                 End If
                 'UseBlog UseBlog
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.VirtualCall)) Then
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseBlog)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_VirtualQueuedCallAnswering)
                 End If
                 'UseVoiceM UseVoiceM
                 If Not licensedSkillSet.Values.Any(Function(skill) skill.IsQualified(SkillQualificationType.WebCallback)) Then
-                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.UseVoiceM)
+                    AgentFeatureSetRequester.TryRemoveFeature(FeatureType.AGENT_WebCallbackAnswering)
                 End If
             End SyncLock
         Catch ex As Exception

@@ -463,7 +463,7 @@ Partial Public Class Agent
             Trace.Info("SetWrapOrBreak ", conversation, " with agent ", conversation.Agent)
 
             ' Info access program conversations and those of type None never lead to wrapup.
-            If (Not conversation.ConversationType = VellaTo.ConversationType.InfoAccessProgram AndAlso Not conversation.ConversationType = VellaTo.ConversationType.None) Then
+            If (Not conversation.ConversationType = VellaTo.ConversationType.InfoAccessProgram AndAlso Not conversation.ConversationType = VellaTo.ConversationType.Undefined) Then
                If (conversation.ManualWrapup) Then
                   ' This uses the default OWNER activator, so the maximum manual wrapup time
                   ' applies.
@@ -582,7 +582,7 @@ Partial Public Class Agent
             Dim channel = ChannelValues.Where(Function(ch) ch.Lineinstances IsNot Nothing AndAlso
                                                             (From li In ch.Lineinstances.Values
                                                           Let line = TryCast(li, AgentLine)
-                                                          Where line.InboundConversation Is inboundConversation
+                                                          Where line.Conversation Is inboundConversation
                                                           Select line).Any()).FirstOrDefault()
 
             If (channel IsNot Nothing) Then

@@ -245,7 +245,7 @@ Partial Public Class Agent
                                 Conv.SetState(ConversationState.Disconnected, Timestamp)
                                 Conv.QuickPicker = Me
                                 Conv.MCCPickTargetName = Me.Name
-                                Conv.DispatchMode = PickMode.normal
+                                Conv.DispatchMode = GeneralEnums.PickMode.MyCCPick
                                 Conv.SetState(ConversationState.QuickPickActive, Timestamp)
 
                                 ' ApplyMCCPick reads this to fill in the pick target.

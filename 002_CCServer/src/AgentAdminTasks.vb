@@ -58,7 +58,7 @@ Public Module AgentAdminTasks
             For Each loggedInAgent In GetLoggedInAgents()
                 Try
                     loggedInAgent.Unregister(Reason, ActionActivator.ByServer)
-                    If loggedInAgent.TCPConnection IsNot Nothing Then loggedInAgent.TCPConnection.Close(_Closed.OK)
+                    If loggedInAgent.TCPConnection IsNot Nothing Then loggedInAgent.TCPConnection.Close()
                 Catch ex As Exception
                     GlobalElements.AgentTrace.[Error](ex)
                 End Try
@@ -1147,7 +1147,7 @@ Public Module AgentAdminTasks
                             ' A qualification type missing from the agent's own dictionary gets
                             ' CompletelyDenied as its change permission. A missing visibility
                             ' entry counts as True.
-                            Dim changePermission As Permission = Permission.CompletelyDenied
+                            Dim changePermission As Permission = Permission.None
                             If agent.Profile.SkillQualificationChangePermissions.ContainsKey(skillQualifiationType) Then
                                 changePermission = agent.Profile.SkillQualificationChangePermissions(skillQualifiationType)
                             End If
@@ -1407,7 +1407,7 @@ Public Module AgentAdminTasks
                             ' Unqualified included.
                             .SkillQualificationChangePermissions = New Dictionary(Of SkillQualificationType, Permission)
                             For Each skillQualifiationType As SkillQualificationType In [Enum].GetValues(GetType(SkillQualificationType))
-                                .SkillQualificationChangePermissions.Add(skillQualifiationType, Permission.CompletelyDenied)
+                                .SkillQualificationChangePermissions.Add(skillQualifiationType, Permission.None)
                             Next
                         End If
                         If Not IsDBNull(row("SkillQualificationPrivateVisibility")) Then
@@ -1487,7 +1487,7 @@ Public Module AgentAdminTasks
                         .AllowChangeForceFeed = IsDBNull(row("ChangeAutoCallPick")) OrElse CBool(row("ChangeAutoCallPick"))
                         .Culture = If(IsDBNull(row("Culture")), "en", CStr(row("Culture")))
                         .HotKeys.HotkeysActive = IsDBNull(row("HotKeysOn")) OrElse CBool(row("HotKeysOn"))
-                        .HotKeys.ModifierKey = If(IsDBNull(row("HotKeysModifierKey")), MODKEY.Alt, CInt(row("HotKeysModifierKey")))
+                        .HotKeys.ModifierKey = If(IsDBNull(row("HotKeysModifierKey")), MODKEY.MOD_ALT, CInt(row("HotKeysModifierKey")))
                         .HotKeys.ConfiguredHotKeys = If(IsDBNull(row("Hotkeys")), New Dictionary(Of AvailableHotKeys, Integer), ProtoBufSerializer.Deserialize(Of Dictionary(Of AvailableHotKeys, Integer))(CType(row("Hotkeys"), Byte())))
                         .ShowConversationAttachedData = IsDBNull(row("ShowCallerData")) OrElse CBool(row("ShowCallerData"))
                         .IgnoreWrapupConstraints = Not IsDBNull(row("OverruleAfterWork")) AndAlso CBool(row("OverruleAfterWork"))

@@ -89,8 +89,8 @@ Partial Class Agent
                 If Activity Then
                     StopActivity(activator, timeOfLogoff)
                 End If
-                If Me(ActionActivator.ByAgent, Nothing) Then
-                    Me(activator, Nothing) = False
+                If Me.Wrapup(ActionActivator.ByAgent, Nothing) Then
+                    Me.Wrapup(activator, Nothing) = False
                 End If
                 ' Only a system logoff records the last missed conversation with the action.
                 If activator = ActionActivator.ByServer Then
@@ -115,7 +115,7 @@ Partial Class Agent
                 StopTimers()
                 CloseTCPConnection()
                 TCPConnection = Nothing
-                IndicatorEvaluatorAdminTasks.AgentEvaluators.RemoveSource(IDString)
+                IndicatorEvaluatorAdminTasks.AgentEvaluators.RemoveSource(Key)
 
                 ClearData()
                 SetNipoChannelHandler(Nothing)

@@ -960,7 +960,7 @@ Public Class AgentLine
           If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.Connected
         Case DisconnectReason.DividedDestNotSat
           If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.Connecting
-        Case DisconnectReason.NoAnswer, DisconnectReason.OutOfOrder
+        Case DisconnectReason.NoAnswer, DisconnectReason.Unreachable
           If previewCall IsNot Nothing Then previewCall.SessionHandler.CustomerData.LastState = OutboundContactState.AlertingTimeout
 
         Case DisconnectReason.NoReason
@@ -976,7 +976,7 @@ Public Class AgentLine
           activity.SkipInEscalation = ServerDataAdminTasks.MCCServerData.SpecialActivitiesHandling.Keys.Where(Function(A) A.ID = activity.ID).FirstOrDefault.SkipInEscalation
           Agent.StartActivity(activity, ActionActivator.ByServer, wellevex.ServerTime.Now)
 
-        Case DisconnectReason.CallerCancel
+        Case DisconnectReason.Cancelled
           Dim activity As New GeneralDefinitions.Struct_Activity() With {.ErrorType = GeneralEnums.AgentErrorType.CallerCanceled}
           activity.Name = activity.ErrorType.ToString
           activity.ID = -2
@@ -1004,8 +1004,8 @@ Public Class AgentLine
   ''' </summary>
   Private Function IsCallDiverted(newLineData As GeneralDefinitions.Line) As Boolean
     Try
-      Return (newLineData.DisconnectReason = DisconnectReason.CalledDest) Or
-             (newLineData.DisconnectReason = DisconnectReason.DestinationParking)
+      Return (newLineData.DisconnectReason = DisconnectReason.CallDiverted) Or
+             (newLineData.DisconnectReason = DisconnectReason.CallDiverted)
     Catch ex As Exception
       Trace.Error(ex)
     End Try
@@ -1720,6 +1720,8 @@ Public Class AgentLine
 
   End Sub
   Private writeStatisticsToDB As Boolean = True
+  ''' <summary>Set when the line went inactive because its call was picked by another.</summary>
+  Private isBeingPicked As Boolean
   Private Sub writeStatistics()
     If writeStatisticsToDB Then
 

@@ -59,7 +59,7 @@ Public Class AgentLogonHandler
             Dim a = AgentAdminTasks.GetAgent(logonMessage.Agent.ID)
             If a Is Nothing Then
                 Trace.Info("No agent with ID ", logonMessage.Agent.ID, " found on server side.")
-                SendLogoffMessage(logonMessage.Agent.ID, Logoff)
+                SendLogoffMessage(logonMessage.Agent.ID, RequestByServer)
                 CloseConnection()
                 Exit Sub
             End If
@@ -69,7 +69,7 @@ Public Class AgentLogonHandler
             ' Im Prinzip müßte das schon beim ausfüllen der Stammdaten verhindert werden.
             If a.Extension = String.Empty Then
                 Trace.Verbose("Logon not possible: Agent ", a, " has no extension.")
-                SendLogoffMessage(logonMessage.Agent.ID, NoExtension)
+                SendLogoffMessage(logonMessage.Agent.ID, NoPhoneNumber)
                 CloseConnection()
                 Exit Sub
             End If
@@ -79,11 +79,11 @@ Public Class AgentLogonHandler
                 ' Altbekannter Client.
                 If logonMessage.Version < New wellevex.Versioning.VersionNumber(6, 10, 0, 0) Then
                     '6.0-Client.
-                    SendLogoffMessage(a.ID, Logoff)
+                    SendLogoffMessage(a.ID, RequestByServer)
                 Else
                     ' neuere Client
                     SendWrongVersionMessage()
-                    SendLogoffMessage(a.ID, WrongVersion)
+                    SendLogoffMessage(a.ID, VersionNotSupported)
                 End If
                 CloseConnection()
                 Exit Sub

@@ -63,7 +63,7 @@ Public Class Alarm
         Try
             Me.Severity = Severity
             Me.RaiseTime = wellevex.ServerTime.Now
-            Me.State = AlarmState.Alarm
+            Me.State = AlarmState.Raised
             Trace.Info("Raise ", Severity, ", ", RaiseTime)
             ' The alarm must be in ActiveAlarms under its ID so Close can remove it. The TryAdd
             ' result is not checked, so the remaining steps run either way.
@@ -90,7 +90,7 @@ Public Class Alarm
             SyncLock ChangeStateLock
                 If Me.Severity = Severity OrElse Me.State = AlarmState.Closed Then Exit Sub
                 Me.Severity = Severity
-                Me.State = AlarmState.Updated
+                Me.State = AlarmState.Changed
                 Me.ChangeTime = wellevex.ServerTime.Now
                 Trace.Info("Update ", Severity, ", ", ChangeTime)
                 Dim AlarmUpdate As New AlarmMessaging.MSG_Alarm_Update
@@ -228,7 +228,7 @@ Public Class Alarm
                     SendTrapForAgentIndicators()
                 Case PerformanceIndicatorType.Campaign
                     SendTrapForCampaignIndicators()
-                Case PerformanceIndicatorType.Conversation
+                Case PerformanceIndicatorType.Contact
                     SendTrapForContactIndicators()
             End Select
         Catch ex As Exception
@@ -409,7 +409,7 @@ Public Class Alarm
                             End If
                         End If
                         tmpValue = IndicatorEvaluatorAdminTasks.CampaignEvaluators.GetValue(Me.PerformanceIndicatorID)
-                    Case AlarmSystem.PerformanceIndicatorType.Conversation
+                    Case AlarmSystem.PerformanceIndicatorType.Contact
                         tmpPerformanceIndicator = PerformanceIndicatorAdminTasks.ConversationPerformanceIndicators.Item(Me.PerformanceIndicatorID)
                         If SeverityMappingAdminTasks.SeverityMappings IsNot Nothing Then
                             If SeverityMappingAdminTasks.SeverityMappings.ContainsKey(tmpPerformanceIndicator.ID) Then

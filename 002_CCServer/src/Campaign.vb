@@ -721,7 +721,7 @@ Public Class Campaign
                             Select Case NewSession.CreationState
                                 Case CreationState.Success
                                 ' nothing 
-                                Case CreationState.NoLicense, CreationState.CallError
+                                Case CreationState.NoLicense, CreationState.[Error]
                                     Trace.Info("Creation of PreviewDialerSession for Contact ID ", startContactData.ID, " failed")
                                     NewSession = Nothing
                                     ' A contact whose session failed is due again immediately.
@@ -1516,7 +1516,7 @@ Public Class Campaign
                     ' Agents are skipped when missing, logged out, or busy through Activity or
                     ' their wrapup, or when they lack the campaign's skill or language
                     ' qualification.
-                    If a Is Nothing OrElse (a.Activity OrElse a(GeneralEnums.ActionActivator.ByAgent, Nothing)) OrElse Not a.Login Then
+                    If a Is Nothing OrElse (a.Activity OrElse a.Wrapup(GeneralEnums.ActionActivator.ByAgent, Nothing)) OrElse Not a.Login Then
 
                         ' skip agent
                         Continue For

@@ -741,7 +741,7 @@ Public Module CampaignAdminTasks
 
             If (oldCampaign IsNot Nothing) Then
 
-                IndicatorEvaluatorAdminTasks.CampaignEvaluators.RemoveSource(oldCampaign.IDString)
+                IndicatorEvaluatorAdminTasks.CampaignEvaluators.RemoveSource(oldCampaign.Key)
             End If
 
         Catch ex As Exception
@@ -780,7 +780,7 @@ Public Module CampaignAdminTasks
 
             ' dltCampaign is set only when TryRemove actually took the entry out.
             If (dltCampaign IsNot Nothing) Then
-                IndicatorEvaluatorAdminTasks.CampaignEvaluators.RemoveSource(dltCampaign.IDString)
+                IndicatorEvaluatorAdminTasks.CampaignEvaluators.RemoveSource(dltCampaign.Key)
             End If
 
         Catch ex As Exception

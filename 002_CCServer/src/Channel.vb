@@ -47,6 +47,16 @@ Public Class Channel
     ''' <remarks></remarks>
     Public Property SuppressWrapOrBreak As Boolean = False
 
+    ''' <summary>
+    ''' The agent's lines on this channel: a line carries the ID of the channel it was made for.
+    ''' </summary>
+    Public ReadOnly Property Lineinstances As Dictionary(Of String, GeneralDefinitions.Line)
+        Get
+            If Agent Is Nothing OrElse Agent.Lines Is Nothing Then Return Nothing
+            Return Agent.Lines.Values.Where(Function(l) l.ID = ID).ToDictionary(Function(l) l.ID)
+        End Get
+    End Property
+
     Private _conversation As InboundConversation
     Public Property Conversation As InboundConversation
         Get
@@ -276,7 +286,7 @@ Public Class Channel
             If channelState = ChannelState.CTIReady Then
                 chActivity.DisconnectReason = DisconnectReason.CTIReady
             Else
-                chActivity.DisconnectReason = DisconnectReason.Unknown
+                chActivity.DisconnectReason = DisconnectReason.NoReason
             End If
         Else
             ' Channel activity without a conversation is booked on the private skill and

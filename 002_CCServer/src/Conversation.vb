@@ -1486,17 +1486,17 @@ Public MustInherit Class Conversation
         Try
             Select Case ConversationType
                 Case VellaTo.ConversationType.InboundCall, VellaTo.ConversationType.CallBack, VellaTo.ConversationType.DialIn, VellaTo.ConversationType.WebCallBack
-                    Return StrategyType.Voice
+                    Return StrategyType.Inbound
                 Case VellaTo.ConversationType.InboundEMail, VellaTo.ConversationType.OutboundEMail
-                    Return StrategyType.Back_Office
+                    Return StrategyType.EMail
                 Case VellaTo.ConversationType.InboundFax, VellaTo.ConversationType.OutboundFax
-                    Return StrategyType.QA
+                    Return StrategyType.Fax
                 Case VellaTo.ConversationType.PreviewDialer, VellaTo.ConversationType.PredictiveDialer, VellaTo.ConversationType.PredictiveBroadcast, VellaTo.ConversationType.OutboundCall
                     Return StrategyType.Outbound
                 Case VellaTo.ConversationType.WebChat
-                    Return StrategyType.Multimedia
+                    Return StrategyType.WebChat
                 Case Else
-                    Return StrategyType.Undefined
+                    Return StrategyType.NotUsed
             End Select
         Catch ex As Exception
             Trace.Error(ex)

@@ -122,7 +122,7 @@ Public Class ConversationTrackingDatabaseEntry
     Public Sub New()
         ' This sets the backing field of Key. Each instance gets a new random key that has no link
         ' to the row's GUID.
-        _key = Guid.NewGuid().ToString
+        _key = System.Guid.NewGuid().ToString
     End Sub
 
     ''' <summary>
@@ -133,7 +133,7 @@ Public Class ConversationTrackingDatabaseEntry
     ''' </summary>
     Public Sub New(ByVal Reader As SqlClient.SqlDataReader)
         Try
-            _key = Guid.NewGuid().ToString
+            _key = System.Guid.NewGuid().ToString
             ' DBNull becomes empty text through ToString.
             GUID = Reader("GUID").ToString
             SkillID = getInteger(Reader("SkillID"))

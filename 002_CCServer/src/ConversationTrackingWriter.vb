@@ -11,7 +11,7 @@ Public Class ConversationTrackingWriter
     Public WriteEntriesToDatabase As Boolean = True
 
     Private _trackingEntries As New VellaTo.KeyedCollection(Of ConversationTrackingDatabaseEntry)
-    Private _conversationTrackingStatementCreator As New ConversationTrackingStatementCreator(withDbExistenceCheck:=False)
+    Private _conversationTrackingStatementCreator As New ConversationTrackingStatementCreator(withBunches:=False)
 
     Public Sub New(ByVal tableName As String)
         _tableName = tableName

@@ -241,7 +241,7 @@ Public Class NipoCallStateChangedHandler
                 If _conversation.Line IsNot Nothing Then
                     _conversation.Line.IsNipoLine = True
                 End If
-                Await _channelHandler.SendAgentConnectStateAndConnectMessageAsync(_conversation.Agent, wellevex.Netty.Nipo.NipoAgentConnectState.CallConnected, Me.TelephoneNumberID)
+                Await _channelHandler.SendAgentConnectStateAndConnectMessageAsync(_conversation.Agent, wellevex.Netty.Nipo.NipoAgentConnectState.ConnectedToRemoteParty, Me.TelephoneNumberID)
             End If
         Catch ex As Exception
             Trace.Error(ex)

@@ -63,6 +63,36 @@ Public MustInherit Class EMailRetrieverBase(Of TMail As {EMailBase, New})
     ''' <summary>
     ''' SkillID 0 means no fixed skill, so the skill comes from the mail itself.
     ''' </summary>
+    ''' <summary>
+    ''' Queues again the stored messages of this retriever's type that were still open when the
+    ''' server stopped (arrived, drafted, parked or reviewed); one already registered is skipped.
+    ''' </summary>
+    Public Sub RequeueStored()
+        Try
+            Dim channel = If(ContactType = VellaTo.ConversationType.InboundFax, ChannelType.Fax, ChannelType.EMail)
+            Dim openStates = {WorkingState.Arrived, WorkingState.Drafted, WorkingState.Parked, WorkingState.Reviewed}
+            Dim stored = TicketAdminTasks.MailFaxTicketService.GetTicketMessages(channel)
+            If stored Is Nothing Then Return
+            For Each EMailMessage In stored.Where(Function(m) openStates.Contains(m.State)).ToList()
+                Try
+                    If InboundConversationAdminTasks.InboundConversations.ContainsKey(EMailMessage.GUID) Then Continue For
+                    Dim data = TicketAdminTasks.MailFaxTicketService.GetTicketMessageData(channel, openStates, EMailMessage.GUID).FirstOrDefault()
+                    If data Is Nothing OrElse data.Data Is Nothing Then
+                        Trace.Info("No stored data for ", EMailMessage.GUID)
+                        Continue For
+                    End If
+                    Trace.Info("Requeue stored ", EMailMessage.GUID)
+                    Dim Mail As New TMail
+                    Mail.Requeue(EMailMessage, data.Data.ToMimeMessage())
+                Catch ex As Exception
+                    Trace.Error(ex)
+                End Try
+            Next
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Sub
+
     Public Sub RetrieveMailbox(ACD As Struct_ACD, PopConfiguration As MailServerSettings)
         RetrieveMailbox(ACD, PopConfiguration, 0)
     End Sub

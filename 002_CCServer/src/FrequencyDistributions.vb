@@ -117,7 +117,7 @@ Public Class FrequencyDistributions
 	''' </summary>
 	Public Function ProbabilityOfEventWithinInterval(ByVal id As Integer, ByVal LowerBoundOfInterval As Integer, ByVal Width As Integer, Optional ByVal DefaultValue As Double = 0.0) As Double
 		If _FrequencyDistributions.ContainsKey(id) Then
-			Return _FrequencyDistributions(id).Probability(LowerBoundOfInterval:=LowerBoundOfInterval, Width:=Width)
+			Return _FrequencyDistributions(id).Probability(Lowerbound:=LowerBoundOfInterval, Width:=Width)
 		Else
 			Return DefaultValue
 		End If

@@ -53,7 +53,7 @@ Module GeneralFunctions
     Public Function ReplaceTemplateVariables(conversation As InboundConversation, template As String) As String
         Try
             If template <> String.Empty Then
-                template = template.Replace("%AGENTNAME%", If(conversation.Agent IsNot Nothing, conversation.Agent.Name, "")).Replace("%AGENTEXTENSION%", If(conversation.Agent IsNot Nothing, conversation.Agent.Extension, "")).Replace("%SKILL%", If(conversation.ACD IsNot Nothing, conversation.ACD.Name, "")).Replace("%CALLID%", conversation.ConversationID).Replace("%TIME%", If(conversation.StartTime <> Nothing, conversation.StartTime.ToString, wellevex.ServerTime.Now.ToString)).Replace("%LANGUAGE%", If(conversation.Language IsNot Nothing, conversation.Language.Name, "")).Replace("%DESTINATIONNUMBER%", If(conversation.Recipient IsNot Nothing, conversation.Recipient, "")).Replace("%RECIPIENT%", If(conversation.Recipient IsNot Nothing, conversation.Recipient, "")).Replace("%CALLERNUMBER%", If(conversation.Sender IsNot Nothing, conversation.Sender, "")).Replace("%SENDER%", If(conversation.Sender IsNot Nothing, conversation.Sender, "")).Replace("%FAXNUMBER%", If(conversation.Recipient IsNot Nothing, conversation.Recipient, "")).Replace("%MODE%", If(conversation.Campaign IsNot Nothing, conversation.Campaign.ConversationType.ToString, "")).Replace("%NEXTBUSINESSDAY%", If(conversation.ACD IsNot Nothing, Localizer.Localize(conversation.ACD.NextOpenTime(wellevex.ServerTime.Now, 0)), ""))
+                template = template.Replace("%AGENTNAME%", If(conversation.Agent IsNot Nothing, conversation.Agent.Name, "")).Replace("%AGENTEXTENSION%", If(conversation.Agent IsNot Nothing, conversation.Agent.Extension, "")).Replace("%SKILL%", If(conversation.ACD IsNot Nothing, conversation.ACD.Name, "")).Replace("%CALLID%", conversation.ConversationID).Replace("%TIME%", If(conversation.StartTime <> Nothing, conversation.StartTime.ToString, wellevex.ServerTime.Now.ToString)).Replace("%LANGUAGE%", If(conversation.Language IsNot Nothing, conversation.Language.Name, "")).Replace("%DESTINATIONNUMBER%", If(conversation.Recipient IsNot Nothing, conversation.Recipient, "")).Replace("%RECIPIENT%", If(conversation.Recipient IsNot Nothing, conversation.Recipient, "")).Replace("%CALLERNUMBER%", If(conversation.Sender IsNot Nothing, conversation.Sender, "")).Replace("%SENDER%", If(conversation.Sender IsNot Nothing, conversation.Sender, "")).Replace("%FAXNUMBER%", If(conversation.Recipient IsNot Nothing, conversation.Recipient, "")).Replace("%MODE%", If(conversation.Campaign IsNot Nothing, conversation.Campaign.ConversationType.ToString, "")).Replace("%NEXTBUSINESSDAY%", If(conversation.ACD IsNot Nothing, Localizer.Localize(conversation.ACD.NextOpenDate(wellevex.ServerTime.Now, 0)), ""))
 
                 If conversation.ChannelType > 1 Then
                     If conversation.State = ConversationState.HolidayClosed Then
@@ -86,6 +86,24 @@ Module GeneralFunctions
 
     Public Function IndependentSQLTimeFormat(Stamp As Date) As String
         Return Stamp.Year & "-" & Stamp.Month.ToString.PadLeft(2, "0"c) & "-" & Stamp.Day.ToString.PadLeft(2, "0"c) & " " & Stamp.Hour.ToString.PadLeft(2, "0"c) & ":" & Stamp.Minute.ToString.PadLeft(2, "0"c) & ":" & Stamp.Second.ToString.PadLeft(2, "0"c) & "." & Stamp.Millisecond.ToString.PadLeft(3, "0"c)
+    End Function
+
+    ''' <summary>
+    ''' True when both strings, split at separator, hold the same entries in any order; empty
+    ''' entries and Nothing count as no entries.
+    ''' </summary>
+    Public Function SplittableStringsEqual(a As String, b As String, separator As Char) As Boolean
+        Dim entriesA = If(a, String.Empty).Split(separator).Where(Function(e) e <> String.Empty)
+        Dim entriesB = If(b, String.Empty).Split(separator).Where(Function(e) e <> String.Empty)
+        Return New HashSet(Of String)(entriesA).SetEquals(entriesB)
+    End Function
+
+    ''' <summary>
+    ''' The list's mailbox addresses joined by semicolons, e.g. "a@x.com;b@y.com".
+    ''' </summary>
+    <Runtime.CompilerServices.Extension>
+    Public Function ToSemicolonSeparatedString(list As MimeKit.InternetAddressList) As String
+        Return String.Join(";", list.Mailboxes.Select(Function(m) m.Address))
     End Function
 
 End Module

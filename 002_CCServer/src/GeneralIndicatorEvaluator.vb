@@ -158,7 +158,7 @@ Public Class GeneralIndicatorEvaluator(Of ResultType As IComparable) : Inherits 
     Private Sub RaiseAlarm(Severity As VellaTo.AlarmSystem.Severity)
         Try
             ' If creation fails, Alarm stays Nothing and the next evaluation tries again.
-            Me.Alarm = New Alarm(Me.CurrentIndicator.Name, VellaTo.AlarmSystem.PerformanceIndicatorType.GeneralPerformanceIndicator, Me.CurrentIndicator.ID, Severity)
+            Me.Alarm = New Alarm(Me.CurrentIndicator.Name, VellaTo.AlarmSystem.PerformanceIndicatorType.General, Me.CurrentIndicator.ID, Severity)
         Catch ex As Exception
             Trace.Error(ex)
         End Try

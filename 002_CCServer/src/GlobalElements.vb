@@ -51,7 +51,7 @@ Public Module GlobalElements
     ''' A failure on any report, or a Nothing dictionary, returns Nothing rather than a partial
     ''' list.
     ''' </summary>
-    Public Function ToReportList(Reports As Dictionary(Of Integer, Report)) As IEnumerable(Of Struct_Report)
+    <Runtime.CompilerServices.Extension> Public Function ToReportList(Reports As Dictionary(Of Integer, Report)) As IEnumerable(Of Struct_Report)
         Try
             Dim reportList As New List(Of Struct_Report)
             For Each reportItem In Reports.Values

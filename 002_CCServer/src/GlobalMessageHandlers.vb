@@ -193,7 +193,7 @@ Public Module GlobalMessageHandlers
     ''' </summary>
     Public Sub SendRealtimeStatistics(ByVal agents As IEnumerable(Of Struct_Agent), socket As wellevex.Messaging.TCPConnection)
         Dim agentsIDs As New List(Of Long)
-        Call agentsIDs.AddRange(agents.ToIDs)
+        Call agentsIDs.AddRange(VellaTo.GeneralFunctions.ToIDs(agents))
 
         Dim Message As New MSG_RealtimeStatistics
         With Message

@@ -131,7 +131,7 @@ Public Class MailFormatter
                             ' Only files that resolve inside the Documents folder are deleted; an
                             ' attachment without a file name resolves to the folder itself and is
                             ' skipped.
-                            If IsInsideFolder(DocumentsPath, FilePath) Then IO.File.Delete(FilePath)
+                            If IsInsideFolder(DocumentsPath, FilePath) Then System.IO.File.Delete(FilePath)
 
                         End If
                     Next
@@ -148,8 +148,8 @@ Public Class MailFormatter
         ' The trailing separator stops a sibling like "Documents2" from matching, and the length
         ' check rejects the folder itself. For example, "..\x.txt" leaves Documents and returns
         ' False.
-        Dim BasePath As String = IO.Path.GetFullPath(BaseFolder & "\")
-        Dim FullPath As String = IO.Path.GetFullPath(FilePath)
+        Dim BasePath As String = System.IO.Path.GetFullPath(BaseFolder & "\")
+        Dim FullPath As String = System.IO.Path.GetFullPath(FilePath)
         Return FullPath.Length > BasePath.Length AndAlso FullPath.StartsWith(BasePath, StringComparison.OrdinalIgnoreCase)
     End Function
 

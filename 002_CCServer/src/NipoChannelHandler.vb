@@ -486,7 +486,7 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
 
         ' Campaign parameters are sent before the acknowledgment, and they are sent even if
         ' OpenCampaign failed, because its errors are only traced.
-        Await SendMessageAsync(New SetCampaignParametersNipoMessage(message.CampaignName, NipoDisconnectReportSettings.Disable))
+        Await SendMessageAsync(New SetCampaignParametersNipoMessage(message.CampaignName, NipoDisconnectReportSettings.Never))
 
         Await SendMessageAsync(New AcknowledgeNipoMessage(message.MessageId))
 
@@ -531,7 +531,7 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
         AddAgent(message.AgentName, agent, campaign)
         Await SendMessageAsync(New AcknowledgeNipoMessage(message.MessageId))
         ' After a successful logon, the agent starts in the disconnect_watch state.
-        Await SendMessageAsync(New AgentConnectStateNipoMessage(message.AgentName, NipoAgentConnectState.disconnect_watch))
+        Await SendMessageAsync(New AgentConnectStateNipoMessage(message.AgentName, NipoAgentConnectState.Disconnected))
     End Function
 
     Private Async Function HandleMessageAsync(message As AgentLogoffNipoMessage) As Task
@@ -642,7 +642,7 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
         ' No acknowledgment is sent for a hangup.
         If Not agent Is Nothing Then
             'need this cause nipo don´t sends disconnect message before hangup message
-            Await SendAgentConnectStateMessageAsync(agent, NipoAgentConnectState.disconnect)
+            Await SendAgentConnectStateMessageAsync(agent, NipoAgentConnectState.Disconnected)
             HookOnLine(agent)
         End If
 

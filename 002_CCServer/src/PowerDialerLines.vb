@@ -73,7 +73,7 @@ Public Class PowerDialerLines
             If Line IsNot Nothing Then
                 ' UseRFC2833 maps to 1 and every other mode, Undefined included, to 0. This is set
                 ' on each hand-out, so a change to the shared mode takes effect on the next line.
-                Line.Line.DispSetDtmfDetectionMode(If(DTMFDetectionMode = GeneralEnums.DTMFMode.UseRFC2833, 1, 0))
+                Line.Line.DispSetDtmfDetectionMode(If(DTMFDetectionMode = GeneralEnums.DTMFMode.RFC2833, 1, 0))
             End If
             Return Line
 

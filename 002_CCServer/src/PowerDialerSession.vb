@@ -1779,7 +1779,7 @@ Public Class PowerDialerSession
                                         Me.CustomerData.LastState = OutboundContactState.Unreachable
                                     End If
                                     Me.CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
-                                Case DisconnectReason.ErrorNotAllowed
+                                Case DisconnectReason.PermissionDenied
                                     Me.CustomerData.LastState = OutboundContactState.Unreachable
                                     Me.CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
                                 Case DisconnectReason.WrongNumber

@@ -116,7 +116,7 @@ Public Class PreviewDialerSession
                         ' A rejected agent does not make this session retry. It signals the shared
                         ' agent search to run again.
                         PowerDialerGeneral.GetNextAgentForCampaigns.Set()
-                    ElseIf Agent.EffectiveLineState <> VellaTo.SwyxWareRelated.LineState.Inactive Then
+                    ElseIf Agent.EffectiveLineState <> VellaTo.SwyxWareRelated.ChannelState.Inactive Then
                         Trace.Info(Agent, " line state is not inactive. Restart agent search.")
                         PowerDialerGeneral.GetNextAgentForCampaigns.Set()
                     Else
@@ -209,9 +209,9 @@ Public Class PreviewDialerSession
 
                         Select Case PhoneCall.Line.DisconnectReason
 
-                            Case VellaTo.SwyxWareRelated.DisconnectReason.BadReq,
-                                 VellaTo.SwyxWareRelated.DisconnectReason.LineFull,
-                                 VellaTo.SwyxWareRelated.DisconnectReason.CongWhileConnection
+                            Case VellaTo.SwyxWareRelated.DisconnectReason.BadAddressFormat,
+                                 VellaTo.SwyxWareRelated.DisconnectReason.NoChannelAvailable,
+                                 VellaTo.SwyxWareRelated.DisconnectReason.NetworkCongestion
                                 CustomerData.NumberOfContacts -= 1
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.Corrupted
                                 CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.UnknownConversation
@@ -227,26 +227,26 @@ Public Class PreviewDialerSession
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
 
                             ' A timeout still counts as a contact and stays Free for a redial.
-                            Case VellaTo.SwyxWareRelated.DisconnectReason.TimeOut
+                            Case VellaTo.SwyxWareRelated.DisconnectReason.NoAnswer
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.Free
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
 
-                            Case VellaTo.SwyxWareRelated.DisconnectReason.Refused
+                            Case VellaTo.SwyxWareRelated.DisconnectReason.Rejected
                                 CustomerData.NumberOfContacts -= 1
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.Corrupted
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)
 
-                            Case VellaTo.SwyxWareRelated.DisconnectReason.Unauthorized
+                            Case VellaTo.SwyxWareRelated.DisconnectReason.PermissionDenied
                                 CustomerData.NumberOfContacts -= 1
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.NotSolicited
                                 CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.UnknownConversation
 
                             ' Busy counts as a contact and uses the separate busy redial delay.
-                            Case VellaTo.SwyxWareRelated.DisconnectReason.BusyHere
+                            Case VellaTo.SwyxWareRelated.DisconnectReason.Busy
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.Busy
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtBusy)
 
-                            Case VellaTo.SwyxWareRelated.DisconnectReason.NotAvailable
+                            Case VellaTo.SwyxWareRelated.DisconnectReason.Unreachable
                                 CustomerData.NumberOfContacts -= 1
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.NonOperatingNumber
                                 CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtUnreachable)

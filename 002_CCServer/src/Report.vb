@@ -50,7 +50,7 @@ Public Class Report
 			If Not Data.AutoRunCalendar Is Nothing AndAlso Not Data.AutoRunCalendar.Appointments Is Nothing AndAlso Data.AutoRunCalendar.Appointments.Count > 0 Then
 				FeatureSetRequester.RequestAdditionalFeature(FeatureType.SERVER_ScheduledReports)
 				If FeatureSetRequester.BookedFeatures.Contains(FeatureType.SERVER_ScheduledReports) Then
-					AutoRunState = VellaTo.AutoRunState.Active
+					AutoRunState = VellaTo.AutoRunState.Enabled
 				Else
 					AutoRunState = VellaTo.AutoRunState.Disabled
 				End If
@@ -128,7 +128,7 @@ Public Class Report
 	''' </summary>
 	Private Sub RenderReport(renderConfig As GeneralDefinitions.Struct_Report_AutoRenderConfig)
 		Try
-			If Me.AutoRunState = VellaTo.AutoRunState.Active Then
+			If Me.AutoRunState = VellaTo.AutoRunState.Enabled Then
 				' An unknown or empty TimeZoneID falls back to UTC, so targetTimeZone is never
 				' Nothing after this.
 				Dim targetTimeZone As TimeZoneInfo = TimeZoneInfo.GetSystemTimeZones.Where(Function(TZ) TZ.Id = renderConfig.TimeZoneID).FirstOrDefault

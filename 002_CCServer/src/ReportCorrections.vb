@@ -258,9 +258,9 @@ Module ReportCorrections
     ''' </summary>
     Private Sub updateTicketsToUniversalTime(databaseType As DatabaseType)
         Select Case databaseType
-            Case DatabaseType.SQLDatabase
+            Case DatabaseType.MsSql
                 updateSqlTicketsToUniversalTime()
-            Case DatabaseType.PostGreDatabase
+            Case DatabaseType.PostgreSql
                 updatePostgreTicketsToUniversalTime()
             ' An unsupported type only logs. The UTCUpdate step stays as it is until the caller
             ' sets it to 100.

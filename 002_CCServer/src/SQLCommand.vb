@@ -85,12 +85,26 @@ Public Class SQLCommand
         StopWatch.Start()
         MyCommand.BeginExecuteNonQuery(callback, stateObject)
     End Sub
-    Sub ExecuteNonQuery()
+    Function ExecuteNonQuery() As Integer
         _ExecutionCount += 1
         StopWatch.Start()
-        MyCommand.ExecuteNonQuery()
+        ExecuteNonQuery = MyCommand.ExecuteNonQuery()
         StopWatch.Stop()
-    End Sub
+    End Function
+    Function ExecuteReader() As SqlClient.SqlDataReader
+        _ExecutionCount += 1
+        StopWatch.Start()
+        ExecuteReader = MyCommand.ExecuteReader()
+        StopWatch.Stop()
+    End Function
+    Public Property CommandType As CommandType
+        Get
+            Return MyCommand.CommandType
+        End Get
+        Set(value As CommandType)
+            MyCommand.CommandType = value
+        End Set
+    End Property
     ReadOnly Property ExecutionTime As Double
         Get
             ' Whole milliseconds widened to Double, so a run of 1.7 ms reads as 1.

@@ -730,12 +730,12 @@ Public Class Server
                                       ' order, is used. Exit Sub leaves the task lambda. If no
                                       ' address qualifies, LocalIP is left unchanged.
                                       ' IPAddress.Any is set only after an exception.
-                                      Dim Nics() As Net.NetworkInformation.NetworkInterface = Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces
-                                      Dim Nic As Net.NetworkInformation.NetworkInterface
+                                      Dim Nics() As System.Net.NetworkInformation.NetworkInterface = System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces
+                                      Dim Nic As System.Net.NetworkInformation.NetworkInterface
                                       For Index As Integer = 0 To Nics.Length - 1
                                           Nic = Nics(Index)
-                                          For Each IP As Net.NetworkInformation.UnicastIPAddressInformation In Nic.GetIPProperties.UnicastAddresses
-                                              If IP.Address.AddressFamily = Net.Sockets.AddressFamily.InterNetwork And Not Net.IPAddress.IsLoopback(IP.Address) Then
+                                          For Each IP As System.Net.NetworkInformation.UnicastIPAddressInformation In Nic.GetIPProperties.UnicastAddresses
+                                              If IP.Address.AddressFamily = System.Net.Sockets.AddressFamily.InterNetwork And Not System.Net.IPAddress.IsLoopback(IP.Address) Then
                                                   SNMPAgent.SNMP.SNMPTraps.LocalIP = IP.Address
                                                   Exit Sub
                                               End If
@@ -744,7 +744,7 @@ Public Class Server
                                   Catch ex As Exception
                                       ServerTrace.Error(ex)
                                       Try
-                                          SNMPAgent.SNMP.SNMPTraps.LocalIP = Net.IPAddress.Any
+                                          SNMPAgent.SNMP.SNMPTraps.LocalIP = System.Net.IPAddress.Any
                                       Catch ex3 As Exception
                                       End Try
 
@@ -995,7 +995,7 @@ Public Class Server
             ' such as access violations. These are only written to the crash log.
             ServiceBase.Run(New ServiceBase() {New Server()})
         Catch ex As Exception
-            VellaTo.Minidump.WriteCrashLogToFile(ex.ToString())
+            Minidump.WriteCrashLogToFile(ex.ToString())
         End Try
     End Sub
 End Class

@@ -522,12 +522,12 @@ Public Module ServerDataAdminTasks
                     .SNMPPort = 162
                     .SNMPSecurityName = String.Empty
                     .SNMPServer = String.Empty
-                    .SNMPVersion = SNMPVersion.V2C
+                    .SNMPVersion = SNMPVersion.V2
                     .MaxMailSize = 5 * 1024 * 1024
                     .MaxCallGenerationRate = 2
                     .FaxMaxTemplateSize = 100000
                     .EMailMaxTemplateSize = 100000
-                    .RegOptions = RegexOptions.None
+                    .RegOptions = System.Text.RegularExpressions.RegexOptions.None
                     .BannedNumbers = New List(Of String)
                     .UseBest = True
                     .HistogramBins = {5, 10, 15, 30, 60, 90, 120}

@@ -126,7 +126,7 @@ Public Module SeverityAdminTasks
                 SeverityClass.Description = If(IsDBNull(LanguageRow("Description")), "", LanguageRow("Description"))
                 SeverityClass.Name = If(IsDBNull(LanguageRow("Name")), "", LanguageRow("Name"))
                 SeverityClass.ID = If(IsDBNull(LanguageRow("ID")), -1, LanguageRow("ID"))
-                SeverityClass.Eventlog = If(IsDBNull(LanguageRow("Eventlog")), EventLogType.none, LanguageRow("Eventlog"))
+                SeverityClass.Eventlog = If(IsDBNull(LanguageRow("Eventlog")), EventLogType.NoWriting, LanguageRow("Eventlog"))
                 SeverityClass.SendEMail = If(IsDBNull(LanguageRow("SendEMail")), False, LanguageRow("SendEMail"))
                 SeverityClass.SendSnmp = If(IsDBNull(LanguageRow("SendSnmp")), False, LanguageRow("SendSnmp"))
                 NewSeverity = SeverityClass

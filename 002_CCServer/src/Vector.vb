@@ -165,6 +165,20 @@ Public Class Vector
 		Return Result
 	End Function
 
+	''' <summary>
+	''' The element-wise sum; Nothing when either is Nothing or the lengths differ.
+	''' </summary>
+	Public Shared Function Addition(v1 As Vector, v2 As Vector) As Vector
+		If v1 IsNot Nothing AndAlso v2 IsNot Nothing AndAlso v1._Elements.Length = v2._Elements.Length Then
+			Dim Result As New Vector(v1._Elements.Length)
+			For i = 0 To v1._Elements.Length - 1
+				Result._Elements(i) = v1._Elements(i) + v2._Elements(i)
+			Next
+			Return Result
+		End If
+		Return Nothing
+	End Function
+
 	Public Shared Function Divide(v1 As Vector, v2 As Vector) As Vector
 		If v1 IsNot Nothing Then
 			If v2 IsNot Nothing Then

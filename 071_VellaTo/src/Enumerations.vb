@@ -96,6 +96,7 @@ Public Enum AutoRunState
     Disabled
     Enabled
     NoLicense
+    NotUsed
 End Enum
 
 Public Enum TemplateType

@@ -46,6 +46,26 @@ Namespace GeneralDefinitions
             Return Not A = B
         End Operator
 
+        ''' <summary>The more permissive of two configurations: each limit is the larger one. Nothing yields the other.</summary>
+        Public Shared Operator Or(A As ChannelAvailabilityConfiguration, B As ChannelAvailabilityConfiguration) As ChannelAvailabilityConfiguration
+            Return Combine(A, B, AddressOf Math.Max)
+        End Operator
+
+        ''' <summary>The stricter of two configurations: each limit is the smaller one. Nothing yields the other.</summary>
+        Public Shared Operator And(A As ChannelAvailabilityConfiguration, B As ChannelAvailabilityConfiguration) As ChannelAvailabilityConfiguration
+            Return Combine(A, B, AddressOf Math.Min)
+        End Operator
+
+        Private Shared Function Combine(A As ChannelAvailabilityConfiguration, B As ChannelAvailabilityConfiguration, pick As Func(Of Integer, Integer, Integer)) As ChannelAvailabilityConfiguration
+            If A Is Nothing Then Return B
+            If B Is Nothing Then Return A
+            Dim Result As New ChannelAvailabilityConfiguration With {.MaxTotalChannels = pick(A.MaxTotalChannels, B.MaxTotalChannels)}
+            For Each t In If(A.Limits, New Dictionary(Of GeneralEnums.ChannelType, Integer)).Keys.Union(If(B.Limits, New Dictionary(Of GeneralEnums.ChannelType, Integer)).Keys)
+                Result.MaxChannels(t) = pick(A.MaxChannels(t), B.MaxChannels(t))
+            Next
+            Return Result
+        End Function
+
         Public Overrides Function ToString() As String
             Return String.Format("MaxTotalChannels[{0}] {1}", MaxTotalChannels, String.Join(" ", (If(Limits, New Dictionary(Of GeneralEnums.ChannelType, Integer))).Select(Function(l) String.Format("{0}[{1}]", l.Key, l.Value))))
         End Function

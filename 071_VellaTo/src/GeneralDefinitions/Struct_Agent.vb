@@ -1296,6 +1296,26 @@ Public Class Struct_Agent
     End Sub
 
 
+    ''' <summary>
+    ''' True when the group's ID is in the agent's comma-separated SkillGroups list.
+    ''' </summary>
+    Public Function isMemberOf(group As Struct_SkillGroup) As Boolean
+        Return group IsNot Nothing AndAlso IsInIDList(SkillGroups, group.ID)
+    End Function
+
+    ''' <summary>
+    ''' True when the group's ID is in the agent's comma-separated LanguageGroups list.
+    ''' </summary>
+    Public Function isMemberOf(group As Struct_LanguageGroup) As Boolean
+        Return group IsNot Nothing AndAlso IsInIDList(LanguageGroups, group.ID)
+    End Function
+
+    Private Shared Function IsInIDList(list As String, id As Integer) As Boolean
+        If String.IsNullOrEmpty(list) Then Return False
+        Dim entryID As Integer
+        Return list.Split(","c).Any(Function(entry) Integer.TryParse(entry, entryID) AndAlso entryID = id)
+    End Function
+
 End Class
 
 End Namespace

@@ -23,6 +23,11 @@ Namespace GeneralDefinitions
             End Set
         End Property
 
+        ''' <summary>Removes every level, so each type counts as unqualified.</summary>
+        Public Sub Clear()
+            If Levels IsNot Nothing Then Levels.Clear()
+        End Sub
+
         ''' <summary>Another name of the default property KnowledgeLevel.</summary>
         Public Property Item(skillQualificationType As GeneralEnums.SkillQualificationType) As Integer
             Get

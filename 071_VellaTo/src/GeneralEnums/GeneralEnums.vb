@@ -3,6 +3,7 @@ Namespace GeneralEnums
         NotVirtual
         CallBack
         DialIn
+        Transfer
     End Enum
 
     ''' <summary>
@@ -23,6 +24,7 @@ Namespace GeneralEnums
         Success
         ErrorOccurred
         InternalMailboxAddressNoSupported
+        EmailSentToAgent
     End Enum
 
     Public Enum PortState
@@ -304,6 +306,10 @@ Namespace GeneralEnums
         PeerAbsend 'Problems with CTI Peer State (deactivated)
         Established 'Connection to Switch is available -> CTI is working
         Failure 'Connection C3 <-> CTI Server <-> Switch is not available
+        Registered
+        ToRegister
+        Available
+        NotAvailableDirectAgentHostDown
     End Enum
 
     Public Enum InboundState
@@ -326,6 +332,7 @@ Namespace GeneralEnums
         PBXPush
         AgentDispatch
         ManagerDispatch
+        WithSkill
     End Enum
 
     Public Enum ChannelType
@@ -610,6 +617,7 @@ Namespace GeneralEnums
         Active
         Passive
         Synchronisation
+        Rendering_Node_Backlog
     End Enum
 
     Public Enum EventLogID
@@ -688,6 +696,7 @@ Namespace GeneralEnums
         NotAllowed
         SecondaryLogin
         WrongUserOrPassword
+        Restricted
     End Enum
 
     Public Enum IntrusionMode
