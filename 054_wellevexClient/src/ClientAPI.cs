@@ -36,6 +36,9 @@ namespace wellevex.Client
         public event EventHandler<LicensingEventArgs> LicensingReceived;
         public event EventHandler<TicketReceiveEventArgs> TicketsReceived;
         public event EventHandler<MailFaxContentReceiveEventArgs> MailFaxContentReceived;
+        public event EventHandler<MailFaxContentReceiveEventArgs> CorrespondingMailFaxContentReceived;
+        public event EventHandler<EventArgClasses.AnonymizedPersonalDataResultEventArgs> AnonymizedPersonalDataResultReceived;
+        public event EventHandler<EventArgClasses.DeletedPersonalDataResultEventArgs> DeletedPersonalDataResultReceived;
         public event EventHandler<PhonecallContentReceiveEventArgs> PhonecallContentReceived;
         public event EventHandler<ChatContentReceiveEventArgs> ChatContentReceived;
         public event EventHandler<PopupMessageEventArgs> PopupMessageReceived;
@@ -1097,7 +1100,7 @@ namespace wellevex.Client
 
         public void HandleMessage(MSG_CorrespondingMailFaxContent message)
         {
-            Raise(MailFaxContentReceived, new MailFaxContentReceiveEventArgs
+            Raise(CorrespondingMailFaxContentReceived, new MailFaxContentReceiveEventArgs
             {
                 GUID = message.GUID,
                 ChannelType = message.ChannelType,
@@ -1118,6 +1121,28 @@ namespace wellevex.Client
         public void HandleMessage(MSG_ChatContent message)
         {
             Raise(ChatContentReceived, new ChatContentReceiveEventArgs { Chat = message.Chat });
+        }
+        #endregion
+
+        #region personal data (GDPR)
+        public void RequestAnonymizePersonalData(string personalData, short numberOfCharsToHide)
+        {
+            SendMessage(new GDPRMessages.MSG_AnonymizePersonalData { PersonalData = personalData, NumberOfCharsToHide = numberOfCharsToHide });
+        }
+
+        public void RequestDeletePersonalData(string personalData)
+        {
+            SendMessage(new GDPRMessages.MSG_DeletePersonalData { PersonalData = personalData });
+        }
+
+        public void HandleMessage(GDPRMessages.MSG_AnonymizePersonalData_Result message)
+        {
+            Raise(AnonymizedPersonalDataResultReceived, new EventArgClasses.AnonymizedPersonalDataResultEventArgs { PersonalData = message.PersonalData, CharactersToHide = message.NumberOfCharsToHide, NumberOfEntriesAffected = message.NumberOfAnonymizedEntries });
+        }
+
+        public void HandleMessage(GDPRMessages.MSG_DeletePersonalData_Result message)
+        {
+            Raise(DeletedPersonalDataResultReceived, new EventArgClasses.DeletedPersonalDataResultEventArgs { PersonalData = message.PersonalData, NumberOfEntriesAffected = message.NumberOfDeletedEntries });
         }
         #endregion
     }

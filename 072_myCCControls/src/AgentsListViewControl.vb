@@ -144,10 +144,10 @@ Public Class AgentsListViewControl
                         Dim TF_state As ChannelTransferResult = getTransferState(usr)
                         e.Value = IconManager.GetBitmap(ContactChannel, TF_state)
                     Else
-                        e.Value = IconManager.GetBitmap(ChannelType.Unknown, ChannelTransferResult.NotApplicable)
+                        e.Value = IconManager.GetBitmap(ChannelType.Undefined, ChannelTransferResult.Undefined)
                     End If
                 Else
-                    e.Value = IconManager.GetBitmap(ChannelType.Unknown, ChannelTransferResult.NotApplicable)
+                    e.Value = IconManager.GetBitmap(ChannelType.Undefined, ChannelTransferResult.Undefined)
                 End If
             End If
 
@@ -328,7 +328,7 @@ Public Class AgentsListViewControl
             ' Falls back to Unknown when the channel type cannot be read, for example when there
             ' is no current conversation.
             Try : Return CurrentConversation.ChannelType : Catch ex As Exception : Trace.Error(ex) : End Try
-            Return ChannelType.Unknown
+            Return ChannelType.Undefined
         End Get
     End Property
 
@@ -346,36 +346,36 @@ Public Class AgentsListViewControl
             ' If the agent is available for being called, the Calltransfer will be done.
             ' If the transfer of the current call is already started, the return value shall enable to  finalize the call  transfer
             ' In all other cases, a private queuing should be done
-            If CurrentConversation Is Nothing OrElse Not _forTransferOnly Then Return ChannelTransferResult.TransferNotPossible   ' Transfer is not enabled
+            If CurrentConversation Is Nothing OrElse Not _forTransferOnly Then Return ChannelTransferResult.NoTransferPossible   ' Transfer is not enabled
 
             ' While a direct telephone transfer is pending, only its destination agent can be
             ' finalized and every other agent is blocked. The pending destination is cleared only
             ' when CurrentConversation is set to Nothing or when the own line goes to Connecting.
             ' The comparison is by reference.
             If Not callTransferDestination Is Nothing Then
-                If ToAgent Is callTransferDestination Then Return ChannelTransferResult.FinalizeTransfer
-                Return ChannelTransferResult.TransferNotPossible 'An Transfer is already in progress
+                If ToAgent Is callTransferDestination Then Return ChannelTransferResult.DirectTransferFinalizer
+                Return ChannelTransferResult.NoTransferPossible 'An Transfer is already in progress
             End If
 
-            If ToAgent Is Nothing OrElse ToAgent.Login = False Then Return ChannelTransferResult.TransferNotPossible 'Agent is not logged on 
+            If ToAgent Is Nothing OrElse ToAgent.Login = False Then Return ChannelTransferResult.NoTransferPossible 'Agent is not logged on 
 
-            If ToAgent = API.Agent Then Return ChannelTransferResult.TransferNotPossible
+            If ToAgent = API.Agent Then Return ChannelTransferResult.NoTransferPossible
 
             ' Only held or accepted conversations can be passed on.
-            If CurrentConversation Is Nothing OrElse Not (CurrentConversation.State = ConversationState.OnHold OrElse CurrentConversation.State = ConversationState.Accepted) Then Return ChannelTransferResult.TransferNotPossible
+            If CurrentConversation Is Nothing OrElse Not (CurrentConversation.State = ConversationState.OnHold OrElse CurrentConversation.State = ConversationState.Accepted) Then Return ChannelTransferResult.NoTransferPossible
             If CurrentConversation.IsQualified Then
                 ' When an ACD is set, the campaign qualification is not checked. Unqualified
                 ' conversations skip the skill and language check entirely.
                 If Not CurrentConversation.ACD Is Nothing Then
 
                     If Not ToAgent.HasSkillAndLanguageQualification(CurrentConversation.ACD.ID, CurrentConversation.LanguageID, CurrentConversation.ACD.EscalationConfiguration.MinSkillQualification, CurrentConversation.ACD.EscalationConfiguration.MinLanguageQualification, CurrentConversation.SkillQualificationType) Then
-                        Return ChannelTransferResult.TransferNotPossible
+                        Return ChannelTransferResult.NoTransferPossible
                     End If
 
                 Else
                     If Not CurrentConversation.Campaign Is Nothing Then
                         If Not ToAgent.HasSkillAndLanguageQualification(CurrentConversation.Campaign.ID, CurrentConversation.LanguageID, CurrentConversation.Campaign.EscalationConfiguration.MinSkillQualification, CurrentConversation.Campaign.EscalationConfiguration.MinLanguageQualification, CurrentConversation.SkillQualificationType) Then
-                            Return ChannelTransferResult.TransferNotPossible
+                            Return ChannelTransferResult.NoTransferPossible
                         End If
                     End If
                 End If
@@ -386,7 +386,7 @@ Public Class AgentsListViewControl
                 ' NoTransferPossibleStates applies only while the agent is in activity with a
                 ' known activity type. Any other activity type falls through to the queue rule
                 ' below.
-                If ToAgent.Activity AndAlso Not ToAgent.ActivityType Is Nothing AndAlso NoTransferPossibleStates.Contains(ToAgent.ActivityType.ID) Then Return ChannelTransferResult.TransferNotPossible
+                If ToAgent.Activity AndAlso Not ToAgent.ActivityType Is Nothing AndAlso NoTransferPossibleStates.Contains(ToAgent.ActivityType.ID) Then Return ChannelTransferResult.NoTransferPossible
                 ' For calls, an agent in wrap-up or activity can only be reached through a private
                 ' queue. That is possible only if a skill-language target exists for the PBX
                 ' offset, skill and language. SL stays Nothing when the conversation has neither
@@ -395,9 +395,9 @@ Public Class AgentsListViewControl
                     Dim SL As Struct_Skill = Nothing
                     If Not CurrentConversation.ACD Is Nothing Then SL = API.Skills.TryGetValue(CurrentConversation.ACD.ID) Else If Not CurrentConversation.Campaign Is Nothing Then SL = API.Skills.TryGetValue(CurrentConversation.Campaign.ID)
                     If Not String.IsNullOrEmpty(API.SkillLanguageTargets.Item(CurrentConversation.PBXOffset, SL, CurrentConversation.Language)) Then
-                        Return ChannelTransferResult.QueueNeeded
+                        Return ChannelTransferResult.PrivateQueueTransfer
                     Else
-                        Return ChannelTransferResult.TransferNotPossible
+                        Return ChannelTransferResult.NoTransferPossible
                     End If
                 End If
 
@@ -405,13 +405,13 @@ Public Class AgentsListViewControl
                 ' neither in wrap-up nor in activity.
                 If ToAgent.EffectiveLineState = ChannelState.ChannelIdle Then Return ChannelTransferResult.DirectTransfer  'Agent not in call
 
-                If (ToAgent.EffectiveLineState = ChannelState.Connecting) Or ToAgent.EffectiveLineState = ChannelState.Alerting Then Return ChannelTransferResult.FinalizeTransfer  ' A transfer to this Agent is already in progress
+                If (ToAgent.EffectiveLineState = ChannelState.Connecting) Or ToAgent.EffectiveLineState = ChannelState.Alerting Then Return ChannelTransferResult.DirectTransferFinalizer  ' A transfer to this Agent is already in progress
 
             Else
                 ' For non-call channels the line state is not considered. An agent who is free
                 ' gets a direct transfer and a busy one gets a private queue.
-                If ToAgent.Activity AndAlso Not ToAgent.ActivityType Is Nothing AndAlso NoTransferPossibleStates.Contains(ToAgent.ActivityType.ID) Then Return ChannelTransferResult.TransferNotPossible
-                If ToAgent.Wrapup Or ToAgent.Activity Then Return ChannelTransferResult.QueueNeeded
+                If ToAgent.Activity AndAlso Not ToAgent.ActivityType Is Nothing AndAlso NoTransferPossibleStates.Contains(ToAgent.ActivityType.ID) Then Return ChannelTransferResult.NoTransferPossible
+                If ToAgent.Wrapup Or ToAgent.Activity Then Return ChannelTransferResult.PrivateQueueTransfer
                 Return ChannelTransferResult.DirectTransfer 'Agent currently not active
             End If
         Catch ex As Exception
@@ -420,7 +420,7 @@ Public Class AgentsListViewControl
 
         ' Reached when an exception was traced, or for a call whose destination line is in a state
         ' other than idle, connecting or alerting.
-        Return ChannelTransferResult.TransferNotPossible
+        Return ChannelTransferResult.NoTransferPossible
     End Function
 
     ''' <summary>
@@ -497,17 +497,17 @@ Public Class AgentsListViewControl
                                 ' CurrentConversation is not Nothing here, because
                                 ' getTransferState returns TransferNotPossible when it is.
                                 Dim cA As New AgentConversationTransferEventArgs With {.Agent = usr, .GUID = CurrentConversation.ID}
-                                If CurrentConversation.ChannelType = ChannelType.Telephone Then
+                                If CurrentConversation.ChannelType = ChannelType.PhoneCall Then
                                     OnDirectTransferTo(Me, cA)
                                     callTransferDestination = usr
                                 Else
                                     OnQueuedTransferTo(Me, cA)
                                 End If
 
-                            Case ChannelTransferResult.FinalizeTransfer
+                            Case ChannelTransferResult.DirectTransferFinalizer
                                 Dim cA As New AgentConversationTransferEventArgs With {.Agent = usr, .GUID = CurrentConversation.ID}
                                 OnDirectTransferToFinalize(Me, cA)
-                            Case ChannelTransferResult.QueueNeeded
+                            Case ChannelTransferResult.PrivateQueueTransfer
                                 Dim cA As New AgentConversationTransferEventArgs With {.Agent = usr, .GUID = CurrentConversation.ID}
                                 OnQueuedTransferTo(Me, cA)
                         End Select

@@ -98,7 +98,7 @@ Public Class BaseConfigurationControl : Inherits myCCLayoutControl : Implements 
         ' localized captions, and only the select buttons put the path back.
         EMailSignalAudioFile.Text = Localizer.Localize(ChannelType.EMail) & " " & Localizer.Localize("SignalledBy") & ": " & My.Settings.EMailSignalTone
         FaxSignalAudioFile.Text = Localizer.Localize(ChannelType.Fax) & " " & Localizer.Localize("SignalledBy") & ": " & My.Settings.FaxSignalTone
-        PhonecallSignalAudioFile.Text = Localizer.Localize(ChannelType.Phone) & " " & Localizer.Localize("SignalledBy") & ": " & My.Settings.PhoneCallSignalTone
+        PhonecallSignalAudioFile.Text = Localizer.Localize(ChannelType.PhoneCall) & " " & Localizer.Localize("SignalledBy") & ": " & My.Settings.PhoneCallSignalTone
         WebChatSignalAudioFile.Text = Localizer.Localize(ChannelType.WebChat) & " " & Localizer.Localize("SignalledBy") & ": " & My.Settings.WebChatSignalTone
         SignalingAudioFilesTAB.Text = Localizer.Localize("SignalledBy")
         ShowSignallingPOPUPCheckEdit.Text = Localizer.Localize("ShowSignallingPOPUP")
@@ -436,7 +436,7 @@ Public Class BaseConfigurationControl : Inherits myCCLayoutControl : Implements 
         If fd.ShowDialog() = DialogResult.OK Then
             My.Settings.PhoneCallSignalTone = fd.FileName
             My.Settings.Save()
-            PhonecallSignalAudioFile.Text = Localizer.Localize(ChannelType.Phone) & " " & Localizer.Localize("SignalledBy") & ": " & My.Settings.PhoneCallSignalTone
+            PhonecallSignalAudioFile.Text = Localizer.Localize(ChannelType.PhoneCall) & " " & Localizer.Localize("SignalledBy") & ": " & My.Settings.PhoneCallSignalTone
         End If
     End Sub
 

@@ -556,7 +556,7 @@ Public Class ConversationListViewControl
 
                         Select Case Conversation.ChannelType
 
-                            Case ChannelType.Voice
+                            Case ChannelType.PhoneCall
                                 Dim NoneIntrusionMenu As New DXMenuItem(Localizer.Localize(IntrusionMode.None), AddressOf ConversationMonitorClicked)
                                 NoneIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Monitored, IconSize.Small)
                                 NoneIntrusionMenu.Enabled = True
@@ -648,12 +648,12 @@ Public Class ConversationListViewControl
             Dim Param = CType(DispatchMenu.Tag, PhoneCallsGridHelper.ConversationMonitoringTag)
             If Param.Conversation IsNot Nothing Then
                 Select Case Param.Conversation.ChannelType
-                    Case ChannelType.Voice
+                    Case ChannelType.PhoneCall
                         If Param.Conversation.Agent IsNot Nothing Then
                             Trace.Info("PhoneCallMonitorClicked: ", Param.Conversation, " ", Param.IntrusionMode, " ", Param.Conversation.Agent.Extension)
                             API.PhoneManager.CallIntrusion(Param.Conversation, Param.IntrusionMode)
                         End If
-                    Case ChannelType.Mail,
+                    Case ChannelType.EMail,
                          ChannelType.Fax
                         Dim Message As New MSG_Supervise_EMails With {.GUID = Param.Conversation.GUID, .State = True, .SupervisorAgentID = API.Agent.ID}
                         API.SendMessage(Message)

@@ -92,7 +92,7 @@ Public Class CrystalReportRenderingSettings
                 If True Then
                     Dim OneSMTPReceiver As New SMTPReceiver
                     OneSMTPReceiver.Receivers = New List(Of String)
-                    OneSMTPReceiver.Type = ReceiverType.Receiver
+                    OneSMTPReceiver.Type = ReceiverType.Normal
                     If RenderingSettings.Render_Receivers <> String.Empty Then
                         Dim Receivers As String() = RenderingSettings.Render_Receivers.Split(",")
                         For Each Receiver As String In Receivers
@@ -105,7 +105,7 @@ Public Class CrystalReportRenderingSettings
                 If True Then
                     Dim OneSMTPReceiver As New SMTPReceiver
                     OneSMTPReceiver.Receivers = New List(Of String)
-                    OneSMTPReceiver.Type = ReceiverType.CC_Receiver
+                    OneSMTPReceiver.Type = ReceiverType.CarbonCopy
                     If RenderingSettings.Render_CC_Receivers <> String.Empty Then
                         Dim Receivers As String() = RenderingSettings.Render_CC_Receivers.Split(",")
                         For Each Receiver As String In Receivers
@@ -118,7 +118,7 @@ Public Class CrystalReportRenderingSettings
                 If True Then
                     Dim OneSMTPReceiver As New SMTPReceiver
                     OneSMTPReceiver.Receivers = New List(Of String)
-                    OneSMTPReceiver.Type = ReceiverType.BCC_Receiver
+                    OneSMTPReceiver.Type = ReceiverType.BlindCarbonCopy
                     If RenderingSettings.Render_BCC_Receivers <> String.Empty Then
                         Dim Receivers As String() = RenderingSettings.Render_BCC_Receivers.Split(",")
                         For Each Receiver As String In Receivers
@@ -164,11 +164,11 @@ Public Class CrystalReportRenderingSettings
                 ' entry wins. If a type is absent, its stored value stays unchanged.
                 For Each _SMTPReceiver In EMailConfig.SMTPReceivers
                     Select Case _SMTPReceiver.Type
-                        Case ReceiverType.Receiver
+                        Case ReceiverType.Normal
                             .Render_Receivers = _SMTPReceiver.ReceiverList
-                        Case ReceiverType.CC_Receiver
+                        Case ReceiverType.CarbonCopy
                             .Render_CC_Receivers = _SMTPReceiver.ReceiverList
-                        Case ReceiverType.BCC_Receiver
+                        Case ReceiverType.BlindCarbonCopy
                             .Render_BCC_Receivers = _SMTPReceiver.ReceiverList
                     End Select
                 Next

@@ -105,9 +105,9 @@ Public Class EMailConfigControl
             ' empty.
             Dim receiverList As New List(Of SMTPReceiver)
             Try
-                receiverList.Add(New SMTPReceiver With {.Type = ReceiverType.Receiver, .ReceiverList = Me.Receivers.EditValue})
-                receiverList.Add(New SMTPReceiver With {.Type = ReceiverType.Carbon_copy, .ReceiverList = Me.CCReceivers.EditValue})
-                receiverList.Add(New SMTPReceiver With {.Type = ReceiverType.Blind_carbon_copy, .ReceiverList = Me.BCCReceivers.EditValue})
+                receiverList.Add(New SMTPReceiver With {.Type = ReceiverType.Normal, .ReceiverList = Me.Receivers.EditValue})
+                receiverList.Add(New SMTPReceiver With {.Type = ReceiverType.CarbonCopy, .ReceiverList = Me.CCReceivers.EditValue})
+                receiverList.Add(New SMTPReceiver With {.Type = ReceiverType.BlindCarbonCopy, .ReceiverList = Me.BCCReceivers.EditValue})
             Catch ex As Exception
                 Trace.Error(ex)
             End Try
@@ -126,11 +126,11 @@ Public Class EMailConfigControl
                         ' Entries of the same type are appended as they are, with nothing inserted
                         ' between them. Other types are ignored.
                         Select Case receiver.Type
-                            Case ReceiverType.Blind_carbon_copy
+                            Case ReceiverType.BlindCarbonCopy
                                 Me.BCCReceivers.EditValue = CStr(Me.BCCReceivers.EditValue) & receiver.ReceiverList
-                            Case ReceiverType.Carbon_copy
+                            Case ReceiverType.CarbonCopy
                                 Me.CCReceivers.EditValue = CStr(Me.CCReceivers.EditValue) & receiver.ReceiverList
-                            Case ReceiverType.Receiver
+                            Case ReceiverType.Normal
                                 Me.Receivers.EditValue = CStr(Me.Receivers.EditValue) & receiver.ReceiverList
                         End Select
                     Next

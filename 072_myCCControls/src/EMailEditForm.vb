@@ -226,17 +226,17 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
     End Sub
     Private Sub setAccordionIcons()
         Try
-            Attachments_Accordion.Image = My.Resources.Icons32.tag_white
+            Attachments_Accordion.Image = IconManager.My.Resources.Icons32.tag_white
             If currentChannelType = ChannelType.EMail Then
-                EMail_Accordion.Image = My.Resources.Icons32.mail_white
+                EMail_Accordion.Image = IconManager.My.Resources.Icons32.mail_white
             ElseIf currentChannelType = ChannelType.Fax Then
-                EMail_Accordion.Image = My.Resources.Icons32.print_white
+                EMail_Accordion.Image = IconManager.My.Resources.Icons32.print_white
             End If
-            Find_Accordion.Image = My.Resources.Icons32.search_white
-            History_Accordion.Image = My.Resources.Icons32.eye_white
-            Transfer_Accordion.Image = My.Resources.Icons32.forward_white
-            AttachedData_Accordion.Image = My.Resources.Icons32.contacts_white
-            PreviousAgents_Accordion.Image = My.Resources.Icons32.agent_list_white
+            Find_Accordion.Image = IconManager.My.Resources.Icons32.search_white
+            History_Accordion.Image = IconManager.My.Resources.Icons32.eye_white
+            Transfer_Accordion.Image = IconManager.My.Resources.Icons32.forward_white
+            AttachedData_Accordion.Image = IconManager.My.Resources.Icons32.contacts_white
+            PreviousAgents_Accordion.Image = IconManager.My.Resources.Icons32.agent_list_white
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -537,12 +537,12 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
                               ([conversation].IsSupervised AndAlso [conversation].AnsweringAgent IsNot Nothing AndAlso
                               [conversation].AnsweringAgent.ID = api.Agent.ID) Then
 
-                              BTN_SendOrReview.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, ChannelState.START_EMAIL_SEND), My.Resources.Icons8.back_red)
+                              BTN_SendOrReview.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, ChannelState.START_EMAIL_SEND), IconManager.My.Resources.Icons8.back_red)
                               BTN_SendOrReview.SuperTip = New DevExpress.Utils.SuperToolTip
                               BTN_SendOrReview.SuperTip.Items.Add(Localizer.Tip("ReviewContact"))
                               BTN_SendOrReview.Text = Localizer.Localize("Review")
 
-                              BTN_SendAllOrReview.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, ChannelState.START_ALL_EMAIL_SEND), My.Resources.Icons8.back_red)
+                              BTN_SendAllOrReview.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, ChannelState.START_ALL_EMAIL_SEND), IconManager.My.Resources.Icons8.back_red)
                               BTN_SendAllOrReview.SuperTip = New DevExpress.Utils.SuperToolTip
                               BTN_SendAllOrReview.SuperTip.Items.Add(Localizer.Tip("ReviewContact"))
                               BTN_SendAllOrReview.Text = Localizer.Localize("Review")
@@ -560,7 +560,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
 
                           If [conversation].IsSupervised AndAlso [conversation].AnsweringAgent IsNot Nothing AndAlso
                                 Not [conversation].AnsweringAgent.ID = api.Agent.ID Then
-                              BTN_ParkOrCorrect.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, ChannelState.START_PARK), My.Resources.Icons8.back_green)
+                              BTN_ParkOrCorrect.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, ChannelState.START_PARK), IconManager.My.Resources.Icons8.back_green)
                               BTN_ParkOrCorrect.SuperTip = New DevExpress.Utils.SuperToolTip
                               BTN_ParkOrCorrect.SuperTip.Items.Add(Localizer.Tip("CorrectContact"))
                               BTN_ParkOrCorrect.Text = Localizer.Localize("Correct")
@@ -859,9 +859,9 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
             ElseIf e.Column.FieldName = "ReceivedImage" Then
                 Dim row As DataRow = attachmentTable.Rows.Item(e.ListSourceRowIndex)
                 If CBool(row.Item("Received")) Then
-                    e.Value = IconsManager.CombineImageWithBackground(My.Resources.Icons16.back_green, My.Resources.Icons16.cart_white)
+                    e.Value = IconsManager.CombineImageWithBackground(IconManager.My.Resources.Icons16.back_green, IconManager.My.Resources.Icons16.cart_white)
                 Else
-                    e.Value = IconsManager.CombineImageWithBackground(My.Resources.Icons16.back_yellow, My.Resources.Icons16.cart_white)
+                    e.Value = IconsManager.CombineImageWithBackground(IconManager.My.Resources.Icons16.back_yellow, IconManager.My.Resources.Icons16.cart_white)
                 End If
             End If
         Catch ex As Exception

@@ -64,7 +64,7 @@ Public Class FindControl
                     Dim types = New List(Of GeneralEnums.ChannelType)
                     For Each ct As GeneralEnums.ChannelType In [Enum].GetValues(GetType(GeneralEnums.ChannelType))
                         ' unset is left out so it cannot be chosen as a filter.
-                        If ct <> GeneralEnums.ChannelType.unset Then
+                        If ct <> GeneralEnums.ChannelType.Undefined Then
                             types.Add(ct)
                         End If
                     Next
@@ -74,7 +74,7 @@ Public Class FindControl
                     ' fully included.
                     StartDateEdit.EditValue = Today.AddDays(-14)
                     EndDateEdit.EditValue = Today.AddDays(1)
-                    Me.BTN_Find.Image = My.Resources.Icons32.search_white
+                    Me.BTN_Find.Image = IconManager.My.Resources.Icons32.search_white
                 End If
             Catch ex As Exception
                 ControlsTrace.Trace.Error(ex)

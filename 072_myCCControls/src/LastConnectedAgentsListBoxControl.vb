@@ -48,7 +48,7 @@ Partial Public Class LastConnectedAgentsListBoxControl
         Dim CL As GeneralDefinitions.Struct_Conversation = API.Conversations.Where(Function(C) C.ConversationID = CallID.ToString).FirstOrDefault
         ' With no ID match, this falls back to the first call-channel conversation owned by the
         ' current agent.
-        If CL Is Nothing Then CL = API.Conversations.Where(Function(C) C.Agent = API.Agent AndAlso C.ChannelType = GeneralEnums.ChannelType.Call).FirstOrDefault
+        If CL Is Nothing Then CL = API.Conversations.Where(Function(C) C.Agent = API.Agent AndAlso C.ChannelType = GeneralEnums.ChannelType.PhoneCall).FirstOrDefault
 
         SetConversation(CL)
 

@@ -94,7 +94,7 @@ Public Class MediaPlayer
 
     End Sub
 
-    Private WithEvents Player As New NAudio.Wave.WaveOut
+    Private WithEvents Player As New NAudio.Wave.WaveOutEvent
     Private WithEvents AudioFileReader As NAudio.Wave.AudioFileReader
     Private FileName As String = String.Empty
 

@@ -40,7 +40,7 @@ Public Class PermissionEdit
         Me.Permission = Permission.NONE
     End Sub
     Public Readonly Skillqualification As SkillQualificationType
-    Private _Permission As Permission
+    Private _Permission As VellaTo.Permissions.Base.Permission
     Public Property Text() As String
         Get
             Return Label.Text
@@ -74,11 +74,11 @@ Public Class PermissionEdit
             PermissionNONE.Checked = False
         End If
     End Sub
-    Public Property Permission() As Permission
+    Public Property Permission() As VellaTo.Permissions.Base.Permission
         Get
             Return _Permission
         End Get
-        Set(value As Permission)
+        Set(value As VellaTo.Permissions.Base.Permission)
             ' The field is written before the marshalled update, so the getter returns the new
             ' value immediately, whichever thread sets it.
             _Permission = value

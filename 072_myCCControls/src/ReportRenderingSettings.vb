@@ -99,7 +99,7 @@ Public Class ReportRenderingSettings
             Dim RenderReceivers As New List(Of EMail.SMTPReceiver)
             Dim TO_Receivers As New EMail.SMTPReceiver
             TO_Receivers.Receivers = New List(Of String)
-            TO_Receivers.Type = EMail.ReceiverType.TO
+            TO_Receivers.Type = EMail.ReceiverType.Normal
 
             ' An empty list is skipped, because splitting an empty string would give one empty
             ' address.
@@ -114,7 +114,7 @@ Public Class ReportRenderingSettings
 
             Dim CC_Receivers As New EMail.SMTPReceiver
             CC_Receivers.Receivers = New List(Of String)
-            CC_Receivers.Type = EMail.ReceiverType.CC
+            CC_Receivers.Type = EMail.ReceiverType.CarbonCopy
 
             If Not RenderingSettings.Render_CC_Receivers = String.Empty Then
                 For Each _Receiver As String In RenderingSettings.Render_CC_Receivers.Split(CChar(","))
@@ -126,7 +126,7 @@ Public Class ReportRenderingSettings
 
             Dim BCC_Receivers As New EMail.SMTPReceiver
             BCC_Receivers.Receivers = New List(Of String)
-            BCC_Receivers.Type = EMail.ReceiverType.BCC
+            BCC_Receivers.Type = EMail.ReceiverType.BlindCarbonCopy
 
             If Not RenderingSettings.Render_BCC_Receivers = String.Empty Then
                 For Each _Receiver As String In RenderingSettings.Render_BCC_Receivers.Split(CChar(","))
@@ -187,13 +187,13 @@ Public Class ReportRenderingSettings
                 For Each _Receivers As EMail.SMTPReceiver In EMailConfig.SMTPReceivers
                     ' If several groups share a type, the last one in the list wins.
                     Select Case _Receivers.Type
-                        Case EMail.ReceiverType.TO
+                        Case EMail.ReceiverType.Normal
                             .Render_Receivers = _Receivers.ReceiverList
 
-                        Case EMail.ReceiverType.CC
+                        Case EMail.ReceiverType.CarbonCopy
                             .Render_CC_Receivers = _Receivers.ReceiverList
 
-                        Case EMail.ReceiverType.BCC
+                        Case EMail.ReceiverType.BlindCarbonCopy
                             .Render_BCC_Receivers = _Receivers.ReceiverList
                     End Select
                 Next

@@ -163,7 +163,7 @@ Public Class SoftPhoneControl
                             ' twice.
                             If Not LineControlAvailable(x) Then
                                 Dim SoftPhoneLine As SoftPhoneLineControl = New SoftPhoneLineControl(CStr(x), API)
-                                SoftPhoneLine.Image = DirectCast(FormHelper.IconsManager.GetImage(VellaTo.GeneralEnums.ChannelType.Telephony, ChannelState.STATE_IDLE, IconSize.ExtraLarge), Image)
+                                SoftPhoneLine.Image = DirectCast(FormHelper.IconsManager.GetImage(VellaTo.GeneralEnums.ChannelType.PhoneCall, ChannelState.STATE_IDLE, IconSize.ExtraLarge), Image)
                                 ' The control is bound to the agent's existing line with the same
                                 ' key, if there is one. Otherwise ClientLineCreated fills it
                                 ' later.
@@ -901,9 +901,9 @@ Public Class SoftPhoneControl
             Trace.Info("Update recording state")
             For Each PhoneLine As BasePhoneManagerLine In PhoneManager.PhoneLines
                 If PhoneLine.ChannelState = ChannelState.STATE_CONNECTED Or PhoneLine.ChannelState = ChannelState.STATE_ON_HOLD Then
-                    For Each Conversation As Struct_Conversation In API.Conversations.Values.Where(Function(AgentsConversation) AgentsConversation.Agent IsNot Nothing AndAlso AgentsConversation.Agent Is API.Agent AndAlso AgentsConversation.ChannelType = GeneralEnums.ChannelType.Telephony)
+                    For Each Conversation As Struct_Conversation In API.Conversations.Values.Where(Function(AgentsConversation) AgentsConversation.Agent IsNot Nothing AndAlso AgentsConversation.Agent Is API.Agent AndAlso AgentsConversation.ChannelType = GeneralEnums.ChannelType.PhoneCall)
                         If Conversation.Agent.ID = API.ID Then
-                            If Conversation.ChannelType = GeneralEnums.ChannelType.Telephony Then
+                            If Conversation.ChannelType = GeneralEnums.ChannelType.PhoneCall Then
                                 If Conversation.State = GeneralEnums.ConversationState.Connected Or Conversation.State = GeneralEnums.ConversationState.Dialing Then
                                     If Conversation.IsRecording Then
                                         If Not API.PhoneManager.IsRecording Then
@@ -1069,7 +1069,7 @@ Public Class SoftPhoneControl
                     CRITERIA.Add(CallerName)
                 End If
                 CRITERIA.Add(e.Conversation.Sender)
-                Me.API.FindTickets(0, RequestID, {GeneralEnums.ChannelType.Telephony}.ToList(), Nothing, Nothing, Nothing, DateTime.MinValue, DateTime.MaxValue, CRITERIA)
+                Me.API.FindTickets(0, RequestID, {GeneralEnums.ChannelType.PhoneCall}.ToList(), Nothing, Nothing, Nothing, DateTime.MinValue, DateTime.MaxValue, CRITERIA)
             End If
         End If
     End Sub
@@ -1106,7 +1106,7 @@ Public Class SoftPhoneControl
     ''' </summary>
     Private Sub _API_my_ConversationUnregistered(ByVal sender As System.Object, ByVal e As wellevex.Client.ConversationEventArgs) Handles _API.my_ConversationUnregistered
         If e.Conversation IsNot Nothing Then
-            If e.Conversation.ChannelType = GeneralEnums.ChannelType.Telephony Then
+            If e.Conversation.ChannelType = GeneralEnums.ChannelType.PhoneCall Then
                 Me.TicketView.Tickets = Nothing
             End If
         Else

@@ -140,12 +140,12 @@ Friend Class SwitchBoardControl
     Private ReadOnly Property CurrentChannelType As GeneralEnums.ChannelType
         Get
             If CurrentConversation IsNot Nothing Then
-                If CurrentConversation.IsCall Then Return GeneralEnums.ChannelType.Voice
+                If CurrentConversation.IsCall Then Return GeneralEnums.ChannelType.PhoneCall
                 If CurrentConversation.IsFax Then Return GeneralEnums.ChannelType.Fax
                 If CurrentConversation.IsEmail Then Return GeneralEnums.ChannelType.eMail
                 If CurrentConversation.IsWebChat Then Return GeneralEnums.ChannelType.Webchat
             End If
-            Return GeneralEnums.ChannelType.Unknown
+            Return GeneralEnums.ChannelType.Undefined
         End Get
     End Property
 
@@ -208,7 +208,7 @@ Friend Class SwitchBoardControl
                                                 If UsedPanel IsNot Nothing Then
                                                     UsedPanel.AutoScroll = True
                                                     Select Case CurrentChannelType
-                                                        Case GeneralEnums.ChannelType.Voice
+                                                        Case GeneralEnums.ChannelType.PhoneCall
                                                             If CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold Then
                                                                 UsedPanel.Visible = True
                                                             Else
@@ -358,11 +358,11 @@ Friend Class SwitchBoardControl
                                 Was = Agent.HasSkillQualification(skill, GeneralEnums.SkillQualificationType.eMail, Integer.MaxValue)
                             Case GeneralEnums.ChannelType.Fax
                                 Was = Agent.HasSkillQualification(skill, GeneralEnums.SkillQualificationType.Fax, Integer.MaxValue)
-                            Case GeneralEnums.ChannelType.Voice
+                            Case GeneralEnums.ChannelType.PhoneCall
                                 Was = Agent.HasSkillQualification(skill, CurrentConversation.SkillQualificationType, Integer.MaxValue)
                             Case GeneralEnums.ChannelType.Webchat
                                 Was = Agent.HasSkillQualification(skill, GeneralEnums.SkillQualificationType.Webchat, Integer.MaxValue)
-                            Case GeneralEnums.ChannelType.Unknown
+                            Case GeneralEnums.ChannelType.Undefined
 
                         End Select
                     End If

@@ -230,7 +230,7 @@ Public Class TicketView
                                 dr.Item("Start") = email.Start
                                 ' For sender types other than Employee or Customer, Sender stays
                                 ' DBNull.
-                                If email.SenderType = SenderType.Employee Then
+                                If email.SenderType = SenderType.Agent Then
                                     dr.Item("Sender") = email.AgentName
                                 ElseIf email.SenderType = SenderType.Customer Then
                                     dr.Item("Sender") = email.Sender
@@ -254,7 +254,7 @@ Public Class TicketView
                                 dr.Item("Channel") = chat.ChannelType
                                 dr.Item("CreatedAt") = Ticket.CreatedAt
                                 dr.Item("Start") = chat.Start
-                                If chat.SenderType = SenderType.Employee Then
+                                If chat.SenderType = SenderType.Agent Then
                                     dr.Item("Sender") = chat.AgentName
                                 ElseIf chat.SenderType = SenderType.Customer Then
                                     dr.Item("Sender") = chat.Sender
@@ -276,7 +276,7 @@ Public Class TicketView
                                 dr.Item("Channel") = call1.ChannelType
                                 dr.Item("CreatedAt") = Ticket.CreatedAt
                                 dr.Item("Start") = call1.Start
-                                If call1.SenderType = SenderType.Employee Then
+                                If call1.SenderType = SenderType.Agent Then
                                     dr.Item("Sender") = call1.AgentName
                                 ElseIf call1.SenderType = SenderType.Customer Then
                                     dr.Item("Sender") = call1.Sender
@@ -410,10 +410,10 @@ Public Class TicketView
             Dim dr As DataRow = TicketTable.Rows(e.ListSourceRowIndex)
             ' The icon state depends on the sender type: Employee uses NotRegistered, the value 2
             ' uses Unsuccessful, and everything else uses Successfull.
-            If CInt(dr.Item("EMailSenderType")) = SenderType.Employee Then
+            If CInt(dr.Item("EMailSenderType")) = SenderType.Agent Then
                 e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.NotRegistered, IconManager.IconSize.S16x16)
             ElseIf CInt(dr.Item("EMailSenderType")) = 2 Then
-                e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.Unsuccessful, IconManager.IconSize.S16x16)
+                e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.Failed, IconManager.IconSize.S16x16)
             Else
                 e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.Successfull, IconManager.IconSize.S16x16)
             End If

@@ -322,7 +322,7 @@ Partial Public Class WebChatClientForm
 
             searchStrings.Add(WebChat?.Sender)
 
-            Me.API.FindTickets(0, Me.RequestID, {ChannelType.Chat}.ToList(), Nothing, Nothing, Nothing, Date.MinValue, DateTime.MaxValue, searchStrings)
+            Me.API.FindTickets(0, Me.RequestID, {ChannelType.WebChat}.ToList(), Nothing, Nothing, Nothing, Date.MinValue, DateTime.MaxValue, searchStrings)
         Catch ex As Exception
             Trace.Error(ex)
         End Try

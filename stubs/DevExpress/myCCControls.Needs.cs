@@ -76,18 +76,76 @@ namespace DevExpress.XtraEditors
     }
 
     public partial class GroupControl : GroupBox { }
-    public partial class PanelControl : Panel { }
+    public partial class PanelControl : Panel
+    {
+        public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
+        /// <summary>NoBorder: no frame; the others a single line.</summary>
+        public new DevExpress.XtraEditors.Controls.BorderStyles BorderStyle
+        {
+            get { return borderStyle; }
+            set { borderStyle = value; base.BorderStyle = value == DevExpress.XtraEditors.Controls.BorderStyles.NoBorder ? System.Windows.Forms.BorderStyle.None : System.Windows.Forms.BorderStyle.FixedSingle; }
+        }
+        DevExpress.XtraEditors.Controls.BorderStyles borderStyle;
+    }
+
+    public enum SplitFixedPanel { None, Panel1, Panel2 }
 
     public partial class SplitContainerControl : SplitContainer
     {
         public SplitterPanel Panel1Control => Panel1;
         public SplitterPanel Panel2Control => Panel2;
+        /// <summary>The splitter's distance from the fixed panel's side.</summary>
+        public int SplitterPosition { get { return SplitterDistance; } set { if (value > 0) SplitterDistance = value; } }
+        /// <summary>True: the panels side by side.</summary>
+        public bool Horizontal { get { return Orientation == Orientation.Vertical; } set { Orientation = value ? Orientation.Vertical : Orientation.Horizontal; } }
+        public new SplitFixedPanel FixedPanel { get { return (SplitFixedPanel)(int)base.FixedPanel; } set { base.FixedPanel = (System.Windows.Forms.FixedPanel)(int)value; } }
     }
 
-    public partial class CheckedComboBoxEdit : ComboBox { }
-    public partial class TrackBarControl : TrackBar { }
-    public partial class ProgressBarControl : ProgressBar { }
-    public partial class ToggleSwitch : CheckBox { }
+    /// <summary>A drop-down of check boxes: the list opens under the box; the text shows the checked items.</summary>
+    public partial class CheckedComboBoxEdit : ComboBox
+    {
+        public CheckedComboBoxEdit() { Properties = new DevExpress.XtraEditors.Repository.RepositoryItemCheckedComboBoxEdit(this); DropDownStyle = ComboBoxStyle.DropDownList; DropDownHeight = 1; }
+        public DevExpress.XtraEditors.Repository.RepositoryItemCheckedComboBoxEdit Properties { get; }
+        protected override void OnDropDown(EventArgs e)
+        {
+            base.OnDropDown(e);
+            var list = new CheckedListBox { CheckOnClick = true, BorderStyle = BorderStyle.None, Width = Width, Height = Math.Min(300, 4 + Math.Max(1, Properties.Items.Count) * 18) };
+            foreach (var item in Properties.Items) list.Items.Add(item, item.CheckState == CheckState.Checked);
+            list.ItemCheck += (s, a) => { ((DevExpress.XtraEditors.Controls.CheckedListBoxItem)list.Items[a.Index]).CheckState = a.NewValue; BeginInvoke((Action)ShowChecked); };
+            var host = new ToolStripDropDown { Padding = Padding.Empty };
+            host.Items.Add(new ToolStripControlHost(list) { Padding = Padding.Empty, AutoSize = false, Size = list.Size });
+            host.Show(this, 0, Height);
+        }
+        internal void ShowChecked()
+        {
+            Items.Clear();
+            var text = string.Join(", ", Properties.Items.Where(i => i.CheckState == CheckState.Checked).Select(i => i.ToString()));
+            Items.Add(text); SelectedIndex = 0;
+        }
+    }
+
+    public partial class TrackBarControl : TrackBar
+    {
+        public TrackBarControl() { Properties = new DevExpress.XtraEditors.Repository.RepositoryItemTrackBar(this); }
+        public DevExpress.XtraEditors.Repository.RepositoryItemTrackBar Properties { get; }
+        public object EditValue { get { return Value; } set { Value = Math.Max(Minimum, Math.Min(Maximum, Convert.ToInt32(value))); } }
+    }
+
+    public partial class ProgressBarControl : ProgressBar
+    {
+        public ProgressBarControl() { Properties = new DevExpress.XtraEditors.Repository.RepositoryItemProgressBar(this); }
+        public DevExpress.XtraEditors.Repository.RepositoryItemProgressBar Properties { get; }
+        public int Position { get { return Value; } set { Value = Math.Max(Minimum, Math.Min(Maximum, value)); } }
+    }
+
+    /// <summary>An on/off switch: the box's text is the on or off text.</summary>
+    public partial class ToggleSwitch : CheckBox
+    {
+        public ToggleSwitch() { Properties = new DevExpress.XtraEditors.Repository.RepositoryItemToggleSwitch(this); Appearance = System.Windows.Forms.Appearance.Button; }
+        public DevExpress.XtraEditors.Repository.RepositoryItemToggleSwitch Properties { get; }
+        public bool IsOn { get { return Checked; } set { Checked = value; } }
+        protected override void OnCheckedChanged(EventArgs e) { Properties.ShowText(); base.OnCheckedChanged(e); }
+    }
     public partial class PopupContainerControl : Panel { }
 
     public partial class XtraFolderBrowserDialog : Component
@@ -149,7 +207,7 @@ namespace DevExpress.Utils
 
     public partial class SuperToolTip
     {
-        public List<string> Items { get; } = new List<string>();
+        public ToolTipItemCollection Items { get; } = new ToolTipItemCollection();
     }
 }
 
@@ -194,12 +252,16 @@ namespace DevExpress.Utils.Menu
     /// <summary>A context menu built from DXMenuItems, shown as a ContextMenuStrip.</summary>
     public partial class DXPopupMenu : DXSubMenuItem
     {
+        ContextMenuStrip shown;
         public void Show(Control control, Point location)
         {
             var strip = new ContextMenuStrip();
             foreach (var item in Items) strip.Items.Add(item.ToToolStripItem());
+            shown = strip;
             strip.Show(control, location);
         }
+        /// <summary>Closes the menu if it is open.</summary>
+        public void HidePopup() { shown?.Close(); shown = null; }
     }
 }
 
@@ -430,7 +492,7 @@ namespace DevExpress.XtraGrid
         public string DataMember { get { return Grid.DataMember; } set { Grid.DataMember = value; } }
         public BaseView MainView { get { return mainView; } set { mainView = value; if (value != null) { value.GridControl = this; ViewSet(value); } } }
         public BaseView FocusedView => mainView;
-        public Collection<BaseView> ViewCollection { get; } = new Collection<BaseView>();
+        public DevExpress.XtraGrid.ViewRepositoryCollection ViewCollection { get; } = new DevExpress.XtraGrid.ViewRepositoryCollection();
         public RepositoryItemCollection RepositoryItems { get; } = new RepositoryItemCollection();
         public bool UseEmbeddedNavigator { get; set; }
         public void BeginInit() => SuspendLayout();
@@ -491,7 +553,7 @@ namespace DevExpress.XtraGrid.Views.Base
 {
     public partial class BaseView : Component
     {
-        public GridControl GridControl { get; internal set; }
+        public GridControl GridControl { get; set; }
         public string Name { get; set; }
         public object Tag { get; set; }
         public virtual void RefreshData() => GridControl?.RefreshDataSource();
@@ -522,7 +584,9 @@ namespace DevExpress.XtraGrid.Views.Base
                 var shown = new DataGridViewTextBoxColumn { DataPropertyName = c.FieldName, HeaderText = c.Caption, Name = c.Name ?? c.FieldName, Width = c.Width, Visible = c.Visible };
                 c.Shown = shown;
                 grid.Columns.Add(shown);
+                c.ApplyOptions();
             }
+            ApplyOptions();
         }
 
         public int RowCount => Grid?.Rows.Count ?? 0;
@@ -688,8 +752,62 @@ namespace DevExpress.Utils
         public Color BackColor { get; set; }
         public Color BackColor2 { get; set; }
         public Color ForeColor { get; set; }
+        public Color BorderColor { get; set; }
         public Font Font { get; set; }
-        public bool Options { get; set; }
+        public Image Image { get; set; }
+        public AppearanceOptions Options { get; } = new AppearanceOptions();
+        /// <summary>Back to no colors, font or options of its own.</summary>
+        public void Reset()
+        {
+            BackColor = BackColor2 = ForeColor = BorderColor = Color.Empty; Font = null; Image = null;
+            Options.UseBackColor = Options.UseForeColor = Options.UseFont = Options.UseTextOptions = Options.UseBorderColor = Options.UseImage = false;
+            TextOptions.WordWrap = WordWrap.Default; TextOptions.HAlignment = HorzAlignment.Default; TextOptions.VAlignment = VertAlignment.Default;
+        }
+        /// <summary>Puts this appearance on a WinForms control: colors and font where set, alignment of a label.</summary>
+        public void ApplyTo(Control control)
+        {
+            if (control == null) return;
+            if (!BackColor.IsEmpty) control.BackColor = BackColor;
+            if (!ForeColor.IsEmpty) control.ForeColor = ForeColor;
+            if (Font != null) control.Font = Font;
+            if (control is Label label && TextOptions.HAlignment != HorzAlignment.Default)
+                label.TextAlign = TextOptions.HAlignment == HorzAlignment.Near ? ContentAlignment.MiddleLeft : TextOptions.HAlignment == HorzAlignment.Center ? ContentAlignment.MiddleCenter : ContentAlignment.MiddleRight;
+        }
+    }
+
+    public partial class AppearanceOptions
+    {
+        public bool UseBackColor { get; set; }
+        public bool UseForeColor { get; set; }
+        public bool UseFont { get; set; }
+        public bool UseTextOptions { get; set; }
+        public bool UseBorderColor { get; set; }
+        public bool UseImage { get; set; }
+    }
+
+    public enum WordWrap { Default, Wrap, NoWrap }
+    public enum Trimming { Default, None, Character, Word, EllipsisCharacter, EllipsisWord, EllipsisPath }
+    public enum DefaultBoolean { True, False, Default }
+    public enum FormatType { None, Numeric, DateTime, Custom }
+    public enum GroupElementLocation { Default, BeforeText, AfterText }
+
+    public partial class TextOptions
+    {
+        public WordWrap WordWrap { get; set; }
+        public Trimming Trimming { get; set; }
+    }
+
+    /// <summary>How a value is written as text: a .NET format string, for numbers or dates.</summary>
+    public partial class FormatInfo
+    {
+        public FormatType FormatType { get; set; }
+        public string FormatString { get; set; } = string.Empty;
+        public string GetDisplayText(object value)
+        {
+            if (value == null || value == DBNull.Value) return string.Empty;
+            if (FormatType == FormatType.None || string.IsNullOrEmpty(FormatString)) return Convert.ToString(value);
+            return value is IFormattable f ? f.ToString(FormatString, null) : string.Format("{0:" + FormatString + "}", value);
+        }
     }
 }
 
@@ -726,6 +844,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public int RowHandle { get; }
         public GridColumn Column { get; }
         public RepositoryItem RepositoryItem { get; set; }
+        public object CellValue { get; set; }
     }
 
     public partial class RowStyleEventArgs : EventArgs
@@ -818,7 +937,24 @@ namespace DevExpress.XtraTab
         public XtraTabPage SelectedTabPage { get { return SelectedTab as XtraTabPage; } set { SelectedTab = value; } }
         public TabPageCollection TabPages => base.TabPages;
     }
-    public partial class XtraTabPage : TabPage { }
+    public partial class XtraTabPage : TabPage
+    {
+        public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
+        public bool FireScrollEventOnMouseWheel { get; set; }
+        /// <summary>A hidden page leaves its tab control and comes back at its place when shown.</summary>
+        public bool PageVisible
+        {
+            get { return pageVisible; }
+            set
+            {
+                if (pageVisible == value) return;
+                pageVisible = value;
+                if (!value && Parent is TabControl tc) { owner = tc; index = tc.TabPages.IndexOf(this); tc.TabPages.Remove(this); }
+                else if (value && owner != null) owner.TabPages.Insert(Math.Min(index, owner.TabPages.Count), this);
+            }
+        }
+        bool pageVisible = true; TabControl owner; int index;
+    }
 }
 
 namespace DevExpress.XtraLayout.Utils
@@ -879,7 +1015,13 @@ namespace DevExpress.XtraLayout
 
 namespace DevExpress.XtraLayout.Dragging
 {
-    public partial class DragFrameWindow : Form { public DragFrameWindow() { FormBorderStyle = FormBorderStyle.None; ShowInTaskbar = false; Opacity = 0.5; } }
+    public partial class DragFrameWindow : Form
+    {
+        public DragFrameWindow() { FormBorderStyle = FormBorderStyle.None; ShowInTaskbar = false; Opacity = 0.5; }
+        /// <summary>A drag frame over the given layout control.</summary>
+        public DragFrameWindow(Control owner) : this() { OwnerControl = owner; }
+        public Control OwnerControl { get; }
+    }
 }
 
 namespace DevExpress.XtraLayout.Customization
@@ -940,19 +1082,156 @@ namespace DevExpress.XtraScheduler.UI
 {
     public partial class AppointmentForm : DevExpress.XtraEditors.XtraForm
     {
-        public AppointmentForm() { }
-        public AppointmentForm(SchedulerControl control, Appointment apt) { Control = control; Appointment = apt; }
+        public AppointmentForm() { BuildControls(); }
+        public AppointmentForm(SchedulerControl control, Appointment apt)
+        {
+            Control = control; Appointment = apt;
+            Controller = new AppointmentFormControllerBase(control, apt);
+            BuildControls();
+            if (apt != null)
+            {
+                tbSubject.Text = apt.Subject; tbDescription.Text = apt.Description; chkAllDay.Checked = apt.AllDay;
+                edtStartDate.EditValue = apt.Start.Date; edtStartTime.EditValue = apt.Start;
+                edtEndDate.EditValue = apt.End.Date; edtEndTime.EditValue = apt.End;
+                btnRecurrence.Enabled = apt.Type == AppointmentType.Normal || apt.Type == AppointmentType.Pattern;
+            }
+        }
         public SchedulerControl Control { get; }
         public Appointment Appointment { get; }
-        /// <summary>OK: closes the form with DialogResult OK.</summary>
-        protected virtual void OnOkButton() { DialogResult = DialogResult.OK; }
+        public AppointmentFormControllerBase Controller { get; }
+
+        protected DevExpress.XtraEditors.TextEdit tbSubject = new DevExpress.XtraEditors.TextEdit();
+        protected DevExpress.XtraEditors.TextEdit tbLocation = new DevExpress.XtraEditors.TextEdit();
+        protected DevExpress.XtraEditors.MemoEdit tbDescription = new DevExpress.XtraEditors.MemoEdit();
+        protected DevExpress.XtraEditors.CheckEdit chkAllDay = new DevExpress.XtraEditors.CheckEdit { Text = "All day event" };
+        protected DevExpress.XtraEditors.CheckEdit chkReminder = new DevExpress.XtraEditors.CheckEdit { Text = "Reminder" };
+        protected DevExpress.XtraEditors.DateEdit edtStartDate = new DevExpress.XtraEditors.DateEdit();
+        protected DevExpress.XtraEditors.DateEdit edtEndDate = new DevExpress.XtraEditors.DateEdit();
+        protected DevExpress.XtraEditors.TimeEdit edtStartTime = new DevExpress.XtraEditors.TimeEdit();
+        protected DevExpress.XtraEditors.TimeEdit edtEndTime = new DevExpress.XtraEditors.TimeEdit();
+        protected DevExpress.XtraEditors.ComboBoxEdit edtLabel = new DevExpress.XtraEditors.ComboBoxEdit();
+        protected DevExpress.XtraEditors.ComboBoxEdit edtShowTimeAs = new DevExpress.XtraEditors.ComboBoxEdit();
+        protected DevExpress.XtraEditors.ComboBoxEdit edtResource = new DevExpress.XtraEditors.ComboBoxEdit();
+        protected AppointmentResourcesEdit edtResources = new AppointmentResourcesEdit();
+        protected DevExpress.XtraEditors.ComboBoxEdit cbReminder = new DevExpress.XtraEditors.ComboBoxEdit();
+        protected DevExpress.XtraEditors.LabelControl lblSubject = new DevExpress.XtraEditors.LabelControl { Text = "Subject:" };
+        protected DevExpress.XtraEditors.LabelControl lblLocation = new DevExpress.XtraEditors.LabelControl { Text = "Location:" };
+        protected DevExpress.XtraEditors.LabelControl lblLabel = new DevExpress.XtraEditors.LabelControl { Text = "Label:" };
+        protected DevExpress.XtraEditors.LabelControl lblShowTimeAs = new DevExpress.XtraEditors.LabelControl { Text = "Show time as:" };
+        protected DevExpress.XtraEditors.LabelControl lblStartTime = new DevExpress.XtraEditors.LabelControl { Text = "Start time:" };
+        protected DevExpress.XtraEditors.LabelControl lblEndTime = new DevExpress.XtraEditors.LabelControl { Text = "End time:" };
+        protected DevExpress.XtraEditors.LabelControl lblResource = new DevExpress.XtraEditors.LabelControl { Text = "Resource:" };
+        protected DevExpress.XtraEditors.LabelControl lblPercentComplete = new DevExpress.XtraEditors.LabelControl { Text = "Complete:" };
+        protected DevExpress.XtraEditors.LabelControl lblPercentCompleteValue = new DevExpress.XtraEditors.LabelControl { Text = "0%" };
+        protected DevExpress.XtraEditors.SimpleButton btnOk = new DevExpress.XtraEditors.SimpleButton { Text = "OK" };
+        protected DevExpress.XtraEditors.SimpleButton btnCancel = new DevExpress.XtraEditors.SimpleButton { Text = "Cancel", DialogResult = DialogResult.Cancel };
+        protected DevExpress.XtraEditors.SimpleButton btnDelete = new DevExpress.XtraEditors.SimpleButton { Text = "Delete" };
+        protected DevExpress.XtraEditors.SimpleButton btnRecurrence = new DevExpress.XtraEditors.SimpleButton { Text = "Recurrence" };
+        protected DevExpress.XtraEditors.PanelControl panel1 = new DevExpress.XtraEditors.PanelControl();
+        protected DevExpress.XtraEditors.PanelControl progressPanel = new DevExpress.XtraEditors.PanelControl();
+        protected DevExpress.XtraEditors.TrackBarControl tbProgress = new DevExpress.XtraEditors.TrackBarControl();
+
+        /// <summary>The form's editors, one row each, with the buttons at the bottom.</summary>
+        void BuildControls()
+        {
+            var table = new TableLayoutPanel { Dock = DockStyle.Fill, ColumnCount = 2, AutoScroll = true };
+            table.ColumnStyles.Add(new ColumnStyle(SizeType.AutoSize)); table.ColumnStyles.Add(new ColumnStyle(SizeType.Percent, 100));
+            void Row(Control caption, Control editor) { table.Controls.Add(caption ?? new Label()); editor.Dock = DockStyle.Fill; table.Controls.Add(editor); }
+            Row(lblSubject, tbSubject); Row(lblLocation, tbLocation); Row(lblLabel, edtLabel); Row(lblShowTimeAs, edtShowTimeAs);
+            Row(lblStartTime, edtStartDate); Row(null, edtStartTime); Row(lblEndTime, edtEndDate); Row(null, edtEndTime);
+            Row(null, chkAllDay); Row(lblResource, edtResource); Row(null, edtResources); Row(chkReminder, cbReminder);
+            progressPanel.Controls.Add(tbProgress); tbProgress.Dock = DockStyle.Fill; Row(lblPercentComplete, progressPanel); Row(lblPercentCompleteValue, new Label());
+            tbDescription.Height = 120; table.Controls.Add(tbDescription); table.SetColumnSpan(tbDescription, 2); tbDescription.Dock = DockStyle.Fill;
+            var buttons = new FlowLayoutPanel { Dock = DockStyle.Bottom, FlowDirection = FlowDirection.RightToLeft, AutoSize = true };
+            buttons.Controls.AddRange(new Control[] { btnCancel, btnOk, btnDelete, btnRecurrence });
+            panel1.Dock = DockStyle.Fill; panel1.Controls.Add(table);
+            Controls.Add(panel1); Controls.Add(buttons);
+            AcceptButton = btnOk; CancelButton = btnCancel;
+            btnOk.Click += (s, e) => OnOkButton();
+            btnDelete.Click += (s, e) => OnDeleteButton();
+            btnRecurrence.Click += (s, e) => OnRecurrenceButton();
+            tbProgress.ValueChanged += (s, e) => lblPercentCompleteValue.Text = tbProgress.Value + "%";
+            chkAllDay.CheckedChanged += (s, e) => { edtStartTime.Visible = edtEndTime.Visible = !chkAllDay.Checked; };
+        }
+
+        static DateTime Combine(object date, object time, bool allDay)
+        {
+            var d = date is DateTime dd ? dd.Date : DateTime.Today;
+            if (allDay) return d;
+            return time is DateTime t ? d.Add(t.TimeOfDay) : time is TimeSpan ts ? d.Add(ts) : d;
+        }
+
+        /// <summary>OK: writes the editors back to the appointment and closes the form with DialogResult OK.</summary>
+        protected virtual void OnOkButton()
+        {
+            if (Appointment != null)
+            {
+                var start = Combine(edtStartDate.EditValue, edtStartTime.EditValue, chkAllDay.Checked);
+                var end = Combine(edtEndDate.EditValue, edtEndTime.EditValue, chkAllDay.Checked);
+                if (chkAllDay.Checked && end <= start) end = start.AddDays(1);
+                if (end < start) { MessageBox.Show(this, "The end date you entered occurs before the start date.", Text); return; }
+                Appointment.Subject = tbSubject.Text; Appointment.Description = tbDescription.Text; Appointment.AllDay = chkAllDay.Checked;
+                Appointment.Start = start; Appointment.End = end;
+            }
+            DialogResult = DialogResult.OK;
+        }
+
+        /// <summary>Delete: takes the appointment out of the scheduler's storage and closes the form.</summary>
+        protected virtual void OnDeleteButton()
+        {
+            if (Appointment != null && Control?.Storage != null) Control.Storage.Appointments.Remove(Appointment);
+            DialogResult = DialogResult.Abort;
+        }
+
+        /// <summary>Recurrence: the recurrence dialog for the appointment.</summary>
+        protected virtual void OnRecurrenceButton()
+        {
+            using (var form = CreateAppointmentRecurrenceForm(Appointment, FirstDayOfWeek.System)) form.ShowDialog(this);
+        }
         /// <summary>The recurrence dialog for a copy of the pattern.</summary>
         protected virtual Form CreateAppointmentRecurrenceForm(Appointment patternCopy, FirstDayOfWeek firstDayOfWeek) => new AppointmentRecurrenceForm(patternCopy, firstDayOfWeek, new AppointmentFormControllerBase(Control, Appointment));
     }
     public partial class AppointmentRecurrenceForm : DevExpress.XtraEditors.XtraForm
     {
-        public AppointmentRecurrenceForm() { }
-        public AppointmentRecurrenceForm(Appointment pattern, FirstDayOfWeek firstDayOfWeek, AppointmentFormControllerBase controller) { Pattern = pattern; FirstDayOfWeek = firstDayOfWeek; Controller = controller; }
+        public AppointmentRecurrenceForm() { BuildControls(); }
+        public AppointmentRecurrenceForm(Appointment pattern, FirstDayOfWeek firstDayOfWeek, AppointmentFormControllerBase controller) { Pattern = pattern; FirstDayOfWeek = firstDayOfWeek; Controller = controller; BuildControls(); }
+
+        protected DevExpress.XtraEditors.GroupControl grpAptTime = new DevExpress.XtraEditors.GroupControl { Text = "Appointment time" };
+        protected DevExpress.XtraEditors.GroupControl grpRecurrencePattern = new DevExpress.XtraEditors.GroupControl { Text = "Recurrence pattern" };
+        protected DevExpress.XtraEditors.GroupControl grpRecurrenceRange = new DevExpress.XtraEditors.GroupControl { Text = "Range of recurrence" };
+        protected DevExpress.XtraEditors.TimeEdit edtStartTime = new DevExpress.XtraEditors.TimeEdit();
+        protected DevExpress.XtraEditors.TimeEdit edtEndTime = new DevExpress.XtraEditors.TimeEdit();
+        protected DevExpress.XtraEditors.ComboBoxEdit cbDuration = new DevExpress.XtraEditors.ComboBoxEdit();
+        protected DevExpress.XtraEditors.CheckEdit chkDaily = new DevExpress.XtraEditors.CheckEdit { Text = "Daily" };
+        protected DevExpress.XtraEditors.CheckEdit chkWeekly = new DevExpress.XtraEditors.CheckEdit { Text = "Weekly" };
+        protected DevExpress.XtraEditors.CheckEdit chkMonthly = new DevExpress.XtraEditors.CheckEdit { Text = "Monthly" };
+        protected DevExpress.XtraEditors.CheckEdit chkYearly = new DevExpress.XtraEditors.CheckEdit { Text = "Yearly" };
+        protected DevExpress.XtraEditors.CheckEdit chkNoEndDate = new DevExpress.XtraEditors.CheckEdit { Text = "No end date" };
+        protected DevExpress.XtraEditors.CheckEdit chkEndAfterNumberOfOccurrences = new DevExpress.XtraEditors.CheckEdit { Text = "End after:" };
+        protected DevExpress.XtraEditors.CheckEdit chkEndByDate = new DevExpress.XtraEditors.CheckEdit { Text = "End by:" };
+        protected DevExpress.XtraEditors.DateEdit edtRangeStart = new DevExpress.XtraEditors.DateEdit();
+        protected DevExpress.XtraEditors.DateEdit edtRangeEnd = new DevExpress.XtraEditors.DateEdit();
+        protected DevExpress.XtraEditors.TextEdit spinRangeOccurrencesCount = new DevExpress.XtraEditors.TextEdit();
+        protected DevExpress.XtraEditors.PanelControl weeklyRecurrenceControl1 = new DevExpress.XtraEditors.PanelControl();
+        protected DevExpress.XtraEditors.PanelControl monthlyRecurrenceControl1 = new DevExpress.XtraEditors.PanelControl();
+        protected DevExpress.XtraEditors.PanelControl yearlyRecurrenceControl1 = new DevExpress.XtraEditors.PanelControl();
+        protected DevExpress.XtraEditors.SimpleButton btnOk = new DevExpress.XtraEditors.SimpleButton { Text = "OK", DialogResult = DialogResult.OK };
+        protected DevExpress.XtraEditors.SimpleButton btnCancel = new DevExpress.XtraEditors.SimpleButton { Text = "Cancel", DialogResult = DialogResult.Cancel };
+        protected DevExpress.XtraEditors.SimpleButton btnRemoveRecurrence = new DevExpress.XtraEditors.SimpleButton { Text = "Remove Recurrence" };
+
+        /// <summary>The three groups (time, pattern, range) above the buttons.</summary>
+        void BuildControls()
+        {
+            var flow = new FlowLayoutPanel { Dock = DockStyle.Fill, FlowDirection = FlowDirection.TopDown, AutoScroll = true, WrapContents = false };
+            void Group(GroupBox g, params Control[] cs) { var f = new FlowLayoutPanel { Dock = DockStyle.Fill, AutoSize = true }; f.Controls.AddRange(cs); g.Controls.Add(f); g.AutoSize = true; flow.Controls.Add(g); }
+            Group(grpAptTime, edtStartTime, edtEndTime, cbDuration);
+            Group(grpRecurrencePattern, chkDaily, chkWeekly, chkMonthly, chkYearly, weeklyRecurrenceControl1, monthlyRecurrenceControl1, yearlyRecurrenceControl1);
+            Group(grpRecurrenceRange, edtRangeStart, chkNoEndDate, chkEndAfterNumberOfOccurrences, spinRangeOccurrencesCount, chkEndByDate, edtRangeEnd);
+            var buttons = new FlowLayoutPanel { Dock = DockStyle.Bottom, FlowDirection = FlowDirection.RightToLeft, AutoSize = true };
+            buttons.Controls.AddRange(new Control[] { btnCancel, btnOk, btnRemoveRecurrence });
+            Controls.Add(flow); Controls.Add(buttons);
+            AcceptButton = btnOk; CancelButton = btnCancel;
+        }
         public Appointment Pattern { get; }
         public FirstDayOfWeek FirstDayOfWeek { get; }
         public AppointmentFormControllerBase Controller { get; }
@@ -1007,7 +1286,53 @@ namespace DevExpress.XtraSpellChecker
 
 namespace DevExpress.XtraVerticalGrid
 {
-    public partial class VGridControl : PropertyGrid { }
+    /// <summary>A vertical grid: one row per field, caption on the left and the value beside it.</summary>
+    public partial class VGridControl : TableLayoutPanel, ISupportInitialize
+    {
+        private DevExpress.XtraVerticalGrid.Rows.BaseRow focusedRow;
+
+        public VGridControl()
+        {
+            ColumnCount = 2;
+            AutoScroll = true;
+            Rows = new DevExpress.XtraVerticalGrid.Rows.VGridRows(this);
+        }
+
+        public DevExpress.XtraVerticalGrid.Rows.VGridRows Rows { get; }
+        public event DevExpress.XtraVerticalGrid.Events.FocusedRowChangedEventHandler FocusedRowChanged;
+
+        public DevExpress.XtraVerticalGrid.Rows.BaseRow FocusedRow
+        {
+            get { return focusedRow; }
+            set
+            {
+                if (value == focusedRow || (value != null && !value.OptionsRow.AllowFocus)) return;
+                var old = focusedRow;
+                focusedRow = value;
+                value?.Editor.Focus();
+                FocusedRowChanged?.Invoke(this, new DevExpress.XtraVerticalGrid.Events.FocusedRowChangedEventArgs(value, old));
+            }
+        }
+
+        /// <summary>Widens the caption column to its longest caption.</summary>
+        public void BestFit()
+        {
+            ColumnStyles.Clear();
+            ColumnStyles.Add(new ColumnStyle(SizeType.AutoSize));
+            ColumnStyles.Add(new ColumnStyle(SizeType.Percent, 100));
+        }
+
+        internal void Place(DevExpress.XtraVerticalGrid.Rows.BaseRow row)
+        {
+            RowCount = Rows.Count;
+            Controls.Add(row.CaptionLabel, 0, row.Index);
+            Controls.Add(row.Editor, 1, row.Index);
+            row.Editor.Enter += (s, e) => FocusedRow = row;
+        }
+
+        public void BeginInit() => SuspendLayout();
+        public void EndInit() => ResumeLayout();
+    }
 }
 
 namespace DevExpress.XtraGauges.Win
@@ -1481,4 +1806,908 @@ namespace DevExpress.XtraGrid.Views.Layout
 namespace DevExpress.XtraBars
 {
     public partial class PopupMenu { public event CancelEventHandler BeforePopup; internal bool RaiseBeforePopup() { var a = new CancelEventArgs(); BeforePopup?.Invoke(this, a); return !a.Cancel; } }
+}
+
+namespace DevExpress.XtraVerticalGrid.Rows
+{
+    public partial class VGridOptionsRow { public bool AllowFocus { get; set; } = true; }
+
+    public partial class RowProperties
+    {
+        private readonly BaseRow row;
+        internal RowProperties(BaseRow row) { this.row = row; }
+        public string Caption { get { return row.CaptionLabel.Text; } set { row.CaptionLabel.Text = value; } }
+        public string FieldName { get; set; }
+    }
+
+    /// <summary>The look of a row; a reset gives the grid's colors back.</summary>
+    public partial class RowAppearance
+    {
+        private readonly BaseRow row;
+        internal RowAppearance(BaseRow row) { this.row = row; }
+        public Color BackColor { get { return row.Editor.BackColor; } set { row.Editor.BackColor = value; row.CaptionLabel.BackColor = value; } }
+        public void Reset() { row.Editor.ResetBackColor(); row.CaptionLabel.ResetBackColor(); }
+    }
+
+    public partial class BaseRow
+    {
+        public BaseRow() { Properties = new RowProperties(this); Appearance = new RowAppearance(this); }
+        internal Label CaptionLabel { get; } = new Label { AutoSize = true, Anchor = AnchorStyles.Left };
+        internal TextBox Editor { get; } = new TextBox { Dock = DockStyle.Fill };
+        public string Name { get; set; }
+        public int Index { get; internal set; } = -1;
+        public RowProperties Properties { get; }
+        public RowAppearance Appearance { get; }
+        public VGridOptionsRow OptionsRow { get; } = new VGridOptionsRow();
+    }
+
+    public partial class EditorRow : BaseRow { }
+
+    public partial class VGridRows : Collection<BaseRow>
+    {
+        private readonly VGridControl grid;
+        internal VGridRows(VGridControl grid) { this.grid = grid; }
+        public BaseRow this[string name] => this.FirstOrDefault(r => r.Name == name);
+        public void AddRange(BaseRow[] rows) { foreach (var r in rows) Add(r); }
+        protected override void InsertItem(int index, BaseRow item)
+        {
+            base.InsertItem(index, item);
+            item.Index = index;
+            grid.Place(item);
+        }
+    }
+}
+
+namespace DevExpress.XtraVerticalGrid.Events
+{
+    public partial class FocusedRowChangedEventArgs : EventArgs
+    {
+        public FocusedRowChangedEventArgs(DevExpress.XtraVerticalGrid.Rows.BaseRow row, DevExpress.XtraVerticalGrid.Rows.BaseRow oldRow) { Row = row; OldRow = oldRow; }
+        public DevExpress.XtraVerticalGrid.Rows.BaseRow Row { get; }
+        public DevExpress.XtraVerticalGrid.Rows.BaseRow OldRow { get; }
+    }
+    public delegate void FocusedRowChangedEventHandler(object sender, FocusedRowChangedEventArgs e);
+}
+
+namespace DevExpress.XtraEditors.Repository
+{
+    public partial class RepositoryItem
+    {
+        /// <summary>The editor losing focus.</summary>
+        public event EventHandler Leave { add { OwnerEdit.Leave += value; } remove { OwnerEdit.Leave -= value; } }
+    }
+
+    public partial class RepositoryItemPopupContainerEdit
+    {
+        /// <summary>The control shown in the drop-down.</summary>
+        public Control PopupControl { get; set; }
+    }
+}
+
+namespace DevExpress.XtraScheduler
+{
+    public delegate void PopupMenuShowingEventHandler(object sender, PopupMenuShowingEventArgs e);
+    public delegate void AppointmentFormEventHandler(object sender, AppointmentFormEventArgs e);
+
+    public partial class SchedulerControl
+    {
+        private ListView list;
+
+        /// <summary>Right click: the menu, after the handlers had it. Double click on an appointment: its edit form.</summary>
+        public event PopupMenuShowingEventHandler PopupMenuShowing;
+        public event AppointmentFormEventHandler EditAppointmentFormShowing;
+
+        private ListView List
+        {
+            get
+            {
+                if (list != null) return list;
+                list = new ListView { Dock = DockStyle.Fill, View = View.Details, FullRowSelect = true };
+                list.Columns.Add("Start", 140); list.Columns.Add("End", 140); list.Columns.Add("Subject", 300);
+                list.MouseUp += (s, e) => { if (e.Button == MouseButtons.Right) ShowMenu(e.Location); };
+                list.DoubleClick += (s, e) => { if (list.SelectedItems.Count > 0) ShowEditForm((Appointment)list.SelectedItems[0].Tag); };
+                Controls.Add(list);
+                return list;
+            }
+        }
+
+        protected override void OnHandleCreated(EventArgs e) { base.OnHandleCreated(e); RefreshData(); }
+
+        /// <summary>Lists the storage's appointments in start order.</summary>
+        public void RefreshData()
+        {
+            List.BeginUpdate();
+            List.Items.Clear();
+            if (Storage != null)
+                foreach (var apt in Storage.Appointments.Items.OrderBy(a => a.Start))
+                    List.Items.Add(new ListViewItem(new[] { apt.Start.ToString("g"), apt.End.ToString("g"), apt.Subject }) { Tag = apt });
+            List.EndUpdate();
+        }
+
+        private void ShowMenu(Point location)
+        {
+            var menu = new SchedulerPopupMenu { Id = List.SelectedItems.Count > 0 ? SchedulerMenuItemId.AppointmentMenu : SchedulerMenuItemId.DefaultMenu };
+            if (menu.Id == SchedulerMenuItemId.DefaultMenu)
+            {
+                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.NewAppointment, Caption = "New Appointment" });
+                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.NewAllDayEvent, Caption = "New All Day Event" });
+                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.NewRecurringAppointment, Caption = "New Recurring Appointment" });
+                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.GotoToday, Caption = "Go to Today" });
+            }
+            else
+            {
+                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.OpenAppointment, Caption = "Open" });
+                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.DeleteAppointment, Caption = "Delete" });
+            }
+            foreach (SchedulerMenuItem item in menu.Items.OfType<SchedulerMenuItem>().ToList()) item.Click += (s, e) => RunMenuItem(item.Id);
+            var args = new PopupMenuShowingEventArgs(menu);
+            PopupMenuShowing?.Invoke(this, args);
+            if (args.Menu != null && args.Menu.Items.Count > 0) args.Menu.Show(List, location);
+        }
+
+        private void RunMenuItem(SchedulerMenuItemId id)
+        {
+            var selected = List.SelectedItems.Count > 0 ? (Appointment)List.SelectedItems[0].Tag : null;
+            switch (id)
+            {
+                case SchedulerMenuItemId.OpenAppointment: if (selected != null) ShowEditForm(selected); break;
+                case SchedulerMenuItemId.DeleteAppointment: if (selected != null) { Storage.Appointments.Remove(selected); RefreshData(); } break;
+                case SchedulerMenuItemId.GotoToday: Start = DateTime.Today; break;
+                case SchedulerMenuItemId.NewAppointment:
+                case SchedulerMenuItemId.NewAllDayEvent:
+                case SchedulerMenuItemId.NewRecurringAppointment:
+                    var apt = Storage.CreateAppointment(AppointmentType.Normal); apt.Start = Start.Date.AddHours(DateTime.Now.Hour); apt.Duration = TimeSpan.FromMinutes(30); apt.AllDay = id == SchedulerMenuItemId.NewAllDayEvent;
+                    if (ShowEditForm(apt) == DialogResult.OK) { Storage.Appointments.Add(apt); RefreshData(); }
+                    break;
+            }
+        }
+
+        /// <summary>The edit form of an appointment: the handlers' own when they set Handled, else the stand-in's AppointmentForm.</summary>
+        public DialogResult ShowEditForm(Appointment apt)
+        {
+            var args = new AppointmentFormEventArgs(apt);
+            EditAppointmentFormShowing?.Invoke(this, args);
+            if (args.Handled) { RefreshData(); return DialogResult.OK; }
+            using (var form = new DevExpress.XtraScheduler.UI.AppointmentForm(this, apt))
+            {
+                var result = form.ShowDialog(this);
+                RefreshData();
+                return result;
+            }
+        }
+    }
+}
+
+namespace DevExpress.XtraEditors.Repository
+{
+    public enum TimeEditStyle { Default, SpinButtons, TouchUI }
+
+    public partial class RepositoryItem
+    {
+        /// <summary>How values are shown and how they are written while editing.</summary>
+        public DevExpress.Utils.FormatInfo DisplayFormat { get; } = new DevExpress.Utils.FormatInfo();
+        public DevExpress.Utils.FormatInfo EditFormat { get; } = new DevExpress.Utils.FormatInfo();
+        public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.XtraEditors.Controls.EditValueChangedFiringMode EditValueChangedFiringMode { get; set; }
+        public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
+        public bool AutoHeight { get; set; } = true;
+        public string NullText { get; set; } = string.Empty;
+        /// <summary>A read-only editor takes no input.</summary>
+        public bool ReadOnly
+        {
+            get { return OwnerEdit is TextBoxBase t ? t.ReadOnly : !OwnerEdit.Enabled; }
+            set { if (OwnerEdit is TextBoxBase t) t.ReadOnly = value; else OwnerEdit.Enabled = !value; }
+        }
+    }
+
+    public partial class RepositoryItemTextEdit
+    {
+        /// <summary>The editor's buttons (a plain text editor shows none; date and time editors keep their drop-down here).</summary>
+        public DevExpress.XtraEditors.Controls.EditorButtonCollection Buttons { get; } = new DevExpress.XtraEditors.Controls.EditorButtonCollection();
+        public TimeEditStyle TimeEditStyle { get; set; }
+        public int MaxLength { get { return OwnerEdit is TextBoxBase t ? t.MaxLength : 0; } set { if (OwnerEdit is TextBoxBase t) t.MaxLength = value <= 0 ? 32767 : value; } }
+        public char PasswordChar { get { return OwnerEdit is TextBox t ? t.PasswordChar : '\0'; } set { if (OwnerEdit is TextBox t) t.PasswordChar = value; } }
+        /// <summary>The time part of a date editor.</summary>
+        public RepositoryItemTextEdit CalendarTimeProperties => this;
+    }
+
+    public partial class RepositoryItemComboBox
+    {
+        public DevExpress.XtraEditors.Controls.TextEditStyles TextEditStyle
+        {
+            get { return OwnerEdit is ComboBox c && c.DropDownStyle == ComboBoxStyle.DropDownList ? DevExpress.XtraEditors.Controls.TextEditStyles.DisableTextEditor : DevExpress.XtraEditors.Controls.TextEditStyles.Standard; }
+            set { if (OwnerEdit is ComboBox c) c.DropDownStyle = value == DevExpress.XtraEditors.Controls.TextEditStyles.Standard ? ComboBoxStyle.DropDown : ComboBoxStyle.DropDownList; }
+        }
+        public bool Sorted { get { return OwnerEdit is ComboBox c && c.Sorted; } set { if (OwnerEdit is ComboBox c) c.Sorted = value; } }
+    }
+}
+
+namespace DevExpress.XtraEditors.Controls
+{
+    public enum EditValueChangedFiringMode { Default, Buffered }
+    public enum BorderStyles { Default, NoBorder, Simple, Flat, HotFlat, UltraFlat, Style3D, Office2003 }
+    public enum TextEditStyles { Standard, DisableTextEditor, HideTextEditor }
+}
+
+namespace DevExpress.XtraEditors.Mask
+{
+    public enum AutoCompleteType { Default, None, Strong, Optimistic }
+
+    public partial class MaskProperties
+    {
+        public bool BeepOnError { get; set; }
+        public AutoCompleteType AutoComplete { get; set; }
+        public bool ShowPlaceHolders { get; set; } = true;
+        public char PlaceHolder { get; set; } = '_';
+        public bool IgnoreMaskBlank { get; set; } = true;
+        public bool SaveLiteral { get; set; } = true;
+    }
+}
+
+namespace DevExpress.XtraEditors
+{
+    public enum ImageLocation { Default, TopCenter, TopLeft, TopRight, MiddleCenter, MiddleLeft, MiddleRight, BottomCenter, BottomLeft, BottomRight }
+}
+
+namespace DevExpress.Data
+{
+    public enum ColumnSortOrder { None, Ascending, Descending }
+}
+
+namespace DevExpress.XtraGrid
+{
+    public enum ColumnSortMode { Default, Value, DisplayText, Custom }
+}
+
+namespace DevExpress.XtraGrid.Columns
+{
+    public partial class OptionsColumn
+    {
+        internal GridColumn Column;
+        bool allowEdit = true, allowSize = true, readOnly;
+        public bool AllowEdit { get { return allowEdit; } set { allowEdit = value; Column?.ApplyOptions(); } }
+        public bool ReadOnly { get { return readOnly; } set { readOnly = value; Column?.ApplyOptions(); } }
+        public bool AllowSize { get { return allowSize; } set { allowSize = value; Column?.ApplyOptions(); } }
+        public bool AllowFocus { get; set; } = true;
+        public DevExpress.Utils.DefaultBoolean AllowGroup { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public DevExpress.Utils.DefaultBoolean AllowSort { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public DevExpress.Utils.DefaultBoolean AllowMerge { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public bool AllowIncrementalSearch { get; set; } = true;
+        public bool AllowMove { get; set; } = true;
+        public bool AllowShowHide { get; set; } = true;
+        public bool FixedWidth { get; set; }
+        public bool ShowCaption { get; set; } = true;
+        public bool ShowInCustomizationForm { get; set; } = true;
+    }
+
+    public partial class OptionsColumnFilter
+    {
+        public bool AllowAutoFilter { get; set; } = true;
+        public bool AllowFilter { get; set; } = true;
+        public bool AllowFilterModeChanging { get; set; } = true;
+        public bool ImmediateUpdateAutoFilter { get; set; } = true;
+        public bool ImmediateUpdatePopupDateFilterOnCheck { get; set; } = true;
+        public bool ImmediateUpdatePopupDateFilterOnDateChange { get; set; } = true;
+        public bool ShowAllTableValuesInCheckedFilterPopup { get; set; } = true;
+    }
+
+    public partial class GridColumn
+    {
+        OptionsColumn optionsColumn;
+        DevExpress.Data.ColumnSortOrder sortOrder;
+        public OptionsColumn OptionsColumn => optionsColumn ?? (optionsColumn = new OptionsColumn { Column = this });
+        public OptionsColumnFilter OptionsFilter { get; } = new OptionsColumnFilter();
+        public DevExpress.Utils.FormatInfo DisplayFormat { get; } = new DevExpress.Utils.FormatInfo();
+        public DevExpress.Utils.AppearanceObject AppearanceCell { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject AppearanceHeader { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.XtraGrid.ColumnSortMode SortMode { get; set; }
+        public int SortIndex { get; set; } = -1;
+        public int GroupIndex { get; set; } = -1;
+        public Type ColumnType => (View?.Grid?.DataSource as DataTable)?.Columns[FieldName]?.DataType ?? typeof(object);
+        /// <summary>Sorts the shown rows by this column.</summary>
+        public DevExpress.Data.ColumnSortOrder SortOrder
+        {
+            get { return sortOrder; }
+            set
+            {
+                sortOrder = value;
+                if (SortIndex < 0 && value != DevExpress.Data.ColumnSortOrder.None) SortIndex = 0;
+                var grid = View?.Grid;
+                if (grid != null && Shown != null && Shown.DataGridView == grid && value != DevExpress.Data.ColumnSortOrder.None && grid.DataSource != null)
+                    grid.Sort(Shown, value == DevExpress.Data.ColumnSortOrder.Ascending ? ListSortDirection.Ascending : ListSortDirection.Descending);
+            }
+        }
+        public void UnGroup() => GroupIndex = -1;
+        public void ClearFilter() { if (View?.Grid?.DataSource is DataTable t) t.DefaultView.RowFilter = string.Empty; else if (View?.Grid?.DataSource is DataView v) v.RowFilter = string.Empty; }
+        public void BestFit() => Shown?.DataGridView?.AutoResizeColumn(Shown.Index, DataGridViewAutoSizeColumnMode.AllCells);
+        internal void ApplyOptions()
+        {
+            if (Shown == null) return;
+            Shown.ReadOnly = !OptionsColumn.AllowEdit || OptionsColumn.ReadOnly;
+            Shown.Resizable = OptionsColumn.AllowSize && !OptionsColumn.FixedWidth ? DataGridViewTriState.True : DataGridViewTriState.False;
+            Shown.SortMode = OptionsColumn.AllowSort == DevExpress.Utils.DefaultBoolean.False ? DataGridViewColumnSortMode.NotSortable : DataGridViewColumnSortMode.Automatic;
+            if (DisplayFormat.FormatType != DevExpress.Utils.FormatType.None && !string.IsNullOrEmpty(DisplayFormat.FormatString)) Shown.DefaultCellStyle.Format = DisplayFormat.FormatString;
+        }
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Base
+{
+    public enum ShowFilterPanelMode { Default, ShowAlways, Never }
+    public enum ShowButtonModeEnum { Default, ShowAlways, ShowForFocusedRow, ShowForFocusedCell, ShowOnlyInEditor }
+
+    public partial class ColumnViewOptionsView
+    {
+        internal ColumnView View;
+        bool oddRow, showIndicator = true, columnAutoWidth = true;
+        public bool ShowGroupPanel { get; set; } = true;
+        public bool ShowHeaderPanel { get; set; } = true;
+        public bool EnableAppearanceEvenRow { get; set; }
+        public bool EnableAppearanceOddRow { get { return oddRow; } set { oddRow = value; View?.ApplyOptions(); } }
+        public bool ShowIndicator { get { return showIndicator; } set { showIndicator = value; View?.ApplyOptions(); } }
+        public bool ColumnAutoWidth { get { return columnAutoWidth; } set { columnAutoWidth = value; View?.ApplyOptions(); } }
+        public ShowFilterPanelMode ShowFilterPanelMode { get; set; }
+        public bool AllowHotTrackFields { get; set; } = true;
+        public bool ShowCardExpandButton { get; set; } = true;
+        public bool ShowCardLines { get; set; } = true;
+        public bool ShowFieldHints { get; set; } = true;
+        public object CardArrangeRule { get; set; }
+        public object ContentAlignment { get; set; }
+        public DevExpress.XtraGrid.Views.Layout.LayoutViewMode ViewMode { get; set; }
+    }
+
+    public partial class ColumnViewOptionsBehavior
+    {
+        internal ColumnView View;
+        bool editable = true, readOnly;
+        public bool Editable { get { return editable; } set { editable = value; View?.ApplyOptions(); } }
+        public bool ReadOnly { get { return readOnly; } set { readOnly = value; View?.ApplyOptions(); } }
+        public DevExpress.Utils.DefaultBoolean AllowAddRows { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public DevExpress.Utils.DefaultBoolean AllowDeleteRows { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+        public bool AllowExpandCollapse { get; set; } = true;
+        public bool AllowPanCards { get; set; } = true;
+        public bool AllowRuntimeCustomization { get; set; } = true;
+        public bool AllowSwitchViewModes { get; set; } = true;
+        public object EditorShowMode { get; set; }
+        public string ClientTimeZoneId { get; set; }
+    }
+
+    public partial class ColumnViewOptionsSelection
+    {
+        internal ColumnView View;
+        bool multiSelect;
+        public bool MultiSelect { get { return multiSelect; } set { multiSelect = value; View?.ApplyOptions(); } }
+        public object MultiSelectMode { get; set; }
+        public bool EnableAppearanceFocusedCell { get; set; } = true;
+        public bool EnableAppearanceFocusedRow { get; set; } = true;
+    }
+
+    public partial class ColumnViewOptionsCustomization
+    {
+        public bool AllowColumnResizing { get; set; } = true;
+        public bool AllowFilter { get; set; } = true;
+        public bool AllowGroup { get; set; } = true;
+        public bool AllowRowSizing { get; set; }
+        public bool AllowSort { get; set; } = true;
+    }
+
+    public partial class ColumnViewOptionsFilter
+    {
+        public bool AllowFilterEditor { get; set; } = true;
+        public object DefaultFilterEditorView { get; set; }
+    }
+
+    public partial class ColumnViewOptionsFind
+    {
+        public int FindDelay { get; set; } = 1000;
+        public string FindFilterColumns { get; set; } = "*";
+        public object FindMode { get; set; }
+        public bool ShowFindButton { get; set; } = true;
+        public bool ShowClearButton { get; set; } = true;
+        public bool ShowCloseButton { get; set; } = true;
+    }
+
+    public partial class ColumnViewOptionsMenu { public bool EnableColumnMenu { get; set; } = true; public bool EnableFooterMenu { get; set; } = true; public bool EnableGroupPanelMenu { get; set; } = true; }
+    public partial class ColumnViewOptionsDetail { public bool EnableMasterViewMode { get; set; } = true; }
+
+    /// <summary>The view's appearances: rows, cells and headers.</summary>
+    public partial class ColumnViewAppearances
+    {
+        public DevExpress.Utils.AppearanceObject Row { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject EvenRow { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject OddRow { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject FocusedCell { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject FocusedRow { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject SelectedRow { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject HeaderPanel { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject Header { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject HeaderActive { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject HeaderHotTracked { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject GroupRow { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject PageClient { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject Empty { get; } = new DevExpress.Utils.AppearanceObject();
+    }
+
+    public partial class ColumnView
+    {
+        ColumnViewOptionsView optionsView;
+        ColumnViewOptionsBehavior optionsBehavior;
+        ColumnViewOptionsSelection optionsSelection;
+        public ColumnViewOptionsView OptionsView => optionsView ?? (optionsView = new ColumnViewOptionsView { View = this });
+        public ColumnViewOptionsBehavior OptionsBehavior => optionsBehavior ?? (optionsBehavior = new ColumnViewOptionsBehavior { View = this });
+        public ColumnViewOptionsSelection OptionsSelection => optionsSelection ?? (optionsSelection = new ColumnViewOptionsSelection { View = this });
+        public ColumnViewOptionsCustomization OptionsCustomization { get; } = new ColumnViewOptionsCustomization();
+        public ColumnViewOptionsFilter OptionsFilter { get; } = new ColumnViewOptionsFilter();
+        public ColumnViewOptionsFind OptionsFind { get; } = new ColumnViewOptionsFind();
+        public ColumnViewOptionsMenu OptionsMenu { get; } = new ColumnViewOptionsMenu();
+        public ColumnViewOptionsDetail OptionsDetail { get; } = new ColumnViewOptionsDetail();
+        public ColumnViewAppearances Appearance { get; } = new ColumnViewAppearances();
+        public int RowHeight { get { return Grid?.RowTemplate.Height ?? -1; } set { if (Grid != null && value > 0) Grid.RowTemplate.Height = value; } }
+
+        /// <summary>The row filter of the bound table's view, in DataView syntax.</summary>
+        public string ActiveFilterString
+        {
+            get { return (Grid?.DataSource as DataTable)?.DefaultView.RowFilter ?? (Grid?.DataSource as DataView)?.RowFilter ?? string.Empty; }
+            set { if (Grid?.DataSource is DataTable t) t.DefaultView.RowFilter = value ?? string.Empty; else if (Grid?.DataSource is DataView v) v.RowFilter = value ?? string.Empty; }
+        }
+
+        public int ViewRowHandleToDataSourceIndex(int rowHandle) => GetDataSourceRowIndex(rowHandle);
+
+        /// <summary>Writes the columns' order, widths, visibility and sorting as lines of text.</summary>
+        public void SaveLayoutToStream(System.IO.Stream stream)
+        {
+            var w = new System.IO.StreamWriter(stream);
+            foreach (var c in Columns) w.WriteLine(string.Join("\t", c.FieldName, c.VisibleIndex, c.Width, c.Visible, (int)c.SortOrder));
+            w.Flush();
+        }
+
+        /// <summary>Reads what SaveLayoutToStream wrote; columns not named in it stay as they are.</summary>
+        public void RestoreLayoutFromStream(System.IO.Stream stream)
+        {
+            var r = new System.IO.StreamReader(stream);
+            string line;
+            while ((line = r.ReadLine()) != null)
+            {
+                var p = line.Split('\t');
+                if (p.Length < 5) continue;
+                var c = Columns.FirstOrDefault(x => x.FieldName == p[0]);
+                if (c == null) continue;
+                c.Width = int.Parse(p[2]);
+                c.VisibleIndex = int.Parse(p[1]);
+                c.Visible = bool.Parse(p[3]);
+                c.SortOrder = (DevExpress.Data.ColumnSortOrder)int.Parse(p[4]);
+            }
+            Bind();
+        }
+
+        internal void ApplyOptions()
+        {
+            var grid = Grid;
+            if (grid == null) return;
+            grid.ReadOnly = !OptionsBehavior.Editable || OptionsBehavior.ReadOnly;
+            grid.MultiSelect = OptionsSelection.MultiSelect;
+            grid.RowHeadersVisible = OptionsView.ShowIndicator;
+            grid.AutoSizeColumnsMode = OptionsView.ColumnAutoWidth ? DataGridViewAutoSizeColumnsMode.Fill : DataGridViewAutoSizeColumnsMode.None;
+            grid.AlternatingRowsDefaultCellStyle.BackColor = OptionsView.EnableAppearanceOddRow && !Appearance.OddRow.BackColor.IsEmpty ? Appearance.OddRow.BackColor : grid.DefaultCellStyle.BackColor;
+        }
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Layout
+{
+    public enum LayoutViewMode { SingleRecord, Row, Column, MultiRow, MultiColumn, Carousel }
+}
+
+namespace DevExpress.XtraGrid
+{
+    public partial class ViewRepositoryCollection : Collection<DevExpress.XtraGrid.Views.Base.BaseView>
+    {
+        public void AddRange(DevExpress.XtraGrid.Views.Base.BaseView[] views) { foreach (var v in views) Add(v); }
+    }
+}
+
+namespace DevExpress.XtraEditors.Controls
+{
+    public partial class CheckedListBoxItem
+    {
+        public CheckedListBoxItem() { }
+        public CheckedListBoxItem(object value, string description = null, CheckState checkState = CheckState.Unchecked) { Value = value; Description = description; CheckState = checkState; }
+        public object Value { get; set; }
+        public string Description { get; set; }
+        public CheckState CheckState { get; set; }
+        public bool Enabled { get; set; } = true;
+        public override string ToString() => Description ?? Convert.ToString(Value);
+    }
+
+    public partial class CheckedListBoxItemCollection : Collection<CheckedListBoxItem>
+    {
+        public void Add(object value, bool isChecked) => Add(new CheckedListBoxItem(value, null, isChecked ? CheckState.Checked : CheckState.Unchecked));
+        public void AddRange(CheckedListBoxItem[] items) { foreach (var i in items) Add(i); }
+    }
+}
+
+namespace DevExpress.XtraEditors.Repository
+{
+    public partial class RepositoryItemCheckedComboBoxEdit : RepositoryItemButtonEdit
+    {
+        object dataSource;
+        public RepositoryItemCheckedComboBoxEdit(Control owner) : base(owner) { }
+        public RepositoryItemCheckedComboBoxEdit() : base(new CheckedComboBoxEdit()) { }
+        public DevExpress.XtraEditors.Controls.CheckedListBoxItemCollection Items { get; } = new DevExpress.XtraEditors.Controls.CheckedListBoxItemCollection();
+        public string DisplayMember { get; set; }
+        public string ValueMember { get; set; }
+        public char SeparatorChar { get; set; } = ',';
+        /// <summary>Fills the items from a list: one unchecked item per element (its ValueMember as value, its DisplayMember as text).</summary>
+        public object DataSource
+        {
+            get { return dataSource; }
+            set
+            {
+                dataSource = value;
+                Items.Clear();
+                if (value is IEnumerable list)
+                    foreach (var o in list)
+                    {
+                        object v = string.IsNullOrEmpty(ValueMember) ? o : TypeDescriptor.GetProperties(o)[ValueMember]?.GetValue(o) ?? o;
+                        string d = string.IsNullOrEmpty(DisplayMember) ? Convert.ToString(o) : Convert.ToString(TypeDescriptor.GetProperties(o)[DisplayMember]?.GetValue(o));
+                        Items.Add(new DevExpress.XtraEditors.Controls.CheckedListBoxItem(v, d));
+                    }
+                (OwnerEdit as CheckedComboBoxEdit)?.ShowChecked();
+            }
+        }
+    }
+
+    public partial class RepositoryItemTrackBar : RepositoryItem
+    {
+        public RepositoryItemTrackBar(TrackBar owner) : base(owner) { }
+        TrackBar Bar => (TrackBar)OwnerEdit;
+        public int Maximum { get { return Bar.Maximum; } set { Bar.Maximum = value; } }
+        public int Minimum { get { return Bar.Minimum; } set { Bar.Minimum = value; } }
+        public int LargeChange { get { return Bar.LargeChange; } set { Bar.LargeChange = value; } }
+        public int SmallChange { get { return Bar.SmallChange; } set { Bar.SmallChange = value; } }
+        public int TickFrequency { get { return Bar.TickFrequency; } set { Bar.TickFrequency = value; } }
+        public Orientation Orientation { get { return Bar.Orientation; } set { Bar.Orientation = value; } }
+        public TickStyle TickStyle { get { return Bar.TickStyle; } set { Bar.TickStyle = value; } }
+        public bool ShowValueToolTip { get; set; }
+        public bool ShowLabels { get; set; }
+        public DevExpress.Utils.AppearanceObject LabelAppearance { get; } = new DevExpress.Utils.AppearanceObject();
+    }
+
+    public partial class RepositoryItemProgressBar : RepositoryItem
+    {
+        public RepositoryItemProgressBar(ProgressBar owner) : base(owner) { }
+        ProgressBar Bar => (ProgressBar)OwnerEdit;
+        public int Maximum { get { return Bar.Maximum; } set { Bar.Maximum = value; } }
+        public int Minimum { get { return Bar.Minimum; } set { Bar.Minimum = value; } }
+        public int Step { get { return Bar.Step; } set { Bar.Step = value; } }
+        public bool ShowTitle { get; set; }
+        public bool PercentView { get; set; } = true;
+    }
+
+    public partial class RepositoryItemToggleSwitch : RepositoryItem
+    {
+        string onText = "On", offText = "Off";
+        public RepositoryItemToggleSwitch(CheckBox owner) : base(owner) { ShowText(); }
+        public string OnText { get { return onText; } set { onText = value; ShowText(); } }
+        public string OffText { get { return offText; } set { offText = value; ShowText(); } }
+        internal void ShowText() => OwnerEdit.Text = ((CheckBox)OwnerEdit).Checked ? onText : offText;
+    }
+}
+
+namespace DevExpress.Utils
+{
+    public partial class SuperToolTip
+    {
+        /// <summary>The tip's lines as one text.</summary>
+        public override string ToString() => string.Join(Environment.NewLine, Items);
+        static readonly ToolTip shared = new ToolTip();
+        /// <summary>Shows the tip when the mouse rests on the control.</summary>
+        internal static void Attach(Control control, Func<SuperToolTip> tip)
+        {
+            control.MouseHover += (s, e) => { var t = tip(); if (t != null && t.Items.Count > 0) shared.Show(t.ToString(), control, control.Width / 2, control.Height, 4000); };
+            control.MouseLeave += (s, e) => shared.Hide(control);
+        }
+    }
+}
+
+namespace DevExpress.XtraEditors
+{
+    public partial class SimpleButton
+    {
+        public SimpleButton() { DevExpress.Utils.SuperToolTip.Attach(this, () => SuperTip); }
+        public DevExpress.Utils.SuperToolTip SuperTip { get; set; }
+        public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.DefaultBoolean ShowFocusRectangle { get { return showFocus; } set { showFocus = value; } }
+        DevExpress.Utils.DefaultBoolean showFocus = DevExpress.Utils.DefaultBoolean.Default;
+        protected override bool ShowFocusCues => showFocus != DevExpress.Utils.DefaultBoolean.False && base.ShowFocusCues;
+        /// <summary>NoBorder gives a flat button without border.</summary>
+        public new DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get { return borderStyle; } set { borderStyle = value; ApplyBorder(); } }
+        public DevExpress.XtraEditors.Controls.BorderStyles ButtonStyle { get { return borderStyle; } set { borderStyle = value; ApplyBorder(); } }
+        DevExpress.XtraEditors.Controls.BorderStyles borderStyle;
+        void ApplyBorder()
+        {
+            bool flat = borderStyle == DevExpress.XtraEditors.Controls.BorderStyles.NoBorder || borderStyle == DevExpress.XtraEditors.Controls.BorderStyles.UltraFlat || borderStyle == DevExpress.XtraEditors.Controls.BorderStyles.Flat;
+            FlatStyle = flat ? FlatStyle.Flat : FlatStyle.Standard;
+            if (flat) FlatAppearance.BorderSize = borderStyle == DevExpress.XtraEditors.Controls.BorderStyles.NoBorder ? 0 : 1;
+        }
+        /// <summary>Where the image sits on the button.</summary>
+        public ImageLocation ImageLocation
+        {
+            get { return imageLocation; }
+            set
+            {
+                imageLocation = value;
+                switch (value)
+                {
+                    case ImageLocation.MiddleLeft: ImageAlign = ContentAlignment.MiddleLeft; TextImageRelation = TextImageRelation.ImageBeforeText; break;
+                    case ImageLocation.MiddleRight: ImageAlign = ContentAlignment.MiddleRight; TextImageRelation = TextImageRelation.TextBeforeImage; break;
+                    case ImageLocation.TopCenter: ImageAlign = ContentAlignment.TopCenter; TextImageRelation = TextImageRelation.ImageAboveText; break;
+                    case ImageLocation.BottomCenter: ImageAlign = ContentAlignment.BottomCenter; TextImageRelation = TextImageRelation.TextAboveImage; break;
+                    default: ImageAlign = ContentAlignment.MiddleCenter; TextImageRelation = TextImageRelation.Overlay; break;
+                }
+            }
+        }
+        ImageLocation imageLocation;
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            Appearance.ApplyTo(this);
+            base.OnPaint(e);
+        }
+    }
+
+    public enum LabelLineOrientation { Default, Horizontal, Vertical }
+
+    public partial class LabelControl
+    {
+        public bool AllowHtmlString { get; set; }
+        /// <summary>A line label (no text) draws its line across or down.</summary>
+        public LabelLineOrientation LineOrientation { get; set; }
+    }
+
+    public partial class TextEdit
+    {
+        static ErrorProvider errors;
+        public DevExpress.Utils.SuperToolTip SuperTip { get { return superTip; } set { if (superTip == null && value != null) DevExpress.Utils.SuperToolTip.Attach(this, () => superTip); superTip = value; } }
+        DevExpress.Utils.SuperToolTip superTip;
+        public ErrorIconAlignment ErrorIconAlignment { get { return errorIconAlignment; } set { errorIconAlignment = value; if (errors != null) errors.SetIconAlignment(this, value); } }
+        ErrorIconAlignment errorIconAlignment = ErrorIconAlignment.MiddleRight;
+        /// <summary>A text set here shows the error icon beside the editor; an empty text clears it.</summary>
+        public string ErrorText
+        {
+            get { return errors?.GetError(this) ?? string.Empty; }
+            set { if (errors == null) errors = new ErrorProvider { BlinkStyle = ErrorBlinkStyle.NeverBlink }; errors.SetIconAlignment(this, errorIconAlignment); errors.SetError(this, value ?? string.Empty); }
+        }
+    }
+
+    public partial class XtraForm
+    {
+        private DevExpress.LookAndFeel.UserLookAndFeel lookAndFeel;
+        public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel => lookAndFeel ?? (lookAndFeel = new DevExpress.LookAndFeel.UserLookAndFeel(this));
+    }
+}
+
+namespace DevExpress.LookAndFeel
+{
+    public partial class UserLookAndFeel
+    {
+        /// <summary>The look and feel in force: the parent's unless this one has its own.</summary>
+        public UserLookAndFeel ActiveLookAndFeel => UseDefaultLookAndFeel ? ParentLookAndFeel : this;
+        public bool UseDefaultLookAndFeel { get; set; } = true;
+        public string SkinName { get; set; } = "DevExpress Style";
+        public string ActiveSkinName => ActiveLookAndFeel == this ? SkinName : ActiveLookAndFeel.ActiveSkinName;
+        public void SetSkinStyle(string skinName) { SkinName = skinName; UseDefaultLookAndFeel = false; }
+    }
+}
+
+namespace DevExpress.XtraBars.Navigation
+{
+    public partial class AccordionControlElement
+    {
+        public DevExpress.Utils.SuperToolTip SuperTip { get; set; }
+        public Image Image { get { return ImageOptions.Image; } set { ImageOptions.Image = value; } }
+    }
+}
+
+namespace DevExpress.XtraBars
+{
+    public partial class BarManager
+    {
+        /// <summary>The dock areas of the form; their bars go to the form's edges.</summary>
+        public Collection<BarDockControl> DockControls { get; } = new Collection<BarDockControl>();
+        public bool ShowFullMenus { get; set; }
+    }
+}
+
+namespace DevExpress.XtraScheduler.UI
+{
+    /// <summary>The resources of an appointment, as a list of check boxes.</summary>
+    public partial class AppointmentResourcesEdit : DevExpress.XtraEditors.PanelControl
+    {
+        public AppointmentResourcesEdit() { Properties = new DevExpress.XtraEditors.Repository.RepositoryItem(this); Controls.Add(ResourcesCheckedListBoxControl); }
+        public DevExpress.XtraEditors.Repository.RepositoryItem Properties { get; }
+        public CheckedListBox ResourcesCheckedListBoxControl { get; } = new CheckedListBox { Dock = DockStyle.Fill };
+    }
+}
+
+
+namespace DevExpress.XtraEditors
+{
+    public partial class XtraUserControl
+    {
+        /// <summary>The control's colors and font; applied when the control is shown.</summary>
+        public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
+        protected override void OnCreateControl() { Appearance.ApplyTo(this); base.OnCreateControl(); }
+    }
+}
+
+namespace DevExpress.Utils
+{
+    /// <summary>The lines of a tip: titles, texts and separators (a separator is an empty line).</summary>
+    public partial class ToolTipItemCollection : List<string>
+    {
+        public void AddTitle(string title) => Add(title);
+        public void AddSeparator() => Add(string.Empty);
+    }
+}
+
+namespace DevExpress.XtraGrid
+{
+    public enum ColumnFilterMode { Value, DisplayText }
+}
+
+namespace DevExpress.XtraScheduler
+{
+    public partial class SchedulerPopupMenu
+    {
+        /// <summary>Takes the item with this ID out of the menu.</summary>
+        public bool RemoveMenuItem(SchedulerMenuItemId id)
+        {
+            var item = Items.OfType<SchedulerMenuItem>().FirstOrDefault(i => i.Id == id);
+            return item != null && Items.Remove(item);
+        }
+    }
+}
+
+namespace DevExpress.XtraEditors.Repository
+{
+    public partial class RepositoryItem
+    {
+        public object Tag { get; set; }
+    }
+
+    public partial class RepositoryItemCheckEdit
+    {
+        public DevExpress.Utils.DefaultBoolean AllowNullInput { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+    }
+
+    public partial class RepositoryItemTextEdit
+    {
+        public DevExpress.Utils.DefaultBoolean AllowNullInput { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+    }
+}
+
+namespace DevExpress.XtraGrid.Columns
+{
+    public partial class GridColumn
+    {
+        public DevExpress.XtraGrid.ColumnFilterMode FilterMode { get; set; }
+        public DevExpress.XtraGrid.Views.Base.ShowButtonModeEnum ShowButtonMode { get; set; }
+        /// <summary>The width that shows the header and every cell in full.</summary>
+        public int GetBestWidth() => Shown?.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, true) ?? Width;
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Base
+{
+    public partial class ColumnViewOptionsMenu { public bool ShowGroupSortSummaryItems { get; set; } = true; public bool ShowGroupSummaryEditorItem { get; set; } }
+    public partial class ColumnViewOptionsCustomization { public bool AllowColumnMoving { get; set; } = true; public bool AllowQuickHideColumns { get; set; } = true; }
+}
+
+
+namespace DevExpress.XtraLayout.Utils
+{
+    public enum LayoutType { Horizontal, Vertical }
+
+    /// <summary>The space around an item's control, in pixels.</summary>
+    public struct Padding
+    {
+        public Padding(int all) { Left = Right = Top = Bottom = all; }
+        public Padding(int left, int right, int top, int bottom) { Left = left; Right = right; Top = top; Bottom = bottom; }
+        public int Left { get; set; }
+        public int Right { get; set; }
+        public int Top { get; set; }
+        public int Bottom { get; set; }
+        public int All { get { return Left == Right && Right == Top && Top == Bottom ? Left : -1; } set { Left = Right = Top = Bottom = value; } }
+        internal System.Windows.Forms.Padding ToWinForms() => new System.Windows.Forms.Padding(Left, Top, Right, Bottom);
+    }
+}
+
+namespace DevExpress.XtraLayout
+{
+    using DevExpress.XtraLayout.Utils;
+
+    public enum SizeConstraintsType { Default, SupportHorzAlignment, Custom }
+
+    public partial class BaseLayoutItem
+    {
+        public string CustomizationFormText { get; set; }
+        public int X { get { return Location.X; } set { Location = new Point(value, Location.Y); } }
+        public int Y { get { return Location.Y; } set { Location = new Point(Location.X, value); } }
+        public int Width { get { return Size.Width; } set { Size = new Size(value, Size.Height); OnSizeChanged(); } }
+        public int Height { get { return Size.Height; } set { Size = new Size(Size.Width, value); OnSizeChanged(); } }
+        protected virtual void OnSizeChanged() { }
+    }
+
+    public partial class LayoutControlItem
+    {
+        Padding padding;
+        /// <summary>The space around the control: the control's margin in the layout's panel.</summary>
+        public Padding Padding { get { return padding; } set { padding = value; if (control != null) control.Margin = value.ToWinForms(); } }
+        public Size MinSize { get { return control?.MinimumSize ?? Size.Empty; } set { if (control != null) control.MinimumSize = value; } }
+        public Size MaxSize { get { return control?.MaximumSize ?? Size.Empty; } set { if (control != null) control.MaximumSize = value; } }
+        public SizeConstraintsType SizeConstraintsType { get; set; }
+        protected override void OnSizeChanged() { if (control != null && Width > 0 && Height > 0) control.Size = Size; }
+        /// <summary>Takes the control out of the layout; the item stays.</summary>
+        public void RemoveControl() { if (control != null) { control.Parent?.Controls.Remove(control); control = null; } }
+    }
+
+    public partial class LayoutControlGroup
+    {
+        public LayoutType DefaultLayoutType { get; set; } = LayoutType.Vertical;
+        public DevExpress.Utils.DefaultBoolean EnableIndentsWithoutBorders { get; set; } = DevExpress.Utils.DefaultBoolean.Default;
+    }
+
+    public partial class OptionsCustomizationForm { public Rectangle DesignTimeCustomizationFormPositionAndSize { get; set; } }
+
+    public partial class LayoutControl
+    {
+        public OptionsCustomizationForm OptionsCustomizationForm { get; } = new OptionsCustomizationForm();
+        public bool AllowCustomization { get; set; } = true;
+        /// <summary>Adds an item holding the control to the root group.</summary>
+        public LayoutControlItem AddItem(string text, Control control) => Root.AddItem(text, control);
+        /// <summary>Takes every item and control out of the layout.</summary>
+        public void Clear() { Root.Items.Clear(); Controls.Clear(); }
+        /// <summary>Sizes the panel's controls to their preferred sizes.</summary>
+        public void BestFit() { foreach (Control c in Controls) if (c.AutoSize == false) c.Size = c.GetPreferredSize(Size.Empty); PerformLayout(); }
+        /// <summary>The items changed: lays the panel out again in the items' order.</summary>
+        public void LayoutChanged()
+        {
+            SuspendLayout();
+            int i = 0;
+            foreach (var item in Root.Items.OfType<LayoutControlItem>()) if (item.Control != null && Controls.Contains(item.Control)) Controls.SetChildIndex(item.Control, i++);
+            ResumeLayout();
+        }
+    }
+}
+
+namespace DevExpress.XtraEditors.Controls
+{
+    public partial class EditorButton
+    {
+        public EditorButton() : this(ButtonPredefines.Glyph) { }
+    }
+}
+
+namespace DevExpress.XtraEditors.Repository
+{
+    public partial class RepositoryItemTextEdit { public RepositoryItemTextEdit() : base(new TextBox()) { } }
+    public partial class RepositoryItemComboBox { public RepositoryItemComboBox() : base(new ComboBox()) { } }
+}
+
+namespace DevExpress.Utils
+{
+    public partial class ToolTipController
+    {
+        public ToolTipController() { }
+        public ToolTipController(IContainer container) { container?.Add(this); }
+    }
+}
+
+namespace DevExpress.XtraScheduler
+{
+    public partial class SchedulerStorage
+    {
+        public SchedulerStorage() { }
+        public SchedulerStorage(IContainer container) { container?.Add(this); }
+    }
 }

@@ -74,7 +74,7 @@ namespace DevExpress.Skins
 namespace DevExpress.LookAndFeel
 {
     /// <summary>A control's look and feel; WinForms paints no skins, so it only links to the parent's.</summary>
-    public class UserLookAndFeel
+    public partial class UserLookAndFeel
     {
         public UserLookAndFeel(Control owner) { Owner = owner; }
         public Control Owner { get; }
@@ -160,7 +160,7 @@ namespace DevExpress.Utils
 {
     public enum VertAlignment { Default, Top, Center, Bottom }
 
-    public class TextOptions
+    public partial class TextOptions
     {
         public HorzAlignment HAlignment { get; set; }
         public VertAlignment VAlignment { get; set; }
