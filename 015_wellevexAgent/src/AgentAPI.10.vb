@@ -369,6 +369,13 @@ Partial Public Class AgentAPI
     End If
   End Sub
 
+  ''' <summary>
+  ''' Asks for the mail or fax that corresponds to entry ID of a conversation; the answer comes as MSG_CorrespondingMailFaxContent.
+  ''' </summary>
+  Public Sub Request_CorrespondingConversationContent(ByVal conversationGUID As String, ByVal ID As Integer)
+    MyBase.SendMessage(New wellevex.Tickets.Messages.MSG_Request_CorrespondingConversationContent With {.ConversationGUID = conversationGUID, .ID = ID})
+  End Sub
+
   Public Sub Request_ConversationState(ByVal conversation As Struct_Conversation, ByVal state As ConversationState)
     Dim msg As New MSG_Conversation_State With {.GUID = conversation.ID, .State = state}
     MyBase.SendMessage(msg)

@@ -8,4 +8,5 @@ Public Enum ControlState
     GRAY = 2
     GRAYyellow = 3
     ORANGE = 4
+    Undefined = 5
 End Enum

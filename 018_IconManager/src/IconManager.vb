@@ -374,7 +374,7 @@ Public Class IconManager
     ''' This is not cached. For sizes other than Small or Medium it returns Nothing instead of
     ''' throwing. Channel types other than the four listed get the cloud mark.
     ''' </summary>
-    Public Function GetBitmap(ByVal channelType As GeneralEnums.ChannelType, ByVal channelTransferResult As ChannelTransferResult, ByVal iconSize As IconSize) As Bitmap
+    Public Function GetBitmap(ByVal channelType As GeneralEnums.ChannelType, ByVal channelTransferResult As ChannelTransferResult, Optional ByVal iconSize As IconSize = IconSize.Small) As Bitmap
         If iconSize = IconSize.Small Then
             Dim ResultMark As Bitmap = My.Resources.Icons16.user_white
             Dim ResultBackground As Bitmap = My.Resources.Icons16.back_gray
@@ -459,7 +459,7 @@ Public Class IconManager
         Return GetAgent_OverlayIcon(agent)
     End Function
 
-    Public Function GetBitmap(agent As DisplayAgent, iconSize As IconSize) As Bitmap
+    Public Function GetBitmap(agent As DisplayAgent, Optional iconSize As IconSize = IconSize.Small) As Bitmap
         Return GetAgent_Bitmap(agent, iconSize)
     End Function
 
@@ -1097,7 +1097,7 @@ Public Class IconManager
     ''' ChannelType.Undefined gives a gray cloud. Any other unlisted type gives a gray background with no
     ''' mark. Sizes other than Small or Medium throw here and in every helper.
     ''' </summary>
-    Public Function GetImage(Type As VellaTo.GeneralEnums.ChannelType, State As ChannelState, Size As IconSize) As Bitmap
+    Public Function GetImage(Type As VellaTo.GeneralEnums.ChannelType, State As ChannelState, Optional Size As IconSize = IconSize.Small) As Bitmap
         Select Case Type
             Case ChannelType.Email
                 Return GetImage_EmailChannel(State, Size)
@@ -1427,7 +1427,7 @@ Public Class IconManager
     ''' trash, 2 and 16 use forward, 11 and 17 use channel_list, 4, 12 and 31 use agent_list, and 13
     ''' and 30 use contacts. A value with no case leaves both bitmaps Nothing.
     ''' </summary>
-    Public Function GetImage(Control As ControlTypes, State As ControlState, size As IconSize) As Bitmap
+    Public Function GetImage(Control As ControlTypes, Optional State As ControlState = ControlState.GREEN, Optional size As IconSize = IconSize.Small) As Bitmap
         Dim BitmapSmall As Bitmap = Nothing
         Dim BitmapMedium As Bitmap = Nothing
         Select Case Control

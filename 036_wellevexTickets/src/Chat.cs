@@ -61,6 +61,12 @@ namespace wellevex.Tickets
         [ProtoMember(6)]
         [MaxLength(250)]
         public string ConversationID { get; set; }
+        /// <summary>
+        /// The supervisor's intrusion mode the message was sent in; not stored in the database, so a transcript read back from it has None.
+        /// </summary>
+        [ProtoMember(7)]
+        [System.ComponentModel.DataAnnotations.Schema.NotMapped]
+        public IntrusionMode IntrusionMode { get; set; }
         public virtual Chat Chat { get; set; }
     }
 }

@@ -92,7 +92,8 @@ namespace wellevex.Tickets
                                             ConversationID = conversation.ConversationID,
                                             PeerName = Message.ParticipantType == ParticipantType.System ? "System" : Message.ParticipantName,
                                             ParticipantType = Message.ParticipantType,
-                                            Time = Message.Time
+                                            Time = Message.Time,
+                                            IntrusionMode = Message.IntrusionMode
                                         };
                                         ChatData.Add(Data);
                                     }

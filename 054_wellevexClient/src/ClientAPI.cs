@@ -404,6 +404,24 @@ namespace wellevex.Client
         }
 
         /// <summary>
+        /// The same for one ticket ID; 0 stands for no ticket ID, as the callers that search by other criteria pass it.
+        /// </summary>
+        public void FindTickets(int ticketID, string requestID, IEnumerable<VellaTo.GeneralEnums.ChannelType> channelTypes,
+            IEnumerable<Struct_Skill> skills, IEnumerable<Struct_Language> languages, IEnumerable<Struct_Agent> agents,
+            DateTime lowerTimeBound, DateTime upperTimeBound, IEnumerable<string> senders)
+        {
+            FindTickets(ticketID == 0 ? null : new List<int> { ticketID }, requestID, channelTypes, skills, languages, agents, lowerTimeBound, upperTimeBound, senders);
+        }
+
+        /// <summary>
+        /// The ticket with this ID, at any time.
+        /// </summary>
+        public void FindTickets(int ticketID, string requestID)
+        {
+            FindTickets(ticketID, requestID, null, null, null, null, DateTime.MinValue, DateTime.MaxValue, null);
+        }
+
+        /// <summary>
         /// Asks for the content (mail, fax, phone call or chat) of one entry of a conversation.
         /// </summary>
         public void Request_ConversationContent(string conversationGUID, int id)
@@ -958,7 +976,7 @@ namespace wellevex.Client
             Struct_Conversation conversation = GetConversation(message.GUID);
             if (conversation is null) return;
             conversation.IntrusionMode = message.IntrusionMode;
-            Raise(ConversationIntrusionModeChanged, new ConversationIntrusionModeEventArgs { Conversation = conversation, IntrusionMode = message.IntrusionMode });
+            Raise(ConversationIntrusionModeChanged, new ConversationIntrusionModeEventArgs { Conversation = conversation, IntrusionMode = message.IntrusionMode, Timestamp = ServerTime.Now, Message = message.TraceString });
         }
 
         public void HandleMessage(MSG_Conversation_ConversationAttachedData message)

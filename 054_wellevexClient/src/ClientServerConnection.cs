@@ -448,6 +448,8 @@ namespace wellevex.Client
     {
         #region properties and fields
         public VellaTo.GeneralEnums.IntrusionMode IntrusionMode;
+        public DateTime Timestamp;
+        public string Message;
         #endregion
     }
     

@@ -72,4 +72,5 @@ Public Enum UnregisterReason
     AgentDisconnect
     AbortedWhileQueued
     DisconnectWithFarewell
+    NotSet
 End Enum

@@ -24,7 +24,7 @@ End Enum
 'Control-Type is not allowed to exceed 255 ... as rights-definitions are ORed as byte
 Public Enum ControlTypes
     ''' <summary>
-    ''' Members take 0 to 34 in declaration order, inside the byte limit above. Inserting a
+    ''' Members take 0 to 37 in declaration order, inside the byte limit above. Inserting a
     ''' member in the middle shifts every value after it.
     ''' </summary>
     Reporting
@@ -62,6 +62,9 @@ Public Enum ControlTypes
     PlayToMe
     IsSupervised
     SuppressedOutgoingNumber
+    Recent
+    RelatedOutboundConversation
+    SwitchDialogMode
 End Enum
 
 Public Enum RegistryPath
@@ -70,6 +73,9 @@ Public Enum RegistryPath
     Wallboard
     Dispatcher
     Administration
+    MCC
+    UserRoot
+    UserExtendedSetting
 End Enum
 
 Public Enum ReportType
@@ -151,6 +157,14 @@ Public Enum SeriesType
     PresentedPredictiveCalls
     PresentedPreviewCalls
     PresentedWebChats
+    Calls
+    VoiceMail
+    Callback
+    OutboundService
+    WindowsWorkItem
+    Faxes
+    eMails
+    Chat
 End Enum
 
 Public Enum ThresholdType
@@ -180,6 +194,7 @@ Public Enum ChannelTransferResult
     NotCompleted
     TransferDialing
     IsInProgress
+    NotRegistered
 End Enum
 
 Public Enum OverlayIconType
@@ -258,6 +273,28 @@ Public Enum ConversationType
     eSocialMedia
     eVideoCall
     ContentProvider
+    InternalCall
+    Consultation
+    OutboundService
+    Fax2Service
+    InboundFixedNumber
+    OutboundCallback
+    OutboundFixedNumber
+    OutboundPredictiveFixedNumber
+    InternalEMail
+    SMSOutboundMassDispatch
+    ctActiveInbound
+    ctPendingInbound
+    ctParkedInbound
+    ctOpenQueue
+    ctPredictiveCall
+    ctOutbound
+    ctFaxPending
+    ctEMailPending
+    ctWebChatPending
+    ctInternalCall
+    ctEMailActive
+    ctFaxActive
 End Enum
 
 
@@ -512,6 +549,7 @@ Public Enum ChannelState
     SuperVisorWhisper = 5027
     SuperVisorBarge = 5028
     NoErreichbar_Ziel = 5029
+    SwitchToHoldAnother = 5030
 End Enum
 
 ''' <summary>

@@ -12,7 +12,7 @@ Imports wellevex.Extensions
     ''' Reading a missing field adds an inactive element for it, so the getter changes Data and
     ''' the new entry is serialized.
     ''' </summary>
-    Default Public Property Indexer(HeaderField As HeaderId) As HeaderFilterElement
+    Default Public Property Item(HeaderField As HeaderId) As HeaderFilterElement
         Get
             If Data.ContainsKey(HeaderField) = False Then
                 Data.Add(HeaderField, New HeaderFilterElement With {.HeaderField = HeaderField, .Active = False})

@@ -388,7 +388,7 @@ Partial Public Class AgentProfileSettingsControl
     ''' <summary>
     ''' This recurses through the whole control tree. Containers, forms, scrollbars and types whose
     ''' direct base is XtraUserControl or XtraForm are left unchanged, but their children are still
-    ''' visited. Under Permission.No, hiding a container would otherwise hide everything inside it.
+    ''' visited. Under Base.Permission.None, hiding a container would otherwise hide everything inside it.
     ''' </summary>
     Public Sub SetControlState(Control As Control)
         Try
@@ -401,11 +401,11 @@ Partial Public Class AgentProfileSettingsControl
                 ' handlers below had disabled. Those handlers only run again when their box
                 ' changes.
                 Select Case Permission
-                    Case Permission.Full
+                    Case Base.Permission.Full
                         Control.Enabled = True
-                    Case Permission.ReadOnly
+                    Case Base.Permission.Read
                         Control.Enabled = False
-                    Case Permission.No
+                    Case Base.Permission.None
                         Control.Enabled = False
                         Control.Visible = False
                 End Select
@@ -415,11 +415,11 @@ Partial Public Class AgentProfileSettingsControl
             ' any other Permission value, nothing changes.
             If Control.GetType = GetType(PermissionEdit) Then
                 Select Case Permission
-                    Case Permission.Full
+                    Case Base.Permission.Full
                         Control.Enabled = True
-                    Case Permission.ReadOnly
+                    Case Base.Permission.Read
                         Control.Enabled = False
-                    Case Permission.No
+                    Case Base.Permission.None
                         Control.Enabled = False
                         Control.Visible = False
                 End Select
@@ -449,11 +449,11 @@ Partial Public Class AgentProfileSettingsControl
         Try
             If Control IsNot Nothing Then
                 Select Case Permission
-                    Case Permission.Full
+                    Case Base.Permission.Full
                         Control.Enabled = State
-                    Case Permission.ReadOnly
+                    Case Base.Permission.Read
                         Control.Enabled = False
-                    Case Permission.No
+                    Case Base.Permission.None
                         Control.Enabled = False
                         Control.Visible = False
                 End Select

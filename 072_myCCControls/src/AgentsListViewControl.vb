@@ -207,7 +207,7 @@ Public Class AgentsListViewControl
                         e.Menu.Items.Add(mnuItem)
                     Else
                         mnuItem = New DXMenuItem(Localization.Localizer.Localize("ReleaseWrapup"), AddressOf WrapupChange_Clicked)
-                        mnuItem.Image = IconManager.GetImage(ControlTypes.Wrapup, ControlState.Negated)
+                        mnuItem.Image = IconManager.GetImage(ControlTypes.Wrapup, ControlState.RED)
                         mnuItem.Tag = usr
                         e.Menu.Items.Add(mnuItem)
                     End If
@@ -219,14 +219,14 @@ Public Class AgentsListViewControl
                         e.Menu.Items.Add(mnuItem)
                     Else
                         mnuItem = New DXMenuItem(Localization.Localizer.Localize("ReleaseActivity"), AddressOf ActivityChange_Clicked)
-                        mnuItem.Image = IconManager.GetImage(ControlTypes.Activity, ControlState.Negated)
+                        mnuItem.Image = IconManager.GetImage(ControlTypes.Activity, ControlState.RED)
                         mnuItem.Tag = usr
                         e.Menu.Items.Add(mnuItem)
                     End If
                     ' Log off is offered only for an agent without any channels.
                     If usr.TotalNumberOfChannels = 0 Then
                         mnuItem = New DXMenuItem(Localization.Localizer.Localize("Logoff"), AddressOf Logoff_Clicked)
-                        mnuItem.Image = IconManager.GetImage(ControlTypes.Logout)
+                        mnuItem.Image = IconManager.GetImage(ControlTypes.Logoff)
                         mnuItem.Tag = usr
                         e.Menu.Items.Add(mnuItem)
                     End If
@@ -235,7 +235,7 @@ Public Class AgentsListViewControl
                     If usr.EffectiveAgentProfile.IsSupervisor = False Then
                         If usr.EffectiveAgentProfile.IsEMailSupervised Then
                             mnuItem = New DXMenuItem(Localization.Localizer.Localize("SuperviseOff"), AddressOf IsSupervised_Clicked)
-                            mnuItem.Image = IconManager.GetImage(ControlTypes.SwitchDialogMode, ControlState.Negated)
+                            mnuItem.Image = IconManager.GetImage(ControlTypes.SwitchDialogMode, ControlState.RED)
                             mnuItem.Tag = usr
                             e.Menu.Items.Add(mnuItem)
                         ElseIf usr.EffectiveAgentProfile.IsSupervisor = False Then
@@ -403,7 +403,7 @@ Public Class AgentsListViewControl
 
                 ' Line state is only consulted for calls. It is reached only when the agent is
                 ' neither in wrap-up nor in activity.
-                If ToAgent.EffectiveLineState = ChannelState.ChannelIdle Then Return ChannelTransferResult.DirectTransfer  'Agent not in call
+                If ToAgent.EffectiveLineState = ChannelState.Inactive Then Return ChannelTransferResult.DirectTransfer  'Agent not in call
 
                 If (ToAgent.EffectiveLineState = ChannelState.Connecting) Or ToAgent.EffectiveLineState = ChannelState.Alerting Then Return ChannelTransferResult.DirectTransferFinalizer  ' A transfer to this Agent is already in progress
 
@@ -544,12 +544,12 @@ Public Class AgentsListViewControl
 
             Dim ConfLine As wellevex.PhoneManager.BasePhoneManagerLine = API.PhoneManager.PhoneLines.Values.FirstOrDefault(
                 Function(Line)
-                    Return Line.ChannelState = ChannelState.ConferencingIdle
+                    Return Line.ChannelState = ChannelState.ConferenceOnHold
                 End Function)
 
             Dim ActiveLine As wellevex.PhoneManager.BasePhoneManagerLine = API.PhoneManager.PhoneLines.Values.FirstOrDefault(
                 Function(Line)
-                    Return Line.ChannelState = ChannelState.Connecting Or Line.ChannelState = ChannelState.ChannelActive
+                    Return Line.ChannelState = ChannelState.Connecting Or Line.ChannelState = ChannelState.Active
                 End Function)
             If Not ConfLine Is Nothing AndAlso Not ActiveLine Is Nothing Then
                 API.PhoneManager.Transfer(ConfLine.ID, ActiveLine.ID)
@@ -580,8 +580,8 @@ Public Class AgentsListViewControl
                         .ConversationID = cs.ID
                         If Not cs.Language Is Nothing Then .ToLanguage = cs.Language
                         Select Case cs.ConversationType
-                            Case ConversationType.OutboundPredictive,
-                                ConversationType.OutboundPreview,
+                            Case ConversationType.PredictiveDialer,
+                                ConversationType.PreviewDialer,
                                 ConversationType.OutboundPredictiveFixedNumber
                                 ' If the Conversation is portion of an Campaign do the Routing to the Campaign 
                                 If Not cs Is Nothing AndAlso Not cs.Campaign Is Nothing Then
@@ -599,7 +599,7 @@ Public Class AgentsListViewControl
                                 End If
                                 ' If the Conversation is portion of an ACD do the Routing to the ACD 
                                 If Not cs Is Nothing AndAlso Not cs.ACD Is Nothing Then .ToSkill = API.Skills.TryGetValue(cs.ACD.ID)
-                            Case ConversationType.OutboundManual, ConversationType.OutboundCallback,
+                            Case ConversationType.OutboundCall, ConversationType.OutboundCallback,
                                 ConversationType.OutboundFixedNumber
                                 If Not cs Is Nothing AndAlso Not cs.ACD Is Nothing Then .ToSkill = API.Skills.TryGetValue(cs.ACD.ID)
                                 .Target = API.SkillLanguageTargets.Item(cs.PBXOffset, .ToSkill, .ToLanguage)
@@ -608,7 +608,7 @@ Public Class AgentsListViewControl
                                 ' skill-language target.
                                 If Not cs Is Nothing AndAlso Not String.IsNullOrEmpty(cs.Recipient) Then .Target = cs.Recipient
                                 If Not cs Is Nothing AndAlso Not cs.ACD Is Nothing Then .ToSkill = API.Skills.TryGetValue(cs.ACD.ID)
-                            Case ConversationType.Fax, ConversationType.InboundEMail,
+                            Case ConversationType.InboundFax, ConversationType.InboundEMail,
                                 ConversationType.OutboundEMail, ConversationType.InternalEMail
                                 ' OnEMailTransfer is raised before the private-queue message is
                                 ' sent.

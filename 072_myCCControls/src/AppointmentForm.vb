@@ -30,13 +30,13 @@ Public Class AppointmentForm : Inherits DevExpress.XtraScheduler.UI.AppointmentF
                                     ' ReadWrite and ReadOnly both show Recurrence only for an
                                     ' appointment that has RecurrenceInfo. None always hides it,
                                     ' and any other value leaves it as it was.
-                                    If Permission = VellaTo.Permissions.Base.Permission.ReadWrite Then
+                                    If Permission = VellaTo.Permissions.Base.Permission.Full Then
                                         If Appointment.RecurrenceInfo Is Nothing Then
                                             btnRecurrence.Visible = False
                                         Else
                                             btnRecurrence.Visible = True
                                         End If
-                                    ElseIf Permission = VellaTo.Permissions.Base.Permission.ReadOnly Then
+                                    ElseIf Permission = VellaTo.Permissions.Base.Permission.Read Then
                                         If Appointment.RecurrenceInfo Is Nothing Then
                                             btnRecurrence.Visible = False
                                         Else
@@ -353,12 +353,12 @@ Public Class AppointmentForm : Inherits DevExpress.XtraScheduler.UI.AppointmentF
             chkAllDay.Checked = Not chkAllDay.Checked
             ' This runs after CreateControlsForData so the new tab's controls are included. Cancel
             ' stays enabled at every level so the form can always be left.
-            If Me.Permission = VellaTo.Permissions.Base.Permission.ReadWrite Then
+            If Me.Permission = VellaTo.Permissions.Base.Permission.Full Then
                 SetControlsEnabledState(Me, True)
                 btnDelete.Enabled = True
                 btnCancel.Enabled = True
                 btnOk.Enabled = True
-            ElseIf Me.Permission = VellaTo.Permissions.Base.Permission.ReadOnly Then
+            ElseIf Me.Permission = VellaTo.Permissions.Base.Permission.Read Then
                 SetControlsEnabledState(Me, False)
                 btnDelete.Enabled = False
                 btnCancel.Enabled = True
@@ -380,7 +380,7 @@ Public Class AppointmentForm : Inherits DevExpress.XtraScheduler.UI.AppointmentF
         Try
             ' The recurrence dialog is editable only for ReadWrite.
             RecurrenceForm = New myCCControls.MyAppointmentRecurrenceForm(patternCopy,
-                firstDayOfWeek, Me.Controller, Me.Permission = VellaTo.Permissions.Base.Permission.ReadWrite) ' create a specific form.
+                firstDayOfWeek, Me.Controller, Me.Permission = VellaTo.Permissions.Base.Permission.Full) ' create a specific form.
             Return RecurrenceForm
         Catch ex As Exception
             Trace.Error(ex)

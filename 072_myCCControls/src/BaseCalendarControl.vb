@@ -91,15 +91,15 @@ Public Class BaseCalendarControl(Of T As Class)
         Set(ByVal value As Permission)
             _Permissions = value
             With Scheduler.OptionsCustomization
-                .AllowAppointmentCopy = If(_Permissions = Permission.FullControl, UsedAppointmentType.All, UsedAppointmentType.None)
-                .AllowAppointmentCreate = If(_Permissions = Permission.FullControl, UsedAppointmentType.All, UsedAppointmentType.None)
-                .AllowAppointmentDelete = If(_Permissions = Permission.FullControl, UsedAppointmentType.All, UsedAppointmentType.None)
-                .AllowAppointmentDrag = If(_Permissions = Permission.FullControl, UsedAppointmentType.All, UsedAppointmentType.None)
-                .AllowAppointmentDragBetweenResources = If(_Permissions = Permission.FullControl, UsedAppointmentType.All, UsedAppointmentType.None)
+                .AllowAppointmentCopy = If(_Permissions = Base.Permission.Full, UsedAppointmentType.All, UsedAppointmentType.None)
+                .AllowAppointmentCreate = If(_Permissions = Base.Permission.Full, UsedAppointmentType.All, UsedAppointmentType.None)
+                .AllowAppointmentDelete = If(_Permissions = Base.Permission.Full, UsedAppointmentType.All, UsedAppointmentType.None)
+                .AllowAppointmentDrag = If(_Permissions = Base.Permission.Full, UsedAppointmentType.All, UsedAppointmentType.None)
+                .AllowAppointmentDragBetweenResources = If(_Permissions = Base.Permission.Full, UsedAppointmentType.All, UsedAppointmentType.None)
                 ' Editing stays enabled at every permission level so any user can open the entry
                 ' form. The form receives Permissions and decides what may change there.
                 .AllowAppointmentEdit = UsedAppointmentType.All
-                .AllowAppointmentResize = If(_Permissions = Permission.FullControl, UsedAppointmentType.All, UsedAppointmentType.None)
+                .AllowAppointmentResize = If(_Permissions = Base.Permission.Full, UsedAppointmentType.All, UsedAppointmentType.None)
 
             End With
 
@@ -135,7 +135,7 @@ Public Class BaseCalendarControl(Of T As Class)
 
         ' The same menu items are captioned as edit actions with full control and as show actions
         ' otherwise.
-        If Permissions = Permission.FullControl Then
+        If Permissions = Base.Permission.Full Then
             SetPopupMenuCaptionByID(e.Menu, DevExpress.XtraScheduler.SchedulerMenuItemId.EditSeries, Localizer.Localize("CalendarEditSeries"))
             SetPopupMenuCaptionByID(e.Menu, DevExpress.XtraScheduler.SchedulerMenuItemId.OpenAppointment, Localizer.Localize("CalendarEditEntry"))
 

@@ -336,7 +336,7 @@ Public Class ConversationAttachedDataGridControl
                     Me.UpdateAttachedDataEndTime(e.Conversation.GUID)
 
                     ' conversation entered and left the queue within the same second or called dispatched was sent twice
-                ElseIf (e.Conversation.PreviousState = ConversationState.CallQueueEnter) OrElse (e.Conversation.PreviousState = ConversationState.EmailRoutingQueueEnter) Then
+                ElseIf (e.Conversation.PreviousState = ConversationState.InQueue) OrElse (e.Conversation.PreviousState = ConversationState.EmailRoutingQueueEnter) Then
                     If e.Conversation.State <> ConversationState.CallDispatched Then
                         ' Only conversations that never got an end time are dropped. Ones already
                         ' stamped at queue exit stay listed.
@@ -348,7 +348,7 @@ Public Class ConversationAttachedDataGridControl
                     End If
 
                     ' remove routed conversations
-                ElseIf (e.Conversation.PreviousState = ConversationState.CallDispatched OrElse e.Conversation.PreviousState = ConversationState.AgentResponseTimeout) AndAlso e.Conversation.State = ConversationState.CallRouted Then
+                ElseIf (e.Conversation.PreviousState = ConversationState.CallDispatched OrElse e.Conversation.PreviousState = ConversationState.NoAgentResponded) AndAlso e.Conversation.State = ConversationState.CallRouted Then
                     ' A conversation routed on after dispatch or after an agent response timeout
                     ' is removed from the grid.
                     Me.RemoveConversationFromAttachedDataTable(e.Conversation.GUID)

@@ -147,7 +147,7 @@ Public Class ConversationListViewControl
                 Exit Sub
             End If
             Dim DispatchMenu As New DevExpress.Utils.Menu.DXMenuItem(Localizer.Localize("Terminate"), AddressOf ContactTerminateClicked)
-            DispatchMenu.Image = IconManager.GetImage(ControlTypes.ConversationTerminate, ControlState.None, IconSize.Small)
+            DispatchMenu.Image = IconManager.GetImage(ControlTypes.TerminateContact, ControlState.GRAY, IconSize.Small)
             ' The tag is the plain ID string, which ContactTerminateClicked reads back with CStr.
             DispatchMenu.Tag = Conversation.ID
             Menu.Items.Add(DispatchMenu)
@@ -275,7 +275,7 @@ Public Class ConversationListViewControl
                 Dim DispatchListWithoutQualification As New List(Of wellevex.Client.GeneralDefinitions.DisplayAgent)
                 For Each Agent In API.Agents.Values
                     If Agent.ConversationCanBeDispatchedToAgent(Conversation) AndAlso
-                        (Agent.CTIState = CTIState.Online Or Agent.CTIState = CTIState.None) AndAlso
+                        (Agent.CTIState = CTIState.Established Or Agent.CTIState = CTIState.NotUsed) AndAlso
                             Not Agent.ID = API.Agent.ID Then
 
                         If Agent.HasLanguageQualification(Conversation.Language, Int32.MaxValue) Then
@@ -292,14 +292,14 @@ Public Class ConversationListViewControl
 
 
                 Dim CallDispatchingToAgent As New DXSubMenuItem(Localizer.Localize("CallDispatchingToAgent"))
-                CallDispatchingToAgent.Image = IconManager.GetImage(ControlTypes.AgentMenuTransfer, ControlState.Normal, IconSize.Small)
+                CallDispatchingToAgent.Image = IconManager.GetImage(ControlTypes.Dispatch, ControlState.GRAY, IconSize.Small)
 
                 If DispatchList.Count > 0 Then
                     For Each AgentTarget In DispatchList
                         If Not AgentTarget.ID = API.Agent.ID Then
                             Dim CallDispatchingMenu As New DevExpress.Utils.Menu.DXMenuItem(AgentTarget.Name, AddressOf ContactDispatchClicked)
                             Dim Param As New PhoneCallsGridHelper.MenuAgentTag With {.GUID = GUID, .Agent = AgentTarget}
-                            If AgentTarget.EffectiveLineState <> InternalLineState.Online Then
+                            If AgentTarget.EffectiveLineState <> ChannelState.Inactive Then
                                 CallDispatchingMenu.Enabled = False
                             End If
                             CallDispatchingMenu.Image = IconManager.GetBitmap(AgentTarget, IconSize.Small)
@@ -310,14 +310,14 @@ Public Class ConversationListViewControl
                 End If
 
                 Dim CallDispatchingtoUnQualifiedAgent As New DXSubMenuItem(Localizer.Localize("CallDispatchingToUnQualifiedAgent"))
-                CallDispatchingtoUnQualifiedAgent.Image = IconManager.GetImage(ControlTypes.AgentMenuTransfer, ControlState.None, IconSize.Small)
+                CallDispatchingtoUnQualifiedAgent.Image = IconManager.GetImage(ControlTypes.Dispatch, ControlState.GRAY, IconSize.Small)
 
                 If DispatchListWithoutQualification.Count > 0 Then
                     For Each Agent In DispatchListWithoutQualification
                         If Not Agent.ID = API.Agent.ID Then
                             Dim CallDispatchingMenu As New DevExpress.Utils.Menu.DXMenuItem(Agent.Name, AddressOf ContactDispatchClicked)
                             Dim Param As New PhoneCallsGridHelper.MenuAgentTag With {.GUID = GUID, .Agent = Agent}
-                            If Agent.EffectiveLineState <> InternalLineState.Online Then
+                            If Agent.EffectiveLineState <> ChannelState.Inactive Then
                                 CallDispatchingMenu.Enabled = False
                             End If
                             CallDispatchingMenu.Image = IconManager.GetBitmap(Agent, IconSize.Small)
@@ -348,7 +348,7 @@ Public Class ConversationListViewControl
         Try
             If API.Agent.EffectiveAgentProfile.IsSupervisor Then
                 Dim Menu As New DXSubMenuItem(Localizer.Localize("CallDispatchingToQueue"))
-                Menu.Image = IconManager.GetImage(ControlTypes.AgentMenuTransfer, ControlState.Normal, IconSize.Small)
+                Menu.Image = IconManager.GetImage(ControlTypes.Dispatch, ControlState.GRAY, IconSize.Small)
                 Dim Conversation = API.Conversations.TryGetValue(GUID)
                 For Each Skill In API.ACDs.Values
                     If Conversation.ACD.ID <> Skill.ID AndAlso
@@ -383,7 +383,7 @@ Public Class ConversationListViewControl
         Try
             If API.Agent.EffectiveAgentProfile.IsSupervisor Then
                 Dim Menu As New DXSubMenuItem(Localizer.Localize("CallDispatchingToLanguage"))
-                Menu.Image = IconManager.GetImage(ControlTypes.AgentMenuTransfer, ControlState.Normal, IconSize.Small)
+                Menu.Image = IconManager.GetImage(ControlTypes.Dispatch, ControlState.GRAY, IconSize.Small)
                 Dim Conversation = API.Conversations.TryGetValue(GUID)
                 For Each Language In API.Languages.Values
                     If Conversation.Language.ID <> Language.ID AndAlso
@@ -413,7 +413,7 @@ Public Class ConversationListViewControl
             If API.Agent.EffectiveAgentProfile.IsSupervisor Then
                 Dim Conversation = API.Conversations.TryGetValue(GUID)
                 Dim ArbitraryTargetMenu As New DXMenuItem(Localizer.Localize("CallDispatching"), AddressOf ContactTransferToArbitraryTargetClicked)
-                ArbitraryTargetMenu.Image = IconManager.GetImage(ControlTypes.AgentMenuTransfer, ControlState.Disabled, IconSize.Small)
+                ArbitraryTargetMenu.Image = IconManager.GetImage(ControlTypes.Dispatch, ControlState.GRAY, IconSize.Small)
                 ' The tag holds the conversation object itself, not its ID;
                 ' ContactTransferToArbitraryTargetClicked casts it back to Struct_Conversation.
                 ArbitraryTargetMenu.Tag = Conversation
@@ -431,7 +431,7 @@ Public Class ConversationListViewControl
         Try
             If API.Agent.EffectiveAgentProfile.IsSupervisor Then
                 Dim MoveToPositionMenu As New DXSubMenuItem(Localizer.Localize("ConversationMove"))
-                MoveToPositionMenu.Image = IconManager.GetImage(ControlTypes.ConversationMove, ControlState.Normal, IconSize.Small)
+                MoveToPositionMenu.Image = IconManager.GetImage(ControlTypes.Move, ControlState.GRAY, IconSize.Small)
                 Dim Conversation = API.Conversations.TryGetValue(GUID)
 
                 ' Only inbound calls, e-mails and faxes can be moved; every other type returns
@@ -455,9 +455,9 @@ Public Class ConversationListViewControl
                                 ' A larger position number gets the down icon and a smaller one
                                 ' the up icon; equal positions never reach this point.
                                 If Conversation.Position < Other.Position Then
-                                    MoveToPosition.Image = IconManager.GetImage(ControlTypes.BankDown, ControlState.Normal, IconSize.Small)
+                                    MoveToPosition.Image = IconManager.GetImage(ControlTypes.MoveDown, ControlState.GRAY, IconSize.Small)
                                 ElseIf Conversation.Position > Other.Position Then
-                                    MoveToPosition.Image = IconManager.GetImage(ControlTypes.BankUp, ControlState.Normal, IconSize.Small)
+                                    MoveToPosition.Image = IconManager.GetImage(ControlTypes.MoveUp, ControlState.GRAY, IconSize.Small)
                                 End If
                                 MoveToPosition.Tag = Param
                                 MoveToPositionMenu.Items.Add(MoveToPosition)
@@ -487,9 +487,9 @@ Public Class ConversationListViewControl
                                 Dim MoveToPosition As New DXMenuItem(Localizer.Localize("CallMoveToPosition").Replace("%P%", CStr(C)), AddressOf ContactPositionMoveToClicked)
                                 Dim Param As New PhoneCallsGridHelper.MenuMoveToTag With {.GUID = GUID, .Position = C}
                                 If Conversation.Position < C Then
-                                    MoveToPosition.Image = IconManager.GetImage(ControlTypes.BankDown, ControlState.Normal, IconSize.Small)
+                                    MoveToPosition.Image = IconManager.GetImage(ControlTypes.MoveDown, ControlState.GRAY, IconSize.Small)
                                 ElseIf Conversation.Position > C Then
-                                    MoveToPosition.Image = IconManager.GetImage(ControlTypes.BankUp, ControlState.Normal, IconSize.Small)
+                                    MoveToPosition.Image = IconManager.GetImage(ControlTypes.MoveUp, ControlState.GRAY, IconSize.Small)
                                 End If
                                 MoveToPosition.Tag = Param
                                 MoveToPositionMenu.Items.Add(MoveToPosition)
@@ -558,21 +558,21 @@ Public Class ConversationListViewControl
 
                             Case ChannelType.PhoneCall
                                 Dim NoneIntrusionMenu As New DXMenuItem(Localizer.Localize(IntrusionMode.None), AddressOf ConversationMonitorClicked)
-                                NoneIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Monitored, IconSize.Small)
+                                NoneIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.SuperVisorListen, IconSize.Small)
                                 NoneIntrusionMenu.Enabled = True
                                 Dim Param1 As New PhoneCallsGridHelper.ConversationMonitoringTag With {.Conversation = Conversation, .IntrusionMode = IntrusionMode.None}
                                 NoneIntrusionMenu.Tag = Param1
                                 MonitorSubMenu.Items.Add(NoneIntrusionMenu)
 
                                 Dim FullIntrusionMenu As New DXMenuItem(Localizer.Localize(IntrusionMode.Full), AddressOf ConversationMonitorClicked)
-                                FullIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Intruded, IconSize.Small)
+                                FullIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.SuperVisorBarge, IconSize.Small)
                                 FullIntrusionMenu.Enabled = True
                                 Dim Param2 As New PhoneCallsGridHelper.ConversationMonitoringTag With {.Conversation = Conversation, .IntrusionMode = IntrusionMode.Full}
                                 FullIntrusionMenu.Tag = Param2
                                 MonitorSubMenu.Items.Add(FullIntrusionMenu)
 
                                 Dim ConferenceIntrusionMenu As New DXMenuItem(Localizer.Localize(IntrusionMode.Conference), AddressOf ConversationMonitorClicked)
-                                ConferenceIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Conferenced, IconSize.Small)
+                                ConferenceIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.ConferenceActive, IconSize.Small)
                                 ConferenceIntrusionMenu.Enabled = True
                                 Dim Param3 As New PhoneCallsGridHelper.ConversationMonitoringTag With {.Conversation = Conversation, .IntrusionMode = IntrusionMode.Conference}
                                 ConferenceIntrusionMenu.Tag = Param3
@@ -580,7 +580,7 @@ Public Class ConversationListViewControl
 
                                 If Conversation.IsRecording Then
                                     Dim RecordingMenu As New DXMenuItem(Localizer.Localize("StopRecording"), AddressOf PhoneCallRecordingClicked)
-                                    RecordingMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Conferenced, IconSize.Small)
+                                    RecordingMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.ConferenceActive, IconSize.Small)
                                     RecordingMenu.Enabled = True
                                     ' Recording mirrors the current IsRecording state, so True
                                     ' means this entry stops the recording.
@@ -590,7 +590,7 @@ Public Class ConversationListViewControl
                                     MonitorSubMenu.Items.Add(RecordingMenu)
                                 Else
                                     Dim RecordingMenu As New DXMenuItem(Localizer.Localize("StartRecording"), AddressOf PhoneCallRecordingClicked)
-                                    RecordingMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Conferenced, IconSize.Small)
+                                    RecordingMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.ConferenceActive, IconSize.Small)
                                     RecordingMenu.Enabled = True
                                     Dim Recording As New PhoneCallsGridHelper.PhoneCallRecordingTag With {.Contact = Conversation, .Recording = False}
                                     RecordingMenu.Tag = Recording
@@ -598,24 +598,24 @@ Public Class ConversationListViewControl
                                 End If
 
                             Case ChannelType.WebChat
-                                If Conversation.IntrusionMode = IntrusionMode.Undefined Then
+                                If Conversation.IntrusionMode = IntrusionMode.None Then
 
                                     Dim NoneIntrusionMenu As New DXMenuItem(Localizer.Localize(IntrusionMode.None), AddressOf ConversationMonitorClicked)
-                                    NoneIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Monitored, IconSize.Small)
+                                    NoneIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.SuperVisorListen, IconSize.Small)
                                     NoneIntrusionMenu.Enabled = True
                                     Dim Param1 As New PhoneCallsGridHelper.ConversationMonitoringTag With {.Conversation = Conversation, .IntrusionMode = IntrusionMode.None}
                                     NoneIntrusionMenu.Tag = Param1
                                     MonitorSubMenu.Items.Add(NoneIntrusionMenu)
 
                                     Dim FullIntrusionMenu As New DXMenuItem(Localizer.Localize(IntrusionMode.Full), AddressOf ConversationMonitorClicked)
-                                    FullIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Intruded, IconSize.Small)
+                                    FullIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.SuperVisorBarge, IconSize.Small)
                                     FullIntrusionMenu.Enabled = True
                                     Dim Param2 As New PhoneCallsGridHelper.ConversationMonitoringTag With {.Conversation = Conversation, .IntrusionMode = IntrusionMode.Full}
                                     FullIntrusionMenu.Tag = Param2
                                     MonitorSubMenu.Items.Add(FullIntrusionMenu)
 
                                     Dim ConferenceIntrusionMenu As New DXMenuItem(Localizer.Localize(IntrusionMode.Conference), AddressOf ConversationMonitorClicked)
-                                    ConferenceIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.Conferenced, IconSize.Small)
+                                    ConferenceIntrusionMenu.Image = IconManager.GetImage(Conversation.ChannelType, ChannelState.ConferenceActive, IconSize.Small)
                                     ConferenceIntrusionMenu.Enabled = True
                                     Dim Param3 As New PhoneCallsGridHelper.ConversationMonitoringTag With {.Conversation = Conversation, .IntrusionMode = IntrusionMode.Conference}
                                     ConferenceIntrusionMenu.Tag = Param3
@@ -747,7 +747,7 @@ Public Class ConversationListViewControl
             Dim Conversation As Struct_Conversation = CType(ArbitraryTargetMenu.Tag, Struct_Conversation)
 
             Select Case Conversation.ConversationType
-                Case ConversationType.Fax, ConversationType.OutboundFax
+                Case ConversationType.InboundFax, ConversationType.OutboundFax
                     Target = New TargetForm(True)
                 Case Else
                     Target = New TargetForm(False)

@@ -272,9 +272,9 @@ Public Class CreateTextBasedContactForm
 
             ' Any other channel type leaves ConversationType at its default.
             If _channelType = GeneralEnums.ChannelType.Fax Then
-                CmdRequest.ConversationType = ConversationType.Fax
+                CmdRequest.ConversationType = ConversationType.OutboundFax
             ElseIf _channelType = GeneralEnums.ChannelType.Email Then
-                CmdRequest.ConversationType = ConversationType.Email
+                CmdRequest.ConversationType = ConversationType.OutboundEMail
             End If
 
             _agentApi.SendMessage(CmdRequest)

@@ -134,9 +134,9 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
             currentChannelType = conversation.ChannelType
             If conversation.State = ConversationState.INCOMING Then
                 currentViewMode = ViewMode.Review
-            ElseIf conversation.pastStates.Any(ConversationState.REQUEST_CORRECT, api.Agent) Then
+            ElseIf conversation.pastStates.Any(ConversationState.WaitingForCorrections, api.Agent) Then
                 currentViewMode = ViewMode.Parked
-            ElseIf conversation.State = ConversationState.CORRECT Then
+            ElseIf conversation.State = ConversationState.Correcting Then
                 currentViewMode = ViewMode.Review
             Else
                 currentViewMode = ViewMode.Edit
@@ -435,7 +435,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
                         If part.ContentDisposition IsNot Nothing Then
                             If part.ContentDisposition.Disposition = "inline" Then
                                 Dim EMailImageStream = New MemoryStream
-                                part.ContentObject.Open.CopyTo(EMailImageStream)
+                                part.Content.Open.CopyTo(EMailImageStream)
                                 EMailImageStream.ReadToEnd
                                 Dim Bytes = EMailImageStream.ToArray
                                 Dim base64 = Convert.ToBase64String(Bytes, Base64FormattingOptions.InsertLineBreaks)
@@ -506,8 +506,8 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
 
     Private Sub RequestRelatedEMail()
         Try
-            If Not [conversation].ConversationType = ConversationType.EMail And
-                Not [conversation].ConversationType = ConversationType.Fax Then
+            If Not [conversation].ConversationType = ConversationType.InboundEMail And
+                Not [conversation].ConversationType = ConversationType.InboundFax Then
 
                 For Each currentTicket As Ticket In Tickets
                     Dim eMailList As List(Of EMail) = currentTicket.EMails
@@ -537,22 +537,22 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
                               ([conversation].IsSupervised AndAlso [conversation].AnsweringAgent IsNot Nothing AndAlso
                               [conversation].AnsweringAgent.ID = api.Agent.ID) Then
 
-                              BTN_SendOrReview.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, ChannelState.START_EMAIL_SEND), IconManager.My.Resources.Icons8.back_red)
+                              BTN_SendOrReview.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.Sending), IconManager.My.Resources.Icons8.back_red)
                               BTN_SendOrReview.SuperTip = New DevExpress.Utils.SuperToolTip
                               BTN_SendOrReview.SuperTip.Items.Add(Localizer.Tip("ReviewContact"))
                               BTN_SendOrReview.Text = Localizer.Localize("Review")
 
-                              BTN_SendAllOrReview.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, ChannelState.START_ALL_EMAIL_SEND), IconManager.My.Resources.Icons8.back_red)
+                              BTN_SendAllOrReview.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.Sending), IconManager.My.Resources.Icons8.back_red)
                               BTN_SendAllOrReview.SuperTip = New DevExpress.Utils.SuperToolTip
                               BTN_SendAllOrReview.SuperTip.Items.Add(Localizer.Tip("ReviewContact"))
                               BTN_SendAllOrReview.Text = Localizer.Localize("Review")
                           Else
-                              BTN_SendOrReview.Image = IconsManager.GetImage(currentChannelType, ChannelState.START_EMAIL_SEND)
+                              BTN_SendOrReview.Image = IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.Sending)
                               BTN_SendOrReview.SuperTip = New DevExpress.Utils.SuperToolTip
                               BTN_SendOrReview.SuperTip.Items.Add(Localizer.Tip("SendContact"))
                               BTN_SendOrReview.Text = Localizer.Localize("Send")
 
-                              BTN_SendAllOrReview.Image = IconsManager.GetImage(currentChannelType, ChannelState.START_ALL_EMAIL_SEND)
+                              BTN_SendAllOrReview.Image = IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.Sending)
                               BTN_SendAllOrReview.SuperTip = New DevExpress.Utils.SuperToolTip
                               BTN_SendAllOrReview.SuperTip.Items.Add(Localizer.Tip("SendAllContact"))
                               BTN_SendAllOrReview.Text = Localizer.Localize("SendAll")
@@ -560,23 +560,23 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
 
                           If [conversation].IsSupervised AndAlso [conversation].AnsweringAgent IsNot Nothing AndAlso
                                 Not [conversation].AnsweringAgent.ID = api.Agent.ID Then
-                              BTN_ParkOrCorrect.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, ChannelState.START_PARK), IconManager.My.Resources.Icons8.back_green)
+                              BTN_ParkOrCorrect.Image = IconsManager.CombineImageWithBackground(IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.OnHold), IconManager.My.Resources.Icons8.back_green)
                               BTN_ParkOrCorrect.SuperTip = New DevExpress.Utils.SuperToolTip
                               BTN_ParkOrCorrect.SuperTip.Items.Add(Localizer.Tip("CorrectContact"))
                               BTN_ParkOrCorrect.Text = Localizer.Localize("Correct")
                           Else
-                              BTN_ParkOrCorrect.Image = IconsManager.GetImage(currentChannelType, ChannelState.START_PARK)
+                              BTN_ParkOrCorrect.Image = IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.OnHold)
                               BTN_ParkOrCorrect.SuperTip = New DevExpress.Utils.SuperToolTip
                               BTN_ParkOrCorrect.SuperTip.Items.Add(Localizer.Tip("ParkContact"))
                               BTN_ParkOrCorrect.Text = Localizer.Localize("Park")
                           End If
 
-                          BTN_Reject.Image = IconsManager.GetImage(currentChannelType, ChannelState.CONF_REJECT)
+                          BTN_Reject.Image = IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.Rejected)
                           BTN_Reject.SuperTip = New DevExpress.Utils.SuperToolTip
                           BTN_Reject.SuperTip.Items.Add(Localizer.Tip("RejectContact"))
                           BTN_Reject.Text = Localizer.Localize("Reject")
 
-                          BTN_CloseAsAnswered.Image = IconsManager.GetImage(currentChannelType, ChannelState.CONF_COMPLETE)
+                          BTN_CloseAsAnswered.Image = IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.EmailHandled)
                           BTN_CloseAsAnswered.SuperTip = New DevExpress.Utils.SuperToolTip
                           BTN_CloseAsAnswered.SuperTip.Items.Add(Localizer.Tip("CloseAsSend"))
                           BTN_CloseAsAnswered.Text = Localizer.Localize("CloseAsSend")
@@ -585,11 +585,11 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
                           Transfer_Accordion.SuperTip.Items.Add(Localizer.Tip("OpenSwitchboard"))
                           Transfer_Accordion.Text = Localizer.Localize("Transfer")
                       Else
-                          BTN_SendOrReview.Image = IconsManager.GetImage(currentChannelType, ChannelState.START_EMAIL_SEND)
+                          BTN_SendOrReview.Image = IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.Sending)
                           BTN_SendOrReview.SuperTip.Items.Add(Localizer.Tip("SendContact"))
                           BTN_SendOrReview.Text = Localizer.Localize("Send")
 
-                          BTN_SendAllOrReview.Image = IconsManager.GetImage(currentChannelType, ChannelState.START_ALL_EMAIL_SEND)
+                          BTN_SendAllOrReview.Image = IconsManager.GetImage(currentChannelType, SwyxWareRelated.ChannelState.Sending)
                           BTN_SendAllOrReview.SuperTip.Items.Add(Localizer.Tip("SendAllContact"))
                           BTN_SendAllOrReview.Text = Localizer.Localize("SendAll")
                       End If
@@ -719,9 +719,9 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
             msg.BaseMessage = receivedCommentedMimeMessage.ToByteArray
 
             If currentChannelType = ChannelType.Fax Then
-                msg.ConversationType = ConversationType.Fax
+                msg.ConversationType = ConversationType.OutboundFax
             ElseIf currentChannelType = ChannelType.EMail Then
-                msg.ConversationType = ConversationType.EMail
+                msg.ConversationType = ConversationType.OutboundEMail
             End If
 
             api.SendMessage(msg)
@@ -822,7 +822,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
     Private Sub api_my_ConversationStateChanged(sender As Object, e As ConversationStateChangedEventArgs) Handles api.my_ConversationStateChanged
         Try
             If e.Conversation.GUID = conversationGUID Then
-                If e.State = ConversationState.DONE Then
+                If e.State = ConversationState.Finished Then
                     _conversationHandled = True
                     InvokeIfRequired(Me, Sub() Close())
                 End If
@@ -855,7 +855,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
         Try
             If e.Column.FieldName = "Image" Then
                 Dim row As DataRow = attachmentTable.Rows.Item(e.ListSourceRowIndex)
-                e.Value = getAssociatedIcon(IO.Path.GetExtension(row.Item("FileName")))
+                e.Value = getAssociatedIcon(System.IO.Path.GetExtension(row.Item("FileName")))
             ElseIf e.Column.FieldName = "ReceivedImage" Then
                 Dim row As DataRow = attachmentTable.Rows.Item(e.ListSourceRowIndex)
                 If CBool(row.Item("Received")) Then
@@ -905,7 +905,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
                     XtraMessageBox.AllowCustomLookAndFeel = True
                     If XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, Localizer.Localize($"Reject{[conversation].ChannelType.ToString}"), Localizer.Localize($"Reject{[conversation].ChannelType.ToString}"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
                         If [conversation].IsManuallyCreated Then
-                            api.MSG_RejectConversation([conversation], GeneralEnums.RejectReason.Manual)
+                            api.MSG_RejectConversation([conversation], GeneralEnums.RejectReason.AgentReject)
                         Else
                             api.MSG_RejectConversation([conversation], GeneralEnums.RejectReason.InformProcess)
                         End If
@@ -1039,7 +1039,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
                 If Not SelectedCommentedMimePart Is Nothing Then
                     Dim myDocumentPath = String.Format("{0}\{1}", Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), Path.GetFileName(SelectedCommentedMimePart.FileName))
                     Using fs As System.IO.FileStream = File.Create(myDocumentPath)
-                        SelectedCommentedMimePart.ContentObject.DecodeTo(fs)
+                        SelectedCommentedMimePart.Content.DecodeTo(fs)
                         fs.Flush()
                         fs.Close()
                         System.Diagnostics.Process.Start(myDocumentPath)
@@ -1061,7 +1061,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
                 XtraMessageBox.AllowCustomLookAndFeel = True
                 If XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, Localizer.Localize($"Reject{[conversation].ChannelType.ToString}"), Localizer.Localize($"Reject{[conversation].ChannelType.ToString}"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
                     If [conversation].IsManuallyCreated Then
-                        api.MSG_RejectConversation([conversation], GeneralEnums.RejectReason.Manual)
+                        api.MSG_RejectConversation([conversation], GeneralEnums.RejectReason.AgentReject)
                     Else
                         api.MSG_RejectConversation([conversation], GeneralEnums.RejectReason.InformProcess)
                     End If

@@ -59,6 +59,16 @@ Partial Public Class EMailRichEditor
                             End Sub)
     End Sub
 
+    Public Property ViewMode As ViewMode
+        Get
+            Return _viewMode
+        End Get
+        Set(value As ViewMode)
+            _viewMode = value
+            setViewModeUISettings()
+        End Set
+    End Property
+
     Public Property API() As wellevex.Agent.AgentAPI
         Get
             Return Me._api

@@ -36,7 +36,7 @@ Public Class ExtendedPhoneCallSwitchBoardControl
                                           ' becomes Nothing.
                                           Case Else
                                               Conversation = (From Contact In API.Conversations.Values
-                                                              Where Contact.Agent = API.Agent AndAlso Contact.IsCall AndAlso (Contact.State = VellaTo.GeneralEnums.ConversationState.CallIncoming Or Contact.State = VellaTo.GeneralEnums.ConversationState.CallInHold)).FirstOrDefault
+                                                              Where Contact.Agent = API.Agent AndAlso Contact.IsCall AndAlso (Contact.State = VellaTo.GeneralEnums.ConversationState.CallIncoming Or Contact.State = VellaTo.GeneralEnums.ConversationState.OnHold)).FirstOrDefault
                                       End Select
                                   Catch ex As Exception
                                       ControlsTrace.Trace.Error(ex)

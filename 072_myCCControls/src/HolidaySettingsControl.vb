@@ -126,10 +126,10 @@ Public Class HolidaySettingsControl
         NameTable.Clear()
         With NameTable
             .Columns.Add("Language", GetType(Struct_Language))
-            .Columns("Language").Caption = Localize("Language")
+            .Columns("Language").Caption = wellevex.Localization.Localizer.Localize("Language")
 
             .Columns.Add("HolidayName", GetType(String))
-            .Columns("HolidayName").Caption = Localize("Holiday")
+            .Columns("HolidayName").Caption = wellevex.Localization.Localizer.Localize("Holiday")
         End With
 
         NameGrid.DataSource = NameTable
@@ -139,9 +139,9 @@ Public Class HolidaySettingsControl
         AudioTemplatesTable.Clear()
         With AudioTemplatesTable
             .Columns.Add("Skill", GetType(Struct_Skill))
-            .Columns("Skill").Caption = Localize("Skill")
+            .Columns("Skill").Caption = wellevex.Localization.Localizer.Localize("Skill")
             .Columns.Add("Language", GetType(Struct_Language))
-            .Columns("Language").Caption = Localize("Language")
+            .Columns("Language").Caption = wellevex.Localization.Localizer.Localize("Language")
 
             .Columns.Add("Filename", GetType(String))
         End With
@@ -162,11 +162,11 @@ Public Class HolidaySettingsControl
         TextTemplateTable.Clear()
         With TextTemplateTable
             .Columns.Add("Skill", GetType(Struct_Skill))
-            .Columns("Skill").Caption = Localize("Skill")
+            .Columns("Skill").Caption = wellevex.Localization.Localizer.Localize("Skill")
             For Each _visCType As ChannelType In [Enum].GetValues(GetType(ChannelType))
                 If _visCType = ChannelType.DoNotUse OrElse _visCType = ChannelType.Undefined Then Continue For
                 .Columns.Add(_visCType.ToString, GetType(Struct_BoilerPlate))
-                .Columns(_visCType.ToString).Caption = Localize(_visCType)
+                .Columns(_visCType.ToString).Caption = wellevex.Localization.Localizer.Localize(_visCType)
             Next
         End With
 

@@ -76,7 +76,7 @@ Public Class MediaPlayer
         Timer.AutoReset = False
         TrackBarControl.Value = 0
 
-        BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayButton, ControlState.Disabled)
+        BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayToMe, ControlState.GRAY)
         BTN_PlayToMe.ShowFocusRectangle = DevExpress.Utils.DefaultBoolean.False
         BTN_PlayToMe.ImageLocation = DevExpress.XtraEditors.ImageLocation.MiddleCenter
         BTN_PlayToMe.SuperTip = New DevExpress.Utils.SuperToolTip()
@@ -84,7 +84,7 @@ Public Class MediaPlayer
         BTN_PlayToMe.SuperTip.Items.AddSeparator()
         BTN_PlayToMe.SuperTip.Items.Add(wellevex.Localization.Localizer.Localize("PlayToAgent"))
 
-        BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayAllButton, ControlState.Disabled)
+        BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayToAll, ControlState.GRAY)
         BTN_PlayToAll.ShowFocusRectangle = DevExpress.Utils.DefaultBoolean.False
         BTN_PlayToAll.ImageLocation = DevExpress.XtraEditors.ImageLocation.MiddleCenter
         BTN_PlayToAll.SuperTip = New DevExpress.Utils.SuperToolTip()
@@ -216,19 +216,19 @@ Public Class MediaPlayer
             If Player.PlaybackState = NAudio.Wave.PlaybackState.Playing Then
                 Player.Pause()
                 Timer.Stop()
-                BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayButton)
+                BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayToMe)
             ElseIf Player.PlaybackState = NAudio.Wave.PlaybackState.Paused Then
-                Player.Resume()
+                Player.Play()
                 ' Resuming locally ends any playback into the call so both never run at once.
                 _API.PhoneManager.StopPlaySoundFile()
                 Timer.Start()
                 playToAllInvoked = True
-                BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayButton, ControlState.Active)
-                BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayAllButton)
+                BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayToMe, ControlState.GREEN)
+                BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayToAll)
                 Exit Sub
             ElseIf Player.PlaybackState = NAudio.Wave.PlaybackState.Stopped Then
-                BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayButton)
-                BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayAllButton)
+                BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayToMe)
+                BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayToAll)
                 play(RecordingsComboBox.SelectedItem)
                 playToAllInvoked = True
                 Timer.Start()
@@ -276,8 +276,8 @@ Public Class MediaPlayer
             End If
 
 
-            BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayButton)
-            BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayAllButton)
+            BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayToMe)
+            BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayToAll)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -309,7 +309,7 @@ Public Class MediaPlayer
                 AudioFileReader.CurrentTime = New TimeSpan(0, 0, 0, TrackBarControl.Value)
                 Player.Play()
                 Timer.Start()
-                BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayButton, ControlState.Active)
+                BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayToMe, ControlState.GREEN)
             End If
         Catch ex As Exception
             Trace.Error(ex)
@@ -322,9 +322,9 @@ Public Class MediaPlayer
                                  ' This flag decides which button's icon is reset when local
                                  ' playback ends.
                                  If playToAllInvoked Then
-                                     BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayAllButton)
+                                     BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayToAll)
                                  Else
-                                     BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayButton)
+                                     BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayToMe)
                                  End If
                              End Sub)
     End Sub
@@ -342,7 +342,7 @@ Public Class MediaPlayer
 
         If API.PhoneManager.IsActive Then
 
-            BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayButton)
+            BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayToMe)
             If Not _API.PhoneManager.isPlayingSoundFile Then
 
                 ' Local playback is stopped before the trimmed copy is sent into the call.
@@ -420,13 +420,13 @@ Public Class MediaPlayer
 
     Private Sub PhoneManager_PlaybackStarted(sender As Object, e As EventArgs) Handles PhoneManager.PlaybackStarted
         InvokeIfRequired(Me, Sub()
-                                 BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayAllButton, ControlState.Active)
-                                 BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayButton)
+                                 BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayToAll, ControlState.GREEN)
+                                 BTN_PlayToMe.Image = IconManager.GetImage(ControlTypes.PlayToMe)
                              End Sub)
     End Sub
     Private Sub PhoneManager_PlaybackStopped(sender As Object, e As EventArgs) Handles PhoneManager.PlaybackStopped
         InvokeIfRequired(Me, Sub()
-                                 BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayAllButton)
+                                 BTN_PlayToAll.Image = IconManager.GetImage(ControlTypes.PlayToAll)
                              End Sub)
     End Sub
 

@@ -276,22 +276,22 @@ Public Class ShortStatisticsControl
                                              ' Four conversation types count as outgoing calls and
                                              ' four as incoming. Each bar's text reads
                                              ' connected(presented) for outgoing / incoming.
-                                             Dim outgoingPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.Telephony) +
+                                             Dim outgoingPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.OutboundCall) +
                                                                         .UniquePresented(Me.API.Agent, ConversationType.OutboundService) +
                                                                         .UniquePresented(Me.API.Agent, ConversationType.InternalCall) +
                                                                         .UniquePresented(Me.API.Agent, ConversationType.Consultation)
 
-                                             Dim outgoingConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.Telephony) +
+                                             Dim outgoingConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.OutboundCall) +
                                                                         .UniqueConnected(Me.API.Agent, ConversationType.OutboundService) +
                                                                         .UniqueConnected(Me.API.Agent, ConversationType.InternalCall) +
                                                                         .UniqueConnected(Me.API.Agent, ConversationType.Consultation)
 
-                                             Dim incomingPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.Service) +
+                                             Dim incomingPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.InboundCall) +
                                                                         .UniquePresented(Me.API.Agent, ConversationType.Callback) +
                                                                         .UniquePresented(Me.API.Agent, ConversationType.Fax2Service) +
                                                                         .UniquePresented(Me.API.Agent, ConversationType.VoiceMail)
 
-                                             Dim incomingConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.Service) +
+                                             Dim incomingConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.InboundCall) +
                                                                         .UniqueConnected(Me.API.Agent, ConversationType.Callback) +
                                                                         .UniqueConnected(Me.API.Agent, ConversationType.Fax2Service) +
                                                                         .UniqueConnected(Me.API.Agent, ConversationType.VoiceMail)
@@ -318,8 +318,8 @@ Public Class ShortStatisticsControl
 
                                              Dim outgoingFaxPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.OutboundFax)
                                              Dim outgoingFaxConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.OutboundFax)
-                                             Dim incomingFaxPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.Fax)
-                                             Dim incomingFaxConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.Fax)
+                                             Dim incomingFaxPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.InboundFax)
+                                             Dim incomingFaxConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.InboundFax)
                                              ' Unlike the call bar, this test also adds the
                                              ' connected counts. Maximum still comes only from the
                                              ' presented counts.
@@ -335,10 +335,10 @@ Public Class ShortStatisticsControl
                                                  Me.Bar_FaxCount.Position = outgoingFaxConnectedSum + incomingFaxConnectedSum
                                              End If
 
-                                             Dim outgoingEMailPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.EMail)
-                                             Dim outgoingEMailConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.EMail)
-                                             Dim incomingEMailPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.EMail2Service)
-                                             Dim incomingEMailConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.EMail2Service)
+                                             Dim outgoingEMailPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.OutboundEMail)
+                                             Dim outgoingEMailConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.OutboundEMail)
+                                             Dim incomingEMailPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.InboundEMail)
+                                             Dim incomingEMailConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.InboundEMail)
                                              If outgoingEMailPresentedSum + incomingEMailPresentedSum + outgoingEMailConnectedSum + incomingEMailConnectedSum = 0 Then
                                                  Me.Bar_EMailCount.Minimum = 0
                                                  Me.Bar_EMailCount.Maximum = 1
@@ -351,8 +351,8 @@ Public Class ShortStatisticsControl
                                                  Me.Bar_EMailCount.Position = outgoingEMailConnectedSum + incomingEMailConnectedSum
                                              End If
 
-                                             Dim WebChatPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.Chat)
-                                             Dim WebChatConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.Chat)
+                                             Dim WebChatPresentedSum = .UniquePresented(Me.API.Agent, ConversationType.WebChat)
+                                             Dim WebChatConnectedSum = .UniqueConnected(Me.API.Agent, ConversationType.WebChat)
                                              If WebChatPresentedSum + WebChatConnectedSum = 0 Then
                                                  Me.Bar_WebChatCount.Minimum = 0
                                                  Me.Bar_WebChatCount.Maximum = 1

@@ -142,13 +142,13 @@ Public Class SkillSetCreatorControl
                                                     ' The "-" item, which clears a level, is offered
                                                     ' only with Update permission. A type with no
                                                     ' permission entry gets no "-".
-                                                    If SkillQualificationPermissions.ContainsKey(_skillQualificationType) AndAlso SkillQualificationPermissions(_skillQualificationType) = Permission.Update Then
+                                                    If SkillQualificationPermissions.ContainsKey(_skillQualificationType) AndAlso SkillQualificationPermissions(_skillQualificationType) = VellaTo.Permissions.Base.Permission.Full Then
                                                         CType(.ColumnEdit, RepositoryItemComboBox).Items.Add("-")
                                                     End If
                                                     If Qualifications IsNot Nothing Then
                                                         For Each _qualification As VellaTo.GeneralDefinitions.Struct_SkillQualification In Qualifications.Values
                                                             CType(.ColumnEdit, RepositoryItemComboBox).Items.Add(_qualification.Name)
-                                                            If SkillQualificationPermissions.ContainsKey(_skillQualificationType) AndAlso SkillQualificationPermissions(_skillQualificationType) = Permission.NoAccess Then
+                                                            If SkillQualificationPermissions.ContainsKey(_skillQualificationType) AndAlso SkillQualificationPermissions(_skillQualificationType) = VellaTo.Permissions.Base.Permission.None Then
                                                                 .ColumnEdit.ReadOnly = True
                                                             Else
                                                                 .ColumnEdit.ReadOnly = False
@@ -315,7 +315,7 @@ Public Class SkillSetCreatorControl
                     If GridView.FocusedColumn.FieldName = _skillQualificationType.ToString Then
                         ' Any permission whose value is at or below NoAccess blocks the editor for
                         ' that column.
-                        If CInt(SkillQualificationPermissions(_skillQualificationType)) <= CInt(Permission.NoAccess) Then
+                        If CInt(SkillQualificationPermissions(_skillQualificationType)) <= CInt(VellaTo.Permissions.Base.Permission.None) Then
                             e.Cancel = True
                         End If
                     End If

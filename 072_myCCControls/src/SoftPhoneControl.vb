@@ -95,7 +95,7 @@ Public Class SoftPhoneControl
     Private Sub PhoneManager_OnLineStateChanged(sender As Object, e As BasePhoneManagerLine) Handles PhoneManager.LineStateChanged
         Try
             If API IsNot Nothing AndAlso API.Agent IsNot Nothing Then
-                If API.Agent.EffectiveLineState = ChannelState.STATE_IDLE OrElse API.Agent.EffectiveLineState = ChannelState.STATE_CONNECTED Then
+                If API.Agent.EffectiveLineState = ChannelState.Inactive OrElse API.Agent.EffectiveLineState = ChannelState.Active Then
                     Me.InvokeIfRequired(Sub()
                                             Try
                                                 DialStringEdit.Text = String.Empty
@@ -121,7 +121,7 @@ Public Class SoftPhoneControl
             Me.Create_AttachedDataButton()
             ' Going idle always brings back the ticket view, in case the last-connected-agents
             ' list was open.
-            If e.ChannelState = ChannelState.STATE_IDLE Then
+            If e.ChannelState = ChannelState.Inactive Then
                 Me.InvokeIfRequired(Sub()
                                         Me.LastConnectedAgentsListBoxControl.Visible = False
                                         Me.TicketView.Visible = True
@@ -163,7 +163,7 @@ Public Class SoftPhoneControl
                             ' twice.
                             If Not LineControlAvailable(x) Then
                                 Dim SoftPhoneLine As SoftPhoneLineControl = New SoftPhoneLineControl(CStr(x), API)
-                                SoftPhoneLine.Image = DirectCast(FormHelper.IconsManager.GetImage(VellaTo.GeneralEnums.ChannelType.PhoneCall, ChannelState.STATE_IDLE, IconSize.ExtraLarge), Image)
+                                SoftPhoneLine.Image = DirectCast(FormHelper.IconsManager.GetImage(VellaTo.GeneralEnums.ChannelType.PhoneCall, ChannelState.Inactive, IconSize.Medium), Image)
                                 ' The control is bound to the agent's existing line with the same
                                 ' key, if there is one. Otherwise ClientLineCreated fills it
                                 ' later.
@@ -318,17 +318,17 @@ Public Class SoftPhoneControl
             If PhoneManager IsNot Nothing Then
                 ttCTI.Text = Localizer.Tip("CTIState").Replace("%1%", Localizer.Localize(PhoneManager.CTIState))
                 Select Case PhoneManager.CTIState
-                    Case CTIState.CTI_DOWN
-                        ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Active, IconSize.[Default]), Image)
-                    Case CTIState.CTI_UP
-                        ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Offline, IconSize.[Default]), Image)
+                    Case CTIState.Failure
+                        ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.GREEN, IconSize.Small), Image)
+                    Case CTIState.Established
+                        ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.RED, IconSize.Small), Image)
                     Case CTIState.CTI_INVALID
-                        ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Undefined, IconSize.[Default]), Image)
+                        ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Undefined, IconSize.Small), Image)
                     Case Else
-                        ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Inactive, IconSize.[Default]), Image)
+                        ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.GRAY, IconSize.Small), Image)
                 End Select
             Else
-                ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Offline, IconSize.[Default]), Image)
+                ttCTI.Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.RED, IconSize.Small), Image)
             End If
 
             Me.BTN_CTI.SuperTip.Items.AddTitle(Localizer.Tip("CTI"))
@@ -376,7 +376,7 @@ Public Class SoftPhoneControl
                     SetDisplayText(Me.DisplayLine1, Localizer.Localize(API.Agent.EffectiveLineState))
                     SetDisplayText(Me.DisplayLine2, String.Format("{0} {1}", Localizer.Localize("Dialing"), Me.DialStringEdit.Text))
                 Else
-                    If API.Agent.EffectiveLineState = ChannelState.STATE_IDLE Then
+                    If API.Agent.EffectiveLineState = ChannelState.Inactive Then
                         SetDisplayText(Me.DisplayLine1, Localizer.Localize(wellevex.ServerTime.Now.ToLocalTime().TimeOfDay))
                         SetDisplayText(Me.DisplayLine2, wellevex.ServerTime.Now.ToLocalTime().Date.ToShortDateString)
                     Else
@@ -455,7 +455,7 @@ Public Class SoftPhoneControl
     ''' connected line, using the agent's DTMF mode.
     ''' </summary>
     Private Sub DialStringEdit_KeyPress(sender As Object, e As KeyPressEventArgs) Handles DialStringEdit.KeyPress
-        Dim ActiveLine As BasePhoneManagerLine = API.PhoneManager.PhoneLines.Values.Where(Function(Line) Line.ChannelState = ChannelState.STATE_CONNECTED).FirstOrDefault
+        Dim ActiveLine As BasePhoneManagerLine = API.PhoneManager.PhoneLines.Values.Where(Function(Line) Line.ChannelState = ChannelState.Active).FirstOrDefault
         If ActiveLine IsNot Nothing Then
             ActiveLine.SendDTMF(CStr(e.KeyChar), API.Agent.dtmfMode)
         End If
@@ -680,13 +680,13 @@ Public Class SoftPhoneControl
     Private Sub Transfer(sender As Object, e As EventArgs)
         If TypeOf (sender) Is SoftPhoneLineControl Then
             Dim ClientLine As ClientLine = CType(sender, SoftPhoneLineControl).ClientLine
-            If ClientLine.Linestate = ChannelState.STATE_CONNECTED Or ClientLine.Linestate = ChannelState.STATE_ALERTING Then
-                Dim TargetLine = PhoneManager.PhoneLines.Values.Where(Function(PhoneLine) PhoneLine.ChannelState = ChannelState.STATE_ON_HOLD).FirstOrDefault
+            If ClientLine.Linestate = ChannelState.Active Or ClientLine.Linestate = ChannelState.Alerting Then
+                Dim TargetLine = PhoneManager.PhoneLines.Values.Where(Function(PhoneLine) PhoneLine.ChannelState = ChannelState.OnHold).FirstOrDefault
                 If TargetLine IsNot Nothing Then
                     PhoneManager.Transfer(TargetLine.ID, ClientLine.PBXLineID)
                 End If
-            ElseIf ClientLine.Linestate = ChannelState.STATE_ON_HOLD Then
-                Dim TargetLine = PhoneManager.PhoneLines.Values.Where(Function(PhoneLine) PhoneLine.ChannelState = ChannelState.STATE_CONNECTED Or PhoneLine.ChannelState = ChannelState.STATE_ALERTING).FirstOrDefault
+            ElseIf ClientLine.Linestate = ChannelState.OnHold Then
+                Dim TargetLine = PhoneManager.PhoneLines.Values.Where(Function(PhoneLine) PhoneLine.ChannelState = ChannelState.Active Or PhoneLine.ChannelState = ChannelState.Alerting).FirstOrDefault
                 If TargetLine IsNot Nothing Then
                     PhoneManager.Transfer(ClientLine.PBXLineID, TargetLine.ID)
                 End If
@@ -702,17 +702,17 @@ Public Class SoftPhoneControl
                     With Me.BTN_CTI
                         If PhoneManager IsNot Nothing Then
                             Select Case PhoneManager.CTIState
-                                Case CTIState.CTI_DOWN
-                                    .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Active, IconSize.ExtraLarge), Image)
-                                Case CTIState.CTI_UP
-                                    .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Offline, IconSize.ExtraLarge), Image)
+                                Case CTIState.Failure
+                                    .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.GREEN, IconSize.Medium), Image)
+                                Case CTIState.Established
+                                    .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.RED, IconSize.Medium), Image)
                                 Case CTIState.CTI_INVALID
-                                    .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Undefined, IconSize.ExtraLarge), Image)
+                                    .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Undefined, IconSize.Medium), Image)
                                 Case Else
-                                    .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Inactive, IconSize.ExtraLarge), Image)
+                                    .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.GRAY, IconSize.Medium), Image)
                             End Select
                         Else
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.Offline, IconSize.ExtraLarge), Image)
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Softphone, ControlState.RED, IconSize.Medium), Image)
                         End If
                         createCTISuperTip()
                     End With
@@ -749,25 +749,25 @@ Public Class SoftPhoneControl
                 Try
                     With Me.BTN_Record
                         If PhoneManager IsNot Nothing Then
-                            If PhoneManager.CTIState <> CTIState.CTI_UP Then
-                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.Offline, IconSize.ExtraLarge), Image)
+                            If PhoneManager.CTIState <> CTIState.Established Then
+                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Medium), Image)
                                 .Enabled = False
                             Else
                                 Select Case API.GetRecordingState()
-                                    Case VellaTo.RecordingState.None
+                                    Case VellaTo.RecordingState.RecordingImpossible
                                         .Enabled = True
-                                        .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.Undefined, IconSize.ExtraLarge), Image)
-                                    Case VellaTo.RecordingState.Available
+                                        .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.Undefined, IconSize.Medium), Image)
+                                    Case VellaTo.RecordingState.RecordingPossible
                                         .Enabled = True
-                                        .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.Offline, IconSize.ExtraLarge), Image)
-                                    Case VellaTo.RecordingState.Running
+                                        .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Medium), Image)
+                                    Case VellaTo.RecordingState.isRecording
                                         .Enabled = False
-                                        .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.Offline, IconSize.ExtraLarge), Image)
+                                        .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Medium), Image)
                                 End Select
                             End If
                         Else
                             .Enabled = False
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.Offline, IconSize.ExtraLarge), Image)
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Medium), Image)
                         End If
                     End With
                 Catch ex As Exception
@@ -785,11 +785,11 @@ Public Class SoftPhoneControl
             Sub()
                 Try
                     With Me.BTN_FindTicket
-                        If API.PhoneManager.HasLineInState(ChannelState.STATE_CONNECTED) Or API.PhoneManager.HasLineInState(ChannelState.STATE_ON_HOLD) Then
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SearchTicket, ControlState.Active, IconSize.ExtraLarge), Image)
+                        If API.PhoneManager.HasLineInState(ChannelState.Active) Or API.PhoneManager.HasLineInState(ChannelState.OnHold) Then
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Find, ControlState.GREEN, IconSize.Medium), Image)
                             .Enabled = True
                         Else
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SearchTicket, ControlState.Offline, IconSize.ExtraLarge), Image)
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Find, ControlState.RED, IconSize.Medium), Image)
                             .Enabled = False
                         End If
                     End With
@@ -804,11 +804,11 @@ Public Class SoftPhoneControl
             Sub()
                 Try
                     With Me.BTN_LastConnectedAgents
-                        If API.PhoneManager.HasLineInState(ChannelState.STATE_CONNECTED) Or API.PhoneManager.HasLineInState(ChannelState.STATE_ON_HOLD) Then
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recent, ControlState.Active, IconSize.ExtraLarge), Image)
+                        If API.PhoneManager.HasLineInState(ChannelState.Active) Or API.PhoneManager.HasLineInState(ChannelState.OnHold) Then
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recent, ControlState.GREEN, IconSize.Medium), Image)
                             .Enabled = True
                         Else
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recent, ControlState.Offline, IconSize.ExtraLarge), Image)
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.Recent, ControlState.RED, IconSize.Medium), Image)
                             .Enabled = False
                         End If
                     End With
@@ -823,11 +823,11 @@ Public Class SoftPhoneControl
             Sub()
                 Try
                     With Me.BTN_RelatedPhonecalls
-                        If API.PhoneManager.HasLineInState(ChannelState.STATE_CONNECTED) Or API.PhoneManager.HasLineInState(ChannelState.STATE_ON_HOLD) Then
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.RelatedOutboundConversation, ControlState.Active, IconSize.ExtraLarge), Image)
+                        If API.PhoneManager.HasLineInState(ChannelState.Active) Or API.PhoneManager.HasLineInState(ChannelState.OnHold) Then
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.RelatedOutboundConversation, ControlState.GREEN, IconSize.Medium), Image)
                             .Enabled = True
                         Else
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.RelatedOutboundConversation, ControlState.Offline, IconSize.ExtraLarge), Image)
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.RelatedOutboundConversation, ControlState.RED, IconSize.Medium), Image)
                             .Enabled = False
                         End If
                     End With
@@ -849,16 +849,16 @@ Public Class SoftPhoneControl
                     With Me.BTN_SuppressOutgoingNumber
                         If API.Agent.EffectiveAgentProfile.AllowChangeOutgoingNumberSuppressState Then
                             If Me.PhoneManager.OutgoingNumberSuppressed Then
-                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SuppressOutgoingNumber, ControlState.Undefined, IconSize.ExtraLarge), Image)
+                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SuppressedOutgoingNumber, ControlState.Undefined, IconSize.Medium), Image)
                             Else
-                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SuppressOutgoingNumber, ControlState.Active, IconSize.ExtraLarge), Image)
+                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SuppressedOutgoingNumber, ControlState.GREEN, IconSize.Medium), Image)
                             End If
-                            .Enabled = Not API.PhoneManager.PhoneLines.Any(Function(P) P.ChannelState <> ChannelState.STATE_IDLE)
+                            .Enabled = Not API.PhoneManager.PhoneLines.Any(Function(P) P.ChannelState <> ChannelState.Inactive)
                         Else
                             If Me.API.Agent.EffectiveAgentProfile.MandatoryOutgoingNumberSuppressState Then
-                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SuppressOutgoingNumber, ControlState.Undefined, IconSize.ExtraLarge), Image)
+                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SuppressedOutgoingNumber, ControlState.Undefined, IconSize.Medium), Image)
                             Else
-                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SuppressOutgoingNumber, ControlState.Active, IconSize.ExtraLarge), Image)
+                                .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.SuppressedOutgoingNumber, ControlState.GREEN, IconSize.Medium), Image)
                             End If
                             .Enabled = False
                         End If
@@ -878,10 +878,10 @@ Public Class SoftPhoneControl
                 Try
                     With Me.BTN_AttachedData
                         If Me.API.Agent.EffectiveAgentProfile.PermitAttachedDataChange Then
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.EditAttachedConversationData, ControlState.Active, IconSize.ExtraLarge), Image)
-                            .Enabled = API.PhoneManager.PhoneLines.Any(Function(P) P.ChannelState = ChannelState.STATE_CONNECTED Or P.ChannelState = ChannelState.STATE_ON_HOLD)
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.AttachedData, ControlState.GREEN, IconSize.Medium), Image)
+                            .Enabled = API.PhoneManager.PhoneLines.Any(Function(P) P.ChannelState = ChannelState.Active Or P.ChannelState = ChannelState.OnHold)
                         Else
-                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.EditAttachedConversationData, ControlState.Undefined, IconSize.ExtraLarge), Image)
+                            .Image = CType(FormHelper.IconsManager.GetImage(ControlTypes.AttachedData, ControlState.Undefined, IconSize.Medium), Image)
                             .Enabled = False
                         End If
                     End With
@@ -900,7 +900,7 @@ Public Class SoftPhoneControl
         Try
             Trace.Info("Update recording state")
             For Each PhoneLine As BasePhoneManagerLine In PhoneManager.PhoneLines
-                If PhoneLine.ChannelState = ChannelState.STATE_CONNECTED Or PhoneLine.ChannelState = ChannelState.STATE_ON_HOLD Then
+                If PhoneLine.ChannelState = ChannelState.Active Or PhoneLine.ChannelState = ChannelState.OnHold Then
                     For Each Conversation As Struct_Conversation In API.Conversations.Values.Where(Function(AgentsConversation) AgentsConversation.Agent IsNot Nothing AndAlso AgentsConversation.Agent Is API.Agent AndAlso AgentsConversation.ChannelType = GeneralEnums.ChannelType.PhoneCall)
                         If Conversation.Agent.ID = API.ID Then
                             If Conversation.ChannelType = GeneralEnums.ChannelType.PhoneCall Then
@@ -927,7 +927,7 @@ Public Class SoftPhoneControl
     ''' their line here.
     ''' </summary>
     Private Sub Record_Click(sender As Object, e As EventArgs) Handles BTN_Record.Click
-        If _API.GetRecordingPermission() = VellaTo.RecordingState.Available Then
+        If _API.GetRecordingPermission() = VellaTo.RecordingState.RecordingPossible Then
             Trace.Verbose("Recording clicked and permitted")
             If API.PhoneManagerIsRecording Then
                 API.StopCallRecording()
@@ -1034,7 +1034,7 @@ Public Class SoftPhoneControl
     ''' </summary>
     Private Sub DisplayLine1_TextChanged(sender As Object, e As EventArgs) Handles DisplayLine1.TextChanged
         If Me.API IsNot Nothing AndAlso Me.API.Agent IsNot Nothing Then
-            If Me.API.Agent.EffectiveLineState = ChannelState.STATE_IDLE Then
+            If Me.API.Agent.EffectiveLineState = ChannelState.Inactive Then
                 If Not String.IsNullOrEmpty(Me.DialStringEdit.Text) Then
                     Me.DialStringEdit.Focus()
                 End If
@@ -1131,9 +1131,9 @@ Public Class SoftPhoneControl
     ''' </summary>
     Private Sub BTN_LastConnectedAgents_Click(sender As System.Object, e As System.EventArgs) Handles BTN_LastConnectedAgents.Click
         Try
-            Dim line = Me.API.PhoneManager.GetLinesInState(ChannelState.STATE_CONNECTED).FirstOrDefault
+            Dim line = Me.API.PhoneManager.GetLinesInState(ChannelState.Active).FirstOrDefault
             If line Is Nothing Then
-                line = Me.API.PhoneManager.GetLinesInState(ChannelState.STATE_ON_HOLD).FirstOrDefault
+                line = Me.API.PhoneManager.GetLinesInState(ChannelState.OnHold).FirstOrDefault
             End If
             If line IsNot Nothing Then
                 Me.LastConnectedAgentsListBoxControl.SetConversation(CInt(line.ConversationID))

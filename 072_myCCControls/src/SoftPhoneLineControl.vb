@@ -52,7 +52,7 @@ Public Class SoftPhoneLineControl
     Private Sub UpdateIcon(ByVal LineState As ChannelState)
         Me.InvokeIfRequired(Sub()
                                 Try
-                                    Me.Image = FormHelper.IconsManager.GetImage(ChannelType.Line, LineState, IconManager.IconSize.Small)
+                                    Me.Image = FormHelper.IconsManager.GetImage(ChannelType.PhoneCall, LineState, IconManager.IconSize.Small)
                                 Catch ex As Exception
                                     Trace.Error(ex)
                                 End Try
@@ -70,7 +70,7 @@ Public Class SoftPhoneLineControl
 
             ' Runs after the menu rebuild, so the LineOff menu is already built. Dropping the
             ' reference also stops StateChanged events for that line.
-            If e.State = ChannelState.LineOff Then
+            If e.State = ChannelState.Inactive Then
                 _ClientLine = Nothing
             End If
 
@@ -87,16 +87,16 @@ Public Class SoftPhoneLineControl
         If ClientLine IsNot Nothing Then
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 Select Case ClientLine.Linestate
-                    Case ChannelState.LineOff
+                    Case ChannelState.Inactive
                         ClientLine.HookOffLine()
-                    Case ChannelState.LineOn
+                    Case ChannelState.Active
                         ClientLine.ActivateLine()
-                    Case ChannelState.LineOutgoing, ChannelState.LineIncoming, ChannelState.LineInitialized
+                    Case ChannelState.Dialing, ChannelState.Ringing, ChannelState.HookOffInternal
                         ClientLine.HookOnLine()
-                    Case ChannelState.LineonHold
+                    Case ChannelState.OnHold
                         ClientLine.HoldLine()
-                    Case ChannelState.LineINCOMINGINHOLD : ClientLine.HookOnLine()
-                    Case ChannelState.LineTRYING
+                    Case ChannelState.Knocking : ClientLine.HookOnLine()
+                    Case ChannelState.Calling
                         ClientLine.HookOffLine()
                 End Select
             End If
@@ -116,7 +116,7 @@ Public Class SoftPhoneLineControl
                                         LineContextMenu.MenuItems.Clear()
 
                                         Select Case LineState
-                                            Case ChannelState.LineOff
+                                            Case ChannelState.Inactive
                                                 Dim M1 As New MenuItem(wellevex.Localization.Localizer.Localize("HookOff"))
                                                 M1.Tag = "HOOKOFF"
                                                 With M1
@@ -124,7 +124,7 @@ Public Class SoftPhoneLineControl
                                                 End With
                                                 LineContextMenu.MenuItems.Add(M1)
 
-                                            Case ChannelState.LineIncoming, ChannelState.LineOutgoing
+                                            Case ChannelState.Ringing, ChannelState.Dialing
                                                 Dim M2 As New MenuItem(wellevex.Localization.Localizer.Localize("HookOn"))
                                                 M2.Tag = "HOOKON"
                                                 With M2
@@ -132,7 +132,7 @@ Public Class SoftPhoneLineControl
                                                 End With
                                                 LineContextMenu.MenuItems.Add(M2)
 
-                                            Case ChannelState.LineonHold
+                                            Case ChannelState.OnHold
                                                 Dim MHookON As New MenuItem(wellevex.Localization.Localizer.Localize("HookOn"))
                                                 MHookON.Tag = "HOOKON"
                                                 With MHookON
@@ -152,7 +152,7 @@ Public Class SoftPhoneLineControl
                                                 ' active line needs a held one. This is checked only
                                                 ' when this line's own state changes. A later change
                                                 ' on another line does not update this menu.
-                                                If API.PhoneManager.HasLineInState(ChannelState.LineOn) Then
+                                                If API.PhoneManager.HasLineInState(ChannelState.Active) Then
                                                     Dim MHOLDTransfer As New MenuItem(wellevex.Localization.Localizer.Localize("Transfer"))
                                                     MHOLDTransfer.Tag = "TRANSFER"
                                                     With MHOLDTransfer
@@ -161,7 +161,7 @@ Public Class SoftPhoneLineControl
                                                     LineContextMenu.MenuItems.Add(MHOLDTransfer)
                                                 End If
 
-                                            Case ChannelState.LineTRYING
+                                            Case ChannelState.Calling
                                                 Dim M5 As New MenuItem(wellevex.Localization.Localizer.Localize("HookOff"))
                                                 M5.Tag = "HOOKOFF"
                                                 With M5
@@ -169,7 +169,7 @@ Public Class SoftPhoneLineControl
                                                 End With
                                                 LineContextMenu.MenuItems.Add(M5)
 
-                                            Case ChannelState.LineOn
+                                            Case ChannelState.Active
                                                 Dim MHookON As New MenuItem(wellevex.Localization.Localizer.Localize("Activate"))
                                                 MHookON.Tag = "ACTIVATE"
                                                 With MHookON
@@ -177,7 +177,7 @@ Public Class SoftPhoneLineControl
                                                 End With
                                                 LineContextMenu.MenuItems.Add(MHookON)
 
-                                                If API.PhoneManager.HasLineInState(ChannelState.LineonHold) Then
+                                                If API.PhoneManager.HasLineInState(ChannelState.OnHold) Then
                                                     Dim MHOLDTransfer As New MenuItem(wellevex.Localization.Localizer.Localize("Transfer"))
                                                     MHOLDTransfer.Tag = "TRANSFER"
                                                     With MHOLDTransfer
@@ -186,7 +186,7 @@ Public Class SoftPhoneLineControl
                                                     LineContextMenu.MenuItems.Add(MHOLDTransfer)
                                                 End If
 
-                                            Case ChannelState.LineINCOMINGINHOLD
+                                            Case ChannelState.Knocking
                                                 Dim M7 As New MenuItem(wellevex.Localization.Localizer.Localize("HookOn"))
                                                 M7.Tag = "HOOKON"
                                                 With M7

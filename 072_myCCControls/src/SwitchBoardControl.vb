@@ -180,7 +180,7 @@ Friend Class SwitchBoardControl
     End Sub
 
     Private _channelSwitchBoard As New Dictionary(Of String, DevExpress.XtraEditors.PanelControl)
-    Private UsedPanel As DevExpress.XtraEditors.XtraScrollableControl
+    Private UsedPanel As DevExpress.XtraEditors.PanelControl
     Private SwitchboardItemWidth As Integer = 200
     Private Sub UpdateSwitchBoard()
         Try
@@ -195,7 +195,7 @@ Friend Class SwitchBoardControl
                                             ' Tiles appear only for a conversation owned by this
                                             ' agent, compared by reference with _API.Agent, and
                                             ' only while it is Active or OutgoingOnhold.
-                                            If CurrentConversation IsNot Nothing AndAlso CurrentConversation.Agent IsNot Nothing AndAlso (CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold) AndAlso CurrentConversation.Agent Is _API.Agent Then
+                                            If CurrentConversation IsNot Nothing AndAlso CurrentConversation.Agent IsNot Nothing AndAlso (CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OnHold) AndAlso CurrentConversation.Agent Is _API.Agent Then
                                                 ' Columns come from the panel width and the tile
                                                 ' width, e.g. 650 / 200 = 3.25 gives 3. Math.Round
                                                 ' rounds halves to even, so 500 / 200 = 2.5 gives 2.
@@ -209,13 +209,13 @@ Friend Class SwitchBoardControl
                                                     UsedPanel.AutoScroll = True
                                                     Select Case CurrentChannelType
                                                         Case GeneralEnums.ChannelType.PhoneCall
-                                                            If CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold Then
+                                                            If CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OnHold Then
                                                                 UsedPanel.Visible = True
                                                             Else
                                                                 UsedPanel.Visible = False
                                                             End If
                                                         Case GeneralEnums.ChannelType.eMail, GeneralEnums.ChannelType.Fax, GeneralEnums.ChannelType.Webchat
-                                                            If CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OutgoingOnhold Then
+                                                            If CurrentConversation.State = GeneralEnums.ConversationState.Connected Or CurrentConversation.State = GeneralEnums.ConversationState.OnHold Then
                                                                 UsedPanel.Visible = True
                                                             Else
                                                                 UsedPanel.Visible = False

@@ -100,12 +100,12 @@ Class SwitchBoardItemControl : Inherits DevExpress.XtraEditors.XtraUserControl
 
             If _Open Then
                 If ContactLanguage() Then
-                    Icon.Image = FormHelper.IconsManager.GetImage(Conversation.ChannelType, ChannelState.Closing, IconManager.IconSize.Small)
+                    Icon.Image = FormHelper.IconsManager.GetImage(Conversation.ChannelType, ChannelState.WaitingForDisconnect, IconManager.IconSize.Small)
                 Else
-                    Icon.Image = FormHelper.IconsManager.GetImage(Conversation.ChannelType, ChannelState.OnHook, IconManager.IconSize.Small)
+                    Icon.Image = FormHelper.IconsManager.GetImage(Conversation.ChannelType, ChannelState.Inactive, IconManager.IconSize.Small)
                 End If
             Else
-                Icon.Image = FormHelper.IconsManager.GetImage(Conversation.ChannelType, ChannelState.NotReachable, IconManager.IconSize.Small)
+                Icon.Image = FormHelper.IconsManager.GetImage(Conversation.ChannelType, ChannelState.NoErreichbar_Ziel, IconManager.IconSize.Small)
             End If
         End If
     End Sub

@@ -360,7 +360,7 @@ Public Class TicketView
 
             e.CaptionImageLocation = GroupElementLocation.BeforeText
             e.CaptionImageVisible = True
-            e.Image = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.Successfull, IconManager.IconSize.S16x16)
+            e.Image = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.Successfull, IconManager.IconSize.Small)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -411,11 +411,11 @@ Public Class TicketView
             ' The icon state depends on the sender type: Employee uses NotRegistered, the value 2
             ' uses Unsuccessful, and everything else uses Successfull.
             If CInt(dr.Item("EMailSenderType")) = SenderType.Agent Then
-                e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.NotRegistered, IconManager.IconSize.S16x16)
+                e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.NotRegistered, IconManager.IconSize.Small)
             ElseIf CInt(dr.Item("EMailSenderType")) = 2 Then
-                e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.Failed, IconManager.IconSize.S16x16)
+                e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.Failed, IconManager.IconSize.Small)
             Else
-                e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.Successfull, IconManager.IconSize.S16x16)
+                e.Value = FormHelper.IconsManager.GetBitmap(CType(dr.Item("Channel"), GeneralEnums.ChannelType), ChannelTransferResult.Successfull, IconManager.IconSize.Small)
             End If
         Catch ex As Exception
             Trace.Error(ex)

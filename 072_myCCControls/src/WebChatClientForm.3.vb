@@ -71,7 +71,7 @@ Partial Public Class WebChatClientForm
         ' after it keep their designer values.
         Try
             'Überschrift
-            Me.Text = String.Format("{0}: {1}[ {2}, {3}]", Localize(WebChat.ChannelType), WebChat.Sender, WebChat.SkillName, WebChat.Language.Name)
+            Me.Text = String.Format("{0}: {1}[ {2}, {3}]", wellevex.Localization.Localizer.Localize(WebChat.ChannelType), WebChat.Sender, WebChat.SkillName, WebChat.Language.Name)
 
             '' Damit nur Bausteine der Sprache des Chats angezeigt werden seit Revision 1360
             VellaTo.GeneralDefinitions.Struct_BoilerPlate.Language = WebChat.Language
@@ -80,9 +80,9 @@ Partial Public Class WebChatClientForm
             BoilerPlates.Conversation = WebChat
             BoilerPlates.UpdateBoilerPlates()
 
-            Me.Customer_BarText.Caption = String.Format("{0}: {1}", Localize("Name"), WebChat.Sender)
-            Me.Language_BarText.Caption = String.Format("{0}: {1}", Localize("Language"), WebChat.Language.Name)
-            Me.Skill_BarText.Caption = String.Format("{0}: {1}", Localize("Skill"), WebChat.SkillName)
+            Me.Customer_BarText.Caption = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Name"), WebChat.Sender)
+            Me.Language_BarText.Caption = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Language"), WebChat.Language.Name)
+            Me.Skill_BarText.Caption = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Skill"), WebChat.SkillName)
             Me.BTN_IncreaseIntrusionMode.Image = FormHelper.IconsManager.GetImage(WebChat.ChannelType, VellaTo.SwyxWareRelated.ChannelState.Inactive, IconManager.IconSize.Small)
             Me.LastConnectedAgentsListBoxControl.SetConversation(WebChat)
 
@@ -126,17 +126,17 @@ Partial Public Class WebChatClientForm
             AddHandler API.Conversations.ValueChanged, AddressOf ConversationStateChanged
             AddHandler API.Conversations.ValueAdded, AddressOf ConversationStateChanged
 
-            Me.BTN_SwitchBoard.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.SWITCHBOARD, IconManager.ControlState.Normal, IconManager.IconSize.Small)
-            Me.BTN_Reject.Image = FormHelper.IconsManager.GetImage(VellaTo.GeneralEnums.ChannelType.WebChat, VellaTo.SwyxWareRelated.ChannelState.Rejecting, IconManager.IconSize.Small)
+            Me.BTN_SwitchBoard.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.SWITCHBOARD, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
+            Me.BTN_Reject.Image = FormHelper.IconsManager.GetImage(VellaTo.GeneralEnums.ChannelType.WebChat, VellaTo.SwyxWareRelated.ChannelState.Rejected, IconManager.IconSize.Small)
             Me.BTN_Close.Image = FormHelper.IconsManager.GetImage(VellaTo.GeneralEnums.ChannelType.WebChat, VellaTo.SwyxWareRelated.ChannelState.Active, IconManager.IconSize.Small)
-            Me.BTN_FindTicket.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.FINDTICKET, IconManager.ControlState.Normal, IconManager.IconSize.Small)
-            Me.BTN_ShowLastConnectedAgents.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.HISTORY, IconManager.ControlState.Normal, IconManager.IconSize.Small)
+            Me.BTN_FindTicket.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.Find, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
+            Me.BTN_ShowLastConnectedAgents.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.Recent, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
 
             If API.Agent.EffectiveAgentProfile.PermitAttachedDataChange Then
-                BTN_AttachedData.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.ATTACHED_DATA, IconManager.ControlState.Normal, IconManager.IconSize.Small)
+                BTN_AttachedData.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.AttachedData, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                 BTN_AttachedData.Enabled = True
             Else
-                BTN_AttachedData.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.ATTACHED_DATA, IconManager.ControlState.Disabled, IconManager.IconSize.Small)
+                BTN_AttachedData.Image = FormHelper.IconsManager.GetImage(VellaTo.ControlTypes.AttachedData, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                 BTN_AttachedData.Enabled = False
             End If
 
@@ -162,19 +162,19 @@ Partial Public Class WebChatClientForm
             Me.CommentsGridView.OptionsView.EnableAppearanceEvenRow = True
             Me.CommentsGridView.OptionsView.EnableAppearanceOddRow = True
 
-            Me.CommentsGridView.Columns("Agent").Caption = Localize("Agent")
+            Me.CommentsGridView.Columns("Agent").Caption = wellevex.Localization.Localizer.Localize("Agent")
             Me.CommentsGridView.Columns("Agent").OptionsColumn.AllowEdit = False
             Me.CommentsGridView.Columns("Agent").Width = 120
             Me.CommentsGridView.Columns("Agent").OptionsColumn.FixedWidth = True
             Me.CommentsGridView.Columns("Agent").OptionsColumn.AllowSize = False
 
-            Me.CommentsGridView.Columns("Date").Caption = Localize("Date")
+            Me.CommentsGridView.Columns("Date").Caption = wellevex.Localization.Localizer.Localize("Date")
             Me.CommentsGridView.Columns("Date").OptionsColumn.AllowEdit = False
             Me.CommentsGridView.Columns("Date").Width = 120
             Me.CommentsGridView.Columns("Date").OptionsColumn.FixedWidth = True
             Me.CommentsGridView.Columns("Date").OptionsColumn.AllowSize = False
 
-            Me.CommentsGridView.Columns("Comment").Caption = Localize("Comment")
+            Me.CommentsGridView.Columns("Comment").Caption = wellevex.Localization.Localizer.Localize("Comment")
             Me.CommentsGridView.Columns("Comment").ColumnEdit = New RepositoryItemRichTextEdit With {.AutoHeight = True}
 
             ' A RowHeight of -1 lets each row size to its content. This works together with the
@@ -206,7 +206,7 @@ Partial Public Class WebChatClientForm
                             AndAlso Not (CType(channel, wellevex.Agent.ClientChannel).Conversation.State = wellevex.AvayaProxy.AvayaConversationState.ENDED) Then
 
                             XtraMessageBox.AllowCustomLookAndFeel = True
-                            If XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, Localize("Terminate" & WebChat.ChannelType.ToString()), Localize("Terminate"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
+                            If XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, wellevex.Localization.Localizer.Localize("Terminate" & WebChat.ChannelType.ToString()), wellevex.Localization.Localizer.Localize("Terminate"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
                                 terminationChannel = CType(channel, wellevex.Agent.ClientChannel)
                                 Exit For
                             Else
@@ -344,7 +344,7 @@ Partial Public Class WebChatClientForm
             If e.Value.ID = Me.GUID Then
                 If e.Value.Agent.ID <> API.ID Then
                     Select Case e.Value.State
-                        Case VellaTo.GeneralEnums.ConversationState.Ended, VellaTo.GeneralEnums.ConversationState.Queue_Timeout
+                        Case VellaTo.GeneralEnums.ConversationState.Finalized, VellaTo.GeneralEnums.ConversationState.TimeOut
                             ' do nothing...
                         Case Else
                             ' CloseImmediately is set before the close so FormClosing skips the
@@ -404,8 +404,8 @@ Partial Public Class WebChatClientForm
                                                             Me.ACW_Timer.Interval = 1000
                                                             Me.ACW_Timer.Start()
 
-                                                        Case VellaTo.GeneralEnums.ConversationState.Ended,
-                                                             VellaTo.GeneralEnums.ConversationState.Queue_Timeout,
+                                                        Case VellaTo.GeneralEnums.ConversationState.Finalized,
+                                                             VellaTo.GeneralEnums.ConversationState.TimeOut,
                                                              VellaTo.GeneralEnums.ConversationState.Rejected
                                                             Me.WebChat.State = e.ConversationState
 

@@ -125,8 +125,8 @@ Partial Public Class WebChatClientForm
                                                 N = Me.RichEditFeed.Document.Tables(0)
                                                 Dim P As SubDocument
                                                 P = Me.RichEditFeed.Document
-                                                P.InsertSingleLineText(N(N.Rows.Count - 1, 0).Range.Start, dataEntry.TimeStamp.ToString())
-                                                P.InsertSingleLineText(N(N.Rows.Count - 1, 1).Range.Start, dataEntry.ParticipantName)
+                                                P.InsertSingleLineText(N(N.Rows.Count - 1, 0).Range.Start, dataEntry.Time.ToString())
+                                                P.InsertSingleLineText(N(N.Rows.Count - 1, 1).Range.Start, dataEntry.PeerName)
                                                 P.InsertSingleLineText(N(N.Rows.Count - 1, 2).Range.Start, VellaTo.Enum_Extensions.ToFriendlyString(dataEntry.IntrusionMode))
                                                 P.AppendHtmlText(dataEntry.Message)
                                             End Sub)
@@ -171,10 +171,10 @@ Partial Public Class WebChatClientForm
                     End If
 
                     If API.Agent.EffectiveAgentProfile.PermitAttachedDataChange Then
-                        Me.BTN_AttachedData.Image = FormHelper.IconsManager.GetImage(ControlTypes.AttachedData, IconManager.ControlState.Active, IconManager.IconSize.TwentyFour)
+                        Me.BTN_AttachedData.Image = FormHelper.IconsManager.GetImage(ControlTypes.AttachedData, IconManager.ControlState.GREEN, IconManager.IconSize.Medium)
                         Me.BTN_AttachedData.Enabled = True
                     Else
-                        Me.BTN_AttachedData.Image = FormHelper.IconsManager.GetImage(ControlTypes.AttachedData, IconManager.ControlState.InActive, IconManager.IconSize.TwentyFour)
+                        Me.BTN_AttachedData.Image = FormHelper.IconsManager.GetImage(ControlTypes.AttachedData, IconManager.ControlState.GRAY, IconManager.IconSize.Medium)
                         Me.BTN_AttachedData.Enabled = False
                     End If
                 Catch ex As Exception
@@ -290,7 +290,7 @@ Partial Public Class WebChatClientForm
             If XtraMessageBox.Show(Me.LookAndFeel.ActiveLookAndFeel, Localizer.Localize("Reject" & _webChat.ChannelType.ToString), Localizer.Localize("Reject"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
                 Me.CloseImmediately = True
                 If Me.API IsNot Nothing Then
-                    Me.API.MSG_RejectConversation(WebChat, RejectReason.Rejected)
+                    Me.API.MSG_RejectConversation(WebChat, RejectReason.AgentReject)
                 End If
                 Me.Close()
             End If
@@ -367,7 +367,7 @@ Partial Public Class WebChatClientForm
 
     Private Sub _API_ConversationIntrusionModeChanged(ByVal sender As Object, ByVal e As ConversationIntrusionModeEventArgs) Handles _API.ConversationIntrusionModeChanged
         Me.InvokeIfRequired(Sub()
-                                Me.RichEditFeed.Document.HtmlText.Insert(0, e.Timestamp & vbTab & e.Conversation.Sender & vbTab & e.Mode.ToString & vbTab & e.Message.ToString & vbCrLf)
+                                Me.RichEditFeed.Document.HtmlText.Insert(0, e.Timestamp & vbTab & e.Conversation.Sender & vbTab & e.IntrusionMode.ToString & vbTab & e.Message.ToString & vbCrLf)
                                 Me.RichEditFeed.ScrollToCaret()
                             End Sub)
     End Sub
@@ -379,16 +379,16 @@ Partial Public Class WebChatClientForm
             If WebChat IsNot Nothing Then
                 Select Case (WebChat.IntrusionMode)
                     Case IntrusionMode.None
-                        newMode = IntrusionMode.Info
+                        newMode = IntrusionMode.Listen
 
-                    Case IntrusionMode.Info
-                        newMode = IntrusionMode.Coach
+                    Case IntrusionMode.Listen
+                        newMode = IntrusionMode.Whisper
 
-                    Case IntrusionMode.Coach
-                        newMode = IntrusionMode.Intrusion
+                    Case IntrusionMode.Whisper
+                        newMode = IntrusionMode.Conference
 
-                    Case IntrusionMode.Intrusion
-                        newMode = IntrusionMode.Info
+                    Case IntrusionMode.Conference
+                        newMode = IntrusionMode.Listen
                 End Select
 
                 Dim msg As New MSG_Agent_Chat_Intrusion()
@@ -409,11 +409,11 @@ Partial Public Class WebChatClientForm
             If Me.LastConnectedAgentsListBoxControl.Visible Then
                 Me.LastConnectedAgentsListBoxControl.Visible = False
                 Me.TicketView.Visible = True
-                Me.BTN_ShowLastConnectedAgents.Image = FormHelper.IconsManager.GetImage(ControlTypes.UpArrow, IconManager.ControlState.Active, IconManager.IconSize.TwentyFour)
+                Me.BTN_ShowLastConnectedAgents.Image = FormHelper.IconsManager.GetImage(ControlTypes.MoveUp, IconManager.ControlState.GREEN, IconManager.IconSize.Medium)
             Else
                 Me.LastConnectedAgentsListBoxControl.Visible = True
                 Me.TicketView.Visible = False
-                Me.BTN_ShowLastConnectedAgents.Image = FormHelper.IconsManager.GetImage(ControlTypes.DownArrow, IconManager.ControlState.Active, IconManager.IconSize.TwentyFour)
+                Me.BTN_ShowLastConnectedAgents.Image = FormHelper.IconsManager.GetImage(ControlTypes.MoveDown, IconManager.ControlState.GREEN, IconManager.IconSize.Medium)
             End If
         Catch ex As Exception
             Trace.Error(ex)
@@ -425,7 +425,7 @@ Partial Public Class WebChatClientForm
             If e.Conversation.ID = Me.GUID Then
                 If e.State <> ConversationState.Alerting AndAlso
                     e.State <> ConversationState.Connecting AndAlso
-                    e.State <> ConversationState.PendingAgent Then
+                    e.State <> ConversationState.WaitingForAgent Then
                     Me.InvokeIfRequired(
                     Sub()
                         Me.CloseImmediately = True

@@ -168,7 +168,7 @@ Partial Public Class WebChatClientForm
         ' uses Me.WebChat and exits after the first match.
         For Each WC As VellaTo.GeneralDefinitions.Struct_Conversation In API.Conversations.Where(
             Function(C As VellaTo.GeneralDefinitions.Struct_Conversation)
-                Return C.Agent = API.Agent AndAlso C.State = GeneralEnums.ConversationState.talking
+                Return C.Agent = API.Agent AndAlso C.State = GeneralEnums.ConversationState.Connected
             End Function)
             ' The editor register is keyed by chat, so an open editor is brought to front instead
             ' of being duplicated.

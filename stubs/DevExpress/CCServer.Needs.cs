@@ -1,4 +1,4 @@
-// Stands in for DevExpress: what 002 CCServer calls beyond the other files: RichEditDocumentServer's mail-merge events, appointment reminders, storage count, the four-argument CreateAppointment and the iCalendar and vCalendar 1.0 exports of a storage.
+// Stands in for DevExpress: what 002 CCServer calls beyond the other files: RichEditDocumentServer's mail-merge events, appointment reminders, storage count, the four-argument CreateAppointment, the iCalendar and vCalendar 1.0 exports of a storage, a report's SQL data source with its SQL Server connection parameters, and the CSV, text and image export options.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -108,5 +108,57 @@ namespace DevExpress.XtraScheduler
                 default: return rule + " #0";
             }
         }
+    }
+}
+
+namespace DevExpress.DataAccess.ConnectionParameters
+{
+    public enum MsSqlAuthorizationType { Windows, SqlServer }
+
+    public abstract class DataConnectionParametersBase { }
+
+    /// <summary>A SQL Server connection: server, database, login and password, or Windows authentication.</summary>
+    public class MsSqlConnectionParameters : DataConnectionParametersBase
+    {
+        public MsSqlConnectionParameters(string serverName, string databaseName, string userName, string password, MsSqlAuthorizationType authorizationType)
+        {
+            ServerName = serverName; DatabaseName = databaseName; UserName = userName; Password = password; AuthorizationType = authorizationType;
+        }
+        public string ServerName { get; set; }
+        public string DatabaseName { get; set; }
+        public string UserName { get; set; }
+        public string Password { get; set; }
+        public MsSqlAuthorizationType AuthorizationType { get; set; }
+    }
+}
+
+namespace DevExpress.DataAccess.Sql
+{
+    /// <summary>A report's data source: the connection its queries run on.</summary>
+    public class SqlDataSource
+    {
+        public DevExpress.DataAccess.ConnectionParameters.DataConnectionParametersBase ConnectionParameters { get; set; }
+    }
+}
+
+namespace DevExpress.XtraPrinting
+{
+    /// <summary>CSV export: the text put between two values.</summary>
+    public class CsvExportOptions
+    {
+        public string Separator { get; set; } = ",";
+    }
+
+    /// <summary>Text export: the text put between two values.</summary>
+    public class TextExportOptions
+    {
+        public string Separator { get; set; } = "\t";
+    }
+
+    /// <summary>Image export: the picture format written.</summary>
+    public class ImageExportOptions
+    {
+        public ImageExportOptions(System.Drawing.Imaging.ImageFormat format) { Format = format; }
+        public System.Drawing.Imaging.ImageFormat Format { get; set; }
     }
 }

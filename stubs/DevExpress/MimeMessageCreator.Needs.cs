@@ -41,7 +41,7 @@ namespace DevExpress.XtraRichEdit.Export
 {
     public interface IExporterOptions { }
 
-    public class HtmlDocumentExporterOptions : IExporterOptions
+    public partial class HtmlDocumentExporterOptions : IExporterOptions
     {
         public Encoding Encoding { get; set; } = Encoding.UTF8;
     }
@@ -49,33 +49,22 @@ namespace DevExpress.XtraRichEdit.Export
 
 namespace DevExpress.XtraRichEdit.API.Native
 {
-    /// <summary>A range of the document; the stand-in only knows the whole document.</summary>
-    public class DocumentRange
-    {
-        internal DocumentRange() { }
-    }
-
-    public class Document
+    public partial class Document
     {
         private static readonly Regex DataImage = new Regex(@"(<img\b[^>]*?\bsrc\s*=\s*)([""'])data:([^;,""']+);base64,([^""']*)\2", RegexOptions.IgnoreCase | RegexOptions.Singleline);
         private readonly RichEditDocumentServer server;
 
         internal Document(RichEditDocumentServer server) { this.server = server; }
 
-        public DocumentRange Range { get; } = new DocumentRange();
-
-        /// <summary>The document's text, one paragraph a line.</summary>
-        public string GetText(DocumentRange range) => server.Text;
-
         /// <summary>
         /// The document as HTML, declaring the export options' encoding. Each embedded picture (a data: URI) is handed to
         /// the URI provider, and its img source becomes the URI the provider returns.
         /// </summary>
-        public string GetHtmlText(DocumentRange range, IUriProvider provider)
+        public override string GetHtmlText(DocumentRange range, IUriProvider provider)
         {
             var options = new HtmlDocumentExporterOptions();
-            server.OnBeforeExport(new BeforeExportEventArgs(DocumentFormat.Html, options));
-            string html = server.HtmlText ?? string.Empty;
+            server?.OnBeforeExport(new BeforeExportEventArgs(DocumentFormat.Html, options));
+            string html = Html ?? string.Empty;
             if (!Regex.IsMatch(html, @"<\s*(html|body|p|div|br|span|table|img)\b", RegexOptions.IgnoreCase))
                 html = "<p>" + System.Net.WebUtility.HtmlEncode(html).Replace("\r\n", "\n").Replace("\n", "<br>") + "</p>";
             if (provider != null)

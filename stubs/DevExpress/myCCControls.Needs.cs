@@ -247,7 +247,17 @@ namespace DevExpress.Utils.Menu
         }
     }
 
-    public partial class DXMenuItemCollection : Collection<DXMenuItem> { }
+    /// <summary>The items of a menu; a CollectionBase, as callers clear it through that type.</summary>
+    public partial class DXMenuItemCollection : CollectionBase, IEnumerable<DXMenuItem>
+    {
+        public DXMenuItem this[int index] => (DXMenuItem)List[index];
+        public void Add(DXMenuItem item) => List.Add(item);
+        public void Insert(int index, DXMenuItem item) => List.Insert(index, item);
+        public bool Remove(DXMenuItem item) { if (!List.Contains(item)) return false; List.Remove(item); return true; }
+        public bool Contains(DXMenuItem item) => List.Contains(item);
+        public int IndexOf(DXMenuItem item) => List.IndexOf(item);
+        public new IEnumerator<DXMenuItem> GetEnumerator() => InnerList.Cast<DXMenuItem>().GetEnumerator();
+    }
 
     /// <summary>A context menu built from DXMenuItems, shown as a ContextMenuStrip.</summary>
     public partial class DXPopupMenu : DXSubMenuItem
@@ -520,7 +530,7 @@ namespace DevExpress.XtraGrid.Columns
         public bool Visible { get { return visible; } set { visible = value; if (Shown != null) Shown.Visible = value; } }
         public int VisibleIndex { get { return visible ? Math.Max(0, visibleIndex) : -1; } set { visibleIndex = value; Visible = value >= 0; } }
         int visibleIndex;
-        public int AbsoluteIndex { get; internal set; }
+        public int AbsoluteIndex { get; set; }
         public RepositoryItem ColumnEdit { get; set; }
         public DevExpress.Data.UnboundColumnType UnboundType { get; set; }
         public ColumnView View { get; internal set; }
@@ -662,14 +672,11 @@ namespace DevExpress.XtraGrid.Views.Base
     }
     public delegate void RowCellCustomDrawEventHandler(object sender, RowCellCustomDrawEventArgs e);
 
-    public partial class RowObjectCustomDrawEventArgs : EventArgs
+    public partial class RowObjectCustomDrawEventArgs : CustomDrawEventArgs
     {
-        public RowObjectCustomDrawEventArgs(int rowHandle, Graphics graphics, Rectangle bounds) { RowHandle = rowHandle; Graphics = graphics; Bounds = bounds; }
+        public RowObjectCustomDrawEventArgs(int rowHandle, Graphics graphics, Rectangle bounds) : base(graphics, bounds) { RowHandle = rowHandle; }
         public int RowHandle { get; }
-        public Graphics Graphics { get; }
-        public Rectangle Bounds { get; }
         public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
-        public bool Handled { get; set; }
     }
 
     public partial class CustomDrawEventArgs : EventArgs
@@ -896,8 +903,8 @@ namespace DevExpress.XtraGrid.Menu
 namespace DevExpress.XtraGrid.Views.Layout
 {
     public partial class LayoutView : ColumnView { }
-    public partial class LayoutViewField : Component { public string FieldName { get; set; } public string Name { get; set; } }
-    public partial class LayoutViewCard : Component { public string Name { get; set; } public string Text { get; set; } }
+    public partial class LayoutViewField : DevExpress.XtraLayout.BaseLayoutItem { public string FieldName { get; set; } }
+    public partial class LayoutViewCard : DevExpress.XtraLayout.LayoutControlGroup { }
 }
 
 namespace DevExpress.XtraGrid.Views.Layout.Events
@@ -939,7 +946,7 @@ namespace DevExpress.XtraTab
     }
     public partial class XtraTabPage : TabPage
     {
-        public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
+        public PageAppearance Appearance { get; } = new PageAppearance();
         public bool FireScrollEventOnMouseWheel { get; set; }
         /// <summary>A hidden page leaves its tab control and comes back at its place when shown.</summary>
         public bool PageVisible
@@ -993,7 +1000,7 @@ namespace DevExpress.XtraLayout
 
     public partial class LayoutControlGroup : LayoutItem
     {
-        public Collection<BaseLayoutItem> Items { get; } = new Collection<BaseLayoutItem>();
+        public BaseItemCollection Items { get; } = new BaseItemCollection();
         public bool GroupBordersVisible { get; set; } = true;
         public LayoutControlItem AddItem(string text, Control control) { var item = new LayoutControlItem { Text = text, Control = control, Parent = this, Owner = Owner }; Items.Add(item); Owner?.Place(item); return item; }
         public void AddItem(BaseLayoutItem item) { item.Parent = this; item.Owner = Owner; Items.Add(item); Owner?.Place(item as LayoutControlItem); }
@@ -1037,7 +1044,7 @@ namespace DevExpress.XtraLayout.Customization
 namespace DevExpress.XtraScheduler
 {
     public enum FirstDayOfWeek { System, Sunday, Monday, Tuesday, Wednesday, Thursday, Friday, Saturday }
-    public enum SchedulerMenuItemId { Custom, DefaultMenu, AppointmentMenu, NewAppointment, NewAllDayEvent, NewRecurringAppointment, NewRecurringEvent, OpenAppointment, DeleteAppointment, EditSeries, RestoreOccurrence, SwitchViewMenu, GotoToday, GotoDate, RulerMenu }
+    public enum SchedulerMenuItemId { Custom, DefaultMenu, AppointmentMenu, NewAppointment, NewAllDayEvent, NewRecurringAppointment, NewRecurringEvent, OpenAppointment, DeleteAppointment, EditSeries, RestoreOccurrence, SwitchViewMenu, GotoToday, GotoDate, RulerMenu, LabelSubMenu, StatusSubMenu }
 
     public partial class SchedulerPopupMenu : DevExpress.Utils.Menu.DXPopupMenu
     {
@@ -1281,7 +1288,11 @@ namespace DevExpress.XtraSpellChecker
         public System.Globalization.CultureInfo Culture { get; set; } = System.Globalization.CultureInfo.CurrentCulture;
         public SpellCheckMode SpellCheckMode { get; set; }
         public Control ParentContainer { get; set; }
+        public bool LoadOnDemand { get; set; }
+        public SpellingFormType SpellingFormType { get; set; }
+        public bool UseSharedDictionaries { get; set; } = true;
     }
+    public enum SpellingFormType { Outlook, Word }
 }
 
 namespace DevExpress.XtraVerticalGrid
@@ -1337,12 +1348,12 @@ namespace DevExpress.XtraVerticalGrid
 
 namespace DevExpress.XtraGauges.Win
 {
-    public partial class GaugeControl : Control { public Collection<object> Gauges { get; } = new Collection<object>(); }
+    public partial class GaugeControl : Control { public GaugeCollection Gauges { get; } }
 }
 
 namespace DevExpress.XtraGauges.Win.Gauges.Digital
 {
-    public partial class DigitalGauge : Component { public string Text { get; set; } public int DigitCount { get; set; } }
+    public partial class DigitalGauge : Component { public string Text { get { return text; } set { text = value; Owner?.Invalidate(); } } public int DigitCount { get; set; } }
 }
 
 namespace DevExpress.XtraRichEdit.UI
@@ -1353,7 +1364,7 @@ namespace DevExpress.XtraRichEdit.UI
     /// <summary>Binds the ribbon's commands to one RichEditControl.</summary>
     public partial class RichEditBarController : Component
     {
-        public DevExpress.XtraRichEdit.RichEditControl Control { get; set; }
+        public DevExpress.XtraRichEdit.RichEditControl RichEditControl { get; set; }
         public Collection<BarItem> BarItems { get; } = new Collection<BarItem>();
         public void BeginInit() { }
         public void EndInit() { }
@@ -1929,15 +1940,18 @@ namespace DevExpress.XtraScheduler
             var menu = new SchedulerPopupMenu { Id = List.SelectedItems.Count > 0 ? SchedulerMenuItemId.AppointmentMenu : SchedulerMenuItemId.DefaultMenu };
             if (menu.Id == SchedulerMenuItemId.DefaultMenu)
             {
-                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.NewAppointment, Caption = "New Appointment" });
-                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.NewAllDayEvent, Caption = "New All Day Event" });
-                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.NewRecurringAppointment, Caption = "New Recurring Appointment" });
+                if (OptionsCustomization.AllowAppointmentCreate != UsedAppointmentType.None)
+                {
+                    menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.NewAppointment, Caption = "New Appointment" });
+                    menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.NewAllDayEvent, Caption = "New All Day Event" });
+                    menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.NewRecurringAppointment, Caption = "New Recurring Appointment" });
+                }
                 menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.GotoToday, Caption = "Go to Today" });
             }
             else
             {
                 menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.OpenAppointment, Caption = "Open" });
-                menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.DeleteAppointment, Caption = "Delete" });
+                if (OptionsCustomization.AllowAppointmentDelete != UsedAppointmentType.None) menu.Items.Add(new SchedulerMenuItem { Id = SchedulerMenuItemId.DeleteAppointment, Caption = "Delete" });
             }
             foreach (SchedulerMenuItem item in menu.Items.OfType<SchedulerMenuItem>().ToList()) item.Click += (s, e) => RunMenuItem(item.Id);
             var args = new PopupMenuShowingEventArgs(menu);
@@ -2709,5 +2723,864 @@ namespace DevExpress.XtraScheduler
     {
         public SchedulerStorage() { }
         public SchedulerStorage(IContainer container) { container?.Add(this); }
+    }
+}
+
+// What 072's calendars, layouts, card views, gauges, bars and settings pages call beyond the above.
+
+namespace DevExpress.XtraScheduler
+{
+    public enum UsedAppointmentType { None, Recurring, NonRecurring, All, Custom }
+    public enum SchedulerViewType { Day, Week, Month, Timeline, WorkWeek, FullWeek, Gantt, Agenda, Year }
+
+    /// <summary>One time scale shown beside the day columns of a view.</summary>
+    public partial class TimeRuler
+    {
+        public string Caption { get; set; }
+        public bool Visible { get; set; } = true;
+    }
+
+    public partial class SchedulerViewBase
+    {
+        public SchedulerViewBase(SchedulerViewType type) { Type = type; }
+        public SchedulerViewType Type { get; }
+        public bool Enabled { get; set; } = true;
+        public Collection<TimeRuler> TimeRulers { get; } = new Collection<TimeRuler>();
+    }
+
+    public partial class SchedulerViewRepository
+    {
+        public SchedulerViewBase DayView { get; } = new SchedulerViewBase(SchedulerViewType.Day);
+        public SchedulerViewBase WorkWeekView { get; } = new SchedulerViewBase(SchedulerViewType.WorkWeek);
+        public SchedulerViewBase FullWeekView { get; } = new SchedulerViewBase(SchedulerViewType.FullWeek);
+        public SchedulerViewBase WeekView { get; } = new SchedulerViewBase(SchedulerViewType.Week);
+        public SchedulerViewBase MonthView { get; } = new SchedulerViewBase(SchedulerViewType.Month);
+        public SchedulerViewBase TimelineView { get; } = new SchedulerViewBase(SchedulerViewType.Timeline);
+        public SchedulerViewBase GanttView { get; } = new SchedulerViewBase(SchedulerViewType.Gantt);
+    }
+
+    /// <summary>What the user may do with appointments; the menu offers only what is allowed.</summary>
+    public partial class SchedulerOptionsCustomization
+    {
+        public UsedAppointmentType AllowAppointmentCopy { get; set; } = UsedAppointmentType.All;
+        public UsedAppointmentType AllowAppointmentCreate { get; set; } = UsedAppointmentType.All;
+        public UsedAppointmentType AllowAppointmentDelete { get; set; } = UsedAppointmentType.All;
+        public UsedAppointmentType AllowAppointmentDrag { get; set; } = UsedAppointmentType.All;
+        public UsedAppointmentType AllowAppointmentDragBetweenResources { get; set; } = UsedAppointmentType.All;
+        public UsedAppointmentType AllowAppointmentEdit { get; set; } = UsedAppointmentType.All;
+        public UsedAppointmentType AllowAppointmentResize { get; set; } = UsedAppointmentType.All;
+    }
+
+    public partial class SchedulerOptionsBehavior { public string ClientTimeZoneId { get; set; } = TimeZoneInfo.Local.Id; }
+
+    public partial class SchedulerControl
+    {
+        public SchedulerViewRepository Views { get; } = new SchedulerViewRepository();
+        public SchedulerOptionsCustomization OptionsCustomization { get; } = new SchedulerOptionsCustomization();
+        public SchedulerOptionsBehavior OptionsBehavior { get; } = new SchedulerOptionsBehavior();
+        public SchedulerViewType ActiveViewType { get; set; } = SchedulerViewType.Day;
+        /// <summary>Shows today.</summary>
+        public void GoToToday() => Start = DateTime.Today;
+        /// <summary>The appointments selected in the list.</summary>
+        public AppointmentBaseCollection SelectedAppointments => new AppointmentBaseCollection(List.SelectedItems.Cast<ListViewItem>().Select(i => (Appointment)i.Tag));
+    }
+
+    public partial class DateNavigator : ISupportInitialize
+    {
+        public DateNavigatorAppearances CalendarAppearance { get; } = new DateNavigatorAppearances();
+        public DevExpress.XtraEditors.Repository.RepositoryItemTextEdit CalendarTimeProperties { get; } = new DevExpress.XtraEditors.Repository.RepositoryItemTextEdit();
+        public System.Windows.Forms.Padding CellPadding { get; set; }
+        /// <summary>The first day of a week row, as a DayOfWeek (the calendar's own Day counts from Monday).</summary>
+        public new DayOfWeek FirstDayOfWeek { get { return (DayOfWeek)(((int)base.FirstDayOfWeek + 1) % 7); } set { base.FirstDayOfWeek = (Day)(((int)value + 6) % 7); } }
+        public void BeginInit() { }
+        public void EndInit() { }
+    }
+
+    public partial class DateNavigatorAppearances
+    {
+        /// <summary>Days with appointments: shown bold by the calendar.</summary>
+        public DevExpress.Utils.AppearanceObject DayCellSpecial { get; } = new DevExpress.Utils.AppearanceObject();
+    }
+
+    public partial class AppointmentCustomFieldMapping
+    {
+        public AppointmentCustomFieldMapping(string name, string member) : this(name, member, FieldValueType.Object) { }
+    }
+
+    public partial class AppointmentStorage
+    {
+        /// <summary>Reloading from the data source is this storage's own list; kept as a setting.</summary>
+        public bool AutoReload { get; set; }
+        /// <summary>Takes every appointment out of the storage.</summary>
+        public void Clear()
+        {
+            var removed = Items.ToArray();
+            Items.Clear();
+            foreach (var a in removed) a.Storage = null;
+            if (removed.Length > 0) owner.Raise(owner.appointmentsDeleted, removed);
+        }
+    }
+
+    public partial class Appointment
+    {
+        readonly AppointmentBaseCollection exceptions = new AppointmentBaseCollection();
+
+        /// <summary>Takes over the other appointment's times, texts, custom fields and recurrence.</summary>
+        public void Assign(Appointment source)
+        {
+            if (source == null) return;
+            start = source.start; duration = source.duration; allDay = source.allDay; subject = source.subject; description = source.description;
+            var fields = new CustomFieldCollection();
+            foreach (var kv in source.CustomFields.Pairs) fields[kv.Key] = kv.Value;
+            CustomFields = fields;
+            if (source.RecurrenceInfo != null && RecurrenceInfo != null)
+            {
+                var r = source.RecurrenceInfo;
+                RecurrenceInfo.Type = r.Type; RecurrenceInfo.Periodicity = r.Periodicity; RecurrenceInfo.WeekDays = r.WeekDays; RecurrenceInfo.DayNumber = r.DayNumber;
+                RecurrenceInfo.Month = r.Month; RecurrenceInfo.Range = r.Range; RecurrenceInfo.OccurrenceCount = r.OccurrenceCount; RecurrenceInfo.End = r.End;
+            }
+            Changed();
+        }
+
+        /// <summary>The changed or deleted occurrences of a pattern.</summary>
+        public AppointmentBaseCollection GetExceptions() => new AppointmentBaseCollection(exceptions);
+
+        /// <summary>Makes the occurrence at recurrenceIndex a changed or deleted one of this pattern.</summary>
+        public Appointment CreateException(AppointmentType type, int recurrenceIndex)
+        {
+            if (Type != AppointmentType.Pattern) return null;
+            var occurrence = GetOccurrence(recurrenceIndex);
+            var exception = new Appointment(type) { RecurrenceIndex = recurrenceIndex, Storage = Storage };
+            if (occurrence != null) { exception.start = occurrence.start; exception.duration = occurrence.duration; exception.allDay = allDay; exception.subject = subject; exception.description = description; }
+            exception.RecurrenceInfo = RecurrenceInfo;
+            exceptions.RemoveAll(e => e.RecurrenceIndex == recurrenceIndex);
+            exceptions.Add(exception);
+            return exception;
+        }
+    }
+
+    public partial class CustomFieldCollection { internal IEnumerable<KeyValuePair<string, object>> Pairs => values; }
+}
+
+namespace DevExpress.XtraGrid.Views.Grid
+{
+    public enum GridMultiSelectMode { RowSelect, CellSelect, CheckBoxRowSelect }
+    public enum GridMenuType { User, Summary, Column, Group, Row, AutoFilter }
+
+    public partial class PopupMenuShowingEventArgs
+    {
+        /// <summary>The menu of a column header, or of a row.</summary>
+        public GridMenuType MenuType => HitInfo != null && HitInfo.InColumn ? GridMenuType.Column : GridMenuType.Row;
+    }
+
+    public partial class RowClickEventArgs
+    {
+        public DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo HitInfo => new DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo { HitPoint = Location, RowHandle = RowHandle };
+    }
+
+    public partial class GridView
+    {
+        /// <summary>What lies at the point of the grid: row, column or column header.</summary>
+        public DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo CalcHitInfo(Point pt)
+        {
+            var info = new DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo { HitPoint = pt };
+            if (Grid == null) return info;
+            var hit = Grid.HitTest(pt.X, pt.Y);
+            if (hit.RowIndex >= 0) info.RowHandle = hit.RowIndex;
+            if (hit.ColumnIndex >= 0) info.Column = Columns.FirstOrDefault(c => c.Shown == Grid.Columns[hit.ColumnIndex]);
+            info.InColumn = hit.Type == DataGridViewHitTestType.ColumnHeader;
+            return info;
+        }
+        /// <summary>The rows under a group row; the table view shows no group rows, so none.</summary>
+        public int GetChildRowCount(int rowHandle) => 0;
+
+        Form customizationForm;
+        /// <summary>The column chooser: a window with a check box per column that shows or hides it.</summary>
+        public Form CustomizationForm
+        {
+            get
+            {
+                if (customizationForm != null && !customizationForm.IsDisposed) return customizationForm;
+                customizationForm = new Form { Text = "Customization", Size = new Size(220, 300), FormBorderStyle = FormBorderStyle.SizableToolWindow };
+                var list = new CheckedListBox { Dock = DockStyle.Fill, CheckOnClick = true };
+                foreach (var c in Columns) list.Items.Add(c, c.Visible);
+                list.ItemCheck += (s, e) => ((GridColumn)list.Items[e.Index]).Visible = e.NewValue == CheckState.Checked;
+                customizationForm.Controls.Add(list);
+                return customizationForm;
+            }
+        }
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
+{
+    /// <summary>A group row's painting information: its column, value and text.</summary>
+    public partial class GridGroupRowInfo
+    {
+        public GridColumn Column { get; set; }
+        public object EditValue { get; set; }
+        public string GroupText { get; set; }
+    }
+}
+
+namespace DevExpress.XtraGrid.Localization
+{
+    public enum GridStringId
+    {
+        MenuColumnSortAscending, MenuColumnSortDescending, MenuColumnClearSorting, MenuColumnGroup, MenuColumnUnGroup, MenuColumnColumnCustomization,
+        MenuColumnBestFit, MenuColumnFilter, MenuColumnClearFilter, MenuColumnBestFitAllColumns, MenuColumnGroupBox, MenuColumnRemoveColumn,
+        MenuColumnFilterEditor, MenuColumnFindFilterShow, MenuColumnFindFilterHide, MenuColumnAutoFilterRowShow, MenuColumnAutoFilterRowHide,
+        MenuColumnFilterMode, MenuColumnFilterModeValue, MenuColumnFilterModeDisplayText
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Base
+{
+    public partial class RowObjectCustomDrawEventArgs
+    {
+        /// <summary>The painting information of the row (a GridGroupRowInfo for a group row).</summary>
+        public object Info { get; set; }
+    }
+
+    public partial class DragObjectOverEventArgs
+    {
+        public DragObjectDropInfo DropInfo { get; } = new DragObjectDropInfo();
+    }
+    public partial class DragObjectDropInfo { public bool Valid { get; set; } = true; }
+
+    public partial class ColumnViewOptionsFilter
+    {
+        public bool ShowAllTableValuesInCheckedFilterPopup { get; set; }
+    }
+
+    public partial class ColumnView
+    {
+        bool activeFilterEnabled = true;
+        string disabledFilter;
+        /// <summary>Off: the filter string is kept but the rows are not filtered.</summary>
+        public bool ActiveFilterEnabled
+        {
+            get { return activeFilterEnabled; }
+            set
+            {
+                if (activeFilterEnabled == value) return;
+                activeFilterEnabled = value;
+                if (!value) { disabledFilter = ActiveFilterString; ActiveFilterString = string.Empty; }
+                else if (disabledFilter != null) { ActiveFilterString = disabledFilter; disabledFilter = null; }
+            }
+        }
+
+        GridColumnSortInfoCollection sortInfo;
+        public GridColumnSortInfoCollection SortInfo => sortInfo ?? (sortInfo = new GridColumnSortInfoCollection());
+    }
+}
+
+namespace DevExpress.XtraGrid.Columns
+{
+    public partial class GridColumnSortInfo
+    {
+        public GridColumnSortInfo(GridColumn column, DevExpress.Data.ColumnSortOrder sortOrder) { Column = column; SortOrder = sortOrder; }
+        public GridColumn Column { get; }
+        public DevExpress.Data.ColumnSortOrder SortOrder { get; }
+    }
+
+    /// <summary>The sorted columns: adding one sorts its column.</summary>
+    public partial class GridColumnSortInfoCollection : Collection<GridColumnSortInfo>
+    {
+        public GridColumnSortInfo Add(GridColumn column, DevExpress.Data.ColumnSortOrder sortOrder) { var info = new GridColumnSortInfo(column, sortOrder); Add(info); return info; }
+        public void AddRange(GridColumnSortInfo[] infos) { foreach (var i in infos) Add(i); }
+        protected override void InsertItem(int index, GridColumnSortInfo item) { base.InsertItem(index, item); if (item.Column != null) item.Column.SortOrder = item.SortOrder; }
+    }
+
+    public partial class LayoutViewColumn
+    {
+        public DevExpress.XtraGrid.Views.Layout.LayoutViewField LayoutViewField { get; set; }
+    }
+}
+
+namespace DevExpress.XtraGrid
+{
+    public partial class GridControl
+    {
+        public object MenuManager { get; set; }
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Layout
+{
+    public enum LayoutCardArrangeRule { ShowWholeCards, AllowPartialCards }
+
+    public partial class LayoutViewOptionsItemText { public int TextToControlDistance { get; set; } = 5; }
+
+    public partial class LayoutView
+    {
+        public Size CardMinSize { get; set; }
+        public int DetailHeight { get; set; } = 350;
+        public LayoutViewOptionsItemText OptionsItemText { get; } = new LayoutViewOptionsItemText();
+        public LayoutViewCard TemplateCard { get; set; }
+
+        /// <summary>What lies at the point: the card (row) there.</summary>
+        public DevExpress.XtraGrid.Views.Layout.ViewInfo.LayoutViewHitInfo CalcHitInfo(Point pt)
+        {
+            var info = new DevExpress.XtraGrid.Views.Layout.ViewInfo.LayoutViewHitInfo { HitPoint = pt };
+            var hit = Grid?.HitTest(pt.X, pt.Y);
+            if (hit != null && hit.RowIndex >= 0) info.RowHandle = hit.RowIndex;
+            return info;
+        }
+    }
+
+    public partial class LayoutViewCard
+    {
+        public DevExpress.Utils.GroupElementLocation HeaderButtonsLocation { get; set; }
+        public LayoutViewOptionsItemText OptionsItemText { get; } = new LayoutViewOptionsItemText();
+        public Size MinSize { get; set; }
+    }
+
+    public partial class LayoutViewField
+    {
+        public int EditorPreferredWidth { get; set; }
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Layout.ViewInfo
+{
+    public partial class LayoutViewHitInfo { public Point HitPoint { get; set; } }
+}
+
+namespace DevExpress.XtraGrid.Views.Layout.Events
+{
+    public partial class LayoutViewCardCaptionImageEventArgs
+    {
+        public DevExpress.Utils.GroupElementLocation CaptionImageLocation { get; set; }
+        public bool CaptionImageVisible { get; set; }
+    }
+}
+
+namespace DevExpress.XtraEditors
+{
+    public partial class HScrollBar : System.Windows.Forms.HScrollBar { }
+    public partial class VScrollBar : System.Windows.Forms.VScrollBar { }
+
+    public enum FilterEditorViewMode { Visual, Text, VisualAndText, TextAndVisual }
+    public enum FindMode { Default, Always, FindClick }
+
+    public partial class XtraFolderBrowserDialog
+    {
+        public XtraFolderBrowserDialog() { }
+        public XtraFolderBrowserDialog(IContainer container) { container?.Add(this); }
+    }
+
+    public static partial class XtraMessageBox
+    {
+        public static DialogResult Show(string text, string caption) => MessageBox.Show(text, caption);
+        public static DialogResult Show(DevExpress.LookAndFeel.UserLookAndFeel lookAndFeel, string text, string caption, MessageBoxButtons buttons) =>
+            MessageBox.Show(lookAndFeel?.Owner, text, caption, buttons);
+    }
+
+    /// <summary>The image of a button, set on the button itself.</summary>
+    public partial class SimpleButtonImageOptions
+    {
+        readonly SimpleButton button;
+        internal SimpleButtonImageOptions(SimpleButton button) { this.button = button; }
+        public Image Image { get { return button.Image; } set { button.Image = value; } }
+        public ImageLocation Location { get { return button.ImageLocation; } set { button.ImageLocation = value; } }
+    }
+
+    public partial class SimpleButton
+    {
+        SimpleButtonImageOptions imageOptions;
+        public SimpleButtonImageOptions ImageOptions => imageOptions ?? (imageOptions = new SimpleButtonImageOptions(this));
+    }
+}
+
+namespace DevExpress.XtraEditors.Repository
+{
+    public partial class RepositoryItemPictureEdit : RepositoryItem { public RepositoryItemPictureEdit() : base(new PictureBox { SizeMode = PictureBoxSizeMode.Zoom }) { } }
+    public partial class RepositoryItemMemoEdit : RepositoryItemTextEdit { public RepositoryItemMemoEdit() : base(new TextBox { Multiline = true, ScrollBars = ScrollBars.Vertical }) { } }
+
+    /// <summary>Shows rich text (RTF or plain) in a cell.</summary>
+    public partial class RepositoryItemRichTextEdit : RepositoryItem
+    {
+        public RepositoryItemRichTextEdit() : base(new RichTextBox { BorderStyle = System.Windows.Forms.BorderStyle.None }) { }
+        public bool AutoHeight { get; set; } = true;
+        public int CustomHeight { get; set; }
+        public bool ReadOnly { get { return ((RichTextBox)OwnerEdit).ReadOnly; } set { ((RichTextBox)OwnerEdit).ReadOnly = value; } }
+        public int HorizontalIndent { get { return ((RichTextBox)OwnerEdit).SelectionIndent; } set { ((RichTextBox)OwnerEdit).SelectionIndent = value; } }
+        public int VerticalIndent { get; set; }
+    }
+}
+
+namespace DevExpress.Utils
+{
+    public enum EditorShowMode { Default, MouseDown, MouseUp, Click, MouseDownFocused }
+
+    /// <summary>A mouse event that handlers can mark handled.</summary>
+    public partial class DXMouseEventArgs : MouseEventArgs
+    {
+        public DXMouseEventArgs(MouseButtons button, int clicks, int x, int y, int delta) : base(button, clicks, x, y, delta) { }
+        public bool Handled { get; set; }
+        public static DXMouseEventArgs GetMouseArgs(MouseEventArgs e) => e as DXMouseEventArgs ?? new DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta);
+    }
+
+    /// <summary>A line of a tip with an image; in the tip's lines it stands as its text.</summary>
+    public partial class ToolTipItem
+    {
+        public string Text { get; set; }
+        public Image Image { get; set; }
+        public static implicit operator string(ToolTipItem item) => item?.Text;
+    }
+
+    public partial class AppearanceObject
+    {
+        /// <summary>The style added to the font (bold days, for example).</summary>
+        public FontStyle FontStyleDelta { get; set; }
+    }
+}
+
+namespace DevExpress.XtraTab
+{
+    /// <summary>The appearances of a tab page: its header in each state and its client area.</summary>
+    public partial class PageAppearance : DevExpress.Utils.AppearanceObject
+    {
+        public DevExpress.Utils.AppearanceObject Header { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject HeaderActive { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject HeaderHotTracked { get; } = new DevExpress.Utils.AppearanceObject();
+        public DevExpress.Utils.AppearanceObject PageClient { get; } = new DevExpress.Utils.AppearanceObject();
+    }
+
+    public partial class XtraTabControl
+    {
+        /// <summary>True: the tabs fill the width of the control.</summary>
+        public DevExpress.Utils.DefaultBoolean HeaderAutoFill
+        {
+            get { return SizeMode == TabSizeMode.FillToRight ? DevExpress.Utils.DefaultBoolean.True : DevExpress.Utils.DefaultBoolean.Default; }
+            set { SizeMode = value == DevExpress.Utils.DefaultBoolean.True ? TabSizeMode.FillToRight : TabSizeMode.Normal; }
+        }
+        /// <summary>The space inside the control around its pages.</summary>
+        public new System.Windows.Forms.Padding Padding { get { return ((Control)this).Padding; } set { ((Control)this).Padding = value; } }
+    }
+}
+
+namespace DevExpress.Skins
+{
+    public partial class SkinSize
+    {
+        public Size MinSize { get; set; }
+    }
+
+    public partial class SkinElement
+    {
+        /// <summary>WinForms draws a form's frame outside its client area, so a skin frame takes no client space.</summary>
+        public SkinSize Size { get; } = new SkinSize();
+    }
+
+    /// <summary>The named colors of a skin, read from the system colors of the same meaning.</summary>
+    public partial class SkinColors
+    {
+        public Color this[string name]
+        {
+            get
+            {
+                switch (name)
+                {
+                    case "Text": case "ControlText": return SystemColors.ControlText;
+                    case "WindowText": return SystemColors.WindowText;
+                    case "Window": return SystemColors.Window;
+                    case "Control": return SystemColors.Control;
+                    case "Highlight": return SystemColors.Highlight;
+                    case "HighlightText": return SystemColors.HighlightText;
+                    case "DisabledText": return SystemColors.GrayText;
+                    case "Critical": return Color.Red;
+                    default: return Color.Empty;
+                }
+            }
+        }
+    }
+
+    public partial class Skin
+    {
+        public SkinElement this[string name]
+        {
+            get
+            {
+                var element = elements.FirstOrDefault(e => e.Name == name);
+                if (element == null) { element = new SkinElement(name); elements.Add(element); }
+                return element;
+            }
+        }
+        public SkinColors Colors { get; } = new SkinColors();
+    }
+
+    public static class FormSkins
+    {
+        public const string SkinFormFrameRight = "FormFrameRight";
+        public const string SkinFormFrameLeft = "FormFrameLeft";
+        public static Skin GetSkin(DevExpress.LookAndFeel.UserLookAndFeel lookAndFeel) => new Skin(lookAndFeel?.ActiveSkinName ?? "DevExpress Style", 0);
+    }
+
+    public static class CommonSkins
+    {
+        public static Skin GetSkin(DevExpress.LookAndFeel.UserLookAndFeel lookAndFeel) => new Skin(lookAndFeel?.ActiveSkinName ?? "DevExpress Style", 0);
+    }
+}
+
+namespace DevExpress.XtraPrinting
+{
+    /// <summary>Report export formats, in the order the server's report renderer reads them (PDF, HTML, MHT, RTF, XLS, XLSX, CSV, text, image).</summary>
+    public enum ExportFormat { Pdf, Html, Mht, Rtf, Xls, Xlsx, Csv, Text, Image, NativeFormat }
+}
+
+namespace DevExpress.XtraBars
+{
+    [Flags] public enum BarCanDockStyle { None = 0, Floating = 1, Left = 2, Top = 4, Right = 8, Bottom = 16, Standalone = 32, All = 63 }
+    public enum BarDockStyle { None, Left, Top, Right, Bottom, Standalone }
+
+    public partial class LinkPersistInfo
+    {
+        public LinkPersistInfo(BarItem item) { Item = item; }
+        public LinkPersistInfo(BarItem item, bool beginGroup) { Item = item; BeginGroup = beginGroup; }
+        public BarItem Item { get; }
+        public bool BeginGroup { get; }
+    }
+
+    /// <summary>The links of a bar: adding one puts its item on the bar.</summary>
+    public partial class LinksInfo : Collection<LinkPersistInfo>
+    {
+        readonly Bar bar;
+        internal LinksInfo(Bar bar) { this.bar = bar; }
+        public void AddRange(LinkPersistInfo[] links) { foreach (var l in links) Add(l); }
+        protected override void InsertItem(int index, LinkPersistInfo item)
+        {
+            base.InsertItem(index, item);
+            if (item.BeginGroup) bar.ToolStrip.Items.Add(new ToolStripSeparator());
+            bar.AddItem(item.Item);
+        }
+    }
+
+    public partial class BarOptions
+    {
+        public bool AllowQuickCustomization { get; set; } = true;
+        public bool DrawDragBorder { get; set; } = true;
+        public bool UseWholeRow { get; set; }
+    }
+
+    public partial class Bar
+    {
+        LinksInfo links;
+        BarDockStyle dockStyle = BarDockStyle.Top;
+        public BarCanDockStyle CanDockStyle { get; set; } = BarCanDockStyle.All;
+        public int DockCol { get; set; }
+        public int DockRow { get; set; }
+        /// <summary>The edge of the form the bar sits at.</summary>
+        public BarDockStyle DockStyle
+        {
+            get { return dockStyle; }
+            set
+            {
+                dockStyle = value;
+                ToolStrip.Dock = value == BarDockStyle.Bottom ? System.Windows.Forms.DockStyle.Bottom : value == BarDockStyle.Left ? System.Windows.Forms.DockStyle.Left
+                    : value == BarDockStyle.Right ? System.Windows.Forms.DockStyle.Right : value == BarDockStyle.Top ? System.Windows.Forms.DockStyle.Top : System.Windows.Forms.DockStyle.None;
+            }
+        }
+        public LinksInfo LinksPersistInfo => links ?? (links = new LinksInfo(this));
+        public BarOptions OptionsBar { get; } = new BarOptions();
+    }
+
+    public partial class BarManager
+    {
+        /// <summary>Puts the bars on the form now, at the edges their dock style names.</summary>
+        public void ForceInitialize()
+        {
+            if (form == null) return;
+            foreach (var bar in Bars) { if (bar.DockStyle == BarDockStyle.Top) bar.ToolStrip.Dock = System.Windows.Forms.DockStyle.Top; if (!form.Controls.Contains(bar.ToolStrip)) form.Controls.Add(bar.ToolStrip); }
+        }
+    }
+
+    public partial class BarPropertiesBar
+    {
+        public Size DefaultGlyphSize { get; set; } = new Size(16, 16);
+        public Size DefaultLargeGlyphSize { get; set; } = new Size(32, 32);
+    }
+
+    public partial class BarAndDockingController
+    {
+        public BarPropertiesBar PropertiesBar { get; } = new BarPropertiesBar();
+    }
+
+    public partial class PopupMenu
+    {
+        public string Name { get; set; }
+    }
+}
+
+namespace DevExpress.XtraBars.Navigation
+{
+    public enum AnimationType { None, Default, Simple, Spline }
+
+    public partial class AccordionControl
+    {
+        public AnimationType AnimationType { get; set; }
+    }
+}
+
+namespace DevExpress.XtraLayout
+{
+    public partial class BaseItemCollection : Collection<BaseLayoutItem>
+    {
+        public void AddRange(BaseLayoutItem[] items) { foreach (var i in items) Add(i); }
+    }
+
+    public partial class BaseLayoutItem
+    {
+        public Size TextSize { get; set; }
+    }
+
+    /// <summary>An empty place in a layout.</summary>
+    public partial class EmptySpaceItem : BaseLayoutItem { }
+
+    public partial class LayoutControlItem
+    {
+        /// <summary>Whether the control is shown.</summary>
+        public bool ContentVisible { get { return control == null || control.Visible; } set { if (control != null) control.Visible = value; } }
+        /// <summary>The control fills the whole item.</summary>
+        public bool FillControlToClientArea { get { return control != null && control.Dock == DockStyle.Fill; } set { if (control != null) control.Dock = value ? DockStyle.Fill : DockStyle.None; } }
+    }
+
+    /// <summary>What lies at a point of a layout: the item, and whether the point is on its sizing edge.</summary>
+    public partial class BaseLayoutHitInfo
+    {
+        public BaseLayoutItem Item { get; set; }
+        public bool IsSizing { get; set; }
+        public Point HitPoint { get; set; }
+    }
+
+    public partial class LayoutControl
+    {
+        /// <summary>Adds the item to the root group.</summary>
+        public void AddItem(BaseLayoutItem item) => Root.AddItem(item);
+
+        /// <summary>The item whose control holds the point; within 4 pixels of its right or bottom edge the point is on the sizing edge.</summary>
+        public BaseLayoutHitInfo CalcHitInfo(Point pt)
+        {
+            var info = new BaseLayoutHitInfo { HitPoint = pt };
+            foreach (var item in AllItems(Root).OfType<LayoutControlItem>())
+            {
+                var c = item.Control;
+                if (c == null || !c.Visible || c.Parent != this || !c.Bounds.Contains(pt)) continue;
+                info.Item = item;
+                info.IsSizing = c.Bounds.Right - pt.X <= 4 || c.Bounds.Bottom - pt.Y <= 4;
+                break;
+            }
+            return info;
+        }
+
+        /// <summary>The item that holds the control.</summary>
+        public BaseLayoutItem GetItemByControl(Control control) => AllItems(Root).OfType<LayoutControlItem>().FirstOrDefault(i => i.Control == control);
+
+        internal static IEnumerable<BaseLayoutItem> AllItems(LayoutControlGroup group)
+        {
+            if (group == null) yield break;
+            foreach (var item in group.Items)
+            {
+                yield return item;
+                if (item is LayoutControlGroup g) foreach (var sub in AllItems(g)) yield return sub;
+            }
+        }
+    }
+}
+
+namespace DevExpress.XtraLayout.Customization
+{
+    public partial class LayoutItemDragController
+    {
+        /// <summary>A drop at the point of the group: before the item whose control holds it, else at the end.</summary>
+        public LayoutItemDragController(DevExpress.XtraLayout.BaseLayoutItem dragItem, DevExpress.XtraLayout.LayoutControlGroup group, Point pt)
+        {
+            DragItem = dragItem;
+            Group = group;
+            Item = DevExpress.XtraLayout.LayoutControl.AllItems(group).OfType<DevExpress.XtraLayout.LayoutControlItem>()
+                .FirstOrDefault(i => i.Control != null && i.Control.Visible && i.Control.Bounds.Contains(pt));
+        }
+        /// <summary>The other controller's drop place, for this item.</summary>
+        public LayoutItemDragController(DevExpress.XtraLayout.BaseLayoutItem dragItem, LayoutItemDragController place)
+        {
+            DragItem = dragItem; Item = place?.Item; Group = place?.Group;
+        }
+        public DevExpress.XtraLayout.LayoutControlGroup Group { get; }
+
+        /// <summary>Moves the dragged item to the drop place and lays the layout out again.</summary>
+        public void Drag()
+        {
+            var target = (Item?.Parent) ?? Group;
+            if (DragItem == null || target == null || DragItem == Item) return;
+            DragItem.Parent?.Items.Remove(DragItem);
+            int index = Item == null ? target.Items.Count : Math.Max(0, target.Items.IndexOf(Item));
+            target.Items.Insert(index, DragItem);
+            DragItem.Parent = target;
+            var owner = target.Owner ?? DragItem.Owner;
+            if (owner != null) { owner.Place(DragItem as DevExpress.XtraLayout.LayoutControlItem); owner.LayoutChanged(); }
+        }
+    }
+}
+
+namespace DevExpress.XtraLayout.Dragging
+{
+    public partial class DragFrameWindow
+    {
+        public DevExpress.XtraLayout.Customization.LayoutItemDragController DragController { get; set; }
+        /// <summary>Forgets the drop place.</summary>
+        public void Reset() => DragController = null;
+    }
+}
+
+namespace DevExpress.XtraGauges.Base
+{
+    public interface IGauge { string Name { get; } }
+}
+
+namespace DevExpress.XtraGauges.Core.Drawing
+{
+    /// <summary>A solid brush given as "Color:Name" (or "Color:#RRGGBB").</summary>
+    public partial class SolidBrushObject
+    {
+        public SolidBrushObject(string definition)
+        {
+            var value = definition != null && definition.StartsWith("Color:") ? definition.Substring(6) : definition;
+            Color = string.IsNullOrEmpty(value) ? Color.Empty : ColorTranslator.FromHtml(value);
+        }
+        public Color Color { get; }
+    }
+}
+
+namespace DevExpress.XtraGauges.Core.Base
+{
+    public partial struct TextSpacing
+    {
+        public TextSpacing(int left, int top, int right, int bottom) { Left = left; Top = top; Right = right; Bottom = bottom; }
+        public int Left { get; }
+        public int Top { get; }
+        public int Right { get; }
+        public int Bottom { get; }
+    }
+}
+
+namespace DevExpress.XtraGauges.Core.Model
+{
+    public enum DigitalGaugeDisplayMode { Default, Matrix5x8, Matrix8x14, FourteenSegment, SevenSegment }
+    public partial class DigitalGaugeAppearance { public DevExpress.XtraGauges.Core.Drawing.SolidBrushObject ContentBrush { get; set; } }
+}
+
+namespace DevExpress.XtraGauges.Win
+{
+    /// <summary>The gauges of a control; adding one shows it there.</summary>
+    public partial class GaugeCollection : Collection<object>
+    {
+        readonly GaugeControl owner;
+        internal GaugeCollection(GaugeControl owner) { this.owner = owner; }
+        public void AddRange(DevExpress.XtraGauges.Base.IGauge[] gauges) { foreach (var g in gauges) Add(g); }
+        protected override void InsertItem(int index, object item)
+        {
+            base.InsertItem(index, item);
+            if (item is DevExpress.XtraGauges.Win.Gauges.Digital.DigitalGauge d) d.Owner = owner;
+            owner.Invalidate();
+        }
+    }
+
+    /// <summary>Draws its digital gauges' texts in their bounds.</summary>
+    public partial class GaugeControl
+    {
+        public GaugeControl() { Gauges = new GaugeCollection(this); SetStyle(ControlStyles.OptimizedDoubleBuffer | ControlStyles.AllPaintingInWmPaint | ControlStyles.UserPaint | ControlStyles.SupportsTransparentBackColor, true); }
+        public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            base.OnPaint(e);
+            foreach (var gauge in Gauges.OfType<DevExpress.XtraGauges.Win.Gauges.Digital.DigitalGauge>())
+            {
+                var bounds = gauge.Bounds.IsEmpty ? ClientRectangle : gauge.Bounds;
+                if (gauge.AppearanceOff.ContentBrush != null && !gauge.AppearanceOff.ContentBrush.Color.IsEmpty)
+                    using (var back = new SolidBrush(gauge.AppearanceOff.ContentBrush.Color)) e.Graphics.FillRectangle(back, bounds);
+                var fore = gauge.AppearanceOn.ContentBrush?.Color ?? ForeColor;
+                using (var font = new Font(FontFamily.GenericMonospace, Math.Max(6f, bounds.Height * 0.5f), FontStyle.Bold, GraphicsUnit.Pixel))
+                    TextRenderer.DrawText(e.Graphics, gauge.Text ?? string.Empty, font, bounds, fore.IsEmpty ? ForeColor : fore, TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter);
+            }
+        }
+    }
+}
+
+namespace DevExpress.XtraGauges.Win.Gauges.Digital
+{
+    public partial class DigitalGauge : DevExpress.XtraGauges.Base.IGauge
+    {
+        string text;
+        internal Control Owner { get; set; }
+        public string Name { get; set; }
+        public Rectangle Bounds { get; set; }
+        public DevExpress.XtraGauges.Core.Model.DigitalGaugeDisplayMode DisplayMode { get; set; }
+        public DevExpress.XtraGauges.Core.Base.TextSpacing Padding { get; set; }
+        public DevExpress.XtraGauges.Core.Model.DigitalGaugeAppearance AppearanceOn { get; } = new DevExpress.XtraGauges.Core.Model.DigitalGaugeAppearance();
+        public DevExpress.XtraGauges.Core.Model.DigitalGaugeAppearance AppearanceOff { get; } = new DevExpress.XtraGauges.Core.Model.DigitalGaugeAppearance();
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Grid
+{
+    /// <summary>The edit form of a row: the control shown in it in place of the default one.</summary>
+    public partial class GridOptionsEditForm
+    {
+        public Control CustomEditFormLayout { get; set; }
+    }
+
+    public partial class GridView
+    {
+        public GridOptionsEditForm OptionsEditForm { get; } = new GridOptionsEditForm();
+
+        /// <summary>Opens the edit form of the focused row: the custom layout in a dialog with OK and Cancel; OK reports the row as updated.</summary>
+        public void ShowEditForm()
+        {
+            var layout = OptionsEditForm.CustomEditFormLayout;
+            if (layout == null || !IsValidRowHandle(FocusedRowHandle)) return;
+            using (var form = new Form { Text = GridControl?.FindForm()?.Text ?? string.Empty, StartPosition = FormStartPosition.CenterParent, ClientSize = new Size(Math.Max(300, layout.Width), Math.Max(150, layout.Height) + 40) })
+            {
+                var buttons = new FlowLayoutPanel { Dock = DockStyle.Bottom, FlowDirection = FlowDirection.RightToLeft, Height = 36 };
+                var ok = new Button { Text = "OK", DialogResult = DialogResult.OK };
+                var cancel = new Button { Text = "Cancel", DialogResult = DialogResult.Cancel };
+                buttons.Controls.Add(cancel); buttons.Controls.Add(ok);
+                form.AcceptButton = ok; form.CancelButton = cancel;
+                var oldParent = layout.Parent;
+                layout.Dock = DockStyle.Fill;
+                form.Controls.Add(layout); form.Controls.Add(buttons);
+                var result = form.ShowDialog(GridControl?.FindForm());
+                form.Controls.Remove(layout);
+                oldParent?.Controls.Add(layout);
+                if (result == DialogResult.OK) { Grid?.EndEdit(); RefreshData(); }
+            }
+        }
+    }
+}
+
+namespace DevExpress.XtraEditors.Controls
+{
+    /// <summary>The items of a combo box editor: its ComboBox's items, also filled from any collection.</summary>
+    public partial class ComboBoxItemCollection : IList
+    {
+        readonly ComboBox.ObjectCollection items;
+        internal ComboBoxItemCollection(ComboBox.ObjectCollection items) { this.items = items; }
+        public object this[int index] { get { return items[index]; } set { items[index] = value; } }
+        public int Count => items.Count;
+        public bool IsReadOnly => false;
+        public bool IsFixedSize => false;
+        public bool IsSynchronized => false;
+        public object SyncRoot => items;
+        public int Add(object item) => items.Add(item);
+        public void AddRange(object[] values) => items.AddRange(values);
+        public void AddRange(IEnumerable values) { foreach (var v in values) items.Add(v); }
+        public void Clear() => items.Clear();
+        public bool Contains(object value) => items.Contains(value);
+        public int IndexOf(object value) => items.IndexOf(value);
+        public void Insert(int index, object value) => items.Insert(index, value);
+        public void Remove(object value) => items.Remove(value);
+        public void RemoveAt(int index) => items.RemoveAt(index);
+        public void CopyTo(Array array, int index) => ((ICollection)items).CopyTo(array, index);
+        public IEnumerator GetEnumerator() => items.GetEnumerator();
     }
 }

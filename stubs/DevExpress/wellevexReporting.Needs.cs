@@ -32,7 +32,7 @@ namespace DevExpress.Skins
         public List<Skin> GetSkins() => skins;
     }
 
-    public class Skin
+    public partial class Skin
     {
         private readonly List<SkinElement> elements = new List<SkinElement>();
 
@@ -47,7 +47,7 @@ namespace DevExpress.Skins
     }
 
     /// <summary>One painted element of a skin: its colours and, if it has them, its glyph and image.</summary>
-    public class SkinElement
+    public partial class SkinElement
     {
         public SkinElement(string name) { Name = name; }
 
@@ -126,7 +126,7 @@ namespace DevExpress.XtraEditors
         }
     }
 
-    public static class XtraMessageBox
+    public static partial class XtraMessageBox
     {
         public static bool AllowCustomLookAndFeel { get; set; }
 
@@ -142,7 +142,7 @@ namespace DevExpress.XtraEditors.Repository
     public partial class RepositoryItemComboBox
     {
         /// <summary>The items of the combo box that owns these settings.</summary>
-        public ComboBox.ObjectCollection Items => ((ComboBox)OwnerEdit).Items;
+        public DevExpress.XtraEditors.Controls.ComboBoxItemCollection Items => new DevExpress.XtraEditors.Controls.ComboBoxItemCollection(((ComboBox)OwnerEdit).Items);
     }
 }
 

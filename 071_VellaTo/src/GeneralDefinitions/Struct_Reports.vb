@@ -97,6 +97,12 @@ Namespace GeneralDefinitions
         <ProtoMember(9)> Public Property Render_Receivers As String = String.Empty
         <ProtoMember(10)> Public Property Render_CC_Receivers As String = String.Empty
         <ProtoMember(11)> Public Property Render_BCC_Receivers As String = String.Empty
+        ''' <summary>
+        ''' A copy of these settings, so a rendering keeps the values it started with.
+        ''' </summary>
+        Public Function Clone() As Struct_Report_AutoRenderConfig
+            Return DirectCast(MemberwiseClone(), Struct_Report_AutoRenderConfig)
+        End Function
     End Class
 
     ''' <summary>
@@ -117,6 +123,8 @@ Namespace GeneralDefinitions
         <ProtoMember(10)> Public Property Render_Receivers As String = String.Empty
         <ProtoMember(11)> Public Property Render_CC_Receivers As String = String.Empty
         <ProtoMember(12)> Public Property Render_BCC_Receivers As String = String.Empty
+        <ProtoMember(13)> Public Property CrystalReport_Group_Time_Type As String = String.Empty
+        <ProtoMember(14)> Public Property CrystalReport_Group_Time_Count As Integer
     End Class
 
 End Namespace

@@ -215,6 +215,18 @@ Namespace GeneralEnums
         Setup
         ScheduledRingback
         InConnection
+        CallQueueExit
+        CallDispatched
+        CallRouted
+        CallIncoming
+        Pickup
+        IdleConnected
+        DestinationSelected
+        EmailRoutingQueueEnter
+        EmailRoutingQueueExit
+        INCOMING
+        EMAIL_COMPOSE
+        EMAIL_IDLE
 
         ''' <summary>
         ''' Explicit values start new bands, which leaves room for the implicit run below 1000 to
@@ -310,6 +322,7 @@ Namespace GeneralEnums
         ToRegister
         Available
         NotAvailableDirectAgentHostDown
+        CTI_INVALID
     End Enum
 
     Public Enum InboundState
@@ -342,6 +355,9 @@ Namespace GeneralEnums
         Fax
         WebChat
         MAPI
+        DoNotUse
+        Total
+        Max
     End Enum
 
     Public Enum RejectReason
@@ -356,6 +372,8 @@ Namespace GeneralEnums
         OutboundNotProcessed
         PreviewTimeout
         Telephone
+        InformProcess
+        CloseUnanswered
     End Enum
 
     Public Enum AdminErrorType
@@ -432,6 +450,10 @@ Namespace GeneralEnums
         PreviewCall
         CustomerServiceAssociation
         CustomerServiceAssociationFuture
+        REVERSED
+        Connected
+        Held
+        Waiting
     End Enum
 
     Public Enum OutboundContactState
@@ -704,6 +726,7 @@ Namespace GeneralEnums
         Listen
         Whisper
         Conference
+        Full
     End Enum
 
     Public Enum DTMFMode
