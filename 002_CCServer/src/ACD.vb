@@ -373,6 +373,13 @@ Public Class ACD
     End Sub
 
     ''' <summary>
+    ''' True when the number is the caller ID this ACD presents on its calls (NumberToPresent).
+    ''' </summary>
+    Public Function IsCallerIDEqual(callerID As String) As Boolean
+        Return Not String.IsNullOrWhiteSpace(NumberToPresent) AndAlso Not String.IsNullOrWhiteSpace(callerID) AndAlso NumberToPresent.Trim() = callerID.Trim()
+    End Function
+
+    ''' <summary>
     ''' LastConversations is keyed by sender, so it holds one entry per caller. The current agent is
     ''' preferred, then the previous one. It returns Nothing when neither is set or the caller is
     ''' unknown.

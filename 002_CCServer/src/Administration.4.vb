@@ -238,10 +238,10 @@ Partial Public Class Administration
 
 	Public Sub HandleMessage(Message As MSG_Check_SMTP_Settings)
 		' The check runs on a pool task so the message handler returns at once. The answer echoes
-		' ServerData so the admin can match it to the settings tested.
+		' RequestID and Configuration so the admin can match it to the settings tested.
 		Dim WorkerThread = Task.Factory.StartNew(Sub()
-													 Dim response = ServerDataAdminTasks.CheckSMTPSettings(Message.ServerData)
-													 Dim responseMessage = New MSG_Check_SMTP_Settings_Answer() With {.ServerData = Message.ServerData, .CanConnect = response}
+													 Dim response = ServerDataAdminTasks.CheckSMTPSettings(Message)
+													 Dim responseMessage = New MSG_Check_SMTP_Result() With {.RequestID = Message.RequestID, .Configuration = Message.Configuration, .Result = response Is Nothing, .ResultText = response}
 													 SendMessage(responseMessage)
 												 End Sub)
 
@@ -249,8 +249,8 @@ Partial Public Class Administration
 
 	Public Sub HandleMessage(Message As MSG_Check_POP_Settings)
 		Dim WorkerThread = Task.Factory.StartNew(Sub()
-													 Dim response = ServerDataAdminTasks.CheckPOP3Settings(Message.ServerData)
-													 Dim responseMessage = New MSG_Check_POP_Settings_Answer() With {.ServerData = Message.ServerData, .CanConnect = response}
+													 Dim response = ServerDataAdminTasks.CheckPOP3Settings(Message.Configuration)
+													 Dim responseMessage = New MSG_Check_POP_Result() With {.RequestID = Message.RequestID, .Configuration = Message.Configuration, .Result = response Is Nothing, .ResultText = response}
 													 SendMessage(responseMessage)
 												 End Sub)
 
@@ -263,9 +263,9 @@ Partial Public Class Administration
 		' The three stores are processed one after another: tickets, tracking, conversation data.
 		' Each helper traps its own exceptions, so a failure in one does not stop the next.
 		Dim AnonymizeThread = Task.Factory.StartNew(Sub()
-														Dim AnonymizedTickets As Integer = AnonymizeRecordingData(message.AnonymizeValue, message.AnonymizeLength)
-														Dim AnonymizedTracking As Integer = AnonymizeTrackingData(message.AnonymizeValue, message.AnonymizeLength)
-														Dim AnonymizedEdgeConvo As Integer = AnonymizeConversationAttachedData(message.AnonymizeValue, message.AnonymizeLength)
+														Dim AnonymizedTickets As Integer = AnonymizeRecordingData(message.PersonalData, message.NumberOfCharsToHide)
+														Dim AnonymizedTracking As Integer = AnonymizeTrackingData(message.PersonalData, message.NumberOfCharsToHide)
+														Dim AnonymizedEdgeConvo As Integer = AnonymizeConversationAttachedData(message.PersonalData, message.NumberOfCharsToHide)
 													End Sub)
 	End Sub
 
@@ -337,9 +337,9 @@ Partial Public Class Administration
 		' This runs in the same order and with the same per-step error trapping as the anonymize
 		' path.
 		Dim DeleteThread = Task.Factory.StartNew(Sub()
-													 Dim DeletedTickets As Integer = DeleteRecordingData(message.AnonymizeValue)
-													 Dim DeletedTracking As Integer = DeleteTrackingData(message.AnonymizeValue)
-													 Dim DeletedEdgeConvo As Integer = DeleteConversationAttachedData(message.AnonymizeValue)
+													 Dim DeletedTickets As Integer = DeleteRecordingData(message.PersonalData)
+													 Dim DeletedTracking As Integer = DeleteTrackingData(message.PersonalData)
+													 Dim DeletedEdgeConvo As Integer = DeleteConversationAttachedData(message.PersonalData)
 												 End Sub)
 	End Sub
 
@@ -630,7 +630,7 @@ Partial Public Class Administration
 			' The Try only guards starting the task. Exceptions thrown inside the worker stay in
 			' the returned task and are not traced here.
 			Dim WorkerThread = Task.Factory.StartNew(Sub()
-														 ServerDataAdminTasks.GetBackupFilesFromBackupServer(Message.path, Message.BackupFilter)
+														 SendMessage(New MSG_Admin_GetBackups With {.BackupFiles = GetBackups()})
 													 End Sub)
 		Catch ex As Exception
 			AdminTrace.Error(TraceHead, ex)
@@ -640,7 +640,9 @@ Partial Public Class Administration
 	Public Sub HandleMessage(Message As MSG_Admin_Create_Backup)
 		Try
 			Dim WorkerThread = Task.Factory.StartNew(Sub()
-														 CreateBackupFromBackupServer(Message)
+														 Dim FileName As String = Nothing
+														 Dim Status As Boolean = CreateBackup(FileName)
+														 SendMessage(New MSG_Admin_Create_Backup With {.BackupFile = FileName, .Status = Status})
 													 End Sub)
 		Catch ex As Exception
 			AdminTrace.Error(TraceHead, ex)
@@ -650,7 +652,7 @@ Partial Public Class Administration
 	Public Sub HandleMessage(Message As MSG_Admin_Restore_Backup)
 		Try
 			Dim WorkerThread = Task.Factory.StartNew(Sub()
-														 RestoreBackupFromBackupServer(Message)
+														 SendMessage(New MSG_Admin_Restore_Backup With {.BackupFile = Message.BackupFile, .Status = RestoreBackup(Message.BackupFile)})
 													 End Sub)
 		Catch ex As Exception
 			AdminTrace.Error(TraceHead, ex)
@@ -660,7 +662,7 @@ Partial Public Class Administration
 	Public Sub HandleMessage(Message As MSG_Admin_Delete_Backup)
 		Try
 			Dim WorkerThread = Task.Factory.StartNew(Sub()
-														 DeleteBackup(Message)
+														 SendMessage(New MSG_Admin_Delete_Backup With {.BackupFile = Message.BackupFile, .Status = DeleteBackup(Message.BackupFile)})
 													 End Sub)
 		Catch ex As Exception
 			AdminTrace.Error(TraceHead, ex)

@@ -344,7 +344,7 @@ Partial Public Class Administration
         Try
             ' Agents are matched by ID. If the agent is not logged in, the message is dropped
             ' without notice.
-            Dim agent As Agent = (From ag In AgentAdminTasks.GetLoggedInAgents Where ag.ID = Message.Agent Select ag).FirstOrDefault
+            Dim agent As Agent = (From ag In AgentAdminTasks.GetLoggedInAgents Where ag.ID = Message.Sender Select ag).FirstOrDefault
 
             If agent Is Nothing Then
             Else
@@ -359,7 +359,7 @@ Partial Public Class Administration
 
     Public Sub HandleMessage(ByVal Message As MSG_SendSupervisorChatMessage)
         Try
-            Dim agent As Agent = (From ag In AgentAdminTasks.GetLoggedInAgents Where ag.ID = Message.Agent Select ag).FirstOrDefault
+            Dim agent As Agent = (From ag In AgentAdminTasks.GetLoggedInAgents Where ag.ID = Message.Supervisor Select ag).FirstOrDefault
 
             If agent Is Nothing Then
             Else

@@ -250,4 +250,22 @@ Partial Public Class Agent
 
         Return Nothing
     End Function
+
+    ''' <summary>
+    ''' The agent rejected a conversation offered to it: the conversation records the rejection
+    ''' and the agent's rejection count (with its no-pick pause/logout threshold) rises.
+    ''' </summary>
+    Public Sub HandleMessage(ByVal Message As MSG_Agent_RejectConversation)
+        Try
+            Dim conversation As Conversation = Nothing
+            If Message.GUID IsNot Nothing AndAlso ConversationAdminTasks.Conversations.TryGetValue(Message.GUID, conversation) Then
+                Trace.Info("Conversation ", conversation, " rejected: ", Message.RejectReason)
+                conversation.SetState(ConversationState.Rejected, Message.RejectTime)
+                RejectedConversations += 1
+            End If
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Sub
+
 End Class

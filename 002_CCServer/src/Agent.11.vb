@@ -137,7 +137,6 @@ Partial Public Class Agent
                 SendMessage(Message)
                 Task.Factory.StartNew(Sub()
                                           chat.NotifyFeedRead(ID)
-                                          END_TransmissionDone(ID, IsHugeTransfer_Active)
                                       End Sub)
             End If
         Catch ex As Exception

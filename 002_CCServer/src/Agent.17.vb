@@ -40,7 +40,7 @@ Partial Public Class Agent
             ' a call conversation, the sender matches the caller number of another logged-in
             ' agent, or the sender is the caller ID of any ACD.
             If ConversationAdminTasks.Conversations.Values.Any(Function(Conversation As Conversation) Conversation.IsCall AndAlso DirectCast(Conversation.Agent, Struct_Agent) = Me) OrElse
-               AgentAdminTasks.GetLoggedInAgents.Any(Function(Agent As Agent) Agent IsNot Me AndAlso IDPHONEMANAGER.NumberType.Caller = Agent.PhoneNumberTokenInputUsage AndAlso PBXHelpers.IsCallerIDEqual(PBXHelpers.NormalizeCallerID(Agent.PhoneNumberToken), PBXHelpers.NormalizeCallerID(sender))) OrElse
+               AgentAdminTasks.GetLoggedInAgents.Any(Function(Agent As Agent) Agent IsNot Me AndAlso Agent.HasPhoneNumber(sender)) OrElse
                ACDAdminTasks.AllACDs.Values.Any(Function(x) x.IsCallerIDEqual(sender)) Then
                 Exit Sub
             End If
@@ -74,8 +74,8 @@ Partial Public Class Agent
             ' The ID is fixed at -2, and the description carries the agent's name rather than the
             ' error.
             activity = New Struct_Activity With {.Description = Name, .ID = -2}
-            ' SkipInEscalation is copied from the first special activity marked PostNoCallTime.
-            activity.SkipInEscalation = ServerDataAdminTasks.MCCServerData.SpecialActivitiesHandling.Keys.Where(Function(k) k.PostNoCallTime).FirstOrDefault.SkipInEscalation
+            ' SkipInEscalation is copied from the special activity with the same ID (-2, AgentError).
+            activity.SkipInEscalation = ServerDataAdminTasks.MCCServerData.SpecialActivitiesHandling.Keys.Where(Function(k) k.ID = activity.ID).FirstOrDefault.SkipInEscalation
 
             ' Any other error type leaves Name and ErrorType unset.
             Select Case errorType

@@ -87,7 +87,7 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements IHandleMessage
         Try
             ' A match needs both the PBX user name and the phone number; only then does the dummy
             ' keep the stored agent's ID.
-            Dim dbAgent = AgentAdminTasks.GetAgents.FirstOrDefault(Function(a) a.Name = pbxUserName AndAlso a.PhoneNumber = phoneNumber)
+            Dim dbAgent = AgentAdminTasks.GetAgents.FirstOrDefault(Function(a) a.Name = pbxUserName AndAlso a.HasPhoneNumber(phoneNumber))
             If dbAgent IsNot Nothing Then
                 Return CreateDummyAgent(CType(dbAgent, Struct_Agent), dummyType)
             End If

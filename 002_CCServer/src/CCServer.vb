@@ -393,10 +393,10 @@ Module TicketMessageHandlers
                         mfm.Data = EMail.FirstOrDefault
 
                         ' Among entries with the requested ID, picks the one with the latest
-                        ' End whose SenderType is not Participant. Its language, skill, start,
+                        ' End whose SenderType is not Customer. Its language, skill, start,
                         ' comments and sender type describe the reply. If there is none, those
                         ' fields stay unset while Data may still be filled.
-                        Dim lastInbound = EMail.Where(Function(entry) entry.EMail.SenderType <> SenderType.Participant).OrderByDescending(Function(entry) entry.EMail.End).FirstOrDefault
+                        Dim lastInbound = EMail.Where(Function(entry) entry.EMail.SenderType <> VellaTo.SenderType.Customer).OrderByDescending(Function(entry) entry.EMail.End).FirstOrDefault
                         If lastInbound IsNot Nothing Then
                             mfm.LanguageID = lastInbound.EMail.LanguageID
                             mfm.SkillID = lastInbound.EMail.SkillID

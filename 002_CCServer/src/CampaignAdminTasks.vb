@@ -938,8 +938,8 @@ Public Module CampaignAdminTasks
                         ' weight 2 for Inbound and Outbound. The trace line is written on every
                         ' load of such a row.
                         .StrategyComposition = New Dictionary(Of Integer, Integer)
-                        .StrategyComposition.Add(Campaign_Purpose.CampaignPurpose.Inbound, 2)
-                        .StrategyComposition.Add(Campaign_Purpose.CampaignPurpose.Outbound, 2)
+                        .StrategyComposition.Add(StrategyType.Inbound, 2)
+                        .StrategyComposition.Add(StrategyType.Outbound, 2)
 
                         ServerTrace.Info("Set default strategy for Outbound")
                     End If
@@ -1472,8 +1472,8 @@ Public Module CampaignAdminTasks
                 .AgentActivityStrategyComposition = 0
 
                 .StrategyComposition = New Dictionary(Of Integer, Integer)
-                .StrategyComposition.Add(Campaign_Purpose.CampaignPurpose.Inbound, 2)
-                .StrategyComposition.Add(Campaign_Purpose.CampaignPurpose.Outbound, 2)
+                .StrategyComposition.Add(StrategyType.Inbound, 2)
+                .StrategyComposition.Add(StrategyType.Outbound, 2)
 
                 .AutomaticRecording = False
                 .AllowManualRecordings = False

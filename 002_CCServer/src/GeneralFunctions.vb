@@ -12,7 +12,13 @@ Imports VellaTo.GeneralEnums
 Imports VellaTo.GeneralTrace
 Module GeneralFunctions
 
-    Public WithEvents BroadcastChannelFeatureSetRequester As New FeatureMultiRequester(BroadcastChannelFeature, UserType.BroadcastChannel)
+    Private ReadOnly Property BroadcastChannelFeature As Feature
+        Get
+            Return MCCLicensingModule.Licensing.Feature(FeatureType.SERVER_BroadcastChannel)
+        End Get
+    End Property
+
+    Public WithEvents BroadcastChannelFeatureSetRequester As New FeatureMultiRequester(BroadcastChannelFeature, UserType.Server)
 
     Private Sub BroadcastChannelFeatureSetRequester_NumberOfBookedLicensesChanged(sender As Object, e As NumberOfBookedLicensesChangedEventArgs) Handles BroadcastChannelFeatureSetRequester.NumberOfBookedLicensesChanged
         GlobalElements.MaxLicensedBroadcastLines = BroadcastChannelFeature.NumberOfBookedLicenses

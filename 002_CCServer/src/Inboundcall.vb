@@ -845,7 +845,7 @@ Public Class Inboundcall
 	End Sub
 	Public Sub HandleMessage(ByVal Message As MSG_Conversation_Sender)
 		' Ignored once a sender is known. If the sender is an agent with any line in
-		' ConnectingOutboundCall, the call is marked Outbound.
+		' Connecting, the call is marked Outbound.
 		If String.IsNullOrEmpty(Sender) AndAlso Message.Sender <> String.Empty Then
 			Trace.Verbose("Received MSG_Contact_Sender ", Message.Sender)
 			SetSender(Message.Sender)
@@ -856,7 +856,7 @@ Public Class Inboundcall
 
 				If sendingAgent.Lines IsNot Nothing Then
 					For Each agentLine As GeneralDefinitions.Line In sendingAgent.Lines.Values
-						If agentLine.Linestate = LineState.ConnectingOutboundCall Then
+						If agentLine.Linestate = VellaTo.SwyxWareRelated.ChannelState.Connecting Then
 							MyBase.SetState(GeneralEnums.ConversationState.Outbound, ServerTime.Now)
 						End If
 					Next

@@ -230,7 +230,7 @@ Public Class PowerDialerSession
                 Dim NipoHandler As NipoCallStateChangedHandler
                 If (Me.Campaign.ContactDatasourceType = ContactDatasourceType.Nipo) Then
                     ' ContactToDial.ID must parse as an integer for NIPO campaigns.
-                    NipoHandler = New NipoCallStateChangedHandler(Me.PhoneCall, AddressOf Me.NipoChannelHandler, Integer.Parse(ContactToDial.ID))
+                    NipoHandler = New NipoCallStateChangedHandler(Me.PhoneCall, Me.NipoChannelHandler, Integer.Parse(ContactToDial.ID))
                 End If
                 Me.PhoneCall.ContactSelectTime = ContactToDial.SelectFromDatabase_Time
                 For Each PBXCluster As Struct_PBXClusterMember In ServerDataAdminTasks.MCCServerData.PBXClusterMembers

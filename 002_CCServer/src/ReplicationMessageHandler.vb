@@ -278,7 +278,7 @@ Public Class ReplicationMessageHandler
         Try
             If Not Message Is Nothing AndAlso Message.Message IsNot Nothing Then
                 If Message.Message IsNot Nothing Then
-                    Dim _Agent As New Agent(Nothing)
+                    Dim _Agent As New Agent()
                     _Agent.UpdateLayout(Message.Agent)
                     _Agent.UpdateConfiguration(Message.Agent)
                     _Agent.UpdateBaseData(Message.Agent)

@@ -235,33 +235,33 @@ Public Class Report
 							' copy and attachment point to a missing ".unknown" file.
 							Dim fileExtency As String = ".unknown"
 							Select Case renderConfig.Render_Receivers_SMTPServer_ExportFormat
-								Case ReportFormatEnum.PDF
+								Case DevExpress.XtraPrinting.ExportFormat.Pdf
 									fileExtency = ".pdf"
 									Report.ExportToPdf(String.Concat(FileName, fileExtency))
-								Case ReportFormatEnum.HTML
+								Case DevExpress.XtraPrinting.ExportFormat.Html
 									fileExtency = ".htm"
 									Report.ExportToHtml(String.Concat(FileName, fileExtency))
-								Case ReportFormatEnum.MHTM
+								Case DevExpress.XtraPrinting.ExportFormat.Mht
 									fileExtency = ".mht"
 									Report.ExportToMht(String.Concat(FileName, fileExtency))
-								Case ReportFormatEnum.RTF
+								Case DevExpress.XtraPrinting.ExportFormat.Rtf
 									fileExtency = ".rtf"
 									Report.ExportToRtf(String.Concat(FileName, fileExtency))
-								Case ReportFormatEnum.EXCEL
+								Case DevExpress.XtraPrinting.ExportFormat.Xls
 									fileExtency = ".xls"
 									Report.ExportToXls(String.Concat(FileName, fileExtency))
-								Case ReportFormatEnum.EXCELX
+								Case DevExpress.XtraPrinting.ExportFormat.Xlsx
 									fileExtency = ".xlsx"
 									Report.ExportToXlsx(String.Concat(FileName, fileExtency))
-								Case ReportFormatEnum.CSV
+								Case DevExpress.XtraPrinting.ExportFormat.Csv
 									fileExtency = ".csv"
 									Dim exportOptions = New DevExpress.XtraPrinting.CsvExportOptions()
 									exportOptions.Separator = renderConfig.TextFileSeperator
 									Report.ExportToCsv(String.Concat(FileName, fileExtency), exportOptions)
-								Case ReportFormatEnum.TEXT
+								Case DevExpress.XtraPrinting.ExportFormat.Text
 									fileExtency = ".txt"
 									Report.ExportToText(String.Concat(FileName, fileExtency), New DevExpress.XtraPrinting.TextExportOptions With {.Separator = renderConfig.TextFileSeperator})
-								Case ReportFormatEnum.PNG
+								Case DevExpress.XtraPrinting.ExportFormat.Image
 									fileExtency = ".png"
 									Report.ExportToImage(String.Concat(FileName, fileExtency), New DevExpress.XtraPrinting.ImageExportOptions(System.Drawing.Imaging.ImageFormat.Png))
 							End Select
@@ -426,7 +426,7 @@ Public Class Report
 	''' </summary>
 	Public Sub New(report As GeneralDefinitions.Struct_Report)
 		Try
-			FeatureSetRequester = New FeatureSetRequester(UserType.Report, report.ID.ToString, $"{report.Name}[{report.ID}]", MCCLicensingModule.Licensing)
+			FeatureSetRequester = New FeatureSetRequester(UserType.Server, report.ID.ToString, $"{report.Name}[{report.ID}]", MCCLicensingModule.Licensing)
 			Update(report)
 		Catch ex As Exception
 			ReportGeneral.Trace.Error(ex)

@@ -1410,4 +1410,42 @@ Public Module ServerDataAdminTasks
         Return result
     End Function
 
+    ''' <summary>
+    ''' Sends the test mail the administrator asked for through the given SMTP settings. Returns
+    ''' Nothing when it was sent, else the error text.
+    ''' </summary>
+    Public Function CheckSMTPSettings(Message As MSG_Check_SMTP_Settings) As String
+        Try
+            Dim Mail As New MimeKit.MimeMessage()
+            Mail.From.Add(New MimeKit.MailboxAddress(Message.FromDisplayName, Message.From))
+            Mail.To.Add(MimeKit.MailboxAddress.Parse(Message.To))
+            Mail.Subject = Message.Subject
+            Mail.Body = New MimeKit.TextPart(MimeKit.Text.TextFormat.Html) With {.Text = Message.Body}
+            Using Client = Message.Configuration.TryCreateSmtpClient()
+                Client.Send(Mail)
+                Client.Disconnect(True)
+            End Using
+            Return Nothing
+        Catch ex As Exception
+            ServerTrace.Error(ex)
+            Return ex.Message
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Connects and logs on to the given POP3 mailbox. Returns Nothing on success, else the error
+    ''' text.
+    ''' </summary>
+    Public Function CheckPOP3Settings(Configuration As MailServerSettings) As String
+        Try
+            Using Client = Configuration.TryCreatePopClient()
+                Client.Disconnect(True)
+            End Using
+            Return Nothing
+        Catch ex As Exception
+            ServerTrace.Error(ex)
+            Return ex.Message
+        End Try
+    End Function
+
 End Module

@@ -70,7 +70,7 @@ Public Class SystemInformationReader
             End Try
 
             Try
-                ._traceRouteHops = New wellevex.LicensingFramework.TraceRoute().TraceRT("8.8.8.8", True)
+                ._traceRouteHops = New wellevex.LicensingFramework.TraceRoute().TraceRT(GetRegistryValue("TraceRouteHost", "8.8.8.8"), True)
             Catch ex As Exception
 
             End Try

@@ -44,4 +44,5 @@ Imports ProtoBuf
     SERVER_Alarms
     ADMINISTRATION_Key = 3000
     ADMINISTRATION_ReportModule
+    ADMINISTRATION_OEMConfiguration
 End Enum

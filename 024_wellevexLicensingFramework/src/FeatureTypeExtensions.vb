@@ -6,7 +6,7 @@ Module FeatureTypeExtensions
 
     <System.Runtime.CompilerServices.Extension>
     Public Function GetMaxAllowedValue(featureType As FeatureType) As FeatureType
-        Return FeatureType.ADMINISTRATION_ReportModule
+        Return FeatureType.ADMINISTRATION_OEMConfiguration
     End Function
 
 End Module

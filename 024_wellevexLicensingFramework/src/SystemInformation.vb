@@ -9,8 +9,8 @@ Public Class SystemInformation
 
     ''' <summary>
     ''' Tag numbers set the wire format and are not consecutive, so keep existing numbers when
-    ''' adding members. Fields are Friend so only this assembly fills them, and the public surface
-    ''' is read-only.
+    ''' adding members. Fields are Friend so only this assembly and the server's
+    ''' SystemInformationReader (InternalsVisibleTo) fill them; the public surface is read-only.
     ''' </summary>
     <ProtoMember(1)>
     Friend _adapters As New Dictionary(Of String, NetworkInterfaceProperties)

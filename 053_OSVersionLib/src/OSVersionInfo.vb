@@ -96,6 +96,19 @@ Public Class OSVersionInfo
     End Sub
 
     Private Sub getOSVersion()
+        If _Major = 0 AndAlso Environment.OSVersion.Platform = PlatformID.Unix Then
+            ' Under Mono on Unix there is no kernel32.dll and no WMI; the runtime gives the
+            ' kernel's version and name.
+            Dim unixVersion As Version = Environment.OSVersion.Version
+            _Major = unixVersion.Major
+            _Minor = unixVersion.Minor
+            _Build = unixVersion.Build
+            _Revision = unixVersion.Revision
+            _OSVersionNumberString = unixVersion.ToString()
+            _OSVersionName = Environment.OSVersion.VersionString
+            _Platform = Environment.OSVersion.Platform
+            _Architecture = If(Environment.Is64BitOperatingSystem, OSArchitecture.x64, OSArchitecture.x86)
+        End If
         ' Runs the lookup only while Major is still 0, so later instances reuse the stored values.
         If _Major = 0 Then
             Dim SystemDir As String = Environment.SystemDirectory

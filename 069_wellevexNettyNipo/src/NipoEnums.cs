@@ -27,7 +27,8 @@ namespace wellevex.Netty.Nipo
         Inbound = 0,
         Preview = 1,
         Power = 2,
-        Predictive = 3
+        Predictive = 3,
+        ContentProvider = 4
     }
 
     public enum NipoSendingNumberBackReason

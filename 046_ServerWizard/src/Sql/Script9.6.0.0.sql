@@ -497,6 +497,16 @@ CREATE TABLE [dbo].[SkillConfigurations] (
 GO
 CREATE TABLE [dbo].[CampaignConfiguration] (
     [ID] int NOT NULL,
+    [DTMFAction_0] nvarchar(255) NULL,
+    [DTMFAction_1] nvarchar(255) NULL,
+    [DTMFAction_2] nvarchar(255) NULL,
+    [DTMFAction_3] nvarchar(255) NULL,
+    [DTMFAction_4] nvarchar(255) NULL,
+    [DTMFAction_5] nvarchar(255) NULL,
+    [DTMFAction_6] nvarchar(255) NULL,
+    [DTMFAction_7] nvarchar(255) NULL,
+    [DTMFAction_8] nvarchar(255) NULL,
+    [DTMFAction_9] nvarchar(255) NULL,
     [DTMFAction_asterisk] nvarchar(255) NULL,
     [DTMFAction_hash] nvarchar(255) NULL,
     [FixedActionTarget] nvarchar(255) NULL,
@@ -1027,6 +1037,11 @@ CREATE TABLE [dbo].[ConversationTrackingDetails] (
     [PBX] nvarchar(255) NULL,
     [isConnectedToPreferredExtensions] int NULL,
     [isManuallyCreated] int NULL,
+    [isAbandoned] int NULL,
+    [isConnected] int NULL,
+    [isRejected] int NULL,
+    [hasAnnouncement] int NULL,
+    [hasVoicemail] int NULL,
     [isDisconnectByCaller] int NULL,
     [isFirstOccurred] int NULL,
     [CallID] int NULL,
@@ -1521,6 +1536,10 @@ CREATE TABLE [dbo].[ManagerCampaigns] (
 GO
 CREATE TABLE [dbo].[SkillProfile] (
     [ID] int NOT NULL,
+    [Name] nvarchar(255) NULL,
+    [Description] nvarchar(max) NULL,
+    [ACDPermissionSet] varbinary(max) NULL,
+    [CampaignPermissionSet] varbinary(max) NULL,
     CONSTRAINT [PK_SkillProfile] PRIMARY KEY ([ID])
 )
 GO
@@ -1541,6 +1560,12 @@ CREATE TABLE [dbo].[SkillPauseTypes] (
 GO
 CREATE TABLE [dbo].[SpellCheckerDictionaries] (
     [ID] int NOT NULL,
+    [Culture] nvarchar(50) NULL,
+    [Name] nvarchar(255) NULL,
+    [Dictionary] varbinary(max) NULL,
+    [Affix] varbinary(max) NULL,
+    [WordCount] int NULL,
+    [DictionaryOriginalName] nvarchar(255) NULL,
     CONSTRAINT [PK_SpellCheckerDictionaries] PRIMARY KEY ([ID])
 )
 GO
