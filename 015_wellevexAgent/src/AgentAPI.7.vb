@@ -357,7 +357,7 @@ Partial Public Class AgentAPI
     Public Overloads Sub HandleMessage(Message As MSG_WebChat_Feed)
         Try
             If Message.AgentID = ID Then
-                RaiseEvent my_AgentChatFeedReceived(Me, New AgentWebChatFeedReceivedEventArgs With {.Agent = Agent, .GUID = Message.GUID, .Feed = Message.Messages, .Comments = Message.Comments})
+                RaiseEvent my_AgentChatFeedReceived(Me, New AgentWebChatFeedReceivedEventArgs With {.Agent = Agent, .GUID = Message.GUID, .Feed = Message.Messages, .Comments = Message.Comments, .ConversationState = If(Conversations.TryGetValue(Message.GUID)?.State, GeneralEnums.ConversationState.Initialized)})
             End If
 
         Catch ex As Exception

@@ -809,6 +809,10 @@ namespace wellevex.Client
         /// The comments
         /// </summary>
         public System.Collections.Generic.IEnumerable<VellaTo.Struct_Comment> Comments;
+        /// <summary>
+        /// The state of the conversation when the feed arrived
+        /// </summary>
+        public VellaTo.GeneralEnums.ConversationState ConversationState;
 		#endregion
 	}
     public class AgentWebChatMessageReceivedEventArgs : AgentEventArgs

@@ -123,7 +123,7 @@ Public Class BrowserControl
             Me.BrowserLink.Text = e.Url.AbsoluteUri
             Dim History As Boolean = True
             If Not Me.URLFilters Is Nothing AndAlso Me.URLFilters.Count > 0 Then
-                For Each Filter In Me.URLFilters
+                For Each Filter As String In Me.URLFilters
                     If RegExParser.RegExpressionMatches(e.Url.AbsoluteUri, Filter) Then
                         Me.BrowserLink.ResetBackColor()
                         History = True
@@ -157,7 +157,7 @@ Public Class BrowserControl
                 ' An empty pattern list allows every page. URLFilters returns an empty list, not
                 ' Nothing, when the API, agent or profile is missing.
                 If Not Me.URLFilters Is Nothing AndAlso Me.URLFilters.Count > 0 Then
-                    For Each Filter In Me.URLFilters
+                    For Each Filter As String In Me.URLFilters
                         ' The first matching pattern allows the page and restores the address box
                         ' colour.
                         If RegExParser.RegExpressionMatches(e.Url.AbsoluteUri, Filter) Then

@@ -35,4 +35,41 @@ Partial Public Class ConstraintSettingsControl
     ''' </summary>
     Dim _Constraints As Struct_SkillConstraints
 
+    Public Sub New(IsACD As Boolean, Constraints As Struct_SkillConstraints)
+        InitializeComponent()
+        Me.IsACD = IsACD
+        _Constraints = Constraints
+    End Sub
+
+    Public Property Constraints As Struct_SkillConstraints
+        Get
+            Return _Constraints
+        End Get
+        Set(value As Struct_SkillConstraints)
+            _Constraints = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Puts the localized column headings in place. The e-mail, web chat and fax headings show only
+    ''' in ACD mode, like their editors.
+    ''' </summary>
+    Private Sub SetUI()
+        AgentHitsIf.Text = wellevex.Localization.Localizer.Localize("AgentHitsIf")
+        CallRateHitsIf.Text = wellevex.Localization.Localizer.Localize("CallRateHitsIf")
+        CallWaitTimeHitsIf.Text = wellevex.Localization.Localizer.Localize("CallWaitTimeHitsIf")
+        EMailRateHitsIf.Text = wellevex.Localization.Localizer.Localize("EMailRateHitsIf")
+        EMailWaitTimeHitsIf.Text = wellevex.Localization.Localizer.Localize("EMailWaitTimeHitsIf")
+        WebChatRateHitsIf.Text = wellevex.Localization.Localizer.Localize("WebChatRateHitsIf")
+        WebChatWaitTimeHitsIf.Text = wellevex.Localization.Localizer.Localize("WebChatWaitTimeHitsIf")
+        FaxRateHitsIf.Text = wellevex.Localization.Localizer.Localize("FaxRateHitsIf")
+        FaxWaitTimeHitsIf.Text = wellevex.Localization.Localizer.Localize("FaxWaitTimeHitsIf")
+        EMailRateHitsIf.Visible = IsACD
+        EMailWaitTimeHitsIf.Visible = IsACD
+        WebChatRateHitsIf.Visible = IsACD
+        WebChatWaitTimeHitsIf.Visible = IsACD
+        FaxRateHitsIf.Visible = IsACD
+        FaxWaitTimeHitsIf.Visible = IsACD
+    End Sub
+
 End Class

@@ -360,7 +360,7 @@ Public Class ConversationListViewControl
                             Skill.Holiday Then
                             SkillMenu.Enabled = False
                         Else
-                            SkillMenu.Enabled = API.Agents.Any(Function(Agent) (Not Agent.ID = API.Agent.ID) AndAlso Agent.HasSkillQualification(Skill, Conversation.SkillQualificationType, Int32.MaxValue) AndAlso Agent.HasLanguageQualification(Conversation.LanguageID, Int32.MaxValue))
+                            SkillMenu.Enabled = API.Agents.Any(Function(Agent) (Not Agent.ID = API.Agent.ID) AndAlso Agent.HasSkillQualification(Skill.ID, Conversation.SkillQualificationType, Int32.MaxValue) AndAlso Agent.HasLanguageQualification(Conversation.LanguageID, Int32.MaxValue))
                         End If
                         SkillMenu.Image = IconManager.GetImage(Skill, IconSize.Small)
                         SkillMenu.Tag = Param

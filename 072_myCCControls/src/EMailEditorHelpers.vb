@@ -43,4 +43,15 @@ Friend Module EMailEditorHelpers
         End Try
         Return Template
     End Function
+
+    ''' <summary>
+    ''' The bytes from the stream's position to its end.
+    ''' </summary>
+    <Runtime.CompilerServices.Extension>
+    Public Function ReadToEnd(stream As IO.Stream) As Byte()
+        Using rest As New IO.MemoryStream
+            stream.CopyTo(rest)
+            Return rest.ToArray
+        End Using
+    End Function
 End Module

@@ -105,7 +105,7 @@ Partial Public Class EMailRichEditor
         End Set
     End Property
 
-    Private Sub ReplyRichEdit_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub ReplyRichEdit_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles ReplyRichEdit.DragOver
         Try
             If Not BoilerplateControl.selectedCardData Is Nothing Then
                 ' Control.MousePosition is in screen pixels. It is converted to client pixels and
@@ -132,7 +132,7 @@ Partial Public Class EMailRichEditor
         End Try
     End Sub
 
-    Private Sub ReplyRichEdit_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs)
+    Private Sub ReplyRichEdit_DragDrop(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles ReplyRichEdit.DragDrop
         Try
             ' Drag data of any other type gives Nothing and is ignored. A drop outside a text
             ' position inserts nothing.
@@ -155,7 +155,7 @@ Partial Public Class EMailRichEditor
         End Try
     End Sub
 
-    Private Sub BoilerplateControl_BoilerplateSelected(sender As Object, e As GeneralDefinitions.Struct_BoilerPlate)
+    Private Sub BoilerplateControl_BoilerplateSelected(sender As Object, e As GeneralDefinitions.Struct_BoilerPlate) Handles BoilerplateControl.BoilerplateSelected
         AddBoilerplateToText(e)
     End Sub
 

@@ -25,7 +25,7 @@ Public Class ExtendedSwitchBoardControl
                                                                           ' comparison Nothing, which If treats as False, so
                                                                           ' both lists stay enabled; only a ticket-system
                                                                           ' campaign disables them.
-                                                                          If value?.Campaign?.ContactDatasourceType = ControlAPI.BaseDefinitions.Struct_Campaign.astContactDatasourceType.TicketSystem Then
+                                                                          If value?.Campaign?.ContactDatasourceType = GeneralEnums.ContactDatasourceType.TicketSystem Then
                                                                               AgentSwitchBoard.Enabled = False
                                                                               SkillSwitchBoard.Enabled = False
                                                                           Else

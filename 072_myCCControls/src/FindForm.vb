@@ -45,7 +45,7 @@ Public Class FindForm
     ''' The permission check runs only once the form is shown.
     ''' </summary>
     Private Sub FindForm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
-        If Not API.Agent.EffectiveAgentProfile.PermitSearchModule Then
+        If Not CType(API, wellevex.Agent.AgentAPI).Agent.EffectiveAgentProfile.PermitSearchModule Then
             Me.Close()
         End If
 

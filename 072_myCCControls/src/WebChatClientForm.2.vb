@@ -160,7 +160,7 @@ Partial Public Class WebChatClientForm
     End Sub
 
 
-    Private Sub TextEdit_Enter(sender As Object, e As KeyEventArgs)
+    Private Sub TextEdit_Enter(sender As Object, e As KeyEventArgs) Handles RichEditMyText.KeyDown
         Try
             If e.KeyCode = Keys.Enter Then
                 ' Only exactly Ctrl or exactly Shift holds Enter back. Ctrl+Shift+Enter has both
@@ -191,7 +191,7 @@ Partial Public Class WebChatClientForm
         End Try
         Return String.Empty
     End Function
-    Private Sub RichEditMyText_KeyUp(sender As Object, e As KeyEventArgs)
+    Private Sub RichEditMyText_KeyUp(sender As Object, e As KeyEventArgs) Handles RichEditMyText.KeyUp
         Try
             If e.KeyCode = Keys.Enter Then
                 ' This uses the same modifier test as TextEdit_Enter, so the editor is cleared
@@ -305,7 +305,7 @@ Partial Public Class WebChatClientForm
             Trace.Error(ex)
         End Try
     End Sub
-    Private Sub DoDragOver(sender As Object, e As DragEventArgs)
+    Private Sub DoDragOver(sender As Object, e As DragEventArgs) Handles RichEditMyText.DragOver
         Try
             ' Only active chats accept a drop, matching the insert rule in
             ' BoilerPlates_OnItemSelected.
@@ -333,7 +333,7 @@ Partial Public Class WebChatClientForm
 
 
     End Sub
-    Private Sub DoDrag(sender As Object, e As DragEventArgs)
+    Private Sub DoDrag(sender As Object, e As DragEventArgs) Handles RichEditMyText.DragDrop
         Try
             Dim BoilerPlate As Struct_BoilerPlate = e.Data.GetData(GetType(Struct_BoilerPlate))
             ' GetData returns Nothing for other payloads; InsertBoilerPlate ignores that.

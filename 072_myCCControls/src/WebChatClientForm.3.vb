@@ -203,7 +203,7 @@ Partial Public Class WebChatClientForm
                 For Each channel As VellaTo.GeneralDefinitions.Struct_Channel In API.Agent.Channels.Values()
                     If TypeOf (channel) Is wellevex.Agent.ClientChannel Then
                         If CType(channel, wellevex.Agent.ClientChannel).Conversation.ID = Me.GUID _
-                            AndAlso Not (CType(channel, wellevex.Agent.ClientChannel).Conversation.State = wellevex.AvayaProxy.AvayaConversationState.ENDED) Then
+                            AndAlso Not (CType(channel, wellevex.Agent.ClientChannel).Conversation.State = VellaTo.GeneralEnums.ConversationState.End) Then
 
                             XtraMessageBox.AllowCustomLookAndFeel = True
                             If XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, wellevex.Localization.Localizer.Localize("Terminate" & WebChat.ChannelType.ToString()), wellevex.Localization.Localizer.Localize("Terminate"), MessageBoxButtons.YesNo) = DialogResult.Yes Then
@@ -317,7 +317,7 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub TextEdit_SizeChanged(sender As Object, e As EventArgs)
+    Private Sub TextEdit_SizeChanged(sender As Object, e As EventArgs) Handles RichEditMyText.SizeChanged
         Try
             Me.RichEditMyText.Document.Sections(0).Page.PaperKind = DevExpress.Drawing.Printing.DXPaperKind.Custom
             Me.RichEditMyText.Document.Unit = DevExpress.Office.DocumentUnit.Document
@@ -392,13 +392,13 @@ Partial Public Class WebChatClientForm
             Me.BeginInvokeIfRequired(New Action(Sub()
                                                     Select Case e.ConversationState
                                                         Case VellaTo.GeneralEnums.ConversationState.ACW_Finished
-                                                            Me.WebChat.State = e.ConversationState
+                                                            Me.WebChat.SetState(e.ConversationState, wellevex.ServerTime.Now)
 
                                                         Case VellaTo.GeneralEnums.ConversationState.ACW_Unfinished,
                                                              VellaTo.GeneralEnums.ConversationState.ACW_Unfinished_Offline
 
 
-                                                            Me.WebChat.State = e.ConversationState
+                                                            Me.WebChat.SetState(e.ConversationState, wellevex.ServerTime.Now)
                                                             ' In the unfinished after-call-work states,
                                                             ' ACW_Timer ticks every 1000 ms.
                                                             Me.ACW_Timer.Interval = 1000
@@ -407,12 +407,12 @@ Partial Public Class WebChatClientForm
                                                         Case VellaTo.GeneralEnums.ConversationState.Finalized,
                                                              VellaTo.GeneralEnums.ConversationState.TimeOut,
                                                              VellaTo.GeneralEnums.ConversationState.Rejected
-                                                            Me.WebChat.State = e.ConversationState
+                                                            Me.WebChat.SetState(e.ConversationState, wellevex.ServerTime.Now)
 
                                                         Case VellaTo.GeneralEnums.ConversationState.PostCallHandling,
                                                              VellaTo.GeneralEnums.ConversationState.WrapUp_Offline
 
-                                                            Me.WebChat.State = e.ConversationState
+                                                            Me.WebChat.SetState(e.ConversationState, wellevex.ServerTime.Now)
                                                     End Select
                                                 End Sub))
 
@@ -431,7 +431,7 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub RichEditMyText_MouseDown(sender As Object, e As EventArgs)
+    Private Sub RichEditMyText_MouseDown(sender As Object, e As EventArgs) Handles RichEditMyText.MouseDown
         Try
             ' The formatting bar is pointed at whichever editor was clicked last, so its commands
             ' apply there.
@@ -443,7 +443,7 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub RichEditFeed_Click(sender As Object, e As EventArgs)
+    Private Sub RichEditFeed_Click(sender As Object, e As EventArgs) Handles RichEditFeed.Click
         Try
             Me.RichEditBar.RichEditControl = RichEditFeed
         Catch ex As Exception

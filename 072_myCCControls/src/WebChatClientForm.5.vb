@@ -128,7 +128,7 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub MainRibbon_SizeChanged(sender As Object, e As EventArgs)
+    Private Sub MainRibbon_SizeChanged(sender As Object, e As EventArgs) Handles MainRibbon.SizeChanged
         ' Sizes are not final until the window handle exists.
         If Not IsHandleCreated Then Return
         ' Client 600, ribbon 140, grid 200 and no CustomBar give 600 - 140 - 200 - 30 = 230.

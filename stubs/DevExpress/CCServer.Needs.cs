@@ -135,7 +135,7 @@ namespace DevExpress.DataAccess.ConnectionParameters
 namespace DevExpress.DataAccess.Sql
 {
     /// <summary>A report's data source: the connection its queries run on.</summary>
-    public class SqlDataSource
+    public partial class SqlDataSource
     {
         public DevExpress.DataAccess.ConnectionParameters.DataConnectionParametersBase ConnectionParameters { get; set; }
     }

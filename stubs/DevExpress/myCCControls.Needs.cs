@@ -342,6 +342,20 @@ namespace DevExpress.XtraBars
         public string BarName { get; set; }
         public string Text { get; set; }
         public ToolStrip ToolStrip { get; } = new ToolStrip();
+        DevExpress.XtraBars.Controls.CustomBarControl barControl;
+        /// <summary>The control that shows the bar: its tool strip, placed in it on first use.</summary>
+        internal DevExpress.XtraBars.Controls.CustomBarControl BarControl
+        {
+            get
+            {
+                if (barControl == null)
+                {
+                    barControl = new DevExpress.XtraBars.Controls.CustomBarControl { Height = ToolStrip.PreferredSize.Height };
+                    ToolStrip.SizeChanged += (s, e) => barControl.Height = ToolStrip.Height;
+                }
+                return barControl;
+            }
+        }
         public void AddItem(BarItem item) => ToolStrip.Items.Add(item.ToolStripItem);
         public void AddItems(BarItem[] items) { foreach (var i in items) AddItem(i); }
     }
@@ -1255,7 +1269,7 @@ namespace DevExpress.XtraRichEdit
             get { return "<html><body>" + System.Net.WebUtility.HtmlEncode(Text).Replace("\n", "<br>") + "</body></html>"; }
             set { var server = new RichEditDocumentServer { HtmlText = value }; Text = server.Text; }
         }
-        public string RtfText { get { return Rtf; } set { Rtf = value; } }
+        public string RtfText { get { return Rtf; } set { if (string.IsNullOrEmpty(value)) Text = string.Empty; else Rtf = value; } }
     }
 
     public partial class PopupMenuShowingEventArgs : EventArgs
@@ -3530,6 +3544,23 @@ namespace DevExpress.XtraGrid.Views.Grid
         public Control CustomEditFormLayout { get; set; }
     }
 
+    /// <summary>A custom edit form: its editors are bound by name to fields of the edited row.</summary>
+    public partial class EditFormUserControl : DevExpress.XtraEditors.XtraUserControl
+    {
+        internal readonly Dictionary<Control, string> BoundFields = new Dictionary<Control, string>();
+        internal readonly Dictionary<Control, string> BoundProperties = new Dictionary<Control, string>();
+        public void SetBoundFieldName(Control editor, string fieldName) { BoundFields[editor] = fieldName; }
+        public void SetBoundPropertyName(Control editor, string propertyName) { BoundProperties[editor] = propertyName; }
+
+        /// <summary>The editor's bound property: the one named, else EditValue where the editor has it, else Text.</summary>
+        internal System.Reflection.PropertyInfo BoundProperty(Control editor)
+        {
+            string name;
+            if (!BoundProperties.TryGetValue(editor, out name)) name = editor.GetType().GetProperty("EditValue") != null ? "EditValue" : "Text";
+            return editor.GetType().GetProperty(name);
+        }
+    }
+
     public partial class GridView
     {
         public GridOptionsEditForm OptionsEditForm { get; } = new GridOptionsEditForm();
@@ -3547,12 +3578,27 @@ namespace DevExpress.XtraGrid.Views.Grid
                 buttons.Controls.Add(cancel); buttons.Controls.Add(ok);
                 form.AcceptButton = ok; form.CancelButton = cancel;
                 var oldParent = layout.Parent;
+                var bound = layout as EditFormUserControl;
+                int rowHandle = FocusedRowHandle;
+                if (bound != null)
+                    foreach (var pair in bound.BoundFields)
+                    {
+                        var value = GetRowCellValue(rowHandle, pair.Value);
+                        var property = bound.BoundProperty(pair.Key);
+                        property.SetValue(pair.Key, value == null || value is DBNull ? (property.PropertyType == typeof(string) ? string.Empty : null) : value);
+                    }
                 layout.Dock = DockStyle.Fill;
                 form.Controls.Add(layout); form.Controls.Add(buttons);
                 var result = form.ShowDialog(GridControl?.FindForm());
                 form.Controls.Remove(layout);
                 oldParent?.Controls.Add(layout);
-                if (result == DialogResult.OK) { Grid?.EndEdit(); RefreshData(); }
+                if (result == DialogResult.OK)
+                {
+                    if (bound != null)
+                        foreach (var pair in bound.BoundFields)
+                            if (!(pair.Key is TextBoxBase box && box.ReadOnly)) SetRowCellValue(rowHandle, pair.Value, bound.BoundProperty(pair.Key).GetValue(pair.Key));
+                    Grid?.EndEdit(); RefreshData();
+                }
             }
         }
     }
@@ -3582,5 +3628,21 @@ namespace DevExpress.XtraEditors.Controls
         public void RemoveAt(int index) => items.RemoveAt(index);
         public void CopyTo(Array array, int index) => ((ICollection)items).CopyTo(array, index);
         public IEnumerator GetEnumerator() => items.GetEnumerator();
+    }
+}
+
+namespace DevExpress.XtraGrid.Views.Base
+{
+    /// <summary>Views take part in the designer's BeginInit/EndInit pairs.</summary>
+    public partial class BaseView : ISupportInitialize { }
+}
+
+namespace DevExpress.XtraLayout
+{
+    /// <summary>Layout items take part in the designer's BeginInit/EndInit pairs; nothing is deferred.</summary>
+    public partial class BaseLayoutItem : ISupportInitialize
+    {
+        public void BeginInit() { }
+        public void EndInit() { }
     }
 }

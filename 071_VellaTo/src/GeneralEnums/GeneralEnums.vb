@@ -273,6 +273,10 @@ Namespace GeneralEnums
         IntrusionAndConsultation
         Originated
         Preview
+        ACW_Finished
+        ACW_Unfinished
+        ACW_Unfinished_Offline
+        WrapUp_Offline
     End Enum
 
     Public Enum SpecialActivity
@@ -398,6 +402,7 @@ Namespace GeneralEnums
         [Nipo]
         [None]
         PhoneLine
+        TicketSystem
     End Enum
 
     Public Enum ServerStateChangeSource
