@@ -685,6 +685,31 @@ Partial Public Class myccReport
             trace.Error(ex)
         End Try
     End Sub
+    ''' <summary>
+    ''' translateCharts: legend texts of the series and custom labels of the X and Y axes are
+    ''' localized from their designed texts, which are stored the first time.
+    ''' </summary>
+    Private Sub beforePrintXRChart(sender As Object, e As System.ComponentModel.CancelEventArgs)
+        Try
+            Dim chart As XRChart = CType(sender, XRChart)
+            For Each S As Series In chart.Series
+                If Not originalLegentText.ContainsKey(S) Then originalLegentText.Add(S, S.LegendText)
+                If Not String.IsNullOrEmpty(originalLegentText(S)) Then S.LegendText = Localizer.Localize(originalLegentText(S), currentCulture)
+            Next
+            If TypeOf chart.Diagram Is XYDiagram Then
+                For Each axis As Axis2D In {CType(chart.Diagram, XYDiagram).AxisX, CType(chart.Diagram, XYDiagram).AxisY}
+                    If Not originalCustomAxisLabel.ContainsKey(axis) Then
+                        originalCustomAxisLabel.Add(axis, axis.CustomLabels.Select(Function(L) New CustomAxisLabel(L.Name, L.AxisValue)).ToList)
+                    End If
+                    For i = 0 To Math.Min(axis.CustomLabels.Count, originalCustomAxisLabel(axis).Count) - 1
+                        axis.CustomLabels(i).Name = Localizer.Localize(originalCustomAxisLabel(axis)(i).Name, currentCulture)
+                    Next
+                Next
+            End If
+        Catch ex As Exception
+            trace.Error(ex)
+        End Try
+    End Sub
     Private Sub beforePrintXRTable(sender As Object, e As System.ComponentModel.CancelEventArgs)
         Try
             For Each row As XRTableRow In CType(sender, XRTable).Rows
@@ -706,9 +731,9 @@ Partial Public Class myccReport
                             If String.IsNullOrEmpty(CType(c, XRLabel).TextFormatString) Then
                                 Dim durationValue As Double
                                 If Double.TryParse(c.Text, durationValue) Then
-                                    c.Text = Localize(New TimeSpan(0, 0, durationValue), currentCulture)
+                                    c.Text = Localizer.Localize(New TimeSpan(0, 0, durationValue), currentCulture)
                                 Else
-                                    c.Text = Localize(New TimeSpan(0, 0, 0), currentCulture)
+                                    c.Text = Localizer.Localize(New TimeSpan(0, 0, 0), currentCulture)
                                 End If
                             End If
                         ElseIf fieldName.Contains("Time")
@@ -717,9 +742,9 @@ Partial Public Class myccReport
                                 ' A value at exactly midnight is shown as a date only, which suits
                                 ' day, week and longer groups.
                                 If tmpDate.TimeOfDay = New TimeSpan(0, 0, 0) Then
-                                    c.Text = Localize(tmpDate, currentCulture.DateTimeFormat.ShortDatePattern, False, currentCulture)
+                                    c.Text = Localizer.Localize(tmpDate, currentCulture.DateTimeFormat.ShortDatePattern, False, currentCulture)
                                 Else
-                                    c.Text = Localize(tmpDate, False, currentCulture)
+                                    c.Text = Localizer.Localize(tmpDate, False, currentCulture)
                                 End If
                             End If
                         Else
@@ -765,9 +790,9 @@ Partial Public Class myccReport
                         If String.IsNullOrEmpty(label.TextFormatString) Then
                             Dim durationValue As Double
                             If Double.TryParse(label.Text, durationValue) Then
-                                label.Text = Localize(New TimeSpan(0, 0, durationValue), currentCulture)
+                                label.Text = Localizer.Localize(New TimeSpan(0, 0, durationValue), currentCulture)
                             Else
-                                label.Text = Localize(New TimeSpan(0, 0, 0), currentCulture)
+                                label.Text = Localizer.Localize(New TimeSpan(0, 0, 0), currentCulture)
                             End If
                         End If
 
@@ -784,9 +809,9 @@ Partial Public Class myccReport
                         Dim tmpDate As DateTime
                         If DateTime.TryParse(label.Text, tmpDate) Then
                             If tmpDate.TimeOfDay = New TimeSpan(0, 0, 0) Then
-                                label.Text = Localize(tmpDate, currentCulture.DateTimeFormat.ShortDatePattern, False, currentCulture)
+                                label.Text = Localizer.Localize(tmpDate, currentCulture.DateTimeFormat.ShortDatePattern, False, currentCulture)
                             Else
-                                label.Text = Localize(tmpDate, False, currentCulture)
+                                label.Text = Localizer.Localize(tmpDate, False, currentCulture)
                             End If
                         End If
                     Else
@@ -799,17 +824,17 @@ Partial Public Class myccReport
                             Dim tmpDate As DateTime
                             If DateTime.TryParse(label.Text, tmpDate) Then
                                 If tmpDate.TimeOfDay = New TimeSpan(0, 0, 0) Then
-                                    label.Text = Localize(tmpDate, currentCulture.DateTimeFormat.ShortDatePattern, False, currentCulture)
+                                    label.Text = Localizer.Localize(tmpDate, currentCulture.DateTimeFormat.ShortDatePattern, False, currentCulture)
                                 Else
-                                    label.Text = Localize(tmpDate, False, currentCulture)
+                                    label.Text = Localizer.Localize(tmpDate, False, currentCulture)
                                 End If
                             End If
                         Case DevExpress.XtraReports.UI.FieldType.TimeSpan
                             Dim tmpDate As TimeSpan
                             If TimeSpan.TryParse(label.Text, tmpDate) Then
-                                label.Text = Localize(tmpDate, currentCulture)
+                                label.Text = Localizer.Localize(tmpDate, currentCulture)
                             Else
-                                label.Text = Localize(New TimeSpan(0, 0, 0), currentCulture)
+                                label.Text = Localizer.Localize(New TimeSpan(0, 0, 0), currentCulture)
                             End If
                     End Select
                 End If
@@ -825,11 +850,11 @@ Partial Public Class myccReport
                     Dim parts As String() = originalLableText(label).Split(" ")
                     label.Text = String.Empty
                     For Each p In parts
-                        label.Text += Localize(p, currentCulture) & " "
+                        label.Text += Localizer.Localize(p, currentCulture) & " "
                     Next
                     label.Text = label.Text.Trim
                 Else
-                    label.Text = Localize(originalLableText(label), currentCulture)
+                    label.Text = Localizer.Localize(originalLableText(label), currentCulture)
                 End If
             End If
         Catch ex As Exception
@@ -851,7 +876,7 @@ Partial Public Class myccReport
                     If String.IsNullOrEmpty(label.TextFormatString) Then
                         ' Summary values arrive as seconds, and e.Value must convert to Double.
                         Dim durationValue As Double = CType(e.Value, Double)
-                        e.Text = Localize(New TimeSpan(0, 0, durationValue), currentCulture)
+                        e.Text = Localizer.Localize(New TimeSpan(0, 0, durationValue), currentCulture)
                     End If
                 End If
             End If
@@ -868,56 +893,56 @@ Partial Public Class myccReport
             If Member.Contains(GetType(ConversationType).Name) Then
                 Dim result As ConversationType
                 If System.Enum.TryParse(Of ConversationType)(Text, result) Then
-                    returnValue = Localize(result, currentCulture)
+                    returnValue = Localizer.Localize(result, currentCulture)
                 End If
             ElseIf Member.Contains(GetType(ChannelState).Name) Then
                 Dim result As ChannelState
                 If System.Enum.TryParse(Of ChannelState)(Text, result) Then
-                    returnValue = Localize(result, currentCulture)
+                    returnValue = Localizer.Localize(result, currentCulture)
                 End If
             ElseIf Member.Contains("Action") Or Member.Contains(GetType(ActionActivator).Name) Then
                 ' The three action keywords are localized as plain strings. Other action texts are
                 ' tried as ChannelState and then as ConversationState.
                 If actionKeywords.Contains(Text) Then
-                    returnValue = Localize(Text, currentCulture)
+                    returnValue = Localizer.Localize(Text, currentCulture)
                 Else
                     If returnValue = Text Then
                         Dim result As ChannelState
                         If System.Enum.TryParse(Of ChannelState)(Text, result) Then
-                            returnValue = Localize(result, currentCulture)
+                            returnValue = Localizer.Localize(result, currentCulture)
                         End If
                     End If
                     If returnValue = Text Then
                         Dim result As ConversationState
                         If System.Enum.TryParse(Of ConversationState)(Text, result) Then
-                            returnValue = Localize(result, currentCulture)
+                            returnValue = Localizer.Localize(result, currentCulture)
                         End If
                     End If
                 End If
             ElseIf Member.Contains("Activator") Or Member.Contains(GetType(ActionActivator).Name) Then
                 Dim result As ActionActivator
                 If System.Enum.TryParse(Of ActionActivator)(Text, result) Then
-                    returnValue = Localize(result, currentCulture)
+                    returnValue = Localizer.Localize(result, currentCulture)
                 End If
             ElseIf Member.Contains(GetType(PickMode).Name) Then
                 Dim result As PickMode
                 If System.Enum.TryParse(Of PickMode)(Text, result) Then
-                    returnValue = Localize(result, currentCulture)
+                    returnValue = Localizer.Localize(result, currentCulture)
                 End If
             ElseIf Member.Contains(GetType(DisconnectReason).Name) Then
                 Dim result As DisconnectReason
                 If System.Enum.TryParse(Of DisconnectReason)(Text, result) Then
-                    returnValue = Localize(result, currentCulture)
+                    returnValue = Localizer.Localize(result, currentCulture)
                 End If
             ElseIf Member.Contains(GetType(ChannelType).Name) Then
                 Dim result As ChannelType
                 If System.Enum.TryParse(Of ChannelType)(Text, result) Then
-                    returnValue = Localize(result, currentCulture)
+                    returnValue = Localizer.Localize(result, currentCulture)
                 End If
             ElseIf Member.Contains("Duration")
                 Dim durationValue As Double
                 If Double.TryParse(Text, durationValue) Then
-                    returnValue = Localize(New TimeSpan(0, 0, durationValue), currentCulture)
+                    returnValue = Localizer.Localize(New TimeSpan(0, 0, durationValue), currentCulture)
                 End If
             Else
                 returnValue = Text
@@ -952,7 +977,7 @@ Partial Public Class myccReport
                         If (TypeOf S.View Is XYDiagramSeriesViewBase) OrElse (TypeOf S.View Is XYDiagram2DSeriesViewBase) OrElse (TypeOf S.View Is XYDiagram3DSeriesViewBase) Then
                             If S.SummaryFunction.Contains("Time") Then
                                 ' Axis values under a Time summary are read as seconds.
-                                e.Item.Text = Localize(New TimeSpan(0, 0, CInt(e.Item.AxisValue)), currentCulture)
+                                e.Item.Text = Localizer.Localize(New TimeSpan(0, 0, CInt(e.Item.AxisValue)), currentCulture)
                             Else
                                 If TypeOf e.Item.Axis Is AxisX OrElse TypeOf e.Item.Axis Is AxisX3D Then
                                     Dim date_value As DateTime
@@ -961,9 +986,9 @@ Partial Public Class myccReport
                                             Case enumXAxisDateRepresentation.DateAndTime
                                                 e.Item.Text = date_value.ToString
                                             Case enumXAxisDateRepresentation.DateOnly
-                                                e.Item.Text = Localize(date_value, currentCulture.DateTimeFormat.ShortDatePattern, False, currentCulture)
+                                                e.Item.Text = Localizer.Localize(date_value, currentCulture.DateTimeFormat.ShortDatePattern, False, currentCulture)
                                             Case enumXAxisDateRepresentation.TimeOnly
-                                                e.Item.Text = Localize(date_value, currentCulture.DateTimeFormat.ShortTimePattern, False, currentCulture)
+                                                e.Item.Text = Localizer.Localize(date_value, currentCulture.DateTimeFormat.ShortTimePattern, False, currentCulture)
                                             Case Else
                                                 e.Item.Text = date_value.ToString
                                         End Select
@@ -972,7 +997,7 @@ Partial Public Class myccReport
                                     End If
                                 Else
                                     If S.NumericSummaryOptions.SummaryFunction.Contains("Duration") Then
-                                        e.Item.Text = Localize(New TimeSpan(0, 0, CInt(e.Item.AxisValue)), currentCulture)
+                                        e.Item.Text = Localizer.Localize(New TimeSpan(0, 0, CInt(e.Item.AxisValue)), currentCulture)
                                     Else
                                         e.Item.Text = getENUMText(S.NumericSummaryOptions.SummaryFunction, e.Item.AxisValue.ToString)
                                     End If
@@ -981,13 +1006,13 @@ Partial Public Class myccReport
                             End If
                         ElseIf TypeOf S.View Is RadarSeriesViewBase Then
                             If S.NumericSummaryOptions.SummaryFunction.Contains("Time") Then
-                                e.Item.Text = Localize(New TimeSpan(0, 0, CInt(e.Item.AxisValue)), currentCulture)
+                                e.Item.Text = Localizer.Localize(New TimeSpan(0, 0, CInt(e.Item.AxisValue)), currentCulture)
                             Else
                                 If TypeOf e.Item.Axis Is RadarAxisX Then
                                     e.Item.Text = getENUMText(S.ArgumentDataMember, e.Item.AxisValue.ToString)
                                 Else
                                     If S.NumericSummaryOptions.SummaryFunction.Contains("Duration") Then
-                                        e.Item.Text = Localize(New TimeSpan(0, 0, CInt(e.Item.AxisValue)), currentCulture)
+                                        e.Item.Text = Localizer.Localize(New TimeSpan(0, 0, CInt(e.Item.AxisValue)), currentCulture)
                                     Else
                                         e.Item.Text = getENUMText(S.NumericSummaryOptions.SummaryFunction, e.Item.AxisValue.ToString)
                                     End If
@@ -1022,11 +1047,11 @@ Partial Public Class myccReport
             If String.IsNullOrEmpty(e.Series.Label.TextPattern) Then
                 If TypeOf e.Series.View Is Pie3DSeriesView OrElse TypeOf e.Series.View Is Funnel3DSeriesView OrElse TypeOf e.Series.View Is FunnelSeriesView OrElse TypeOf e.Series.View Is PieSeriesView OrElse TypeOf e.Series.View Is RadarSeriesViewBase Then
                     If e.Series.SummaryFunction.Contains("Duration") Then
-                        e.LabelText = Localize(New TimeSpan(0, 0, CInt(e.SeriesPoint.Values(0))), currentCulture)
+                        e.LabelText = Localizer.Localize(New TimeSpan(0, 0, CInt(e.SeriesPoint.Values(0))), currentCulture)
                     ElseIf e.Series.SummaryFunction.Contains("Time") Then
                         ' Time values are held as OLE Automation dates, so the fractional part is
                         ' the time of day, e.g. .5 is noon.
-                        e.LabelText = Localize(DateTime.FromOADate(e.SeriesPoint.Values(0)), False, currentCulture)
+                        e.LabelText = Localizer.Localize(DateTime.FromOADate(e.SeriesPoint.Values(0)), False, currentCulture)
                     Else
                         e.LabelText = CInt(e.SeriesPoint.Values(0)).ToString
                     End If
@@ -1037,11 +1062,11 @@ Partial Public Class myccReport
                     End If
                 Else
                     If e.Series.SummaryFunction.Contains("Duration") Then
-                        e.LabelText = Localize(New TimeSpan(0, 0, CInt(e.SeriesPoint.Values(0))), currentCulture)
+                        e.LabelText = Localizer.Localize(New TimeSpan(0, 0, CInt(e.SeriesPoint.Values(0))), currentCulture)
                     Else
                         For Each s As Object In e.Series.ValueDataMembers
                             If s.ToString.Contains("Duration") Then
-                                e.LabelText = Localize(New TimeSpan(0, 0, CInt(e.SeriesPoint.Values(0))), currentCulture)
+                                e.LabelText = Localizer.Localize(New TimeSpan(0, 0, CInt(e.SeriesPoint.Values(0))), currentCulture)
                             End If
                         Next
                     End If
@@ -1167,7 +1192,7 @@ Partial Public Class myccReport
                 lastParameters.Item(ID).Clear()
             End If
             For Each p In Parameters
-                p.Description = Localize(p.Name, currentCulture)
+                p.Description = Localizer.Localize(p.Name, currentCulture)
             Next
             Dim groupBase = Parameters("TimeGroupBase")
             If groupBase Is Nothing Then
@@ -1351,7 +1376,7 @@ Partial Public Class myccReport
                     Dim DataSource As New LookUpValue
                     Dim c As New Globalization.CultureInfo(cult)
                     DataSource.Value = cult
-                    DataSource.Description = Localize(c, currentCulture)
+                    DataSource.Description = Localizer.Localize(c, currentCulture)
                     list.Add(DataSource)
                 Next
                 lookupsettings.LookUpValues.AddRange(list.OrderBy(Function(LV) LV.Description))
@@ -1375,7 +1400,7 @@ Partial Public Class myccReport
                     ' Values are the enum names, which the ConversationType filter compares with
                     ' the column.
                     DataSource.Value = c.ToString
-                    DataSource.Description = Localize(c.ToString, currentCulture)
+                    DataSource.Description = Localizer.Localize(c.ToString, currentCulture)
                     lookupValues.Add(DataSource)
                 Next
                 lookupsettings.LookUpValues.AddRange(lookupValues.OrderBy(Function(LV) LV.Description))
@@ -1396,13 +1421,13 @@ Partial Public Class myccReport
 
                 ' These values must match the Select Case strings for the axis and the datepart
                 ' names used in the SQL.
-                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Minute", .Description = Localize(.Value.ToString, currentCulture)})
-                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Hour", .Description = Localize(.Value.ToString, currentCulture)})
-                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Day", .Description = Localize(.Value.ToString, currentCulture)})
-                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Week", .Description = Localize(.Value.ToString, currentCulture)})
-                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Month", .Description = Localize(.Value.ToString, currentCulture)})
-                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Quarter", .Description = Localize(.Value.ToString, currentCulture)})
-                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Year", .Description = Localize(.Value.ToString, currentCulture)})
+                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Minute", .Description = Localizer.Localize(.Value.ToString, currentCulture)})
+                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Hour", .Description = Localizer.Localize(.Value.ToString, currentCulture)})
+                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Day", .Description = Localizer.Localize(.Value.ToString, currentCulture)})
+                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Week", .Description = Localizer.Localize(.Value.ToString, currentCulture)})
+                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Month", .Description = Localizer.Localize(.Value.ToString, currentCulture)})
+                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Quarter", .Description = Localizer.Localize(.Value.ToString, currentCulture)})
+                lookupsettings.LookUpValues.Add(New LookUpValue With {.Value = "Year", .Description = Localizer.Localize(.Value.ToString, currentCulture)})
 
                 lookupsettings = Nothing
                 trace.Info("Set Parameter ", defaultParameter.Name, " to value: ", defaultParameter.DisplayValue)
@@ -1418,15 +1443,15 @@ Partial Public Class myccReport
         Try
             For Each cf In CalculatedFields
                 If cf.Name = "_HeaderExpressionName" Then
-                    cf.DisplayName = Localize("_HeaderExpressionName", currentCulture)
-                    cf.Expression = Localize("Report_HeaderExpression", currentCulture)
+                    cf.DisplayName = Localizer.Localize("_HeaderExpressionName", currentCulture)
+                    cf.Expression = Localizer.Localize("Report_HeaderExpression", currentCulture)
                     If parameterExists("StartTime") Then
                         ' The header shows the local values the user entered, not the shifted
                         ' ones.
-                        cf.Expression = cf.Expression.Replace("%1%", Localize(originalStartTimeParameterValue, String.Empty, False, currentCulture))
+                        cf.Expression = cf.Expression.Replace("%1%", Localizer.Localize(originalStartTimeParameterValue, String.Empty, False, currentCulture))
                     End If
                     If parameterExists("EndTime") Then
-                        cf.Expression = cf.Expression.Replace("%2%", Localize(originalEndTimeParameterValue, String.Empty, False, currentCulture))
+                        cf.Expression = cf.Expression.Replace("%2%", Localizer.Localize(originalEndTimeParameterValue, String.Empty, False, currentCulture))
                     End If
                     ' The single quotes make the expression evaluate to a string constant.
                     cf.Expression = "'" & cf.Expression & "'"

@@ -1,7 +1,9 @@
-// Stands in for DevExpress: the RadioGroup editor the server wizard (046) uses, as radio buttons on a panel.
+// Stands in for DevExpress: the RadioGroup editor the server wizard (046) uses, as radio buttons on a panel, and the list box appearance of 063, the default look and feel component and the nth-weekday recurrence rules.
 using System;
 using System.Collections.ObjectModel;
+using System.ComponentModel;
 using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
 using DevExpress.XtraEditors.Controls;
 using DevExpress.XtraEditors.Repository;
@@ -48,6 +50,16 @@ namespace DevExpress.XtraEditors
     }
 }
 
+namespace DevExpress.XtraEditors
+{
+    public partial class ListBoxControl
+    {
+        /// <summary>Colors and font of the list, put on it when it is created.</summary>
+        public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
+        protected override void OnCreateControl() { Appearance.ApplyTo(this); base.OnCreateControl(); }
+    }
+}
+
 namespace DevExpress.XtraEditors.Repository
 {
     public class RepositoryItemRadioGroup : RepositoryItem
@@ -75,5 +87,36 @@ namespace DevExpress.XtraEditors.Controls
         protected override void InsertItem(int index, RadioGroupItem item) { base.InsertItem(index, item); owner.ShowItems(); }
         protected override void RemoveItem(int index) { base.RemoveItem(index); owner.ShowItems(); }
         protected override void ClearItems() { base.ClearItems(); owner.ShowItems(); }
+    }
+}
+
+namespace DevExpress.LookAndFeel
+{
+    /// <summary>The form's default look and feel, held as a component of its container.</summary>
+    public partial class DefaultLookAndFeel : Component
+    {
+        public DefaultLookAndFeel(IContainer container) { container?.Add(this); }
+    }
+}
+
+namespace DevExpress.XtraScheduler
+{
+    /// <summary>Which of the matching week days of a month a monthly or yearly rule takes; None takes the day number.</summary>
+    public enum WeekOfMonth { None = 0, First = 1, Second = 2, Third = 3, Fourth = 4, Last = 5 }
+
+    public partial class RecurrenceInfo
+    {
+        public WeekOfMonth WeekOfMonth { get; set; }
+
+        /// <summary>The day of the month chosen by WeekOfMonth among the days in WeekDays; null where the month has too few.</summary>
+        internal DateTime? NthWeekDay(int year, int month)
+        {
+            var days = Enumerable.Range(1, DateTime.DaysInMonth(year, month)).Select(d => new DateTime(year, month, d))
+                .Where(d => ((int)WeekDays & (1 << (int)d.DayOfWeek)) != 0).ToList();
+            if (days.Count == 0) return null;
+            if (WeekOfMonth == WeekOfMonth.Last) return days[days.Count - 1];
+            int n = (int)WeekOfMonth;
+            return n <= days.Count ? days[n - 1] : (DateTime?)null;
+        }
     }
 }

@@ -117,10 +117,12 @@ namespace DevExpress.XtraScheduler
                         if (((int)WeekDays & (1 << d)) != 0) yield return week.AddDays(d);
                     break;
                 case RecurrenceType.Monthly:
-                    if (DayNumber <= DateTime.DaysInMonth(p.Year, p.Month)) yield return new DateTime(p.Year, p.Month, DayNumber) + s.TimeOfDay;
+                    if (WeekOfMonth != WeekOfMonth.None) { var n = NthWeekDay(p.Year, p.Month); if (n.HasValue) yield return n.Value + s.TimeOfDay; }
+                    else if (DayNumber <= DateTime.DaysInMonth(p.Year, p.Month)) yield return new DateTime(p.Year, p.Month, DayNumber) + s.TimeOfDay;
                     break;
                 case RecurrenceType.Yearly:
-                    if (DayNumber <= DateTime.DaysInMonth(p.Year, Month)) yield return new DateTime(p.Year, Month, DayNumber) + s.TimeOfDay;
+                    if (WeekOfMonth != WeekOfMonth.None) { var n = NthWeekDay(p.Year, Month); if (n.HasValue) yield return n.Value + s.TimeOfDay; }
+                    else if (DayNumber <= DateTime.DaysInMonth(p.Year, Month)) yield return new DateTime(p.Year, Month, DayNumber) + s.TimeOfDay;
                     break;
                 default: yield return p; break;
             }

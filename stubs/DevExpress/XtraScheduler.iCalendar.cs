@@ -73,7 +73,9 @@ namespace DevExpress.XtraScheduler.iCalendar
         {
             var s = "FREQ=" + r.Type.ToString().ToUpperInvariant() + ";INTERVAL=" + Math.Max(1, r.Periodicity);
             if (r.Type == RecurrenceType.Weekly) s += ";BYDAY=" + string.Join(",", Enumerable.Range(0, 7).Where(d => ((int)r.WeekDays & (1 << d)) != 0).Select(d => Days[d]));
-            if (r.Type == RecurrenceType.Monthly || r.Type == RecurrenceType.Yearly) s += ";BYMONTHDAY=" + r.DayNumber;
+            if ((r.Type == RecurrenceType.Monthly || r.Type == RecurrenceType.Yearly) && r.WeekOfMonth != WeekOfMonth.None)
+                s += ";BYDAY=" + string.Join(",", Enumerable.Range(0, 7).Where(d => ((int)r.WeekDays & (1 << d)) != 0).Select(d => Days[d])) + ";BYSETPOS=" + (r.WeekOfMonth == WeekOfMonth.Last ? -1 : (int)r.WeekOfMonth);
+            else if (r.Type == RecurrenceType.Monthly || r.Type == RecurrenceType.Yearly) s += ";BYMONTHDAY=" + r.DayNumber;
             if (r.Type == RecurrenceType.Yearly) s += ";BYMONTH=" + r.Month;
             if (r.Range == RecurrenceRange.OccurrenceCount) s += ";COUNT=" + r.OccurrenceCount;
             if (r.Range == RecurrenceRange.EndByDate) s += ";UNTIL=" + r.End.ToString(Stamp, CultureInfo.InvariantCulture);
@@ -91,6 +93,7 @@ namespace DevExpress.XtraScheduler.iCalendar
                     case "INTERVAL": r.Periodicity = int.Parse(v, CultureInfo.InvariantCulture); break;
                     case "BYDAY": r.WeekDays = (WeekDays)v.Split(',').Sum(d => 1 << Array.IndexOf(Days, d.Trim().Substring(d.Trim().Length - 2).ToUpperInvariant())); break;
                     case "BYMONTHDAY": r.DayNumber = int.Parse(v, CultureInfo.InvariantCulture); break;
+                    case "BYSETPOS": var pos = int.Parse(v, CultureInfo.InvariantCulture); r.WeekOfMonth = pos < 0 ? WeekOfMonth.Last : (WeekOfMonth)pos; break;
                     case "BYMONTH": r.Month = int.Parse(v, CultureInfo.InvariantCulture); break;
                     case "COUNT": r.Range = RecurrenceRange.OccurrenceCount; r.OccurrenceCount = int.Parse(v, CultureInfo.InvariantCulture); break;
                     case "UNTIL": r.Range = RecurrenceRange.EndByDate; r.End = ParseDate(v); break;
