@@ -424,9 +424,8 @@ Public Class WallboardListener
 
     Public Sub New()
         MyBase.New("Wallboard", 6003)
+        Trace = New wellevex.Tracing.Trace(TraceFacilities.WallboardTraceFacility, TraceSwitches.WallboardTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion())
     End Sub
-
-    Private ReadOnly Trace As Trace = New wellevex.Tracing.Trace(TraceFacilities.WallboardTraceFacility, TraceSwitches.WallboardTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion())
 
     Protected Overrides Sub CreateMessageHandler(Socket As Net.Sockets.Socket)
         Dim newWallboard As New Wallboard(Socket)

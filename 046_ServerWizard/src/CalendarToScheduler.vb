@@ -151,8 +151,8 @@ Public Module CalendarToScheduler
             .IgnoreWrapupConstraints = agentProfile.IgnoreWrapupConstraints
             .IsEMailSupervised = False
             .IsSupervisor = False
-            ' Language changes map only to ReadWrite or Deny; Write is never produced.
-            .LanguageChangePermission = If(agentProfile.AllowChangeLanguages, Permissions.Base.Permission.ReadWrite, Permissions.Base.Permission.Deny)
+            ' Language changes map only to Full or None; Read is never produced.
+            .LanguageChangePermission = If(agentProfile.AllowChangeLanguages, Permissions.Base.Permission.Full, Permissions.Base.Permission.None)
             .MandatoryAudioSignalingConversations = False
             .MandatoryHighlightAndDialImmediately = False
             .MandatoryOutgoingNumberSuppressState = False
@@ -168,90 +168,90 @@ Public Module CalendarToScheduler
 
             .PrivateConversationsVisibility.Add(SkillQualificationType.EMail, agentProfile.ShowPrivateEMails)
             .PrivateConversationsVisibility.Add(SkillQualificationType.Fax, agentProfile.ShowPrivateFaxes)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.Chat, agentProfile.ShowPrivateChat)
-            ' ShowPrivateCalls covers every call-type channel: Inbound, Outbound, OutboundPreview,
-            ' WorkAssignment and Voice.
-            .PrivateConversationsVisibility.Add(SkillQualificationType.Inbound, agentProfile.ShowPrivateCalls)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.Outbound, agentProfile.ShowPrivateCalls)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.OutboundPreview, agentProfile.ShowPrivateCalls)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.WorkAssignment, agentProfile.ShowPrivateCalls)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.Voice, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.WebChat, agentProfile.ShowPrivateChat)
+            ' ShowPrivateCalls covers every call-type channel: InboundCall, PredictiveCall, PreviewCall,
+            ' VirtualCall and WebCallback.
+            .PrivateConversationsVisibility.Add(SkillQualificationType.InboundCall, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.PredictiveCall, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.PreviewCall, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.VirtualCall, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.WebCallback, agentProfile.ShowPrivateCalls)
 
             .QualifiedContactMatrix = agentProfile.QualifiedContactMatrix
 
             .QualifiedConversationsVisibility.Add(SkillQualificationType.EMail, agentProfile.ShowQualifiedEMails)
             .QualifiedConversationsVisibility.Add(SkillQualificationType.Fax, agentProfile.ShowQualifiedFaxes)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.Chat, agentProfile.ShowQualifiedChat)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.WebChat, agentProfile.ShowQualifiedChat)
             ' ShowQualifiedCalls covers the same five call-type channels.
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.Inbound, agentProfile.ShowQualifiedCalls)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.Outbound, agentProfile.ShowQualifiedCalls)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.OutboundPreview, agentProfile.ShowQualifiedCalls)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.WorkAssignment, agentProfile.ShowQualifiedCalls)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.Voice, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.InboundCall, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.PredictiveCall, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.PreviewCall, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.VirtualCall, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.WebCallback, agentProfile.ShowQualifiedCalls)
 
             .ShowConversationAttachedData = agentProfile.ShowConversationAttachedData
             .ShowPresenceInformation = agentProfile.ShowPresenceInformation
-            ' Each channel group gets exactly one permission. Activate gives ReadWrite and wins
-            ' over ChangeQualification, which gives Write; if neither is set, the result is Deny.
-            ' ACD calls cover Inbound, WorkAssignment and Voice.
+            ' Each channel group gets exactly one permission. Activate gives Full and wins
+            ' over ChangeQualification, which gives Read; if neither is set, the result is None.
+            ' ACD calls cover InboundCall, VirtualCall and WebCallback.
             If agentProfile.AllowActivateForACDCalls Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Inbound, Permissions.Base.Permission.ReadWrite)
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.WorkAssignment, Permissions.Base.Permission.ReadWrite)
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Voice, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.InboundCall, Permissions.Base.Permission.Full)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.VirtualCall, Permissions.Base.Permission.Full)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.WebCallback, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForACDCalls Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Inbound, Permissions.Base.Permission.Write)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WorkAssignment, Permissions.Base.Permission.Write)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Voice, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.InboundCall, Permissions.Base.Permission.Read)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.VirtualCall, Permissions.Base.Permission.Read)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WebCallback, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Inbound, Permissions.Base.Permission.Deny)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WorkAssignment, Permissions.Base.Permission.Deny)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Voice, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.InboundCall, Permissions.Base.Permission.None)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.VirtualCall, Permissions.Base.Permission.None)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WebCallback, Permissions.Base.Permission.None)
                 End If
             End If
 
             If agentProfile.AllowActivateForACDChat Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Chat, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.WebChat, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForACDChat Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Chat, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WebChat, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Chat, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WebChat, Permissions.Base.Permission.None)
                 End If
             End If
 
             If agentProfile.AllowActivateForACDEMail Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForACDEMail Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.None)
                 End If
             End If
 
             If agentProfile.AllowActivateForACDFax Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForACDFax Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.None)
                 End If
             End If
 
-            ' Campaign calls cover Outbound and OutboundPreview, with the same ReadWrite, Write,
-            ' Deny precedence.
+            ' Campaign calls cover PredictiveCall and PreviewCall, with the same Full, Read,
+            ' None precedence.
             If agentProfile.AllowActivateForCampaignCalls Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Outbound, Permissions.Base.Permission.ReadWrite)
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.OutboundPreview, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.PredictiveCall, Permissions.Base.Permission.Full)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.PreviewCall, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForCampaignCalls Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Outbound, Permissions.Base.Permission.Write)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.OutboundPreview, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.PredictiveCall, Permissions.Base.Permission.Read)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.PreviewCall, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Outbound, Permissions.Base.Permission.Deny)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.OutboundPreview, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.PredictiveCall, Permissions.Base.Permission.None)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.PreviewCall, Permissions.Base.Permission.None)
                 End If
             End If
 
@@ -344,8 +344,8 @@ Public Module CalendarToScheduler
             .IgnoreWrapupConstraints = agentProfile.IgnoreWrapupConstraints
             .IsEMailSupervised = False
             .IsSupervisor = False
-            ' Only ReadWrite or Deny, never Write.
-            .LanguageChangePermission = If(agentProfile.AllowChangeLanguages, Permissions.Base.Permission.ReadWrite, Permissions.Base.Permission.Deny)
+            ' Only Full or None, never Read.
+            .LanguageChangePermission = If(agentProfile.AllowChangeLanguages, Permissions.Base.Permission.Full, Permissions.Base.Permission.None)
             .MandatoryAudioSignalingConversations = False
             .MandatoryHighlightAndDialImmediately = False
             .MandatoryOutgoingNumberSuppressState = False
@@ -361,85 +361,85 @@ Public Module CalendarToScheduler
 
             .PrivateConversationsVisibility.Add(SkillQualificationType.EMail, agentProfile.ShowPrivateEMails)
             .PrivateConversationsVisibility.Add(SkillQualificationType.Fax, agentProfile.ShowPrivateFaxes)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.Chat, agentProfile.ShowPrivateChat)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.Inbound, agentProfile.ShowPrivateCalls)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.Outbound, agentProfile.ShowPrivateCalls)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.OutboundPreview, agentProfile.ShowPrivateCalls)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.WorkAssignment, agentProfile.ShowPrivateCalls)
-            .PrivateConversationsVisibility.Add(SkillQualificationType.Voice, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.WebChat, agentProfile.ShowPrivateChat)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.InboundCall, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.PredictiveCall, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.PreviewCall, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.VirtualCall, agentProfile.ShowPrivateCalls)
+            .PrivateConversationsVisibility.Add(SkillQualificationType.WebCallback, agentProfile.ShowPrivateCalls)
 
             .QualifiedContactMatrix = agentProfile.QualifiedContactMatrix
 
             .QualifiedConversationsVisibility.Add(SkillQualificationType.EMail, agentProfile.ShowQualifiedEMails)
             .QualifiedConversationsVisibility.Add(SkillQualificationType.Fax, agentProfile.ShowQualifiedFaxes)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.Chat, agentProfile.ShowQualifiedChat)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.Inbound, agentProfile.ShowQualifiedCalls)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.Outbound, agentProfile.ShowQualifiedCalls)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.OutboundPreview, agentProfile.ShowQualifiedCalls)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.WorkAssignment, agentProfile.ShowQualifiedCalls)
-            .QualifiedConversationsVisibility.Add(SkillQualificationType.Voice, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.WebChat, agentProfile.ShowQualifiedChat)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.InboundCall, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.PredictiveCall, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.PreviewCall, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.VirtualCall, agentProfile.ShowQualifiedCalls)
+            .QualifiedConversationsVisibility.Add(SkillQualificationType.WebCallback, agentProfile.ShowQualifiedCalls)
 
             .ShowConversationAttachedData = agentProfile.ShowConversationAttachedData
             .ShowPresenceInformation = agentProfile.ShowPresenceInformation
-            ' Activate gives ReadWrite and wins over ChangeQualification (Write); if neither is
-            ' set, the result is Deny. ACD calls cover Inbound, WorkAssignment and Voice.
+            ' Activate gives Full and wins over ChangeQualification (Read); if neither is
+            ' set, the result is None. ACD calls cover InboundCall, VirtualCall and WebCallback.
             If agentProfile.AllowActivateForACDCalls Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Inbound, Permissions.Base.Permission.ReadWrite)
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.WorkAssignment, Permissions.Base.Permission.ReadWrite)
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Voice, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.InboundCall, Permissions.Base.Permission.Full)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.VirtualCall, Permissions.Base.Permission.Full)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.WebCallback, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForACDCalls Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Inbound, Permissions.Base.Permission.Write)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WorkAssignment, Permissions.Base.Permission.Write)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Voice, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.InboundCall, Permissions.Base.Permission.Read)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.VirtualCall, Permissions.Base.Permission.Read)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WebCallback, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Inbound, Permissions.Base.Permission.Deny)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WorkAssignment, Permissions.Base.Permission.Deny)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Voice, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.InboundCall, Permissions.Base.Permission.None)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.VirtualCall, Permissions.Base.Permission.None)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WebCallback, Permissions.Base.Permission.None)
                 End If
             End If
 
             If agentProfile.AllowActivateForACDChat Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Chat, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.WebChat, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForACDChat Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Chat, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WebChat, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Chat, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.WebChat, Permissions.Base.Permission.None)
                 End If
             End If
 
             If agentProfile.AllowActivateForACDEMail Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForACDEMail Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.EMail, Permissions.Base.Permission.None)
                 End If
             End If
 
             If agentProfile.AllowActivateForACDFax Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForACDFax Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Fax, Permissions.Base.Permission.None)
                 End If
             End If
 
             ' Campaign calls cover Outbound and OutboundPreview, with the same precedence.
             If agentProfile.AllowActivateForCampaignCalls Then
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.Outbound, Permissions.Base.Permission.ReadWrite)
-                .SkillQualificationChangePermissions.Add(SkillQualificationType.OutboundPreview, Permissions.Base.Permission.ReadWrite)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.PredictiveCall, Permissions.Base.Permission.Full)
+                .SkillQualificationChangePermissions.Add(SkillQualificationType.PreviewCall, Permissions.Base.Permission.Full)
             Else
                 If agentProfile.AllowChangeQualificationForCampaignCalls Then
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Outbound, Permissions.Base.Permission.Write)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.OutboundPreview, Permissions.Base.Permission.Write)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.PredictiveCall, Permissions.Base.Permission.Read)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.PreviewCall, Permissions.Base.Permission.Read)
                 Else
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.Outbound, Permissions.Base.Permission.Deny)
-                    .SkillQualificationChangePermissions.Add(SkillQualificationType.OutboundPreview, Permissions.Base.Permission.Deny)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.PredictiveCall, Permissions.Base.Permission.None)
+                    .SkillQualificationChangePermissions.Add(SkillQualificationType.PreviewCall, Permissions.Base.Permission.None)
                 End If
             End If
 
@@ -505,7 +505,7 @@ Public Module CalendarToScheduler
                 mySqlConnection.Open()
                 For Each _report In reportList
                     If _report.RenderCalendar IsNot Nothing Then
-                        Dim sqlCommand = New SqlCommand("Update Reports set RenderCalendar=@RenderCalendar where id=@ID", mySqlConnection)
+                        Dim sqlCommand = New SqlClient.SqlCommand("Update Reports set RenderCalendar=@RenderCalendar where id=@ID", mySqlConnection)
 
                         sqlCommand.Parameters.Add("ID", SqlDbType.Int)
                         sqlCommand.Parameters("ID").Value = _report.ID
@@ -613,7 +613,7 @@ Public Module CalendarToScheduler
                     ' Constraint_Hours = @ConstraintHours where ID=@ID"; with only constraints the
                     ' list starts with "Constraint_Hours". A row whose two columns were both null
                     ' gets a command that is never executed.
-                    Dim sqlCommand = New SqlCommand("Update SkillConfigurations set ", mySqlConnection)
+                    Dim sqlCommand = New SqlClient.SqlCommand("Update SkillConfigurations set ", mySqlConnection)
 
                     sqlCommand.Parameters.Add("ID", SqlDbType.Int)
                     sqlCommand.Parameters("ID").Value = _acd.ID
@@ -698,7 +698,7 @@ Public Module CalendarToScheduler
                 For Each _campaign In _struct_CampaignList
                     ' The SET list is built from the present columns exactly as for
                     ' SkillConfigurations.
-                    Dim sqlCommand = New SqlCommand("Update CampaignConfiguration set ", mySqlConnection)
+                    Dim sqlCommand = New SqlClient.SqlCommand("Update CampaignConfiguration set ", mySqlConnection)
 
                     sqlCommand.Parameters.Add("ID", SqlDbType.Int)
                     sqlCommand.Parameters("ID").Value = _campaign.ID
@@ -806,7 +806,7 @@ Public Module CalendarToScheduler
                 mySqlConnection.Open()
                 For Each lngroup In groupList
                     If lngroup.Calendar IsNot Nothing Then
-                        Dim sqlCommand = New SqlCommand("Update AgentProfiles set Calendar=@Calendar where ID=@ID", mySqlConnection)
+                        Dim sqlCommand = New SqlClient.SqlCommand("Update AgentProfiles set Calendar=@Calendar where ID=@ID", mySqlConnection)
 
                         sqlCommand.Parameters.Add("ID", SqlDbType.Int)
                         sqlCommand.Parameters("ID").Value = lngroup.ID
@@ -903,7 +903,7 @@ Public Module CalendarToScheduler
                 mySqlConnection.Open()
                 For Each lngroup In groupList
                     If lngroup.Calendar IsNot Nothing Then
-                        Dim sqlCommand = New SqlCommand("Update LanguageGroup set Calendar=@Calendar where id=@ID", mySqlConnection)
+                        Dim sqlCommand = New SqlClient.SqlCommand("Update LanguageGroup set Calendar=@Calendar where id=@ID", mySqlConnection)
 
                         sqlCommand.Parameters.Add("ID", SqlDbType.Int)
                         sqlCommand.Parameters("ID").Value = lngroup.ID
@@ -1332,14 +1332,14 @@ Public Module CalendarToScheduler
                     Dim skillQualificationEntry As New Struct_SkillQualificationEntry
                     With skillQualificationEntry
                         .SkillID = _entry.Key
-                        .Qualification.KnowledgeLevel(SkillQualificationType.Inbound) = _entry.Value.QualificationInbound
+                        .Qualification.KnowledgeLevel(SkillQualificationType.InboundCall) = _entry.Value.QualificationInbound
                         .Qualification.KnowledgeLevel(SkillQualificationType.EMail) = _entry.Value.QualificationEMail
                         .Qualification.KnowledgeLevel(SkillQualificationType.Fax) = _entry.Value.QualificationFax
-                        .Qualification.KnowledgeLevel(SkillQualificationType.Outbound) = _entry.Value.QualificationOutbound
-                        .Qualification.KnowledgeLevel(SkillQualificationType.OutboundPreview) = -1
-                        .Qualification.KnowledgeLevel(SkillQualificationType.WorkAssignment) = -1
-                        .Qualification.KnowledgeLevel(SkillQualificationType.Voice) = -1
-                        .Qualification.KnowledgeLevel(SkillQualificationType.Chat) = -1
+                        .Qualification.KnowledgeLevel(SkillQualificationType.PredictiveCall) = _entry.Value.QualificationOutbound
+                        .Qualification.KnowledgeLevel(SkillQualificationType.PreviewCall) = -1
+                        .Qualification.KnowledgeLevel(SkillQualificationType.VirtualCall) = -1
+                        .Qualification.KnowledgeLevel(SkillQualificationType.WebCallback) = -1
+                        .Qualification.KnowledgeLevel(SkillQualificationType.WebChat) = -1
                     End With
                     newDataTag.Add(skillQualificationEntry.SkillID, skillQualificationEntry)
                 Next
@@ -1411,8 +1411,8 @@ Public Module CalendarToScheduler
         Dim setToReturn = New Dictionary(Of Integer, Struct_SkillQualificationEntry)
         For Each _entry In OldSet
             Dim newEntry As Struct_SkillQualificationEntry = New Struct_SkillQualificationEntry() With {.ID = _entry.Value.ID, .SkillID = _entry.Value.SkillID}
-            newEntry.Qualification.KnowledgeLevel(SkillQualificationType.Inbound) = _entry.Value.QualificationInbound
-            newEntry.Qualification.KnowledgeLevel(SkillQualificationType.Outbound) = _entry.Value.QualificationOutbound
+            newEntry.Qualification.KnowledgeLevel(SkillQualificationType.InboundCall) = _entry.Value.QualificationInbound
+            newEntry.Qualification.KnowledgeLevel(SkillQualificationType.PredictiveCall) = _entry.Value.QualificationOutbound
             newEntry.Qualification.KnowledgeLevel(SkillQualificationType.EMail) = _entry.Value.QualificationEMail
             newEntry.Qualification.KnowledgeLevel(SkillQualificationType.Fax) = _entry.Value.QualificationFax
 
@@ -1460,10 +1460,10 @@ Public Module CalendarToScheduler
                         ' absent. A null column counts as False.
                         Try
                             If Not IsDBNull(datareader("UseForInboundCalls")) Then
-                                skillApplies.Add(ChannelType.CallIn, CBool(datareader("UseForInboundCalls")))
+                                skillApplies.Add(ChannelType.PhoneCall, CBool(datareader("UseForInboundCalls")))
                             Else
 
-                                skillApplies.Add(ChannelType.CallIn, False)
+                                skillApplies.Add(ChannelType.PhoneCall, False)
                             End If
                             If Not IsDBNull(datareader("UseForEMails")) Then
                                 skillApplies.Add(ChannelType.EMail, CBool(datareader("UseForEMails")))
@@ -1477,7 +1477,7 @@ Public Module CalendarToScheduler
                             End If
 
                             ' Chat has no old column and always starts as False.
-                            skillApplies.Add(ChannelType.Chat, False)
+                            skillApplies.Add(ChannelType.WebChat, False)
 
                         Catch ex As Exception
                             WriteInfo(ex.ToString)
@@ -1614,9 +1614,9 @@ Public Module CalendarToScheduler
                         ' False.
                         Try
                             If Not IsDBNull(datareader("UseForInboundCalls")) Then
-                                phoneapplies.Add(ChannelType.CallIn, CBool(datareader("UseForInboundCalls")))
+                                phoneapplies.Add(ChannelType.PhoneCall, CBool(datareader("UseForInboundCalls")))
                             Else
-                                phoneapplies.Add(ChannelType.CallIn, False)
+                                phoneapplies.Add(ChannelType.PhoneCall, False)
                             End If
                             If Not IsDBNull(datareader("UseForEMails")) Then
                                 phoneapplies.Add(ChannelType.EMail, CBool(datareader("UseForEMails")))
@@ -1628,7 +1628,7 @@ Public Module CalendarToScheduler
                             Else
                                 phoneapplies.Add(ChannelType.Fax, False)
                             End If
-                            phoneapplies.Add(ChannelType.Chat, False)
+                            phoneapplies.Add(ChannelType.WebChat, False)
 
                         Catch ex As Exception
                             WriteInfo(ex.ToString)

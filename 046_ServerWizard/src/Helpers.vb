@@ -46,45 +46,30 @@ Public Module Helpers
     Private _initialActivationKey As String = "{""Type"":""ActivationKey"",""AssemblyVersion"":""9.0.2.0"",""KeyVersion"":3,""Key"":""YOUR_ACTIVATION_KEY""}"
 
     ''' <summary>
-    ''' Written to row 4 by protobuf. Each agent type gets 500, most media features get 20,
-    ''' DirectConnect and WhiteBoard get 1, and client-side recording gets 10.
+    ''' Written to row 4 by protobuf. Each agent feature gets 500.
     ''' </summary>
     Private defaultPayPerUseLicenseLimits As New LicenseQuantities(New Concurrent.ConcurrentDictionary(Of FeatureType, Integer)(New KeyValuePair(Of FeatureType, Integer)() {
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent1, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent2, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent3, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent4, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent5, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent6, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent7, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent8, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent9, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent10, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent11, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent12, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent13, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent14, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent15, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent16, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent17, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent18, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent19, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent20, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Agent21, 500),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.PhoneCall, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.UnifiedMessaging, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.VideoCall, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.Callback, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.ChatOnSite, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.ChatOffSite, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.TeamSupervisor, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.DirectConnect, 1),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.ServerSideFileTransfer, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.ClientSideFileTransfer, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.WhiteBoard, 1),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.ServerSideRecording, 20),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.ClientSideRecording, 10),
-                New KeyValuePair(Of FeatureType, Integer)(FeatureType.ClientSideVoiceRecording, 10)
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_EMailAnswering, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_FaxAnswering, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_InboundCallAnswering, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_PreviewCallAnswering, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_PredictiveCallAnswering, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_VirtualQueuedCallAnswering, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_WebChatAnswering, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_WebCallbackAnswering, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_ManualConversationCreation, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_GraphicalUserInterface, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_SearchModule, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_Scripting, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_InternalSoftphone, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_StatisticsChart, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_Supervisor, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_CallRecording, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_RunReports, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_DesignReports, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_QuickPick, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_Classifiers, 500),
+                New KeyValuePair(Of FeatureType, Integer)(FeatureType.AGENT_Browser, 500)
     }))
 
     ''' <summary>

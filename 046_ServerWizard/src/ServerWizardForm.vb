@@ -1569,7 +1569,7 @@ Public Class ServerWizardForm
             .PBXPassword = ""
             .PBXType = PbxType.Undefined
             .UseForDialer = True
-            .DTMFMode = DTMFMode.SendAsDTMF
+            .DTMFMode = DTMFMode.InBand
         End With
         Try
             Dim MyCon As New SqlConnection(SQLConnectionString(False))
@@ -1587,9 +1587,9 @@ Public Class ServerWizardForm
                         .PBXType = PbxType.Undefined
                         .UseForDialer = True
                         If Not IsDBNull(myreader("SendDTMFasInband")) Then
-                            ' A null SendDTMFasInband keeps the default SendAsDTMF. True also
-                            ' gives SendAsDTMF, and False switches to SendAsDialingStream.
-                            If myreader("SendDTMFasInband") Then .DTMFMode = DTMFMode.SendAsDTMF Else .DTMFMode = DTMFMode.SendAsDialingStream
+                            ' A null SendDTMFasInband keeps the default InBand. True also
+                            ' gives InBand, and False switches to RFC2833.
+                            If myreader("SendDTMFasInband") Then .DTMFMode = DTMFMode.InBand Else .DTMFMode = DTMFMode.RFC2833
                         End If
                     End With
                 Loop

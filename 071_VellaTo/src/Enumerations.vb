@@ -165,6 +165,33 @@ Public Enum SeriesType
     Faxes
     eMails
     Chat
+    CallCount
+    CallDuration
+    CallDurationPercent
+    CallDurationPerCall
+    CallDelayInSeconds
+    CallDelayInSecondsPercent
+    CallDelayInSecondsPerCall
+    CallsPerHour
+    Transfer_finished
+    TerminationReason
+    EMailDuration
+    EMailDurationPerItem
+    EMailDurationPer
+    EMailsPerHour
+    FaxDuration
+    FaxDurationPerItem
+    FaxDurationPer
+    FaxesPerHour
+    PhoneCall_Average_Satisfactionlevel
+    SteppedCallDurationSeries
+    SteppedCallDelay
+    SteppedCallsPerLocation
+    SteppedCallSatisfactionDistribution
+    QoSP2MOS
+    QoSP2MOSSteppedSeries
+    ChatDurationPerUser
+    ChatCount
 End Enum
 
 Public Enum ThresholdType

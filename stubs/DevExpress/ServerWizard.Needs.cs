@@ -52,6 +52,41 @@ namespace DevExpress.XtraEditors
 
 namespace DevExpress.XtraEditors
 {
+    public partial class XtraForm
+    {
+        /// <summary>Colors and font of the form, put on it when it is created.</summary>
+        public DevExpress.Utils.AppearanceObject Appearance { get; } = new DevExpress.Utils.AppearanceObject();
+        protected override void OnCreateControl() { Appearance.ApplyTo(this); base.OnCreateControl(); }
+    }
+
+    public partial class PanelControl : ISupportInitialize
+    {
+        public void BeginInit() => SuspendLayout();
+        public void EndInit() => ResumeLayout();
+    }
+
+    public partial class ProgressBarControl
+    {
+        DevExpress.LookAndFeel.UserLookAndFeel lookAndFeel;
+        public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel => lookAndFeel ?? (lookAndFeel = new DevExpress.LookAndFeel.UserLookAndFeel(this));
+    }
+
+    public partial class ComboBoxEdit
+    {
+        static ErrorProvider errors;
+        /// <summary>A text set here shows the error icon beside the editor; an empty text clears it.</summary>
+        public string ErrorText
+        {
+            get { return errors?.GetError(this) ?? string.Empty; }
+            set { if (errors == null) errors = new ErrorProvider { BlinkStyle = ErrorBlinkStyle.NeverBlink }; errors.SetError(this, value ?? string.Empty); }
+        }
+    }
+
+    public static partial class XtraMessageBox
+    {
+        public static DialogResult Show(string text, string caption, MessageBoxButtons buttons, MessageBoxIcon icon) => MessageBox.Show(text, caption, buttons, icon);
+    }
+
     public partial class ListBoxControl
     {
         /// <summary>Colors and font of the list, put on it when it is created.</summary>
@@ -107,6 +142,10 @@ namespace DevExpress.XtraScheduler
     public partial class RecurrenceInfo
     {
         public WeekOfMonth WeekOfMonth { get; set; }
+        /// <summary>Start, length and all-day flag of the series' occurrences.</summary>
+        public DateTime Start { get; set; }
+        public TimeSpan Duration { get; set; }
+        public bool AllDay { get; set; }
 
         /// <summary>The day of the month chosen by WeekOfMonth among the days in WeekDays; null where the month has too few.</summary>
         internal DateTime? NthWeekDay(int year, int month)

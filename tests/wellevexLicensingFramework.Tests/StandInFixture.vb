@@ -47,6 +47,19 @@ Public NotInheritable Class StandInFixture
         End Using
     End Sub
 
+    Public Function Query(database As String, sql As String) As List(Of String)
+        Dim rows As New List(Of String)
+        Using connection As New SqlConnection("Data Source=" & Server & ";Initial Catalog=" & database & ";User ID=sa;Password=unused")
+            connection.Open()
+            Using reader = New SqlCommand(sql, connection).ExecuteReader()
+                While reader.Read()
+                    rows.Add(CStr(reader(0)))
+                End While
+            End Using
+        End Using
+        Return rows
+    End Function
+
     Private Shared Sub Run(exe As String, args As String, user As String)
         Dim psi = If(user Is Nothing, New ProcessStartInfo(exe, args), New ProcessStartInfo("runuser", "-u " & user & " -- " & exe & " " & args))
         psi.UseShellExecute = False
