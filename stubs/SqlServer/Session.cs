@@ -21,7 +21,7 @@ namespace SqlServerStandIn
     public class Session
     {
         static int spids = 50; static long tranIds;
-        readonly TcpClient client; readonly Stream net; readonly string pgBase; readonly int spid = Interlocked.Increment(ref spids);
+        readonly TcpClient client; readonly Stream net; readonly string pgBase, password; readonly int spid = Interlocked.Increment(ref spids);
         int packetSize = 4096, nextPacketSize, packetId, tranCount, rowCount, returnValue, depth, nextHandle = 1;
         long tranId; string loginDb = "master", db, isolation = ""; bool nocount, fmtonly, browse;
         NpgsqlConnection pg; TdsOut o;
@@ -29,7 +29,7 @@ namespace SqlServerStandIn
         readonly HashSet<string> savepoints = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
         readonly Dictionary<int, string[]> prepared = new Dictionary<int, string[]>();
 
-        public Session(TcpClient c, string pgBase) { client = c; net = c.GetStream(); this.pgBase = pgBase; }
+        public Session(TcpClient c, string pgBase, string password = null) { client = c; net = c.GetStream(); this.pgBase = pgBase; this.password = password; }
 
         static Dictionary<string, Var> NewScope() => new Dictionary<string, Var>(StringComparer.OrdinalIgnoreCase);
 
@@ -146,6 +146,11 @@ namespace SqlServerStandIn
         {
             string S(int at) => Encoding.Unicode.GetString(m, BitConverter.ToUInt16(m, at), BitConverter.ToUInt16(m, at + 2) * 2);
             int size = BitConverter.ToInt32(m, 8);
+            // LOGIN7 sends the password with each byte's nibbles swapped and xor-ed with 0xA5.
+            var given = new byte[BitConverter.ToUInt16(m, 46) * 2];
+            for (int i = 0; i < given.Length; i++) { int b = m[BitConverter.ToUInt16(m, 44) + i] ^ 0xA5; given[i] = (byte)((b << 4 | b >> 4) & 0xFF); }
+            if (password != null && Encoding.Unicode.GetString(given) != password)
+                throw new TSqlException(18456, "Login failed for user '" + S(40) + "'.");
             var database = S(68);
             loginDb = database == "" ? "master" : database;
             Connect(loginDb);

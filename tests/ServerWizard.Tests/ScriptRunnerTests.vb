@@ -55,6 +55,27 @@ Public Class ScriptRunnerTests
         Assert.Equal({"one", "two", "two", "kept"}, standIn.Query(database, "SELECT Note FROM Notes ORDER BY ID"))
     End Sub
 
+    <Fact>
+    Public Sub WrongSqlPasswordStaysOnTheDatabasePage()
+        Dim wizard As New ServerWizardForm
+        Dim hostPanel = CType(GetType(ServerWizardForm).GetProperty("HostPanel", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(wizard), Control)
+        CallWizard(wizard, "NextButton_Click", Nothing, EventArgs.Empty)
+        With General.myCCMsSqlServerSetupData
+            .SQLServers.Text = standIn.Server
+            .UseSQLLoginCheckBox.Checked = True
+            .UserName.Text = "sa"
+            .Password.Text = "wrong"
+        End With
+
+        CallWizard(wizard, "NextButton_Click", Nothing, EventArgs.Empty)
+        Assert.True(hostPanel.Controls.Contains(General.myCCMsSqlServerSetupData))
+        Assert.Equal(wellevex.Localization.Localizer.Localize("SQLLoginFailed"), General.myCCMsSqlServerSetupData.SQLServers.ErrorText)
+
+        General.myCCMsSqlServerSetupData.Password.Text = "unused"
+        CallWizard(wizard, "NextButton_Click", Nothing, EventArgs.Empty)
+        Assert.False(hostPanel.Controls.Contains(General.myCCMsSqlServerSetupData))
+    End Sub
+
     ''' <summary>
     ''' Runs ExecuteSql on a new wizard, as Finish does. The update hint it shows is a message box,
     ''' closed here as a user would.

@@ -30,7 +30,7 @@ Public NotInheritable Class StandInFixture
             Run(_pgCtl, "-D " & _dir & "/data -w -l " & _dir & "/log -o ""-p " & port & " -h 127.0.0.1 -k " & _dir & " -F"" start", _asUser)
             pg = "Host=127.0.0.1;Port=" & port & ";Username=postgres"
         End If
-        _tds = New TdsServer(0, pg)
+        _tds = New TdsServer(0, pg, "unused")
         _tds.Start()
     End Sub
 
