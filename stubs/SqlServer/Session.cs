@@ -29,7 +29,7 @@ namespace SqlServerStandIn
         readonly HashSet<string> savepoints = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
         readonly Dictionary<int, string[]> prepared = new Dictionary<int, string[]>();
 
-        public Session(TcpClient c, string pgBase, string password = null) { client = c; net = c.GetStream(); this.pgBase = pgBase; this.password = password; }
+        public Session(TcpClient c, string pgBase, string password) { client = c; net = c.GetStream(); this.pgBase = pgBase; this.password = password; }
 
         static Dictionary<string, Var> NewScope() => new Dictionary<string, Var>(StringComparer.OrdinalIgnoreCase);
 
