@@ -269,7 +269,7 @@ Partial Public Class ACDConfigurationForm
             AddClassificationSimpleButton.Text = Localizer.Localize("Add")
             ' The delete bar item gets a small icon as well as a caption, so it is set up here
             ' together with the text rather than in the designer.
-            DeleteClassificationBarButtonItem.Glyph = BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.None, IconManager.IconSize.Small)
+            DeleteClassificationBarButtonItem.Glyph = BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
             DeleteClassificationBarButtonItem.Caption = Localizer.Localize("DeleteClassifier")
 
             BTNCancel.Text = Localizer.Localize(BTNCancel)

@@ -589,7 +589,7 @@ Partial Public Class ACDConfigurationForm
                                                                 ConstraintCalendar.ConstraintsChecked = Nothing
                                                                 ConstraintCalendar.Refresh()
                                                                 DeleteClassificationBarButtonItem.Enabled = False
-                                                                DeleteClassificationBarButtonItem2.Enabled = False
+                                                                DeleteClassificationBarButtonItem.Enabled = False
                                                             End If
                                                         End Sub)
 

@@ -100,7 +100,7 @@ Partial Public Class ACDConfigurationForm
             AgentsListBox.Items.Clear()
             If API.Agents IsNot Nothing Then
                 If AllAgentsCB.Checked Then
-                    AgentsListBox.Items.AddRange(API.Agents.Values)
+                    AgentsListBox.Items.AddRange(API.Agents.Values.ToArray())
                 Else
                     AgentsListBox.Items.AddRange(API.Agents.Values.Where(Function(AG As DisplayAgent) AG.Login AndAlso AG.HasAnyAcdSkillQualification(SkillConfiguration.ID, Integer.MaxValue)).ToArray)
                 End If

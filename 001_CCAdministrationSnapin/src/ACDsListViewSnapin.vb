@@ -258,31 +258,31 @@ Public Class ACDsListViewSnapin
                 Catch
                 End Try
                 If ACDFiredContext IsNot Nothing AndAlso Not ACDFiredContext.IsDummy Then
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACDFiredContext.ID, ACD_PermissionElement.Configuration, ACD_PermissionElement.ConfigurationCurrent) = Permission.Modify Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.ACD, ControlState.Default, IconSize.Small))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACDFiredContext.ID, ACD_PermissionElement.Configuration, ACD_PermissionElement.ConfigurationCurrent) = Permission.Read Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("See"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.ACD, ControlState.ReadOnly, IconSize.Small))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACDFiredContext.ID) = Permission.Full Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.ACD, ControlState.GREEN, IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACDFiredContext.ID) = Permission.Read Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("See"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.ACD, ControlState.GRAY, IconSize.Small))
                     End If
                     ' Whether Open or Close is offered depends only on the clicked queue. The
                     ' chosen action is then applied to every selected queue, whatever its
                     ' current state.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.ManualOpenClose, ACDFiredContext.ID) = Permission.Modify Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.ManualOpen, ACDFiredContext.ID) = Permission.Full Then
                         If ACDFiredContext.ManualOpen Then
                             AddContextMenuEntry(ContextMenu, Localizer.Localize("CloseManually"), "CLOSE", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.ACDManualOpenClose, 0, IconSize.Small))
                         Else
-                            AddContextMenuEntry(ContextMenu, Localizer.Localize("OpenManually"), "OPEN", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.ACDManualOpenClose, ControlState.Default, IconSize.Small))
+                            AddContextMenuEntry(ContextMenu, Localizer.Localize("OpenManually"), "OPEN", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.ACDManualOpenClose, ControlState.GREEN, IconSize.Small))
                         End If
                     End If
 
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACDFiredContext.ID, ACD_PermissionElement.Configuration, ACD_PermissionElement.ConfigurationCurrent) = Permission.Modify Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACDFiredContext.ID) = Permission.Full Then
                         ' A copied source stays in CopyFromACD across menus until it is pasted
                         ' or Esc is pressed. While it is set, Paste replaces Copy.
                         If CopyFromACD Is Nothing Then
-                            AddContextMenuEntry(ContextMenu, Localizer.Localize("CopyConfiguration"), "COPYPROPERTIES", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.ACD, ControlState.Default, IconSize.Small))
+                            AddContextMenuEntry(ContextMenu, Localizer.Localize("CopyConfiguration"), "COPYPROPERTIES", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.ACD, ControlState.GREEN, IconSize.Small))
                         Else
                             ' %A% in the localized text is replaced by the source queue's
                             ' name.
-                            AddContextMenuEntry(ContextMenu, Localizer.Localize("PasteConfiguration").Replace("%A%", CopyFromACD.Name), "PASTEPROPERTIES", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.ACD, ControlState.New, IconSize.Small))
+                            AddContextMenuEntry(ContextMenu, Localizer.Localize("PasteConfiguration").Replace("%A%", CopyFromACD.Name), "PASTEPROPERTIES", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.ACD, ControlState.GREEN, IconSize.Small))
                         End If
                     End If
                 End If

@@ -157,10 +157,10 @@ Public Class ActivationRequestControl
         ' Pay-by-use is checked first and wins. The CheckedChanged handlers keep at most one of
         ' the two boxes checked, and neither checked sends Mode.KeyUsage without a server type.
         If Me.ActivateAsPayByUseCheckEdit.Checked = True Then
-            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.PayPerUse, c, ServerType.Client)
+            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.PayPerUse, c, LicensingFramework.ServerType.Production)
 
         ElseIf Me.ActivateAsPayByUseStandbyCheckEdit.Checked = True Then
-            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.PayPerUse, c, ServerType.Standby)
+            Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.PayPerUse, c, LicensingFramework.ServerType.Standby)
         Else
             Me.API.Request_ActivationRequest(d.ActivationReason, wellevex.LicensingFramework.Mode.KeyUsage, c)
         End If
@@ -201,7 +201,7 @@ Public Class ActivationRequestControl
                                                  Me.ActivateAsPayByUseCheckEdit.CheckState = CheckState.Unchecked
                                              ElseIf Me.API.Licensing.LicensingState.Mode = Mode.PayPerUse Then
                                                  Me.ActivateAsPayByUseCheckEdit.CheckState = CheckState.Checked
-                                                 If Me.API.Licensing.LicensingState.ServerType = ServerType.Standby Then
+                                                 If Me.API.Licensing.LicensingState.ServerType = LicensingFramework.ServerType.Standby Then
                                                      Me.ActivateAsPayByUseStandbyCheckEdit.Checked = True
                                                  Else
                                                      Me.ActivateAsPayByUseStandbyCheckEdit.Checked = False
@@ -300,7 +300,7 @@ Public Class ActivationRequestControl
     ''' </summary>
     Private Sub _API_ActivationRequestReceived(ByVal sender As Object, ByVal e As wellevex.ActivationRequestEventArgs) Handles _API.ActivationRequestReceived
         Select Case e.ActivationRequestResult
-            Case GetActivationRequestResult.Success
+            Case GetActivationRequestResult.Successfully
                 ' The customer is rebuilt from the boxes here only to name the file. It reflects
                 ' the texts at the time of the reply.
                 Dim c = CreateCustomer()
@@ -336,7 +336,7 @@ Public Class ActivationRequestControl
     Private Function GetActivationRequestFileName(customer As Customer) As String
         Dim r = customer.Company
         ' The suffix follows the server's configured type, not the standby check box on this form.
-        If API.ServerConfiguration.ServerType = ServerType.Standby Then
+        If API.ServerConfiguration.ServerType = wellevex.ServerType.Standby Then
             r &= " Standby"
         End If
         r &= String.Format(" {0:00}{1:00}{2} {3}", ServerTime.Now.Day, ServerTime.Now.Month, ServerTime.Now.Year, API.ServerConfiguration.Version)
@@ -688,7 +688,7 @@ Public Class ActivationRequestControl
     ''' </summary>
     Private Sub _API_ActivationKeyApplyResultReceived(sender As Object, e As ActivationKeyApplyResultEventArgs) Handles _API.ActivationKeyApplyResultReceived
         Me.InvokeIfRequired(Sub()
-                                If e.Result = ApplyActivationKeyResult.Success Then
+                                If e.Result = ApplyActivationKeyResult.AddedSuccessfully Then
                                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("APPLYACTIVATIONSUCCESS"), Localizer.Localize("SUCCESS"), MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 Else
                                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("APPLYACTIVATIONERROR").Replace("%1%", Localizer.Localize(e.Result)), Localizer.Localize("ERROR"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -114,7 +114,7 @@ Public Class ActiveAlarmsListViewSnapin
                 If AlarmFiredContext IsNot Nothing Then
                     ' Only root administrators get the Close entry. Others see an empty menu
                     ' on a row.
-                    If AdminAPI.LoggedinAdministrator.IsRootAdmin Then AddContextMenuEntry(ContextMenu, Localizer.Localize("Close"), "CLOSE", SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.ALARM_CLOSE))
+                    If AdminAPI.LoggedinAdministrator.IsRootAdmin Then AddContextMenuEntry(ContextMenu, Localizer.Localize("Close"), "CLOSE", SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.Alarm))
                 End If
 
             End If

@@ -163,16 +163,16 @@ Public Class ActivitiesListViewSnapin
                 ' Full access gets Properties and Delete; ReadOnly gets Show, which uses the
                 ' PROPERTY tag and opens the same form; any other level gets neither.
                 If ActivityFiredContext IsNot Nothing Then
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile(Permissions.Base.General_PermissionElement.Activity) = Permissions.Base.Permission.Full Then
-                        MyBase.AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Properties_Image, IconManager.ControlState.Enabled, IconManager.IconSize.Small))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile(Permissions.Base.General_PermissionElement.Activity_Configuration) = Permissions.Base.Permission.Full Then
+                        MyBase.AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                         MyBase.AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.OK, Nothing, IconManager.IconSize.Small))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile(Permissions.Base.General_PermissionElement.Activity) = Permissions.Base.Permission.ReadOnly Then
-                        MyBase.AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Properties_Image, IconManager.ControlState.Visible, IconManager.IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile(Permissions.Base.General_PermissionElement.Activity_Configuration) = Permissions.Base.Permission.Read Then
+                        MyBase.AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                     End If
                 End If
                 ' Add is offered to Full access alone and does not depend on the clicked activity.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile(Permissions.Base.General_PermissionElement.Activity) = Permissions.Base.Permission.Full Then
-                    MyBase.AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Activity, IconManager.ElementSelectionState.NotSelected))
+                If AdminAPI.LoggedinAdministrator.PermissionProfile(Permissions.Base.General_PermissionElement.Activity_Configuration) = Permissions.Base.Permission.Full Then
+                    MyBase.AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Activities, IconManager.ElementSelectionState.Unselected))
                 End If
             End If
 
@@ -297,10 +297,10 @@ Public Class ActivitiesListViewSnapin
 
 
         ' Add is put into the popup menu for Full access alone.
-        If Me.AdminAPI.LoggedinAdministrator.PermissionProfile(Permissions.Base.General_PermissionElement.Activity) = Permissions.Base.Permission.Full Then
+        If Me.AdminAPI.LoggedinAdministrator.PermissionProfile(Permissions.Base.General_PermissionElement.Activity_Configuration) = Permissions.Base.Permission.Full Then
             Menu_New.Caption = Localizer.Localize("Add")
             Menu_New.Name = Localizer.Localize("Add")
-            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Activity, IconManager.ElementSelectionState.NotSelected)
+            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Activities, IconManager.ElementSelectionState.Unselected)
             MyBase.AddContextMenuItem(Me.Menu_New)
         End If
     End Sub

@@ -76,13 +76,13 @@ Public Class ActivityForm
         Try
 
             ' do nothing if loggedin admin has full access
-            If (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.FullAccess) = (Permission.Granted)) Then
+            If (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Activity_Configuration) = (Permission.Full)) Then
                 Return
             End If
 
             ' Without full access, the controls follow the PermissionsManagment permission of the
             ' logged-in profile.
-            CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.PermissionsManagment).Permission)
+            CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_ProfileConfiguration).Permission)
 
             ' SetControlState may disable every control, so Cancel is re-enabled to leave the user
             ' a way out.

@@ -161,7 +161,6 @@ Partial Public Class AdministrationSnapin
     Private WithEvents AlarmList As MmcListViewDescription
     Private WithEvents AlarmConfigurationNode As ScopeNode
     Private WithEvents AlarmConfigurationList As MmcListViewDescription
-    Private WithEvents AlarmFormViewDescription As FormViewDescription
 
     Private WithEvents GlobalElementsNode As ScopeNode
     Private WithEvents GDPRElementsNode As ScopeNode

@@ -103,7 +103,7 @@ Partial Public Class AdministrationSnapin
             AdminTrace.Error(ex)
         Finally
             If API IsNot Nothing Then
-                API.Close()
+                API.Stop()
             End If
         End Try
     End Sub
@@ -136,7 +136,7 @@ Partial Public Class AdministrationSnapin
     Private Sub Server_OnAgentError(sender As Object, e As wellevex.AgentErrorEventArgs) Handles API.AgentErrorReceived
         Try
             SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
-                                                                  MsgBox(e.Message, e.ErrorText, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                                  MsgBox.Show(Localizer.Localize(e.ActivityType), Localizer.Localize(e.ActivityType.ErrorType), MessageBoxButtons.OK, MessageBoxIcon.Error)
                                                               End Sub)
 
         Catch ex As Exception
@@ -148,7 +148,7 @@ Partial Public Class AdministrationSnapin
     Private Sub Server_PopupMessageReceived(sender As Object, e As wellevex.Client.PopupMessageEventArgs) Handles API.PopupMessageReceived
         Try
             SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
-                                                                  MsgBox(e.Message, Localizer.Localize(401) & ": " & e.Headline, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                                                  MsgBox.Show(e.PopupBody, Localizer.Localize(401) & ": " & e.PopupHead, MessageBoxButtons.OK, MessageBoxIcon.Error)
                                                               End Sub)
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -158,12 +158,10 @@ Partial Public Class AdministrationSnapin
     Private Sub Server_OnAgentRequestActivity(sender As Object, e As wellevex.AgentActivityRequestEventArgs) Handles API.AgentActivityRequestReceived
         Try
             SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
-                                                                  ' The message lists the old state and contact type,
-                                                                  ' then the requested ones. The caption is the
-                                                                  ' requested state's description.
-                                                                  MsgBox(e.Agent.FullName & Localizer.Localize("Requests ActivityChange from") &
-                                                                         e.OldState.Description & " (" & AgentActivities.ContactTypes.GetTypeText(e.OldState.ContactType) & ")" &
-                                                                         " " & Localizer.Localize("to") & " " & e.RequestedState.Description & " (" & AgentActivities.ContactTypes.GetTypeText(e.RequestedState.ContactType) & ")", e.RequestedState.Description, vbOKOnly)
+                                                                  ' The message names the requested activity; the caption
+                                                                  ' is its description.
+                                                                  MsgBox.Show(e.Agent.Name & Localizer.Localize("Requests ActivityChange from") &
+                                                                         " " & Localizer.Localize("to") & " " & e.Activity.Description, e.Activity.Description, vbOKOnly)
 
                                                               End Sub)
 
@@ -176,7 +174,7 @@ Partial Public Class AdministrationSnapin
     Private Sub Server_OnAgentRequestWrapup(sender As Object, e As wellevex.Client.AgentEventArgs) Handles API.AgentWrapupRequestReceived
         Try
             SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
-                                                                  MsgBox(e.Agent.FullName & Localizer.Localize("Requests End of PostHandling"), "")
+                                                                  MsgBox.Show(e.Agent.Name & Localizer.Localize("Requests End of PostHandling"), "")
                                                               End Sub)
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -186,7 +184,7 @@ Partial Public Class AdministrationSnapin
     Private Sub Server_OnAgentRequestLogoff(sender As Object, e As wellevex.Client.AgentEventArgs) Handles API.AgentLogoffRequestReceived
         Try
             SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
-                                                                  MsgBox(e.Agent.FullName & " " & Localizer.Localize("Requests Logoff"), "")
+                                                                  MsgBox.Show(e.Agent.Name & " " & Localizer.Localize("Requests Logoff"), "")
                                                               End Sub)
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -196,7 +194,7 @@ Partial Public Class AdministrationSnapin
     Private Sub Server_OnChatClosed(sender As Object, e As wellevex.Client.AgentEventArgs) Handles API.InternalChatClosed
         Try
             SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
-                                                                  MsgBox(e.Agent.FullName & " " & Localizer.Localize("Requests Logoff"), "")
+                                                                  MsgBox.Show(e.Agent.Name & " " & Localizer.Localize("Requests Logoff"), "")
                                                               End Sub)
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -211,7 +209,7 @@ Partial Public Class AdministrationSnapin
             ' its text is not passed on. Agents missing from API.Agents are dropped.
             If Chat.ChatWindows.ContainsKey(e.Agent.ID) Then
                 SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
-                                                                      Chat.ChatWindows(e.Agent.ID).InternalChatControl.NewMessage(e.Agent.FullName, e.Message)
+                                                                      Chat.ChatWindows(e.Agent.ID).AddMessage(e.Message)
                                                                   End Sub)
 
 
@@ -254,7 +252,7 @@ Partial Public Class AdministrationSnapin
     ''' </summary>
     Private Sub Server_OnRegister(sender As Object, e As wellevex.RegisterEventArgs) Handles API.Registered
         SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
-                                                              RealRegister(e.Admin, e.State, e.LoginReasons, e.LicensingOK, e.LoggedInHost)
+                                                              RealRegister(e.Administrator, e.State, e.LoginResult, e.LicensingOK, e.LoggedinHost)
                                                           End Sub)
     End Sub
 
@@ -285,9 +283,9 @@ Partial Public Class AdministrationSnapin
                         Catch ex As Exception
                             AdminTrace.Error(ex)
                         End Try
-                        ' Only LicenseMissing clears hasLicense and enables the license manager
+                        ' Only NoLicense clears hasLicense and enables the license manager
                         ' action. Other refusal reasons leave both flags as they were.
-                        If LoginReason = VellaTo.GeneralEnums.LoginResult.LicenseMissing Then
+                        If LoginReason = VellaTo.GeneralEnums.LoginResult.NoLicense Then
                             ShowLicensManager = True
                             Me.hasLicense = False
                         End If
@@ -364,6 +362,30 @@ Partial Public Class AdministrationSnapin
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Tells the administrator why the server refused the login: the localized reason, with the
+    ''' host that holds the session for a second login.
+    ''' </summary>
+    Private Sub DisplayNoLogin(LoginReason As VellaTo.GeneralEnums.LoginResult, LoggedinHost As String)
+        SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
+                                                              Try
+                                                                  Dim Form As New InfoForm(API, 300)
+                                                                  Select Case LoginReason
+                                                                      Case VellaTo.GeneralEnums.LoginResult.NotAllowed
+                                                                          Form.Text = Localizer.Localize("LoginImpossible")
+                                                                      Case VellaTo.GeneralEnums.LoginResult.SecondaryLogin
+                                                                          Form.Text = String.Format("{0} ({1})", Localizer.Localize("SecondLogin"), LoggedinHost)
+                                                                      Case Else
+                                                                          Form.Text = Localizer.Localize(LoginReason.ToString)
+                                                                  End Select
+                                                                  Form.InfoText.Text = Form.Text
+                                                                  ShowForm(Form)
+                                                              Catch ex As Exception
+                                                                  AdminTrace.Error(ex)
+                                                              End Try
+                                                          End Sub)
+    End Sub
+
     Private Sub DisplayHelp(obj As Object)
         Try
             Dim cmd As String = API.GetHelpLocation()
@@ -389,10 +411,10 @@ Partial Public Class AdministrationSnapin
                 ' Allow adds Config, and the server actions further need the ServerConfiguration
                 ' permission in the profile. Read adds only Show. Any other permission adds
                 ' neither.
-                If Me.ServerPermission = VellaTo.Permissions.Base.Permission.Allow Then
+                If Me.ServerPermission = VellaTo.Permissions.Base.Permission.Full Then
                     Me.ActionsPaneItems.Add(CreateAction("Config"))
 
-                    If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.ServerConfiguration) = VellaTo.Permissions.Base.Permission.Allow Then
+                    If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.ServerConfiguration) = VellaTo.Permissions.Base.Permission.Full Then
                         ' Type 1 gets the Database group plus the state switch. Type 2 gets only
                         ' the switch.
                         If API.ServerConfiguration.ServerType = 1 Then

@@ -53,71 +53,71 @@ Partial Public Class AdministrationSnapin
                     'Administrator Permission and Administrator Profile Permission are both inherited from Permission,
                     'this is why we have to check for IsRootAdmin because only AdministratorProfile has these permissions.
                     If .IsRootAdmin Then
-                        Return Permissions.Base.Permission.WriteAndDelete
+                        Return Permissions.Base.Permission.Full
                     End If
                     ' A non-root administrator without a permission profile gets None.
                     If .PermissionProfile IsNot Nothing Then
-                        If .PermissionProfile.Permission(General_PermissionElement.AdministratorProfiles) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Administrators) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.ACDs) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.GlobalElements) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Languages) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Groups) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Roles) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Rules) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Users) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.BoilerPlates) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionaries) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.WebUsers) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.WebUserSessions) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Wallboards) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.WallboardDisplays) = Permissions.Base.Permission.WriteAndDelete Then
-                            Return Permissions.Base.Permission.WriteAndDelete
+                        If .PermissionProfile.Permission(General_PermissionElement.Admin_ProfileConfiguration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.ACD_Configuration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.GlobalElements) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Language_Configuration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Agent_ProfileConfiguration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Agent_Configuration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.BoilerPlate_Configuration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionary_Configuration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.WebUsers) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.WebUserSessions) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration) = Permissions.Base.Permission.Full Then
+                            Return Permissions.Base.Permission.Full
 
                             'Now for read permission
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.AdministratorProfiles) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Admin_ProfileConfiguration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Administrators) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.ACDs) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.ACD_Configuration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
                         ElseIf .PermissionProfile.Permission(General_PermissionElement.GlobalElements) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Languages) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Language_Configuration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Groups) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Roles) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Rules) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Agent_ProfileConfiguration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Users) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Agent_Configuration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.BoilerPlates) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.BoilerPlate_Configuration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionaries) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionary_Configuration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
                         ElseIf .PermissionProfile.Permission(General_PermissionElement.WebUsers) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
                         ElseIf .PermissionProfile.Permission(General_PermissionElement.WebUserSessions) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Wallboards) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
-                        ElseIf .PermissionProfile.Permission(General_PermissionElement.WallboardDisplays) = Permissions.Base.Permission.Read Then
+                        ElseIf .PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration) = Permissions.Base.Permission.Read Then
                             Return Permissions.Base.Permission.Read
                         End If
                     End If
@@ -182,7 +182,7 @@ Partial Public Class AdministrationSnapin
                 CreateAdministratorProfilesNode()
                 ' Only WriteAndDelete builds the GDPR tools. Read is treated the same as None and
                 ' removes them.
-                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.GDPR) = Permissions.Base.Permission.WriteAndDelete Then
+                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.GDPR) = Permissions.Base.Permission.Full Then
                     'moved relevant nodes to GDPR-Node, changings to other nodes may cause changes of GDPR Tool aswell.
                     Me.CreateGDPRElementsNode()
                     Me.CreateTicketFindAndExportNode()
@@ -190,18 +190,18 @@ Partial Public Class AdministrationSnapin
                     Me.RemoveGDPRNode()
                 End If
                 'Global Elements Stuff
-                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Holidays) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Activities) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Languages) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skills) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Qualifications) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClasses) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClassFilters) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClasses) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClassFilters) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.BoilerPlates) = Permissions.Base.Permission.WriteAndDelete _
-                        Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionaries) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.RoutingGroups) = Permissions.Base.Permission.WriteAndDelete Then
+                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Holiday_Configuration) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Activity_Configuration) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_Configuration) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Configuration) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Qualification) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Configuration) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Filters) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Filters) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.BoilerPlate_Configuration) = Permissions.Base.Permission.Full _
+                        Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionary_Configuration) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.RoutingGroups) = Permissions.Base.Permission.Full Then
 
 
                     ' The Global Elements parent must exist before the child creators below run,
@@ -231,7 +231,7 @@ Partial Public Class AdministrationSnapin
                     Me.RemoveGlobalElementsNode()
                 End If
 
-                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.PerformanceIndicators) = Permissions.Base.Permission.WriteAndDelete Then
+                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.PerformanceCounters) = Permissions.Base.Permission.Full Then
                     ' Only WriteAndDelete on PerformanceIndicators builds these nodes.
                     Me.CreatePerformanceMonitoringGroupNode()
                     Me.CreatePerformanceIndicatorsNode()
@@ -243,9 +243,9 @@ Partial Public Class AdministrationSnapin
 
 
                 'Groups / Permission Stuff
-                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Groups) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Roles) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Rules) = Permissions.Base.Permission.WriteAndDelete Then
+                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Agent_ProfileConfiguration) = Permissions.Base.Permission.Full Then
 
                     ' The Groups parent is created before the language group, skill group and user
                     ' profile nodes. Any one of Groups, Roles or Rules is enough.
@@ -270,10 +270,10 @@ Partial Public Class AdministrationSnapin
 
                 ' Reporting needs WriteAndDelete on ProcessContextMailProviders for at least one
                 ' ACD or campaign, or on WebPortalSessionsLogging.
-                If Me.API.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.ProcessContextMailProviders) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.ProcessContextMailProviders) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.WebPortalSessionsLogging) = Permissions.Base.Permission.WriteAndDelete _
-                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.WebPortalSessionsLogging) = Permissions.Base.Permission.WriteAndDelete Then
+                If Me.API.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.WebPortalSessionsLogging) = Permissions.Base.Permission.Full _
+                    Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.WebPortalSessionsLogging) = Permissions.Base.Permission.Full Then
 
 
                     ' The reporting nodes are only built when exactly one booking of the report
@@ -282,7 +282,9 @@ Partial Public Class AdministrationSnapin
                     ' and so does a missing Licensing object. In either of those cases nothing is
                     ' removed either, because the Else only applies when the permission check
                     ' fails.
-                    If Me.API.Licensing IsNot Nothing AndAlso Me.API.Licensing.Feature(FeatureType.numberCrystalReportAdministrator).BookedBy.Where(Function(C) C.UserType = UserType.Administrator AndAlso String.Compare(C.UserName, Me.API.LoggedinAdministrator.Name, True) = 0).Count = 1 Then
+                    ' A licence without the report module feature (Feature returns Nothing) builds
+                    ' nothing here too, instead of ending CreateNodes before the wallboard nodes.
+                    If Me.API.Licensing IsNot Nothing AndAlso Me.API.Licensing.Feature(FeatureType.ADMINISTRATION_ReportModule)?.BookedBy IsNot Nothing AndAlso Me.API.Licensing.Feature(FeatureType.ADMINISTRATION_ReportModule).BookedBy.Where(Function(C) C.UserType = UserType.Admin AndAlso String.Compare(C.UserName, Me.API.LoggedinAdministrator.Name, True) = 0).Count = 1 Then
                         Me.CreateCrystalReportsNode()
 
                         Me.CreateReportingNode()
@@ -297,7 +299,7 @@ Partial Public Class AdministrationSnapin
                 ' Either Wallboards or WallboardDisplays is enough. The parent node is created
                 ' first because the display and wallboard nodes are its children, and
                 ' RemoveWallboardNode takes them out of that parent.
-                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboards) = Permissions.Base.Permission.WriteAndDelete Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.WallboardDisplays) = Permissions.Base.Permission.WriteAndDelete Then
+                If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration) = Permissions.Base.Permission.Full Or Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration) = Permissions.Base.Permission.Full Then
                     Me.CreateWallboardNode()
                     Me.CreateWallboardDisplayNode()
                     Me.CreateWallboardsNode()
@@ -341,7 +343,7 @@ Partial Public Class AdministrationSnapin
     ''' exist already.
     ''' </summary>
     Private Sub CreateBoilerPlateNode()
-        If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.BoilerPlates) = Permissions.Base.Permission.WriteAndDelete Then
+        If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.BoilerPlate_Configuration) = Permissions.Base.Permission.Full Then
             If Not Me.GlobalElementsNode.Children.Contains(Me.BoilerPlatesNodeFormView) Then
                 ' Existing node and view objects are reused when the node is put back into the
                 ' tree.
@@ -396,7 +398,7 @@ Partial Public Class AdministrationSnapin
     ''' SpellCheckerDictionaries permission.
     ''' </summary>
     Private Sub CreateSpellCheckerDictionaryNode()
-        If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionaries) = Permissions.Base.Permission.WriteAndDelete Then
+        If Me.API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionary_Configuration) = Permissions.Base.Permission.Full Then
             If Not Me.GlobalElementsNode.Children.Contains(Me.SpellCheckerDictionariesNodeFormView) Then
                 If Me.SpellCheckerDictionariesNodeFormView Is Nothing Then
                     Me.SpellCheckerDictionariesNodeFormView = New ScopeNode(True)
@@ -407,8 +409,8 @@ Partial Public Class AdministrationSnapin
                 Me.SpellCheckerDictionariesNodeFormView.ViewDescriptions.Clear()
                 Me.SpellCheckerDictionariesNodeFormView.DisplayName = Localizer.Localize("SpellCheckerDictionaries")
                 Me.SpellCheckerDictionariesNodeFormView.Tag = Me.API
-                Me.SpellCheckerDictionariesNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Dictionaries)
-                Me.SpellCheckerDictionariesNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Dictionaries, IconManager.ElementSelectionState.Unselected)
+                Me.SpellCheckerDictionariesNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Distionaries)
+                Me.SpellCheckerDictionariesNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Distionaries, IconManager.ElementSelectionState.Unselected)
 
                 Me.GlobalElementsNode.Children.Add(Me.SpellCheckerDictionariesNodeFormView)
 

@@ -16,7 +16,7 @@ Partial Public Class AdministrationSnapin
     Private Sub CreateContactClassesNode()
         ' Only Permission.Allowed shows the node. Every other permission value removes it if
         ' present.
-        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClasses) = Permission.Allowed Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) = Permission.Full Then
 
             ' GlobalElementsNode must already exist, so CreateGlobalElementsNode has to run
             ' first; otherwise reading its Children throws a NullReferenceException. On the
@@ -37,8 +37,8 @@ Partial Public Class AdministrationSnapin
                 ' The icon index comes from the bitmap manager, so it has to match the image
                 ' list the snap-in registers. EmptySelection is the normal icon and
                 ' SelectedState is the icon shown while the node is selected.
-                Me.ContactClassesNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ContactClasses, ElementSelectionState.EmptySelection)
-                Me.ContactClassesNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ContactClasses, ElementSelectionState.SelectedState)
+                Me.ContactClassesNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ContactNode, ElementSelectionState.Unselected)
+                Me.ContactClassesNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ContactNode, ElementSelectionState.Selected)
                 'add node to globalelements node
                 Me.GlobalElementsNode.Children.Add(Me.ContactClassesNodeFormView)
                 'create view descriptions
@@ -74,7 +74,7 @@ Partial Public Class AdministrationSnapin
         End If
     End Sub
     Private Sub CreateAdministratorProfilesNode()
-        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.AdminProfiles) = Permission.Allowed Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_ProfileConfiguration) = Permission.Full Then
             ' Administrator profiles hang off the root node, so this method does not depend on
             ' GlobalElementsNode existing.
             If Not Me.Children.Contains(Me.AdministratorProfileNodeFormView) Then
@@ -85,8 +85,8 @@ Partial Public Class AdministrationSnapin
                 'init node
                 Me.AdministratorProfileNodeFormView.DisplayName = Localizer.Localize("AdministratorProfiles")
                 Me.AdministratorProfileNodeFormView.Tag = Me.API
-                Me.AdministratorProfileNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.AdministratorProfiles, ElementSelectionState.EmptySelection)
-                Me.AdministratorProfileNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.AdministratorProfiles, ElementSelectionState.SelectedState)
+                Me.AdministratorProfileNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.AdministratorProfiles, ElementSelectionState.Unselected)
+                Me.AdministratorProfileNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.AdministratorProfiles, ElementSelectionState.Selected)
                 'add node to root node
                 Me.Children.Add(Me.AdministratorProfileNodeFormView)
 
@@ -113,7 +113,7 @@ Partial Public Class AdministrationSnapin
     End Sub
     Private Sub CreateActivitiesNode()
         'start permission check
-        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ActivityManagement) = Permission.Allowed Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Activity_Configuration) = Permission.Full Then
 
             ' GlobalElementsNode must already exist; otherwise reading its Children throws a
             ' NullReferenceException.
@@ -125,8 +125,8 @@ Partial Public Class AdministrationSnapin
                 'init node
                 Me.ActivitiesNodeFormView.DisplayName = Localizer.Localize("ActivityManagement")
                 Me.ActivitiesNodeFormView.Tag = Me.API
-                Me.ActivitiesNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Activities, ElementSelectionState.EmptySelection)
-                Me.ActivitiesNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Activities, ElementSelectionState.SelectedState)
+                Me.ActivitiesNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Activities, ElementSelectionState.Unselected)
+                Me.ActivitiesNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Activities, ElementSelectionState.Selected)
                 'add node to globalelements node
                 Me.GlobalElementsNode.Children.Add(Me.ActivitiesNodeFormView)
 
@@ -168,8 +168,8 @@ Partial Public Class AdministrationSnapin
             Me.GlobalElementsNode.ViewDescriptions.Clear()
             'init node
             Me.GlobalElementsNode.DisplayName = Localizer.Localize("GlobalElements")
-            Me.GlobalElementsNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.GlobalElements, ElementSelectionState.EmptySelection)
-            Me.GlobalElementsNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.GlobalElements, ElementSelectionState.SelectedState)
+            Me.GlobalElementsNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.GlobalElements, ElementSelectionState.Unselected)
+            Me.GlobalElementsNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.GlobalElements, ElementSelectionState.Selected)
             ' A reused GlobalElementsNode object loses its old children here, but the child
             ' fields keep their objects. Each Create*Node call then finds Contains False and
             ' re-adds the same instances.
@@ -322,7 +322,7 @@ Partial Public Class AdministrationSnapin
     End Sub
 
     Private Sub CreateHolidaysNode()
-        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Holidays) = Permission.Allowed Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Holiday_Configuration) = Permission.Full Then
             ' GlobalElementsNode must already exist; otherwise reading its Children throws a
             ' NullReferenceException.
             If Not Me.GlobalElementsNode.Children.Contains(Me.HolidaysNodeFormView) Then
@@ -333,8 +333,8 @@ Partial Public Class AdministrationSnapin
                 'init node
                 Me.HolidaysNodeFormView.DisplayName = Localizer.Localize("Holidays")
                 Me.HolidaysNodeFormView.Tag = Me.API
-                Me.HolidaysNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Holidays, ElementSelectionState.EmptySelection)
-                Me.HolidaysNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Holidays, ElementSelectionState.SelectedState)
+                Me.HolidaysNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Holidays, ElementSelectionState.Unselected)
+                Me.HolidaysNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Holidays, ElementSelectionState.Selected)
                 'add node to globalelements node
                 Me.GlobalElementsNode.Children.Add(Me.HolidaysNodeFormView)
                 'create view descriptions
@@ -365,8 +365,8 @@ Partial Public Class AdministrationSnapin
     Private Sub CreateQualificationsNode()
         ' The qualifications folder is shown if either sub-permission is Allowed. Or evaluates
         ' both permission lookups, unlike OrElse.
-        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Qualifications_Skills) = Permission.Allowed _
-            Or API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Qualifications_Languages) = Permission.Allowed Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Qualification) = Permission.Full _
+            Or API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_Qualification) = Permission.Full Then
 
             ' GlobalElementsNode must already exist; otherwise reading its Children throws a
             ' NullReferenceException.
@@ -376,8 +376,8 @@ Partial Public Class AdministrationSnapin
                 Me.QualificationScopeNode.ViewDescriptions.Clear()
                 'init node
                 Me.QualificationScopeNode.DisplayName = Localizer.Localize("Qualifications")
-                Me.QualificationScopeNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Qualifications, ElementSelectionState.EmptySelection)
-                Me.QualificationScopeNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Qualifications, ElementSelectionState.SelectedState)
+                Me.QualificationScopeNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Qualifications, ElementSelectionState.Unselected)
+                Me.QualificationScopeNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Qualifications, ElementSelectionState.Selected)
                 Me.QualificationScopeNode.Tag = Me.API
                 'add node to globalelements node
                 Me.GlobalElementsNode.Children.Add(Me.QualificationScopeNode)
@@ -437,7 +437,7 @@ Partial Public Class AdministrationSnapin
     ''' only safe after CreateQualificationsNode has attached the parent.
     ''' </summary>
     Private Sub CreateSkillQualificationsNode()
-        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Qualifications_Skills) = Permission.Allowed Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Qualification) = Permission.Full Then
             ' Contains(Nothing) is False on the first call, so the node is built then.
             If Not Me.QualificationScopeNode.Children.Contains(Me.SkillQualificationsNodeFormView) Then
                 If Me.SkillQualificationsNodeFormView Is Nothing Then Me.SkillQualificationsNodeFormView = New Microsoft.ManagementConsole.ScopeNode(True)
@@ -447,8 +447,8 @@ Partial Public Class AdministrationSnapin
                 'init node
                 Me.SkillQualificationsNodeFormView.DisplayName = Localizer.Localize("Skills")
                 Me.SkillQualificationsNodeFormView.Tag = Me.API
-                Me.SkillQualificationsNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.SkillQualifications, ElementSelectionState.EmptySelection)
-                Me.SkillQualificationsNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.SkillQualifications, ElementSelectionState.SelectedState)
+                Me.SkillQualificationsNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.SkillQualifications, ElementSelectionState.Unselected)
+                Me.SkillQualificationsNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.SkillQualifications, ElementSelectionState.Selected)
                 'add node to qualifications node
                 Me.QualificationScopeNode.Children.Add(Me.SkillQualificationsNodeFormView)
                 'create view descriptions
@@ -477,7 +477,7 @@ Partial Public Class AdministrationSnapin
     ''' only safe after CreateQualificationsNode has attached the parent.
     ''' </summary>
     Private Sub CreateLanguageQualificationsNode()
-        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Qualifications_Languages) = Permission.Allowed Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_Qualification) = Permission.Full Then
             ' Contains(Nothing) is False on the first call, so the node is built then.
             If Not Me.QualificationScopeNode.Children.Contains(Me.LanguageQualificationsNodeFormView) Then
                 If Me.LanguageQualificationsNodeFormView Is Nothing Then Me.LanguageQualificationsNodeFormView = New Microsoft.ManagementConsole.ScopeNode(True)
@@ -487,8 +487,8 @@ Partial Public Class AdministrationSnapin
                 'init node
                 Me.LanguageQualificationsNodeFormView.DisplayName = Localizer.Localize("Languages")
                 Me.LanguageQualificationsNodeFormView.Tag = Me.API
-                Me.LanguageQualificationsNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.LanguageQualifications, ElementSelectionState.EmptySelection)
-                Me.LanguageQualificationsNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.LanguageQualifications, ElementSelectionState.SelectedState)
+                Me.LanguageQualificationsNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.LanguageQualifications, ElementSelectionState.Unselected)
+                Me.LanguageQualificationsNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.LanguageQualifications, ElementSelectionState.Selected)
                 'add node to qualifications node
                 Me.QualificationScopeNode.Children.Add(Me.LanguageQualificationsNodeFormView)
                 'create view descriptions
@@ -514,7 +514,7 @@ Partial Public Class AdministrationSnapin
     End Sub
 
     Private Sub CreateSkillGroupsNode()
-        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillGroups) = Permission.Allowed Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = Permission.Full Then
             ' GroupsNode must already exist, so CreateGroupsNode has to run first. Only the
             ' denied branch below tolerates a missing GroupsNode.
             If Not Me.GroupsNode.Children.Contains(Me.SkillGroupsNodeFormView) Then
@@ -525,8 +525,8 @@ Partial Public Class AdministrationSnapin
                 'init node
                 Me.SkillGroupsNodeFormView.DisplayName = Localizer.Localize("SkillGroups")
                 Me.SkillGroupsNodeFormView.Tag = Me.API
-                Me.SkillGroupsNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.SkillGroups, ElementSelectionState.EmptySelection)
-                Me.SkillGroupsNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.SkillGroups, ElementSelectionState.SelectedState)
+                Me.SkillGroupsNodeFormView.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.SkillGroups, ElementSelectionState.Unselected)
+                Me.SkillGroupsNodeFormView.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.SkillGroups, ElementSelectionState.Selected)
                 'add node to groups node
                 Me.GroupsNode.Children.Add(Me.SkillGroupsNodeFormView)
                 'create view descriptions
@@ -566,8 +566,8 @@ Partial Public Class AdministrationSnapin
             'init node
             Me.GroupsNode.DisplayName = Localizer.Localize("GroupDefinitions")
             Me.GroupsNode.Tag = Me.API
-            Me.GroupsNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Groups, ElementSelectionState.EmptySelection)
-            Me.GroupsNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Groups, ElementSelectionState.EmptySelection)
+            Me.GroupsNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Groups, ElementSelectionState.Unselected)
+            Me.GroupsNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Groups, ElementSelectionState.Unselected)
             'add node
             Me.Children.Add(Me.GroupsNode)
         Else

@@ -75,7 +75,7 @@ Partial Public Class AdministrationSnapin
         ' Requires GroupsNode to exist when the permission is granted, because only the revoke
         ' branch checks it for Nothing. Granted is the only value that shows the node, and every
         ' other permission value removes it.
-        If API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.LanguageGroups) = VellaTo.Permissions.Base.Permission.Granted Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Language_GroupConfiguration) = VellaTo.Permissions.Base.Permission.Full Then
             ' When the node is already attached, only the display names are refreshed. A language
             ' switch relabels it without rebuilding the view.
             If GroupsNode.Children.Contains(LanguageGroupsNodeFormView) = False Then
@@ -89,7 +89,7 @@ Partial Public Class AdministrationSnapin
                 LanguageGroupsNodeFormView.DisplayName = Localize("LanguageGroups")
                 ' The API object travels with both the node and its view description.
                 LanguageGroupsNodeFormView.Tag = API
-                LanguageGroupsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.LanguageGroups, IconManager.ElementSelectionState.NotSelected)
+                LanguageGroupsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.LanguageGroups, IconManager.ElementSelectionState.Unselected)
                 LanguageGroupsNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.LanguageGroups, IconManager.ElementSelectionState.Selected)
                 GroupsNode.Children.Add(LanguageGroupsNodeFormView)
 
@@ -127,8 +127,8 @@ Partial Public Class AdministrationSnapin
         ' Shown when reports permission is Granted in the best ACD profile or in the best campaign
         ' profile. VB's Or evaluates both permission calls even when the first one already decides
         ' the result.
-        If API.LoggedinAdministrator.PermissionProfile.get_BestACDPermission(VellaTo.Permissions.Base.ACD_PermissionElement.Reports) = VellaTo.Permissions.Base.Permission.Granted Or _
-            API.LoggedinAdministrator.PermissionProfile.get_BestCampaignPermission(VellaTo.Permissions.Base.Campaign_PermissionElement.Reports) = VellaTo.Permissions.Base.Permission.Granted Then
+        If API.LoggedinAdministrator.PermissionProfile.BestACDPermission(VellaTo.Permissions.Base.ACD_PermissionElement.Report) = VellaTo.Permissions.Base.Permission.Full Or _
+            API.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(VellaTo.Permissions.Base.Campaign_PermissionElement.Report) = VellaTo.Permissions.Base.Permission.Full Then
             If MyBase.Children.Contains(CrystalReportsNodeFormView) = False Then
                 If CrystalReportsNodeFormView Is Nothing Then CrystalReportsNodeFormView = New ScopeNode(True)
                 If CrystalReportsNodeFormList Is Nothing Then CrystalReportsNodeFormList = New FormViewDescription
@@ -139,7 +139,7 @@ Partial Public Class AdministrationSnapin
                 ' carries the same label.
                 CrystalReportsNodeFormView.DisplayName = Localize("Reports") + " " + Localize("EOL")
                 CrystalReportsNodeFormView.Tag = API
-                CrystalReportsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.NotSelected)
+                CrystalReportsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.Unselected)
                 CrystalReportsNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.Selected)
                 MyBase.Children.Add(CrystalReportsNodeFormView)
 
@@ -171,8 +171,8 @@ Partial Public Class AdministrationSnapin
     ''' the ViewDescriptions.Clear below leaves it empty.
     ''' </summary>
     Private Sub CreateReportingNode()
-        If API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.LogReporting) = VellaTo.Permissions.Base.Permission.Granted Or _
-            API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.WallboardReporting) = VellaTo.Permissions.Base.Permission.Granted Or _
+        If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.ReportExecution) = VellaTo.Permissions.Base.Permission.Full Or _
+            API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.ReportExecution) = VellaTo.Permissions.Base.Permission.Full Or _
                 API.LoggedinAdministrator.IsRootAdmin Then
             ' Reattaching after a removal creates a new node, because RemoveReportingNode resets
             ' the field.
@@ -183,8 +183,8 @@ Partial Public Class AdministrationSnapin
 
                 ReportingNode.DisplayName = Localize("ReportingModule")
                 ReportingNode.Tag = API
-                ReportingNode.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.ReportingModule, IconManager.ElementSelectionState.NotSelected)
-                ReportingNode.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.ReportingModule, IconManager.ElementSelectionState.NotSelected)
+                ReportingNode.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.Unselected)
+                ReportingNode.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.Unselected)
                 MyBase.Children.Add(ReportingNode)
             Else
                 ReportingNode.DisplayName = Localize("ReportingModule")
@@ -226,7 +226,7 @@ Partial Public Class AdministrationSnapin
     ''' access.
     ''' </summary>
     Private Sub CreateReportDesignerNode()
-        If API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.LogReporting) = VellaTo.Permissions.Base.Permission.Granted Or _
+        If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.ReportExecution) = VellaTo.Permissions.Base.Permission.Full Or _
             API.LoggedinAdministrator.IsRootAdmin Then
             If ReportingNode.Children.Contains(ReportDesignerNodeFormView) = False Then
                 If ReportDesignerNodeFormView Is Nothing Then ReportDesignerNodeFormView = New ScopeNode(True)
@@ -236,7 +236,7 @@ Partial Public Class AdministrationSnapin
 
                 ReportDesignerNodeFormView.DisplayName = Localize("ReportDesign")
                 ReportDesignerNodeFormView.Tag = API
-                ReportDesignerNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.NotSelected)
+                ReportDesignerNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.Unselected)
                 ReportDesignerNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.Selected)
                 ReportingNode.Children.Add(ReportDesignerNodeFormView)
 
@@ -266,8 +266,8 @@ Partial Public Class AdministrationSnapin
     ''' list is shown too. ReportingNode must be non-null in both branches.
     ''' </summary>
     Private Sub CreateReportNode()
-        If API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.LogReporting) = VellaTo.Permissions.Base.Permission.Granted Or _
-           API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.WallboardReporting) = VellaTo.Permissions.Base.Permission.Granted Or _
+        If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.ReportExecution) = VellaTo.Permissions.Base.Permission.Full Or _
+           API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.ReportExecution) = VellaTo.Permissions.Base.Permission.Full Or _
                API.LoggedinAdministrator.IsRootAdmin Then
             If ReportingNode.Children.Contains(ReportsNodeFormView) = False Then
                 If ReportsNodeFormView Is Nothing Then ReportsNodeFormView = New ScopeNode(True)
@@ -277,7 +277,7 @@ Partial Public Class AdministrationSnapin
 
                 ReportsNodeFormView.DisplayName = Localize("Reports")
                 ReportsNodeFormView.Tag = API
-                ReportsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.NotSelected)
+                ReportsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.Unselected)
                 ReportsNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Reports, IconManager.ElementSelectionState.Selected)
                 ReportingNode.Children.Add(ReportsNodeFormView)
 
@@ -308,7 +308,7 @@ Partial Public Class AdministrationSnapin
     ''' so the next grant rebuilds them.
     ''' </summary>
     Private Sub CreateAdministratorsNode()
-        If API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.Administrators) = VellaTo.Permissions.Base.Permission.Granted Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration) = VellaTo.Permissions.Base.Permission.Full Then
             If MyBase.Children.Contains(AdministratorsNodeFormView) = False Then
                 If AdministratorsNodeFormView Is Nothing Then AdministratorsNodeFormView = New ScopeNode(True)
                 If AdministratorsNodeFormList Is Nothing Then AdministratorsNodeFormList = New FormViewDescription
@@ -317,7 +317,7 @@ Partial Public Class AdministrationSnapin
 
                 AdministratorsNodeFormView.DisplayName = Localize("Administrators")
                 AdministratorsNodeFormView.Tag = API
-                AdministratorsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.NotSelected)
+                AdministratorsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.Unselected)
                 AdministratorsNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.Selected)
                 MyBase.Children.Add(AdministratorsNodeFormView)
 
@@ -355,7 +355,7 @@ Partial Public Class AdministrationSnapin
             GDPRElementsNode.ViewDescriptions.Clear()
 
             GDPRElementsNode.DisplayName = Localize("GDPR")
-            GDPRElementsNode.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.GDPR, IconManager.ElementSelectionState.NotSelected)
+            GDPRElementsNode.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.GDPR, IconManager.ElementSelectionState.Unselected)
             GDPRElementsNode.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.GDPR, IconManager.ElementSelectionState.Selected)
             ' Clearing the children on reattach means the child Create methods must run
             ' afterwards. Their Contains check then fails, and they add their kept instances back.
@@ -390,7 +390,7 @@ Partial Public Class AdministrationSnapin
     Private Sub CreateTicketFindAndExportNode()
         ' GDPRElementsNode must not be Nothing in either branch, so CreateGDPRElementsNode has to
         ' run before this.
-        If API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.GDPR) = VellaTo.Permissions.Base.Permission.Granted Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.GDPR) = VellaTo.Permissions.Base.Permission.Full Then
             If GDPRElementsNode.Children.Contains(TicketFindAndExportNodeFormView) = False Then
                 If TicketFindAndExportNodeFormView Is Nothing Then TicketFindAndExportNodeFormView = New ScopeNode(True)
                 If TicketFindAndExportNodeFormList Is Nothing Then TicketFindAndExportNodeFormList = New FormViewDescription
@@ -399,7 +399,7 @@ Partial Public Class AdministrationSnapin
 
                 TicketFindAndExportNodeFormView.DisplayName = Localize("FindAndExport")
                 TicketFindAndExportNodeFormView.Tag = API
-                TicketFindAndExportNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.NotSelected)
+                TicketFindAndExportNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.Unselected)
                 TicketFindAndExportNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.Selected)
                 GDPRElementsNode.Children.Add(TicketFindAndExportNodeFormView)
 
@@ -431,7 +431,7 @@ Partial Public Class AdministrationSnapin
     Private Sub CreatePersonalDataNode()
         ' Gated by the Administrators permission rather than the GDPR one, so an administrator
         ' holding only GDPR sees Find and export but not Personal data.
-        If API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.Administrators) = VellaTo.Permissions.Base.Permission.Granted Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration) = VellaTo.Permissions.Base.Permission.Full Then
             If GDPRElementsNode.Children.Contains(PersonalDataNodeFormView) = False Then
                 If PersonalDataNodeFormView Is Nothing Then PersonalDataNodeFormView = New ScopeNode(True)
                 If PersonalDataNodeFormList Is Nothing Then PersonalDataNodeFormList = New FormViewDescription
@@ -440,7 +440,7 @@ Partial Public Class AdministrationSnapin
 
                 PersonalDataNodeFormView.DisplayName = Localize("PersonalData")
                 PersonalDataNodeFormView.Tag = API
-                PersonalDataNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.NotSelected)
+                PersonalDataNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.Unselected)
                 PersonalDataNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.Selected)
                 GDPRElementsNode.Children.Add(PersonalDataNodeFormView)
 
@@ -470,7 +470,7 @@ Partial Public Class AdministrationSnapin
     Private Sub CreateSkillsNode()
         ' The granted branch assumes GlobalElementsNode exists. Only the revoke branch guards
         ' against it or its Children being Nothing.
-        If API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.AgentSkills) = VellaTo.Permissions.Base.Permission.Granted Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill_Qualification) = VellaTo.Permissions.Base.Permission.Full Then
             If GlobalElementsNode.Children.Contains(SkillsNodeFormView) = False Then
                 If SkillsNodeFormView Is Nothing Then SkillsNodeFormView = New ScopeNode(True)
                 If SkillsFormViewList Is Nothing Then SkillsFormViewList = New FormViewDescription
@@ -479,8 +479,8 @@ Partial Public Class AdministrationSnapin
 
                 SkillsNodeFormView.DisplayName = Localize("Skills")
                 SkillsNodeFormView.Tag = API
-                SkillsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.AgentSkills, IconManager.ElementSelectionState.NotSelected)
-                SkillsNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.AgentSkills, IconManager.ElementSelectionState.Selected)
+                SkillsNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.SkillQualifications, IconManager.ElementSelectionState.Unselected)
+                SkillsNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.SkillQualifications, IconManager.ElementSelectionState.Selected)
                 GlobalElementsNode.Children.Add(SkillsNodeFormView)
 
                 SkillsFormViewList.DisplayName = Localize("Skills")
@@ -515,7 +515,7 @@ Partial Public Class AdministrationSnapin
     Private Sub CreateLanguagesNode()
         ' Follows the same pattern as CreateSkillsNode, gated by the Languages permission.
         ' GlobalElementsNode must exist when the permission is granted.
-        If API.LoggedinAdministrator.PermissionProfile.get_Permission(VellaTo.Permissions.Base.General_PermissionElement.Languages) = VellaTo.Permissions.Base.Permission.Granted Then
+        If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Language_Configuration) = VellaTo.Permissions.Base.Permission.Full Then
             If GlobalElementsNode.Children.Contains(LanguagesNodeFormView) = False Then
                 If LanguagesNodeFormView Is Nothing Then LanguagesNodeFormView = New ScopeNode(True)
                 If LanguagesFormViewList Is Nothing Then LanguagesFormViewList = New FormViewDescription
@@ -524,7 +524,7 @@ Partial Public Class AdministrationSnapin
 
                 LanguagesNodeFormView.DisplayName = Localize("Languages")
                 LanguagesNodeFormView.Tag = API
-                LanguagesNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.NotSelected)
+                LanguagesNodeFormView.ImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.Unselected)
                 LanguagesNodeFormView.SelectedImageIndex = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Administrators, IconManager.ElementSelectionState.Selected)
                 GlobalElementsNode.Children.Add(LanguagesNodeFormView)
 

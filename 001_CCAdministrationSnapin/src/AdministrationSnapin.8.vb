@@ -49,7 +49,7 @@ Partial Public Class AdministrationSnapin
                                              ' License errors are traced but show no message box
                                              ' here. Every other error type shows its localized
                                              ' text.
-                                             If ErrorType = AdminErrorType.License Then
+                                             If ErrorType = AdminErrorType.LicenseLimitSaveFailed Then
                                              Else
                                                  MsgBox(Localizer.Localize(ErrorType), MsgBoxStyle.Exclamation, Application.ProductName)
 
@@ -90,7 +90,7 @@ Partial Public Class AdministrationSnapin
                                                          ShowTopMostForm(SplashScreen)
                                                      End If
                                                  Catch ex As Exception
-                                                     Trace.Error(ex)
+                                                     GeneralTrace.Trace.Error(ex)
                                                  End Try
                                              End Sub)
             End If
@@ -113,7 +113,7 @@ Partial Public Class AdministrationSnapin
                                                  InfoPopup.Text = Localizer.Localize("SyncComplete")
                                                  ShowForm(InfoPopup)
                                              Catch ex As Exception
-                                                 Trace.Error(ex)
+                                                 GeneralTrace.Trace.Error(ex)
                                              End Try
                                          End Sub)
             ' Called outside the UI lambda because SetServerStrings does its own marshalling.
@@ -134,7 +134,7 @@ Partial Public Class AdministrationSnapin
 
                                                  ShowForm(InfoPopup)
                                              Catch ex As Exception
-                                                 Trace.Error(ex)
+                                                 GeneralTrace.Trace.Error(ex)
                                              End Try
                                          End Sub)
             SetServerStrings()
@@ -146,7 +146,7 @@ Partial Public Class AdministrationSnapin
     Private Sub Server_OnConfigSyncCount(ByVal sender As Object, ByVal e As wellevex.SynchronizationElementCountEventArgs) Handles API.SynchronizationElementCountReceived
         Try
             SnapIn.BeginInvokeIfRequired(Sub()
-                                             ShowSyncCountToolTip(e.Synchronized, e.All)
+                                             ShowSyncCountToolTip(0, e.Count)
                                          End Sub)
             ' SetServerStrings is queued after the percentage update, so the node text reads the
             ' new value.
@@ -166,7 +166,7 @@ Partial Public Class AdministrationSnapin
                                                  SetServerStrings()
                                                  CreateActionItems()
                                              Catch ex As Exception
-                                                 Trace.Error(ex)
+                                                 GeneralTrace.Trace.Error(ex)
                                              End Try
                                          End Sub)
         Catch ex As Exception
@@ -177,14 +177,14 @@ Partial Public Class AdministrationSnapin
     Private Sub Server_OnStandbyLicensingError(ByVal sender As Object, ByVal e As wellevex.StandbyLicensingErrorEventArgs) Handles API.StandbyLicensingErrorReceived
         Try
             SnapIn.BeginInvokeIfRequired(Sub()
-                                             ' The message reads "<agent> <NoLicense>!", then
-                                             ' e.Message, then a blank line and the CheckLicense
+                                             ' The message reads "<server type> <NoLicense>!", then
+                                             ' the missing features, then a blank line and the CheckLicense
                                              ' text. Only a Yes answer starts CCAdministrator.exe
                                              ' from the master path with the argument "Server".
-                                             If (MsgBox(String.Format("{0} {1}!{2}{3}{2}{2}{4}", e.AgentName, Localizer.Localize("NoLicense"), vbNewLine, e.Message, Localizer.Localize("CheckLicense")), MsgBoxStyle.Critical Or MsgBoxStyle.YesNo,
+                                             If (MsgBox(String.Format("{0} {1}!{2}{3}{2}{2}{4}", e.ServerType, Localizer.Localize("NoLicense"), vbNewLine, String.Join(", ", e.Missing_Licenses.Keys.Select(Function(f) f.FeatureType.ToString)), Localizer.Localize("CheckLicense")), MsgBoxStyle.Critical Or MsgBoxStyle.YesNo,
                                              "NoLicense") = MsgBoxResult.Yes) Then
                                                  Dim tmpProcess As New Process
-                                                 tmpProcess.StartInfo.FileName = GetMasterPath() & "\CCAdministrator.exe"
+                                                 tmpProcess.StartInfo.FileName = Path() & "\CCAdministrator.exe"
                                                  tmpProcess.StartInfo.CreateNoWindow = True
                                                  tmpProcess.StartInfo.UseShellExecute = True
                                                  tmpProcess.StartInfo.Arguments = "Server"
@@ -208,7 +208,7 @@ Partial Public Class AdministrationSnapin
         Try
             ' Only a failed registration shows a box. Every unregister reason still refreshes the
             ' node, which then shows the disconnected state.
-            If e.UnregisterReason = UnregisterReason.RegistrationFailed Then
+            If e.UnregisterReason = wellevex.UnregisterReason.RegistrationTimeOut Then
                 SnapIn.BeginInvokeIfRequired(Sub()
                                                  MsgBox(Localizer.Localize("RegistraionFailed"), MsgBoxStyle.OkOnly, Localizer.Localize("LoginError"))
                                              End Sub)
@@ -222,14 +222,14 @@ Partial Public Class AdministrationSnapin
 
     Private Sub Server_OnBackupCreated(ByVal sender As Object, ByVal e As wellevex.DatabaseBackupEventArgs) Handles API.DatabaseBackupCreated
         SnapIn.BeginInvokeIfRequired(Sub()
-                                         MsgBox(String.Format("{0}:{2}{1}", Localizer.Localize("DatabaseBackupCreated"), e.FileName, vbNewLine),
+                                         MsgBox(String.Format("{0}:{2}{1}", Localizer.Localize("DatabaseBackupCreated"), e.BackupFile, vbNewLine),
                                                 MsgBoxStyle.OkOnly, Localizer.Localize("Password"))
                                      End Sub)
     End Sub
 
     Private Sub server_OnBackupDeleted(ByVal sender As Object, ByVal e As wellevex.DatabaseBackupEventArgs) Handles API.DatabaseBackupDeleted
         SnapIn.BeginInvokeIfRequired(Sub()
-                                         MsgBox(String.Format("{0}:{2}{1}", Localizer.Localize("DatabaseBackupDeleted"), e.FileName, vbNewLine),
+                                         MsgBox(String.Format("{0}:{2}{1}", Localizer.Localize("DatabaseBackupDeleted"), e.BackupFile, vbNewLine),
                                                 MsgBoxStyle.OkOnly, Localizer.Localize("Password"))
                                      End Sub)
     End Sub
@@ -295,34 +295,34 @@ Partial Public Class AdministrationSnapin
                                              ' CreateServerNodeString.
                                              If ServerConnected Then
                                                  DisplayName = String.Format("{0}", API.ServerName)
-                                                 If API.ServerConfiguration.State = ServerState.Master Then
+                                                 If API.ServerConfiguration.State = ServerState.Active Then
                                                      If Not API.LoggedinAdministrator Is Nothing AndAlso API.LoggedinAdministrator.HandleActivityRequests Then
                                                          ' The same unselected bitmap is used for both
                                                          ' indexes, so the icon does not change when the node
                                                          ' is selected.
-                                                         ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_ApprovingMachine, ElementSelectionState.Unselected)
-                                                         SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_ApprovingMachine, ElementSelectionState.Unselected)
+                                                         ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerAdminAnserRequests, ElementSelectionState.Unselected)
+                                                         SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerAdminAnserRequests, ElementSelectionState.Unselected)
                                                      Else
-                                                         ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Connected, ElementSelectionState.Unselected)
-                                                         SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Connected, ElementSelectionState.Unselected)
+                                                         ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerActive, ElementSelectionState.Unselected)
+                                                         SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerActive, ElementSelectionState.Unselected)
                                                      End If
-                                                 ElseIf API.ServerConfiguration.State = ServerState.UpdatingPerformance Then
-                                                     ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_UpdatingStatistic, ElementSelectionState.Unselected)
-                                                     SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_UpdatingStatistic, ElementSelectionState.Unselected)
-                                                 ElseIf API.ServerConfiguration.State = ServerState.Synchronizing Then
-                                                     ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Synchronizing, ElementSelectionState.Unselected)
-                                                     SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Synchronizing, ElementSelectionState.Unselected)
+                                                 ElseIf API.ServerConfiguration.State = ServerState.Rendering_Node_Backlog Then
+                                                     ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerUpdating, ElementSelectionState.Unselected)
+                                                     SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerUpdating, ElementSelectionState.Unselected)
+                                                 ElseIf API.ServerConfiguration.State = ServerState.Synchronisation Then
+                                                     ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerSynchronizing, ElementSelectionState.Unselected)
+                                                     SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerSynchronizing, ElementSelectionState.Unselected)
                                                  End If
                                                  DisplayName = CreateServerNodeString()
 
                                              Else
                                                  DisplayName = String.Format("{0}", API.ServerName)
-                                                 ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Disconnected, ElementSelectionState.Unselected)
-                                                 SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server_Disconnected, ElementSelectionState.Unselected)
+                                                 ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerDown, ElementSelectionState.Unselected)
+                                                 SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerDown, ElementSelectionState.Unselected)
                                              End If
 
                                          Catch ex As Exception
-                                             Trace.Error(ex)
+                                             GeneralTrace.Trace.Error(ex)
                                          End Try
 
                                      End Sub)
@@ -338,7 +338,7 @@ Partial Public Class AdministrationSnapin
     Private Function CreateServerNodeString() As String
         Dim NodeText As String = API.ServerName
         Try
-            If API.ServerConfiguration.ServerType = ServerType.HotStandby Then
+            If API.ServerConfiguration.ServerType = wellevex.ServerType.Standby Then
                 ' Only TriState.True counts as the same host. Any other result is treated as a
                 ' real master/standby pair.
                 If HostsEqual(API.ServerConfiguration.MasterServer, API.ServerConfiguration.StandbyServer) = TriState.True Then
@@ -358,7 +358,7 @@ Partial Public Class AdministrationSnapin
                 End If
             End If
 
-            If API.ServerConfiguration.State = ServerState.Synchronizing Then
+            If API.ServerConfiguration.State = ServerState.Synchronisation Then
                 ' Adds text like " Sync: {30.8%}", using the last value stored by
                 ' ShowSyncCountToolTip or Server_OnSyncProceed.
                 NodeText &= " Sync: {" & Synchronized & "%}"
@@ -369,7 +369,7 @@ Partial Public Class AdministrationSnapin
                 NodeText &= Localizer.Localize("Updating") & " [" & Localizer.Localize(Now - API.updateStartTime) & "]"
             End If
         Catch ex As Exception
-            Trace.Error(ex)
+            GeneralTrace.Trace.Error(ex)
         End Try
         Return NodeText
     End Function
@@ -380,11 +380,11 @@ Partial Public Class AdministrationSnapin
     Private Sub Server_OnDatabaseCleanResult(sender As Object, e As wellevex.DatabaseCleanResultEventArgs) Handles API.DatabaseCleanResultReceived
         Try
             SnapIn.BeginInvokeIfRequired(Sub()
-                                             ' The result "OK" shows nothing. Any other result
-                                             ' text is shown to the user as an error.
-                                             If e.Result = "OK" Then
+                                             ' Nothing cleaned shows nothing; otherwise the number
+                                             ' of removed entries is shown.
+                                             If e.Total = 0 Then
                                              Else
-                                                 MsgBox(e.Result, MsgBoxStyle.Critical)
+                                                 MsgBox(String.Format("{0}: {1}", Localizer.Localize("DatabaseCleanTotal"), e.Total), MsgBoxStyle.Information)
                                              End If
                                          End Sub)
         Catch ex As Exception
@@ -454,6 +454,14 @@ Partial Public Class AdministrationSnapin
 
 #Region "Alarms"
 
+    ''' <summary>Alarm pop-ups that are open, by alarm ID; a resolved alarm closes its pop-up.</summary>
+    Private ReadOnly InfoPopups As New System.Collections.Concurrent.ConcurrentDictionary(Of String, InfoForm)
+
+    ''' <summary>Index of the form among the application's open forms; -1 when it is no longer open.</summary>
+    Private Function GetInfoFormComponentIndex(form As Control) As Integer
+        Return Application.OpenForms.Cast(Of Form)().ToList().IndexOf(TryCast(form, Form))
+    End Function
+
     Private Sub API_AlarmResolved(ByVal sender As Object, ByVal e As AlarmResolvedEvent) Handles API.AlarmResolved
         Try
             SnapIn.BeginInvokeIfRequired(Sub()
@@ -461,11 +469,11 @@ Partial Public Class AdministrationSnapin
                                              ' for this alarm ID and still found among the info
                                              ' form components. Exceptions raised while closing
                                              ' are ignored.
-                                             If InfoPopups.ContainsKey(e.Alarm.AlarmID) Then
+                                             If InfoPopups.ContainsKey(e.Alarm.ID) Then
                                                  Try
-                                                     If Not InfoPopups(e.Alarm.AlarmID) Is Nothing AndAlso
-                                                GetInfoFormComponentIndex(CType(InfoPopups(e.Alarm.AlarmID), Control)) > -1 Then
-                                                         InfoPopups(e.Alarm.AlarmID).Close()
+                                                     If Not InfoPopups(e.Alarm.ID) Is Nothing AndAlso
+                                                GetInfoFormComponentIndex(CType(InfoPopups(e.Alarm.ID), Control)) > -1 Then
+                                                         InfoPopups(e.Alarm.ID).Close()
                                                      End If
                                                  Catch ex As Exception
 

@@ -304,26 +304,26 @@ Public Class AdministratorForm
         Try
             ' If the logged-in administrator has SystemDenied for this element, the form is left
             ' as created; otherwise every control takes that permission.
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.TCM_CAS_Manager).Permission = VellaTo.Permissions.Base.Permission.SystemDenied Then
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission = VellaTo.Permissions.Base.Permission.None Then
                 Return
             End If
-            CTRHelpers.SetControlState(Me, Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.TCM_CAS_Manager).Permission)
+            CTRHelpers.SetControlState(Me, Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission)
             ' When the logged-in administrator edits their own record, passwords, language, Save
             ' and Cancel are set to SystemDenied.
             If Me.AdminAPI.LoggedinAdministrator.ID = Me.Administrator.ID Then
                 'The logged In manager is configuring his own access profile
                 'Disable AdministratorPermisions
-                CTRHelpers.SetControlState(Me.Password1Value, VellaTo.Permissions.Base.Permission.SystemDenied)
-                CTRHelpers.SetControlState(Me.Password1Label, VellaTo.Permissions.Base.Permission.SystemDenied)
-                CTRHelpers.SetControlState(Me.Password2Label, VellaTo.Permissions.Base.Permission.SystemDenied)
-                CTRHelpers.SetControlState(Me.Password2Value, VellaTo.Permissions.Base.Permission.SystemDenied)
-                CTRHelpers.SetControlState(Me.BTNSave, VellaTo.Permissions.Base.Permission.SystemDenied)
-                CTRHelpers.SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.SystemDenied)
-                CTRHelpers.SetControlState(Me.CultureLBL, VellaTo.Permissions.Base.Permission.SystemDenied)
-                CTRHelpers.SetControlState(Me.CultureCB, VellaTo.Permissions.Base.Permission.SystemDenied)
+                CTRHelpers.SetControlState(Me.Password1Value, VellaTo.Permissions.Base.Permission.None)
+                CTRHelpers.SetControlState(Me.Password1Label, VellaTo.Permissions.Base.Permission.None)
+                CTRHelpers.SetControlState(Me.Password2Label, VellaTo.Permissions.Base.Permission.None)
+                CTRHelpers.SetControlState(Me.Password2Value, VellaTo.Permissions.Base.Permission.None)
+                CTRHelpers.SetControlState(Me.BTNSave, VellaTo.Permissions.Base.Permission.None)
+                CTRHelpers.SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.None)
+                CTRHelpers.SetControlState(Me.CultureLBL, VellaTo.Permissions.Base.Permission.None)
+                CTRHelpers.SetControlState(Me.CultureCB, VellaTo.Permissions.Base.Permission.None)
             Else
-                CTRHelpers.SetControlState(Me.BTNSave, VellaTo.Permissions.Base.Permission.Allow)
-                CTRHelpers.SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.SystemDenied)
+                CTRHelpers.SetControlState(Me.BTNSave, VellaTo.Permissions.Base.Permission.Full)
+                CTRHelpers.SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.None)
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -549,7 +549,7 @@ Public Class AdministratorForm
             If FromActiveDirectory Then
                 Me.NameValue.Enabled = False
                 Me.ADUserSelectBTN.Visible = True
-                Me.ADUserSelectBTN.Image = IM.GetImage(VellaTo.ControlTypes.ActiveDirectory, IconManager.ControlState.Normal, IconManager.IconSize.Small)
+                Me.ADUserSelectBTN.Image = IM.GetImage(VellaTo.ControlTypes.ActiveDirectory, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                 Me.ADUserSelectBTN.ImageLocation = DevExpress.XtraEditors.ImageLocation.MiddleCenter
                 Me.Password1Label.Visible = False
                 Me.Password1Value.Visible = False

@@ -121,12 +121,12 @@ Public Class AdministratorProfileForm
     Private Sub _ApplyProfile()
         Try
             ' With ClearAllowed the controls stay as the designer left them, fully editable.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Administration_OldProfile) = VellaTo.Permissions.Base.Permission.ClearAllowed Then Exit Sub
-            CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Administration_OldProfile).Permission)
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_ProfileConfiguration) = VellaTo.Permissions.Base.Permission.None Then Exit Sub
+            CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_ProfileConfiguration).Permission)
 
             ' In read-only mode Cancel must stay usable so the dialog can still be closed, while
             ' Save is blocked.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Administration_OldProfile) = VellaTo.Permissions.Base.Permission.ReadOnly Then
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_ProfileConfiguration) = VellaTo.Permissions.Base.Permission.Read Then
                 Me.BTNCancel.Enabled = True
                 Me.BTNSave.Enabled = False
 

@@ -13,7 +13,7 @@ Imports VellaTo.Permissions.Base
 Imports CCAdministrationShared
 Imports wellevex.Localization
 Imports IconManager
-Imports Trace = VellaTo.GeneralTrace.Trace
+Imports VellaTo.GeneralTrace
 
 
 Public Class AdministratorProfilesListViewSnapin
@@ -54,7 +54,7 @@ Public Class AdministratorProfilesListViewSnapin
             ' ListSourceRowIndex is already a data source index, so it indexes the list directly.
             ' If it fails, the row just shows no icon.
             Dim profile As Struct_AdministratorProfile = AdminAPI.AdministratorProfiles(e.ListSourceRowIndex)
-            e.Value = SharedFunctions.BitmapManager.GetImage(profile, IconManager.IconSize._16x16)
+            e.Value = SharedFunctions.BitmapManager.GetImage(profile, IconManager.IconSize.Small)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -166,16 +166,16 @@ Public Class AdministratorProfilesListViewSnapin
                     ' Write_Response offers Properties and Delete. Read offers only Show with a
                     ' locked icon, which uses the same PROPERTY tag and opens the same form. Any
                     ' other permission adds no entries.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.AdministratorProfiles) = Permission.Write_Response Then
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.ButtonProperties, ControlState.Normal, IconSize._16x16))
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.ButtonDelete, ControlState.None, IconSize._16x16))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.AdministratorProfiles) = Permission.Read Then
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.ButtonProperties, ControlState.Locked, IconSize._16x16))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_ProfileConfiguration) = Permission.Full Then
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Properties, ControlState.GREEN, IconSize.Small))
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, ControlState.GRAY, IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_ProfileConfiguration) = Permission.Read Then
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Properties, ControlState.GRAY, IconSize.Small))
                     End If
 
                     ' Add is appended last and only with write permission.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.AdministratorProfiles) = Permission.Write_Response Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.AdministratorProfile))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_ProfileConfiguration) = Permission.Full Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.AdministratorProfiles))
                     End If
                 End If
             End If
@@ -264,10 +264,10 @@ Public Class AdministratorProfilesListViewSnapin
 
     Protected Friend Overrides Sub PopupMenu_BeforePopup(sender As Object, e As System.ComponentModel.CancelEventArgs)
         ' The New item is added only for administrators with write permission.
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.AdministratorProfiles) = Permission.Write_Response Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_ProfileConfiguration) = Permission.Full Then
             Menu_New.Caption = Localizer.Localize("Add")
             Menu_New.Name = Localizer.Localize("Add")
-            Menu_New.Glyph =  SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.AdministratorProfile) 
+            Menu_New.Glyph =  SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.AdministratorProfiles) 
             AddContextMenuItem(Menu_New)
         End If
     End Sub

@@ -187,19 +187,19 @@ Public Class AdministratorsListViewSnapin
                 If AdministratorFiredContext IsNot Nothing Then
                     ' Full permission offers Properties and Delete. Read permission offers only
                     ' Show, which opens the same form through the same PROPERTY tag.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Administrator) = Permissions.Base.Permission.Full Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Full Then
                         AddContextMenuEntry(ContextMenu, Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.AssociatedContextMenu))
-                        AddContextMenuEntry(ContextMenu, Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.DeleteReport))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Administrator) = Permissions.Base.Permission.Read Then
-                        AddContextMenuEntry(ContextMenu, Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.AssociatedContextMenu, IconManager.ControlState.Disabled))
+                        AddContextMenuEntry(ContextMenu, Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Read Then
+                        AddContextMenuEntry(ContextMenu, Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.AssociatedContextMenu, IconManager.ControlState.GRAY))
                     End If
 
                 End If
                 ' Adding by hand or from the directory needs Full permission on administrators,
                 ' whatever row was clicked.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Administrator) = Permissions.Base.Permission.Full Then
-                    AddContextMenuEntry(ContextMenu, Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.MCCAdministratorDisabled))
-                    AddContextMenuEntry(ContextMenu, Localize("AddFromAD"), "ADDFROMAD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.MCCAdministratorDisabled))
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Full Then
+                    AddContextMenuEntry(ContextMenu, Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.myCC))
+                    AddContextMenuEntry(ContextMenu, Localize("AddFromAD"), "ADDFROMAD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.myCC))
                 End If
             End If
 
@@ -326,12 +326,12 @@ Public Class AdministratorsListViewSnapin
             Menu_New.Name = Localize("Add")
             ' This item is handled by Menu_New_ItemClick, not by executeMenuClick.
             Menu_New.Tag = "Add"
-            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.MCCAdministratorDisabled)
+            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.myCC)
             AddContextMenuItem(Menu_New)
             Menu_NewFromAD.Caption = Localize("ADDFROMAD")
             Menu_NewFromAD.Name = Localize("ADDFROMAD")
             Menu_NewFromAD.Tag = "ADDFROMAD"
-            Menu_NewFromAD.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.MCCAdministratorDisabled)
+            Menu_NewFromAD.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.myCC)
             AddContextMenuItem(Menu_NewFromAD)
 
         End If

@@ -65,7 +65,7 @@ Public Class BoilerPlatesListViewSnapin
                                             Trace.Error(ex)
                                         End Try
                                     End Sub,
-                                    Action))
+                                    System.Action))
                         Case "DELETE".ToUpper()
                             SnapIn.BeginInvokeIfRequired(
                                 DirectCast(
@@ -84,7 +84,7 @@ Public Class BoilerPlatesListViewSnapin
                                             Trace.Error(ex)
                                         End Try
                                     End Sub,
-                                    Action))
+                                    System.Action))
                     End Select
                 Catch ex As Exception
                     Trace.Error(ex)
@@ -144,23 +144,23 @@ Public Class BoilerPlatesListViewSnapin
                 ' the same form through the "PROPERTY" tag. Any other permission adds no entry for
                 ' the row.
                 If TextTemplateFiredContext IsNot Nothing Then
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.TextTemplate) = Permissions.Base.Permission.Write Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.BoilerPlate_Configuration) = Permissions.Base.Permission.Full Then
                         ' Permission is write.
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.myCCButton, IconManager.ControlState.Normal, IconManager.IconSize.Small))
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.myCCDeleteButton, IconManager.ControlState.None, IconManager.IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Button, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                     Else
-                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.TextTemplate) = Permissions.Base.Permission.Read Then
+                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.BoilerPlate_Configuration) = Permissions.Base.Permission.Read Then
                             ' Permission is read.
-                            AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.myCCButton, IconManager.ControlState.Disabled, IconManager.IconSize.Small))
+                            AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Button, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                         End If
                     End If
                 End If
 
                 ' This check is inside the InRow branch, so Add is offered in this menu only when
                 ' a row was right-clicked.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.TextTemplate) = Permissions.Base.Permission.Write Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.BoilerPlate_Configuration) = Permissions.Base.Permission.Full Then
                     ' Permission is write.
-                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.BoilerPlate, IconManager.ElementSelectionState.Normal))
+                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.BoilerPlates, IconManager.ElementSelectionState.Unselected))
                 End If
 
             End If
@@ -189,7 +189,7 @@ Public Class BoilerPlatesListViewSnapin
                                                 Trace.Error(ex)
                                             End Try
                                         End Sub,
-                                        Action))
+                                        System.Action))
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -260,10 +260,10 @@ Public Class BoilerPlatesListViewSnapin
         Try
             ' The Add item is added to the menu only for administrators with write rights on text
             ' templates.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.TextTemplate) = Permissions.Base.Permission.Write Then
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.BoilerPlate_Configuration) = Permissions.Base.Permission.Full Then
                 Menu_New.Caption = Localizer.Localize("Add")
                 Menu_New.Name = Localizer.Localize("Add")
-                Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.BoilerPlate, IconManager.ElementSelectionState.Normal)
+                Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.BoilerPlates, IconManager.ElementSelectionState.Unselected)
 
                 AddContextMenuItem(Menu_New)
             End If
@@ -283,7 +283,7 @@ Public Class BoilerPlatesListViewSnapin
                                             Trace.Error(ex)
                                         End Try
                                     End Sub,
-                                    Action))
+                                    System.Action))
         Catch ex As Exception
             Trace.Error(ex)
         End Try

@@ -32,13 +32,13 @@ Public Module CTRHelpers
 
                 ' Any other state changes nothing here, but children are still visited.
                 Select Case State
-                    Case Permission.USE
+                    Case Permission.Full
                         Control.Enabled = True
                         Control.Visible = True
                     Case Permission.NONE
                         Control.Enabled = False
                         Control.Visible = True
-                    Case Permission.REMOVED
+                    Case Permission.None
                         Control.Enabled = False
                         Control.Visible = False
                 End Select
@@ -50,13 +50,13 @@ Public Module CTRHelpers
             ElseIf TypeOf Control Is ComboBoxEdit Then
 
                 Select Case State
-                    Case Permission.USE
+                    Case Permission.Full
                         DirectCast(Control, ComboBoxEdit).ReadOnly = False
                         DirectCast(Control, ComboBoxEdit).Visible = True
                     Case Permission.NONE
                         DirectCast(Control, ComboBoxEdit).ReadOnly = True
                         DirectCast(Control, ComboBoxEdit).Visible = True
-                    Case Permission.REMOVED
+                    Case Permission.None
                         DirectCast(Control, ComboBoxEdit).ReadOnly = True
                         DirectCast(Control, ComboBoxEdit).Visible = False
                 End Select

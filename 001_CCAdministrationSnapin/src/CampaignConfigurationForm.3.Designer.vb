@@ -59,5 +59,5 @@ Partial Class CampaignConfigurationForm
     Friend WithEvents PostCallLBL As DevExpress.XtraEditors.LabelControl
     Friend WithEvents PostCallEB As DevExpress.XtraEditors.TextEdit
     Friend WithEvents StrategyTAB As DevExpress.XtraTab.XtraTabPage
-    Friend WithEvents DistributionStrategy As myCCControls.CampaignDistributionStrategyControl
+    Friend WithEvents DistributionStrategy As myCCControls.DistributionStrategyBaseControl
 End Class

@@ -45,7 +45,7 @@ Partial Public Class CampaignConfigurationForm
 			ClassificationMandatoryCheckEdit.Text = wellevex.Localization.Localizer.Localize("Mandatory")
 			ClassificationForceTimeLabelControl.Text = wellevex.Localization.Localizer.Localize("ClassificationForceTime")
 			AddClassificationSimpleButton.Text = wellevex.Localization.Localizer.Localize("Add")
-			DeleteClassificationBarButtonItem.Glyph = BitmapManager.GetImage(VellaTo.ControlTypes.ClassificationEditor, IconManager.ControlState.None, IconManager.IconSize.Small)
+			DeleteClassificationBarButtonItem.Glyph = BitmapManager.GetImage(VellaTo.ControlTypes.ClassificationEditor, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
 			DeleteClassificationBarButtonItem.Caption = wellevex.Localization.Localizer.Localize("DeleteClassifier")
 
 			'**
@@ -131,8 +131,8 @@ Partial Public Class CampaignConfigurationForm
 			' Power and Progressive dialers label these fields as lines and transfer time, and
 			' Preview dialers as calls and preview time. Any other conversation type keeps the
 			' designer text.
-			If (CampaignConfiguration.ConversationType = VellaTo.ConversationType.PowerDialer _
-				   Or CampaignConfiguration.ConversationType = VellaTo.ConversationType.ProgressiveDialer) Then
+			If (CampaignConfiguration.ConversationType = VellaTo.ConversationType.PredictiveDialer _
+				   Or CampaignConfiguration.ConversationType = VellaTo.ConversationType.PredictiveDialer) Then
 				MaxLinesLabel.Text = wellevex.Localization.Localizer.Localize("MaxLinesUse")
 				MaxTransferTimeLabel.Text = wellevex.Localization.Localizer.Localize("MaxTransferTime")
 			ElseIf CampaignConfiguration.ConversationType = VellaTo.ConversationType.PreviewDialer Then
@@ -211,6 +211,9 @@ Partial Public Class CampaignConfigurationForm
 		End Try
 	End Sub
 
+	''' <summary>Set while this form holds its campaign in configuration state.</summary>
+	Private CampaignMustBeReset As Boolean
+
 	''' <summary>
 	''' Unless Cancel was clicked, closing saves the configuration. Exceptions are only logged
 	''' and e.Cancel is never set to True, so the form closes even when saving fails.
@@ -222,7 +225,7 @@ Partial Public Class CampaignConfigurationForm
 					Sub()
 						' The save runs before the campaign leaves configuration state, so the
 						' stored settings are current when it is released.
-						SaveConfiguration()
+						SaveConfig()
 						If CampaignMustBeReset Then
 							' The campaign is released only when the campaign in configuration
 							' state has this campaign's name. If another campaign holds that

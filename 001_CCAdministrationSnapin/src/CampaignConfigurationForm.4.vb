@@ -176,7 +176,7 @@ Partial Public Class CampaignConfigurationForm
                 _Campaign.ConversationType = CType(DialerModeCB.SelectedItem, ConversationType)
             Catch ex As Exception
                 ' A selection that cannot be cast falls back to voice.
-                _Campaign.ConversationType = ConversationType.Voice
+                _Campaign.ConversationType = ConversationType.InboundCall
             End Try
 
             If MaxConversationTimeValue.EditTimeSpan.TotalSeconds >= 0 Then

@@ -13,12 +13,6 @@ Imports CCAdministrationShared.SharedFunctions
 Partial Public Class CampaignConfigurationForm
     Inherits XtraForm
 
-    ''' <summary>
-    ''' This must be set before _ReadDataToForm runs. Its DTMFActions, EscalationConfiguration and
-    ''' strategies are read without a check for Nothing.
-    ''' </summary>
-    Public Property CampaignConfiguration As GeneralDefinitions.Struct_Campaign
-
 
     ''' <summary>
     ''' Copies CampaignConfiguration into every editor on the form. It only does this when a data
@@ -74,9 +68,9 @@ Partial Public Class CampaignConfigurationForm
                 ' The item list is cleared before it is rebuilt, so reading the form again does
                 ' not add duplicate entries.
                 DialerModeCB.Properties.Items.Clear()
-                DialerModeCB.Properties.Items.Add(ConversationType.Voice)
-                DialerModeCB.Properties.Items.Add(ConversationType.FAX)
-                DialerModeCB.Properties.Items.Add(ConversationType.EMail)
+                DialerModeCB.Properties.Items.Add(ConversationType.InboundCall)
+                DialerModeCB.Properties.Items.Add(ConversationType.InboundFax)
+                DialerModeCB.Properties.Items.Add(ConversationType.InboundEMail)
                 DialerModeCB.SelectedItem = CampaignConfiguration.ConversationType
                 ' The list is rebuilt on every read for the same reason as the dialer mode list
                 ' above.
@@ -219,7 +213,7 @@ Partial Public Class CampaignConfigurationForm
                         If .MaxTransferTimeToAgent >= 5 Then
                             MaxTransferTimeValue.EditTimeSpan = New TimeSpan(0, 0, .MaxTransferTimeToAgent)
                         Else
-                            If (CampaignConfiguration.ConversationType = ConversationType.Voice) Then
+                            If (CampaignConfiguration.ConversationType = ConversationType.InboundCall) Then
                                 MaxTransferTimeValue.EditTimeSpan = New TimeSpan(0, 0, 0)
                             Else
                                 MaxTransferTimeValue.EditTimeSpan = New TimeSpan(0, 0, 5)

@@ -153,7 +153,7 @@ Partial Public Class CampaignConfigurationForm
     Private Sub TextChanger(ByVal sender As Object, ByVal e As EventArgs)
         HasChanges = True
         If AdminAPI IsNot Nothing Then
-            BTNSave.Enabled = AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(CampaignConfiguration.ID) = Permissions.Base.Permission.EDIT
+            BTNSave.Enabled = AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(CampaignConfiguration.ID) = Permissions.Base.Permission.Full
         End If
 
     End Sub
@@ -216,9 +216,9 @@ Partial Public Class CampaignConfigurationForm
                 ' The sub-controls appear only when the check box is ticked and the KnownAgent
                 ' section permission is EDIT. With ACCESS they stay hidden even when known-agent
                 ' routing is on.
-                SearchTimeLabel.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent_Section, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.EDIT
-                AgentSearchTimeSpan.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent_Section, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.EDIT
-                UsePinKnownAgentCB.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent_Section, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.EDIT
+                SearchTimeLabel.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.Full
+                AgentSearchTimeSpan.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.Full
+                UsePinKnownAgentCB.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.Full
             Else
                 SearchTimeLabel.Visible = False
                 AgentSearchTimeSpan.Visible = False
@@ -269,8 +269,8 @@ Partial Public Class CampaignConfigurationForm
             ' Only the first option (index 0) shows the wrap-up time. Reordering the radio group
             ' items changes which option reveals it.
             If AfterworkRadioGroup.SelectedIndex = 0 Then
-                WrapupTimeValue.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup_Section, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.EDIT
-                WrapupTimeLabel.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup_Section, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.EDIT
+                WrapupTimeValue.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.Full
+                WrapupTimeLabel.Visible = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup, CampaignConfiguration.ID).Permission = Permissions.Base.Permission.Full
             Else
                 WrapupTimeValue.Visible = False
                 WrapupTimeLabel.Visible = False
@@ -292,27 +292,27 @@ Partial Public Class CampaignConfigurationForm
 
             ' Known-agent settings apply only to Call conversations. This runs before and apart
             ' from the permission checks, so no profile can show the group for other types.
-            KnownAgentGroupBox.Visible = (CampaignConfiguration.ConversationType = ConversationType.Call)
+            KnownAgentGroupBox.Visible = (CampaignConfiguration.ConversationType = ConversationType.InboundCall)
             'set the permissions according to the profile
 
             If AdminAPI.LoggedinAdministrator.PermissionProfile.Campaign_PermissionSet.Count = 0 Then
                 'This administrator has no profile set. He can only Access, or full Access if it is the Supervisor
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(CampaignConfiguration.ID) = Permissions.Base.Permission.EDIT Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(CampaignConfiguration.ID) = Permissions.Base.Permission.Full Then
                     ' EDIT without a permission set only hands EDIT to the two calendars. All
                     ' other controls keep their designer state. A permission other than EDIT or
                     ' ACCESS matches neither branch and changes nothing.
-                    ConstraintCalendar.Permissions = New Permissions.Permission() With {.Permission = Permissions.Base.Permission.EDIT}
-                    OpenHourCalendar.Permissions = New Permissions.Permission() With {.Permission = Permissions.Base.Permission.EDIT}
-                ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(CampaignConfiguration.ID) = Permissions.Base.Permission.ACCESS Then
+                    ConstraintCalendar.Permissions = New Permissions.Permission() With {.Permission = Permissions.Base.Permission.Full}
+                    OpenHourCalendar.Permissions = New Permissions.Permission() With {.Permission = Permissions.Base.Permission.Full}
+                ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(CampaignConfiguration.ID) = Permissions.Base.Permission.Read Then
                     ' Locks the whole form first. The calendars are then made usable again as
                     ' controls, while their own Permissions property limits them to ACCESS.
-                    SetControlState(Me, Permissions.Base.Permission.ACCESS)
+                    SetControlState(Me, Permissions.Base.Permission.Read)
 
-                    SetControlState(OpenHourCalendar, Permissions.Base.Permission.EDIT)
-                    OpenHourCalendar.Permissions = New Permissions.Permission() With {.Permission = Permissions.Base.Permission.ACCESS}
+                    SetControlState(OpenHourCalendar, Permissions.Base.Permission.Full)
+                    OpenHourCalendar.Permissions = New Permissions.Permission() With {.Permission = Permissions.Base.Permission.Read}
 
-                    SetControlState(ConstraintCalendar, Permissions.Base.Permission.EDIT)
-                    ConstraintCalendar.Permissions = New Permissions.Permission() With {.Permission = Permissions.Base.Permission.ACCESS}
+                    SetControlState(ConstraintCalendar, Permissions.Base.Permission.Full)
+                    ConstraintCalendar.Permissions = New Permissions.Permission() With {.Permission = Permissions.Base.Permission.Read}
 
                     ' Re-enabled after the form-wide lock so the dialog can still be closed.
                     BTNCancel.Enabled = True
@@ -324,112 +324,112 @@ Partial Public Class CampaignConfigurationForm
                 ' one state.
                 With AdminAPI.LoggedinAdministrator
 
-                    SetControlState(DialerModeLBL, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.DialerModel_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(DialerModeCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.DialerModel_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(DialerModeLBL, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.DialMode, CampaignConfiguration.ID).Permission)
+                    SetControlState(DialerModeCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.DialMode, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(AfterworkRadioGroup, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(WrapupTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(WrapupTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(AfterworkRadioGroup, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup, CampaignConfiguration.ID).Permission)
+                    SetControlState(WrapupTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup, CampaignConfiguration.ID).Permission)
+                    SetControlState(WrapupTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Wrapup, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(UseKnownAgentCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(UsePinKnownAgentCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(AgentSearchTimeSpan, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(SearchTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(UseKnownAgentCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent, CampaignConfiguration.ID).Permission)
+                    SetControlState(UsePinKnownAgentCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent, CampaignConfiguration.ID).Permission)
+                    SetControlState(AgentSearchTimeSpan, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent, CampaignConfiguration.ID).Permission)
+                    SetControlState(SearchTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.KnownAgent, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(LanguageLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Language_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(LanguageCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Language_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(MinLanguageQualificationLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MinLanguageQualification_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(MinLanguageQualificationComboBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MinLanguageQualification_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(LanguageLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Language, CampaignConfiguration.ID).Permission)
+                    SetControlState(LanguageCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Language, CampaignConfiguration.ID).Permission)
+                    SetControlState(MinLanguageQualificationLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MinLanguageQualification, CampaignConfiguration.ID).Permission)
+                    SetControlState(MinLanguageQualificationComboBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MinLanguageQualification, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(MinSkillQualificationLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MinSkillQualification_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(MinSkillQualificationComboBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MinSkillQualification_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(MinSkillQualificationLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MinSkillQualification, CampaignConfiguration.ID).Permission)
+                    SetControlState(MinSkillQualificationComboBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MinSkillQualification, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(EscalateByLanguageCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.StepUp_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(EscalateBySkillCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.StepUp_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(EscalateLanguageFirstCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.StepUp_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(EscalateSeperatlyCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.StepUp_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(EscalateByLanguageCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.EscalationScheme, CampaignConfiguration.ID).Permission)
+                    SetControlState(EscalateBySkillCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.EscalationScheme, CampaignConfiguration.ID).Permission)
+                    SetControlState(EscalateLanguageFirstCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.EscalationScheme, CampaignConfiguration.ID).Permission)
+                    SetControlState(EscalateSeperatlyCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.EscalationScheme, CampaignConfiguration.ID).Permission)
 
                     ' Overwritten further down by the DistributionStrategy_Navigator_Section
                     ' permission. That later call is the one that takes effect.
-                    SetControlState(DistributionStrategy, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.GlobalDistributionStrategy_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(DistributionStrategy, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.CallDistributionScheme, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(NumberToPresentLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.NumbersToDialAndPresentValues_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(NumberToPresentValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.NumbersToDialAndPresentValues_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(NumberPrefixLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.NumbersToDialAndPresentValues_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(NumberPrefixValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.NumbersToDialAndPresentValues_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(NumberToPresentLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.PresentedNumberAndPrefix, CampaignConfiguration.ID).Permission)
+                    SetControlState(NumberToPresentValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.PresentedNumberAndPrefix, CampaignConfiguration.ID).Permission)
+                    SetControlState(NumberPrefixLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.PresentedNumberAndPrefix, CampaignConfiguration.ID).Permission)
+                    SetControlState(NumberPrefixValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.PresentedNumberAndPrefix, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(PerformanceParametersGB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.PerformanceRelatedValues_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(PerformanceParametersGB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.PowerDialerPerformanceSettings, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(DropCallOnNoAgentCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Drop_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(PreviewCampaignLB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Drop_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(PreviewCampaignLBL, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Drop_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(DropCallOnNoAgentCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.AbandonedCallsHandling, CampaignConfiguration.ID).Permission)
+                    SetControlState(PreviewCampaignLB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.AbandonedCallsHandling, CampaignConfiguration.ID).Permission)
+                    SetControlState(PreviewCampaignLBL, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.AbandonedCallsHandling, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(MaxConversationTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MaxConversationTime_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(MaxConversationTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.MaxConversationTime_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(MaxConversationTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.CallMaxHandlingTime, CampaignConfiguration.ID).Permission)
+                    SetControlState(MaxConversationTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.CallMaxHandlingTime, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(MaxAlertingTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.AlertingTime_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(MaxAlertingTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.AlertingTime_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(MaxAlertingTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.CallSignalingTime, CampaignConfiguration.ID).Permission)
+                    SetControlState(MaxAlertingTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.CallSignalingTime, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(WarnConversationTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.WarnTime_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(WarnConversationTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.WarnTime_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(WarnConversationTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.CallWarnHandlingTime, CampaignConfiguration.ID).Permission)
+                    SetControlState(WarnConversationTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.CallWarnHandlingTime, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(MaxTransferTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.TransferTime_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(MaxTransferTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.TransferTime_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(MaxTransferTimeLabel, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.TransferTime, CampaignConfiguration.ID).Permission)
+                    SetControlState(MaxTransferTimeValue, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.TransferTime, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(LanguageCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Language_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(LanguageCheckBox, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Language, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(RedialTimeConfig, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.RedialSettings_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(RedialTimeOccurence, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.RedialSettings_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(RedialOccurencesAtBusyEB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.RedialSettings_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(RedialOccurencesAtBusyLBL, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.RedialSettings_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(RedialTimeConfig, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.RedialSettings, CampaignConfiguration.ID).Permission)
+                    SetControlState(RedialTimeOccurence, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.RedialSettings, CampaignConfiguration.ID).Permission)
+                    SetControlState(RedialOccurencesAtBusyEB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.RedialSettings, CampaignConfiguration.ID).Permission)
+                    SetControlState(RedialOccurencesAtBusyLBL, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.RedialSettings, CampaignConfiguration.ID).Permission)
 
                     ' For ACCESS the calendar control stays usable, and its Permissions property,
                     ' assigned right after, limits what it allows.
-                    If .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.OpenHour_Section, CampaignConfiguration.ID) = Permissions.Base.Permission.ACCESS Then
-                        SetControlState(OpenHourCalendar, Permissions.Base.Permission.EDIT)
+                    If .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.BusinessHours, CampaignConfiguration.ID) = Permissions.Base.Permission.Read Then
+                        SetControlState(OpenHourCalendar, Permissions.Base.Permission.Full)
                     Else
                         SetControlState(OpenHourCalendar, Permissions.Base.Permission.NONE)
                     End If
-                    OpenHourCalendar.Permissions = .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.OpenHour_Section, CampaignConfiguration.ID)
+                    OpenHourCalendar.Permissions = .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.BusinessHours, CampaignConfiguration.ID)
 
 
                     ' Same pattern as the open-hour calendar, driven by the SkillConstraint
                     ' section.
-                    If .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.SkillConstraint_Section, CampaignConfiguration.ID) = Permissions.Base.Permission.ACCESS Then
-                        SetControlState(ConstraintCalendar, Permissions.Base.Permission.EDIT)
+                    If .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.ConstraintHours, CampaignConfiguration.ID) = Permissions.Base.Permission.Read Then
+                        SetControlState(ConstraintCalendar, Permissions.Base.Permission.Full)
                     Else
                         SetControlState(ConstraintCalendar, Permissions.Base.Permission.NONE)
                     End If
-                    ConstraintCalendar.Permissions = .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.SkillConstraint_Section, CampaignConfiguration.ID)
+                    ConstraintCalendar.Permissions = .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.ConstraintHours, CampaignConfiguration.ID)
 
-                    SetControlState(DragDrop_HolidayList, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Holiday_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(DialOnHolidaysRG, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Holiday_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(ContactsTAB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Contact_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(DragDrop_HolidayList, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Holidays, CampaignConfiguration.ID).Permission)
+                    SetControlState(DialOnHolidaysRG, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Holidays, CampaignConfiguration.ID).Permission)
+                    SetControlState(ContactsTAB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.ContactData, CampaignConfiguration.ID).Permission)
 
-                    SetControlState(CallRecordingCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Recording_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(ManualRecordingCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Recording_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(CallRecordingCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.CallRecordingBaseSettings, CampaignConfiguration.ID).Permission)
+                    SetControlState(ManualRecordingCB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.CallRecordingBaseSettings, CampaignConfiguration.ID).Permission)
 
 
-                    SetControlState(BannedContactsTAB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.BannedContact_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(PostCallE, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Classification_Navigator_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(AudioE, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.Audio_Navigator_Section, CampaignConfiguration.ID).Permission)
-                    SetControlState(DistributionStrategy, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.DistributionStrategy_Navigator_Section, CampaignConfiguration.ID).Permission)
+                    SetControlState(BannedContactsTAB, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.BannedNumbers, CampaignConfiguration.ID).Permission)
+                    SetControlState(PostCallE, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.PostCallHandling, CampaignConfiguration.ID).Permission)
+                    SetControlState(AudioE, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.BroadcastAudioFiles, CampaignConfiguration.ID).Permission)
+                    SetControlState(DistributionStrategy, .PermissionProfile.Permission(Permissions.Base.Campaign_PermissionElement.DistributionStrategy, CampaignConfiguration.ID).Permission)
                 End With
             End If
 
             ' After both branches, these redial counters are always forced to ACCESS, whatever the
             ' profile grants, including for administrators with EDIT.
-            SetControlState(RedialOccurencesAtAbandonEB, Permissions.Base.Permission.ACCESS)
-            SetControlState(RedialOccurencesAtAbandonLBL, Permissions.Base.Permission.ACCESS)
+            SetControlState(RedialOccurencesAtAbandonEB, Permissions.Base.Permission.Read)
+            SetControlState(RedialOccurencesAtAbandonLBL, Permissions.Base.Permission.Read)
 
-            SetControlState(RedialOccurencesAtNoAgentEB, Permissions.Base.Permission.ACCESS)
-            SetControlState(RedialOccurencesAtNoAgentLBL, Permissions.Base.Permission.ACCESS)
+            SetControlState(RedialOccurencesAtNoAgentEB, Permissions.Base.Permission.Read)
+            SetControlState(RedialOccurencesAtNoAgentLBL, Permissions.Base.Permission.Read)
 
-            SetControlState(RedialOccurencesAtSecondaryCallEB, Permissions.Base.Permission.ACCESS)
-            SetControlState(RedialOccurencesAtSecondaryCallLBL, Permissions.Base.Permission.ACCESS)
+            SetControlState(RedialOccurencesAtSecondaryCallEB, Permissions.Base.Permission.Read)
+            SetControlState(RedialOccurencesAtSecondaryCallLBL, Permissions.Base.Permission.Read)
 
-            SetControlState(RedialOccurencesAtUnreachableEB, Permissions.Base.Permission.ACCESS)
-            SetControlState(RedialOccurencesAtUnreachableLBL, Permissions.Base.Permission.ACCESS)
+            SetControlState(RedialOccurencesAtUnreachableEB, Permissions.Base.Permission.Read)
+            SetControlState(RedialOccurencesAtUnreachableLBL, Permissions.Base.Permission.Read)
 
 
         Catch ex As Exception

@@ -140,7 +140,7 @@ Partial Public Class CampaignConfigurationForm
         Try
             ' Server events may be raised off the UI thread. InvokeIfRequired runs the handler on
             ' the form's thread.
-            InvokeIfRequired(Me, Sub() _ODBCDriversReceived(e.Odbcs))
+            InvokeIfRequired(Me, Sub() _ODBCDriversReceived(e.Sources))
         Catch ex As Exception
             AdminTrace.Error(ex)
         End Try
@@ -218,7 +218,7 @@ Partial Public Class CampaignConfigurationForm
 
     Private Sub Server_OnODBCTablesReceieved(sender As Object, e As ODBCDataSourceTablesEventArgs) Handles AdminAPI.ODBCDataSourceTablesReceived
         Try
-            InvokeIfRequired(Me, Sub() _ODBCTablesReceieved(e.ODBCDataSource, e.ODBCTables))
+            InvokeIfRequired(Me, Sub() _ODBCTablesReceieved(e.Source, e.Tables))
         Catch ex As Exception
             AdminTrace.Error(ex)
         End Try
@@ -262,7 +262,7 @@ Partial Public Class CampaignConfigurationForm
                         If ODBCTable.Contains("xceptio") Then
                             InvokeIfRequired(Me,
                                 Sub()
-                                    If XtraMessageBoxEx.Show(Me, Localizer.Localize("DataOperatorXceptioDetected"), Localizer.Localize("DataQuestion"), Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Warning) = DialogResult.Yes Then
+                                    If XtraMessageBox.Show(Me, Localizer.Localize("DataOperatorXceptioDetected"), Localizer.Localize("DataQuestion"), Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Warning) = DialogResult.Yes Then
                                         DsnCB.SelectedItem = "xceptio"
                                     End If
                                 End Sub)
@@ -301,7 +301,7 @@ Partial Public Class CampaignConfigurationForm
     End Sub
     Private Sub Server_OnODBCTableFieldsReceived(sender As Object, e As ODBCDataSourceTableFieldsEventArgs) Handles AdminAPI.ODBCDataSourceTableFieldsReceived
         Try
-            InvokeIfRequired(Me, Sub() _ODBCTableFieldsReceived(e.ODBCDataSource, e.ODBCDataTable, e.ODBCFields))
+            InvokeIfRequired(Me, Sub() _ODBCTableFieldsReceived(e.Source, e.Table, e.Fields))
         Catch ex As Exception
             AdminTrace.Error(ex)
         End Try
@@ -324,7 +324,7 @@ Partial Public Class CampaignConfigurationForm
                         If Open.Name.Contains("xceptio") Then
                             InvokeIfRequired(Me,
                                 Sub()
-                                    If XtraMessageBoxEx.Show(Me, Localizer.Localize("DataOperatorXceptioDetected"), Localizer.Localize("DataQuestion"), Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Warning) = DialogResult.Yes Then
+                                    If XtraMessageBox.Show(Me, Localizer.Localize("DataOperatorXceptioDetected"), Localizer.Localize("DataQuestion"), Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Warning) = DialogResult.Yes Then
                                         DsnCB.SelectedItem = "xceptio"
                                     End If
                                 End Sub)
@@ -483,7 +483,7 @@ Partial Public Class CampaignConfigurationForm
                         Dim mySkill As Struct_Skill = AdminAPI.GetFilteredSkills(True, True).TryGetValue(thisSkill.ID.ToString)
                         ' Only e-mail campaigns other than the one being edited are offered as
                         ' preview campaigns.
-                        If thisSkill.ConversationType = ConversationType.EMail Then
+                        If thisSkill.ConversationType = ConversationType.InboundEMail Then
                             If thisSkill.Name <> CampaignConfiguration.Name Then
                                 PreviewCampaignLB.Properties.Items.Add(thisSkill)
                             End If
@@ -514,13 +514,13 @@ Partial Public Class CampaignConfigurationForm
 
                 ' Denied and ReadOnly both hide the buttons. Any other permission value shows
                 ' them.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.get_Permission(Permissions.Base.General_PermissionElement.RecordsInstantConnectResponse).Permission = Permissions.Base.Permission.Denied Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.RecordsInstantConnectResponse).Permission = Permissions.Base.Permission.None Then
                     CheckConfigBTN.Visible = False
                     ClearListBTN.Visible = False
                     Exit Sub
                 End If
 
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.get_Permission(Permissions.Base.General_PermissionElement.RecordsInstantConnectResponse).Permission = Permissions.Base.Permission.ReadOnly Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.RecordsInstantConnectResponse).Permission = Permissions.Base.Permission.Read Then
                     CheckConfigBTN.Visible = False
                     ClearListBTN.Visible = False
                     Exit Sub

@@ -49,7 +49,7 @@ Partial Public Class CampaignConfigurationForm
         Try
             ' The result is raised by the API, so handling goes through InvokeIfRequired in case
             ' it arrives off the UI thread.
-            InvokeIfRequired(Me, Sub() ODBCDSChecked(e))
+            InvokeIfRequired(Me, Sub() _OnDBCheckReceived(CampaignConfiguration.DataSource, e.Success, e.ErrorMessage, e.Customer))
         Catch ex As Exception
             AdminTrace.Error(ex)
         End Try
@@ -65,7 +65,7 @@ Partial Public Class CampaignConfigurationForm
                                          MsgBox(Localizer.Localize("DatabaseCheckSuccess") & vbCrLf & Localizer.Localize("ErrorMessage:"))
                                      Else
                                          MsgBox(Localizer.Localize("DatabaseCheckSuccess"))
-                                         GetContactData()
+                                         ReadDataToForm()
                                          ApplyProfile()
                                      End If
                                  End Sub)
@@ -165,9 +165,9 @@ Partial Public Class CampaignConfigurationForm
                 ' Unchecked shows only logged-in agents qualified through this campaign. If
                 ' AdminAPI.Agents is Nothing, the list stays empty.
                 If AllAgentsCB.Checked Then
-                    AgentsListBox.Items.AddRange(AdminAPI.Agents.Values)
+                    AgentsListBox.Items.AddRange(AdminAPI.Agents.Values.ToArray())
                 Else
-                    AgentsListBox.Items.AddRange((From AG As DisplayAgent In AdminAPI.Agents.Values Where AG.Login = True AndAlso AG.HasSkillQualification(CampaignConfiguration.ID, SkillQualificationType.QualifiedViaCampaign, Integer.MaxValue) Select AG).ToArray)
+                    AgentsListBox.Items.AddRange((From AG As DisplayAgent In AdminAPI.Agents.Values Where AG.Login = True AndAlso AG.HasSkillQualification(CampaignConfiguration.ID, SkillQualificationType.PredictiveCall, Integer.MaxValue) Select AG).ToArray)
                 End If
             End If
         Catch ex As Exception
@@ -230,7 +230,7 @@ Partial Public Class CampaignConfigurationForm
         Try
             CampaignConfiguration.ConversationType = CInt(DialerModeCB.SelectedItem)
             ' The known-agent settings apply only to ReachKnownAgent.
-            KnownAgentGroupBox.Visible = CampaignConfiguration.ConversationType = ConversationType.ReachKnownAgent
+            KnownAgentGroupBox.Visible = CampaignConfiguration.ConversationType = ConversationType.InternalCall
             UpdateVisibleElements()
             HasChanges = True
         Catch ex As Exception

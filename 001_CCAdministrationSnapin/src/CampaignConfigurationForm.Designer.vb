@@ -91,7 +91,7 @@ Partial Class CampaignConfigurationForm
         Me.KnownAgentGroupBox = New DevExpress.XtraEditors.GroupControl()
         Me.AgentSearchTimeSpan = New myCCControls.TimeSpanEdit()
         Me.StrategyTAB = New DevExpress.XtraTab.XtraTabPage()
-        Me.DistributionStrategy = New myCCControls.CampaignDistributionStrategyControl()
+        Me.DistributionStrategy = New myCCControls.DistributionStrategyBaseControl()
         Me.DialerSpecificTAB = New DevExpress.XtraTab.XtraTabPage()
         Me.GroupControl1 = New DevExpress.XtraEditors.GroupControl()
         Me.CloseOnPBXErrorCheckEdit = New DevExpress.XtraEditors.CheckEdit()

@@ -67,13 +67,6 @@ Imports VellaTo.GeneralEnums
     ''' </summary>
     Public m_CampaignConfiguration As Struct_Campaign
     ''' <summary>
-    ''' Boolean fields start as False until the form's code sets them.
-    ''' </summary>
-    Private HasChanges As Boolean
-
-    Private CancelClicked As Boolean
-
-    ''' <summary>
     ''' Uid and Pwd are the standard ODBC connection-string keywords for user ID and password, so
     ''' these values must keep that exact spelling to match those keywords in an ODBC connection
     ''' string.

@@ -246,9 +246,9 @@ Public Class CampaignsListViewSnapin
             SnapIn.BeginInvokeIfRequired(
                 Sub()
                     Try
-                        Me.DescriptionBarText = String.Format("{0}: {1}  {2}: {3}", Localization.Localizer.Localize("Active"),
+                        Me.DescriptionBarText = String.Format("{0}: {1}  {2}: {3}", wellevex.Localization.Localizer.Localize("Active"),
                                                               AdminAPI.Campaigns.Values.Where(Function(Campaign) Campaign.CalendarOpen And Campaign.ManualOpen).Count,
-                                                              Localization.Localizer.Localize("All"), AdminAPI.Campaigns.Count)
+                                                              wellevex.Localization.Localizer.Localize("All"), AdminAPI.Campaigns.Count)
                     Catch ex As Exception
                         Trace.Error(ex)
                     End Try
@@ -267,6 +267,43 @@ Public Class CampaignsListViewSnapin
     Private ReadOnly ContextMenu_SelectedCampaigns As New List(Of DisplayCampaign)
 
     Private CampaignFiredContext As DisplayCampaign = Nothing
+
+    ''' <summary>
+    ''' Builds the row menu for the clicked campaign and the other selected ones: properties, manual
+    ''' open or close (by the clicked campaign's state) and copying its configuration.
+    ''' </summary>
+    Protected Friend Overrides Sub ListViewControl_PopupMenuShowing(sender As Object, e As DevExpress.XtraGrid.Views.Grid.PopupMenuShowingEventArgs)
+        Try
+            Dim info As DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo = ListViewControl.CalcHitInfo(e.Point)
+            ContextMenu_SelectedCampaigns.Clear()
+            ContextMenu = e.Menu
+            ListViewControl.SelectRow(e.HitInfo.RowHandle)
+            If info.InRow Then
+                If ContextMenu IsNot Nothing Then ContextMenu.Items.Clear()
+                CampaignFiredContext = AdminAPI.Campaigns.TryGetValue(CStr(ExpressionTable.Rows(ListViewControl.GetDataSourceRowIndex(info.RowHandle))("ID")))
+                ContextMenu_SelectedCampaigns.Add(CampaignFiredContext)
+                For Each row As Integer In ListViewControl.GetSelectedRows()
+                    Dim campaign As DisplayCampaign = AdminAPI.Campaigns.TryGetValue(CStr(ExpressionTable.Rows(ListViewControl.GetDataSourceRowIndex(row))("ID")))
+                    If Not ContextMenu_SelectedCampaigns.Contains(campaign) Then ContextMenu_SelectedCampaigns.Add(campaign)
+                Next
+                If CampaignFiredContext IsNot Nothing AndAlso Not CampaignFiredContext.IsDummy Then
+                    AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Properties"), "PROPERTY")
+                    If CampaignFiredContext.ManualOpen Then
+                        AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("CloseManually"), "CLOSE", True)
+                    Else
+                        AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("OpenManually"), "OPEN", True)
+                    End If
+                    If CopyFromCampaign Is Nothing Then
+                        AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("CopyConfiguration"), "COPYPROPERTIES", True)
+                    Else
+                        AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("PasteConfiguration").Replace("%A%", CopyFromCampaign.Name), "PASTEPROPERTIES", True)
+                    End If
+                End If
+            End If
+        Catch ex As Exception
+            AdminTrace.Error(ex)
+        End Try
+    End Sub
     Private CopyFromCampaign As Struct_Campaign = Nothing
 
     ''' <summary>

@@ -200,9 +200,9 @@ Partial Class CleanDatabaseForm
 
     End Sub
 
-    Friend WithEvents AgentsListBox As CheckedListBoxControl
-    Friend WithEvents SkillsListBox As CheckedListBoxControl
-    Friend WithEvents LanguagesListBox As CheckedListBoxControl
+    Friend WithEvents AgentsListBox As DevExpress.XtraEditors.CheckedListBoxControl
+    Friend WithEvents SkillsListBox As DevExpress.XtraEditors.CheckedListBoxControl
+    Friend WithEvents LanguagesListBox As DevExpress.XtraEditors.CheckedListBoxControl
     Friend WithEvents BTN_OK As SimpleButton
     Friend WithEvents BTN_Cancel As SimpleButton
     Friend WithEvents CleanDateEdit As DateEdit

@@ -42,11 +42,11 @@ Public Class ContactClassFilterForm
     Private Sub _ApplyProfile()
         Try
 
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill) = VellaTo.Permissions.Base.Permission.NotAllowed Then Exit Sub
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill_Configuration) = VellaTo.Permissions.Base.Permission.None Then Exit Sub
 
             ' Applies the Skill permission to every control, then re-enables Cancel so the form
             ' can always be closed. NotAllowed returns early and leaves control states untouched.
-            CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill).Permission)
+            CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill_Configuration).Permission)
             BTNCancel.Enabled = True
 
         Catch ex As Exception
@@ -118,7 +118,7 @@ Public Class ContactClassFilterForm
                 ' Every ChannelType except None has a Boolean column named by its enum name (see
                 ' New), so renaming an enum member renames the column read here.
                 For Each channel As VellaTo.GeneralEnums.ChannelType In System.Enum.GetValues(GetType(VellaTo.GeneralEnums.ChannelType))
-                    If channel <> VellaTo.GeneralEnums.ChannelType.None Then
+                    If channel <> VellaTo.GeneralEnums.ChannelType.Undefined Then
                         If sphone.AppliesTo IsNot Nothing AndAlso sphone.AppliesTo.ContainsKey(channel) Then
                             sphone.AppliesTo(channel) = Not IsDBNull(Line) AndAlso CBool(Line(channel.ToString))
                         Else
@@ -262,7 +262,7 @@ Public Class ContactClassFilterForm
                     Dim Line As DataRow = SkillTable.NewRow
                     Line("Skill") = Skill
                     For Each channel As VellaTo.GeneralEnums.ChannelType In System.Enum.GetValues(GetType(VellaTo.GeneralEnums.ChannelType))
-                        If channel <> VellaTo.GeneralEnums.ChannelType.None Then
+                        If channel <> VellaTo.GeneralEnums.ChannelType.Undefined Then
                             Line(channel.ToString) = False
                         End If
                     Next
@@ -297,13 +297,13 @@ Public Class ContactClassFilterForm
 
                         If IsNew = True Then
                             For Each channel As VellaTo.GeneralEnums.ChannelType In System.Enum.GetValues(GetType(VellaTo.GeneralEnums.ChannelType))
-                                If channel <> VellaTo.GeneralEnums.ChannelType.None Then
+                                If channel <> VellaTo.GeneralEnums.ChannelType.Undefined Then
                                     Line(channel.ToString) = False
                                 End If
                             Next
                         Else
                             For Each channel As VellaTo.GeneralEnums.ChannelType In System.Enum.GetValues(GetType(VellaTo.GeneralEnums.ChannelType))
-                                If channel <> VellaTo.GeneralEnums.ChannelType.None Then
+                                If channel <> VellaTo.GeneralEnums.ChannelType.Undefined Then
                                     ' Channels missing from AppliesTo are shown unchecked.
                                     If phone.AppliesTo IsNot Nothing AndAlso phone.AppliesTo.ContainsKey(channel) Then
                                         Line(channel.ToString) = phone.AppliesTo(channel)
@@ -335,7 +335,7 @@ Public Class ContactClassFilterForm
                         End If
                         Line("Skill") = AdminAPI.Skills.TryGetValue(Skill.ID.ToString)
                         For Each channel As VellaTo.GeneralEnums.ChannelType In System.Enum.GetValues(GetType(VellaTo.GeneralEnums.ChannelType))
-                            If channel <> VellaTo.GeneralEnums.ChannelType.None Then
+                            If channel <> VellaTo.GeneralEnums.ChannelType.Undefined Then
                                 Line(channel.ToString) = False
                             End If
                         Next
@@ -489,7 +489,7 @@ Public Class ContactClassFilterForm
             With SkillTable
                 .Columns.Add("Skill", GetType(VellaTo.GeneralDefinitions.Struct_Skill))
                 For Each ch As VellaTo.GeneralEnums.ChannelType In System.Enum.GetValues(GetType(VellaTo.GeneralEnums.ChannelType))
-                    If ch <> VellaTo.GeneralEnums.ChannelType.None Then .Columns.Add(ch.ToString, GetType(Boolean))
+                    If ch <> VellaTo.GeneralEnums.ChannelType.Undefined Then .Columns.Add(ch.ToString, GetType(Boolean))
                 Next
             End With
 
@@ -500,7 +500,7 @@ Public Class ContactClassFilterForm
             Me.SkillGridView.Columns("Skill").OptionsColumn.AllowEdit = False
 
             For Each ch As VellaTo.GeneralEnums.ChannelType In System.Enum.GetValues(GetType(VellaTo.GeneralEnums.ChannelType))
-                If ch <> VellaTo.GeneralEnums.ChannelType.None Then Me.SkillGridView.Columns(ch.ToString).Caption = wellevex.Localization.Localizer.Localize(ch)
+                If ch <> VellaTo.GeneralEnums.ChannelType.Undefined Then Me.SkillGridView.Columns(ch.ToString).Caption = wellevex.Localization.Localizer.Localize(ch)
             Next
         Catch ex As Exception
             SharedFunctions.AdminTrace.Error(ex)
@@ -571,7 +571,7 @@ Public Class ContactClassFilterForm
 
                 ' A valid expression re-enables Save only as far as the Skill permission allows,
                 ' so a read-only profile stays read-only.
-                CTRHelpers.SetControlState(BTNSave, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill).Permission)
+                CTRHelpers.SetControlState(BTNSave, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill_Configuration).Permission)
 
             Else
                 NumberFilter.BackColor = Color.Coral

@@ -42,11 +42,11 @@ Public Class ContactClassForm
     Private Sub _ApplyProfile()
         Try
             ' With NoAccess the controls keep their designer state, and Save is not disabled.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.GeneralPhoneClass) = Permission.NoAccess Then
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) = Permission.None Then
                 Exit Sub
             End If
-            Call SetControlState(Me.DataTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.GeneralPhoneClass).Permission)
-            Call SetControlState(Me.NumbersTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.GeneralPhoneClass).Permission)
+            Call SetControlState(Me.DataTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration).Permission)
+            Call SetControlState(Me.NumbersTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration).Permission)
             Me.BTNSave.Enabled = False
         Catch ex As Exception
             AdminTrace.Error(ex)

@@ -147,18 +147,18 @@ Public Class ContactClassesListViewSnapin
                     ' Write allows Properties and Delete, and Read only allows Show, which opens
                     ' the same form through the PROPERTY tag. Any other permission adds no entries
                     ' for the class.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClasses) = Permission.Write Then
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), CObj("PROPERTY"), BitmapManager.GetImage(ControlTypes.Configuration, ControlState.Disabled))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) = Permission.Full Then
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), CObj("PROPERTY"), BitmapManager.GetImage(ControlTypes.Configuration, ControlState.GRAY))
                         AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Delete"), CObj("DELETE"), BitmapManager.GetImage(ControlTypes.List_Errors))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClasses) = Permission.Read Then
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Show"), CObj("PROPERTY"), BitmapManager.GetImage(ControlTypes.Configuration, ControlState.Highlighted))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) = Permission.Read Then
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Show"), CObj("PROPERTY"), BitmapManager.GetImage(ControlTypes.Configuration, ControlState.GREENyellow))
                     End If
                 End If
 
                 ' Add is offered only with Write permission, and only when the popup was opened
                 ' over a row.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClasses) = Permission.Write Then
-                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), CObj("ADD"), True, SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Phoneclass, 0))
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) = Permission.Full Then
+                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), CObj("ADD"), True, SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.ContactNode, 0))
                 End If
 
             End If
@@ -248,10 +248,10 @@ Public Class ContactClassesListViewSnapin
     ''' The Add item appears in the action menu only for administrators with Write permission.
     ''' </summary>
     Protected Friend Overrides Sub PopupMenu_BeforePopup(sender As Object, e As CancelEventArgs)
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClasses) = Permission.Write Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) = Permission.Full Then
             Menu_New.Caption = Localizer.Localize("Add")
             Menu_New.Name = Localizer.Localize("Add")
-            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Phoneclass)
+            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.ContactNode)
             AddContextMenuItem(Menu_New)
         End If
     End Sub

@@ -37,7 +37,7 @@ Public Class ConversationListHelpers
 			Dim tf As TargetForm
 			' Supervisor conversations and IVR calls open the target form with True, all others
 			' with False.
-			If Contact.ConversationType = ConversationType.Agent_Supervisor_Conversation OrElse Contact.ConversationType = ConversationType.IVRCall Then tf = New TargetForm(True) Else tf = New TargetForm(False)
+			If Contact.ConversationType = ConversationType.InternalCall OrElse Contact.ConversationType = ConversationType.InboundCall Then tf = New TargetForm(True) Else tf = New TargetForm(False)
 			' Nothing is sent unless the dialog closes with OK.
 			If CCAdministrationShared.SharedFunctions.ShowDialog(tf) = System.Windows.Forms.DialogResult.OK Then
 				Dim Msg As New MSG_Conversation_DispatchToArbitraryTarget

@@ -263,11 +263,11 @@ Public Class ConversationListViewSnapin
             Dim i As Integer = 0
             For Each con As Struct_Conversation In AdminAPI.Conversations
                 Select Case con.State
-                    Case ConversationState.CALL_CONNECTED, ConversationState.DIALING, ConversationState.WAITING_FOR_NEXT_RECORDED_HELLO
+                    Case ConversationState.Connected, ConversationState.DIALING, ConversationState.Announcement
                         Connected += 1
-                    Case ConversationState.CREATED, ConversationState.WAITCALLBACK
+                    Case ConversationState.Initialized, ConversationState.StateInCallbackWaiting
                         Waiting += 1
-                    Case ConversationState.VirtualDestination, ConversationState.VirtualSender
+                    Case ConversationState.VirtualDialIn, ConversationState.VirtualCallBack
                         Virtual += 1
                 End Select
                 i += 1
@@ -319,25 +319,25 @@ Public Class ConversationListViewSnapin
                     Dim Transfer As Boolean = False
                     Dim [Dispatch] As Boolean = False
                     If conversation.ACD IsNot Nothing Then
-                        If (conversation.ConversationType = ConversationType.IncomingCall) Or (conversation.ConversationType = ConversationType.OutgoingProtective) Or (conversation.ConversationType = ConversationType.OutgoingPredictive) Or (conversation.ConversationType = ConversationType.OutgoingPreview) Or (conversation.ConversationType = ConversationType.OutgoingDirect) Or (conversation.ConversationType = ConversationType.OutgoingLogonSpy) Then
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.AcdConversationTransfer, conversation.ACD.ID) = Permission.denied Then Transfer = True
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.AcdConversationDispatching, conversation.ACD.ID) = Permission.denied Then [Dispatch] = True
+                        If (conversation.ConversationType = ConversationType.InboundCall) Or (conversation.ConversationType = ConversationType.OutboundCall) Or (conversation.ConversationType = ConversationType.PredictiveDialer) Or (conversation.ConversationType = ConversationType.PreviewDialer) Or (conversation.ConversationType = ConversationType.OutboundCall) Or (conversation.ConversationType = ConversationType.InternalCall) Then
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.None Then Transfer = True
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.None Then [Dispatch] = True
                         End If
-                        If (conversation.ConversationType = ConversationType.Fax) Or (conversation.ConversationType = ConversationType.Email) Or (conversation.ConversationType = ConversationType.WebChat) Or (conversation.ConversationType = ConversationType.Conference) Or (conversation.ConversationType = ConversationType.ChatRoom) Or (conversation.ConversationType = ConversationType.InstantMessage) Then
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.AcdContactTransfer, conversation.ACD.ID) = Permission.denied Then Transfer = True
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.AcdContactDispatching, conversation.ACD.ID) = Permission.denied Then [Dispatch] = True
+                        If (conversation.ConversationType = ConversationType.InboundFax) Or (conversation.ConversationType = ConversationType.InboundEMail) Or (conversation.ConversationType = ConversationType.WebChat) Or (conversation.ConversationType = ConversationType.Consultation) Or (conversation.ConversationType = ConversationType.WebChat) Or (conversation.ConversationType = ConversationType.WebChat) Then
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.None Then Transfer = True
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.None Then [Dispatch] = True
                         End If
                     ElseIf conversation.Campaign IsNot Nothing Then
-                        If (conversation.ConversationType = ConversationType.OutgoingProtective) Or (conversation.ConversationType = ConversationType.OutgoingDirect) Or (conversation.ConversationType = ConversationType.Fax) Or (conversation.ConversationType = ConversationType.Email) Then
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.ConversationEditing, conversation.Campaign.ID) = Permission.denied Then Transfer = True
+                        If (conversation.ConversationType = ConversationType.OutboundCall) Or (conversation.ConversationType = ConversationType.OutboundCall) Or (conversation.ConversationType = ConversationType.InboundFax) Or (conversation.ConversationType = ConversationType.InboundEMail) Then
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.Contact_Dispatching, conversation.Campaign.ID) = Permission.None Then Transfer = True
                             ' For campaign faxes this check is skipped, so Dispatch stays
                             ' False.
-                            If conversation.ConversationType <> ConversationType.Fax Then
-                                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.ConversationTransfer, conversation.Campaign.ID) = Permission.denied Then [Dispatch] = True
+                            If conversation.ConversationType <> ConversationType.InboundFax Then
+                                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.Contact_Dispatching, conversation.Campaign.ID) = Permission.None Then [Dispatch] = True
                             End If
                         End If
-                        If conversation.ConversationType = ConversationType.IncomingCampaignRelated Then
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.ConversationEditing, conversation.Campaign.ID) = Permission.denied Then Transfer = True
+                        If conversation.ConversationType = ConversationType.DialIn Then
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.Contact_Dispatching, conversation.Campaign.ID) = Permission.None Then Transfer = True
                         End If
                     Else
                         If AdminAPI.LoggedinAdministrator.IsRootAdmin = True Then
@@ -349,7 +349,7 @@ Public Class ConversationListViewSnapin
                     ' With no queue, campaign or language, these two states set both flags
                     ' regardless of the permission results above.
                     If conversation.ACD Is Nothing And conversation.Campaign Is Nothing And conversation.Language Is Nothing Then
-                        If (conversation.State = ConversationState.WAITING_IN_RING_PEEK) Or (conversation.State = ConversationState.TERMINATED) Then
+                        If (conversation.State = ConversationState.Waiting) Or (conversation.State = ConversationState.TERMINATED) Then
                             Transfer = True
                             [Dispatch] = True
                         End If
@@ -358,18 +358,18 @@ Public Class ConversationListViewSnapin
                     If Transfer Then
                         ' Terminate is offered when the state is none of those listed, or when
                         ' a private conversation is in PRIVATE state.
-                        If Not (conversation.State = ConversationState.CALL_CONNECTED Or conversation.State = ConversationState.CONFERENCED Or conversation.State = ConversationState.CONFERENCED_WITH_AGENT_NOT_LOGGED_IN Or conversation.State = ConversationState.CONNECTED_WITH_AGENT_NOT_LOGGED_IN Or conversation.State = ConversationState.CREATED Or conversation.State = ConversationState.CREATED_BY_PREDICTIVESERVER Or conversation.State = ConversationState.DIALING Or conversation.State = ConversationState.DISPATCHED Or conversation.State = ConversationState.DISPATCHING Or conversation.State = ConversationState.INVALID Or conversation.State = ConversationState.NONE Or conversation.State = ConversationState.QUICKPICKED Or conversation.State = ConversationState.REDIALING Or conversation.State = ConversationState.REMOVE_FROM_QUEUE Or conversation.State = ConversationState.SPY Or conversation.State = ConversationState.WAITCALLBACK Or conversation.State = ConversationState.WITHDRAWN Or conversation.State = ConversationState.AFTER_CALL_WORK OrElse conversation.State = ConversationState.WAITING_FOR_NEXT_RECORDED_HELLO) OrElse (conversation.IsPrivate And (conversation.State = ConversationState.PRIVATE)) Then
-                            AddContextMenuEntry(Me.ContextMenu, Localize("Terminate"), "TERMINATE".ToUpper, BitmapManager.GetImage(ControlTypes.Conversation, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
+                        If Not (conversation.State = ConversationState.Connected Or conversation.State = ConversationState.Conference Or conversation.State = ConversationState.Conference Or conversation.State = ConversationState.Connected Or conversation.State = ConversationState.Initialized Or conversation.State = ConversationState.Predictive_Call_Initiating Or conversation.State = ConversationState.DIALING Or conversation.State = ConversationState.CallDispatched Or conversation.State = ConversationState.Routing Or conversation.State = ConversationState.Error Or conversation.State = ConversationState.Unknown Or conversation.State = ConversationState.QuickPickActive Or conversation.State = ConversationState.Dialing Or conversation.State = ConversationState.Call_Removed Or conversation.State = ConversationState.Monitoring Or conversation.State = ConversationState.StateInCallbackWaiting Or conversation.State = ConversationState.AbandonedByCaller Or conversation.State = ConversationState.PostCall OrElse conversation.State = ConversationState.Announcement) OrElse (conversation.IsPrivate And (conversation.State = ConversationState.PRIVATE)) Then
+                            AddContextMenuEntry(Me.ContextMenu, Localize("Terminate"), "TERMINATE".ToUpper, BitmapManager.GetImage(ControlTypes.Contacts, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
                         End If
                     End If
 
-                    If conversation.State = ConversationState.CREATED Or conversation.State = ConversationState.CREATED_BY_PREDICTIVESERVER Or conversation.State = ConversationState.QUICKPICKED Or conversation.State = ConversationState.CALL_CONNECTED Then
+                    If conversation.State = ConversationState.Initialized Or conversation.State = ConversationState.Predictive_Call_Initiating Or conversation.State = ConversationState.QuickPickActive Or conversation.State = ConversationState.Connected Then
                         If [Dispatch] = True Then
 
                             Dim _aganetList As New List(Of Struct_Agent)
                             Dim _Unqualified As New List(Of Struct_Agent)
                             For Each Agent As Struct_Agent In AdminAPI.Agents
-                                If Agent.ConversationCanBeDispatchedToAgent(Conversation) AndAlso Agent.CTIState = CTIState.NotSet Or Agent.CTIState = CTIState.AFTERCALLWORK Then
+                                If Agent.ConversationCanBeDispatchedToAgent(Conversation) AndAlso Agent.CTIState = CTIState.Undefined Or Agent.CTIState = CTIState.AFTERCALLWORK Then
                                     If Agent.Login = True And Agent.EffectiveLineState = ChannelState.Inactive Then
                                         Try
                                             If Agent.HasLanguageQualification(conversation.Language, Integer.MaxValue) = True Then
@@ -387,14 +387,14 @@ Public Class ConversationListViewSnapin
                                     End If
                                 End If
                             Next
-                            Dim DispatchMenuList As DevExpress.Utils.Menu.DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, Localize("CallDispatchingToAgent"), BitmapManager.GetImage(ControlTypes.Agent, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
+                            Dim DispatchMenuList As DevExpress.Utils.Menu.DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, Localize("CallDispatchingToAgent"), BitmapManager.GetImage(ControlTypes.Agents, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
                             For Each Agent As DisplayAgent In _aganetList
                                 AddContextMenuEntry(DispatchMenuList, Agent.Name, Agent, BitmapManager.GetBitmap(Agent, IconManager.IconSize.Small))
                             Next
                             ' The group is always added but shown only when it received at
                             ' least one entry. The groups below follow the same rule.
                             DispatchMenuList.Visible = DispatchMenuList.Items.Count > 0
-                            Dim DispatchToUnqualifiedMenuList As DevExpress.Utils.Menu.DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, Localize("CallDispatchingToUnQualifiedAgent"), BitmapManager.GetImage(ControlTypes.Agent, IconManager.ControlState.Unqualified, IconManager.IconSize.Small))
+                            Dim DispatchToUnqualifiedMenuList As DevExpress.Utils.Menu.DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, Localize("CallDispatchingToUnQualifiedAgent"), BitmapManager.GetImage(ControlTypes.Agents, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                             For Each Agent As DisplayAgent In _Unqualified
                                 AddContextMenuEntry(DispatchToUnqualifiedMenuList, Agent.Name, Agent, BitmapManager.GetBitmap(Agent, IconManager.IconSize.Small))
                             Next
@@ -403,9 +403,9 @@ Public Class ConversationListViewSnapin
                         End If
                     End If
 
-                    If conversation.State = ConversationState.CREATED OrElse conversation.State = ConversationState.CREATED_BY_PREDICTIVESERVER OrElse conversation.State = ConversationState.PRIVATE OrElse conversation.State = ConversationState.PRIVATE_INTERCEPTED OrElse conversation.State = ConversationState.QUICKPICKED OrElse conversation.State = ConversationState.CALL_CONNECTED OrElse conversation.State = ConversationState.WITHDRAWN OrElse conversation.State = ConversationState.AFTERCALLWORK OrElse conversation.State = ConversationState.WAITING_FOR_NEXT_RECORDED_HELLO OrElse conversation.State = ConversationState.INVALID OrElse conversation.State = ConversationState.DISPATCHING OrElse conversation.State = ConversationState.NONE OrElse Not conversation.ACD Is Nothing OrElse conversation.State = ConversationState.CONFERENCED_WITH_AGENT_NOT_LOGGED_IN Then
+                    If conversation.State = ConversationState.Initialized OrElse conversation.State = ConversationState.Predictive_Call_Initiating OrElse conversation.State = ConversationState.PRIVATE OrElse conversation.State = ConversationState.Private OrElse conversation.State = ConversationState.QuickPickActive OrElse conversation.State = ConversationState.Connected OrElse conversation.State = ConversationState.AbandonedByCaller OrElse conversation.State = ConversationState.PostCall OrElse conversation.State = ConversationState.Announcement OrElse conversation.State = ConversationState.Error OrElse conversation.State = ConversationState.Routing OrElse conversation.State = ConversationState.Unknown OrElse Not conversation.ACD Is Nothing OrElse conversation.State = ConversationState.Conference Then
                         If [Dispatch] = True Then
-                            Dim DispatchMenuList As DevExpress.Utils.Menu.DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, Localize("CallDispatchingToQueue"), BitmapManager.GetImage(ControlTypes.Conversation, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
+                            Dim DispatchMenuList As DevExpress.Utils.Menu.DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, Localize("CallDispatchingToQueue"), BitmapManager.GetImage(ControlTypes.Contacts, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
                             For Each ACD As DisplayACD In AdminAPI.ACDs.Values
                                 Try
                                     If Not ACD.IsDummy AndAlso ACD.CalendarOpen Then
@@ -431,7 +431,7 @@ Public Class ConversationListViewSnapin
                         End If
                     End If
 
-                    If conversation.State = ConversationState.CREATED Then
+                    If conversation.State = ConversationState.Initialized Then
                         If [Dispatch] = True Then
                             ' For any other conversation type the group title stays empty.
                             Dim popupText As String = String.Empty
@@ -460,11 +460,11 @@ Public Class ConversationListViewSnapin
                             ' entries 1 and 2 show Up and entries 4 and 5 show Down.
                             For i As Integer = 1 To MaxVisibleConversations
                                 Try
-                                    If conversation.State = ConversationState.CREATED OrElse conversation.State = ConversationState.PRIVATE OrElse conversation.State = ConversationState.PRIVATE_INTERCEPTED Then
+                                    If conversation.State = ConversationState.Initialized OrElse conversation.State = ConversationState.PRIVATE OrElse conversation.State = ConversationState.Private Then
                                         If conversation.Position > i Then
-                                            AddContextMenuEntry(PositionMainMenuList, Localize("CallMoveToPosition").Replace("%P%", i.ToString), i, BitmapManager.GetImage(ControlTypes.Up, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
+                                            AddContextMenuEntry(PositionMainMenuList, Localize("CallMoveToPosition").Replace("%P%", i.ToString), i, BitmapManager.GetImage(ControlTypes.MoveUp, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
                                         ElseIf conversation.Position < i Then
-                                            AddContextMenuEntry(PositionMainMenuList, Localize("CallMoveToPosition").Replace("%P%", i.ToString), i, BitmapManager.GetImage(ControlTypes.Down, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
+                                            AddContextMenuEntry(PositionMainMenuList, Localize("CallMoveToPosition").Replace("%P%", i.ToString), i, BitmapManager.GetImage(ControlTypes.MoveDown, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
                                         End If
                                     End If
                                 Catch ex As Exception
@@ -475,9 +475,9 @@ Public Class ConversationListViewSnapin
                         End If
                     End If
 
-                    If conversation.State = ConversationState.CREATED OrElse conversation.State = ConversationState.CREATED_BY_PREDICTIVESERVER OrElse conversation.State = ConversationState.PRIVATE OrElse conversation.State = ConversationState.PRIVATE_INTERCEPTED OrElse conversation.Language Is Nothing Then
+                    If conversation.State = ConversationState.Initialized OrElse conversation.State = ConversationState.Predictive_Call_Initiating OrElse conversation.State = ConversationState.PRIVATE OrElse conversation.State = ConversationState.Private OrElse conversation.Language Is Nothing Then
                         If [Dispatch] = True Then
-                            Dim DispatchLanguageMenuList As DevExpress.Utils.Menu.DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, Localize("CallDispatchingToLanguage"), BitmapManager.GetImage(ControlTypes.Conversation, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
+                            Dim DispatchLanguageMenuList As DevExpress.Utils.Menu.DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, Localize("CallDispatchingToLanguage"), BitmapManager.GetImage(ControlTypes.Contacts, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
                             For Each Lan As Struct_Language In AdminAPI.GetAllLanguages
                                 Try
                                     If Lan.IsPrivate = False AndAlso Not Lan.Deleted Then
@@ -504,12 +504,12 @@ Public Class ConversationListViewSnapin
                         End If
                     End If
 
-                    If conversation.State = ConversationState.CREATED Or conversation.State = ConversationState.CREATED_BY_PREDICTIVESERVER Or conversation.State = ConversationState.PRIVATE Or conversation.State = ConversationState.PRIVATE_INTERCEPTED Or conversation.State = ConversationState.QUICKPICKED Or conversation.State = ConversationState.CALL_CONNECTED OrElse conversation.State = ConversationState.WITHDRAWN OrElse conversation.State = ConversationState.AFTERCALLWORK OrElse conversation.State = ConversationState.WAITING_FOR_NEXT_RECORDED_HELLO OrElse conversation.State = ConversationState.INVALID OrElse conversation.State = ConversationState.DISPATCHING OrElse conversation.State = ConversationState.NONE Then
+                    If conversation.State = ConversationState.Initialized Or conversation.State = ConversationState.Predictive_Call_Initiating Or conversation.State = ConversationState.PRIVATE Or conversation.State = ConversationState.Private Or conversation.State = ConversationState.QuickPickActive Or conversation.State = ConversationState.Connected OrElse conversation.State = ConversationState.AbandonedByCaller OrElse conversation.State = ConversationState.PostCall OrElse conversation.State = ConversationState.Announcement OrElse conversation.State = ConversationState.Error OrElse conversation.State = ConversationState.Routing OrElse conversation.State = ConversationState.Unknown Then
                         If [Dispatch] = True AndAlso (conversation.IsCall Or conversation.IsEmail Or conversation.IsFax) Then
                             If conversation.IsCall Then
-                                AddContextMenuEntry(Me.ContextMenu, Localize("CallDispatching"), "TRANSFER", BitmapManager.GetImage(ControlTypes.Conversation, IconManager.ControlState.Unqualified, IconManager.IconSize.Small))
+                                AddContextMenuEntry(Me.ContextMenu, Localize("CallDispatching"), "TRANSFER", BitmapManager.GetImage(ControlTypes.Contacts, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                             ElseIf conversation.IsEmail Then
-                                AddContextMenuEntry(Me.ContextMenu, Localize("EMailDispatching"), "TRANSFER", BitmapManager.GetImage(ControlTypes.Conversation, IconManager.ControlState.Unqualified, IconManager.IconSize.Small))
+                                AddContextMenuEntry(Me.ContextMenu, Localize("EMailDispatching"), "TRANSFER", BitmapManager.GetImage(ControlTypes.Contacts, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                             End If
                         End If
                     End If

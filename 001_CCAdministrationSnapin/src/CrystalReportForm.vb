@@ -43,16 +43,16 @@ Public Class CrystalReportForm
             ' Full rights come from either the ACD HTMLForms grant or the campaign ScreenTemplates
             ' grant. Or does not short-circuit, so both permission lookups always run. A profile
             ' that has neither Grant nor ViewOnly leaves every control as designed.
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(Permissions.Base.ACD_PermissionElement.HTMLForms) = Permissions.Base.Permission.Grant Or Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Permissions.Base.Campaign_PermissionElement.ScreenTemplates) = Permissions.Base.Permission.Grant Then
-                OpenHoursCalendar.Permissions = New Permissions.Permission With {.Permission = Permissions.Base.Permission.Grant}
-            ElseIf Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(Permissions.Base.ACD_PermissionElement.HTMLForms) = Permissions.Base.Permission.ViewOnly Or Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Permissions.Base.Campaign_PermissionElement.ScreenTemplates) = Permissions.Base.Permission.ViewOnly Then
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(Permissions.Base.ACD_PermissionElement.Report) = Permissions.Base.Permission.Full Or Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Permissions.Base.Campaign_PermissionElement.Report) = Permissions.Base.Permission.Full Then
+                OpenHoursCalendar.Permissions = New Permissions.Permission With {.Permission = Permissions.Base.Permission.Full}
+            ElseIf Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(Permissions.Base.ACD_PermissionElement.Report) = Permissions.Base.Permission.Read Or Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Permissions.Base.Campaign_PermissionElement.Report) = Permissions.Base.Permission.Read Then
                 ImportBTN.Enabled = False
                 BTNSave.Enabled = False
                 BTNCancel.Enabled = True
 
-                SetControlState(OpenHoursCalendar, Permissions.Base.Permission.Grant)
+                SetControlState(OpenHoursCalendar, Permissions.Base.Permission.Full)
 
-                OpenHoursCalendar.Permissions = New Permissions.Permission With {.Permission = Permissions.Base.Permission.ViewOnly}
+                OpenHoursCalendar.Permissions = New Permissions.Permission With {.Permission = Permissions.Base.Permission.Read}
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -207,7 +207,7 @@ Public Class CrystalReportForm
 
                 With Me.Reporting
                     .SkinSearchPath = Path()
-                    .AllowedACDs = AdminAPI.AllowedACDs(Permissions.Base.ACD_PermissionElement.HTMLForms, True, True)
+                    .AllowedACDs = AdminAPI.AllowedACDs(Permissions.Base.ACD_PermissionElement.Report, True, True)
                     .AllowedAgents = AdminAPI.AllowedAgents
                     .AllowedCampaigns = AdminAPI.AllowedCampaigns(True, True)
                     .AllowedLanguages = AdminAPI.AllowedLanguages(True, True)
@@ -258,7 +258,7 @@ Public Class CrystalReportForm
                     Me.DescriptionValue.Text = .Description
                     ' Only the ACD HTMLForms grant loads the stored schedule into the calendar. A
                     ' campaign-only grant leaves the calendar's own schedule in place.
-                    If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(Permissions.Base.ACD_PermissionElement.HTMLForms) = Permissions.Base.Permission.Grant Then
+                    If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(Permissions.Base.ACD_PermissionElement.Report) = Permissions.Base.Permission.Full Then
                         OpenHoursCalendar.Culture = GeneralFunctions.CurrentCulture
                         OpenHoursCalendar.Schedule = .RenderCalendar
                     End If
@@ -273,7 +273,7 @@ Public Class CrystalReportForm
                 End With
                 With Reporting
                     .SkinSearchPath = Path()
-                    .AllowedACDs = AdminAPI.AllowedACDs(Permissions.Base.ACD_PermissionElement.HTMLForms, True, True)
+                    .AllowedACDs = AdminAPI.AllowedACDs(Permissions.Base.ACD_PermissionElement.Report, True, True)
                     .AllowedAgents = AdminAPI.AllowedAgents
                     .AllowedCampaigns = AdminAPI.AllowedCampaigns(True, True)
                     .AllowedLanguages = AdminAPI.AllowedLanguages(True, True)
@@ -346,7 +346,7 @@ Public Class CrystalReportForm
 
             With Reporting
                 .SkinSearchPath = Path()
-                .AllowedACDs = AdminAPI.AllowedACDs(Permissions.Base.ACD_PermissionElement.HTMLForms, True, True)
+                .AllowedACDs = AdminAPI.AllowedACDs(Permissions.Base.ACD_PermissionElement.Report, True, True)
                 .AllowedAgents = AdminAPI.AllowedAgents
                 .AllowedCampaigns = AdminAPI.AllowedCampaigns(True, True)
                 .AllowedLanguages = AdminAPI.AllowedLanguages(True, True)

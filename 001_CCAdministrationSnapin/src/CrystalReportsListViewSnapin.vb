@@ -137,18 +137,18 @@ Public Class CrystalReportsListViewSnapin
                     ' Modify in either the ACD or the campaign profile is enough and takes
                     ' precedence over View. View alone gives a "Show" entry that uses the same
                     ' PROPERTY tag, so it opens the same form.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.DBReportAddModify) = Permission.Modify Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.ReportUseCrystal) = Permission.Modify Then
-                        AddContextMenuEntry(ContextMenu, Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Edit, ControlState.None, IconSize.Small))
-                        AddContextMenuEntry(ContextMenu, Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.User, ControlState.Stop, IconSize.Small))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.DBReportAddModify) = Permission.View Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.ReportUseCrystal) = Permission.View Then
-                        AddContextMenuEntry(ContextMenu, Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Edit, ControlState.Info, IconSize.Small))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Full Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Full Then
+                        AddContextMenuEntry(ContextMenu, Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Edit, ControlState.GRAY, IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Agents, ControlState.RED, IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Read Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Read Then
+                        AddContextMenuEntry(ContextMenu, Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Edit, ControlState.GREENyellow, IconSize.Small))
                     End If
                 End If
 
                 ''::::: ADMIN MENÜ -> NEW ITEM :::::
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.DBReportAddModify) = Permission.Modify Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.ReportUseCrystal) = Permission.Modify Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Full Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Full Then
                     ' "Add" is offered only on a row hit and only with Modify in either profile.
-                    AddContextMenuEntry(ContextMenu, Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.CrystalReportExport, ElementSelectionState.NotSelected))
+                    AddContextMenuEntry(ContextMenu, Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Reports, ElementSelectionState.Unselected))
                 End If
 
             End If
@@ -243,10 +243,10 @@ Public Class CrystalReportsListViewSnapin
     WithEvents Menu_New As New DevExpress.XtraBars.BarStaticItem
     Protected Friend Overrides Sub PopupMenu_BeforePopup(sender As Object, e As System.ComponentModel.CancelEventArgs)
         ' Same Modify rule as the row menu decides whether "Add" appears in this menu.
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.DBReportAddModify) = Permission.Modify Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.ReportUseCrystal) = Permission.Modify Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Full Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Full Then
             Menu_New.Caption = Localize("Add")
             Menu_New.Name = Localize("Add")
-            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.CrystalReportExport, ElementSelectionState.NotSelected)
+            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Reports, ElementSelectionState.Unselected)
             AddContextMenuItem(Menu_New)
         End If
     End Sub
@@ -269,7 +269,7 @@ Public Class CrystalReportsListViewSnapin
     Protected Friend Overloads Overrides Sub ListView_CustomRowFilter(ByVal sender As Object, ByVal e As RowFilterEventArgs)
         ' The result depends only on the administrator, not the row, so all rows are shown or
         ' none. They show when either best permission equals View.
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.DBReportAddModify) = Permission.View Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.ReportUseCrystal) = Permission.View Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Read Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Read Then
             e.Visible = True
         Else
             e.Visible = False

@@ -49,7 +49,7 @@ Public Class FeatureLimitsControl
 
                                         ' A standalone server gets a read-only view: the grid is
                                         ' disabled, so limits can't be edited or changed there.
-                                        If API.ServerConfiguration.ServerType = wellevex.ServerType.StandAlone Then
+                                        If API.ServerConfiguration.ServerType = wellevex.ServerType.Undefined Then
                                             FeatureLimitsGridControl.Enabled = False
                                         Else : FeatureLimitsGridControl.Enabled = True
                                         End If
@@ -104,7 +104,7 @@ Public Class FeatureLimitsControl
 
             ' This runs after the loop so it overrides whatever limit the grid holds for
             ' FdInstance. Saving always sends 1 for it.
-            Quantities.SetNumberOfLicenses(FeatureType.FdInstance, 1)
+            Quantities.SetNumberOfLicenses(FeatureType.SERVER_Key, 1)
 
             API.SetLicenseLimits(Quantities)
 

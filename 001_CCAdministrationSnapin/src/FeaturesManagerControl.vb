@@ -314,7 +314,7 @@ Public Class FeaturesManagerControl
                 .Add("IsDeleted", GetType(Boolean))
                 .Add("IsEvaluation", GetType(Boolean))
                 .Add("ExpiryDate", GetType(String))
-                .Add("ServerType", GetType(ServerType))
+                .Add("ServerType", GetType(LicensingFramework.ServerType))
 
             End With
 

@@ -24,11 +24,11 @@ Public Module Helpers
         Get
             Try
 
-                ' NONE falls back to the SPECTRATALK plug-in.
-                If pbx = PbxType.NONE Then pbx = PbxType.SPECTRATALK
+                ' Undefined falls back to the Swyx_11 plug-in.
+                If pbx = PbxType.Undefined Then pbx = PbxType.Swyx_11
 
                 ' The enum is formatted by name, e.g.
-                ' Path\PBXLinks\SPECTRATALK\PBXLink_SPECTRATALK.dll.
+                ' Path\PBXLinks\Swyx_11\PBXLink_Swyx_11.dll.
                 Dim assFile As String = String.Format("{0}\PBXLinks\{1}\PBXLink_{1}.dll", Path, pbx)
 
                 AdminTrace.Info("Load PBX Link from: ", Path, "\PBXLinks\", pbx, "\PBXLink_", pbx, ".dll")

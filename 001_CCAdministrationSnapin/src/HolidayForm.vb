@@ -33,17 +33,17 @@ Public Class HolidayForm
     Private Sub _ApplyProfile()
         Try
             ' Full write access leaves every control as it is and returns early.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(GeneralDefinitions.PermissionElements.ConfigurationManagement) = Permissions.Permission.WriteEnabled Then
-                OpenHoursCalendar.Permissions = New Permissions.Permission With {.Permission = Permissions.Permission.WriteEnabled}
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Holiday_Configuration) = Permissions.Base.Permission.Full Then
+                OpenHoursCalendar.Permissions = New Permissions.Permission With {.Permission = Permissions.Base.Permission.Full}
                 Return
             End If
             ' Otherwise every control on the form follows the administrator's permission.
-            CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(GeneralDefinitions.PermissionElements.ConfigurationManagement).Permission)
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(GeneralDefinitions.PermissionElements.ConfigurationManagement) = Permissions.Permission.ReadOnly Then
+            CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Holiday_Configuration).Permission)
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Holiday_Configuration) = Permissions.Base.Permission.Read Then
                 ' In read-only mode the calendar control itself stays enabled, and restriction is
                 ' left to its own Permissions property.
-                CTRHelpers.SetControlState(OpenHoursCalendar, Permissions.Permission.WriteEnabled)
-                OpenHoursCalendar.Permissions = New Permissions.Permission With {.Permission = Permissions.Permission.ReadOnly}
+                CTRHelpers.SetControlState(OpenHoursCalendar, Permissions.Base.Permission.Full)
+                OpenHoursCalendar.Permissions = New Permissions.Permission With {.Permission = Permissions.Base.Permission.Read}
             End If
             ' Cancel is re-enabled after SetControlState so the form can always be closed.
             BTNCancel.Enabled = True

@@ -173,27 +173,27 @@ Public Class HolidaysListViewSnapin
                     ' WRITE offers Properties and Delete. READONLY offers Show, which uses the
                     ' same PROPERTY tag and opens the same form. Any other permission adds no item
                     ' entries.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.HOLIDAYS) = Permission.WRITE Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Holiday_Configuration) = Permission.Full Then
 
                         'Properties
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Form, ControlState.Enabled, IconSize.ContextMenu))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Form, ControlState.GREEN, IconSize.Small))
 
                         'Delete
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.DeleteButton, ControlState.Default, IconSize.ContextMenu))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, ControlState.GREEN, IconSize.Small))
 
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.HOLIDAYS) = Permission.READONLY Then
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Holiday_Configuration) = Permission.Read Then
 
                         'Show
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Form, ControlState.Disabled, IconSize.ContextMenu))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Form, ControlState.GRAY, IconSize.Small))
                     End If
 
                 End If
 
 
                 ' Add does not depend on the clicked item, only on WRITE permission.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.HOLIDAYS) = Permission.WRITE Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Holiday_Configuration) = Permission.Full Then
                     ' New
-                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Holiday, ElementSelectionState.Normal))
+                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Holidays, ElementSelectionState.Unselected))
                 End If
 
 
@@ -346,11 +346,11 @@ Public Class HolidaysListViewSnapin
     ''' <remarks></remarks>
     Protected Friend Overrides Sub PopupMenu_BeforePopup(ByVal sender As Object, ByVal e As CancelEventArgs)
         ' The Add command appears only for WRITE permission.
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.HOLIDAYS) = Permission.WRITE Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Holiday_Configuration) = Permission.Full Then
 
             Menu_New.Caption = Localizer.Localize("Add")
             Menu_New.Name = Localizer.Localize("Add")
-            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Holiday, ElementSelectionState.Normal)
+            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Holidays, ElementSelectionState.Unselected)
             AddContextMenuItem(Menu_New)
         End If
     End Sub

@@ -276,10 +276,10 @@ Public Class LanguageForm
         Try
 
             ' With a Hidden permission, the controls keep their designer state.
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.CannedResponseMain) = VellaTo.Permissions.Base.Permission.Hidden Then Exit Try
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.BoilerPlate_Configuration) = VellaTo.Permissions.Base.Permission.None Then Exit Try
 
             ' Every control on the form takes the state of the CannedResponseMain permission.
-            CTRHelpers.SetControlState(Me, Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.CannedResponseMain).Permission)
+            CTRHelpers.SetControlState(Me, Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.BoilerPlate_Configuration).Permission)
 
             ' Cancel is enabled again after the profile is applied, so the dialog can always be
             ' closed.

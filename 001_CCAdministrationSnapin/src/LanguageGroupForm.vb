@@ -112,13 +112,13 @@ Public Class LanguageGroupForm
     ''' </summary>
     Private Sub _ApplyProfile()
         Try
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.LanguageGroups) = VellaTo.Permissions.Base.Permission.CreateDeleteRead_WriteChangeRead_Read Then
-                Me.OpenHourCalendar.Permissions = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.LanguageGroups)
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration) = VellaTo.Permissions.Base.Permission.Full Then
+                Me.OpenHourCalendar.Permissions = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration)
             Else
-                CTRHelpers.SetControlState(Me, Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.LanguageGroups).Permission)
+                CTRHelpers.SetControlState(Me, Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration).Permission)
 
-                CTRHelpers.SetControlState(OpenHourCalendar, VellaTo.Permissions.Base.Permission.CreateDeleteRead_WriteChangeRead_Read)
-                OpenHourCalendar.Permissions = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.LanguageGroups)
+                CTRHelpers.SetControlState(OpenHourCalendar, VellaTo.Permissions.Base.Permission.Full)
+                OpenHourCalendar.Permissions = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration)
 
                 BTNCancel.Enabled = True
 
@@ -427,7 +427,7 @@ Public Class LanguageGroupForm
                                 CancelClicked = True
                                 Close()
                             Catch ex As Exception
-                                [Error](ex)
+                                GeneralTrace.Trace.Error(ex)
                             End Try
                         End Sub)
                 End If

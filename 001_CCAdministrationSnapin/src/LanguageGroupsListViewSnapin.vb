@@ -130,22 +130,22 @@ Public Class LanguageGroupsListViewSnapin
                 ' ReadWrite offers Properties and Delete, while Read offers only Show, which opens
                 ' the same form. Any other permission adds no item entries.
                 If LanguageGroupFiredContext IsNot Nothing Then
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.LanguageGroups) = Permissions.Base.Permission.ReadWrite Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration) = Permissions.Base.Permission.Full Then
                         AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Properties))
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.DeleteSmall))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.LanguageGroups) = Permissions.Base.Permission.Read Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Properties, ControlState.Disabled))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration) = Permissions.Base.Permission.Read Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Properties, ControlState.GRAY))
                     End If
                 End If
 
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.LanguageGroups) = Permissions.Base.Permission.ReadWrite Then
-                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.LanguageGroup))
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration) = Permissions.Base.Permission.Full Then
+                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.LanguageGroups))
                     ' While a copy source is held, Paste replaces Copy and the %A% placeholder
                     ' shows the source group's name.
                     If CopyFromLanguageGroup Is Nothing Then
                         AddContextMenuEntry(ContextMenu, Localizer.Localize("CopyConfiguration"), "COPYPROPERTIES", True, BitmapManager.GetImage(ControlTypes.Properties))
                     Else
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("PasteConfiguration").Replace("%A%", CopyFromLanguageGroup.Name), "PASTEPROPERTIES", True, BitmapManager.GetImage(ControlTypes.Properties, ControlState.Enabled))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("PasteConfiguration").Replace("%A%", CopyFromLanguageGroup.Name), "PASTEPROPERTIES", True, BitmapManager.GetImage(ControlTypes.Properties, ControlState.GREEN))
                     End If
                 End If
 
@@ -256,10 +256,10 @@ Public Class LanguageGroupsListViewSnapin
     ''' The background menu offers Add only to administrators with ReadWrite on language groups.
     ''' </summary>
     Protected Friend Overrides Sub PopupMenu_BeforePopup(ByVal sender As Object, ByVal e As CancelEventArgs)
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.LanguageGroups) = Permissions.Base.Permission.ReadWrite Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration) = Permissions.Base.Permission.Full Then
             Menu_New.Caption = Localizer.Localize("Add")
             Menu_New.Name = Localizer.Localize("Add")
-            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.LanguageGroup)
+            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.LanguageGroups)
             AddContextMenuItem(Menu_New)
         End If
     End Sub

@@ -230,22 +230,22 @@ Public Class LanguageQualificationsListViewSnapin
                 If Me.LanguageQualificationFiredContext IsNot Nothing Then
                     ' Only FullControl and ReadOnly add entry items. Any other permission
                     ' value adds none.
-                    If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.LanguageQualifications.ContextMenuAccess = GeneralDefinitions.PermissionElements.FullControl Then
-                        AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(VellaTo.ControlTypes.Properties, VellaTo.IconManager.ControlState.Normal))
+                    If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Qualification) = Permissions.Base.Permission.Full Then
+                        AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(VellaTo.ControlTypes.Properties, IconManager.ControlState.GREEN))
                         AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(VellaTo.ControlTypes.Delete))
-                        AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Higher"), "UP", True, BitmapManager.GetImage(VellaTo.ControlTypes.LanguageQualificationSortHigher))
-                        AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Lower"), "DOWN", BitmapManager.GetImage(VellaTo.ControlTypes.LanguageQualificationSortLower))
+                        AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Higher"), "UP", True, BitmapManager.GetImage(VellaTo.ControlTypes.MoveUp))
+                        AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Lower"), "DOWN", BitmapManager.GetImage(VellaTo.ControlTypes.MoveDown))
 
-                    ElseIf Me.AdminAPI.LoggedinAdministrator.PermissionProfile.LanguageQualifications.ContextMenuAccess = GeneralDefinitions.PermissionElements.ReadOnly Then
+                    ElseIf Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Qualification) = Permissions.Base.Permission.Read Then
                         ' Read-only users get "Show", mapped to the same PROPERTY tag, so the
                         ' same form opens.
-                        AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(VellaTo.ControlTypes.Properties, VellaTo.IconManager.ControlState.Active))
+                        AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(VellaTo.ControlTypes.Properties, IconManager.ControlState.GREEN))
                     End If
                 End If
 
                 ' Add depends only on permission, not on whether an entry was resolved.
-                If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.LanguageQualifications.ContextMenuAccess = GeneralDefinitions.PermissionElements.FullControl Then
-                    AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.LanguageQualification))
+                If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Qualification) = Permissions.Base.Permission.Full Then
+                    AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.LanguageQualifications))
                 End If
 
             End If
@@ -459,10 +459,10 @@ Public Class LanguageQualificationsListViewSnapin
 
         ' The list view menu uses ListViewMenuAccess, which is separate from the
         ' ContextMenuAccess used on rows.
-        If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.LanguageQualifications.ListViewMenuAccess = GeneralDefinitions.PermissionElements.FullControl Then
+        If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Qualification) = Permissions.Base.Permission.Full Then
             Me.Menu_New.Caption = Localizer.Localize("Add")
             Me.Menu_New.Name = Localizer.Localize("Add")
-            Me.Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.LanguageQualification)
+            Me.Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.LanguageQualifications)
             Me.AddContextMenuItem(Me.Menu_New)
         End If
     End Sub

@@ -134,19 +134,19 @@ Public Class LanguagesListViewSnapin
                 ' The language stays Nothing if the lookup threw. Then no item entries are added,
                 ' but Add below still can be.
                 If language IsNot Nothing Then
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Admin_Permissions.General_Languages) = Permissions.Base.Permission.Full Then
-                        AddContextMenuEntry(Me.ContextMenu, Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Admin_Languages, IconManager.ControlState.Normal, IconManager.IconSize.Small))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Configuration) = Permissions.Base.Permission.Full Then
+                        AddContextMenuEntry(Me.ContextMenu, Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.LanguageSet, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                         If Not language.IsPrivate AndAlso Not language.Deleted Then
-                            AddContextMenuEntry(Me.ContextMenu, Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete, -1, IconManager.IconSize.Small))
+                            AddContextMenuEntry(Me.ContextMenu, Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.Undefined, IconManager.IconSize.Small))
                         End If
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Admin_Permissions.General_Languages) = Permissions.Base.Permission.Read_Only Then
-                        AddContextMenuEntry(Me.ContextMenu, Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Admin_Languages, IconManager.ControlState.ReadOnly, IconManager.IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Configuration) = Permissions.Base.Permission.Read Then
+                        AddContextMenuEntry(Me.ContextMenu, Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.LanguageSet, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                     End If
                 End If
             End If
 
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Admin_Permissions.General_Languages) = Permissions.Base.Permission.Full Then
-                AddContextMenuEntry(Me.ContextMenu, Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Admin_Language, IconManager.ElementSelectionState.Normal))
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Configuration) = Permissions.Base.Permission.Full Then
+                AddContextMenuEntry(Me.ContextMenu, Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Languages, IconManager.ElementSelectionState.Unselected))
             End If
         Catch exp As Exception
             AdminTrace.Error(exp)
@@ -240,10 +240,10 @@ Public Class LanguagesListViewSnapin
         Try
             ' The bar menu offers Add only with full language permission, the same rule as in the
             ' context menu.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Admin_Permissions.General_Languages) = Permissions.Base.Permission.Full Then
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Configuration) = Permissions.Base.Permission.Full Then
                 _AddLanguageMenu.Caption = Localize("Add")
                 _AddLanguageMenu.Name = Localize("Add")
-                _AddLanguageMenu.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Admin_Language, IconManager.ElementSelectionState.Normal)
+                _AddLanguageMenu.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Languages, IconManager.ElementSelectionState.Unselected)
                 AddContextMenuItem(_AddLanguageMenu)
             End If
         Catch exp As Exception

@@ -82,21 +82,21 @@ Public Class LicenseManager
             Sub()
                 ' AlreadyActivated counts as success, the same as Added. Any result not listed
                 ' below shows no message.
-                If e.Result = AddLicenseCodeResult.Added OrElse e.Result = AddLicenseCodeResult.AlreadyActivated Then
+                If e.Result = AddLicenseCodeResult.AddedSuccessfully OrElse e.Result = AddLicenseCodeResult.KeyAlreadyAdded Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyOK"), Localizer.Localize("KeyOK"), MessageBoxButtons.OK, MessageBoxIcon.Information)
-                ElseIf e.Result = AddLicenseCodeResult.DuplicatedError Then
+                ElseIf e.Result = AddLicenseCodeResult.KeyAlreadyAdded Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyDBAccFailed"), Localizer.Localize("KeyDBAccFailed"), MessageBoxButtons.OK, MessageBoxIcon.Error)
-                ElseIf e.Result = AddLicenseCodeResult.AlreadyInListError Then
+                ElseIf e.Result = AddLicenseCodeResult.KeyAlreadyAdded Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyInList"), Localizer.Localize("KeyInList"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                ElseIf e.Result = AddLicenseCodeResult.LicenseDisabled Then
+                ElseIf e.Result = AddLicenseCodeResult.KeyDisabled Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyDisabled"), Localizer.Localize("KeyDisabled"), MessageBoxButtons.OK, MessageBoxIcon.Error)
-                ElseIf e.Result = AddLicenseCodeResult.WrongCodeError Then
+                ElseIf e.Result = AddLicenseCodeResult.KeyInvalid Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyMalformed"), Localizer.Localize("KeyMalformed"), MessageBoxButtons.OK, MessageBoxIcon.Error)
-                ElseIf e.Result = AddLicenseCodeResult.WrongProgramInstance Then
+                ElseIf e.Result = AddLicenseCodeResult.KeyWrongServerType Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyWrongServerType"), Localizer.Localize("KeyWrongServerType"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ElseIf e.Result = AddLicenseCodeResult.ServerKeyDoesNotExist Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyServerKeyDoesNotExist"), Localizer.Localize("KeyServerKeyDoesNotExist"), MessageBoxButtons.OK, MessageBoxIcon.Error)
-                ElseIf e.Result = AddLicenseCodeResult.UndefinedError Then
+                ElseIf e.Result = AddLicenseCodeResult.Undefined Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyUndefinedError"), Localizer.Localize("KeyUndefinedError"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ElseIf e.Result = AddLicenseCodeResult.IncompatibleManufacturerType Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyIncompatibleManufacturerType"), Localizer.Localize("KeyIncompatibleManufacturerType"), MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -183,7 +183,7 @@ Public MustInherit Class ListViewSnapin
         End Try
     End Sub
 
-    Dim RegManager As New RegistryManager(Microsoft.Win32.Registry.CurrentUser, RegistryPath.UI_Layout)
+    Dim RegManager As New RegistryManager(Microsoft.Win32.Registry.CurrentUser, RegistryPath.UserExtendedSetting)
 
     Public UIRefreshWaiter As New AutoResetEvent(False)
     Dim LastUIUpdate As Date = ServerTime.Now
@@ -428,7 +428,7 @@ Public MustInherit Class ListViewSnapin
         Try
             ' The update is posted through the snap-in, so it may run after this method returns.
             ' Errors inside are logged there, not by the outer catch.
-            SnapInExtensions.BeginInvokeIfRequired(MyBase.SnapIn, New Action(Sub()
+            SnapInExtensions.BeginInvokeIfRequired(MyBase.SnapIn, New System.Action(Sub()
                                                                                  Try
                                                                                      For Each col As GridColumn In Me.ListViewControl.Columns
                                                                                          If Not col Is Nothing Then

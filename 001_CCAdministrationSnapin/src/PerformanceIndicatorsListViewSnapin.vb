@@ -494,24 +494,24 @@ Public Class PerformanceIndicatorsListViewSnapin
                         ' MIB with no trace entry, so the exported file can hold fewer objects
                         ' than the grid shows.
                         If (GeneralFunctions.ContainsUnicodeCharacters(perfind.Name)) Then Continue For
-                        Dim objtype As SNMP.SNMPObjectType = SNMP.SNMPObjectType.String
+                        Dim objtype As SNMP.SNMPObjectType = SNMP.SNMPObjectType.OCTETTSTRING
                         ' Select Case takes the first matching case, so Int16 maps to Int even
                         ' though it also appears in the Long case. Int64 maps to Long, and every
                         ' other result type, including Nothing, is exported as String.
                         Select Case perfind.ResultType
                             Case GetType(System.Int32), GetType(System.Int16), GetType(Int32)
-                                objtype = SNMP.SNMPObjectType.Int
+                                objtype = SNMP.SNMPObjectType.Integer32
                             Case GetType(System.Int64), GetType(System.Int64), GetType(Int16)
-                                objtype = SNMP.SNMPObjectType.Long
+                                objtype = SNMP.SNMPObjectType.Integer64
                             Case Else
-                                objtype = SNMP.SNMPObjectType.String
+                                objtype = SNMP.SNMPObjectType.OCTETTSTRING
                         End Select
                         ' Spaces become underscores in the exported name and description, so
                         ' "Average Wait Time" is written as Average_Wait_Time. General indicators
                         ' are exported read-only and all other types read-write. A Nothing
                         ' description throws here, and the inner Catch then skips only this
                         ' indicator.
-                        MIB.AddObject(AdminAPI.ServerConfiguration.SnmpId, ObjIdentifier, perfind.Name.Replace(" ", "_"), perfind.Description.Replace(" ", "_"), perfind.ID, IIf(perfind.PerformanceIndicatorType = PerformanceIndicatorType.General, SNMP.SNMPAccessLevel.ReadOnly, SNMP.SNMPAccessLevel.ReadWrite), objtype)
+                        MIB.AddObject(AdminAPI.ServerConfiguration.SnmpId, ObjIdentifier, perfind.Name.Replace(" ", "_"), perfind.Description.Replace(" ", "_"), perfind.ID, IIf(perfind.PerformanceIndicatorType = PerformanceIndicatorType.General, SNMP.SNMPAccessLevel.read_only, SNMP.SNMPAccessLevel.read_write), objtype)
                     Catch ex As Exception
                         AdminTrace.Error(ex)
                     End Try

@@ -44,7 +44,7 @@ Public Class ReportDesignListViewSnapin
             If ReportDesign.Owner.HasValue = False Then
                 e.Value = CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ReportDesign)
             Else
-                e.Value = CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ReportDesign, , False)
+                e.Value = CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ReportDesign, IconManager.IconSize.Small, False)
             End If
 
         Catch ex As Exception
@@ -79,7 +79,7 @@ Public Class ReportDesignListViewSnapin
                         Dim Report As New Struct_Report With {.AutoRunCalendar = Nothing, .DesignID = ReportDesign.ID, .Name = ReportDesign.Name, .Description = ReportDesign.Description, .ReportType = ReportType.Freezed, .OwnerID = AdminAPI.LoggedinAdministrator.Key}
                         createScheduledReport(Report)
                     Case "PROPERTY".ToUpper
-                        showDesigner(ReportDesign, VellaTo.Permissions.Base.Permission.Execute)
+                        showDesigner(ReportDesign, VellaTo.Permissions.Base.Permission.Full)
                     Case "SHOW".ToUpper
                         Dim Report As New Struct_Report With {.AutoRunCalendar = Nothing, .DesignID = ReportDesign.ID, .Name = ReportDesign.Name, .Description = ReportDesign.Description, .ReportType = ReportType.Freezed, .OwnerID = AdminAPI.LoggedinAdministrator.Key}
                         showReport(Report)
@@ -146,7 +146,7 @@ Public Class ReportDesignListViewSnapin
         Dim ShowReportThread = New Thread(
                     Sub()
                         Try
-                            Dim ShowForm As New ReportForm(Path) With {.Permission = VellaTo.Permissions.Base.Permission.Execute, .API = AdminAPI, .Report = Report}
+                            Dim ShowForm As New ReportForm(Path) With {.Permission = VellaTo.Permissions.Base.Permission.Full, .API = AdminAPI, .Report = Report}
                             Application.Run(ShowForm)
                         Catch ex As Exception
                             GeneralTrace.Trace.Error(ex)
@@ -165,7 +165,7 @@ Public Class ReportDesignListViewSnapin
                     Sub()
                         Try
 
-                            Dim ShowForm As New ReportForm(Path) With {.Permission = VellaTo.Permissions.Base.Permission.Execute, .API = AdminAPI, .Report = Report}
+                            Dim ShowForm As New ReportForm(Path) With {.Permission = VellaTo.Permissions.Base.Permission.Full, .API = AdminAPI, .Report = Report}
                             Application.Run(ShowForm)
                         Catch ex As Exception
                             GeneralTrace.Trace.Error(ex)
@@ -254,28 +254,28 @@ Public Class ReportDesignListViewSnapin
                 ' offered only for general designs.
                 If ReportDesignFiredContext IsNot Nothing Then
                     If AdminAPI.LoggedinAdministrator.IsRootAdmin Then
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.ReportDesigner))
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Reporting))
                         If ReportDesignFiredContext.Owner.HasValue = False Then
-                            AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("CreateReportFromDesign"), "CreateReportFromDesign", BitmapManager.GetImage(ControlTypes.ReportDesigner))
+                            AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("CreateReportFromDesign"), "CreateReportFromDesign", BitmapManager.GetImage(ControlTypes.Reporting))
                         End If
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(Of ControlTypes)(ControlTypes.Delete))
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete))
                     Else
-                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Report_and_Freezing_Designer) = Permission.Execute Then
+                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.ReportDesign) = Permission.Full Then
                             If ReportDesignFiredContext.Owner.HasValue = False Then
-                                AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("CreateReportFromDesign"), "CreateReportFromDesign", BitmapManager.GetImage(ControlTypes.ReportDesigner))
+                                AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("CreateReportFromDesign"), "CreateReportFromDesign", BitmapManager.GetImage(ControlTypes.Reporting))
                             End If
-                            AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Show"), "SHOW", BitmapManager.GetImage(ControlTypes.ReportDesigner, DevExpress.Utils.Drawing.ObjectState.Focused))
+                            AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Show"), "SHOW", BitmapManager.GetImage(ControlTypes.Reporting, IconManager.ControlState.GREENyellow))
                         End If
                     End If
 
                     ' Add and Copy are available to root administrators and to anyone holding
                     ' Execute on the designer permission.
-                    If AdminAPI.LoggedinAdministrator.IsRootAdmin Or AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Report_and_Freezing_Designer) = Permission.Execute Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.CommandAdd))
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Copy"), "COPY", SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.CommandClone))
+                    If AdminAPI.LoggedinAdministrator.IsRootAdmin Or AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.ReportDesign) = Permission.Full Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ADD))
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Copy"), "COPY", SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Copy))
                         ' Make General is offered only for designs that still have an owner.
                         If ReportDesignFiredContext.Owner.HasValue Then
-                            AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("MakeGeneral"), "MAKEGENERAL", SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.CommandClone))
+                            AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("MakeGeneral"), "MAKEGENERAL", SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Copy))
                         End If
                     End If
 
@@ -302,10 +302,10 @@ Public Class ReportDesignListViewSnapin
                     Sub()
                         ' Execute opens the designer for editing, and View opens it read-only.
                         ' With neither permission, a double-click does nothing.
-                        If AdminAPI.LoggedinAdministrator.IsRootAdmin OrElse AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Report_and_Freezing_Designer) = VellaTo.Permissions.Base.Permission.Execute Then
-                            showDesigner(ReportDesign, VellaTo.Permissions.Base.Permission.Execute)
-                        ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Report_and_Freezing_Designer) = VellaTo.Permissions.Base.Permission.View Then
-                            showDesigner(ReportDesign, VellaTo.Permissions.Base.Permission.View)
+                        If AdminAPI.LoggedinAdministrator.IsRootAdmin OrElse AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.ReportDesign) = VellaTo.Permissions.Base.Permission.Full Then
+                            showDesigner(ReportDesign, VellaTo.Permissions.Base.Permission.Full)
+                        ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.ReportDesign) = VellaTo.Permissions.Base.Permission.Read Then
+                            showDesigner(ReportDesign, VellaTo.Permissions.Base.Permission.Read)
                         End If
 
                     End Sub)
@@ -383,10 +383,10 @@ Public Class ReportDesignListViewSnapin
     Protected Friend Overrides Sub PopupMenu_BeforePopup(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         ' The Add entry is added to the view menu only for administrators who are allowed to
         ' create designs.
-        If AdminAPI.LoggedinAdministrator.IsRootAdmin OrElse AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Report_and_Freezing_Designer) = Permissions.Base.Permission.Execute Then
+        If AdminAPI.LoggedinAdministrator.IsRootAdmin OrElse AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.ReportDesign) = Permissions.Base.Permission.Full Then
             Menu_New.Caption = Localizer.Localize("Add")
             Menu_New.Name = Localizer.Localize("Add")
-            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.CommandAdd)
+            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ADD)
             AddContextMenuItem(Me.Menu_New)
         End If
     End Sub
@@ -395,8 +395,8 @@ Public Class ReportDesignListViewSnapin
             SnapIn.BeginInvokeIfRequired(Sub()
                                              ' Permission is checked again when the click is
                                              ' handled, not only when the menu is built.
-                                             If AdminAPI.LoggedinAdministrator.IsRootAdmin OrElse AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Report_and_Freezing_Designer) = Permissions.Base.Permission.Execute Then
-                                                 showDesigner(New VellaTo.GeneralDefinitions.Struct_ReportDesign, VellaTo.Permissions.Base.Permission.Execute)
+                                             If AdminAPI.LoggedinAdministrator.IsRootAdmin OrElse AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.ReportDesign) = Permissions.Base.Permission.Full Then
+                                                 showDesigner(New VellaTo.GeneralDefinitions.Struct_ReportDesign, VellaTo.Permissions.Base.Permission.Full)
                                              End If
 
                                          End Sub)
@@ -412,8 +412,8 @@ Public Class ReportDesignListViewSnapin
 
         ' The result does not depend on the row, so either every design is visible or none is.
         ' Visibility needs Execute as the best permission on data processing or on campaigns.
-        If (AdminAPI.LoggedinAdministrator.PermissionProfile.BestPermission(Permissions.Base.ACD_PermissionElement.DataProcessing) = Permissions.Base.Permission.Execute Or
-            AdminAPI.LoggedinAdministrator.PermissionProfile.BestPermission(Permissions.Base.Campaign_PermissionElement.Campaigns) = Permissions.Base.Permission.Execute) Then
+        If (AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(Permissions.Base.ACD_PermissionElement.Report) = Permissions.Base.Permission.Full Or
+            AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Permissions.Base.Campaign_PermissionElement.Report) = Permissions.Base.Permission.Full) Then
             e.Visible = True
         Else
             e.Visible = False

@@ -29,7 +29,7 @@ Public Class ReportListViewSnapin
 
             e.Value = SharedFunctions.BitmapManager.GetImage(theReport, IconManager.IconSize.Small)
         Catch ex As Exception
-            Trace.Error(ex)
+            VellaTo.GeneralTrace.Trace.Error(ex)
         End Try
     End Sub
 
@@ -64,7 +64,7 @@ Public Class ReportListViewSnapin
                                                                     AdminAPI.Request_Admin_Delete_Report(selReport.ID)
                                                                 End If
                                                             Catch ex As Exception
-                                                                Trace.Error(ex)
+                                                                VellaTo.GeneralTrace.Trace.Error(ex)
                                                             End Try
                                                         End Sub)
                     Case "COPY"
@@ -75,7 +75,7 @@ Public Class ReportListViewSnapin
 
 
         Catch ex As Exception
-            Trace.Error(ex)
+            VellaTo.GeneralTrace.Trace.Error(ex)
         End Try
     End Sub
 
@@ -107,7 +107,7 @@ Public Class ReportListViewSnapin
             Try
                 Dim RF As New ReportForm(SharedFunctions.Path)
                 With RF
-                    .Permission = Permission.ReadWrite
+                    .Permission = Permission.Full
                     .API = AdminAPI
                     .Report = Report
 
@@ -115,7 +115,7 @@ Public Class ReportListViewSnapin
 
                 Application.Run(RF)
             Catch ex As Exception
-                Trace.Error(ex)
+                VellaTo.GeneralTrace.Trace.Error(ex)
             End Try
         End Sub)
 
@@ -151,13 +151,13 @@ Public Class ReportListViewSnapin
                     Case "UserName"
                         If Report.ReportType = ReportType.Administrator Then
                             e.DisplayText = AdminAPI.Administrators.TryGetValue(Report.OwnerID).Name
-                        ElseIf Report.ReportType = ReportType.Agent Then
+                        ElseIf Report.ReportType = ReportType.Supervisor Then
                             e.DisplayText = CType(AdminAPI.Agents.TryGetValue(Report.OwnerID), Struct_Agent).Name
                         End If
                 End Select
             End If
         Catch ex As Exception
-            Trace.Error(ex)
+            VellaTo.GeneralTrace.Trace.Error(ex)
         End Try
     End Sub
 
@@ -193,15 +193,15 @@ Public Class ReportListViewSnapin
                     ' ReadWrite on either the report-design or the free-campaign permission allows
                     ' open, copy and delete. Read on either allows only viewing, which uses the
                     ' same PROPERTY action. With neither, the menu stays empty.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report_Design) = Permission.ReadWrite Or
-                        AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.free_Campaign_Mode) = Permission.ReadWrite Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Full Or
+                        AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Full Then
 
-                        AddContextMenuEntry(CType(ContextMenu, DevExpress.Utils.Menu.DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Reportdesign, IconManager.ControlState.Normal, IconManager.IconSize.Small))
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Copy"), "COPY", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.PasteAsLink, IconManager.ElementSelectionState.Normal))
-                        AddContextMenuEntry(CType(ContextMenu, DevExpress.Utils.Menu.DXSubMenuItem), Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.None, IconManager.IconSize.Small))
+                        AddContextMenuEntry(CType(ContextMenu, DevExpress.Utils.Menu.DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Reporting, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Copy"), "COPY", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Copy, IconManager.ElementSelectionState.Unselected))
+                        AddContextMenuEntry(CType(ContextMenu, DevExpress.Utils.Menu.DXSubMenuItem), Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
 
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report_Design) = Permission.Read Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.free_Campaign_Mode) = Permission.Read Then
-                        AddContextMenuEntry(CType(ContextMenu, DevExpress.Utils.Menu.DXSubMenuItem), Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Reportdesign, IconManager.ControlState.Down, IconManager.IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Read Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Read Then
+                        AddContextMenuEntry(CType(ContextMenu, DevExpress.Utils.Menu.DXSubMenuItem), Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Reporting, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                     End If
                 End If
 
@@ -303,7 +303,7 @@ Public Class ReportListViewSnapin
     End Sub
 
     Protected Friend Overrides Sub ListView_CustomRowFilter(sender As Object, e As DevExpress.XtraGrid.Views.Base.RowFilterEventArgs)
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report_Design) = Permission.Read Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.free_Campaign_Mode) = Permission.Read Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Read Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Read Then
             e.Visible = True
         Else
             e.Visible = False
@@ -327,7 +327,7 @@ Public Class ReportListViewSnapin
 
             Me.executeMenuClick("DELETE")
         Catch ex As Exception
-            Trace.Error(ex)
+            VellaTo.GeneralTrace.Trace.Error(ex)
         End Try
     End Sub
 

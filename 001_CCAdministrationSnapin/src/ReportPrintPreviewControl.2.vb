@@ -242,7 +242,7 @@ Partial Public Class ReportPrintPreviewControl
     Public Event ReportSaved As EventHandler
 
     Private Sub SaveAsBarButtonItem_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles SaveReportAsBarButtonItem.ItemClick
-        Dim frm As New SaveReportDesignForm
+        Dim frm As New Global.ReportDesigner.SaveReportDesignForm
         With frm
             .DesignName = Report.Name
             .DesignDescription = Report.Description

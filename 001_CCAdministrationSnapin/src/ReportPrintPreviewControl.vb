@@ -50,13 +50,13 @@ Partial Public Class ReportPrintPreviewControl
                         ' X reads "ReportStringId.RibbonXRDesign_X_Caption".
                         ' ResourceManager.GetString returns Nothing for a missing key, which
                         ' clears the caption.
-                        CType(itm, DevExpress.XtraReports.UserDesigner.CommandBarItem).Caption = My.Resources.LocalizationReportDesigner.ResourceManager.GetString($"ReportStringId.RibbonXRDesign_{CType(itm, DevExpress.XtraReports.UserDesigner.CommandBarItem).Command.ToString()}_Caption")
+                        CType(itm, DevExpress.XtraReports.UserDesigner.CommandBarItem).Caption = Global.ReportDesigner.My.Resources.LocalizationReportDesigner.ResourceManager.GetString($"ReportStringId.RibbonXRDesign_{CType(itm, DevExpress.XtraReports.UserDesigner.CommandBarItem).Command.ToString()}_Caption")
 
                         Dim superTooltip = New DevExpress.Utils.SuperToolTip()
                         Dim superToolTipTitleItem = New DevExpress.Utils.ToolTipTitleItem()
-                        superToolTipTitleItem.Text = My.Resources.LocalizationReportDesigner.ResourceManager.GetString($"ReportStringId.RibbonXRDesign_{CType(itm, DevExpress.XtraReports.UserDesigner.CommandBarItem).Command.ToString()}_STipTitle")
+                        superToolTipTitleItem.Text = Global.ReportDesigner.My.Resources.LocalizationReportDesigner.ResourceManager.GetString($"ReportStringId.RibbonXRDesign_{CType(itm, DevExpress.XtraReports.UserDesigner.CommandBarItem).Command.ToString()}_STipTitle")
                         Dim toolTipItem = New DevExpress.Utils.ToolTipItem()
-                        toolTipItem.Text = My.Resources.LocalizationReportDesigner.ResourceManager.GetString($"ReportStringId.RibbonXRDesign_{CType(itm, DevExpress.XtraReports.UserDesigner.CommandBarItem).Command.ToString()}_STipContent")
+                        toolTipItem.Text = Global.ReportDesigner.My.Resources.LocalizationReportDesigner.ResourceManager.GetString($"ReportStringId.RibbonXRDesign_{CType(itm, DevExpress.XtraReports.UserDesigner.CommandBarItem).Command.ToString()}_STipContent")
 
                         superTooltip.Items.Add(superToolTipTitleItem)
                         superTooltip.Items.Add(toolTipItem)
@@ -67,13 +67,13 @@ Partial Public Class ReportPrintPreviewControl
                     If TypeOf itm Is DevExpress.XtraPrinting.Preview.PrintPreviewBarItem Then
                         ' Preview commands use the data-printing resources with the
                         ' "PreviewStringId.RibbonPreview_" prefix instead.
-                        CType(itm, DevExpress.XtraPrinting.Preview.PrintPreviewBarItem).Caption = My.Resources.LocalizationDataPrinting.ResourceManager.GetString($"PreviewStringId.RibbonPreview_{CType(itm, DevExpress.XtraPrinting.Preview.PrintPreviewBarItem).Command.ToString()}_Caption")
+                        CType(itm, DevExpress.XtraPrinting.Preview.PrintPreviewBarItem).Caption = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString($"PreviewStringId.RibbonPreview_{CType(itm, DevExpress.XtraPrinting.Preview.PrintPreviewBarItem).Command.ToString()}_Caption")
 
                         Dim superTooltip = New DevExpress.Utils.SuperToolTip()
                         Dim superToolTipTitleItem = New DevExpress.Utils.ToolTipTitleItem()
-                        superToolTipTitleItem.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString($"PreviewStringId.RibbonPreview_{CType(itm, DevExpress.XtraPrinting.Preview.PrintPreviewBarItem).Command.ToString()}_STipTitle")
+                        superToolTipTitleItem.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString($"PreviewStringId.RibbonPreview_{CType(itm, DevExpress.XtraPrinting.Preview.PrintPreviewBarItem).Command.ToString()}_STipTitle")
                         Dim toolTipItem = New DevExpress.Utils.ToolTipItem()
-                        toolTipItem.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString($"PreviewStringId.RibbonPreview_{CType(itm, DevExpress.XtraPrinting.Preview.PrintPreviewBarItem).Command.ToString()}_STipContent")
+                        toolTipItem.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString($"PreviewStringId.RibbonPreview_{CType(itm, DevExpress.XtraPrinting.Preview.PrintPreviewBarItem).Command.ToString()}_STipContent")
 
                         superTooltip.Items.Add(superToolTipTitleItem)
                         superTooltip.Items.Add(toolTipItem)
@@ -86,25 +86,25 @@ Partial Public Class ReportPrintPreviewControl
             Next
 
 
-            Me.SaveReportRibbonPageGroup.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_Document")
+            Me.SaveReportRibbonPageGroup.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_Document")
 
-            Me.PrintPreviewRibbonPageGroup2.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_Print")
+            Me.PrintPreviewRibbonPageGroup2.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_Print")
 
-            Me.PrintPreviewRibbonPageGroup3.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_PageSetup_STipTitle")
+            Me.PrintPreviewRibbonPageGroup3.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_PageSetup_STipTitle")
 
-            Me.PrintPreviewRibbonPageGroup4.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Navigation")
+            Me.PrintPreviewRibbonPageGroup4.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Navigation")
 
-            Me.ZoomRibbonPageGroup.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Zoom")
+            Me.ZoomRibbonPageGroup.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Zoom")
 
-            Me.BackgroundRibbonPageGroup.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Background")
+            Me.BackgroundRibbonPageGroup.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Background")
 
-            Me.PrintPreviewRibbonPageGroup8.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Close")
+            Me.PrintPreviewRibbonPageGroup8.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Close")
 
-            Me.PrintPreviewRibbonPageGroup7.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Export")
+            Me.PrintPreviewRibbonPageGroup7.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Export")
 
-            Me.PrintPreviewRibbonPage.Text = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Document")
+            Me.PrintPreviewRibbonPage.Text = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.RibbonPreview_PageGroup_Document")
 
-            Me.SaveReportAsBarButtonItem.Caption = My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.SaveDlg_Title")
+            Me.SaveReportAsBarButtonItem.Caption = Global.ReportDesigner.My.Resources.LocalizationDataPrinting.ResourceManager.GetString("PreviewStringId.SaveDlg_Title")
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -134,7 +134,7 @@ Partial Public Class ReportPrintPreviewControl
 
                                      ' The permission field is read here, so it has to be assigned
                                      ' before API is set.
-                                     If permission = VellaTo.Permissions.Base.Permission.VIEW Then
+                                     If permission = VellaTo.Permissions.Base.Permission.Read Then
                                          ' View-only administrators lose both the calendar toggle
                                          ' and the save group. This runs after applyProfile, so it
                                          ' overrides any state that method left.
@@ -151,18 +151,18 @@ Partial Public Class ReportPrintPreviewControl
         Try
             ' Or does not short-circuit, so both profile lookups always run.
             If _
-                API.LoggedinAdministrator.PermissionProfile.BestACDPermission(VellaTo.Permissions.Base.ACD_PermissionElement.ReportDesign) = VellaTo.Permissions.Base.Permission.MODIFY Or _
-                    API.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(VellaTo.Permissions.Base.Campaign_PermissionElement.ReportDesign) = VellaTo.Permissions.Base.Permission.MODIFY Then
+                API.LoggedinAdministrator.PermissionProfile.BestACDPermission(VellaTo.Permissions.Base.ACD_PermissionElement.Report) = VellaTo.Permissions.Base.Permission.Full Or _
+                    API.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(VellaTo.Permissions.Base.Campaign_PermissionElement.Report) = VellaTo.Permissions.Base.Permission.Full Then
                 ' MODIFY is tested first, so MODIFY on either the ACD or the campaign ReportDesign
                 ' element wins over VIEW on the other. The calendar gets the value of the
                 ' permission field, not the level found in the profile.
                 Me.RenderScheduler.Permissions = New VellaTo.Permissions.Permission() With {.Permission = permission}
             ElseIf _
-                API.LoggedinAdministrator.PermissionProfile.BestACDPermission(VellaTo.Permissions.Base.ACD_PermissionElement.ReportDesign) = VellaTo.Permissions.Base.Permission.VIEW Or _
-                    API.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(VellaTo.Permissions.Base.Campaign_PermissionElement.ReportDesign) = VellaTo.Permissions.Base.Permission.VIEW Then
+                API.LoggedinAdministrator.PermissionProfile.BestACDPermission(VellaTo.Permissions.Base.ACD_PermissionElement.Report) = VellaTo.Permissions.Base.Permission.Read Or _
+                    API.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(VellaTo.Permissions.Base.Campaign_PermissionElement.Report) = VellaTo.Permissions.Base.Permission.Read Then
                 ' SetControlState runs before Permissions is assigned. If neither MODIFY nor VIEW
                 ' matches, the calendar is left as it was.
-                Me.RenderScheduler.SetControlState(VellaTo.Permissions.Base.Permission.MODIFY)
+                CTRHelpers.SetControlState(Me.RenderScheduler, VellaTo.Permissions.Base.Permission.Full)
                 Me.RenderScheduler.Permissions = New VellaTo.Permissions.Permission() With {.Permission = permission}
             End If
         Catch ex As Exception

@@ -151,15 +151,15 @@ Public Class RoutingGroupsListViewSnapin
                     ' Full on either Delete or Modify gives "Properties". Otherwise Read on either
                     ' gives "Show". Both use the PROPERTY tag and open the same form, and with
                     ' neither permission no entry is added.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.DeleteRoutingGroups) = Permission.Full Or
-                   AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ModifyRoutingGroups) = Permission.Full Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.RoutingGroups) = Permission.Full Or
+                   AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.RoutingGroups) = Permission.Full Then
                         AddContextMenuEntry(DirectCast(Me.ContextMenu, DevExpress.Utils.Menu.DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTY",
-                                                                       SharedFunctions.BitmapManager.GetImage(ControlTypes.gagent, IconManager.ControlState.Disabled, IconManager.IconSize.Small))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.DeleteRoutingGroups) = Permission.Read Or
-                   AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ModifyRoutingGroups) = Permission.Read Then
+                                                                       SharedFunctions.BitmapManager.GetImage(ControlTypes.Agents, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.RoutingGroups) = Permission.Read Or
+                   AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.RoutingGroups) = Permission.Read Then
 
                         AddContextMenuEntry(DirectCast(Me.ContextMenu, DevExpress.Utils.Menu.DXSubMenuItem), Localizer.Localize("Show"), "PROPERTY",
-                                                                       SharedFunctions.BitmapManager.GetImage(ControlTypes.gagent, IconManager.ControlState.Locked, IconManager.IconSize.Small))
+                                                                       SharedFunctions.BitmapManager.GetImage(ControlTypes.Agents, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
 
 
                     End If
@@ -168,9 +168,9 @@ Public Class RoutingGroupsListViewSnapin
                 End If
 
                 ' Add is only offered with full create permission.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.CreateRoutingGroups) = Permission.Full Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.RoutingGroups) = Permission.Full Then
                     AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Add"), "ADD",
-                                                                   SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.KIARQ, IconManager.ElementSelectionState.Normal))
+                                                                   SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.KIARQ, IconManager.ElementSelectionState.Unselected))
                 End If
 
             End If
@@ -280,10 +280,10 @@ Public Class RoutingGroupsListViewSnapin
 
     Protected Friend Overrides Sub PopupMenu_BeforePopup(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
         ' The Add item is only added with full create permission.
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.CreateRoutingGroups) = Permission.Full Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.RoutingGroups) = Permission.Full Then
             Me.Menu_New.Caption = Localizer.Localize("Add")
             Me.Menu_New.Name = Localizer.Localize("Add")
-            Me.Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.KIARQ, IconManager.ElementSelectionState.Normal)
+            Me.Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.KIARQ, IconManager.ElementSelectionState.Unselected)
             Me.AddContextMenuItem(Menu_New)
         End If
     End Sub

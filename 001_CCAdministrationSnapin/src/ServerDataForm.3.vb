@@ -215,18 +215,18 @@ Partial Public Class ServerDataForm
 
 			' The inactivity group takes the general CCAdmin_Permission entry, not a
 			' setting-specific one like the groups below.
-			SetControlState(AgentInactivityGB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCAdmin_Permission).Permission)
+			SetControlState(AgentInactivityGB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.AgentsInactivityHandling).Permission)
 			' ColorSchemeCB and LBLColorScheme are set again further down with Edit_Allowed. Those
 			' later calls run after these two, so moving either pair changes which state is
 			' applied last.
-			SetControlState(ColorSchemeCB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADM_Change_ColorScheme).Permission)
-			SetControlState(LBLColorScheme, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADM_Change_ColorScheme).Permission)
-			SetControlState(PowerDialerGB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADM_PredictivDialer).Permission)
-			SetControlState(ScriptTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADM_Script).Permission)
-			SetControlState(SyncGroupBox, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADM_SyncGroupBox).Permission)
-			SetControlState(DispatcherGroupBox, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADSettingsOnly).Permission)
-			SetControlState(InternalHistogramGB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADM_InternalHistogramGB).Permission)
-			SetControlState(BannedContacts, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADM_BannedContacts).Permission)
+			SetControlState(ColorSchemeCB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.SkinTheme).Permission)
+			SetControlState(LBLColorScheme, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.SkinTheme).Permission)
+			SetControlState(PowerDialerGB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.PredictiveDialerLogin).Permission)
+			SetControlState(ScriptTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.ScriptConfiguration).Permission)
+			SetControlState(SyncGroupBox, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.StandByConfiguration).Permission)
+			SetControlState(DispatcherGroupBox, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Dispatcher).Permission)
+			SetControlState(InternalHistogramGB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.HistogrammConfiguration).Permission)
+			SetControlState(BannedContacts, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.BannedNumbers).Permission)
 
 
 			' Only the root administrator gets Edit_Allowed on the maintenance calendar and the
@@ -235,39 +235,39 @@ Partial Public Class ServerDataForm
 			If AdminAPI.LoggedinAdministrator.IsRootAdmin Then
 				' The calendar receives a new Permission object instead of a SetControlState call.
 				' Its state comes only from this branch and from no profile entry.
-				MaintenanceCalendar.Permissions = New VellaTo.Permissions.Permission() With {.Permission = Permission.Edit_Allowed}
-				SetControlState(AddLicenceBTN, Permission.Edit_Allowed)
+				MaintenanceCalendar.Permissions = New VellaTo.Permissions.Permission() With {.Permission = Permission.Full}
+				SetControlState(AddLicenceBTN, Permission.Full)
 			Else
-				SetControlState(AddLicenceBTN, Permission.NoCheck)
-				MaintenanceCalendar.Permissions = New VellaTo.Permissions.Permission() With {.Permission = Permission.Read_Allowed}
+				SetControlState(AddLicenceBTN, Permission.Read)
+				MaintenanceCalendar.Permissions = New VellaTo.Permissions.Permission() With {.Permission = Permission.Read}
 			End If
 
 
 			' Cancel gets Edit_Allowed for every profile without looking up any permission entry.
-			SetControlState(BTNCancel, Permission.Edit_Allowed)
+			SetControlState(BTNCancel, Permission.Full)
 
 			' These two calls come after the profile-based calls for the same controls, so the
 			' color scheme controls end with Edit_Allowed for every profile.
-			SetControlState(ColorSchemeCB, Permission.Edit_Allowed)
-			SetControlState(LBLColorScheme, Permission.Edit_Allowed)
+			SetControlState(ColorSchemeCB, Permission.Full)
+			SetControlState(LBLColorScheme, Permission.Full)
 
 			' Each mail and fax tab is checked against its own permission entry, so one area can
 			' be editable while its counterpart in the other channel is not.
-			SetControlState(EMailServersTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Email_Servers).Permission)
-			SetControlState(FaxServersTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Fax_Servers).Permission)
-			SetControlState(MailSkillFilterTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Email_SkillFilters).Permission)
-			SetControlState(FaxSkillFilterTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Fax_SkillFilters).Permission)
-			SetControlState(MailLanguageFilterTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Email_LanguageFilters).Permission)
-			SetControlState(FaxLanguageFilterTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Fax_LanguageFilters).Permission)
-			SetControlState(EMailAttachedDataTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Email_AttachedData).Permission)
-			SetControlState(FAXAttachedDataTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Fax_AttachedData).Permission)
-			SetControlState(EMailTemplatesTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Email_Templates).Permission)
-			SetControlState(FaxTemplatesTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Fax_Templates).Permission)
-			SetControlState(EMailDefaultsTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Email_Defaults).Permission)
-			SetControlState(FaxDefaultsTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(CCADMPBX_Fax_Defaults).Permission)
+			SetControlState(EMailServersTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.EMailMailServers).Permission)
+			SetControlState(FaxServersTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.FaxMailServers).Permission)
+			SetControlState(MailSkillFilterTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.EMailSkillFilter).Permission)
+			SetControlState(FaxSkillFilterTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.FaxSkillFilter).Permission)
+			SetControlState(MailLanguageFilterTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.EMailLanguageFilter).Permission)
+			SetControlState(FaxLanguageFilterTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.FaxLanguageFilter).Permission)
+			SetControlState(EMailAttachedDataTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.EMailAttachedDataFilter).Permission)
+			SetControlState(FAXAttachedDataTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.FaxAttachedDataFilter).Permission)
+			SetControlState(EMailTemplatesTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.EMailTemplates).Permission)
+			SetControlState(FaxTemplatesTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.FaxTemplates).Permission)
+			SetControlState(EMailDefaultsTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.EMailDefaults).Permission)
+			SetControlState(FaxDefaultsTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.FaxDefaults).Permission)
 			' Unlike the mail and fax tabs, the PBX cluster tab gets Edit_Allowed for every
 			' profile.
-			SetControlState(PBXClusterTAB, Permission.Edit_Allowed)
+			SetControlState(PBXClusterTAB, Permission.Full)
 
 
 		Catch ex As Exception

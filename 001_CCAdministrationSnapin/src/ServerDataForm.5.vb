@@ -74,7 +74,7 @@ Partial Public Class ServerDataForm
                 ServerConfiguration.RecordingFileNameTemplate = RecordingFileTemplateTextEdit.Text
                 ServerConfiguration.ReportFileNameTemplate = ReportExportFileTemplateTextEdit.Text
                 ServerConfiguration.Templates.AddChannelMapping(ChannelType.WebChat, WebChatAutoAnswereBoilerPlateMappingControl.Mapping)
-                ServerConfiguration.Templates.AddChannelMapping(ChannelType.Mail, EMailAutoAnswereBoilerPlateMappingControl.Mapping)
+                ServerConfiguration.Templates.AddChannelMapping(ChannelType.EMail, EMailAutoAnswereBoilerPlateMappingControl.Mapping)
                 ServerConfiguration.Templates.AddChannelMapping(ChannelType.FAX, FaxAutoAnswereBoilerPlateMappingControl.Mapping)
 
                 ServerConfiguration.ReportLocation = ReportLocationTextEdit.Text
@@ -122,7 +122,7 @@ Partial Public Class ServerDataForm
                 ServerConfiguration.SNMPComunity = IIf(String.IsNullOrEmpty(SNMPCommunityEB.Text), "public", SNMPCommunityEB.Text).ToString
                 ServerConfiguration.SNMPPort = IIf(String.IsNullOrEmpty(SNMPPortEB.Text), "162", SNMPPortEB.Text)
                 ServerConfiguration.SNMPServer = SNMPServerEB.Text
-                ServerConfiguration.SNMPVersion = IIf(SNMPVersionCB.SelectedItem IsNot Nothing, SNMPVersionCB.SelectedItem, SNMPVersion.SNMPV2C)
+                ServerConfiguration.SNMPVersion = IIf(SNMPVersionCB.SelectedItem IsNot Nothing, SNMPVersionCB.SelectedItem, SNMPVersion.V2)
 
                 'SAVE Tracelevel and masks
                 ServerConfiguration.TraceSettings = TraceSettingsControl.TraceSettings

@@ -36,8 +36,6 @@ Partial Public Class ServerDataForm
 
     Private WithEvents ScriptCompiler As ScriptCompiler = New ScriptCompiler
 
-    Private SpecialActivitiesTable As DataTable = New DataTable
-
 #End Region
 
     Public Sub New()
@@ -91,7 +89,7 @@ Partial Public Class ServerDataForm
             PbxTypeEdit.TextEditStyle = TextEditStyles.HideTextEditor
             For Each PBXtype As GeneralEnums.PbxType In [Enum].GetValues(GetType(GeneralEnums.PbxType))
                 ' InvalidPBX is left out, so it cannot be chosen in the grid.
-                If PBXtype = GeneralEnums.PbxType.InvalidPBX Then Continue For
+                If PBXtype = GeneralEnums.PbxType.Undefined Then Continue For
                 PbxTypeEdit.Items.Add(PBXtype)
             Next
 
@@ -249,7 +247,7 @@ Partial Public Class ServerDataForm
                 Dim PBXStandby As String = If(IsDBNull(Row.Item("PBXStandby")), "", Row.Item("PBXStandby"))
                 Dim PBXUserName As String = If(IsDBNull(Row.Item("PBXUsername")), "", Row.Item("PBXUsername"))
                 Dim PBXPassWord As String = If(IsDBNull(Row.Item("PBXPassword")), "", Row.Item("PBXPassword"))
-                Dim PbxType As GeneralEnums.PbxType = GeneralEnums.PbxType.InvalidPBX
+                Dim PbxType As GeneralEnums.PbxType = GeneralEnums.PbxType.Undefined
                 Dim PbxTypeTemp As Object = If(IsDBNull(Row.Item("PBXType")), Nothing, Row.Item("PBXType"))
                 If PbxTypeTemp IsNot Nothing Then PbxType = CType(PbxTypeTemp, GeneralEnums.PbxType)
                 Dim ActPBX As PBXLink = Helpers.PBXLink(PbxType)
@@ -257,7 +255,7 @@ Partial Public Class ServerDataForm
                 ' an empty list.
                 DTMFEdit.Items.Clear()
                 Select Case PbxType
-                    Case GeneralEnums.PbxType.InvalidPBX
+                    Case GeneralEnums.PbxType.Undefined
                     Case GeneralEnums.PbxType.Standard, GeneralEnums.PbxType.StandardCTI
                         DTMFEdit.Items.Add(GeneralEnums.DTMFMode.Off)
                         DTMFEdit.Items.Add(GeneralEnums.DTMFMode.Relative)
@@ -270,7 +268,7 @@ Partial Public Class ServerDataForm
                 End Select
                 ' No link check is made without a PBXLink object or a valid PBX type, and
                 ' ConnectionState is then left as it was.
-                If ActPBX IsNot Nothing AndAlso Not PbxType = GeneralEnums.PbxType.InvalidPBX Then
+                If ActPBX IsNot Nothing AndAlso Not PbxType = GeneralEnums.PbxType.Undefined Then
                     ' The third argument is True exactly when no user name is set.
                     Dim ConnectionStatus As Boolean = ActPBX.GetLinkStatus(PBXServer, PBXStandby, PBXUserName = String.Empty, PBXUserName, PBXPassWord)
                     Try
@@ -358,10 +356,10 @@ Partial Public Class ServerDataForm
             ' With Modify, the logon group shows unless the Windows account is used, and the
             ' connect check is allowed. ReadOnly shows the same group but blocks the check. Any
             ' other permission hides the group.
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.UseTAPIDevice) = Permission.Modify Then
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.PBXLogin) = VellaTo.Permissions.Base.Permission.Full Then
                 LogonInfoGB.Visible = Not PowerDialerUseWindowsAccount.Checked
                 Me.BTNCheckPDConnectBTN.Enabled = True
-            ElseIf Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.UseTAPIDevice) = Permission.ReadOnly Then
+            ElseIf Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.PBXLogin) = VellaTo.Permissions.Base.Permission.Read Then
                 LogonInfoGB.Visible = Not PowerDialerUseWindowsAccount.Checked
                 Me.BTNCheckPDConnectBTN.Enabled = False
             Else
@@ -423,7 +421,7 @@ Partial Public Class ServerDataForm
         Try
             Me._hasChanges = True
 
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.UseTAPIDevice) = Permission.Modify Then
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.PBXLogin) = VellaTo.Permissions.Base.Permission.Full Then
                 Me.BTNCheckPDConnectBTN.Enabled = True
                 ' The chosen agent's name is written to the server configuration at once, and only
                 ' with Modify permission.
@@ -441,7 +439,7 @@ Partial Public Class ServerDataForm
         Try
             Me._hasChanges = True
 
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.UseTAPIDevice) = Permission.Modify Then
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.PBXLogin) = VellaTo.Permissions.Base.Permission.Full Then
                 Me.BTNCheckPDConnectBTN.Enabled = True
             Else
                 Me.BTNCheckPDConnectBTN.Enabled = False

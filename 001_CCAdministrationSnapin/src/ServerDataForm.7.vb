@@ -6,12 +6,10 @@ Imports wellevex
 Imports wellevex.Localization
 Imports Agent = wellevex.Agent
 Imports Permissions = VellaTo.Permissions.Base
-Imports AdminTrace = CCAdministrationShared.SharedFunctions.AdminTrace
+Imports CCAdministrationShared.SharedFunctions
 
 Partial Public Class ServerDataForm
     Inherits DevExpress.XtraEditors.XtraForm
-
-    Private Property ClusterTable As DataTable
 
 #Region "DefaultSetting"
     ''' <summary>
@@ -109,7 +107,7 @@ Partial Public Class ServerDataForm
             End If
 
             Me.BeginInvokeIfRequired(Sub()
-                                         AdminAPI.TestPowerDialer(logonDat)
+                                         AdminAPI.Request_Admin_PowerDialerLogonTest(logonDat)
                                      End Sub)
 
         Catch ex As Exception
@@ -174,9 +172,9 @@ Partial Public Class ServerDataForm
 
     Private Sub ScriptCompiler_CompilationFailed(sender As Object, e As Agent.CompileFailedEventArgs) Handles ScriptCompiler.CompilationFailed
         Me.BeginInvokeIfRequired(Sub()
-                                     ' CompilationError may be Nothing. In that case the localized
+                                     ' The first compiler error is shown; without one, the localized
                                      ' generic CompilationError text is shown instead.
-                                     Dim message As Object = e.CompilationError
+                                     Dim message As Object = e.Errors.FirstOrDefault
                                      If (message IsNot Nothing) Then
                                          XtraMessageBox.Show(message.ToString)
                                      Else
@@ -202,7 +200,7 @@ Partial Public Class ServerDataForm
         Try
             ' Synchronization may only be requested from the server whose state is Master. Any
             ' other state shows the MustBeActive message and keeps the form open.
-            If (AdminAPI.ServerConfiguration.State = GeneralEnums.ServerState.Master) Then
+            If (AdminAPI.ServerConfiguration.State = GeneralEnums.ServerState.Active) Then
                 ' The two check boxes choose what is synchronized: configuration, statistics, or
                 ' both.
                 AdminAPI.Request_Admin_SynchronizeServers(SyncConfigCB.Checked, SyncStatisticsCB.Checked)
@@ -221,7 +219,7 @@ Partial Public Class ServerDataForm
             If StandbyTAB.Visible Then
                 ' On a cluster server the standby tab's controls get Permission.None each time the
                 ' tab becomes visible.
-                If (AdminAPI.ServerConfiguration.ServerType = ServerType.Cluster) Then
+                If (AdminAPI.ServerConfiguration.ServerType = ServerType.Master) Then
                     CTRHelpers.SetControlState(StandbyTAB, Permissions.Permission.None)
                 End If
             End If
@@ -406,7 +404,6 @@ Partial Public Class ServerDataForm
     Private Sub MailFaxBCCEB_EditValueChanged(sender As Object, e As EventArgs)
     End Sub
 
-    Private Property DTMFEdit As RepositoryItemComboBox
     Private Sub DefaultStagingAddressEB_EditValueChanged(sender As Object, e As EventArgs)
     End Sub
 
@@ -451,7 +448,7 @@ Partial Public Class ServerDataForm
             Select Case CType(CInt(DTMFModeEditor.EditValue), GeneralEnums.PbxType)
                 Case GeneralEnums.PbxType.Ascotel
                     Me.DTMFEdit.Items.Add(GeneralEnums.DTMFMode.RFC2833)
-                    Me.DTMFEdit.Items.Add(GeneralEnums.DTMFMode.SIPINFO)
+                    Me.DTMFEdit.Items.Add(GeneralEnums.DTMFMode.SIP_INFO)
 
                 Case GeneralEnums.PbxType.Mitel,
                     GeneralEnums.PbxType.Suseo_Smartnode,
@@ -459,7 +456,7 @@ Partial Public Class ServerDataForm
                     GeneralEnums.PbxType.Tenovis_Integral33,
                     GeneralEnums.PbxType.ZAP
                     Me.DTMFEdit.Items.Add(GeneralEnums.DTMFMode.RFC2833)
-                    Me.DTMFEdit.Items.Add(GeneralEnums.DTMFMode.SIPINFO)
+                    Me.DTMFEdit.Items.Add(GeneralEnums.DTMFMode.SIP_INFO)
                     Me.DTMFEdit.Items.Add(GeneralEnums.DTMFMode.RFC2833_OOB)
 
                 Case Else

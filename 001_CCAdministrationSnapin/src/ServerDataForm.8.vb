@@ -9,7 +9,6 @@ Partial Public Class ServerDataForm
 
 #Region "Form Initialization"
 
-  Private Property AdminAPI As wellevex.AdminAPI
 
 #End Region
 

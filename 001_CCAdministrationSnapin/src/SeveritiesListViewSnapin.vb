@@ -125,18 +125,18 @@ Public Class SeveritiesListViewSnapin
 
 					' Properties, Delete, Higher and Lower are only offered with Full permission
 					' on severities.
-					If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Severity) = Permission.Full Then
+					If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Severities) = VellaTo.Permissions.Base.Permission.Full Then
 
-						AddContextMenuEntry(DirectCast(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTIES", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ControlTypes.Severity, ControlState.Normal, IconSize.Small))
-						AddContextMenuEntry(DirectCast(ContextMenu, DXSubMenuItem), Localizer.Localize("Delete"), "DELETE", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, ControlState.None, IconSize.Small))
-						AddContextMenuEntry(ContextMenu, Localizer.Localize("Higher"), "UP", True, CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ControlTypes.PWM_Up, ControlState.Normal, IconSize.Small))
-						AddContextMenuEntry(DirectCast(ContextMenu, DXSubMenuItem), Localizer.Localize("Lower"), "DOWN", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ControlTypes.PWM_Down, ControlState.Normal, IconSize.Small))
+						AddContextMenuEntry(DirectCast(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTIES", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ControlTypes.Severity, ControlState.GREEN, IconSize.Small))
+						AddContextMenuEntry(DirectCast(ContextMenu, DXSubMenuItem), Localizer.Localize("Delete"), "DELETE", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, ControlState.GRAY, IconSize.Small))
+						AddContextMenuEntry(ContextMenu, Localizer.Localize("Higher"), "UP", True, CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ControlTypes.MoveUp, ControlState.GREEN, IconSize.Small))
+						AddContextMenuEntry(DirectCast(ContextMenu, DXSubMenuItem), Localizer.Localize("Lower"), "DOWN", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(ControlTypes.MoveDown, ControlState.GREEN, IconSize.Small))
 					End If
 
 				End If
 			End If
-			If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Severity) = Permission.Full Then
-				AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Alarmgroup, ElementSelectionState.Normal))
+			If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Severities) = VellaTo.Permissions.Base.Permission.Full Then
+				AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.AlarmConfiguration, ElementSelectionState.Unselected))
 			End If
 		Catch ex As Exception
 			AdminTrace.Error(ex)
@@ -226,10 +226,10 @@ Public Class SeveritiesListViewSnapin
 	Protected Friend Overrides Sub PopupMenu_BeforePopup(ByVal sender As Object, ByVal e As CancelEventArgs)
 
 		' Root administrators get Add here even without Full permission on severities.
-		If AdminAPI.LoggedinAdministrator.IsRootAdmin = True OrElse AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Severity) = Permission.Full Then
+		If AdminAPI.LoggedinAdministrator.IsRootAdmin = True OrElse AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Severities) = VellaTo.Permissions.Base.Permission.Full Then
 			Menu_New.Caption = Localizer.Localize("Add")
 			Menu_New.Name = "Add"
-			Menu_New.Glyph = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Alarmgroup, ElementSelectionState.Normal)
+			Menu_New.Glyph = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.AlarmConfiguration, ElementSelectionState.Unselected)
 			AddContextMenuItem(Menu_New)
 		End If
 

@@ -161,7 +161,7 @@ Public Class SeverityForm
                         ' Items are the enum values themselves, so the selection casts straight
                         ' back; with no selection it is saved as None.
                         If EventlogCB.SelectedItem Is Nothing Then
-                            sev.Eventlog = AlarmSystem.EventLogType.None
+                            sev.Eventlog = AlarmSystem.EventLogType.NoWriting
                         Else
                             sev.Eventlog = CType(EventlogCB.SelectedItem, AlarmSystem.EventLogType)
                         End If
@@ -192,7 +192,7 @@ Public Class SeverityForm
                     End If
 
                     If EventlogCB.SelectedItem Is Nothing Then
-                        .Eventlog = AlarmSystem.EventLogType.None
+                        .Eventlog = AlarmSystem.EventLogType.NoWriting
                     Else
                         .Eventlog = CType(EventlogCB.SelectedItem, AlarmSystem.EventLogType)
                     End If

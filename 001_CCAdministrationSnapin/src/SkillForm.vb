@@ -127,10 +127,10 @@ Public Class SkillForm
         Try
             ' With no permission at all for skills, the controls are left exactly as the designer
             ' set them.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(GeneralDefinitions.General_PermissionElement.Skill) = Permissions.Base.Permission.None Then
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Skill_Configuration) = Permissions.Base.Permission.None Then
                 Exit Sub
             End If
-            SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.GeneralDefinitions.General_PermissionElement.Skill).Permission)
+            SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Skill_Configuration).Permission)
             ' SetControlState may disable every control, so Cancel is turned back on to let the
             ' user always leave the form.
             BTNCancel.Enabled = True

@@ -196,15 +196,15 @@ Public Class SkillGroupForm
         Try
             ' With full permission only the calendar needs its permission set. The other controls
             ' keep their designer state.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillGrpConfig) = VellaTo.Permissions.Base.Permission.Full_Permission Then
-                Me.OpenHourCalendar.Permissions = New VellaTo.Permissions.Permission With {.Permission = VellaTo.Permissions.Base.Permission.Full_Permission}
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = VellaTo.Permissions.Base.Permission.Full Then
+                Me.OpenHourCalendar.Permissions = New VellaTo.Permissions.Permission With {.Permission = VellaTo.Permissions.Base.Permission.Full}
             Else
                 ' The whole form first takes the profile's state. The calendar is then re-enabled
                 ' and gets the restriction through its own Permissions. Cancel stays usable so the
                 ' dialog can always be left.
-                CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillGrpConfig).Permission)
-                CTRHelpers.SetControlState(Me.OpenHourCalendar, VellaTo.Permissions.Base.Permission.Full_Permission)
-                Me.OpenHourCalendar.Permissions = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillGrpConfig)
+                CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration).Permission)
+                CTRHelpers.SetControlState(Me.OpenHourCalendar, VellaTo.Permissions.Base.Permission.Full)
+                Me.OpenHourCalendar.Permissions = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration)
 
                 Me.BTNCancel.Enabled = True
             End If
@@ -232,7 +232,7 @@ Public Class SkillGroupForm
         Try
             ' Read-only disables the control. No permission hides it. Any other permission leaves
             ' the control as it is.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillGrpConfig) = VellaTo.Permissions.Base.Permission.ReadOnly_Permission Then
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = VellaTo.Permissions.Base.Permission.Read Then
                 If CTR.GetType Is GetType(TextEdit) Then
                     CType(CTR, TextEdit).Enabled = False
                 Else
@@ -240,7 +240,7 @@ Public Class SkillGroupForm
                 End If
             End If
 
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillGrpConfig) = VellaTo.Permissions.Base.Permission.No_Permission Then
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = VellaTo.Permissions.Base.Permission.None Then
                 CTR.Visible = False
             End If
         Catch ex As Exception

@@ -144,25 +144,25 @@ Public Class SkillGroupsListViewSnapin
                 If SkillGroupFiredContext IsNot Nothing Then
                     ' Modify gets Properties and Delete; ReadOnly gets Show, which opens the same
                     ' form through the PROPERTY tag; any other level gets neither.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(AdministratorPermissions.SkillGroupsAdminPermission) = Permission.Modify Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.Normal, IconManager.IconSize.Small))
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.All, IconManager.IconSize.Small))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = Permission.Full Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
 
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(AdministratorPermissions.SkillGroupsAdminPermission) = Permission.ReadOnly Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.Selected, IconManager.IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = Permission.Read Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
 
                     End If
                 End If
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(AdministratorPermissions.SkillGroupsAdminPermission) = Permission.Modify Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = Permission.Full Then
                     AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD",
                                 True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.SkillGroups,
-                                 IconManager.ElementSelectionState.NotSelected))
+                                 IconManager.ElementSelectionState.Unselected))
                     ' No pending source means Copy is offered; otherwise Paste, whose caption gets
                     ' the source's name in place of %A%.
                     If CopyFromSkillGroup Is Nothing Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("CopyConfiguration"), "COPYPROPERTIES", True, BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.Normal, IconManager.IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("CopyConfiguration"), "COPYPROPERTIES", True, BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                     Else
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("PasteConfiguration").Replace("%A%", CopyFromSkillGroup.Name), "PASTEPROPERTIES", True, BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.Disabled, IconManager.IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("PasteConfiguration").Replace("%A%", CopyFromSkillGroup.Name), "PASTEPROPERTIES", True, BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                     End If
                 End If
             End If
@@ -277,10 +277,10 @@ Public Class SkillGroupsListViewSnapin
     Private WithEvents Menu_New As New DevExpress.XtraBars.BarStaticItem
     Protected Friend Overrides Sub PopupMenu_BeforePopup(sender As Object, e As System.ComponentModel.CancelEventArgs)
         ' The Add item is only put into the popup for administrators with Modify permission.
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(AdministratorPermissions.SkillGroupsAdminPermission) = Permission.Modify Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) = Permission.Full Then
             Menu_New.Caption = Localizer.Localize("Add")
             Menu_New.Name = Localizer.Localize("Add")
-            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.SkillGroups, IconManager.ElementSelectionState.NotSelected)
+            Menu_New.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.SkillGroups, IconManager.ElementSelectionState.Unselected)
             AddContextMenuItem(Me.Menu_New)
         End If
 

@@ -208,24 +208,24 @@ Public Class SkillQualificationsListViewSnapin
                 If SkillQualificationFiredContext IsNot Nothing Then
 
 
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillQualification) = Permission.ReadWrite Then
-                        AddContextMenuEntry(ContextMenu, Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillQualification))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Qualification) = Permission.Full Then
+                        AddContextMenuEntry(ContextMenu, Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillSet))
                         AddContextMenuEntry(ContextMenu, Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.skillrecycling))
 
 
-                        AddContextMenuEntry(ContextMenu, Localize("Higher"), "UP", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillRecyclingActive))
-                        AddContextMenuEntry(ContextMenu, Localize("Lower"), "DOWN", SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillRecyclingInactive))
+                        AddContextMenuEntry(ContextMenu, Localize("Higher"), "UP", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillRecycling))
+                        AddContextMenuEntry(ContextMenu, Localize("Lower"), "DOWN", SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillRecycling))
 
 
 
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillQualification) = Permission.ReadOnly Then
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Qualification) = Permission.Read Then
 
-                        AddContextMenuEntry(ContextMenu, Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillQualification, Nothing, Nothing))
+                        AddContextMenuEntry(ContextMenu, Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillSet, Nothing, Nothing))
 
                     End If
 
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillQualification) = Permission.ReadWrite Then
-                        AddContextMenuEntry(ContextMenu, Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Qualification))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Qualification) = Permission.Full Then
+                        AddContextMenuEntry(ContextMenu, Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Qualifications))
 
                     End If
 
@@ -407,10 +407,10 @@ Public Class SkillQualificationsListViewSnapin
     End Sub
 
     Protected Friend Overrides Sub PopupMenu_BeforePopup(sender As Object, e As CancelEventArgs)
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SkillQualification) = Permission.ReadWrite Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Qualification) = Permission.Full Then
             Menu_New.Caption = Localize("Add")
             Menu_New.Name = Localize("Add")
-            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Qualification)
+            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Qualifications)
             ' The Add entry is offered only with read-write permission, matching the row context
             ' menu.
             AddContextMenuItem(Menu_New)

@@ -42,7 +42,7 @@ Partial Public Class SkillSelectTable
                     For Each ch As ChannelType In [Enum].GetValues(GetType(ChannelType))
                         ' NoChannel and All never get a column, so row(ch.ToString) would throw
                         ' for them.
-                        If ch = ChannelType.NoChannel OrElse ch = ChannelType.All Then Continue For
+                        If ch = ChannelType.Undefined OrElse ch = ChannelType.Total Then Continue For
                         ' Only channels with at least one checked skill become keys. A channel
                         ' with nothing checked is absent rather than mapped to an empty list.
                         If CType(row(ch.ToString), Boolean) = True Then
@@ -80,7 +80,7 @@ Partial Public Class SkillSelectTable
                                                  .Columns.Add("Skill", GetType(Struct_Skill))
                                                  .Columns("Skill").Caption = Localize("Skill")
                                                  For Each ch As ChannelType In [Enum].GetValues(GetType(ChannelType))
-                                                     If ch = ChannelType.NoChannel OrElse ch = ChannelType.All Then Continue For
+                                                     If ch = ChannelType.Undefined OrElse ch = ChannelType.Total Then Continue For
                                                      .Columns.Add(ch.ToString, GetType(Boolean))
                                                      ' The column name stays ch.ToString, which the
                                                      ' getter looks up. Only the caption is localized.
@@ -92,7 +92,7 @@ Partial Public Class SkillSelectTable
                                                  Dim dr As DataRow = ActivatedSkillsTable.NewRow()
                                                  dr("Skill") = skill
                                                  For Each ch As ChannelType In [Enum].GetValues(GetType(ChannelType))
-                                                     If ch = ChannelType.NoChannel OrElse ch = ChannelType.All Then Continue For
+                                                     If ch = ChannelType.Undefined OrElse ch = ChannelType.Total Then Continue For
                                                      If Not Skills Is Nothing AndAlso Skills.ContainsKey(ch) AndAlso Skills.ContainsKey(ch) Then
                                                          ' Matching uses List.Contains, meaning the Equals of
                                                          ' Struct_Skill.

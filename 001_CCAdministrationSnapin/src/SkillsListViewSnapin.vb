@@ -128,17 +128,17 @@ Public Class SkillsListViewSnapin
                 If Skill IsNot Nothing Then
                     ' Change gives Properties and maybe Delete, View gives a read-only Show entry,
                     ' and any other permission gives no entry for the row.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skills) = Permissions.Base.Permission.Change Then
-                        AddContextMenuEntry(MyBase.ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Skills, IconManager.ControlState.Regular, IconManager.IconSize.Small))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Configuration) = Permissions.Base.Permission.Full Then
+                        AddContextMenuEntry(MyBase.ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillSet, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                         If Skill.IsPrivate = False AndAlso Skill.Deleted = False Then
-                            AddContextMenuEntry(MyBase.ContextMenu, Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete_16, IconManager.ControlState.None, IconManager.IconSize.Small))
+                            AddContextMenuEntry(MyBase.ContextMenu, Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                         End If
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skills) = Permissions.Base.Permission.View Then
-                        AddContextMenuEntry(MyBase.ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.Skills, IconManager.ControlState.Disabled, IconManager.IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Configuration) = Permissions.Base.Permission.Read Then
+                        AddContextMenuEntry(MyBase.ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillSet, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                     End If
                 End If
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skills) = Permissions.Base.Permission.Change Then
-                    AddContextMenuEntry(MyBase.ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Skill, IconManager.ElementSelectionState.Normal))
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Configuration) = Permissions.Base.Permission.Full Then
+                    AddContextMenuEntry(MyBase.ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Skills, IconManager.ElementSelectionState.Unselected))
                 End If
             End If
         Catch ex As Exception
@@ -241,11 +241,11 @@ Public Class SkillsListViewSnapin
     Protected Friend Overrides Sub PopupMenu_BeforePopup(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Try
 
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skills) = Permissions.Base.Permission.Change Then
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Configuration) = Permissions.Base.Permission.Full Then
 
                 _AddSkillMenu.Caption = Localizer.Localize("Add")
                 _AddSkillMenu.Name = Localizer.Localize("Add")
-                _AddSkillMenu.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Skill, IconManager.ElementSelectionState.Normal)
+                _AddSkillMenu.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Skills, IconManager.ElementSelectionState.Unselected)
                 AddContextMenuItem(_AddSkillMenu)
             End If
 

@@ -6,7 +6,8 @@ Public Module SnapInExtensions
     ''' Runs a on the console thread and waits for it; no exception reaches the caller, failures are
     ''' only traced.
     ''' </summary>
-    Public Sub InvokeIfRequired(snapIn As NamespaceSnapInBase, a As Action)
+    <System.Runtime.CompilerServices.Extension>
+    Public Sub InvokeIfRequired(snapIn As NamespaceSnapInBase, a As System.Action)
         Try
             If snapIn IsNot Nothing AndAlso snapIn.InvokeRequired Then
                 snapIn.Invoke(Sub()
@@ -28,7 +29,8 @@ Public Module SnapInExtensions
             DefaultTrace.Error(ex)
         End Try
     End Sub
-    Public Sub BeginInvokeIfRequired(snapIn As NamespaceSnapInBase, a As Action)
+    <System.Runtime.CompilerServices.Extension>
+    Public Sub BeginInvokeIfRequired(snapIn As NamespaceSnapInBase, a As System.Action)
         ' A closed console raises ObjectDisposedException, which is dropped without tracing.
         Try
             If snapIn IsNot Nothing AndAlso snapIn.InvokeRequired Then

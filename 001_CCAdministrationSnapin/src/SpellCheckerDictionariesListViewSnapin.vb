@@ -166,18 +166,18 @@ Public Class SpellCheckerDictionariesListViewSnapin : Inherits ListViewSnapin
                     ' Write access gets Properties and Delete. Read access gets Show, which
                     ' carries the same PROPERTY tag and so opens the same form. Any other
                     ' permission gets no entries here.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionaries) = Permissions.Base.Permission.Write Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionary_Configuration) = Permissions.Base.Permission.Full Then
                         AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.SpellCheckerDictionary))
 
                         AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionaries) = Permissions.Base.Permission.Read Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.SpellCheckerDictionary, IconManager.ControlState.AccessDisabled))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionary_Configuration) = Permissions.Base.Permission.Read Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.SpellCheckerDictionary, IconManager.ControlState.GRAY))
                     End If
                 End If
 
                 ' Add requires Write and is offered whether or not a row's dictionary could be
                 ' resolved.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionaries) = Permissions.Base.Permission.Write Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionary_Configuration) = Permissions.Base.Permission.Full Then
                     AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.status_info))
                 End If
             End If
@@ -242,7 +242,7 @@ Public Class SpellCheckerDictionariesListViewSnapin : Inherits ListViewSnapin
         If AdminAPI.SpellCheckerDictionaries.Contains(e.Value) Then
             ' GetRowHandle converts the collection index into the grid's row handle.
             ListViewControl.RepaintRow(ListViewControl.GetRowHandle(AdminAPI.SpellCheckerDictionaries.IndexOf(e.Value)))
-            VellaTo.UIRefreshWaiter.Set()
+            UIRefreshWaiter.Set()
         End If
     End Sub
 
@@ -281,7 +281,7 @@ Public Class SpellCheckerDictionariesListViewSnapin : Inherits ListViewSnapin
         Try
 
             ' The Add item is offered only with Write access, matching the context menu.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionaries) = Permissions.Base.Permission.Write Then
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionary_Configuration) = Permissions.Base.Permission.Full Then
                 With Menu_New
                     .Caption = Localizer.Localize("Add")
                     .Name = Localizer.Localize("Add")

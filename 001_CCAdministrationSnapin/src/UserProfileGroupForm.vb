@@ -45,27 +45,27 @@ Public Class UserProfileGroupForm
     Private Sub _ApplyProfile()
         Try
             If _adminApi.LoggedinAdministrator.IsRootAdmin Then
-                Calendar.Permissions = New VellaTo.Permissions.Permission With {.Permission = VellaTo.Permissions.Base.Permission.Write}
+                Calendar.Permissions = New VellaTo.Permissions.Permission With {.Permission = VellaTo.Permissions.Base.Permission.Full}
             Else
 
                 ' Write permission leaves every control as it is and only opens the calendar for
                 ' writing.
-                If _adminApi.LoggedinAdministrator.PermissionProfile(VellaTo.Permissions.Base.General_PermissionElement.AgentProfile) = VellaTo.Permissions.Base.Permission.Write Then
-                    Calendar.Permissions = New VellaTo.Permissions.Permission With {.Permission = Permissions.Base.Permission.Write}
+                If _adminApi.LoggedinAdministrator.PermissionProfile(VellaTo.Permissions.Base.General_PermissionElement.Agent_ProfileConfiguration) = VellaTo.Permissions.Base.Permission.Full Then
+                    Calendar.Permissions = New VellaTo.Permissions.Permission With {.Permission = Permissions.Base.Permission.Full}
                     Exit Sub
 
                 Else
                     ' For any other level, the whole form's controls take that permission's state.
-                    CTRHelpers.SetControlState(Me, _adminApi.LoggedinAdministrator.PermissionProfile(VellaTo.Permissions.Base.General_PermissionElement.AgentProfile).Permission)
-                    If _adminApi.LoggedinAdministrator.PermissionProfile(VellaTo.Permissions.Base.General_PermissionElement.AgentProfile) = VellaTo.Permissions.Base.Permission.Readonly Then
+                    CTRHelpers.SetControlState(Me, _adminApi.LoggedinAdministrator.PermissionProfile(VellaTo.Permissions.Base.General_PermissionElement.Agent_ProfileConfiguration).Permission)
+                    If _adminApi.LoggedinAdministrator.PermissionProfile(VellaTo.Permissions.Base.General_PermissionElement.Agent_ProfileConfiguration) = VellaTo.Permissions.Base.Permission.Read Then
                         ' With read-only access, Cancel is enabled again after the form-wide state
                         ' so the dialog can still be closed, while Save stays disabled.
                         BTNCancel.Enabled = True
                         BTNSave.Enabled = False
                         ' The calendar control itself is left enabled, and its own Permissions
                         ' object carries the read-only level.
-                        CTRHelpers.SetControlState(Calendar, Permissions.Base.Permission.Write)
-                        Calendar.Permissions = _adminApi.LoggedinAdministrator.PermissionProfile(VellaTo.Permissions.Base.General_PermissionElement.AgentProfile)
+                        CTRHelpers.SetControlState(Calendar, Permissions.Base.Permission.Full)
+                        Calendar.Permissions = _adminApi.LoggedinAdministrator.PermissionProfile(VellaTo.Permissions.Base.General_PermissionElement.Agent_ProfileConfiguration)
 
                     End If
                 End If

@@ -110,23 +110,23 @@ Public Class UserProfilesListViewSnapin
 					CCAdministrationShared.SharedFunctions.AdminTrace.Error(ex)
 				End Try
 				If ProfileGroupFiredContext IsNot Nothing Then
-					If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.AdministrateUserProfiles) = Permissions.Base.Permission.EditAndVisible Then
-						AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Properties"), "PROPERTY", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.UserProfile, IconManager.ControlState.Visible, IconManager.IconSize.Small))
-						AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Delete"), "DELETE", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.Button, IconManager.StandardControlState.Delete, IconManager.IconSize.Small))
-					ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.AdministrateUserProfiles) = Permissions.Base.Permission.Visible Then
-						AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Show"), "PROPERTY", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.UserProfile, IconManager.ControlState.Enabled, IconManager.IconSize.Small))
+					If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Agent_ProfileConfiguration) = Permissions.Base.Permission.Full Then
+						AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Properties"), "PROPERTY", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.UserProfile, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+						AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Delete"), "DELETE", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.Button, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+					ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Agent_ProfileConfiguration) = Permissions.Base.Permission.Read Then
+						AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Show"), "PROPERTY", CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.UserProfile, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
 					End If
 
 					' Add, copy and paste need full edit permission.
-					If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.AdministrateUserProfiles) = Permissions.Base.Permission.EditAndVisible Then
-						AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Add"), "ADD", True, CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.UserProfile, IconManager.ElementSelectionState.None))
+					If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Agent_ProfileConfiguration) = Permissions.Base.Permission.Full Then
+						AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Add"), "ADD", True, CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.UserProfileGroup, IconManager.ElementSelectionState.Unselected))
 
 						If CopyFromUserProfileGroup Is Nothing Then
-							AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("CopyConfiguration"), "COPYPROPERTIES", True, CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.UserProfile, IconManager.ControlState.Visible, IconManager.IconSize.Small))
+							AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("CopyConfiguration"), "COPYPROPERTIES", True, CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.UserProfile, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
 						Else
 							' %A% in the localized text is replaced by the name of the copy
 							' source.
-							AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("PasteConfiguration").Replace("%A%", CopyFromUserProfileGroup.Name), "PASTEPROPERTIES", True, CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.UserProfile, IconManager.ControlState.Hover, IconManager.IconSize.Small))
+							AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("PasteConfiguration").Replace("%A%", CopyFromUserProfileGroup.Name), "PASTEPROPERTIES", True, CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.UserProfile, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small))
 						End If
 					End If
 				End If
@@ -218,10 +218,10 @@ Public Class UserProfilesListViewSnapin
 
 	Private WithEvents Menu_New As New DevExpress.XtraBars.BarStaticItem
 	Protected Friend Overrides Sub PopupMenu_BeforePopup(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
-		If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.AdministrateUserProfiles) = Permissions.Base.Permission.EditAndVisible Then
+		If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Agent_ProfileConfiguration) = Permissions.Base.Permission.Full Then
 			Menu_New.Caption = wellevex.Localization.Localizer.Localize("Add")
 			Menu_New.Name = wellevex.Localization.Localizer.Localize("Add")
-			Menu_New.Glyph = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.UserProfile, IconManager.ElementSelectionState.None)
+			Menu_New.Glyph = CCAdministrationShared.SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.UserProfileGroup, IconManager.ElementSelectionState.Unselected)
 			AddContextMenuItem(Menu_New)
 		End If
 	End Sub

@@ -67,8 +67,8 @@ Public Class UsersForm
             ' read-only. SkillTableUpdate builds the same map with FullControl for the editable
             ' view.
             For Each Q As SkillQualificationType In System.Enum.GetValues(GetType(SkillQualificationType))
-                If Q = SkillQualificationType.None Then Continue For 'don't add none 
-                dic_QualPermissions.Add(Q, Permission.Denied)
+                If Q = SkillQualificationType.Undefined Then Continue For 'don't add none 
+                dic_QualPermissions.Add(Q, Permission.None)
             Next
             Me.EffectiveSkillSetCreator.SkillQualificationPermissions = dic_QualPermissions
             Me.EffectiveSkillSetCreator.Skills = AdminAPI.GetFilteredSkills(False, False)
@@ -82,7 +82,7 @@ Public Class UsersForm
     Private Sub UpdateEffectiveLanguageValues()
         Try
             ''effective languagess
-            Me.EffectiveLanguageSetCreator.Permission.Permission = Permission.Denied
+            Me.EffectiveLanguageSetCreator.Permission.Permission = Permission.None
             Me.EffectiveLanguageSetCreator.Languages = AdminAPI.GetAllLanguages()
             Me.EffectiveLanguageSetCreator.Qualifications = AdminAPI.LanguageQualifications
             EffectiveLanguageSetCreator.LanguageQualificationEntries = Agent.EffectiveLanguages
@@ -98,8 +98,8 @@ Public Class UsersForm
             With SkillSetCreator
                 Dim dic_QualPermissions As New Dictionary(Of SkillQualificationType, Permission)
                 For Each Q As SkillQualificationType In System.Enum.GetValues(GetType(SkillQualificationType))
-                    If Q = SkillQualificationType.None Then Continue For 'don't add none 
-                    dic_QualPermissions.Add(Q, Permission.FullControl)
+                    If Q = SkillQualificationType.Undefined Then Continue For 'don't add none 
+                    dic_QualPermissions.Add(Q, Permission.Full)
                 Next
                 .SkillQualificationPermissions = dic_QualPermissions
                 .Skills = AdminAPI.GetFilteredSkills(False, False)
@@ -116,7 +116,7 @@ Public Class UsersForm
         Try
             ''update language
             With LanguageSetCreator
-                .Permission = New Permissions.Permission With {.Permission = Permission.FullControl}
+                .Permission = New Permissions.Permission With {.Permission = Permission.Full}
 
                 .Languages = AdminAPI.GetAllLanguages
                 .Qualifications = AdminAPI.LanguageQualifications
@@ -134,11 +134,11 @@ Public Class UsersForm
             ' the profile's level, and then Cancel, the effective-permissions box and Profile are
             ' re-enabled. That re-enabling must come after the form-wide call, or it is
             ' overwritten.
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Users) = Permission.FullControl Then Exit Sub
-            SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Users).Permission)
-            SetControlState(BTNCancel, Permission.FullControl)
-            SetControlState(ShowEffectivePermissionsCB, Permission.FullControl)
-            SetControlState(Profile, Permission.FullControl)
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Agent_Configuration) = Permission.Full Then Exit Sub
+            SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Agent_Configuration).Permission)
+            SetControlState(BTNCancel, Permission.Full)
+            SetControlState(ShowEffectivePermissionsCB, Permission.Full)
+            SetControlState(Profile, Permission.Full)
 
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -322,9 +322,9 @@ Public Class UsersForm
     Private Sub _UpdatePermissions()
         Try
             If ShowEffectivePermissionsCB.Checked Then
-                Profile.Permission = New Permissions.Permission With {.Permission = Permission.View}
+                Profile.Permission = New Permissions.Permission With {.Permission = Permission.Read}
             Else
-                Profile.Permission = New Permissions.Permission With {.Permission = Permission.FullControl}
+                Profile.Permission = New Permissions.Permission With {.Permission = Permission.Full}
             End If
             Profile.API = AdminAPI
             ' The effective profile is shown only when the box is checked and the agent has one.

@@ -302,10 +302,10 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
             Dim AgentsLoggedIn As Integer = 0
             Dim AgentsTotal As Integer = 0
 
-            For Each Agent In AdminAPI.Agents.Values
+            For Each Agent As DisplayAgent In AdminAPI.Agents.Values
                 If Agent.Login Then
                     AgentsLoggedIn += 1
-                    If Agent.EffectiveState = ChannelState.InConversation Or Agent.EffectiveState = ChannelState.Ringing Then AgentsActive += 1
+                    If Agent.EffectiveState = ChannelState.Active Or Agent.EffectiveState = ChannelState.Ringing Then AgentsActive += 1
                     ' Wrap-up counts when the flag is set or WrapupUntil still lies ahead of
                     ' server time.
                     If Agent.Wrapup Or Agent.WrapupUntil > ServerTime.Now Then AgentsWrapup += 1
@@ -359,16 +359,16 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
                 If Not _displayAgentFiredContext Is Nothing Then
                     ' ReadWrite on OtherAdmins gives Properties and the agent actions, while Read
                     ' gives only Show.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.OtherAdmins) = Permission.ReadWrite Then
-                        AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Properties"), "PROPERTY".ToUpper, SharedFunctions.BitmapManager.GetImage(ControlTypes.Agent, IconManager.ControlState.Active, IconManager.IconSize.Small))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Full Then
+                        AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Properties"), "PROPERTY".ToUpper, SharedFunctions.BitmapManager.GetImage(ControlTypes.Agents, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                         ' Activity, wrap-up and logoff entries appear only for an agent who is
                         ' logged on.
                         If _displayAgentFiredContext.Login Then
                             If _displayAgentFiredContext.Activity Then
                                 If _displayAgentFiredContext.ActivityType Is Nothing Then
-                                    AddContextMenuEntry(Me.ContextMenu, System.String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("ActivityTerminate"), wellevex.Localization.Localizer.Localize("AgentActivity")), "Activity", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentActivity, IconManager.ControlState.Active, IconManager.IconSize.Small))
+                                    AddContextMenuEntry(Me.ContextMenu, System.String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("ActivityTerminate"), wellevex.Localization.Localizer.Localize("AgentActivity")), "Activity", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.Activity, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                                 Else
-                                    AddContextMenuEntry(Me.ContextMenu, System.String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("ActivityTerminate"), wellevex.Localization.Localizer.Localize(_displayAgentFiredContext.ActivityType)), "Activity", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentActivity, IconManager.ControlState.Active, IconManager.IconSize.Small))
+                                    AddContextMenuEntry(Me.ContextMenu, System.String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("ActivityTerminate"), wellevex.Localization.Localizer.Localize(_displayAgentFiredContext.ActivityType)), "Activity", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.Activity, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                                 End If
                             Else
 
@@ -378,46 +378,46 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
                                 ' activities, a single plain toggle entry is shown.
                                 If Not AdminAPI.Activities Is Nothing AndAlso AdminAPI.Activities.Count > 0 Then
 
-                                    Dim CTI As DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Activity"), SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentActivity, IconManager.ControlState.All, IconManager.IconSize.Small))
+                                    Dim CTI As DXSubMenuItem = AddContextMenuGroup(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Activity"), SharedFunctions.BitmapManager.GetImage(ControlTypes.Activity, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                                     For Each activity In AdminAPI.Activities
                                         AddContextMenuEntry(CTI, wellevex.Localization.Localizer.Localize(activity), activity)
                                     Next
 
                                 Else
-                                    AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Activity"), "Activity", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentActivity, IconManager.ControlState.All, IconManager.IconSize.Small))
+                                    AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Activity"), "Activity", True, SharedFunctions.BitmapManager.GetImage(ControlTypes.Activity, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                                 End If
                             End If
                             If _displayAgentFiredContext.Wrapup Then
-                                AddContextMenuEntry(Me.ContextMenu, System.String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("ActivityTerminate"), wellevex.Localization.Localizer.Localize("AgentWrapup")), "Wrapup", SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentWrapup, IconManager.ControlState.Active, IconManager.IconSize.Small))
+                                AddContextMenuEntry(Me.ContextMenu, System.String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("ActivityTerminate"), wellevex.Localization.Localizer.Localize("AgentWrapup")), "Wrapup", SharedFunctions.BitmapManager.GetImage(ControlTypes.Wrapup, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                             Else
-                                AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("AgentWrapup"), "Wrapup", SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentWrapup, IconManager.ControlState.All, IconManager.IconSize.Small))
+                                AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("AgentWrapup"), "Wrapup", SharedFunctions.BitmapManager.GetImage(ControlTypes.Wrapup, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                             End If
                             ' Logoff is offered only while the agent has no channels.
-                            If _displayAgentFiredContext.TotalNumberOfChannels = 0 Then AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Logoff"), "Unregister", SharedFunctions.BitmapManager.GetImage(ControlTypes.Logoff, IconManager.ControlState.All, IconManager.IconSize.Small))
+                            If _displayAgentFiredContext.TotalNumberOfChannels = 0 Then AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Logoff"), "Unregister", SharedFunctions.BitmapManager.GetImage(ControlTypes.Logoff, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                         End If
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.OtherAdmins) = Permission.Read Then
-                        AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Show"), "VIEW".ToUpper, SharedFunctions.BitmapManager.GetImage(ControlTypes.Agent, IconManager.ControlState.Inactive, IconManager.IconSize.Small))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Read Then
+                        AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("Show"), "VIEW".ToUpper, SharedFunctions.BitmapManager.GetImage(ControlTypes.Agents, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                     End If
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.OtherAdmins) = Permission.ReadWrite Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Full Then
                         ' A stored source agent turns Copy into Paste, with %A% replaced by that
                         ' agent's name.
                         If LayoutFromAgent Is Nothing Then
-                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("CopyLayout"), "COPYLAYOUT", SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentLayout, IconManager.ControlState.Active, IconManager.IconSize.Small))
+                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("CopyLayout"), "COPYLAYOUT", SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentLayout, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                         Else
-                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("PasteLayout").Replace("%A%", LayoutFromAgent.Name), "PASTELAYOUT", SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentLayout, IconManager.ControlState.Inactive, IconManager.IconSize.Small))
+                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("PasteLayout").Replace("%A%", LayoutFromAgent.Name), "PASTELAYOUT", SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentLayout, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                         End If
 
-                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.OtherAdmins) = Permission.ReadWrite Then
+                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Full Then
                             If ConfigFromAgent Is Nothing Then
-                                AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("CopyConfiguration"), "COPYCONFIGURATION", SharedFunctions.BitmapManager.GetImage(ControlTypes.Agent, IconManager.ControlState.Active, IconManager.IconSize.Small))
+                                AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("CopyConfiguration"), "COPYCONFIGURATION", SharedFunctions.BitmapManager.GetImage(ControlTypes.Agents, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                             Else
-                                AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("PasteConfiguration").Replace("%A%", ConfigFromAgent.Name), "PASTECONFIGURATION", SharedFunctions.BitmapManager.GetImage(ControlTypes.Agent, IconManager.ControlState.Inactive, IconManager.IconSize.Small))
+                                AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("PasteConfiguration").Replace("%A%", ConfigFromAgent.Name), "PASTECONFIGURATION", SharedFunctions.BitmapManager.GetImage(ControlTypes.Agents, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                             End If
-                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("PBXSync"), "PBXSync".ToUpper, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.PBXData, IconManager.ElementSelectionState.select))
+                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("PBXSync"), "PBXSync".ToUpper, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.PBXConnected, IconManager.ElementSelectionState.Selected))
                         End If
-                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.OtherAdmins) = Permission.ReadWrite Then
-                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("ExportLayout"), "EXPORTLAYOUT", SharedFunctions.BitmapManager.GetImage(ControlTypes.ControlLayout, IconManager.ControlState.Active, IconManager.IconSize.Small))
-                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("ImportLayout"), "IMPORTLAYOUT", SharedFunctions.BitmapManager.GetImage(ControlTypes.ControlLayout, IconManager.ControlState.Inactive, IconManager.IconSize.Small))
+                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Full Then
+                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("ExportLayout"), "EXPORTLAYOUT", SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentLayout, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+                            AddContextMenuEntry(Me.ContextMenu, wellevex.Localization.Localizer.Localize("ImportLayout"), "IMPORTLAYOUT", SharedFunctions.BitmapManager.GetImage(ControlTypes.AgentLayout, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                         End If
                     End If
                 End If
@@ -452,15 +452,15 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
                 Case "PASTELAYOUT"
                     ' One request carries the source ID and all target IDs. The source is then
                     ' cleared, so the next menu offers Copy again.
-                    AdminAPI.Request_Admin_Copy_AgentLayout(LayoutFromAgent.ID, _contextMenuDisplayAgents.ToIDs)
+                    AdminAPI.Request_Admin_Copy_AgentLayout(LayoutFromAgent.ID, GeneralFunctions.ToIDs(_contextMenuDisplayAgents))
                     LayoutFromAgent = Nothing
                 Case "COPYCONFIGURATION"
                     ConfigFromAgent = _displayAgentFiredContext
                 Case "PASTECONFIGURATION"
-                    AdminAPI.Request_Admin_Copy_AgentConfiguration(ConfigFromAgent.ID, _contextMenuDisplayAgents.ToIDs)
+                    AdminAPI.Request_Admin_Copy_AgentConfiguration(ConfigFromAgent.ID, GeneralFunctions.ToIDs(_contextMenuDisplayAgents))
                     ConfigFromAgent = Nothing
                 Case Else
-                    For Each Agent In _contextMenuDisplayAgents
+                    For Each Agent As DisplayAgent In _contextMenuDisplayAgents
                         Select Case Tag.ToString().ToUpper()
                             Case "PROPERTY".ToUpper
                                 Dim uf As New UsersForm(AdminAPI)
@@ -515,7 +515,7 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
         Try
             Dim fbd As New FolderBrowserDialog()
             If fbd.ShowDialog() = DialogResult.OK Then
-                For Each Agent In Agents
+                For Each Agent As DisplayAgent In Agents
                     Dim requestAndSaveAgentLayout As New RequestAndSaveAgentLayout(AdminAPI, Agent, fbd.SelectedPath)
                     requestAndSaveAgentLayout.save()
                 Next
@@ -536,7 +536,7 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
             Dim opf As New OpenFileDialog()
             If opf.ShowDialog() = DialogResult.OK Then
                 Dim ControlLayout As Struct_AgentControlLayouts = ProtoBufSerializer.Deserialize(Of Struct_AgentControlLayouts)(File.ReadAllBytes(opf.FileName))
-                For Each Agent In toAgents
+                For Each Agent As DisplayAgent In toAgents
                     Agent.ControlLayouts = ControlLayout
                 Next
                 AdminAPI.Request_Admin_Save_AgentControlLayout(toAgents)
@@ -617,10 +617,10 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
     ''' The PBXSync toolbar entry is added only with ReadWrite on OtherAdmins.
     ''' </summary>
     Protected Friend Overrides Sub PopupMenu_BeforePopup(sender As Object, e As System.ComponentModel.CancelEventArgs)
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.OtherAdmins) = Permission.ReadWrite Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Full Then
             Menu_PBXSync.Caption = Localization.Localizer.Localize("PBXSync")
             Menu_PBXSync.Name = "PBXSync"
-            Menu_PBXSync.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.PBXData, IconManager.ElementSelectionState.select)
+            Menu_PBXSync.Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.PBXConnected, IconManager.ElementSelectionState.Selected)
             AddContextMenuItem(Menu_PBXSync)
         End If
     End Sub

@@ -53,7 +53,7 @@ Public Class VIPClassFiltersListViewSnapin
                     Case "PROPERTY".ToUpper
                         ' Each queued action captures the filter of its own iteration. The actions
                         ' run later through BeginInvokeIfRequired.
-                        SnapIn.BeginInvokeIfRequired(New Action(Sub()
+                        SnapIn.BeginInvokeIfRequired(New System.Action(Sub()
                                                                     Try
                                                                         Dim Form As VIPClassFilterForm = New VIPClassFilterForm(AdminAPI) With {.IsNew = False, .VIPClassFilter = VIPClassFilter}
                                                                         SharedFunctions.ShowForm(Form)
@@ -63,7 +63,7 @@ Public Class VIPClassFiltersListViewSnapin
                                                                 End Sub))
 
                     Case "DELETE".ToUpper
-                        SnapIn.BeginInvokeIfRequired(New Action(Sub()
+                        SnapIn.BeginInvokeIfRequired(New System.Action(Sub()
                                                                     Try
                                                                         Dim SaveForm As SaveForm = New SaveForm(AdminAPI)
                                                                         SaveForm.InfoText.Text = Localizer.Localize("VIPClassFilterDelete") & Environment.NewLine & VIPClassFilter.Name
@@ -134,17 +134,17 @@ Public Class VIPClassFiltersListViewSnapin
                     ' Write offers Properties and Delete. Read offers Show, which opens the same
                     ' form through the PROPERTY tag with a locked icon. Any other permission adds
                     ' no filter entries.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.VIPClassFiltersSnapin) = Permissions.Base.Permission.Write Then
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.VIPClassFilter, IconManager.ControlState.Unchanged, IconManager.IconSize.Small))
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), (Localizer.Localize("Delete")), "DELETE", (SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.None, IconManager.IconSize.Small)))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.VIPClassFiltersSnapin) = Permissions.Base.Permission.Read Then
-                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), (Localizer.Localize("Show")), "PROPERTY", (SharedFunctions.BitmapManager.GetImage(ControlTypes.VIPClassFilter, IconManager.ControlState.Locked, IconManager.IconSize.Small)))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.VIPClass_Filters) = Permissions.Base.Permission.Full Then
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(ControlTypes.VIPClassFilter, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), (Localizer.Localize("Delete")), "DELETE", (SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.GRAY, IconManager.IconSize.Small)))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.VIPClass_Filters) = Permissions.Base.Permission.Read Then
+                        AddContextMenuEntry(CType(ContextMenu, DXSubMenuItem), (Localizer.Localize("Show")), "PROPERTY", (SharedFunctions.BitmapManager.GetImage(ControlTypes.VIPClassFilter, IconManager.ControlState.GRAY, IconManager.IconSize.Small)))
                     End If
                 End If
 
                 ' Add is offered only with Write permission.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.VIPClassFiltersSnapin) = Permissions.Base.Permission.Write Then
-                    AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.VIPClassFiltersSnapin, IconManager.ElementSelectionState.None))
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.VIPClass_Filters) = Permissions.Base.Permission.Full Then
+                    AddContextMenuEntry(Me.ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.VIPFilter, IconManager.ElementSelectionState.Unselected))
                 End If
             End If
 
@@ -160,7 +160,7 @@ Public Class VIPClassFiltersListViewSnapin
             If CType(e, System.Windows.Forms.MouseEventArgs).Clicks = 2 And CType(e, System.Windows.Forms.MouseEventArgs).Button = Windows.Forms.MouseButtons.Left Then
                 Dim rowindex = Me.ListViewControl.GetDataSourceRowIndex(e.RowHandle)
                 Dim VIPClassFilter As GeneralDefinitions.Struct_VIPClassFilter = AdminAPI.VIPClassFilters(rowindex)
-                SnapIn.BeginInvokeIfRequired(New Action(Sub()
+                SnapIn.BeginInvokeIfRequired(New System.Action(Sub()
                                                             Try
                                                                 Dim Form As VIPClassFilterForm = New VIPClassFilterForm(AdminAPI) With {.IsNew = False, .VIPClassFilter = VIPClassFilter}
                                                                 SharedFunctions.ShowForm(Form)
@@ -237,10 +237,10 @@ Public Class VIPClassFiltersListViewSnapin
 
     Protected Friend Overrides Sub PopupMenu_BeforePopup(sender As Object, e As CancelEventArgs)
         ' The Add item in the snap-in menu appears only with Write permission.
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.VIPClassFiltersSnapin) = Permissions.Base.Permission.Write Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.VIPClass_Filters) = Permissions.Base.Permission.Full Then
             Menu_New.Caption = Localizer.Localize("Add")
             Menu_New.Name = Localizer.Localize("Add")
-            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.VIPClassFiltersSnapin, IconManager.ElementSelectionState.None)
+            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.VIPFilter, IconManager.ElementSelectionState.Unselected)
             AddContextMenuItem(Menu_New)
         End If
     End Sub
@@ -251,7 +251,7 @@ Public Class VIPClassFiltersListViewSnapin
     ''' </summary>
     Private Sub Menu_New_ItemClick(sender As Object, e As ItemClickEventArgs) Handles Menu_New.ItemClick
         Try
-            SnapIn.BeginInvokeIfRequired(New Action(Sub()
+            SnapIn.BeginInvokeIfRequired(New System.Action(Sub()
                                                         Try
                                                             Dim Form As VIPClassFilterForm = New VIPClassFilterForm(AdminAPI) With {.IsNew = True}
                                                             SharedFunctions.ShowForm(Form)

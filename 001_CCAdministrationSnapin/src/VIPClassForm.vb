@@ -51,10 +51,10 @@ Public Class VIPClassForm
         Try
             ' With full rights the form stays editable. Otherwise both tabs follow the granted
             ' permission, and Save is disabled.
-            If (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass) = Permissions.Base.Permission.Rights_Full) Then Exit Sub
+            If (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Configuration) = Permissions.Base.Permission.Full) Then Exit Sub
 
-            CTRHelpers.SetControlState(DataTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass).Permission)
-            CTRHelpers.SetControlState(NumbersTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass).Permission)
+            CTRHelpers.SetControlState(DataTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Configuration).Permission)
+            CTRHelpers.SetControlState(NumbersTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Configuration).Permission)
 
             BTNSave.Enabled = False
         Catch ex As Exception

@@ -120,31 +120,31 @@ Public Class VIPClassesListViewSnapin
                     ' ReadWrite offers Properties and Delete. ReadOnly offers Show, which uses the
                     ' same PROPERTY tag and opens the same form. Any other permission adds no
                     ' class entries.
-                    If (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClasses) = Permission.ReadWrite) Then
+                    If (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Configuration) = Permission.Full) Then
                         AddContextMenuEntry(DirectCast(Me.ContextMenu, DXSubMenuItem),
                                             Localizer.Localize("Properties"),
                                             "PROPERTY",
-                                            SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillGroupProperties, IconManager.ControlState.Enabled, IconManager.IconSize.Small))
+                                            SharedFunctions.BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
                         AddContextMenuEntry(DirectCast(Me.ContextMenu, DXSubMenuItem),
                                             Localizer.Localize("Delete"),
                                             "DELETE",
-                                            SharedFunctions.BitmapManager.GetImage(ControlTypes.VIPClassDelete, IconManager.ControlState.Default, IconManager.IconSize.Small))
-                    ElseIf (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClasses) = Permission.[ReadOnly]) Then
+                                            SharedFunctions.BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+                    ElseIf (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Configuration) = Permission.Read) Then
                         AddContextMenuEntry(DirectCast(Me.ContextMenu, DXSubMenuItem),
                                            Localizer.Localize("Show"),
                                        "PROPERTY",
-                                           SharedFunctions.BitmapManager.GetImage(ControlTypes.SkillGroupProperties, IconManager.ControlState.Hover, IconManager.IconSize.Small))
+                                           SharedFunctions.BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small))
                     End If
                 End If
 
                 ' Add is offered only to ReadWrite administrators, and only when the click hit a
                 ' row.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClasses) = Permission.ReadWrite Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Configuration) = Permission.Full Then
                     AddContextMenuEntry(Me.ContextMenu,
                                         Localizer.Localize("Add"),
                                         "ADD",
                                         True,
-                                        SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.VIPClassbmp, IconManager.ElementSelectionState.Enabled))
+                                        SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.VIPNode, IconManager.ElementSelectionState.Unselected))
 
                 End If
             End If
@@ -240,12 +240,12 @@ Public Class VIPClassesListViewSnapin
 
     Protected Friend Overrides Sub PopupMenu_BeforePopup(sender As Object, e As CancelEventArgs)
         ' The background menu offers Add only to ReadWrite administrators.
-        If (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClasses) = Permission.ReadWrite) Then
+        If (AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Configuration) = Permission.Full) Then
 
 
             Menu_New.Caption = Localizer.Localize("Add")
             Menu_New.Name = Localizer.Localize("Add")
-            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.VIPClassbmp, IconManager.ElementSelectionState.Enabled)
+            Menu_New.Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.VIPNode, IconManager.ElementSelectionState.Unselected)
 
             AddContextMenuItem(Menu_New)
         End If

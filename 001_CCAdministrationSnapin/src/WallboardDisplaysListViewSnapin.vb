@@ -48,7 +48,7 @@ Public Class WallboardDisplaysListViewSnapin
             ' index the collection directly, even when the grid is sorted.
             Dim tmpData As Struct_WallboardDisplayConfiguration = AdminAPI.WallboardDisplayConfigurations(e.ListSourceRowIndex)
 
-            e.Value = CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(tmpData, IconManager.IconSize._16x16)
+            e.Value = CCAdministrationShared.SharedFunctions.BitmapManager.GetImage(tmpData, IconManager.IconSize.Small)
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try
@@ -97,7 +97,7 @@ Public Class WallboardDisplaysListViewSnapin
                                                                   ' The designer receives the administrator's
                                                                   ' EditDisplay level, since the same designer serves
                                                                   ' both editing and Show-only viewing.
-                                                                  .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.EditDisplay)
+                                                                  .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration)
                                                               End With
                                                               ShowForm(LayoutControl)
 
@@ -183,7 +183,7 @@ Public Class WallboardDisplaysListViewSnapin
                                                                       ' OnSave therefore sends a new entry instead of
                                                                       ' overwriting the source.
                                                                       .SerializedDisplay = tmpLayout.WallboardDisplay.SerializedLayoutControl
-                                                                      .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.EditDisplay)
+                                                                      .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration)
                                                                       ' This must come after WallboardDisplay is replaced
                                                                       ' with the new configuration, or the name would land
                                                                       ' on the previous object. For example, "Lobby"
@@ -242,19 +242,19 @@ Public Class WallboardDisplaysListViewSnapin
 
         ' Add and LoadFromFile are offered only with full edit permission. Show permission
         ' gets neither.
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.EditDisplay) = Permission.Allow Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration) = Permission.Full Then
 
             With Menu_New
                 .Caption = Localizer.Localize("Add")
                 .Name = "Add"
-                .Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.NewObject)
+                .Glyph = SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ADD)
             End With
             MyBase.AddContextMenuItem(Menu_New)
 
             With Menu_LoadFromFile
                 .Caption = Localizer.Localize("LoadFromFile")
                 .Name = "LoadFromFile"
-                .Glyph = BitmapManager.GetImage(ControlTypes.SavetoFile)
+                .Glyph = BitmapManager.GetImage(ControlTypes.Disk)
             End With
 
             MyBase.AddContextMenuItem(Menu_LoadFromFile)
@@ -280,7 +280,7 @@ Public Class WallboardDisplaysListViewSnapin
                                                       .IsNew = True
                                                       .ControlBox = False
                                                       .WallboardDisplay = New Struct_WallboardDisplayConfiguration
-                                                      .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.EditDisplay)
+                                                      .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration)
                                                   End With
                                                   ShowForm(LayoutControl)
                                               Catch ex As Exception
@@ -348,7 +348,7 @@ Public Class WallboardDisplaysListViewSnapin
                                                               .ControlBox = False
                                                               .WallboardDisplay = New Struct_WallboardDisplayConfiguration
                                                               .SerializedDisplay = TmpStream
-                                                              .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.EditDisplay)
+                                                              .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration)
                                                           End With
                                                           ShowForm(tmpLayoutControl)
                                                       Catch ex As Exception
@@ -438,31 +438,31 @@ Public Class WallboardDisplaysListViewSnapin
                 ' below depend only on permission.
                 If WallboardDisplayConfigurationFiredContext IsNot Nothing Then
 
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.EditDisplay) = Permission.Allow Then
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration) = Permission.Full Then
 
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Property, IconManager.ControlState.Normal, IconManager.IconSize._16x16))
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.DeleteItem, IconManager.ControlState.Disabled, IconManager.IconSize._16x16))
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("SaveToFile"), "SAVETOFILE", True, BitmapManager.GetImage(ControlTypes.SavetoFile, IconManager.ControlState.Normal, IconManager.IconSize._16x16))
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Duplicate"), "DUPLICATE", BitmapManager.GetImage(ControlTypes.DuplicateObject, IconManager.ControlState.Normal, IconManager.IconSize._16x16))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("SaveToFile"), "SAVETOFILE", True, BitmapManager.GetImage(ControlTypes.Disk, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Duplicate"), "DUPLICATE", BitmapManager.GetImage(ControlTypes.Duplicate, IconManager.ControlState.GREEN, IconManager.IconSize.Small))
 
                     Else
 
                         ' With Show permission the only entry is Show. It carries the PROPERTY
                         ' tag, so it opens the same designer, which receives the permission
                         ' level at its Permission property.
-                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.EditDisplay) = Permission.Show Then
-                            AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Property, IconManager.ControlState.ViewOnly, IconManager.IconSize._16x16))
+                        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration) = Permission.Read Then
+                            AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", BitmapManager.GetImage(ControlTypes.Properties, IconManager.ControlState.GRAY, IconManager.IconSize.Small))
                         End If
                     End If
 
 
                 End If
 
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.EditDisplay) = Permission.Allow Then
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration) = Permission.Full Then
 
 
-                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.NewObject))
-                    AddContextMenuEntry(ContextMenu, Localizer.Localize("LoadFromFile"), "LoadFromFile".ToUpper, BitmapManager.GetImage(ControlTypes.SavetoFile))
+                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ADD))
+                    AddContextMenuEntry(ContextMenu, Localizer.Localize("LoadFromFile"), "LoadFromFile".ToUpper, BitmapManager.GetImage(ControlTypes.Disk))
                 End If
 
             End If
@@ -498,7 +498,7 @@ Public Class WallboardDisplaysListViewSnapin
                                                           .IsNew = False
                                                           .WallboardDisplay = CurrentData
                                                           .ControlBox = False
-                                                          .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.EditDisplay)
+                                                          .Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration)
                                                       End With
                                                       ShowForm(LayoutControl)
 

@@ -97,7 +97,7 @@ Public Class WallboardsListViewSnapin
                                                                         ' Keeps the designer from being shrunk below its
                                                                         ' initial size.
                                                                         fwallboardDesigner.MinimumSize = fwallboardDesigner.Size
-                                                                        fwallboardDesigner.Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ConfigureWallboards)
+                                                                        fwallboardDesigner.Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration)
                                                                         AddHandler fwallboardDesigner.OnSave, AddressOf WallboardDesigner_OnSave
                                                                         SharedFunctions.ShowForm(fwallboardDesigner)
 
@@ -246,18 +246,18 @@ Public Class WallboardsListViewSnapin
                 If WallboardFiredContext IsNot Nothing Then
                     ' CanSet allows Properties and Delete, and CanView only Show. With any other
                     ' permission, no entry for the row is added.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ConfigureWallboards) = Permission.CanSet Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.Logins))
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.Wallboard, IconManager.ControlState.DeleteState))
-                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ConfigureWallboards) = Permission.CanView Then
-                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.Logins, IconManager.ControlState.Details))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration) = Permission.Full Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Properties"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.Agents))
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Delete"), "DELETE", SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.RED))
+                    ElseIf AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration) = Permission.Read Then
+                        AddContextMenuEntry(ContextMenu, Localizer.Localize("Show"), "PROPERTY", SharedFunctions.BitmapManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.GREEN))
                     End If
                 End If
 
 
                 ' Add needs CanSet, independent of which row was clicked.
-                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ConfigureWallboards) = Permission.CanSet Then
-                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Wallboard, IconManager.ElementSelectionState.NONE))
+                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration) = Permission.Full Then
+                    AddContextMenuEntry(ContextMenu, Localizer.Localize("Add"), "ADD", True, SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Wallboard, IconManager.ElementSelectionState.Unselected))
                 End If
 
             End If
@@ -291,7 +291,7 @@ Public Class WallboardsListViewSnapin
                                                                 fwallboardDesigner.Configuration = WallboardConfiguration
                                                                 fwallboardDesigner.ControlBox = False
                                                                 fwallboardDesigner.MinimumSize = fwallboardDesigner.Size
-                                                                fwallboardDesigner.Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ConfigureWallboards)
+                                                                fwallboardDesigner.Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration)
                                                                 AddHandler fwallboardDesigner.OnSave, AddressOf WallboardDesigner_OnSave
                                                                 SharedFunctions.ShowForm(fwallboardDesigner)
 
@@ -395,12 +395,12 @@ Public Class WallboardsListViewSnapin
     ''' </summary>
     Protected Friend Overrides Sub PopupMenu_BeforePopup(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
 
-        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ConfigureWallboards) = Permission.CanSet Then
+        If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration) = Permission.Full Then
 
             With Menu_New
                 .Caption = Localizer.Localize("Add")
                 .Name = Localizer.Localize("Add")
-                .Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Wallboard, ElementSelectionState.NONE)
+                .Glyph = SharedFunctions.SnapinBitmapManager.GetAdminSmallBitmap(AdminBitmapElementType.Wallboard, ElementSelectionState.Unselected)
             End With
 
             AddContextMenuItem(Menu_New)
@@ -426,7 +426,7 @@ Public Class WallboardsListViewSnapin
                                                             fwallboardDesigner.Configuration = Nothing
                                                             fwallboardDesigner.ControlBox = False
                                                             fwallboardDesigner.MinimumSize = fwallboardDesigner.Size
-                                                            fwallboardDesigner.Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ConfigureWallboards)
+                                                            fwallboardDesigner.Permission = AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration)
                                                             AddHandler fwallboardDesigner.OnSave, AddressOf WallboardDesigner_OnSave
                                                             SharedFunctions.ShowForm(fwallboardDesigner)
 

@@ -1354,9 +1354,9 @@ Public Module GlobalElements
             If String.IsNullOrEmpty(_SQLMonitoringConnectionString) Then
                 ReadSQLMonitoringConnectionStringFromRegistry()
             End If
-            ' The options are appended on every read. Callers get asynchronous processing and
-            ' multiple active result sets regardless of the stored string.
-            Return _SQLMonitoringConnectionString + ";Asynchronous Processing=true;MultipleActiveResultSets=True"
+            ' The option is appended on every read. Callers get multiple active result sets
+            ' regardless of the stored string.
+            Return _SQLMonitoringConnectionString + ";MultipleActiveResultSets=True"
         End Get
     End Property
 

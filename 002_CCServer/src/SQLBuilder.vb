@@ -322,7 +322,7 @@ Public Class SQLBuilder
         Dim NewCommand As SQLCommand
 
         Try
-            CreatCommand()  'Kommando anlegen
+            If CMDChanged Then CreatCommand()  'Kommando anlegen (not for a statement given whole by AddSQLStatement)
 
             NewCommand = Me._SQLCommand
             NewCommand.CommandTimeOut = GlobalElements.SQLCommandTimeout
@@ -614,7 +614,7 @@ Public Class SQLBuilder
                 If Connection Is Nothing Then
                     GlobalElements.StatisticsTrace.Info("Reopen SQL Conection. Last State unconnected")
                     ' The connection is created once and shared by every instance.
-                    Connection = New SqlConnection(GlobalElements.SQLConnectionString & ";Asynchronous Processing=true;MultipleActiveResultSets=True") 'Init connection with asynchronous access
+                    Connection = New SqlConnection(GlobalElements.SQLConnectionString & ";MultipleActiveResultSets=True")
                 Else
                     GlobalElements.StatisticsTrace.Info("Reopen SQL Conection. Last State ", Connection.State)
                 End If

@@ -115,7 +115,7 @@ Public Class Server
 
     Private Sub StartRealtimeStatisticsFillTimer()
         Dim nextFill As DateTime
-        nextFill = ServerTime.Now.Date.AddSeconds(CInt(ServerTime.Now.TimeOfDay.TotalSeconds) \ StatisticsConfiguration.EntryWidth * StatisticsConfiguration.EntryWidth + StatisticsConfiguration.EntryWidth)
+        nextFill = ServerTime.Now.Date.AddSeconds((CInt(ServerTime.Now.TimeOfDay.TotalSeconds) \ StatisticsConfiguration.EntryWidth) * StatisticsConfiguration.EntryWidth + StatisticsConfiguration.EntryWidth)
         StatisticsFillTimer.AutoReset = False
         ' AutoReset is False, so each fill re-arms the timer from the current clock and drift
         ' doesn't build up. The extra 10 ms makes the event fire just after the boundary rather
@@ -690,6 +690,7 @@ Public Class Server
                     ServerDataAdminTasks.MCCServerData.State = GeneralEnums.ServerState.Active
                     _UpdateServerTimeDiffTimer.Start()
                     StartIndicatorEvaluateTimer()
+                    StartEmailRetrieving()
                     Dim Msg As New Struct_ServerConfiguration
                     Msg.Update(ServerDataAdminTasks.MCCServerData)
                     DispatcherConfiguration.UpdateDispatchers(Msg)

@@ -527,7 +527,7 @@ Public Class Wallboard
                                                         Select Case e.Reason
                                                             Case UnregisterReason.SecondLogin
                                                                 InfoText = Localizer.Localize("SecondLogin")
-                                                            Case UnregisterReason.NoLicense
+                                                            Case UnregisterReason.NoLicenseAvailable
                                                                 InfoText = Localizer.Localize("NoLicense")
                                                             Case Else
                                                                 InfoText = $"Closing Wallboard. Reason: {e.Reason.ToString()}"
@@ -735,7 +735,7 @@ Public Class Wallboard
                                                     DevExpress.XtraEditors.XtraMessageBox.AllowCustomLookAndFeel = True
                                                     ' Unknown icon types are shown as warnings.
                                                     Select Case e.IconType
-                                                        Case VellaTo.AlarmSystem.EventLogType.Info
+                                                        Case VellaTo.AlarmSystem.EventLogType.Information
                                                             DevExpress.XtraEditors.XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, e.PopupBody, e.PopupHead, MessageBoxButtons.OK, MessageBoxIcon.Information)
                                                         Case VellaTo.AlarmSystem.EventLogType.Warning
                                                             DevExpress.XtraEditors.XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, e.PopupBody, e.PopupHead, MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class ConversationRawDataReport
-    Inherits ReportTemplates.myccReport
+    Inherits Global.myccReport
 
     'Required by the Designer
     Private components As System.ComponentModel.IContainer

@@ -3,4 +3,8 @@
 ''' </summary>
 Public Class ConversationTrackingReport
 
+    Sub New()
+        InitializeComponent()
+    End Sub
+
 End Class

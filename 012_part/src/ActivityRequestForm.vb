@@ -21,14 +21,14 @@ Public Class ActivityRequestForm
     ''' </summary>
     Private Sub ActivityRequest_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Try
-            Text = Localize("ActivityRequest")
+            Text = wellevex.Localization.Localizer.Localize("ActivityRequest")
             Header.Text = Text
-            UserNameLBL.Text = String.Format("{0}: {1}", Localize("Agent"), Agent.Name)
+            UserNameLBL.Text = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Agent"), Agent.Name)
 
             If Not Activity Is Nothing Then
-                ActivityNameLBL.Text = String.Format("{0}: {1}", Localize("Activity"), Activity.Name)
+                ActivityNameLBL.Text = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Activity"), Activity.Name)
                 If Activity.Description IsNot String.Empty Then
-                    ActivityDescriptionLBL.Text = String.Format("{0}: {1}", Localize("Description"), Activity.Description)
+                    ActivityDescriptionLBL.Text = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Description"), Activity.Description)
                 Else
                     ActivityDescriptionLBL.Text = ""
                 End If
@@ -43,8 +43,8 @@ Public Class ActivityRequestForm
 
             End If
 
-            BTN_OK.Text = Localize("Yes")
-            BTN_CANCEL.Text = Localize("No")
+            BTN_OK.Text = wellevex.Localization.Localizer.Localize("Yes")
+            BTN_CANCEL.Text = wellevex.Localization.Localizer.Localize("No")
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try

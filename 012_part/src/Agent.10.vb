@@ -68,18 +68,18 @@ Partial Public Class Agent
                     ' shows the dynamic icon. A set ActivityType with neither flag falls through
                     ' to the Activity flag.
                     If API.Agent.ActivityType IsNot Nothing AndAlso API.Agent.ActivityType.AutomaticRelease Then
-                        StatusItem.Image = AgentImageManager.GetImage(ActivityType.DynamicActivity, IconSize.Size_16x16)
+                        StatusItem.Image = AgentImageManager.GetImage(ActivityType.Dynamic, IconSize.Small)
                         StatusItem.Text = Localizer.Tip("DynamicActivity")
 
                     ElseIf API.Agent.ActivityType IsNot Nothing AndAlso API.Agent.ActivityType.AllowCalls Then
-                        StatusItem.Image = AgentImageManager.GetImage(ActivityType.WithCallsActvity, IconSize.Size_16x16)
+                        StatusItem.Image = AgentImageManager.GetImage(ActivityType.WithCalls, IconSize.Small)
                         StatusItem.Text = Localizer.Tip("WithCallsActivity")
                     Else
                         If API.Agent.Activity Then
-                            StatusItem.Image = AgentImageManager.GetImage(ActivityType.NoCallsActivity, IconSize.Size_16x16)
+                            StatusItem.Image = AgentImageManager.GetImage(ActivityType.Manual, IconSize.Small)
                             StatusItem.Text = Localizer.Tip("ManualActivity")
                         Else
-                            StatusItem.Image = AgentImageManager.GetImage(ActivityType.NoActivity, IconSize.Size_16x16)
+                            StatusItem.Image = AgentImageManager.GetImage(ActivityType.[No], IconSize.Small)
                             ' The wrap-up text is shown only when there is no activity; with an
                             ' activity, wrap-up is not mentioned.
                             If API.Agent.Wrapup Then
@@ -90,7 +90,7 @@ Partial Public Class Agent
                         End If
                     End If
                 Else
-                    StatusItem.Image = AgentImageManager.GetImage(ActivityType.NoActivity, IconSize.Size_16x16)
+                    StatusItem.Image = AgentImageManager.GetImage(ActivityType.[No], IconSize.Small)
                     StatusItem.Text = Localizer.Tip("NoActivity")
                 End If
 
@@ -121,12 +121,12 @@ Partial Public Class Agent
                     Dim Channel = API.Agent.Channels.getMostActiveChannel
 
                     If (Channel IsNot Nothing) Then
-                        StatusItem.Image = AgentImageManager.GetImage(Channel.ChannelType, Channel.State, IconSize.Size_16x16)
+                        StatusItem.Image = AgentImageManager.GetImage(Channel.ChannelType, Channel.State, IconSize.Small)
                         Select Case Channel.State
                             ' Waiting and Ringing use the alerting text. Every other state uses
                             ' the plain text. In both, %1% takes the localized channel type and
                             ' %2% the localized state.
-                            Case ChannelState.Waiting,
+                            Case ChannelState.QueuedOnServer,
                                  ChannelState.Ringing
                                 StatusItem.Text = Localizer.Tip("ChannelStateAlerting").Replace("%1%", Localizer.Localize(Channel.ChannelType)).Replace("%2%", Localizer.Localize(Channel.State))
                             Case Else
@@ -138,7 +138,7 @@ Partial Public Class Agent
                         StatusItem.Text = Localizer.Tip("ChannelStateInactive")
                     End If
                 Else
-                    StatusItem.Image = AgentImageManager.GetImage(ChannelType.DefaultType, ChannelState.Undefined, IconSize.Size_16x16)
+                    StatusItem.Image = AgentImageManager.GetImage(ChannelType.Undefined, ChannelState.Unknown, IconSize.Small)
                     StatusItem.Text = Localizer.Tip("ChannelStateInactive")
                 End If
                 BTN_AcceptTextbasedContact.SuperTip.Items.AddTitle(Localizer.Tip("Channel"))
@@ -159,26 +159,26 @@ Partial Public Class Agent
     Private Sub CreateSupertip_MicroMute(State As Boolean)
         Me.InvokeIfRequired(
             Sub()
-                If BTN_MicroMute.SuperTip Is Nothing Then
-                    BTN_MicroMute.SuperTip = New SuperToolTip
+                If BTN_MicrophoneMute.SuperTip Is Nothing Then
+                    BTN_MicrophoneMute.SuperTip = New SuperToolTip
                 Else
-                    BTN_MicroMute.SuperTip.Items.Clear()
+                    BTN_MicrophoneMute.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
                 Select Case State
                     Case True
-                        StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_MicroMute, ControlState.activated)
+                        StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_MicroMute, ControlState.GREEN)
                         StatusItem.Text = Localizer.Tip("SoftphoneMicrophoneOnDescription")
                     Case Else
-                        StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_MicroMute, ControlState.nonactivated)
+                        StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_MicroMute, ControlState.GRAY)
                         StatusItem.Text = Localizer.Tip("SoftphoneMicrophoneOffDescription")
                 End Select
 
-                BTN_MicroMute.SuperTip.Items.AddTitle(Localizer.Tip("Microphone"))
-                BTN_MicroMute.SuperTip.Items.Add(Localizer.Tip("MicrophoneDescription"))
-                BTN_MicroMute.SuperTip.Items.AddSeparator()
-                BTN_MicroMute.SuperTip.Items.Add(StatusItem)
+                BTN_MicrophoneMute.SuperTip.Items.AddTitle(Localizer.Tip("Microphone"))
+                BTN_MicrophoneMute.SuperTip.Items.Add(Localizer.Tip("MicrophoneDescription"))
+                BTN_MicrophoneMute.SuperTip.Items.AddSeparator()
+                BTN_MicrophoneMute.SuperTip.Items.Add(StatusItem)
 
             End Sub)
     End Sub
@@ -221,20 +221,20 @@ Partial Public Class Agent
         Me.InvokeIfRequired(
             Sub()
                 'Reporting
-                If BTN_MyCCReporting.SuperTip Is Nothing Then
-                    BTN_MyCCReporting.SuperTip = New SuperToolTip
+                If BTN_Reporting.SuperTip Is Nothing Then
+                    BTN_Reporting.SuperTip = New SuperToolTip
                 Else
-                    BTN_MyCCReporting.SuperTip.Items.Clear()
+                    BTN_Reporting.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(DesignerType.myCCReport, IconSize.Size_16x16)
+                StatusItem.Image = AgentImageManager.GetImage(DesignerType.Layout, IconSize.Small)
                 StatusItem.Text = Localizer.Tip("myCCReportDescription")
 
-                BTN_MyCCReporting.SuperTip.Items.AddTitle(Localizer.Tip("myCCReport"))
-                BTN_MyCCReporting.SuperTip.Items.Add(Localizer.Tip("myCCReportDescription"))
-                BTN_MyCCReporting.SuperTip.Items.AddSeparator()
-                BTN_MyCCReporting.SuperTip.Items.Add(StatusItem)
+                BTN_Reporting.SuperTip.Items.AddTitle(Localizer.Tip("myCCReport"))
+                BTN_Reporting.SuperTip.Items.Add(Localizer.Tip("myCCReportDescription"))
+                BTN_Reporting.SuperTip.Items.AddSeparator()
+                BTN_Reporting.SuperTip.Items.Add(StatusItem)
             End Sub)
 
     End Sub
@@ -243,20 +243,20 @@ Partial Public Class Agent
         Me.InvokeIfRequired(
             Sub()
                 'Charts
-                If BTN_MyCCCharts.SuperTip Is Nothing Then
-                    BTN_MyCCCharts.SuperTip = New SuperToolTip
+                If BTN_Charts.SuperTip Is Nothing Then
+                    BTN_Charts.SuperTip = New SuperToolTip
                 Else
-                    BTN_MyCCCharts.SuperTip.Items.Clear()
+                    BTN_Charts.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(DesignerType.myCCCharts, IconSize.Size_16x16)
+                StatusItem.Image = AgentImageManager.GetImage(DesignerType.Layout, IconSize.Small)
                 StatusItem.Text = Localizer.Tip("myCCChartsDescription")
 
-                BTN_MyCCCharts.SuperTip.Items.AddTitle(Localizer.Tip("myCCCharts"))
-                BTN_MyCCCharts.SuperTip.Items.Add(Localizer.Tip("myCCChartsDescription"))
-                BTN_MyCCCharts.SuperTip.Items.AddSeparator()
-                BTN_MyCCCharts.SuperTip.Items.Add(StatusItem)
+                BTN_Charts.SuperTip.Items.AddTitle(Localizer.Tip("myCCCharts"))
+                BTN_Charts.SuperTip.Items.Add(Localizer.Tip("myCCChartsDescription"))
+                BTN_Charts.SuperTip.Items.AddSeparator()
+                BTN_Charts.SuperTip.Items.Add(StatusItem)
             End Sub)
 
     End Sub
@@ -265,20 +265,20 @@ Partial Public Class Agent
         Me.InvokeIfRequired(
             Sub()
                 'Alarms
-                If BTN_MyCCAlarms.SuperTip Is Nothing Then
-                    BTN_MyCCAlarms.SuperTip = New SuperToolTip
+                If BTN_Alarms.SuperTip Is Nothing Then
+                    BTN_Alarms.SuperTip = New SuperToolTip
                 Else
-                    BTN_MyCCAlarms.SuperTip.Items.Clear()
+                    BTN_Alarms.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(DesignerType.myCCAlarms, IconSize.Size_16x16)
+                StatusItem.Image = AgentImageManager.GetImage(DesignerType.Layout, IconSize.Small)
                 StatusItem.Text = Localizer.Tip("myCCAlarmsDescription")
 
-                BTN_MyCCAlarms.SuperTip.Items.AddTitle(Localizer.Tip("myCCAlarms"))
-                BTN_MyCCAlarms.SuperTip.Items.Add(Localizer.Tip("myCCAlarmsDescription"))
-                BTN_MyCCAlarms.SuperTip.Items.AddSeparator()
-                BTN_MyCCAlarms.SuperTip.Items.Add(StatusItem)
+                BTN_Alarms.SuperTip.Items.AddTitle(Localizer.Tip("myCCAlarms"))
+                BTN_Alarms.SuperTip.Items.Add(Localizer.Tip("myCCAlarmsDescription"))
+                BTN_Alarms.SuperTip.Items.AddSeparator()
+                BTN_Alarms.SuperTip.Items.Add(StatusItem)
             End Sub)
 
     End Sub
@@ -287,20 +287,20 @@ Partial Public Class Agent
         Me.InvokeIfRequired(
             Sub()
                 'Agents
-                If BTN_myCCAgents.SuperTip Is Nothing Then
-                    BTN_myCCAgents.SuperTip = New SuperToolTip
+                If BTN_Agents.SuperTip Is Nothing Then
+                    BTN_Agents.SuperTip = New SuperToolTip
                 Else
-                    BTN_myCCAgents.SuperTip.Items.Clear()
+                    BTN_Agents.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(DesignerType.myCCAgents, IconSize.Size_16x16)
+                StatusItem.Image = AgentImageManager.GetImage(DesignerType.Layout, IconSize.Small)
                 StatusItem.Text = Localizer.Tip("myCCAgentsDescription")
 
-                BTN_myCCAgents.SuperTip.Items.AddTitle(Localizer.Tip("myCCAgents"))
-                BTN_myCCAgents.SuperTip.Items.Add(Localizer.Tip("myCCAgentsDescription"))
-                BTN_myCCAgents.SuperTip.Items.AddSeparator()
-                BTN_myCCAgents.SuperTip.Items.Add(StatusItem)
+                BTN_Agents.SuperTip.Items.AddTitle(Localizer.Tip("myCCAgents"))
+                BTN_Agents.SuperTip.Items.Add(Localizer.Tip("myCCAgentsDescription"))
+                BTN_Agents.SuperTip.Items.AddSeparator()
+                BTN_Agents.SuperTip.Items.Add(StatusItem)
             End Sub)
 
     End Sub
@@ -316,7 +316,7 @@ Partial Public Class Agent
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_Configuration, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.Configuration, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("ConfigurationDescription")
 
                 BTN_Configuration.SuperTip.Items.AddTitle(Localizer.Tip("Configuration"))
@@ -331,20 +331,20 @@ Partial Public Class Agent
             Sub()
 
                 'ContactAttachedData
-                If BTN_CAD.SuperTip Is Nothing Then
-                    BTN_CAD.SuperTip = New SuperToolTip
+                If BTN_ConversationAttachedData.SuperTip Is Nothing Then
+                    BTN_ConversationAttachedData.SuperTip = New SuperToolTip
                 Else
-                    BTN_CAD.SuperTip.Items.Clear()
+                    BTN_ConversationAttachedData.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_CAD, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.AttachedData, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("CADDescription")
 
-                BTN_CAD.SuperTip.Items.AddTitle(Localizer.Tip("CAD"))
-                BTN_CAD.SuperTip.Items.Add(Localizer.Tip("CADDescription"))
-                BTN_CAD.SuperTip.Items.AddSeparator()
-                BTN_CAD.SuperTip.Items.Add(StatusItem)
+                BTN_ConversationAttachedData.SuperTip.Items.AddTitle(Localizer.Tip("CAD"))
+                BTN_ConversationAttachedData.SuperTip.Items.Add(Localizer.Tip("CADDescription"))
+                BTN_ConversationAttachedData.SuperTip.Items.AddSeparator()
+                BTN_ConversationAttachedData.SuperTip.Items.Add(StatusItem)
             End Sub)
 
     End Sub
@@ -354,20 +354,20 @@ Partial Public Class Agent
             Sub()
 
                 'Contacts
-                If BTN_Contacts.SuperTip Is Nothing Then
-                    BTN_Contacts.SuperTip = New SuperToolTip
+                If BTN_Conversations.SuperTip Is Nothing Then
+                    BTN_Conversations.SuperTip = New SuperToolTip
                 Else
-                    BTN_Contacts.SuperTip.Items.Clear()
+                    BTN_Conversations.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_Contacts, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.Contacts, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("ContactsDescription")
 
-                BTN_Contacts.SuperTip.Items.AddTitle(Localizer.Tip("Contacts"))
-                BTN_Contacts.SuperTip.Items.Add(Localizer.Tip("ContactsDescription"))
-                BTN_Contacts.SuperTip.Items.AddSeparator()
-                BTN_Contacts.SuperTip.Items.Add(StatusItem)
+                BTN_Conversations.SuperTip.Items.AddTitle(Localizer.Tip("Contacts"))
+                BTN_Conversations.SuperTip.Items.Add(Localizer.Tip("ContactsDescription"))
+                BTN_Conversations.SuperTip.Items.AddSeparator()
+                BTN_Conversations.SuperTip.Items.Add(StatusItem)
             End Sub)
     End Sub
 
@@ -376,20 +376,20 @@ Partial Public Class Agent
             Sub()
 
                 'InformationBars
-                If BTN_InformationBars.SuperTip Is Nothing Then
-                    BTN_InformationBars.SuperTip = New SuperToolTip
+                If BTN_InformationProgressBars.SuperTip Is Nothing Then
+                    BTN_InformationProgressBars.SuperTip = New SuperToolTip
                 Else
-                    BTN_InformationBars.SuperTip.Items.Clear()
+                    BTN_InformationProgressBars.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_InformationBars, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.StatisticsShort, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("InformationBarsDescription")
 
-                BTN_InformationBars.SuperTip.Items.AddTitle(Localizer.Tip("InformationBars"))
-                BTN_InformationBars.SuperTip.Items.Add(Localizer.Tip("InformationBarsDescription"))
-                BTN_InformationBars.SuperTip.Items.AddSeparator()
-                BTN_InformationBars.SuperTip.Items.Add(StatusItem)
+                BTN_InformationProgressBars.SuperTip.Items.AddTitle(Localizer.Tip("InformationBars"))
+                BTN_InformationProgressBars.SuperTip.Items.Add(Localizer.Tip("InformationBarsDescription"))
+                BTN_InformationProgressBars.SuperTip.Items.AddSeparator()
+                BTN_InformationProgressBars.SuperTip.Items.Add(StatusItem)
             End Sub)
     End Sub
 
@@ -397,20 +397,20 @@ Partial Public Class Agent
         Me.InvokeIfRequired(
             Sub()
                 'Language
-                If BTN_Language.SuperTip Is Nothing Then
-                    BTN_Language.SuperTip = New SuperToolTip
+                If BTN_LanguageSettings.SuperTip Is Nothing Then
+                    BTN_LanguageSettings.SuperTip = New SuperToolTip
                 Else
-                    BTN_Language.SuperTip.Items.Clear()
+                    BTN_LanguageSettings.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_Language, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.LanguageSet, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("LanguageDescription")
 
-                BTN_Language.SuperTip.Items.AddTitle(Localizer.Tip("Language"))
-                BTN_Language.SuperTip.Items.Add(Localizer.Tip("LanguageDescription"))
-                BTN_Language.SuperTip.Items.AddSeparator()
-                BTN_Language.SuperTip.Items.Add(StatusItem)
+                BTN_LanguageSettings.SuperTip.Items.AddTitle(Localizer.Tip("Language"))
+                BTN_LanguageSettings.SuperTip.Items.Add(Localizer.Tip("LanguageDescription"))
+                BTN_LanguageSettings.SuperTip.Items.AddSeparator()
+                BTN_LanguageSettings.SuperTip.Items.Add(StatusItem)
             End Sub)
     End Sub
 
@@ -418,20 +418,20 @@ Partial Public Class Agent
         Me.InvokeIfRequired(
             Sub()
                 'Skills
-                If BTN_Skill.SuperTip Is Nothing Then
-                    BTN_Skill.SuperTip = New SuperToolTip
+                If BTN_SkillSettings.SuperTip Is Nothing Then
+                    BTN_SkillSettings.SuperTip = New SuperToolTip
                 Else
-                    BTN_Skill.SuperTip.Items.Clear()
+                    BTN_SkillSettings.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_Skill, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.SkillSet, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("SkillDescription")
 
-                BTN_Skill.SuperTip.Items.AddTitle(Localizer.Tip("Skill"))
-                BTN_Skill.SuperTip.Items.Add(Localizer.Tip("SkillDescription"))
-                BTN_Skill.SuperTip.Items.AddSeparator()
-                BTN_Skill.SuperTip.Items.Add(StatusItem)
+                BTN_SkillSettings.SuperTip.Items.AddTitle(Localizer.Tip("Skill"))
+                BTN_SkillSettings.SuperTip.Items.Add(Localizer.Tip("SkillDescription"))
+                BTN_SkillSettings.SuperTip.Items.AddSeparator()
+                BTN_SkillSettings.SuperTip.Items.Add(StatusItem)
             End Sub)
     End Sub
 
@@ -450,7 +450,7 @@ Partial Public Class Agent
 
                 Dim LayoutTipItem As New ToolTipItem
                 LayoutTipItem.Text = Localizer.Tip("ClearLayoutModuleDescription")
-                LayoutTipItem.Image = AgentImageManager.GetImage(DesignerType.myCCAgent, IconSize.Size_16x16)
+                LayoutTipItem.Image = AgentImageManager.GetImage(DesignerType.Layout, IconSize.Small)
                 BTN_ClearLayout.SuperTip.Items.AddTitle(Localizer.Tip(LayoutTipName))
                 BTN_ClearLayout.SuperTip.Items.Add(LayoutTipItem)
             End Sub)
@@ -468,7 +468,7 @@ Partial Public Class Agent
 
                 Dim LayoutTipItem As New ToolTipItem
                 LayoutTipItem.Text = Localizer.Tip("OpenLayoutModuleDescription")
-                LayoutTipItem.Image = AgentImageManager.GetImage(DesignerType.myCCDesigner, IconSize.Size_16x16)
+                LayoutTipItem.Image = AgentImageManager.GetImage(DesignerType.Layout, IconSize.Small)
 
                 BTN_OpenLayout.SuperTip.Items.AddTitle(Localizer.Tip(LayoutTipName))
                 BTN_OpenLayout.SuperTip.Items.Add(LayoutTipItem)
@@ -481,20 +481,20 @@ Partial Public Class Agent
             Sub()
 
                 'Phonecallswitchboard
-                If BTN_PhoneCallSwitchBoard.SuperTip Is Nothing Then
-                    BTN_PhoneCallSwitchBoard.SuperTip = New SuperToolTip
+                If BTN_ExtendedPhoneCallSwitchBoard.SuperTip Is Nothing Then
+                    BTN_ExtendedPhoneCallSwitchBoard.SuperTip = New SuperToolTip
                 Else
-                    BTN_PhoneCallSwitchBoard.SuperTip.Items.Clear()
+                    BTN_ExtendedPhoneCallSwitchBoard.SuperTip.Items.Clear()
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_PhoneCallSwitchboard, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.SwitchBoard, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("PhoneCallSwitchBoardDescription")
 
-                BTN_PhoneCallSwitchBoard.SuperTip.Items.AddTitle(Localizer.Tip("PhoneCallSwitchboard"))
-                BTN_PhoneCallSwitchBoard.SuperTip.Items.Add(Localizer.Tip("PhoneCallSwitchBoardDescription"))
-                BTN_PhoneCallSwitchBoard.SuperTip.Items.AddSeparator()
-                BTN_PhoneCallSwitchBoard.SuperTip.Items.Add(StatusItem)
+                BTN_ExtendedPhoneCallSwitchBoard.SuperTip.Items.AddTitle(Localizer.Tip("PhoneCallSwitchboard"))
+                BTN_ExtendedPhoneCallSwitchBoard.SuperTip.Items.Add(Localizer.Tip("PhoneCallSwitchBoardDescription"))
+                BTN_ExtendedPhoneCallSwitchBoard.SuperTip.Items.AddSeparator()
+                BTN_ExtendedPhoneCallSwitchBoard.SuperTip.Items.Add(StatusItem)
 
             End Sub)
     End Sub
@@ -511,7 +511,7 @@ Partial Public Class Agent
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_Softphone, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.Softphone, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("SoftphoneDescription")
 
                 BTN_Softphone.SuperTip.Items.AddTitle(Localizer.Tip("Softphone"))
@@ -534,7 +534,7 @@ Partial Public Class Agent
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_InternalChat, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.InternalChat, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("InternalChatDescription")
 
                 BTN_InternalChat.SuperTip.Items.AddTitle(Localizer.Tip("InternalChat"))
@@ -555,7 +555,7 @@ Partial Public Class Agent
                 End If
 
                 Dim StatusItem As New ToolTipItem
-                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_Browser, ControlState.Default)
+                StatusItem.Image = AgentImageManager.GetImage(ControlTypes.Browser, ControlState.GRAY)
                 StatusItem.Text = Localizer.Tip("BrowserDescription")
 
                 BTN_Browser.SuperTip.Items.AddTitle(Localizer.Tip("Browser"))
@@ -583,9 +583,9 @@ Partial Public Class Agent
                 ' The activated icon needs both an agent and Login. With no agent, it falls back
                 ' to the notmeetrequirement icon.
                 If API.Agent IsNot Nothing AndAlso API.Agent.Login Then
-                    StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_Logoff, ControlState.activated, IconSize.Size_16x16)
+                    StatusItem.Image = AgentImageManager.GetImage(ControlTypes.Logoff, ControlState.GREEN, IconSize.Small)
                 Else
-                    StatusItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_Logoff, ControlState.notmeetrequirement, IconSize.Size_16x16)
+                    StatusItem.Image = AgentImageManager.GetImage(ControlTypes.Logoff, ControlState.RED, IconSize.Small)
                 End If
 
                 BTN_Logoff_Statusbar.SuperTip.Items.AddTitle(Localizer.Tip("Logoff"))
@@ -637,7 +637,7 @@ Partial Public Class Agent
 
                 Dim LayoutTipItem As New ToolTipItem
                 LayoutTipItem.Text = Localizer.Tip("FindModule")
-                LayoutTipItem.Image = AgentImageManager.GetImage(ControlTypes.BTN_Find, ControlState.Default, IconSize.Size_16x16)
+                LayoutTipItem.Image = AgentImageManager.GetImage(ControlTypes.Find, ControlState.GRAY, IconSize.Small)
                 BTN_Find.SuperTip.Items.AddTitle(Localizer.Tip(LayoutTipName))
                 ' %1% in ButtonActionDescription is replaced with the localized FindModule name,
                 ' which is also the title.
@@ -774,7 +774,7 @@ Partial Public Class Agent
                 ' Only Suspend unregisters the agent. Resume and StatusChange are traced and
                 ' nothing else, so after standby the agent has to register again by other means.
                 Case Microsoft.Win32.PowerModes.Suspend
-                    API.Request_UnregisterAgent(wellevex.UnregisterReason.SystemEventSuspend)
+                    API.Request_UnregisterAgent(wellevex.UnregisterReason.PowerSaving)
             End Select
         Catch ex As Exception
             trace.Error(ex)
@@ -786,7 +786,7 @@ Partial Public Class Agent
             trace.Info("SystemEvent: ", "Session ending to ", e.Reason)
             ' Every ending reason unregisters the agent. e.Cancel is never set, so Windows is not
             ' held back from ending the session.
-            API.Request_UnregisterAgent(wellevex.UnregisterReason.SystemEventSessionEnding)
+            API.Request_UnregisterAgent(wellevex.UnregisterReason.SessionClosing)
         Catch ex As Exception
             trace.Error(ex)
         End Try
@@ -863,7 +863,7 @@ Partial Public Class Agent
 
                         ' Logoff unregisters with the same reason as SessionEnding, so both events
                         ' give the server one reason for the session going away.
-                        API.Request_UnregisterAgent(wellevex.UnregisterReason.SystemEventSessionEnding)
+                        API.Request_UnregisterAgent(wellevex.UnregisterReason.SessionClosing)
 
                     Case Else
                         ' Among the handled reasons, only this branch sets SessionLocked to True.

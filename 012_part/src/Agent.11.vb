@@ -49,7 +49,7 @@ Partial Public Class Agent
 		Try
 			' SystemParametersInfo writes the running flag into _ScreenSaverState by reference;
 			' ScreenSaverState reads that result.
-			SystemParametersInfo(SPI_GETSCREENSAVERRUNNING, 0, _ScreenSaverState, 0)
+			VellaTo.ScreenSaver.SystemParametersInfo(VellaTo.ScreenSaver.SPI_GETSCREENSAVERRUNNING, 0, _ScreenSaverState, 0)
 			' The screen-saver state is polled on every tick, but a message is sent only when it
 			' changes, so each start or stop gives one message.
 			If OldState <> ScreenSaverState Then
@@ -177,7 +177,7 @@ Partial Public Class Agent
 							If conversation.ACD IsNot Nothing AndAlso conversation.ACD.Fax_UseClassification Then
 								ClassifyConversation(conversation)
 							End If
-						Case ChannelType.Chat
+						Case ChannelType.WebChat
 							If conversation.ACD IsNot Nothing AndAlso conversation.ACD.WebChat_UseClassification Then
 								ClassifyConversation(conversation)
 							End If
@@ -264,10 +264,10 @@ Partial Public Class Agent
 			' An alerting state reached from ManualCreate, Accepted or Dialed is excluded, and
 			' only the listed conversation types signal.
 			Return conversation.State = ConversationState.Alerting AndAlso
-					conversation.PreviousState <> ConversationState.ManualCreate AndAlso
+					conversation.PreviousState <> ConversationState.Originated AndAlso
 					conversation.PreviousState <> ConversationState.Accepted AndAlso
-					conversation.PreviousState <> ConversationState.Dialed AndAlso
-					(conversation.ConversationType = ConversationType.Incoming OrElse conversation.ConversationType = ConversationType.HotLine OrElse conversation.ConversationType = ConversationType.ACDOutgoing OrElse conversation.ConversationType = ConversationType.Invite)
+					conversation.PreviousState <> ConversationState.Dialing AndAlso
+					(conversation.ConversationType = ConversationType.InboundCall OrElse conversation.ConversationType = ConversationType.InboundFixedNumber OrElse conversation.ConversationType = ConversationType.OutboundCall OrElse conversation.ConversationType = ConversationType.InternalCall)
 		Else
 			Return False
 		End If
@@ -276,7 +276,7 @@ Partial Public Class Agent
 	Private Function shouldShowPopupOrSignalPresentingState(conversation As Struct_Conversation) As Boolean
 		If conversation IsNot Nothing Then
 			Return conversation.State = ConversationState.Presenting AndAlso
-					(conversation.ConversationType = ConversationType.OutgoingPreview OrElse conversation.ConversationType = ConversationType.OutgoingPredictive OrElse conversation.ConversationType = ConversationType.EmailPreview)
+					(conversation.ConversationType = ConversationType.PreviewDialer OrElse conversation.ConversationType = ConversationType.PredictiveDialer OrElse conversation.ConversationType = ConversationType.OutboundEMail)
 		Else
 			Return False
 		End If
@@ -315,7 +315,7 @@ Partial Public Class Agent
 							If Not String.IsNullOrEmpty(My.MySettings.Default.FaxSignalTone) Then
 								filepath = My.MySettings.Default.FaxSignalTone
 							End If
-						Case ChannelType.Chat
+						Case ChannelType.WebChat
 							If Not String.IsNullOrEmpty(My.MySettings.Default.WebChatSignalTone) Then
 								filepath = My.MySettings.Default.WebChatSignalTone
 							End If
@@ -336,7 +336,7 @@ Partial Public Class Agent
 						Dim FileReader As New NAudio.Wave.AudioFileReader(filepath)
 						' The reader is wrapped in LoopStream before it is handed to WaveOut.
 						Dim [loop] = New LoopStream(FileReader)
-						NAudioPlayer = New NAudio.Wave.WaveOut()
+						NAudioPlayer = New NAudio.Wave.WaveOutEvent()
 						NAudioPlayer.Init([loop])
 						NAudioPlayer.Play()
 					End If
@@ -499,7 +499,7 @@ Partial Public Class Agent
 			If API IsNot Nothing AndAlso API.Agent IsNot Nothing Then
 				' The menu opens only while wrap-up is still running, measured against server
 				' time. Without an API or agent it never opens.
-				If API.Agent.WrapupUntil >= ServerTime.Now Then
+				If API.Agent.WrapupUntil >= wellevex.ServerTime.Now Then
 					e.Cancel = False
 				Else
 					e.Cancel = True
@@ -569,7 +569,7 @@ Partial Public Class Agent
 				Sub()
 
 				End Sub)
-			ElseIf (API.SusExpiryDate - ServerTime.Now).Days <= 90 Then
+			ElseIf (API.SusExpiryDate - wellevex.ServerTime.Now).Days <= 90 Then
 				' TimeSpan.Days truncates, so 90 days and 23 hours counts as 90 and the notice
 				' shows. An already expired support date gives a negative value and also shows it.
 				BeginInvokeIfRequired(
@@ -641,7 +641,7 @@ Partial Public Class Agent
 									 Thread.CurrentThread.CurrentCulture = CurrentCulture
 									 If API.Agent.EffectiveAgentProfile.PermitReportDesigner Then
 										 myccReport.API = API
-										 ReportingForm = New ReportDesignerForm(API, VellaTo.Permissions.Base.Permission.PermitRead) With {.Dock = DockStyle.Fill}
+										 ReportingForm = New ReportDesignerForm(API, VellaTo.Permissions.Base.Permission.Read) With {.Dock = DockStyle.Fill}
 									 ElseIf API.Agent.EffectiveAgentProfile.PermitReportExecution Then
 										 ReportingForm = New AgentReportForm(API)
 									 End If
@@ -655,7 +655,7 @@ Partial Public Class Agent
 										 Invoke(New MethodInvoker(
 										   Sub()
 											   If Not BTN_Reporting.IsDisposed Then
-												   BTN_Reporting.Image = AgentImageManager.GetImage(Nothing, IconManager.ControlState.Active, IconManager.IconSize.Normal)
+												   BTN_Reporting.Image = AgentImageManager.GetImage(Nothing, IconManager.ControlState.GREEN, IconManager.IconSize.Medium)
 											   End If
 										   End Sub))
 									 Catch ex As Exception
@@ -684,10 +684,10 @@ Partial Public Class Agent
 		If API.Agent IsNot Nothing AndAlso API.Agent.EffectiveAgentProfile.PermitReportExecution Then
 			BTN_Reporting.Visible = True
 			If ReportingForm IsNot Nothing AndAlso ReportingForm.Visible Then
-				BTN_Reporting.Image = AgentImageManager.GetImage(Nothing, IconManager.ControlState.Active, IconManager.IconSize.Normal)
+				BTN_Reporting.Image = AgentImageManager.GetImage(Nothing, IconManager.ControlState.GREEN, IconManager.IconSize.Medium)
 			Else
 
-				BTN_Reporting.Image = AgentImageManager.GetImage(Nothing, IconManager.ControlState.Normal, IconManager.IconSize.Normal)
+				BTN_Reporting.Image = AgentImageManager.GetImage(Nothing, IconManager.ControlState.GRAY, IconManager.IconSize.Medium)
 
 			End If
 

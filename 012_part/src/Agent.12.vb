@@ -72,7 +72,7 @@ Partial Public Class Agent
         If API?.Agent?.EffectiveAgentProfile?.TrayNotifyOn AndAlso API?.Agent?.EffectiveAgentProfile?.IsSupervisor Then
             ' "%A%" is replaced by the alarm name, Details is a single space, and the event args
             ' go in as Tag. The resolved alert uses the Off icon state.
-            Dim AlarmUpdatedAlerter As AlertInfo = New AlertInfo(wellevex.Localization.Localizer.Localize("Alarm"), wellevex.Localization.Localizer.Localize("AlarmResolvedHint").Replace("%A%", e.Alarm.Name), " ", AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.Off, IconManager.IconSize.Normal), e)
+            Dim AlarmUpdatedAlerter As AlertInfo = New AlertInfo(wellevex.Localization.Localizer.Localize("Alarm"), wellevex.Localization.Localizer.Localize("AlarmResolvedHint").Replace("%A%", e.Alarm.Name), " ", AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.GRAY, IconManager.IconSize.Medium), e)
             ' The AlertInfo is built on the thread that raised the event. Only the Show call goes
             ' through InvokeIfRequired.
             Me.InvokeIfRequired(
@@ -87,7 +87,7 @@ Partial Public Class Agent
         If API?.Agent?.EffectiveAgentProfile?.TrayNotifyOn AndAlso API?.Agent?.EffectiveAgentProfile?.IsSupervisor Then
             ' This has the same gating and fields as the resolved alert, with the received hint
             ' and the None icon state.
-            Dim AlarmUpdatedAlerter As AlertInfo = New AlertInfo(wellevex.Localization.Localizer.Localize("Alarm"), wellevex.Localization.Localizer.Localize("AlarmReceivedHint").Replace("%A%", e.Alarm.Name), " ", AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.None, IconManager.IconSize.Normal), e)
+            Dim AlarmUpdatedAlerter As AlertInfo = New AlertInfo(wellevex.Localization.Localizer.Localize("Alarm"), wellevex.Localization.Localizer.Localize("AlarmReceivedHint").Replace("%A%", e.Alarm.Name), " ", AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.GRAY, IconManager.IconSize.Medium), e)
             Me.InvokeIfRequired(
                     Sub()
                         UIManager.AlertControl.Show(Me, AlarmUpdatedAlerter.Caption, AlarmUpdatedAlerter.Text, AlarmUpdatedAlerter.Details, AlarmUpdatedAlerter.Image, AlarmUpdatedAlerter.HotTrackedImage, AlarmUpdatedAlerter.DisplayForm, AlarmUpdatedAlerter.Tag, AlarmUpdatedAlerter.ShowOptions, AlarmUpdatedAlerter.ShowCloseButton, AlarmUpdatedAlerter.AllowHtmlTextInCaption, AlarmUpdatedAlerter.AllowHtmlTextInText, AlarmUpdatedAlerter.AllowHtmlTextInDetails)
@@ -100,7 +100,7 @@ Partial Public Class Agent
         If API?.Agent?.EffectiveAgentProfile?.TrayNotifyOn AndAlso API?.Agent?.EffectiveAgentProfile?.IsSupervisor Then
             ' Unlike the resolved and received hints, this one also fills "%S%" with the severity
             ' name. The icon state combines the Modified and Hint flags.
-            Dim AlarmUpdatedAlerter As AlertInfo = New AlertInfo(wellevex.Localization.Localizer.Localize("Alarm"), wellevex.Localization.Localizer.Localize("AlarmChangedHint").Replace("%A%", e.Alarm.Name).Replace("%S%", e.Alarm.Severity.Name), " ", AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.Modified Or IconManager.ControlState.Hint, IconManager.IconSize.Normal), e)
+            Dim AlarmUpdatedAlerter As AlertInfo = New AlertInfo(wellevex.Localization.Localizer.Localize("Alarm"), wellevex.Localization.Localizer.Localize("AlarmChangedHint").Replace("%A%", e.Alarm.Name).Replace("%S%", e.Alarm.Severity.Name), " ", AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.ORANGE Or IconManager.ControlState.ORANGE, IconManager.IconSize.Medium), e)
             Me.InvokeIfRequired(
                     Sub()
                         UIManager.AlertControl.Show(Me, AlarmUpdatedAlerter.Caption, AlarmUpdatedAlerter.Text, AlarmUpdatedAlerter.Details, AlarmUpdatedAlerter.Image, AlarmUpdatedAlerter.HotTrackedImage, AlarmUpdatedAlerter.DisplayForm, AlarmUpdatedAlerter.Tag, AlarmUpdatedAlerter.ShowOptions, AlarmUpdatedAlerter.ShowCloseButton, AlarmUpdatedAlerter.AllowHtmlTextInCaption, AlarmUpdatedAlerter.AllowHtmlTextInText, AlarmUpdatedAlerter.AllowHtmlTextInDetails)
@@ -113,7 +113,7 @@ Partial Public Class Agent
         If API?.Agent?.EffectiveAgentProfile?.TrayNotifyOn AndAlso API?.Agent?.EffectiveAgentProfile?.IsSupervisor Then
             ' This uses the same icon state as the received alert (None), and like the updated
             ' alert it fills both "%A%" and "%S%".
-            Dim AlarmUpdatedAlerter As AlertInfo = New AlertInfo(wellevex.Localization.Localizer.Localize("Alarm"), wellevex.Localization.Localizer.Localize("AlarmOccurredHint").Replace("%A%", e.Alarm.Name).Replace("%S%", e.Alarm.Severity.Name), " ", AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.None, IconManager.IconSize.Normal), e)
+            Dim AlarmUpdatedAlerter As AlertInfo = New AlertInfo(wellevex.Localization.Localizer.Localize("Alarm"), wellevex.Localization.Localizer.Localize("AlarmOccurredHint").Replace("%A%", e.Alarm.Name).Replace("%S%", e.Alarm.Severity.Name), " ", AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.GRAY, IconManager.IconSize.Medium), e)
             Me.InvokeIfRequired(
                     Sub()
                         UIManager.AlertControl.Show(Me, AlarmUpdatedAlerter.Caption, AlarmUpdatedAlerter.Text, AlarmUpdatedAlerter.Details, AlarmUpdatedAlerter.Image, AlarmUpdatedAlerter.HotTrackedImage, AlarmUpdatedAlerter.DisplayForm, AlarmUpdatedAlerter.Tag, AlarmUpdatedAlerter.ShowOptions, AlarmUpdatedAlerter.ShowCloseButton, AlarmUpdatedAlerter.AllowHtmlTextInCaption, AlarmUpdatedAlerter.AllowHtmlTextInText, AlarmUpdatedAlerter.AllowHtmlTextInDetails)
@@ -245,7 +245,7 @@ Partial Public Class Agent
             ConnectedContacts_BarText.Caption = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Connected"), API.ConversationCount(VellaTo.GeneralEnums.ConversationState.Connected) + API.ConversationCount(VellaTo.GeneralEnums.ConversationState.Conference))
             ' Signaled sums the Signaled and Alerting states. The four counters need not add up to
             ' All, because conversations in other states are counted only there.
-            SignalledContacts_BarText.Caption = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Signaled"), API.ConversationCount(VellaTo.GeneralEnums.ConversationState.Signaled) + API.ConversationCount(VellaTo.GeneralEnums.ConversationState.Alerting))
+            SignalledContacts_BarText.Caption = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Signaled"), API.ConversationCount(VellaTo.GeneralEnums.ConversationState.Alerting) + API.ConversationCount(VellaTo.GeneralEnums.ConversationState.Alerting))
             WaitingContacts_BarText.Caption = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Waiting"), API.ConversationCount(VellaTo.GeneralEnums.ConversationState.Waiting))
         Catch ex As Exception
             trace.Error(ex)
@@ -327,11 +327,11 @@ Partial Public Class Agent
         ' A visible form maps to the Off tip and icon; a hidden form, or one still Nothing, maps
         ' to On. In every tip, "%1%" is replaced by the localized module name.
         If ReportingForm IsNot Nothing AndAlso ReportingForm.Visible Then
-            StateItem.Text = wellevex.Localization.Localizer.Tip(IconManager.ControlState.Off.ToString).Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName))
-            StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Chart, IconManager.ControlState.Off, IconManager.IconSize.Small)
+            StateItem.Text = wellevex.Localization.Localizer.Tip(IconManager.ControlState.GRAY.ToString).Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName))
+            StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
         Else
-            StateItem.Text = wellevex.Localization.Localizer.Tip(IconManager.ControlState.On.ToString).Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName))
-            StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Chart, IconManager.ControlState.On, IconManager.IconSize.Small)
+            StateItem.Text = wellevex.Localization.Localizer.Tip(IconManager.ControlState.GREEN.ToString).Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName))
+            StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
         End If
         BTN_Reporting.SuperTip.Items.AddTitle(wellevex.Localization.Localizer.Tip(ModuleName))
         BTN_Reporting.SuperTip.Items.Add(wellevex.Localization.Localizer.Tip("ButtonActionDescription").Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName)))
@@ -351,7 +351,7 @@ Partial Public Class Agent
         ' The LayoutState value names the tip resource through ToString and also selects the icon,
         ' so the tip text and icon always reflect the same state.
         StateItem.Text = wellevex.Localization.Localizer.Tip(LayoutState(StatisticsChartControlLayoutItem).ToString).Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName))
-        StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Chart, LayoutState(StatisticsChartControlLayoutItem), IconManager.IconSize.Small)
+        StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, LayoutState(StatisticsChartControlLayoutItem), IconManager.IconSize.Small)
         BTN_Charts.SuperTip.Items.AddTitle(wellevex.Localization.Localizer.Tip(ModuleName))
         BTN_Charts.SuperTip.Items.Add(wellevex.Localization.Localizer.Tip("ButtonActionDescription").Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName)))
         BTN_Charts.SuperTip.Items.Add(wellevex.Localization.Localizer.Tip("ButtonLayoutDescription").Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName)))
@@ -368,7 +368,7 @@ Partial Public Class Agent
         End If
         Dim StateItem As New ToolTipItem()
         StateItem.Text = wellevex.Localization.Localizer.Tip(LayoutState(AlarmsControlLayoutItem).ToString).Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName))
-        StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agent, LayoutState(AlarmsControlLayoutItem), IconManager.IconSize.Small)
+        StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, LayoutState(AlarmsControlLayoutItem), IconManager.IconSize.Small)
         BTN_Alarms.SuperTip.Items.AddTitle(wellevex.Localization.Localizer.Tip(ModuleName))
         BTN_Alarms.SuperTip.Items.Add(wellevex.Localization.Localizer.Tip("ButtonActionDescription").Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName)))
         BTN_Alarms.SuperTip.Items.Add(wellevex.Localization.Localizer.Tip("ButtonLayoutDescription").Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName)))
@@ -385,7 +385,7 @@ Partial Public Class Agent
         End If
         Dim StateItem As New ToolTipItem()
         StateItem.Text = wellevex.Localization.Localizer.Tip(LayoutState(AgentsControlLayoutItem).ToString).Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName))
-        StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agent, LayoutState(AgentsControlLayoutItem), IconManager.IconSize.Small)
+        StateItem.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, LayoutState(AgentsControlLayoutItem), IconManager.IconSize.Small)
         BTN_Agents.SuperTip.Items.AddTitle(wellevex.Localization.Localizer.Tip(ModuleName))
         BTN_Agents.SuperTip.Items.Add(wellevex.Localization.Localizer.Tip("ButtonActionDescription").Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName)))
         BTN_Agents.SuperTip.Items.Add(wellevex.Localization.Localizer.Tip("ButtonLayoutDescription").Replace("%1%", wellevex.Localization.Localizer.Tip(ModuleName)))

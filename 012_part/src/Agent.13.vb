@@ -112,7 +112,7 @@ Partial Public Class Agent
         Dim tipItem As New ToolTipItem()
         ' The state shown is that of the conversations layout item.
         tipItem.Text = Localizer.Tip(LayoutState(ConversationsControlLayoutItem).ToString()).Replace("%1%", Localizer.Tip(key))
-        tipItem.Image = AgentImageManager.GetImage(ControlTypes.Conversations, LayoutState(ConversationsControlLayoutItem), IconSize.Small)
+        tipItem.Image = AgentImageManager.GetImage(ControlTypes.Contacts, LayoutState(ConversationsControlLayoutItem), IconSize.Small)
         BTN_Conversations.SuperTip.Items.AddTitle(Localizer.Tip(key))
         BTN_Conversations.SuperTip.Items.Add(Localizer.Tip("ButtonActionDescription").Replace("%1%", Localizer.Tip(key)))
         BTN_Conversations.SuperTip.Items.Add(Localizer.Tip("ButtonLayoutDescription").Replace("%1%", Localizer.Tip(key)))
@@ -159,7 +159,7 @@ Partial Public Class Agent
 
         Dim tipItem As New ToolTipItem()
         tipItem.Text = Localizer.Tip(LayoutState(LanguageSettingsControlLayoutItem).ToString()).Replace("%1%", Localizer.Tip(key))
-        tipItem.Image = AgentImageManager.GetImage(ControlTypes.LanguageSettings, LayoutState(LanguageSettingsControlLayoutItem), IconSize.Small)
+        tipItem.Image = AgentImageManager.GetImage(ControlTypes.LanguageSet, LayoutState(LanguageSettingsControlLayoutItem), IconSize.Small)
         BTN_LanguageSettings.SuperTip.Items.AddTitle(Localizer.Tip(key))
         BTN_LanguageSettings.SuperTip.Items.Add(Localizer.Tip("ButtonActionDescription").Replace("%1%", Localizer.Tip(key)))
         BTN_LanguageSettings.SuperTip.Items.Add(Localizer.Tip("ButtonLayoutDescription").Replace("%1%", Localizer.Tip(key)))
@@ -181,7 +181,7 @@ Partial Public Class Agent
 
         Dim tipItem As New ToolTipItem()
         tipItem.Text = Localizer.Tip(LayoutState(SkillSettingsControlLayoutItem).ToString()).Replace("%1%", Localizer.Tip(key))
-        tipItem.Image = AgentImageManager.GetImage(ControlTypes.SkillSettings, LayoutState(SkillSettingsControlLayoutItem), IconSize.Small)
+        tipItem.Image = AgentImageManager.GetImage(ControlTypes.SkillSet, LayoutState(SkillSettingsControlLayoutItem), IconSize.Small)
         BTN_SkillSettings.SuperTip.Items.AddTitle(Localizer.Tip(key))
         BTN_SkillSettings.SuperTip.Items.Add(Localizer.Tip("ButtonActionDescription").Replace("%1%", Localizer.Tip(key)))
         BTN_SkillSettings.SuperTip.Items.Add(Localizer.Tip("ButtonLayoutDescription").Replace("%1%", Localizer.Tip(key)))
@@ -205,7 +205,7 @@ Partial Public Class Agent
 
         Dim tipItem As New ToolTipItem()
         tipItem.Text = Localizer.Tip(LayoutState(ExtendedPhoneCallSwitchBoardLayoutItem).ToString()).Replace("%1%", Localizer.Tip(key))
-        tipItem.Image = AgentImageManager.GetImage(ControlTypes.ExtendedPhoneCallSwitchBoard, LayoutState(ExtendedPhoneCallSwitchBoardLayoutItem), IconSize.Small)
+        tipItem.Image = AgentImageManager.GetImage(ControlTypes.SwitchBoard, LayoutState(ExtendedPhoneCallSwitchBoardLayoutItem), IconSize.Small)
         BTN_ExtendedPhoneCallSwitchBoard.SuperTip.Items.AddTitle(Localizer.Tip(key))
         BTN_ExtendedPhoneCallSwitchBoard.SuperTip.Items.Add(Localizer.Tip("ButtonActionDescription").Replace("%1%", Localizer.Tip(key)))
         BTN_ExtendedPhoneCallSwitchBoard.SuperTip.Items.Add(Localizer.Tip("ButtonLayoutDescription").Replace("%1%", Localizer.Tip(key)))

@@ -212,12 +212,12 @@ Partial Public Class Agent
             ' The button shows the Mute image while the microphone is live and the UnMute image
             ' while it is muted.
             If Not e.Muted Then
-                Me.BTN_MicrophoneMute.Image = AgentImageManager.GetImage(MicromuteType.Mute, IconSize.Normal)
-                Me.BTN_MicrophoneMute_Statusbar.Glyph = AgentImageManager.GetImage(MicromuteType.Mute, IconSize.Small)
+                Me.BTN_MicrophoneMute.Image = AgentImageManager.GetImage(MicromuteType.Muted, IconSize.Medium)
+                Me.BTN_MicrophoneMute_Statusbar.Glyph = AgentImageManager.GetImage(MicromuteType.Muted, IconSize.Small)
 
             Else
-                Me.BTN_MicrophoneMute.Image = AgentImageManager.GetImage(MicromuteType.UnMute, IconSize.Normal)
-                Me.BTN_MicrophoneMute_Statusbar.Glyph = AgentImageManager.GetImage(MicromuteType.UnMute, IconSize.Small)
+                Me.BTN_MicrophoneMute.Image = AgentImageManager.GetImage(MicromuteType.Open, IconSize.Medium)
+                Me.BTN_MicrophoneMute_Statusbar.Glyph = AgentImageManager.GetImage(MicromuteType.Open, IconSize.Small)
             End If
 
             Me.CreateSupertip_MicroMute(e.Muted)
@@ -236,7 +236,7 @@ Partial Public Class Agent
 
             ' The event arguments are passed with the alert, so the popup keeps a reference to the
             ' conversation that raised it.
-            Dim info = New AlertInfo(Localizer.Localize("MaxContactHandlingTime"), Localizer.Localize("MaxContactHandlingTimeReached"), " ", AgentImageManager.GetImage(e.Conversation, IconSize.Normal), e)
+            Dim info = New AlertInfo(Localizer.Localize("MaxContactHandlingTime"), Localizer.Localize("MaxContactHandlingTimeReached"), " ", AgentImageManager.GetImage(e.Conversation, IconSize.Medium), e)
             Me.InfoPopup.Show(Me, info)
 
         Catch ex As Exception
@@ -254,9 +254,9 @@ Partial Public Class Agent
             ' For example, 90 seconds becomes "00:01:30". A negative value selects the text that
             ' has no remaining time in it.
             If e.RemainingTime >= TimeSpan.Zero Then
-                info = New AlertInfo(Localizer.Localize("WarnContactHandlingTime"), Localizer.Localize("WarnContactHandlingTimeReached").Replace("%", e.RemainingTime.ToString), " ", AgentImageManager.GetImage(e.Conversation, IconSize.Normal), e)
+                info = New AlertInfo(Localizer.Localize("WarnContactHandlingTime"), Localizer.Localize("WarnContactHandlingTimeReached").Replace("%", e.RemainingTime.ToString), " ", AgentImageManager.GetImage(e.Conversation, IconSize.Medium), e)
             Else
-                info = New AlertInfo(Localizer.Localize("WarnContactHandlingTime"), Localizer.Localize("WarnContactHandlingTimeReachedWithoutMaxHandlingTime"), " ", AgentImageManager.GetImage(e.Conversation, IconSize.Normal), e)
+                info = New AlertInfo(Localizer.Localize("WarnContactHandlingTime"), Localizer.Localize("WarnContactHandlingTimeReachedWithoutMaxHandlingTime"), " ", AgentImageManager.GetImage(e.Conversation, IconSize.Medium), e)
             End If
             Me.InfoPopup.Show(Me, info)
         Catch ex As Exception
@@ -349,7 +349,7 @@ Partial Public Class Agent
             ' Requests and revocations open the answer form with WithOK False, and withdrawals use
             ' True. Each event opens a new non-modal form, and nothing here closes one opened
             ' earlier.
-            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.LogoffPermission, e.ConstraintReason)
+            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.Logoff, e.ConstraintReason)
             newPermission.TopMost = True
             newPermission.WithOK = False
             newPermission.Show()
@@ -365,7 +365,7 @@ Partial Public Class Agent
     ''' <param name="e">Arguments of the event.</param>
     Private Sub LogoffPermissionWithdraw(ByVal sender As Object, ByVal e As AgentLogoffPermissionEventArgs)
         Try
-            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.LogoffPermission, e.ConstraintReason)
+            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.Logoff, e.ConstraintReason)
             newPermission.TopMost = True
             newPermission.WithOK = True
             newPermission.Show()
@@ -381,7 +381,7 @@ Partial Public Class Agent
     ''' <param name="e">Arguments of the event.</param>
     Private Sub LogoffPermissionRevoke(ByVal sender As Object, ByVal e As AgentLogoffPermissionEventArgs)
         Try
-            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.LogoffPermission, e.ConstraintReason)
+            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.Logoff, e.ConstraintReason)
             newPermission.TopMost = True
             newPermission.WithOK = False
             newPermission.Show()
@@ -393,7 +393,7 @@ Partial Public Class Agent
     Private Sub AgentActivityPermissionRequested(ByVal sender As Object, ByVal e As AgentActivityPermissionEventArgs)
         Try
             ' Activity permissions also pass the activity type to the answer form.
-            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.AgentActivityPermission, e.ConstraintReason, e.ActivityType)
+            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.Activity, e.ConstraintReason, e.ActivityType)
             newPermission.TopMost = True
             newPermission.WithOK = False
             newPermission.Show()
@@ -404,7 +404,7 @@ Partial Public Class Agent
 
     Private Sub AgentActivityPermissionWithdrawn(ByVal sender As Object, ByVal e As AgentActivityPermissionEventArgs)
         Try
-            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.AgentActivityPermission, e.ConstraintReason, e.ActivityType)
+            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.Activity, e.ConstraintReason, e.ActivityType)
             newPermission.TopMost = True
             newPermission.WithOK = True
             newPermission.Show()
@@ -415,7 +415,7 @@ Partial Public Class Agent
 
     Private Sub AgentActivityPermissionRevoked(ByVal sender As Object, ByVal e As AgentActivityPermissionEventArgs)
         Try
-            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.AgentActivityPermission, e.ConstraintReason, e.ActivityType)
+            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.Activity, e.ConstraintReason, e.ActivityType)
             newPermission.TopMost = True
             newPermission.WithOK = False
             newPermission.Show()
@@ -474,7 +474,7 @@ Partial Public Class Agent
 
     Private Sub WrapupPermissionRequested(ByVal sender As Object, ByVal e As AgentWrapupPermissionEventArgs)
         Try
-            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.WrapupPermission, e.ConstraintReason)
+            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.Wrapup, e.ConstraintReason)
             newPermission.TopMost = True
             newPermission.WithOK = False
             newPermission.Show()
@@ -484,7 +484,7 @@ Partial Public Class Agent
     End Sub
     Private Sub WrapupWithdrawn(ByVal sender As Object, ByVal e As AgentWrapupPermissionEventArgs)
         Try
-            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.WrapupPermission, e.ConstraintReason)
+            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.Wrapup, e.ConstraintReason)
             newPermission.TopMost = True
             newPermission.WithOK = True
             newPermission.Show()
@@ -495,7 +495,7 @@ Partial Public Class Agent
 
     Private Sub WrapupRevoked(ByVal sender As Object, ByVal e As AgentWrapupPermissionEventArgs)
         Try
-            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.WrapupPermission, e.ConstraintReason)
+            Dim newPermission As New PermissionAnswerForm(Me, Me.API, PermissionType.Wrapup, e.ConstraintReason)
             newPermission.TopMost = True
             newPermission.WithOK = False
             newPermission.Show()

@@ -32,12 +32,12 @@ Partial Public Class Agent
         Dim toolTipItem1 As New DevExpress.Utils.ToolTipItem()
         ' Microfon = True means the microphone is open, so the tip shows the unmute icon. Any
         ' other value shows the muted text and icon.
-        If Me.Softphone.SipPhone.Microfon = True Then
+        If API.PhoneManager.MicrophoneOpen = True Then
             toolTipItem1.Text = Localizer.Tip("MicrophoneOpen")
-            toolTipItem1.Image = Me.AgentImageManager.GetImage(IconManager.MicromuteType.MICROPHONE_UNMUTE, IconManager.IconSize.Loader_Icon_32x32)
+            toolTipItem1.Image = Me.AgentImageManager.GetImage(IconManager.MicromuteType.Open, IconManager.IconSize.Medium)
         Else
             toolTipItem1.Text = Localizer.Tip("MicrophoneMuted")
-            toolTipItem1.Image = Me.AgentImageManager.GetImage(IconManager.MicromuteType.MICROPHONE_MUTE, IconManager.IconSize.Loader_Icon_32x32)
+            toolTipItem1.Image = Me.AgentImageManager.GetImage(IconManager.MicromuteType.Muted, IconManager.IconSize.Medium)
         End If
 
         ' add a simple text item
@@ -129,7 +129,7 @@ Partial Public Class Agent
                             If Not String.IsNullOrEmpty(e.Value) Then
                                 ' Each entry starts on a new line, e.g. a visible key "Order" with
                                 ' value "42" adds NewLine & "Order [42]" after localizing the key.
-                                attachedData &= String.Format("{0}{1} [{2}]", Environment.NewLine, Localize(e.Key), e.Value)
+                                attachedData &= String.Format("{0}{1} [{2}]", Environment.NewLine, wellevex.Localization.Localizer.Localize(e.Key), e.Value)
                             End If
                         End If
                     End If
@@ -137,14 +137,14 @@ Partial Public Class Agent
 
                 ' The title reads "Channel:Name/Language". Name is empty when the conversation has
                 ' neither ACD nor Campaign. The conversation is passed as the alert tag.
-                Dim alertInfo As New DevExpress.XtraBars.Alerter.AlertInfo(String.Format("{0}:{1}/{2}", Localize(co.ChannelType), text, language),
-                                                               String.Format("{0}:{1}", Localize("AttachedData"), attachedData), "",
-                                                               Me.AgentImageManager.GetImage(co, IconManager.IconSize.Loader_Icon_48x48), co)
+                Dim alertInfo As New DevExpress.XtraBars.Alerter.AlertInfo(String.Format("{0}:{1}/{2}", wellevex.Localization.Localizer.Localize(co.ChannelType), text, language),
+                                                               String.Format("{0}:{1}", wellevex.Localization.Localizer.Localize("AttachedData"), attachedData), "",
+                                                               Me.AgentImageManager.GetImage(co, IconManager.IconSize.Medium), co)
                 Me.InfoPopup.Show(Me, alertInfo)
             Else
-                Dim alertInfo As New DevExpress.XtraBars.Alerter.AlertInfo(String.Format("{0}:{1}/{2}", Localize(co.ChannelType), text, language),
-                                                               String.Format("{0}:{1}", Localize("AttachedData"), attachedData), "",
-                                                               Me.AgentImageManager.GetImage(co, IconManager.IconSize.Loader_Icon_48x48), co)
+                Dim alertInfo As New DevExpress.XtraBars.Alerter.AlertInfo(String.Format("{0}:{1}/{2}", wellevex.Localization.Localizer.Localize(co.ChannelType), text, language),
+                                                               String.Format("{0}:{1}", wellevex.Localization.Localizer.Localize("AttachedData"), attachedData), "",
+                                                               Me.AgentImageManager.GetImage(co, IconManager.IconSize.Medium), co)
                 Me.InfoPopup.Show(Me, alertInfo)
             End If
 
@@ -192,7 +192,7 @@ Partial Public Class Agent
             ' This uses the event's own State, while the check below uses the conversation's
             ' state. The window is only raised for entering conversations when the agent's
             ' BringToFront flag is set.
-            If (CCevent.State = ConversationState.Entering) AndAlso
+            If (CCevent.State = ConversationState.Initialized) AndAlso
                  API.Agent.BringToFront Then
                 ' FindWindow looks up a top-level window by its caption. Another window with the
                 ' same caption as this form could be the one brought forward.
@@ -498,13 +498,13 @@ Partial Public Class Agent
             ' The localized text carries a %1% placeholder, which is replaced by the localized
             ' result code. The other lines follow as "Label: value", one per line, with no
             ' trailing newline after the subject.
-            info &= Localize("ManualCreateResultError").Replace("%1%", Localize(e.Result)) & Environment.NewLine
-            info &= Localize("Recipient") & ": " & e.Recipient & Environment.NewLine
-            info &= Localize("Sender") & ": " & e.Sender & Environment.NewLine
-            info &= Localize("Subject") & ": " & e.Subject
+            info &= wellevex.Localization.Localizer.Localize("ManualCreateResultError").Replace("%1%", wellevex.Localization.Localizer.Localize(e.Result)) & Environment.NewLine
+            info &= wellevex.Localization.Localizer.Localize("Recipient") & ": " & e.Recipient & Environment.NewLine
+            info &= wellevex.Localization.Localizer.Localize("Sender") & ": " & e.Sender & Environment.NewLine
+            info &= wellevex.Localization.Localizer.Localize("Subject") & ": " & e.Subject
 
 
-            Dim f As New myCCControls.InfoForm(info, Localize("ERROR"), False)
+            Dim f As New myCCControls.InfoForm(info, wellevex.Localization.Localizer.Localize("ERROR"), False)
             myCCControls.FormHelper.ShowFormular(f, True)
             ' The width is applied after ShowFormular, so the form is resized once it is already
             ' displayed.

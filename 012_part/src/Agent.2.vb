@@ -85,9 +85,7 @@ Partial Public Class Agent
     Private LogoffAllowed As Boolean = False
 
     'Zusatzklassen
-    Public Shared API As New wellevex.Agent.AgentAPI
-    Public SplashScreen As New SplashScreen
-    Public Shared MyRegistry As New RegistryManager(Registry.CurrentUser, RegistryPath.Default)
+    Public Shared MyRegistry As New RegistryManager(Microsoft.Win32.Registry.CurrentUser, RegistryPath.Agent)
 
     ''' <summary>
     ''' AutoResetEvent releases one waiting thread per Set and then resets itself. Several Sets made
@@ -142,7 +140,7 @@ Partial Public Class Agent
 
         ' Clearing first keeps the menu at exactly one entry.
         wrapupButtonContextMenuStrip.Items.Clear()
-        wrapupButtonContextMenuStrip.Items.Add(wellevex.Localization.Localizer.Localize("TerminateWrapup"), AgentImageManager.GetImage(WrapupType.TerminateWrapup, IconSize.Small))
+        wrapupButtonContextMenuStrip.Items.Add(wellevex.Localization.Localizer.Localize("TerminateWrapup"), AgentImageManager.GetImage(WrapupType.[No], IconSize.Small))
         BTN_Wrapup.ContextMenuStrip = wrapupButtonContextMenuStrip
 
         ControlsArea.RegisterUserCustomizationForm(GetType(LayoutCustomisationForm))

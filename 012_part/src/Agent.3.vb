@@ -154,29 +154,29 @@ Partial Public Class Agent
     Public Sub InitIcons()
         Me.InvokeIfRequired(
             Sub()
-                BTN_ClearLayout.Image = AgentImageManager.GetImage(DesignerType.Reset, IconSize.Large)
-                BTN_OpenLayout.Image = AgentImageManager.GetImage(DesignerType.DesignerMenu, IconSize.Large)
+                BTN_ClearLayout.Image = AgentImageManager.GetImage(DesignerType.Clear, IconSize.Medium)
+                BTN_OpenLayout.Image = AgentImageManager.GetImage(DesignerType.Layout, IconSize.Medium)
 
-                BTN_MicrophoneMute.Image = AgentImageManager.GetImage(MicromuteType.Mute, IconSize.Large)
-                BTN_MicrophoneMute_Statusbar.Glyph = AgentImageManager.GetImage(MicromuteType.Mute, IconSize.Small)
+                BTN_MicrophoneMute.Image = AgentImageManager.GetImage(MicromuteType.Muted, IconSize.Medium)
+                BTN_MicrophoneMute_Statusbar.Glyph = AgentImageManager.GetImage(MicromuteType.Muted, IconSize.Small)
 
-                BTN_Activity.Image = AgentImageManager.GetImage(ActivityType.Unavailable, IconSize.Large)
-                BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(ActivityType.Unavailable, IconSize.Small)
+                BTN_Activity.Image = AgentImageManager.GetImage(ActivityType.Manual, IconSize.Medium)
+                BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(ActivityType.Manual, IconSize.Small)
 
-                BTN_Logoff_Statusbar.Glyph = AgentImageManager.GetImage(ControlTypes.BTN_Logoff, ControlState.Default, IconSize.Small)
+                BTN_Logoff_Statusbar.Glyph = AgentImageManager.GetImage(ControlTypes.Logoff, ControlState.GRAY, IconSize.Small)
 
-                BTN_Wrapup.Image = AgentImageManager.GetImage(WrapupType.Unknown, IconSize.Large)
-                BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(WrapupType.Unknown, IconSize.Small)
+                BTN_Wrapup.Image = AgentImageManager.GetImage(WrapupType.[No], IconSize.Medium)
+                BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(WrapupType.[No], IconSize.Small)
 
-                BTN_AcceptPhoneCall.Image = AgentImageManager.GetImage(ChannelType.telephony, ChannelState.Notifying, IconSize.Large)
-                BTN_AcceptPhoneCall_Statusbar.Glyph = AgentImageManager.GetImage(ChannelType.telephony, ChannelState.Notifying, IconSize.Small)
+                BTN_AcceptPhoneCall.Image = AgentImageManager.GetImage(ChannelType.PhoneCall, ChannelState.Ringing, IconSize.Medium)
+                BTN_AcceptPhoneCall_Statusbar.Glyph = AgentImageManager.GetImage(ChannelType.PhoneCall, ChannelState.Ringing, IconSize.Small)
 
-                BTN_AcceptTextbasedContact.Image = AgentImageManager.GetImage(ChannelType.text, ChannelState.Notifying, IconSize.Large)
-                BTN_AcceptTextbasedContact_Statusbar.Glyph = AgentImageManager.GetImage(ChannelType.text, ChannelState.Notifying, IconSize.Small)
+                BTN_AcceptTextbasedContact.Image = AgentImageManager.GetImage(ChannelType.EMail, ChannelState.Ringing, IconSize.Medium)
+                BTN_AcceptTextbasedContact_Statusbar.Glyph = AgentImageManager.GetImage(ChannelType.EMail, ChannelState.Ringing, IconSize.Small)
 
-                BTN_Reporting.Image = AgentImageManager.GetImage(ControlTypes.BTN_Reporting, ControlState.Down, IconSize.Large)
-                BTN_Record.Image = AgentImageManager.GetImage(ControlTypes.BTN_Record, ControlState.Down, IconSize.Large)
-                BTN_Record_Statusbar.Glyph = AgentImageManager.GetImage(ControlTypes.BTN_Record, ControlState.Down, IconSize.Small)
+                BTN_Reporting.Image = AgentImageManager.GetImage(ControlTypes.Reporting, ControlState.RED, IconSize.Medium)
+                BTN_Record.Image = AgentImageManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Medium)
+                BTN_Record_Statusbar.Glyph = AgentImageManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Small)
             End Sub)
     End Sub
 
@@ -195,38 +195,38 @@ Partial Public Class Agent
                     If API.PhoneManager IsNot Nothing Then
                         ' While any CTI state other than None is active, recording is disabled and
                         ' shown as Down whatever the recording state is.
-                        If API.PhoneManager.CTIState <> CTIState.None Then
-                            BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.BTN_Record, ControlState.Down, IconSize.Large)
+                        If API.PhoneManager.CTIState <> CTIState.NotUsed Then
+                            BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Medium)
                             BTN_Record.Enabled = False
-                            BTN_Record_Statusbar.Glyph = FormHelper.IconsManager.GetImage(ControlTypes.BTN_Record, ControlState.Down, IconSize.Small)
+                            BTN_Record_Statusbar.Glyph = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Small)
                         Else
                             Dim tmpRecordingState As VellaTo.RecordingState = API.GetRecordingState()
                             ' A state not listed here leaves the button exactly as it was before.
                             Select Case tmpRecordingState
-                                Case VellaTo.RecordingState.Available
+                                Case VellaTo.RecordingState.RecordingPossible
                                     'set button to be clickable and not changed
                                     BTN_Record.Enabled = True
-                                    BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.BTN_Record, ControlState.Default, IconSize.Large)
-                                    BTN_Record_Statusbar.Glyph = FormHelper.IconsManager.GetImage(ControlTypes.BTN_Record, ControlState.Default, IconSize.Small)
-                                Case VellaTo.RecordingState.Active
+                                    BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.GRAY, IconSize.Medium)
+                                    BTN_Record_Statusbar.Glyph = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.GRAY, IconSize.Small)
+                                Case VellaTo.RecordingState.isRecording
                                     'set button to be clickable and changed
                                     BTN_Record.Enabled = True
                                     ' Down is used for both Active and Unavailable. Only Enabled
                                     ' tells them apart.
-                                    BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.BTN_Record, ControlState.Down, IconSize.Large)
-                                    BTN_Record_Statusbar.Glyph = FormHelper.IconsManager.GetImage(ControlTypes.BTN_Record, ControlState.Down, IconSize.Small)
-                                Case VellaTo.RecordingState.Unavailable
+                                    BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Medium)
+                                    BTN_Record_Statusbar.Glyph = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Small)
+                                Case VellaTo.RecordingState.RecordingImpossible
                                     'set button to be NOT clickable and changed
                                     BTN_Record.Enabled = False
-                                    BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.BTN_Record, ControlState.Down, IconSize.Large)
-                                    BTN_Record_Statusbar.Glyph = FormHelper.IconsManager.GetImage(ControlTypes.BTN_Record, ControlState.Down, IconSize.Small)
+                                    BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Medium)
+                                    BTN_Record_Statusbar.Glyph = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Small)
 
                             End Select
                         End If
                     Else
                         ' Without a phone manager, only the large button is updated here. The
                         ' status bar item gets only its Enabled value, from the line below.
-                        BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.BTN_Record, ControlState.Down, IconSize.Large)
+                        BTN_Record.Image = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Medium)
                         BTN_Record.Enabled = False
                     End If
 
@@ -255,7 +255,7 @@ Partial Public Class Agent
         Select Case Rights
             ' Only a permission of Active allows a click to toggle recording. Every other value is
             ' just traced.
-            Case VellaTo.RecordingState.Active
+            Case VellaTo.RecordingState.isRecording
                 trace.Verbose("Recording clicked and permitted")
                 ' The phone manager's current recording flag decides whether this click stops or
                 ' starts recording.

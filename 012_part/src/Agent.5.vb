@@ -31,7 +31,7 @@ Partial Public Class Agent
 
 #Region " Fields "
 
-    Private Icon_Progress As AutoResetEvent
+    Private Icon_Progress As New AutoResetEvent(False)
     Private ConnectedPBX As String
     ''' <summary>
     ''' When True, the SerializedLayout setter ignores incoming layouts.
@@ -43,8 +43,8 @@ Partial Public Class Agent
 
 #Region " Properties "
 
-    Private WithEvents SystemEvents_Timer As System.Timers.Timer
-    Private WithEvents saveLayoutTimer As System.Timers.Timer
+    Private WithEvents SystemEvents_Timer As New System.Timers.Timer(1000)
+    Private WithEvents saveLayoutTimer As New System.Timers.Timer(1000)
 
 #End Region
 
@@ -70,7 +70,7 @@ Partial Public Class Agent
 
             API.Request_UnregisterAgent()
             API.PhoneManager.Close()
-            API.Close()
+            API.Stop()
             LogWriter.GetLogWriter.Close()
             LogWriter.GetLogWriter.StopThread()
 
@@ -136,7 +136,7 @@ Partial Public Class Agent
             End If
 
             If (API.Agent.Channels.Count <> 0) OrElse
-                (API.PhoneManager.IsActive And Not API.PhoneManager.HasLineInState(ChannelState.Receive)) Then
+                (API.PhoneManager.IsActive And Not API.PhoneManager.HasLineInState(ChannelState.Ringing)) Then
                 e.Cancel = True
 
                 If API.Agent.Channels.Count > 0 Then
@@ -230,11 +230,10 @@ Partial Public Class Agent
                             ControlsArea.SuspendLayout()
 
                             ' A null or empty layout falls back to the default embedded in
-                            ' CCAgent.Resources. This only works if that assembly is already
-                            ' loaded, since GetAssemblies lists loaded ones only. If the assembly
-                            ' or the resource is missing, the layout stays unchanged.
+                            ' CCAgent (CCAgent.Resources.defaultLayout.xml). If the resource is
+                            ' missing, the layout stays unchanged.
                             If value Is Nothing OrElse value.Length = 0 Then
-                                Dim resourceAssembly As Assembly = AppDomain.CurrentDomain.GetAssemblies().FirstOrDefault(Function(ass) ass.GetName().Name = "CCAgent.Resources")
+                                Dim resourceAssembly As Assembly = AppDomain.CurrentDomain.GetAssemblies().FirstOrDefault(Function(ass) ass.GetName().Name = "CCAgent")
 
                                 If resourceAssembly IsNot Nothing Then
                                     Using stream As Stream = resourceAssembly.GetManifestResourceStream("CCAgent.Resources.defaultLayout.xml")
@@ -472,7 +471,7 @@ Partial Public Class Agent
         Me.InvokeIfRequired(
             Sub()
                 Icons_UpdaterEvent.[Set]()
-                Set_BTN_MicroPhoneMute_Icon(e.MicrophoneMuteState)
+                SetMicrophoneMuteInfo(sender, e)
             End Sub)
     End Sub
 
@@ -689,10 +688,10 @@ Partial Public Class Agent
                 Try
                     ' The logoff button is enabled only while the agent is logged in.
                     If API.Agent IsNot Nothing AndAlso API.Agent.Login Then
-                        BTN_Logoff_Statusbar.Glyph = AgentImageManager.GetImage(ControlTypes.BTN_Logoff_Statusbar, ControlState.Normal, IconSize.Small)
+                        BTN_Logoff_Statusbar.Glyph = AgentImageManager.GetImage(ControlTypes.Logoff, ControlState.GRAY, IconSize.Small)
                         BTN_Logoff_Statusbar.Enabled = True
                     Else
-                        BTN_Logoff_Statusbar.Glyph = AgentImageManager.GetImage(ControlTypes.BTN_Logoff_Statusbar, ControlState.Disabled, IconSize.Small)
+                        BTN_Logoff_Statusbar.Glyph = AgentImageManager.GetImage(ControlTypes.Logoff, ControlState.GRAY, IconSize.Small)
                         BTN_Logoff_Statusbar.Enabled = False
                     End If
 

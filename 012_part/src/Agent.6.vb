@@ -36,8 +36,8 @@ Partial Public Class Agent
                         If API.Agent.ActivityType Is Nothing Then
 
                             ' An activity without a type is shown with the Break icon.
-                            BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.Break, IconManager.IconSize.MediumSize)
-                            BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.Break, IconManager.IconSize.SmallSize)
+                            BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.Manual, IconManager.IconSize.Medium)
+                            BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.Manual, IconManager.IconSize.Small)
 
                         Else
 
@@ -47,8 +47,8 @@ Partial Public Class Agent
                                 ' AllowCalls is tested before AutomaticRelease, so a type with
                                 ' both flags set shows the CanTakeCallsWork icon, not
                                 ' BatchProgress.
-                                BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.CanTakeCallsWork, IconManager.IconSize.MediumSize)
-                                BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.CanTakeCallsWork, IconManager.IconSize.SmallSize)
+                                BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.WithCalls, IconManager.IconSize.Medium)
+                                BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.WithCalls, IconManager.IconSize.Small)
 
                             Else
 
@@ -56,16 +56,16 @@ Partial Public Class Agent
                                 If API.Agent.ActivityType.AutomaticRelease Then
 
                                     ' Activities not allowing calls and automatically release after BatchSize
-                                    BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.BatchProgress, IconManager.IconSize.MediumSize)
-                                    BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.BatchProgress, IconManager.IconSize.SmallSize)
+                                    BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.Dynamic, IconManager.IconSize.Medium)
+                                    BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.Dynamic, IconManager.IconSize.Small)
 
                                 Else
 
                                     ' Default
-                                    BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.Break, IconManager.IconSize.MediumSize)
+                                    BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.Manual, IconManager.IconSize.Medium)
                                     ' Types that neither allow calls nor release automatically
                                     ' share the Break icon with an activity that has no type.
-                                    BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.Break, IconManager.IconSize.SmallSize)
+                                    BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.Manual, IconManager.IconSize.Small)
 
                                 End If
 
@@ -77,8 +77,8 @@ Partial Public Class Agent
 
                         ' The activity button and the wrap-up button below are set independently,
                         ' so an agent can show Connected here and any wrap-up state there.
-                        BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.Connected, IconManager.IconSize.MediumSize)
-                        BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.Connected, IconManager.IconSize.SmallSize)
+                        BTN_Activity.Image = AgentImageManager.GetImage(IconManager.ActivityType.[No], IconManager.IconSize.Medium)
+                        BTN_Activity_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.ActivityType.[No], IconManager.IconSize.Small)
 
                     End If
 
@@ -90,33 +90,33 @@ Partial Public Class Agent
                     If API.Agent.Wrapup Then
 
                         ' wrapup
-                        BTN_Wrapup.Image = AgentImageManager.GetImage(IconManager.WrapupType.Wrapup, IconManager.IconSize.MediumSize)
+                        BTN_Wrapup.Image = AgentImageManager.GetImage(IconManager.WrapupType.Manual, IconManager.IconSize.Medium)
                         ' The Wrapup flag wins over the timed states, so a future WrapupUntil or
                         ' UnavailableForPhoneCallUntil is ignored while it is set.
-                        BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.WrapupType.Wrapup, IconManager.IconSize.SmallSize)
+                        BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.WrapupType.Manual, IconManager.IconSize.Small)
 
                     ElseIf API.Agent.WrapupUntil > wellevex.ServerTime.Now Then
 
                         ' preview
-                        BTN_Wrapup.Image = AgentImageManager.GetImage(IconManager.WrapupType.Preview, IconManager.IconSize.MediumSize)
+                        BTN_Wrapup.Image = AgentImageManager.GetImage(IconManager.WrapupType.Dynamic, IconManager.IconSize.Medium)
                         ' WrapupUntil is compared with server time, the same clock the progress
                         ' loop and API_ActivityChanged use.
-                        BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.WrapupType.Preview, IconManager.IconSize.SmallSize)
+                        BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.WrapupType.Dynamic, IconManager.IconSize.Small)
 
                     ElseIf API.Agent.UnavailableForPhoneCallUntil > wellevex.ServerTime.Now Then
 
                         ' monitoring
-                        BTN_Wrapup.Image = AgentImageManager.GetImage(IconManager.WrapupType.MonitoringActivity, IconManager.IconSize.MediumSize)
+                        BTN_Wrapup.Image = AgentImageManager.GetImage(IconManager.WrapupType.Unavailable, IconManager.IconSize.Medium)
                         ' Monitoring is shown only when there is neither wrap-up nor a future
                         ' WrapupUntil.
-                        BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.WrapupType.MonitoringActivity, IconManager.IconSize.SmallSize)
+                        BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.WrapupType.Unavailable, IconManager.IconSize.Small)
 
                     Else
 
                         ' idle
-                        BTN_Wrapup.Image = AgentImageManager.GetImage(IconManager.WrapupType.Idle, IconManager.IconSize.MediumSize)
+                        BTN_Wrapup.Image = AgentImageManager.GetImage(IconManager.WrapupType.[No], IconManager.IconSize.Medium)
                         ' Past or unset end times fall through to idle.
-                        BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.WrapupType.Idle, IconManager.IconSize.SmallSize)
+                        BTN_Wrapup_Statusbar.Glyph = AgentImageManager.GetImage(IconManager.WrapupType.[No], IconManager.IconSize.Small)
 
                     End If
 
@@ -153,7 +153,7 @@ Partial Public Class Agent
 
                         ' Only a preview conversation in CustomerAnswered or AutomaticCall counts
                         ' as accepted; no preview or any other state falls back to the line state.
-                        If previewStructConversation IsNot Nothing AndAlso ((previewStructConversation.State = ConversationState.CustomerAnswered) OrElse (previewStructConversation.State = ConversationState.AutomaticCall)) Then
+                        If previewStructConversation IsNot Nothing AndAlso ((previewStructConversation.State = ConversationState.CustomerConnected) OrElse (previewStructConversation.State = ConversationState.Outbound)) Then
 
                             accepted = True
 
@@ -163,13 +163,13 @@ Partial Public Class Agent
 
                             ' An accepted preview overrides the line state with the AgentAnswered
                             ' icon.
-                            BTN_AcceptPhoneCall.Image = AgentImageManager.GetImage(ChannelType.PhoneCall, VellaTo.SwyxWareRelated.ChannelState.AgentAnswered, IconManager.IconSize.MediumSize)
-                            BTN_AcceptPhoneCall_Statusbar.Glyph = AgentImageManager.GetImage(ChannelType.PhoneCall, VellaTo.SwyxWareRelated.ChannelState.AgentAnswered, IconManager.IconSize.SmallSize)
+                            BTN_AcceptPhoneCall.Image = AgentImageManager.GetImage(ChannelType.PhoneCall, VellaTo.SwyxWareRelated.ChannelState.Active, IconManager.IconSize.Medium)
+                            BTN_AcceptPhoneCall_Statusbar.Glyph = AgentImageManager.GetImage(ChannelType.PhoneCall, VellaTo.SwyxWareRelated.ChannelState.Active, IconManager.IconSize.Small)
 
                         Else
 
-                            BTN_AcceptPhoneCall.Image = AgentImageManager.GetImage(ChannelType.PhoneCall, API.Agent.EffectiveLineState, IconManager.IconSize.MediumSize)
-                            BTN_AcceptPhoneCall_Statusbar.Glyph = AgentImageManager.GetImage(ChannelType.PhoneCall, API.Agent.EffectiveLineState, IconManager.IconSize.SmallSize)
+                            BTN_AcceptPhoneCall.Image = AgentImageManager.GetImage(ChannelType.PhoneCall, API.Agent.EffectiveLineState, IconManager.IconSize.Medium)
+                            BTN_AcceptPhoneCall_Statusbar.Glyph = AgentImageManager.GetImage(ChannelType.PhoneCall, API.Agent.EffectiveLineState, IconManager.IconSize.Small)
 
                         End If
 
@@ -219,43 +219,43 @@ Partial Public Class Agent
 
                     ' Priority order is Offered, Answered, CustomerAnswered, Active, ActiveOnHold,
                     ' Terminating; the first state present picks the icon.
-                    If relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.Offered) Then
+                    If relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.Offering) Then
                         'return "pending" state if any channel is offered
-                        representativeState = VellaTo.SwyxWareRelated.ChannelState.Offered
-                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.Offered)
-                    ElseIf relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.Answered) Then
+                        representativeState = VellaTo.SwyxWareRelated.ChannelState.Offering
+                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.Offering)
+                    ElseIf relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.Active) Then
                         'return "active" state if any channel is being connected
-                        representativeState = VellaTo.SwyxWareRelated.ChannelState.Answered
-                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.Answered)
-                    ElseIf relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.CustomerAnswered) Then
+                        representativeState = VellaTo.SwyxWareRelated.ChannelState.Active
+                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.Active)
+                    ElseIf relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.Active) Then
                         'return "on hold" state if any channel is on hold and no other has priority Offered or Answered
-                        representativeState = VellaTo.SwyxWareRelated.ChannelState.CustomerAnswered
-                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.CustomerAnswered)
+                        representativeState = VellaTo.SwyxWareRelated.ChannelState.Active
+                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.Active)
                     ElseIf relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.Active) Then
                         'return "active by chat partner" state if this is the only state
-                        representativeState = VellaTo.SwyxWareRelated.ChannelState.CustomerAnswered
+                        representativeState = VellaTo.SwyxWareRelated.ChannelState.Active
                         ' Active and ActiveOnHold are drawn with the CustomerAnswered state icon;
                         ' only the channel type comes from the chosen channel.
                         representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.Active)
-                    ElseIf relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.ActiveOnHold) Then
+                    ElseIf relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.OnHold) Then
                         'return "active by chat partner onhold" state if this is the only state
-                        representativeState = VellaTo.SwyxWareRelated.ChannelState.CustomerAnswered
-                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.ActiveOnHold)
-                    ElseIf relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.Terminating) Then
+                        representativeState = VellaTo.SwyxWareRelated.ChannelState.Active
+                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.OnHold)
+                    ElseIf relevantClientChannels.ContainsKey(VellaTo.SwyxWareRelated.ChannelState.WaitingForDisconnect) Then
                         'return "terminating" state if any channel is "terminating" and no other channel is in other state
-                        representativeState = VellaTo.SwyxWareRelated.ChannelState.Terminating
-                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.Terminating)
+                        representativeState = VellaTo.SwyxWareRelated.ChannelState.WaitingForDisconnect
+                        representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.WaitingForDisconnect)
                     ElseIf relevantClientChannels IsNot Nothing AndAlso relevantClientChannels.Count > 0 Then
                         representativeState = CType(relevantClientChannels.Values.FirstOrDefault, Struct_Channel).State
                     End If
 
                     'update icons and tooltips
                     If Not representativeClientChannel Is Nothing Then
-                        BTN_AcceptTextbasedContact.Image = AgentImageManager.GetImage(representativeClientChannel.ChannelType, representativeState, IconManager.IconSize.MediumSize)
-                        BTN_AcceptTextbasedContact_Statusbar.Glyph = AgentImageManager.GetImage(representativeClientChannel.ChannelType, representativeState, IconManager.IconSize.SmallSize)
+                        BTN_AcceptTextbasedContact.Image = AgentImageManager.GetImage(representativeClientChannel.ChannelType, representativeState, IconManager.IconSize.Medium)
+                        BTN_AcceptTextbasedContact_Statusbar.Glyph = AgentImageManager.GetImage(representativeClientChannel.ChannelType, representativeState, IconManager.IconSize.Small)
                     Else
-                        BTN_AcceptTextbasedContact.Image = AgentImageManager.GetImage(VellaTo.GeneralEnums.ChannelType.None, VellaTo.SwyxWareRelated.ChannelState.Initializing, IconManager.IconSize.MediumSize)
-                        BTN_AcceptTextbasedContact_Statusbar.Glyph = AgentImageManager.GetImage(VellaTo.GeneralEnums.ChannelType.None, VellaTo.SwyxWareRelated.ChannelState.Initializing, IconManager.IconSize.SmallSize)
+                        BTN_AcceptTextbasedContact.Image = AgentImageManager.GetImage(VellaTo.GeneralEnums.ChannelType.Undefined, VellaTo.SwyxWareRelated.ChannelState.Inactive, IconManager.IconSize.Medium)
+                        BTN_AcceptTextbasedContact_Statusbar.Glyph = AgentImageManager.GetImage(VellaTo.GeneralEnums.ChannelType.Undefined, VellaTo.SwyxWareRelated.ChannelState.Inactive, IconManager.IconSize.Small)
                     End If
 
                     CreateSupertip_AcceptTextbasedContact()
@@ -285,9 +285,9 @@ Partial Public Class Agent
                 Try
                     ' API is tested first so PhoneManager is never read from a missing API.
                     If Me.API IsNot Nothing AndAlso Me.API.PhoneManager.IsConnected Then
-                        ICON_SoftphoneState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ActionPhoneOn, IconManager.ElementSelectionState.Normal)
+                        ICON_SoftphoneState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.PBXConnected, IconManager.ElementSelectionState.Unselected)
                     Else
-                        ICON_SoftphoneState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ActionPhoneOff, IconManager.ElementSelectionState.Normal)
+                        ICON_SoftphoneState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.PBXDisconnected, IconManager.ElementSelectionState.Unselected)
                     End If
 
                 Catch ae As ArgumentException
@@ -295,7 +295,7 @@ Partial Public Class Agent
                     ' switch to phone-off.
                     trace.Error(ae)
                 Catch ex As Exception
-                    ICON_SoftphoneState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ActionPhoneOff, IconManager.ElementSelectionState.Normal)
+                    ICON_SoftphoneState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.PBXDisconnected, IconManager.ElementSelectionState.Unselected)
                     trace.Error(ex)
                 Finally
                     ' Runs on success and on both error paths, so the supertip is always rebuilt.
@@ -344,11 +344,11 @@ Partial Public Class Agent
                     ' connection both exist.
                     If API IsNot Nothing AndAlso API.ClientServerConnection IsNot Nothing AndAlso API.ClientServerConnection.Connected Then
 
-                        ICON_ServerState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Connected, IconManager.ElementSelectionState.Normal)
+                        ICON_ServerState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ServerActive, IconManager.ElementSelectionState.Unselected)
 
                     Else
 
-                        ICON_ServerState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Disconnected, IconManager.ElementSelectionState.Normal)
+                        ICON_ServerState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ServerDown, IconManager.ElementSelectionState.Unselected)
 
                     End If
 
@@ -358,7 +358,7 @@ Partial Public Class Agent
 
                 Catch Ex As Exception
 
-                    ICON_ServerState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Disconnected, IconManager.ElementSelectionState.Normal)
+                    ICON_ServerState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.ServerDown, IconManager.ElementSelectionState.Unselected)
                     trace.Error(Ex)
 
                 Finally
@@ -386,15 +386,15 @@ Partial Public Class Agent
                     ' Non-supervisors get the same glyph in the Disabled state rather than having
                     ' it hidden.
                     If (API IsNot Nothing) AndAlso (API.Agent IsNot Nothing) AndAlso API.Agent.EffectiveAgentProfile.IsSupervisor Then
-                        ICON_SupervisorState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.FilteredOnState, IconManager.ElementSelectionState.Normal)
+                        ICON_SupervisorState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Supervisor, IconManager.ElementSelectionState.Unselected)
                     Else
-                        ICON_SupervisorState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.FilteredOnState, IconManager.ElementSelectionState.Disabled)
+                        ICON_SupervisorState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Supervisor, IconManager.ElementSelectionState.Unconfigured)
                     End If
 
                     CreateSuperTip_SupervisorIndicator()
                 Catch e As Exception
                     ' Any failure falls back to the non-supervisor look.
-                    ICON_SupervisorState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.FilteredOnState, IconManager.ElementSelectionState.Disabled)
+                    ICON_SupervisorState_Statusbar.Glyph = AdministrativeImageManager.GetAdminSmallBitmap(IconManager.AdminBitmapElementType.Supervisor, IconManager.ElementSelectionState.Unconfigured)
                     trace.Error(e)
                 End Try
 
@@ -417,7 +417,7 @@ Partial Public Class Agent
             Me,
             Sub()
                 Try
-                    Me.Icon = myCCControls.FormHelper.IconsManager.GetIcon(API.Agent, IconManager.IconSize.SmallSize)
+                    Me.Icon = myCCControls.FormHelper.IconsManager.GetIcon(API.Agent, IconManager.IconSize.Small)
                     TaskbarManager.OverlayIcon = AgentImageManager.GetTaskBarOverlayBitmap(API.Agent)
                     NotifyIcon.Icon = myCCControls.FormHelper.IconsManager.GetTaskBarOverlayIcon(API.Agent)
                 Catch ex As Exception

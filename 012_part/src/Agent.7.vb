@@ -249,13 +249,13 @@ Partial Public Class Agent
               BTN_AcceptPhoneCall.ContextMenu = New ContextMenu
 
               ' Add Contextmenu only if some permissions exist
-              If _effectivePermissions.QualifiedContactMatrix.Any(Function(p As KeyValuePair(Of Integer, Struct_QualifiedContactMatrixEntry)) p.Value.HasVoiceChatContactOrMailOwnership) Then
-                BTN_AcceptPhoneCall.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.AcceptPhoneCall_ConfirmationDialog), New EventHandler(AddressOf OnAcceptBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.AcceptPhoneCall_ConfirmationDialog})
+              If _effectivePermissions.QualifiedContactMatrix.Any(AddressOf IsPrivatePhonecallEntry) Then
+                BTN_AcceptPhoneCall.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.PrivatePhoneCall), New EventHandler(AddressOf OnAcceptBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.PrivatePhoneCall})
               End If
 
               ' Add Contextmenu only if some permissions exist
-              If _effectivePermissions.QualifiedContactMatrix.Any(Function(p As KeyValuePair(Of Integer, Struct_QualifiedContactMatrixEntry)) p.Value.HasOutboundContactOwnershipOrRight) Then
-                BTN_AcceptPhoneCall.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.Outbound_FromPreviewDial), New EventHandler(AddressOf OnAcceptBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.Outbound_FromPreviewDial})
+              If _effectivePermissions.QualifiedContactMatrix.Any(AddressOf IsQualifiedPhonecallEntry) Then
+                BTN_AcceptPhoneCall.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.QualifiedPhoneCall), New EventHandler(AddressOf OnAcceptBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.QualifiedPhoneCall})
               End If
 
               ' Same rule as the phone menu: built fresh, with items only for the contact kinds
@@ -263,23 +263,23 @@ Partial Public Class Agent
               BTN_AcceptTextbasedContact.ContextMenu = New ContextMenu
 
               ' Add Contextmenu only if some permissions exist
-              If _effectivePermissions.QualifiedContactMatrix.Any(Function(p As KeyValuePair(Of Integer, Struct_QualifiedContactMatrixEntry)) p.Value.HasVoiceChatOwnershipOrRight) Then
-                BTN_AcceptTextbasedContact.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.AcceptInboundChat_ConfirmationDialog), New EventHandler(AddressOf OnAcceptTextContactBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.AcceptInboundChat_ConfirmationDialog})
+              If _effectivePermissions.QualifiedContactMatrix.Any(AddressOf IsPrivateEMailEntry) Then
+                BTN_AcceptTextbasedContact.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.PrivateEMail), New EventHandler(AddressOf OnAcceptTextContactBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.PrivateEMail})
               End If
 
               ' Add Contextmenu only if some permissions exist
-              If _effectivePermissions.QualifiedContactMatrix.Any(Function(p As KeyValuePair(Of Integer, Struct_QualifiedContactMatrixEntry)) p.Value.HasVoiceChatOwnershipOrRight) Then
-                BTN_AcceptTextbasedContact.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.AcceptOutboundChat_PreviewEditor), New EventHandler(AddressOf OnAcceptTextContactBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.AcceptOutboundChat_PreviewEditor})
+              If _effectivePermissions.QualifiedContactMatrix.Any(AddressOf IsQualifiedEMailEntry) Then
+                BTN_AcceptTextbasedContact.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.QualifiedEMail), New EventHandler(AddressOf OnAcceptTextContactBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.QualifiedEMail})
               End If
 
               ' Add Contextmenu only if some permissions exist
-              If _effectivePermissions.QualifiedContactMatrix.Any(Function(p As KeyValuePair(Of Integer, Struct_QualifiedContactMatrixEntry)) p.Value.HasMailOwnershipOrRight) Then
-                BTN_AcceptTextbasedContact.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.AcceptOutboundMail_ConfirmationDialog), New EventHandler(AddressOf OnAcceptTextContactBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.AcceptOutboundMail_ConfirmationDialog})
+              If _effectivePermissions.QualifiedContactMatrix.Any(AddressOf IsPrivateFaxEntry) Then
+                BTN_AcceptTextbasedContact.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.PrivateFax), New EventHandler(AddressOf OnAcceptTextContactBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.PrivateFax})
               End If
 
               ' Add Contextmenu only if some permissions exist
-              If _effectivePermissions.QualifiedContactMatrix.Any(Function(p As KeyValuePair(Of Integer, Struct_QualifiedContactMatrixEntry)) p.Value.HasMailOwnershipOrRight) Then
-                BTN_AcceptTextbasedContact.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.AcceptOutboundMail_PreviewEditor), New EventHandler(AddressOf OnAcceptTextContactBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.AcceptOutboundMail_PreviewEditor})
+              If _effectivePermissions.QualifiedContactMatrix.Any(AddressOf IsQualifiedFaxEntry) Then
+                BTN_AcceptTextbasedContact.ContextMenu.MenuItems.Add(New MenuItem(wellevex.Localization.Localizer.Localize(HotKeys.AvailableHotKeys.QualifiedFax), New EventHandler(AddressOf OnAcceptTextContactBTN_MenuClicked)) With {.Tag = HotKeys.AvailableHotKeys.QualifiedFax})
               End If
 
             Else
@@ -345,11 +345,11 @@ Partial Public Class Agent
       Dim NC As wellevex.Agent.ClientChannel = API.Agent.GetChannelWithID(e.Channel.ID)
       If e.Channel.PreviousState <> SwyxWareRelated.ChannelState.OnHold AndAlso (e.Channel.State = SwyxWareRelated.ChannelState.Active OrElse e.Channel.State = 3100 OrElse e.Channel.State = 3101) Then
         Select Case e.Channel.ChannelType
-          Case ChannelType.Chat_Outgoing
+          Case ChannelType.WebChat
             Me.InvokeIfRequired(
             Sub()
             End Sub)
-          Case ChannelType.Mail_Incoming, ChannelType.Mail_Outgoing
+          Case ChannelType.EMail, ChannelType.EMail
             Me.InvokeIfRequired(
             Sub()
             End Sub)
@@ -361,17 +361,6 @@ Partial Public Class Agent
     End Try
   End Sub
 
-  Private Sub TextContact_FormClosing(sender As Object, e As EventArgs)
-    Me.InvokeIfRequired(
-      Sub()
-        If TypeOf sender Is IBasicContactControl Then
-          ' Removes this handler only from the control that raised OnContactReleased; other
-          ' controls stay subscribed.
-          RemoveHandler CType(sender, IBasicContactControl).OnContactReleased, AddressOf TextContact_FormClosing
-        End If
-      End Sub)
-  End Sub
-
   Private Sub ChannelRemoved(sender As Object, e As AgentChannelRemoveEventArgs) Handles API.AgentChannelRemoved
     Try
       Dim _Agent As wellevex.Client.GeneralDefinitions.DisplayAgent = e.Agent
@@ -379,8 +368,8 @@ Partial Public Class Agent
       If _Agent Is API.Agent Then
         trace.Info("Remove Channel ", e.Channel.GetTraceString)
         Select Case e.Channel.ChannelType
-          Case ChannelType.Phone_Call
-          Case ChannelType.Chat_Incoming
+          Case ChannelType.PhoneCall
+          Case ChannelType.WebChat
             Icons_UpdaterEvent.Set()
           Case Else
             'Manual Mail, Chat optional oder zumindestem Inbound Calls mit Monitoring!
@@ -487,7 +476,7 @@ Partial Public Class Agent
     ' An agent already in an activity leaves it on click (Not True gives False); otherwise the
     ' activity selection starts.
     If CType(API.Agent, Struct_Agent).Activity = True Then
-      If API.PhoneManager.ForwardingState = SpecialActivity.none Then
+      If API.PhoneManager.ForwardingState = SpecialActivity.Default Then
         API.Request_Activity(Not CType(API.Agent, Struct_Agent).Activity, Nothing)
       Else
         API.Request_Activity(Not CType(API.Agent, Struct_Agent).Activity, Nothing)

@@ -24,7 +24,7 @@ Partial Public Class Agent
                 ' alarms button whatever visibility, they had before this call.
                 Try
                     '' Set ImageManager Images to the Buttons
-                    BTN_Find.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.FindButton, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                    BTN_Find.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Find, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
 
 #Region "Internal Chat Control"
 
@@ -37,18 +37,18 @@ Partial Public Class Agent
                         ' Floating decides the icon even for a hidden item, so the button still
                         ' shows whether the panel would come back floating or docked.
                         If myCCControls.LayoutItemForm.IsFloating(InternalChatLayoutItem) Then
-                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf InternalChatLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         ' Reached only by an item that is not hidden but whose Visibility is
                         ' something other than Always. Its Visibility is left unchanged here; only
                         ' the icon is set.
                         If myCCControls.LayoutItemForm.IsFloating(InternalChatLayoutItem) Then
-                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         ' Only an item that is already Always and not hidden reaches this branch,
@@ -56,9 +56,9 @@ Partial Public Class Agent
                         ' "shown" icons.
                         InternalChatLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(InternalChatLayoutItem) Then
-                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_InternalChat.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.InternalChat, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -71,22 +71,22 @@ Partial Public Class Agent
                     If ConversationAttachedDataControlLayoutItem.IsHidden Then
                         ConversationAttachedDataControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(ConversationAttachedDataControlLayoutItem) Then
-                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ConversationAttachedData, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.AttachedData, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ConversationAttachedData, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.AttachedData, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf ConversationAttachedDataControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(ConversationAttachedDataControlLayoutItem) Then
-                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ConversationAttachedData, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.AttachedData, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ConversationAttachedData, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.AttachedData, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         ConversationAttachedDataControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(ConversationAttachedDataControlLayoutItem) Then
-                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ConversationAttachedData, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.AttachedData, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ConversationAttachedData, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_ConversationAttachedData.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.AttachedData, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -98,22 +98,22 @@ Partial Public Class Agent
                     If AgentsControlLayoutItem.IsHidden Then
                         AgentsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(AgentsControlLayoutItem) Then
-                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf AgentsControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(AgentsControlLayoutItem) Then
-                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         AgentsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(AgentsControlLayoutItem) Then
-                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_Agents.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Agents, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -125,22 +125,22 @@ Partial Public Class Agent
                     If ConversationsControlLayoutItem.IsHidden Then
                         ConversationsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(ConversationsControlLayoutItem) Then
-                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Conversations, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Contacts, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Conversations, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Contacts, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf ConversationsControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(ConversationsControlLayoutItem) Then
-                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Conversations, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Contacts, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Conversations, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Contacts, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         ConversationsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(ConversationsControlLayoutItem) Then
-                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Conversations, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Contacts, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Conversations, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_Conversations.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Contacts, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -153,22 +153,22 @@ Partial Public Class Agent
                     If StatisticsChartControlLayoutItem.IsHidden Then
                         StatisticsChartControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(StatisticsChartControlLayoutItem) Then
-                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf StatisticsChartControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(StatisticsChartControlLayoutItem) Then
-                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         StatisticsChartControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(StatisticsChartControlLayoutItem) Then
-                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_Charts.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Statistics, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -181,22 +181,22 @@ Partial Public Class Agent
                     If StatisticsShortControlLayoutItem.IsHidden Then
                         StatisticsShortControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(StatisticsShortControlLayoutItem) Then
-                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf StatisticsShortControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(StatisticsShortControlLayoutItem) Then
-                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         StatisticsShortControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(StatisticsShortControlLayoutItem) Then
-                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_InformationProgressBars.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.StatisticsShort, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -208,22 +208,22 @@ Partial Public Class Agent
                     If BrowserControlLayoutItem.IsHidden Then
                         BrowserControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(BrowserControlLayoutItem) Then
-                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf BrowserControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(BrowserControlLayoutItem) Then
-                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         BrowserControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(BrowserControlLayoutItem) Then
-                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_Browser.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Browser, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -232,27 +232,27 @@ Partial Public Class Agent
 #Region "SkillsSetting Control"
 
                     ' The skill settings button takes its icons from
-                    ' ControlTypes.MultimediaSupport. Changing that enum member changes this
+                    ' ControlTypes.SkillSet. Changing that enum member changes this
                     ' button's look.
                     If SkillSettingsControlLayoutItem.IsHidden Then
                         SkillSettingsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(SkillSettingsControlLayoutItem) Then
-                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.MultimediaSupport, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SkillSet, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.MultimediaSupport, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SkillSet, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf SkillSettingsControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(SkillSettingsControlLayoutItem) Then
-                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.MultimediaSupport, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SkillSet, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.MultimediaSupport, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SkillSet, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         SkillSettingsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(SkillSettingsControlLayoutItem) Then
-                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.MultimediaSupport, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SkillSet, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.MultimediaSupport, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_SkillSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SkillSet, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -261,26 +261,26 @@ Partial Public Class Agent
 #Region "LanguageSettings Control"
 
                     ' The language settings button takes its icons from
-                    ' ControlTypes.LanguageSupport.
+                    ' ControlTypes.LanguageSet.
                     If LanguageSettingsControlLayoutItem.IsHidden Then
                         LanguageSettingsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(LanguageSettingsControlLayoutItem) Then
-                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSupport, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSet, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSupport, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSet, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf LanguageSettingsControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(LanguageSettingsControlLayoutItem) Then
-                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSupport, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSet, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSupport, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSet, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         LanguageSettingsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(LanguageSettingsControlLayoutItem) Then
-                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSupport, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSet, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSupport, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_LanguageSettings.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.LanguageSet, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -292,22 +292,22 @@ Partial Public Class Agent
                     If ConfigurationControlLayoutItem.IsHidden Then
                         ConfigurationControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(ConfigurationControlLayoutItem) Then
-                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf ConfigurationControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(ConfigurationControlLayoutItem) Then
-                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         ConfigurationControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(ConfigurationControlLayoutItem) Then
-                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_Configuration.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Configuration, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -316,26 +316,26 @@ Partial Public Class Agent
 #Region "PhoneCallSwitchBoard Control"
 
                     ' Same rule, applied to the extended switchboard item, with icons from
-                    ' ControlTypes.ExtendedPhoneCallSwitchBoard.
+                    ' ControlTypes.SwitchBoard.
                     If ExtendedPhoneCallSwitchBoardLayoutItem.IsHidden Then
                         ExtendedPhoneCallSwitchBoardLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(ExtendedPhoneCallSwitchBoardLayoutItem) Then
-                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ExtendedPhoneCallSwitchBoard, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SwitchBoard, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ExtendedPhoneCallSwitchBoard, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SwitchBoard, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf ExtendedPhoneCallSwitchBoardLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(ExtendedPhoneCallSwitchBoardLayoutItem) Then
-                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ExtendedPhoneCallSwitchBoard, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SwitchBoard, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ExtendedPhoneCallSwitchBoard, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SwitchBoard, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         ExtendedPhoneCallSwitchBoardLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(ExtendedPhoneCallSwitchBoardLayoutItem) Then
-                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ExtendedPhoneCallSwitchBoard, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SwitchBoard, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.ExtendedPhoneCallSwitchBoard, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_ExtendedPhoneCallSwitchBoard.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SwitchBoard, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -347,22 +347,22 @@ Partial Public Class Agent
                     If SoftPhoneControlLayoutItem.IsHidden Then
                         SoftPhoneControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                         If myCCControls.LayoutItemForm.IsFloating(SoftPhoneControlLayoutItem) Then
-                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     ElseIf SoftPhoneControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                         If myCCControls.LayoutItemForm.IsFloating(SoftPhoneControlLayoutItem) Then
-                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                         Else
-                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         End If
                     Else
                         SoftPhoneControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                         If myCCControls.LayoutItemForm.IsFloating(SoftPhoneControlLayoutItem) Then
-                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                         Else
-                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                            BTN_SoftPhone.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.SoftPhone, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                         End If
                     End If
 
@@ -388,22 +388,22 @@ Partial Public Class Agent
                         If AlarmsControlLayoutItem.IsHidden Then
                             AlarmsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
                             If myCCControls.LayoutItemForm.IsFloating(AlarmsControlLayoutItem) Then
-                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarms, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                             Else
-                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarms, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                             End If
                         ElseIf AlarmsControlLayoutItem.Visibility <> DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
                             If myCCControls.LayoutItemForm.IsFloating(AlarmsControlLayoutItem) Then
-                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarms, IconManager.ControlState.Selected, IconManager.IconSize.Small16)
+                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.GREENyellow, IconManager.IconSize.Small)
                             Else
-                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarms, IconManager.ControlState.Activated, IconManager.IconSize.Small16)
+                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                             End If
                         Else
                             AlarmsControlLayoutItem.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
                             If myCCControls.LayoutItemForm.IsFloating(AlarmsControlLayoutItem) Then
-                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarms, IconManager.ControlState.Active, IconManager.IconSize.Small16)
+                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.GREEN, IconManager.IconSize.Small)
                             Else
-                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarms, IconManager.ControlState.Enabled, IconManager.IconSize.Small16)
+                                BTN_Alarms.Image = AgentImageManager.GetImage(VellaTo.ControlTypes.Alarm, IconManager.ControlState.GRAY, IconManager.IconSize.Small)
                             End If
                         End If
                     Else

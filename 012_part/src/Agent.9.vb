@@ -119,22 +119,22 @@ Partial Public Class Agent
                 ' Only LayoutVisibility.Always counts as open. Any other visibility is reported as
                 ' closed or hidden.
                 If Item.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
-                    Return IconManager.ControlState.OpenFloating
+                    Return IconManager.ControlState.GREEN
                 Else
-                    Return IconManager.ControlState.ClosedFloating
+                    Return IconManager.ControlState.GRAY
                 End If
             Else
                 If Item.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always Then
-                    Return IconManager.ControlState.Visible
+                    Return IconManager.ControlState.GREEN
                 Else
-                    Return IconManager.ControlState.Hidden
+                    Return IconManager.ControlState.GRAY
                 End If
             End If
         Catch ex As Exception
             trace.Error(ex)
         End Try
         ' Reached only when an exception was logged, so callers get None rather than a guess.
-        Return IconManager.ControlState.None
+        Return IconManager.ControlState.GRAY
     End Function
 
     Private Sub ShowControlInForm(Control As myCCLayoutControlItem)
@@ -308,34 +308,34 @@ Partial Public Class Agent
                                     ' The menu is cleared first so that repeated translation does
                                     ' not add the terminate entry more than once.
                                     Me.wrapupButtonContextMenuStrip.Items.Clear()
-                                    Me.wrapupButtonContextMenuStrip.Items.Add(wellevex.Localization.Localizer.Localize("TerminateWrapup"), AgentImageManager.GetImage(IconManager.WrapupType.Terminate, IconManager.IconSize.Small))
+                                    Me.wrapupButtonContextMenuStrip.Items.Add(wellevex.Localization.Localizer.Localize("TerminateWrapup"), AgentImageManager.GetImage(IconManager.WrapupType.[No], IconManager.IconSize.Small))
 
 
                                     'Button Localization 
-                                    Me.AlarmsControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.Alarms)
-                                    Me.AlarmsControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.Alarms)
+                                    Me.AlarmsControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.Alarm)
+                                    Me.AlarmsControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.Alarm)
                                     Me.StatisticsShortControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.StatisticsShort)
                                     Me.StatisticsShortControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.StatisticsShort)
                                     Me.BrowserControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.Browser)
                                     Me.BrowserControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.Browser)
-                                    Me.ConversationsControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.Conversations)
-                                    Me.ConversationsControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.Conversations)
-                                    Me.ConversationAttachedDataControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.ConversationAttachedData)
-                                    Me.ConversationAttachedDataControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.ConversationAttachedData)
+                                    Me.ConversationsControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.Contacts)
+                                    Me.ConversationsControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.Contacts)
+                                    Me.ConversationAttachedDataControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.AttachedData)
+                                    Me.ConversationAttachedDataControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.AttachedData)
                                     Me.AgentsControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.Agents)
                                     Me.AgentsControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.Agents)
-                                    Me.ConfigurationControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.SetStatusCode)
-                                    Me.ConfigurationControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.SetStatusCode)
+                                    Me.ConfigurationControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.Configuration)
+                                    Me.ConfigurationControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.Configuration)
                                     Me.StatisticsChartControlLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.Statistics)
                                     Me.StatisticsChartControl.Text = wellevex.Localization.Localizer.Localize(ControlTypes.Statistics)
-                                    Me.InternalChatLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.InternalEmailChat)
-                                    Me.InternalChatControl.Text = wellevex.Localization.Localizer.Localize(ControlTypes.InternalEmailChat)
-                                    Me.ExtendedPhoneCallSwitchBoardControl.Text = wellevex.Localization.Localizer.Localize(ControlTypes.ExtendedSwitchboard)
-                                    Me.ExtendedPhoneCallSwitchBoardLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.ExtendedSwitchboard)
-                                    Me.SkillSettingsControl.Text = wellevex.Localization.Localizer.Localize(ControlTypes.SkillSettings)
-                                    Me.SkillSettingsControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.SkillSettings)
-                                    Me.LanguageSettingsControl.Text = wellevex.Localization.Localizer.Localize(ControlTypes.LanguageSettings)
-                                    Me.LanguageSettingsControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.LanguageSettings)
+                                    Me.InternalChatLayoutItem.CustomizationFormText = wellevex.Localization.Localizer.Localize(ControlTypes.InternalChat)
+                                    Me.InternalChatControl.Text = wellevex.Localization.Localizer.Localize(ControlTypes.InternalChat)
+                                    Me.ExtendedPhoneCallSwitchBoardControl.Text = wellevex.Localization.Localizer.Localize(ControlTypes.SwitchBoard)
+                                    Me.ExtendedPhoneCallSwitchBoardLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.SwitchBoard)
+                                    Me.SkillSettingsControl.Text = wellevex.Localization.Localizer.Localize(ControlTypes.SkillSet)
+                                    Me.SkillSettingsControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.SkillSet)
+                                    Me.LanguageSettingsControl.Text = wellevex.Localization.Localizer.Localize(ControlTypes.LanguageSet)
+                                    Me.LanguageSettingsControlLayoutItem.Text = wellevex.Localization.Localizer.Localize(ControlTypes.LanguageSet)
                                     'SuperTips
                                     CreateAll_SuperTips()
 

@@ -272,7 +272,7 @@ Partial Class Agent
         Me.ControlsArea.Location = New System.Drawing.Point(0, 34)
         Me.ControlsArea.Margin = New System.Windows.Forms.Padding(0)
         Me.ControlsArea.Name = "ControlsArea"
-        Me.ControlsArea.newDragItem = Nothing
+        Me.ControlsArea.DragItem = Nothing
         Me.ControlsArea.OptionsCustomizationForm.DesignTimeCustomizationFormPositionAndSize = New System.Drawing.Rectangle(640, 232, 250, 350)
         Me.ControlsArea.OptionsCustomizationForm.ShowPropertyGrid = True
         Me.ControlsArea.Root = Me.ControlsLayoutGroup

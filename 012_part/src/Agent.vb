@@ -28,8 +28,8 @@ Partial Public Class Agent
     ''' WithEvents binds Handles clauses to whatever AgentAPI this field holds. Assigning another
     ''' instance moves those handlers to it and detaches the old one.
     ''' </summary>
-    Private WithEvents API As wellevex.Agent.AgentAPI
-    Private WithEvents SplashScreen As SplashScreen
+    Private WithEvents API As New wellevex.Agent.AgentAPI
+    Private WithEvents SplashScreen As New SplashScreen
     Friend WithEvents InternalChatControl As myCCControls.InternalChatControl
     Friend WithEvents InternalChatLayoutItem As myCCControls.myCCLayoutControlItem
 

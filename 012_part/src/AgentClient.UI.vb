@@ -54,8 +54,8 @@ Partial Public Class Agent
                                                 ' e.Reject() is an argument to OrMax, so it runs
                                                 ' before the question is shown, whatever the answer.
                                                 ' Only a Yes resets the selector.
-                                                If My.Application.Question(Me).OrMax(Function() Localize.GetSubstitution(Of String)(Forms.AgentStrings.GUI_RejectController_CurrentlyRejectedByYourController),
-                                                                                     Function() Localize.GetSubstitution(Of String)(Forms.AgentStrings.GUI_RejectController_CurrentlyRejectedByYourControllerLong), e.Reject()) = _
+                                                If My.Application.Question(Me).OrMax(Function() wellevex.Localization.Localizer.Localize(AgentStrings.GUI_RejectController_CurrentlyRejectedByYourController),
+                                                                                     Function() wellevex.Localization.Localizer.Localize(AgentStrings.GUI_RejectController_CurrentlyRejectedByYourControllerLong), e.Reject()) = _
                                                     MsgBoxResult.Yes Then
                                                     LanguageSettingsControl.LanguageQualificationEntries = API.Agent.EffectiveLanguages
                                                 End If
@@ -66,8 +66,8 @@ Partial Public Class Agent
                     Me.InvokeIfRequired(Sub()
                                             ' Unlike the Warning case, the selector is always
                                             ' reset here, after the notice is shown.
-                                            My.Application.Information(Me).OrMax(Function() Localize.GetSubstitution(Of String)(Forms.AgentStrings.GUI_RejectController_LanguageAssignmentsRejectedFromController),
-                                                                                 Function() Localize.GetSubstitution(Of String)(Forms.AgentStrings.GUI_RejectController_LanguageAssignmentsRejectedFromControllerLong), e.Reject())
+                                            My.Application.Information(Me).OrMax(Function() wellevex.Localization.Localizer.Localize(AgentStrings.GUI_RejectController_LanguageAssignmentsRejectedFromController),
+                                                                                 Function() wellevex.Localization.Localizer.Localize(AgentStrings.GUI_RejectController_LanguageAssignmentsRejectedFromControllerLong), e.Reject())
                                             LanguageSettingsControl.LanguageQualificationEntries = API.Agent.EffectiveLanguages
                                         End Sub)
             End Select
@@ -138,11 +138,11 @@ Partial Public Class Agent
 
             Case ConstraintPermission.Warning
                 Me.InvokeIfRequired(Sub()
-                                        Using myCCControls.CenterWin32Dialog.Show(Me)
+                                        Using New CenterWinDialog(Me)
                                             If My.Application.Question.OrMax(Function() AgentStrings.GUI_RejectController_WrapupRejected,
                                                                              Function() AgentStrings.GUI_RejectController_WrapupRejectedLong, e.ConstraintReason.Reject) = _
                                                 MsgBoxResult.Yes Then
-                                                BTN_MacroCall.Down = True
+                                                BTN_Wrapup_Statusbar.Down = True
                                             End If
                                         End Using
                                     End Sub)

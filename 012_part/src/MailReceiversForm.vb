@@ -19,7 +19,7 @@ Public Class MailReceiversForm
                 Try
                     TextBox_To.Text = value
                 Catch ex As Exception
-                    [Error](ex)
+                    Trace.Error(ex)
                 End Try
             End Sub)
         End Set
@@ -35,7 +35,7 @@ Public Class MailReceiversForm
                 Try
                     TextBox_CC.Text = value
                 Catch ex As Exception
-                    [Error](ex)
+                    Trace.Error(ex)
                 End Try
             End Sub)
         End Set
@@ -51,7 +51,7 @@ Public Class MailReceiversForm
                 Try
                     TextBox_BCC.Text = value
                 Catch ex As Exception
-                    [Error](ex)
+                    Trace.Error(ex)
                 End Try
             End Sub)
         End Set
@@ -102,8 +102,8 @@ Public Class MailReceiversForm
         ' Without a conversation nothing is sent, but the dialog still closes.
         If Conversation IsNot Nothing Then
             Select Case Conversation.ConversationType
-                Case ConversationType.Outbound_Mail_DB,
-                     ConversationType.Outbound_Fax_DB
+                Case ConversationType.OutboundEMail,
+                     ConversationType.OutboundFax
                     ' Outbound mail and fax send To and BCC. Inbound sends BCC only. CC reaches
                     ' the server in neither branch.
                     Api.SendMessageConversation_ChangeOutboundMailFaxRecipients(Conversation, TextBox_To.Text, TextBox_BCC.Text)
@@ -129,8 +129,8 @@ Public Class MailReceiversForm
         If Conversation IsNot Nothing Then
             ' To is editable only for outbound mail and fax. Every other type gets a read-only To.
             Select Case Conversation.ConversationType
-                Case ConversationType.Outbound_Mail_DB,
-                     ConversationType.Outbound_Fax_DB
+                Case ConversationType.OutboundEMail,
+                     ConversationType.OutboundFax
                     TextBox_To.ReadOnly = False
                 Case Else
                     TextBox_To.ReadOnly = True
@@ -142,9 +142,9 @@ Public Class MailReceiversForm
         Me.InvokeIfRequired(
         Sub()
             Try
-                Label_Info.Text = Localize("MailReceiversFormInfoText")
+                Label_Info.Text = wellevex.Localization.Localizer.Localize("MailReceiversFormInfoText")
             Catch ex As Exception
-                [Error](ex)
+                Trace.Error(ex)
             End Try
         End Sub)
     End Sub

@@ -17,7 +17,7 @@ Public Class PBXLoginInfoForm
     ''' Alternative registration points live under the current user's hive, separately for each
     ''' Windows account.
     ''' </summary>
-    Private Registry As New RegistryManager(Microsoft.Win32.Registry.CurrentUser)
+    Private Registry As New RegistryManager(Microsoft.Win32.Registry.CurrentUser, RegistryPath.Agent)
 
     Public WithEvents API As AgentAPI
 
@@ -67,7 +67,7 @@ Public Class PBXLoginInfoForm
         Get
             ' Any unchecked state maps to PBX, so only the Windows and PBX modes can come from
             ' this dialog.
-            Return If(Me.CheckEdit_LoginWindowsMode.Checked = True, GeneralEnums.PBXLoginMode.Windows, GeneralEnums.PBXLoginMode.PBX)
+            Return If(Me.CheckEdit_LoginWindowsMode.Checked = True, GeneralEnums.PBXLoginMode.Windows, GeneralEnums.PBXLoginMode.PBXUser)
         End Get
         Set(value As GeneralEnums.PBXLoginMode)
             Me.InvokeIfRequired(Sub()

@@ -94,10 +94,10 @@ Public Class SignallingPOPUPForm
             Select Case _Conversation.ChannelType
                 Case GeneralEnums.ChannelType.EMAIL
                     RemainingSignallingTime = _Conversation.ACD.EMail_SignalingTime
-                Case GeneralEnums.ChannelType.EMAILCampaign
+                Case GeneralEnums.ChannelType.EMail
                     RemainingSignallingTime = _Conversation.ACD.EMail_SignalingTime
-                Case GeneralEnums.ChannelType.TELEPHONY
-                    If _Conversation.ConversationType = ConversationType.CALLBACK_FORWARDEDTOAGENT Then
+                Case GeneralEnums.ChannelType.PhoneCall
+                    If _Conversation.ConversationType = ConversationType.CallBack Then
                         ' MaxTransferTimeToAgent and Call_SignalingTime are whole seconds, while
                         ' the other settings are already TimeSpans.
                         RemainingSignallingTime = New TimeSpan(0, 0, _Conversation.Campaign.MaxTransferTimeToAgent)
@@ -120,8 +120,8 @@ Public Class SignallingPOPUPForm
 
                                             AcceptConversationButton.Visible = True
 
-                                            AcceptConversationButton.BackgroundImage = IconManager.GetImage(_Conversation.ChannelType, SwyxWareRelated.ChannelState.Dialing, Global.IconManager.IconSize._16_16)
-                                            RejectConversationButton.BackgroundImage = IconManager.GetImage(_Conversation.ChannelType, SwyxWareRelated.ChannelState.signalling, Global.IconManager.IconSize._16_16)
+                                            AcceptConversationButton.BackgroundImage = IconManager.GetImage(_Conversation.ChannelType, SwyxWareRelated.ChannelState.Dialing, Global.IconManager.IconSize.Small)
+                                            RejectConversationButton.BackgroundImage = IconManager.GetImage(_Conversation.ChannelType, SwyxWareRelated.ChannelState.Ringing, Global.IconManager.IconSize.Small)
 
                                         End Sub)
                 Case Else
@@ -129,8 +129,8 @@ Public Class SignallingPOPUPForm
 
                                             AcceptConversationButton.Visible = True
 
-                                            AcceptConversationButton.BackgroundImage = IconManager.GetImage(_Conversation.ChannelType, SwyxWareRelated.ChannelState.Accept, Global.IconManager.IconSize._16_16)
-                                            RejectConversationButton.BackgroundImage = IconManager.GetImage(_Conversation.ChannelType, SwyxWareRelated.ChannelState.signalling, Global.IconManager.IconSize._16_16)
+                                            AcceptConversationButton.BackgroundImage = IconManager.GetImage(_Conversation.ChannelType, SwyxWareRelated.ChannelState.Accepted, Global.IconManager.IconSize.Small)
+                                            RejectConversationButton.BackgroundImage = IconManager.GetImage(_Conversation.ChannelType, SwyxWareRelated.ChannelState.Ringing, Global.IconManager.IconSize.Small)
 
                                         End Sub)
             End Select
@@ -253,7 +253,7 @@ Public Class SignallingPOPUPForm
 
     Private Sub API_my_ConversationStateChanged(sender As Object, e As ConversationStateChangedEventArgs) Handles API.my_ConversationStateChanged
 
-        If e.State = GeneralEnums.ConversationState.Closed Or e.State = GeneralEnums.ConversationState.NotAccepted Then
+        If e.State = GeneralEnums.ConversationState.Closed Or e.State = GeneralEnums.ConversationState.Rejected Then
             Me.InvokeIfRequired(Sub()
 
                                     Me.Close()

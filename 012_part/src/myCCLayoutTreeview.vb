@@ -31,14 +31,14 @@ Public Class myCCLayoutTreeview
 
         'add images
         For Each at As ControlTypes In [Enum].GetValues(GetType(ControlTypes))
-            ImageList.Images.Add(AgentImageManager.GetImage(at, ControlState.Normal, IconSize.Small))
+            ImageList.Images.Add(AgentImageManager.GetImage(at, ControlState.GRAY, IconSize.Small))
         Next
 
         ' Highlighted icons start here, one per enum value.
         itemcount = ImageList.Images.Count
 
         For Each at As ControlTypes In [Enum].GetValues(GetType(ControlTypes))
-            ImageList.Images.Add(AgentImageManager.GetImage(at, ControlState.Highlighted, IconSize.Small))
+            ImageList.Images.Add(AgentImageManager.GetImage(at, ControlState.GREENyellow, IconSize.Small))
         Next
 
         For Each tvn As TreeNode In Nodes

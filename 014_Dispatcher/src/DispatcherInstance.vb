@@ -31,6 +31,8 @@ Public Class DispatcherInstance
 
      Private IamMaster As Boolean = False
      Private Refresh As Boolean = True
+     ' The server on this connection, if a server is what connected.
+     Private ReadOnly Server As New DispatcherFailoverInstance(Me)
 
    ''' <summary>
    ''' Called for any incoming connection
@@ -65,6 +67,14 @@ Public Class DispatcherInstance
                   ' The DirectCast selects the typed overload below. Without it, the call would
                   ' resolve to this function again and recurse.
                   HandleMessage(DirectCast(Message, MSG_Dispatcher_Server))
+               Case GetType(MSG_Dispatcher_ServerState)
+                  HandleMessage(DirectCast(Message, MSG_Dispatcher_ServerState))
+               Case GetType(MSG_Licensing)
+                  Server.Licensing = DirectCast(Message, MSG_Licensing).Licensing
+               Case GetType(MSG_Dispatcher_TraceSettings)
+                  UpdateTraceLevels(DirectCast(Message, MSG_Dispatcher_TraceSettings))
+               Case GetType(MSG_Dispatcher_PBXOffset)
+                  Offset = DirectCast(Message, MSG_Dispatcher_PBXOffset).Offset
                Case Else
                   DispatcherTrace.Info("Unknown Message ", MyType)
             End Select
@@ -110,6 +120,25 @@ Public Class DispatcherInstance
       End Try
    End Sub
 
+   ''' <summary>
+   ''' A server reports its state: it is registered under its type with what it reports, and the
+   ''' licensings of master and standby are compared.
+   ''' </summary>
+   Public Sub HandleMessage(ByVal Message As MSG_Dispatcher_ServerState)
+      Try
+         Server.ServerName = Message.ServerAddress
+         Server.ServerExternalName = Message.ServerAlternativeAddress
+         Server.Version = Message.Version
+         Server.CurrentCCState = Message.State
+         Server.ServerType = Message.ServerType
+         MCCServers(Message.ServerType) = Server
+         GlobalElements.TraceServers(Header)
+         GetFailoverState(MCCServer(wellevex.ServerType.Master)?.Licensing, MCCServer(wellevex.ServerType.Standby)?.Licensing)
+      Catch Ex As Exception
+         DispatcherTrace.Error(Ex)
+      End Try
+   End Sub
+
    Public Sub SendMessage(ByVal Message As MessageBase)
       Try
          ' A send failure is traced as "Socket down" and is not passed to the caller.
@@ -121,6 +150,8 @@ Public Class DispatcherInstance
 
    Private Sub TCPConnection_ConnectionClosedEvent() Handles TCPConnection.ConnectionClosedEvent
       DispatcherTrace.Info(Header, "Connection closed gracefully")
+      ' A server whose connection is gone is no longer named.
+      If MCCServer(Server.ServerType) Is Server Then MCCServers.TryRemove(Server.ServerType, Nothing)
    End Sub
 
    Public Sub TCPConnection_ConnectionLostEvent() Handles TCPConnection.ConnectionLostEvent

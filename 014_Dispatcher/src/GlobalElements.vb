@@ -31,7 +31,7 @@ Public Module GlobalElements
    ''' <summary>
    ''' Keyed by ServerType, so at most one instance is held per type (Master, Standby, Unknown).
    ''' </summary>
-   Public MCCServers As Concurrent.ConcurrentDictionary(Of ServerType, DispatcherFailoverInstance) = New Concurrent.ConcurrentDictionary(Of ServerType, DispatcherFailoverInstance)
+   Public MCCServers As Concurrent.ConcurrentDictionary(Of wellevex.ServerType, DispatcherFailoverInstance) = New Concurrent.ConcurrentDictionary(Of wellevex.ServerType, DispatcherFailoverInstance)
    Private Path As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath
 
    Public Property FailowerEnabled As Boolean
@@ -53,7 +53,7 @@ Public Module GlobalElements
    End Property
 
      ' Access routine to get a set of current servers depending on the failowered-state
-     Public ReadOnly Property MCCServer(ByVal Type As ServerType) As DispatcherFailoverInstance
+     Public ReadOnly Property MCCServer(ByVal Type As wellevex.ServerType) As DispatcherFailoverInstance
          Get
              ' Returns Nothing for a type that is not registered, instead of throwing.
              If MCCServers IsNot Nothing Then
@@ -122,16 +122,16 @@ Public Module GlobalElements
       ' Master wins whenever it is present and Available. Standby is used only when Master is
       ' absent or in any other state. Nothing is returned when neither qualifies.
       If FailowerEnabled Then
-             If MCCServer(ServerType.Master) IsNot Nothing AndAlso MCCServer(ServerType.Master).CurrentCCState = ServerState.Available Then
-                 Return MCCServer(ServerType.Master)
-             ElseIf MCCServer(ServerType.Standby) IsNot Nothing AndAlso MCCServer(ServerType.Standby).CurrentCCState = ServerState.Available Then
-                 Return MCCServer(ServerType.Standby)
+             If MCCServer(wellevex.ServerType.Master) IsNot Nothing AndAlso MCCServer(wellevex.ServerType.Master).CurrentCCState = ServerState.Active Then
+                 Return MCCServer(wellevex.ServerType.Master)
+             ElseIf MCCServer(wellevex.ServerType.Standby) IsNot Nothing AndAlso MCCServer(wellevex.ServerType.Standby).CurrentCCState = ServerState.Active Then
+                 Return MCCServer(wellevex.ServerType.Standby)
              End If
          Else
-             If MCCServer(ServerType.Master) IsNot Nothing AndAlso MCCServer(ServerType.Master).CurrentCCState = ServerState.Available Then
-                 Return MCCServer(ServerType.Master)
-             ElseIf MCCServer(ServerType.Standby) IsNot Nothing AndAlso MCCServer(ServerType.Standby).CurrentCCState = ServerState.Available Then
-                 Return MCCServer(ServerType.Standby)
+             If MCCServer(wellevex.ServerType.Master) IsNot Nothing AndAlso MCCServer(wellevex.ServerType.Master).CurrentCCState = ServerState.Active Then
+                 Return MCCServer(wellevex.ServerType.Master)
+             ElseIf MCCServer(wellevex.ServerType.Standby) IsNot Nothing AndAlso MCCServer(wellevex.ServerType.Standby).CurrentCCState = ServerState.Active Then
+                 Return MCCServer(wellevex.ServerType.Standby)
              End If
          End If
          Return Nothing
@@ -142,14 +142,14 @@ Public Module GlobalElements
          ' other levels.
          If DispatcherTrace.Switch.Level = TraceLevel.Verbose Then
              Dim SData As String = String.Empty
-             If MCCServer(ServerType.Master) IsNot Nothing Then
-                 SData += String.Format("{0}{1} Master                 : {2}({3},{4} Version:{5})", Environment.NewLine, Head, MCCServer(ServerType.Master).ServerName, MCCServer(ServerType.Master).CurrentCCState, Localization.Localizer.Localize(MCCServer(ServerType.Master).ServerType), MCCServer(ServerType.Master).Version)
+             If MCCServer(wellevex.ServerType.Master) IsNot Nothing Then
+                 SData += String.Format("{0}{1} Master                 : {2}({3},{4} Version:{5})", Environment.NewLine, Head, MCCServer(wellevex.ServerType.Master).ServerName, MCCServer(wellevex.ServerType.Master).CurrentCCState, Localization.Localizer.Localize(MCCServer(wellevex.ServerType.Master).ServerType), MCCServer(wellevex.ServerType.Master).Version)
              End If
-             If MCCServer(ServerType.Standby) IsNot Nothing Then
-                 SData += String.Format("{0}{1} Standby                : {2}({3},{4} Version:{5})", Environment.NewLine, Head, MCCServer(ServerType.Standby).ServerName, MCCServer(ServerType.Standby).CurrentCCState, Localization.Localizer.Localize(MCCServer(ServerType.Standby).ServerType), MCCServer(ServerType.Standby).Version)
+             If MCCServer(wellevex.ServerType.Standby) IsNot Nothing Then
+                 SData += String.Format("{0}{1} Standby                : {2}({3},{4} Version:{5})", Environment.NewLine, Head, MCCServer(wellevex.ServerType.Standby).ServerName, MCCServer(wellevex.ServerType.Standby).CurrentCCState, Localization.Localizer.Localize(MCCServer(wellevex.ServerType.Standby).ServerType), MCCServer(wellevex.ServerType.Standby).Version)
              End If
-             If MCCServer(ServerType.Unknown) IsNot Nothing Then
-                 SData += String.Format("{0}{1} Unknown                : {2}({3},{4} Version:{5})", Environment.NewLine, Head, MCCServer(ServerType.Unknown).ServerName, MCCServer(ServerType.Unknown).CurrentCCState, Localization.Localizer.Localize(MCCServer(ServerType.Unknown).ServerType), MCCServer(ServerType.Unknown).Version)
+             If MCCServer(wellevex.ServerType.Undefined) IsNot Nothing Then
+                 SData += String.Format("{0}{1} Unknown                : {2}({3},{4} Version:{5})", Environment.NewLine, Head, MCCServer(wellevex.ServerType.Undefined).ServerName, MCCServer(wellevex.ServerType.Undefined).CurrentCCState, Localization.Localizer.Localize(MCCServer(wellevex.ServerType.Undefined).ServerType), MCCServer(wellevex.ServerType.Undefined).Version)
              End If
              SData += String.Format("{0}{1} Failover allowed       : {2}", Environment.NewLine, Head, FailowerEnabled)
              ' ActiveServer is evaluated separately for each line, so these lines can disagree

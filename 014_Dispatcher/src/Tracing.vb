@@ -32,17 +32,18 @@ Public Module Tracing
                             ' nothing to do here.
                             Exit Sub
                         End If
-                    Else
+                    End If
                         ' This is a reference comparison, so an equal but distinct settings object
                         ' is applied again.
                         If Settings IsNot CurrentSettings Then
+                            CurrentSettings = Settings
                             If Settings.TraceSettings IsNot Nothing Then
-                                Registry.UpdateTraceLevel(DefaultTraceSwitch, Settings.TraceSettings(Dispatcher_TraceKeys.default))
-                                ' The Dispatcher switch takes the default key, the same level as
+                                Registry.UpdateTraceLevel(DefaultTraceSwitch, Settings.TraceSettings(Dispatcher_TraceKeys.Dispatcher))
+                                ' The Dispatcher switch takes the Dispatcher key, the same level as
                                 ' DefaultTraceSwitch.
-                                Registry.UpdateTraceLevel(DispatcherTraceSwitch, Settings.TraceSettings(Dispatcher_TraceKeys.default))
-                                Registry.UpdateTraceLevel(DispatcherFailoverTraceSwitch, Settings.TraceSettings(Dispatcher_TraceKeys.Dispatcher_failover))
-                                Registry.UpdateTraceLevel(DispatcherMessagingTraceSwitch, Settings.TraceSettings(Dispatcher_TraceKeys.Dispatcher_messaging))
+                                Registry.UpdateTraceLevel(DispatcherTraceSwitch, Settings.TraceSettings(Dispatcher_TraceKeys.Dispatcher))
+                                Registry.UpdateTraceLevel(DispatcherFailoverTraceSwitch, Settings.TraceSettings(Dispatcher_TraceKeys.DispatcherFailover))
+                                Registry.UpdateTraceLevel(DispatcherMessagingTraceSwitch, Settings.TraceSettings(Dispatcher_TraceKeys.Messaging))
                                 ' The host comparison ignores case, and the writer reconnects only
                                 ' on a real change. Close comes before the host change and Connect
                                 ' after it.
@@ -72,7 +73,6 @@ Public Module Tracing
                         Else
                             ' Ignore, because it is our settings already.
                         End If
-                    End If
                 Catch ex As Exception
                     DispatcherTrace.Error(ex)
                 End Try

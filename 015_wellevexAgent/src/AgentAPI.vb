@@ -245,4 +245,16 @@ Private logoffRequested As Boolean
         End Set
     End Property
 
+    ''' <summary>
+    ''' The name of the layout button the agent's form reported as the one in use (Nothing for none).
+    ''' </summary>
+    Public Property SelectedButton As String
+
+    ''' <summary>
+    ''' The agent's form reports the layout button in use.
+    ''' </summary>
+    Public Sub TransmitButtonSelection(Button As System.Windows.Forms.Control)
+        SelectedButton = Button?.Name
+    End Sub
+
 End Class

@@ -1,4 +1,3 @@
-using IpPbxCDSSharedLib;
 using IpPbxOutlookAddin.Properties;
 using Microsoft.Office.Interop.Outlook;
 using System;

@@ -53,4 +53,7 @@ Public Enum AdminBitmapElementType
     Supervisor
     RoutingGroup
     ServerUpdating
+    GDPR
+    KIARQ
+    status_info
 End Enum

@@ -102,14 +102,17 @@ Public Class AdminBitmapManager
     ''' Returns the bitmap's position in SmallBitmap_List and SmallBitmapArray. Unconfigured shares
     ''' the unselected image here. Any other state returns -1.
     ''' </summary>
-    Public Function GetSmallBitmapIndex(Type As AdminBitmapElementType, State As ElementSelectionState) As Integer
+    Public Function GetSmallBitmapIndex(Type As AdminBitmapElementType, Optional State As ElementSelectionState = ElementSelectionState.Unselected) As Integer
+        ' A type that never got a bitmap (a Nothing result is not cached, e.g. GDPR, KIARQ,
+        ' status_info) has no slot and gets -1, which an image list shows as no image. IndexOf
+        ' compares Bitmap references, so it finds the slot holding this exact cached instance.
+        Dim bm As Bitmap = Nothing
         If (State = ElementSelectionState.Selected) Then
-            ' The dictionary indexer throws KeyNotFoundException for a type that never got a
-            ' bitmap, because a Nothing result is not cached. IndexOf compares Bitmap references,
-            ' so it finds the slot holding this exact cached instance.
-            Return SmallBitmap_List.IndexOf(Selected_SmallBitmapList(Type))
+            If Not Selected_SmallBitmapList.TryGetValue(Type, bm) Then Return -1
+            Return SmallBitmap_List.IndexOf(bm)
         ElseIf (State = ElementSelectionState.Unselected) OrElse (State = ElementSelectionState.Unconfigured) Then
-            Return SmallBitmap_List.IndexOf(Unselected_SmallBitmapList(Type))
+            If Not Unselected_SmallBitmapList.TryGetValue(Type, bm) Then Return -1
+            Return SmallBitmap_List.IndexOf(bm)
         Else
             Return -1
         End If
@@ -147,7 +150,7 @@ Public Class AdminBitmapManager
     ''' The server_green fallback at the end is returned only when an exception is raised inside the
     ''' Try.
     ''' </summary>
-    Public Function GetAdminSmallBitmap(Type As AdminBitmapElementType, State As ElementSelectionState) As Bitmap
+    Public Function GetAdminSmallBitmap(Type As AdminBitmapElementType, Optional State As ElementSelectionState = ElementSelectionState.Unselected) As Bitmap
         Try
             If (State = ElementSelectionState.Selected) Then
                 ' ContainsKey and the indexer are separate lookups. Entries are never removed, so

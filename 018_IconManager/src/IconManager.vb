@@ -673,7 +673,7 @@ Public Class IconManager
     ''' non-root administrator gets the 8-pixel yellow badge whether logged in or not. Administrator
     ''' is dereferenced without a Nothing check.
     ''' </summary>
-    Public Function GetImage(Administrator As Struct_Administrator, size As IconSize) As Bitmap
+    Public Function GetImage(Administrator As Struct_Administrator, Optional size As IconSize = IconSize.Small) As Bitmap
         Dim AdminImage As Bitmap = Nothing
         Dim RootImage As Bitmap = Nothing
         If size = IconSize.Small Then
@@ -700,7 +700,7 @@ Public Class IconManager
         Return ImageManipulators.CombineBitmaps(Nothing, AdminImage, RootImage)
     End Function
 
-    Public Function GetImage(AdministratorProfile As Struct_AdministratorProfile, size As IconSize) As Bitmap
+    Public Function GetImage(AdministratorProfile As Struct_AdministratorProfile, Optional size As IconSize = IconSize.Small) As Bitmap
         If size = IconSize.Small Then
             Return My.Resources.Icons16.administrator_profil_green
         Else
@@ -712,7 +712,7 @@ Public Class IconManager
     ''' The image is green only when Calendar.GetAppointment returns an object. Holiday and its
     ''' Calendar are dereferenced without a check.
     ''' </summary>
-    Public Function GetImage(Holiday As Struct_HolidayCalendar, size As IconSize) As Bitmap
+    Public Function GetImage(Holiday As Struct_HolidayCalendar, Optional size As IconSize = IconSize.Small) As Bitmap
         If size = IconSize.Small Then
             If Not Holiday.Calendar.GetAppointment Is Nothing Then
                 Return My.Resources.Icons16.kalender_green
@@ -729,7 +729,7 @@ Public Class IconManager
     ''' <summary>
     ''' An activity that allows calls gets an 8-pixel yellow badge on the power image.
     ''' </summary>
-    Public Function GetImage(Activity As Struct_Activity, size As IconSize) As Bitmap
+    Public Function GetImage(Activity As Struct_Activity, Optional size As IconSize = IconSize.Small) As Bitmap
         If size = IconSize.Small Then
             If Activity.AllowCalls Then
                 Return ImageManipulators.CombineBitmaps(Nothing, My.Resources.Icons16.power_green, My.Resources.Icons8.back_yellow)
@@ -751,7 +751,7 @@ Public Class IconManager
     ''' blue badge, for example CalendarOpen True, ManualOpen True, Holiday True. No ACD or no
     ''' Business_Hours gives a yellow badge.
     ''' </summary>
-    Public Function GetImage(ACD As DisplayACD, size As IconSize) As Bitmap
+    Public Function GetImage(ACD As DisplayACD, Optional size As IconSize = IconSize.Small) As Bitmap
         If Not ACD Is Nothing Then
             If Not ACD.Business_Hours Is Nothing Then
                 If Not (ACD.CalendarOpen AndAlso ACD.ManualOpen) OrElse ACD.Holiday Then
@@ -785,7 +785,7 @@ Public Class IconManager
     ''' Campaigns use the same open, closed and holiday rules as queues, with kampagne images. A
     ''' Nothing campaign or missing Business_Hours gives the yellow badge at the requested size.
     ''' </summary>
-    Public Function GetImage(Campaign As DisplayCampaign, size As IconSize) As Bitmap
+    Public Function GetImage(Campaign As DisplayCampaign, Optional size As IconSize = IconSize.Small) As Bitmap
         If Not Campaign Is Nothing Then
             If Not Campaign.Business_Hours Is Nothing Then
                 If Not Campaign.Business_Hours Is Nothing Then
@@ -838,7 +838,7 @@ Public Class IconManager
     ''' ServerTime.Now. A Nothing alarm, an unset close time or a close time in the future shows
     ''' green. Example: CloseTime one hour ago gives gray.
     ''' </summary>
-    Public Function GetImage(Alarm As Struct_Alarm, size As IconSize) As Bitmap
+    Public Function GetImage(Alarm As Struct_Alarm, Optional size As IconSize = IconSize.Small) As Bitmap
         If size = IconSize.Small Then
             If Not Alarm Is Nothing Then
                 If Alarm.CloseTime <> DateTime.MinValue Then
@@ -865,7 +865,7 @@ Public Class IconManager
     ''' image, and every other value gets 32 pixels. An unknown indicator type gets the 16-pixel
     ''' black X for any size.
     ''' </summary>
-    Public Function GetImage(PerformanceIndicator As PerformanceIndicator, size As IconSize) As Bitmap
+    Public Function GetImage(PerformanceIndicator As PerformanceIndicator, Optional size As IconSize = IconSize.Small) As Bitmap
         Select Case PerformanceIndicator.PerformanceIndicatorType
             Case PerformanceIndicatorType.Contact
                 Return If(size = 0, My.Resources.Icons16.diagramm_green, My.Resources.Icons32.diagramm_green)
@@ -886,7 +886,7 @@ Public Class IconManager
     ''' The badge shows how alerts are sent: green for both e-mail and SNMP, yellow for e-mail only,
     ''' blue for SNMP only. With neither, the plain 16-pixel image is returned for any size.
     ''' </summary>
-    Public Function GetImage(Severity As Severity, size As IconSize) As Bitmap
+    Public Function GetImage(Severity As Severity, Optional size As IconSize = IconSize.Small) As Bitmap
         If Severity.SendEMail AndAlso Severity.SendSnmp Then
             Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.schweregrad_green, My.Resources.Icons32.schweregrad_green), My.Resources.Icons8.back_green)
         ElseIf Severity.SendEMail Then
@@ -898,18 +898,18 @@ Public Class IconManager
         End If
     End Function
 
-    Public Function GetImage(BoilerPlate As Struct_BoilerPlate, size As IconSize) As Bitmap
+    Public Function GetImage(BoilerPlate As Struct_BoilerPlate, Optional size As IconSize = IconSize.Small) As Bitmap
         Return If(size = 0, My.Resources.Icons16.text_bausteine_green, My.Resources.Icons32.text_bausteine_green)
     End Function
 
-    Public Function GetImage(ContactClass As Struct_ConversationClass, size As IconSize) As Bitmap
+    Public Function GetImage(ContactClass As Struct_ConversationClass, Optional size As IconSize = IconSize.Small) As Bitmap
         Return If(size = 0, My.Resources.Icons16.kontakt_klassen_green, My.Resources.Icons32.kontakt_klassen_green)
     End Function
 
     ''' <summary>
     ''' String.IsNullOrEmpty treats both Nothing and "" as no filter, which shows gray.
     ''' </summary>
-    Public Function GetImage(ContactClassFilter As Struct_ConversationClassFilter, size As IconSize) As Bitmap
+    Public Function GetImage(ContactClassFilter As Struct_ConversationClassFilter, Optional size As IconSize = IconSize.Small) As Bitmap
         If String.IsNullOrEmpty(ContactClassFilter.RegExpression) Then
             Return If(size = 0, My.Resources.Icons16.kontakt_klassen_filter_gray, My.Resources.Icons32.kontakt_klassen_filter_gray)
         Else
@@ -921,7 +921,7 @@ Public Class IconManager
     ''' A red Deleted badge takes priority over a yellow IsPrivate badge. With neither flag set, the
     ''' 16-pixel green image is returned for any size.
     ''' </summary>
-    Public Function GetImage(Language As Struct_Language, size As IconSize) As Bitmap
+    Public Function GetImage(Language As Struct_Language, Optional size As IconSize = IconSize.Small) As Bitmap
         If Language.Deleted Then
             Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.sprachen_gray, My.Resources.Icons32.sprachen_gray), My.Resources.Icons8.back_red)
         ElseIf Language.IsPrivate Then
@@ -931,7 +931,7 @@ Public Class IconManager
         End If
     End Function
 
-    Public Function GetImage(Language As Struct_LanguageQualification, size As IconSize) As Bitmap
+    Public Function GetImage(Language As Struct_LanguageQualification, Optional size As IconSize = IconSize.Small) As Bitmap
         Return If(size = 0, My.Resources.Icons16.qualifikation_green, My.Resources.Icons32.qualifikation_green)
     End Function
 
@@ -940,7 +940,7 @@ Public Class IconManager
     ''' closed gives red even when active. Open but inactive gives blue. The skill-group and
     ''' user-profile-group overloads follow the same order.
     ''' </summary>
-    Public Function GetImage(LanguageGroup As Struct_LanguageGroup, size As IconSize) As Bitmap
+    Public Function GetImage(LanguageGroup As Struct_LanguageGroup, Optional size As IconSize = IconSize.Small) As Bitmap
         If Not LanguageGroup.Calendar Is Nothing Then
             If LanguageGroup.CalendarOpen AndAlso LanguageGroup.Active Then
                 Return If(size = 0, My.Resources.Icons16.sprachgruppen_green, My.Resources.Icons32.sprachgruppen_green)
@@ -954,7 +954,7 @@ Public Class IconManager
         End If
     End Function
 
-    Public Function GetImage(Skill As Struct_Skill, size As IconSize) As Bitmap
+    Public Function GetImage(Skill As Struct_Skill, Optional size As IconSize = IconSize.Small) As Bitmap
         If Skill.Deleted Then
             Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.sprachen_gray, My.Resources.Icons32.sprachen_gray), My.Resources.Icons8.back_red)
         ElseIf Skill.IsPrivate Then
@@ -964,11 +964,11 @@ Public Class IconManager
         End If
     End Function
 
-    Public Function GetImage(Skill As Struct_SkillQualification, size As IconSize) As Bitmap
+    Public Function GetImage(Skill As Struct_SkillQualification, Optional size As IconSize = IconSize.Small) As Bitmap
         Return If(size = 0, My.Resources.Icons16.qualifikation_green, My.Resources.Icons32.qualifikation_green)
     End Function
 
-    Public Function GetImage(SkillGroup As Struct_SkillGroup, size As IconSize) As Bitmap
+    Public Function GetImage(SkillGroup As Struct_SkillGroup, Optional size As IconSize = IconSize.Small) As Bitmap
         If Not SkillGroup.Calendar Is Nothing Then
             If SkillGroup.CalendarOpen AndAlso SkillGroup.Active Then
                 Return My.Resources.Icons16.wissensgruppen_green
@@ -986,7 +986,7 @@ Public Class IconManager
     ''' Without a SerializedReportFile the report is gray with a red badge. With a file, a
     ''' RenderCalendar adds a green badge; otherwise the plain green image is shown.
     ''' </summary>
-    Public Function GetImage(Report As Struct_CrystalReport, size As IconSize) As Bitmap
+    Public Function GetImage(Report As Struct_CrystalReport, Optional size As IconSize = IconSize.Small) As Bitmap
         If Not Report.SerializedReportFile Is Nothing Then
             If Not Report.RenderCalendar Is Nothing Then
                 Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.berichte_wolke_green, My.Resources.Icons32.berichte_wolke_green), My.Resources.Icons8.back_green)
@@ -1002,7 +1002,7 @@ Public Class IconManager
     ''' A dictionary counts as loaded when DictionaryOriginalName is neither Nothing nor empty.
     ''' Otherwise it is gray with a red badge.
     ''' </summary>
-    Public Function GetImage(Distionary As Struct_SpellCheckerDictionary, size As IconSize) As Bitmap
+    Public Function GetImage(Distionary As Struct_SpellCheckerDictionary, Optional size As IconSize = IconSize.Small) As Bitmap
         If Not String.IsNullOrEmpty(Distionary.DictionaryOriginalName) Then
             Return If(size = 0, My.Resources.Icons16.woerterbuch_green, My.Resources.Icons32.woerterbuch_green)
         End If
@@ -1012,7 +1012,7 @@ Public Class IconManager
     ''' <summary>
     ''' An AutoRunCalendar adds a green badge; otherwise the plain image is shown.
     ''' </summary>
-    Public Function GetImage(Report As Struct_Report, size As IconSize) As Bitmap
+    Public Function GetImage(Report As Struct_Report, Optional size As IconSize = IconSize.Small) As Bitmap
         If Not Report.AutoRunCalendar Is Nothing Then
             Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.berichte_wolke_green, My.Resources.Icons32.berichte_wolke_green), My.Resources.Icons8.back_green)
         Else
@@ -1023,7 +1023,7 @@ Public Class IconManager
     ''' <summary>
     ''' The two-argument form treats the design as a general design, so it gets no blue badge.
     ''' </summary>
-    Public Function GetImage(Report As Struct_ReportDesign, size As IconSize) As Bitmap
+    Public Function GetImage(Report As Struct_ReportDesign, Optional size As IconSize = IconSize.Small) As Bitmap
         Return GetImage(Report, size, True)
     End Function
 
@@ -1044,7 +1044,7 @@ Public Class IconManager
         End If
     End Function
 
-    Public Function GetImage(UserProfileGroup As Struct_UserProfileGroup, size As IconSize) As Bitmap
+    Public Function GetImage(UserProfileGroup As Struct_UserProfileGroup, Optional size As IconSize = IconSize.Small) As Bitmap
         If Not UserProfileGroup.Calendar Is Nothing Then
             If UserProfileGroup.CalendarOpen AndAlso UserProfileGroup.Active Then
                 Return If(size = 0, My.Resources.Icons16.agent_schloss_green, My.Resources.Icons32.agent_schloss_green)
@@ -1058,10 +1058,10 @@ Public Class IconManager
         End If
     End Function
 
-    Public Function GetImage(VIPClass As Struct_VIPClass, size As IconSize) As Bitmap
+    Public Function GetImage(VIPClass As Struct_VIPClass, Optional size As IconSize = IconSize.Small) As Bitmap
         Return If(size = 0, My.Resources.Icons16.stern_voll_green, My.Resources.Icons32.stern_voll_green)
     End Function
-    Public Function GetImage(VIPClassFilter As Struct_VIPClassFilter, size As IconSize) As Bitmap
+    Public Function GetImage(VIPClassFilter As Struct_VIPClassFilter, Optional size As IconSize = IconSize.Small) As Bitmap
         If String.IsNullOrEmpty(VIPClassFilter.RegExpression) Then
             Return If(size = 0, My.Resources.Icons16.stern_halb_gray, My.Resources.Icons32.stern_halb_gray)
         Else
@@ -1073,7 +1073,7 @@ Public Class IconManager
     ''' Displays being Nothing or empty marks the wallboard as unconfigured, shown gray with a red
     ''' badge.
     ''' </summary>
-    Public Function GetImage(Wallboard As Struct_WallboardConfiguration, size As IconSize) As Bitmap
+    Public Function GetImage(Wallboard As Struct_WallboardConfiguration, Optional size As IconSize = IconSize.Small) As Bitmap
         If String.IsNullOrEmpty(Wallboard.Displays) Then
             Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.wandanzeigen_gray, My.Resources.Icons32.wandanzeigen_gray), My.Resources.Icons8.back_red)
         Else
@@ -1085,7 +1085,7 @@ Public Class IconManager
     ''' <summary>
     ''' A display with no SerializedLayoutControl is shown gray with a red badge.
     ''' </summary>
-    Public Function GetImage(Wallboard As Struct_WallboardDisplayConfiguration, size As IconSize) As Bitmap
+    Public Function GetImage(Wallboard As Struct_WallboardDisplayConfiguration, Optional size As IconSize = IconSize.Small) As Bitmap
         If Wallboard.SerializedLayoutControl Is Nothing Then
             Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.wandanzeigen_bearbeiten_gray, My.Resources.Icons32.wandanzeigen_bearbeiten_gray), My.Resources.Icons8.back_red)
         Else
@@ -1643,7 +1643,7 @@ Public Class IconManager
         Throw New ImageNotFoundExeption()
     End Function
 
-    Public Function GetImage(RoutingGroup As struct_RoutingGroup, size As IconSize) As Bitmap
+    Public Function GetImage(RoutingGroup As struct_RoutingGroup, Optional size As IconSize = IconSize.Small) As Bitmap
         Return If(size = 0, My.Resources.Icons16.wandanzeigen_bearbeiten_green, My.Resources.Icons32.wandanzeigen_bearbeiten_green)
     End Function
 

@@ -25,6 +25,7 @@ Public Class WBAPI
     Public Event ConfigurationChangedEvent As EventHandler
     Public Event RealtimeStatisticsReceived As EventHandler
     Public Event Unregister As EventHandler(Of wellevex.UnregisterReason)
+    Public Event StatisticsConfigurationChanged As EventHandler(Of StatisticsConfigurationChangedEventArgs)
 #End Region
 
 #Region "Constructors"
@@ -195,7 +196,12 @@ Public Class WBAPI
       ' updated values.
       MyBase.HandleMessage(message)
 
+      If message.StatisticsConfiguration IsNot Nothing Then RaiseEvent StatisticsConfigurationChanged(Me, New StatisticsConfigurationChangedEventArgs With {.Configuration = message.StatisticsConfiguration})
       RaiseEvent RealtimeStatisticsReceived(Me, EventArgs.Empty)
+    End Sub
+
+    Public Overloads Sub HandleMessage(message As MSG_ServerTime)
+      ServerTime.TimeDiff = Now.ToUniversalTime - message.Time
     End Sub
 
     Public Overloads Sub HandleMessage(message As WallboardMessaging.MSG_Wallboard_Configuration)
@@ -234,7 +240,7 @@ Public Class WBAPI
 
       'APIENG-1332 If the clientserver doesn't respond to register we try to reconnect and register.
       'This will stop the client err message
-      If message.Reason = wellevex.UnregisterReason.ServerUnresponsive Then
+      If message.Reason = wellevex.UnregisterReason.RegistrationTimeOut Then
         ' ConnectAllowed is cleared before the Unregister event is raised, so handlers already see
         ' the connection blocked.
         ClientServerConnection.ConnectAllowed = False
@@ -288,6 +294,22 @@ Public Class WBAPI
       End Try
     End Sub
 
+    Public Sub Request_ServerTime()
+      SendMessage(New MSG_Request_Server_Time)
+    End Sub
+
+    Public Sub AddHandlerForAllCollectionEvents(handler As EventHandler)
+      Agents.AddHandlerForAllEvents(handler)
+      Conversations.AddHandlerForAllEvents(handler)
+      Skills.AddHandlerForAllEvents(handler)
+      SkillQualifications.AddHandlerForAllEvents(handler)
+      Languages.AddHandlerForAllEvents(handler)
+      LanguageQualifications.AddHandlerForAllEvents(handler)
+      ACDs.AddHandlerForAllEvents(handler)
+      Campaigns.AddHandlerForAllEvents(handler)
+      Alarms.AddHandlerForAllEvents(handler)
+    End Sub
+
     Public Sub UpdateTraceLevels(Optional settings As MSG_Wallboard_TraceSettings = Nothing)
       Try
         ' Without an argument, the settings saved by an earlier call are read back from the store.
@@ -317,13 +339,13 @@ Public Class WBAPI
 
                                   End Try
                                 End Sub)
-          ' TraceNR drives both the default and wallboard switches; TraceSS, TraceDS and TraceAR
+          ' Wallboard drives both the default and wallboard switches; Statistics, Data and Messaging
           ' each drive one switch.
-          Registry.UpdateTraceLevel(Tracing.TraceSwitches.DefaultTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.TraceNR))
-          Registry.UpdateTraceLevel(TraceSwitches.WallboardTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.TraceNR))
-          Registry.UpdateTraceLevel(TraceSwitches.StatisticsTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.TraceSS))
-          Registry.UpdateTraceLevel(TraceSwitches.DataTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.TraceDS))
-          Registry.UpdateTraceLevel(TraceSwitches.WallboardMessagingTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.TraceAR))
+          Registry.UpdateTraceLevel(Tracing.TraceSwitches.DefaultTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.Wallboard))
+          Registry.UpdateTraceLevel(TraceSwitches.WallboardTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.Wallboard))
+          Registry.UpdateTraceLevel(TraceSwitches.StatisticsTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.Statistics))
+          Registry.UpdateTraceLevel(TraceSwitches.DataTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.Data))
+          Registry.UpdateTraceLevel(TraceSwitches.WallboardMessagingTraceSwitch, settings.TraceSettings.Item(Tracing.Wallboard_TraceKeys.Messaging))
         Else
           ' With no trace settings, logging goes to localhost and every switch is set to Verbose.
           Task.Factory.StartNew(Sub()

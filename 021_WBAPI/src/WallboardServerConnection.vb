@@ -5,7 +5,7 @@ Imports wellevex.Client
 Public Class WallboardServerConnection
     Inherits ClientServerConnection
 
-    Private Reg As New VellaTo.RegistryManager(Microsoft.Win32.Registry.LocalMachine, VellaTo.RegistryPath.zalvovikMCC)
+    Private Reg As New VellaTo.RegistryManager(Microsoft.Win32.Registry.LocalMachine, VellaTo.RegistryPath.MCC)
     Private WithEvents DispatcherClient As wellevex.DispatcherClient.DispatcherClient
     Private ServerPort As Integer = 6003
     Private ServerAlternativePort As Integer = 6003
@@ -161,7 +161,7 @@ Public Class WallboardServerConnection
         Trace.Info("Connection closed with MCCServer")
         ' Unlike a lost connection, a closed one does not start a reconnect.
         IsRegistered = False
-        RaiseDisconnectedEvent(UnregisterReason.Unknown)
+        RaiseDisconnectedEvent(UnregisterReason.NotSet)
     End Sub
 
     Private Sub TCPConnection_ConnectionLostEvent(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -170,7 +170,7 @@ Public Class WallboardServerConnection
             Trace.Info("Connection lost with MCCServer")
             ' Cleared before raising so that listeners already see the unregistered state.
             IsRegistered = False
-            RaiseDisconnectedEvent(UnregisterReason.ConnectionAttemptFailed)
+            RaiseDisconnectedEvent(UnregisterReason.ConnectionLost)
             ' Closed before the reference is dropped. The whole lookup then restarts through a
             ' dispatcher, because the server may have changed.
             TCPConnection.Close(0)

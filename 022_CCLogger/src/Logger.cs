@@ -293,6 +293,8 @@ namespace CCLogger
                 }
             });
 
+            // A background thread: the writer must not keep the process alive once the service has stopped.
+            TMessagePump.IsBackground = true;
             TMessagePump.Start();
         }
 

@@ -5,6 +5,7 @@ using System.Threading.Tasks;
 using wellevex.Net.Listener;
 using Microsoft.VisualBasic.CompilerServices;
 using VellaTo;
+using AlarmSystem = VellaTo.AlarmSystem;
 
 namespace CCLogger
 {
@@ -82,7 +83,7 @@ namespace CCLogger
                 // when setup succeeded.
                 EventLogWriter.WriteEventLog("Logger Listener started, waiting for new incoming connection on IP "
                                              + iPEndPoint.Address + ":" + iPEndPoint.Port,
-                    EventLogWriter.LogSources.CCLogger, AlarmSystem.EventLogType.CommLogging);
+                    EventLogWriter.LogSources.CCLogger, AlarmSystem.EventLogType.Information);
             }
             catch (Exception ex)
             {
@@ -90,7 +91,7 @@ namespace CCLogger
                 var ex2 = ex;
                 EventLogWriter.WriteEventLog(ex2.ToString(),
                     EventLogWriter.LogSources.CCLogger,
-                    AlarmSystem.EventLogType.ErrorLog);
+                    AlarmSystem.EventLogType.Error);
 
                 ProjectData.ClearProjectError();
             }
@@ -106,6 +107,8 @@ namespace CCLogger
             try
             {
                 V6Listner = new Socket(AddressFamily.InterNetworkV6, SocketType.Stream, ProtocolType.Tcp);
+                // IPv6 only, as on Windows: on Linux a wildcard IPv6 socket would also take the V4 listener's port.
+                V6Listner.SetSocketOption(SocketOptionLevel.IPv6, SocketOptionName.IPv6Only, true);
                 var ipep = new IPEndPoint(IPAddress.IPv6Any, PortToListen);
                 V6Listner.Bind(ipep);
                 V6Listner.Blocking = false;
@@ -114,7 +117,7 @@ namespace CCLogger
                 EventLogWriter.WriteEventLog("Logger Listener started, waiting for new incoming connection on IP "
                                              + ipep.Address + ":" + ipep.Port,
                     EventLogWriter.LogSources.CCLogger,
-                    AlarmSystem.EventLogType.CommLogging);
+                    AlarmSystem.EventLogType.Information);
             }
             catch (Exception ex)
             {
@@ -122,7 +125,7 @@ namespace CCLogger
                 var ex2 = ex;
                 EventLogWriter.WriteEventLog(ex2.ToString(),
                     EventLogWriter.LogSources.CCLogger,
-                    AlarmSystem.EventLogType.ErrorLog);
+                    AlarmSystem.EventLogType.Error);
 
                 ProjectData.ClearProjectError();
             }
@@ -144,7 +147,7 @@ namespace CCLogger
                 socket.Blocking = false;
                 EventLogWriter.WriteEventLog("New V4 connection from Logger detected for " + socket.RemoteEndPoint,
                     EventLogWriter.LogSources.CCLogger,
-                    AlarmSystem.EventLogType.CommLogging);
+                    AlarmSystem.EventLogType.Information);
 
                 // A new Logger is created per accepted socket; the listener keeps no reference to
                 // it, so its lifetime is up to StartMessaging.
@@ -152,7 +155,7 @@ namespace CCLogger
                 logger.StartMessaging(logger);
                 EventLogWriter.WriteEventLog("Logger listener waiting for new incoming V4 connection",
                     EventLogWriter.LogSources.CCLogger,
-                    AlarmSystem.EventLogType.CommLogging);
+                    AlarmSystem.EventLogType.Information);
             }
             catch (Exception ex)
             {
@@ -160,7 +163,7 @@ namespace CCLogger
                 var ex2 = ex;
                 EventLogWriter.WriteEventLog(ex2.ToString(),
                     EventLogWriter.LogSources.CCLogger,
-                    AlarmSystem.EventLogType.ErrorLog);
+                    AlarmSystem.EventLogType.Error);
 
                 ProjectData.ClearProjectError();
             }
@@ -179,7 +182,7 @@ namespace CCLogger
                     var ex4 = ex3;
                     EventLogWriter.WriteEventLog(ex4.ToString(),
                         EventLogWriter.LogSources.CCLogger,
-                        AlarmSystem.EventLogType.ErrorLog);
+                        AlarmSystem.EventLogType.Error);
 
                     ProjectData.ClearProjectError();
                 }
@@ -197,12 +200,12 @@ namespace CCLogger
                 socket.Blocking = false;
                 EventLogWriter.WriteEventLog("New V6 connection from Logger detected for " + socket.RemoteEndPoint,
                     EventLogWriter.LogSources.CCLogger,
-                    AlarmSystem.EventLogType.CommLogging);
+                    AlarmSystem.EventLogType.Information);
                 var logger = new Logger(socket);
                 logger.StartMessaging(logger);
                 EventLogWriter.WriteEventLog("Logger listener waiting for new incoming V6 connection",
                     EventLogWriter.LogSources.CCLogger,
-                    AlarmSystem.EventLogType.CommLogging);
+                    AlarmSystem.EventLogType.Information);
             }
             catch (Exception ex)
             {
@@ -210,7 +213,7 @@ namespace CCLogger
                 EventLogWriter.WriteEventLog(
                     ex.ToString(),
                     EventLogWriter.LogSources.CCLogger,
-                    AlarmSystem.EventLogType.ErrorLog);
+                    AlarmSystem.EventLogType.Error);
                 ProjectData.ClearProjectError();
             }
             finally
@@ -229,7 +232,7 @@ namespace CCLogger
                     EventLogWriter.WriteEventLog(
                         ex4.ToString(),
                         EventLogWriter.LogSources.CCLogger,
-                        AlarmSystem.EventLogType.ErrorLog);
+                        AlarmSystem.EventLogType.Error);
                     ProjectData.ClearProjectError();
                 }
             }

@@ -44,6 +44,13 @@ Public Class Licensing
         End Set
     End Property
 
+    ''' <summary>
+    ''' The copy a client reads from MSG_Licensing (the server's licensing as the message carries it);
+    ''' like LicensingBase's, for deserialization.
+    ''' </summary>
+    Private Sub New()
+    End Sub
+
     Public Sub New(releaseInformation As ReleaseInformation,
                    database As ILicensingDatabase,
                    updateTimerActionBlock As ITimerTriggeredActionBlock,

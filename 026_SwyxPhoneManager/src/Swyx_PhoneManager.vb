@@ -189,7 +189,7 @@ Public Class Swyx_PhoneManager
             If Not Lines.ContainsKey(CStr(lineIdx)) Then
                 Dim l As New SwyxPhoneManagerLine(Line)
                 l.ID = CStr(lineIdx)
-                l.ChannelState = SwyxWareRelated.ChannelState.idleImmediate
+                l.ChannelState = SwyxWareRelated.ChannelState.Inactive
                 Lines.Add(l)
                 Return l
             Else
@@ -209,7 +209,7 @@ Public Class Swyx_PhoneManager
             If Not Lines.ContainsKey(LineIndex) Then
                 Dim l As New SwyxPhoneManagerLine(LineManager.DispGetLine(LineIndex))
                 l.ID = LineIndex
-                l.ChannelState = SwyxWareRelated.ChannelState.idleImmediate
+                l.ChannelState = SwyxWareRelated.ChannelState.Inactive
                 Lines.Add(l)
                 Return l
             End If
@@ -227,7 +227,7 @@ Public Class Swyx_PhoneManager
             If Not Lines.ContainsKey(LineIndex) Then
                 Dim l As New SwyxPhoneManagerLine(LineManager.DispGetLine(LineIndex))
                 l.ID = LineIndex
-                l.ChannelState = SwyxWareRelated.ChannelState.idleImmediate
+                l.ChannelState = SwyxWareRelated.ChannelState.Inactive
                 Lines.Add(l)
                 Return l
             End If
@@ -247,7 +247,7 @@ Public Class Swyx_PhoneManager
             If Not Lines.ContainsKey(LineIndex) Then
                 Dim l As New SwyxPhoneManagerLine(LineManager.DispGetLine(LineIndex))
                 l.ID = LineIndex
-                l.ChannelState = SwyxWareRelated.ChannelState.idleImmediate
+                l.ChannelState = SwyxWareRelated.ChannelState.Inactive
                 Lines.Add(l)
                 Return l
             End If
@@ -267,7 +267,7 @@ Public Class Swyx_PhoneManager
             For i As Integer = 0 To LineManager.DispNumberOfLines
                 Dim ActualLine As ClientLine = LineManager.DispGetLine(i)
                 If ActualLine IsNot Nothing Then
-                    If ActualLine.DispState = SwyxWareRelated.ChannelState.idleImmediate Then
+                    If ActualLine.DispState = SwyxWareRelated.ChannelState.Inactive Then
                         Return i
                     End If
                 End If
@@ -288,7 +288,7 @@ Public Class Swyx_PhoneManager
             Dim LineA As ClientLine = LineManager.DispGetLine(CInt(ChannelID_A))
             Dim LineB As ClientLine = LineManager.DispGetLine(CInt(ChannelID_B))
             If LineA IsNot Nothing AndAlso LineB IsNot Nothing AndAlso Not LineA Is LineB Then
-                If LineA.DispState = SwyxWareRelated.ChannelState.chAnswered OrElse LineA.DispState = SwyxWareRelated.ChannelState.chOnHold Then
+                If LineA.DispState = SwyxWareRelated.ChannelState.Active OrElse LineA.DispState = SwyxWareRelated.ChannelState.OnHold Then
                     LineB.DispTransferCall(LineA)
                 Else
                     LineA.DispTransferCall(LineB)
@@ -307,7 +307,7 @@ Public Class Swyx_PhoneManager
             For i As Integer = 0 To LineManager.DispNumberOfLines - 1
                 Dim ActualLine As ClientLine = CType(LineManager.DispGetLine(i), ClientLine)
                 If ActualLine IsNot Nothing Then
-                    If ActualLine.DispState = SwyxWareRelated.ChannelState.chSignalling Then
+                    If ActualLine.DispState = SwyxWareRelated.ChannelState.Ringing Then
                         ActualLine.DispHookOff()
                         Exit For
                     End If
@@ -326,7 +326,7 @@ Public Class Swyx_PhoneManager
             For i As Integer = 0 To LineManager.DispNumberOfLines - 1
                 Dim ActualLine As ClientLine = CType(LineManager.DispGetLine(i), ClientLine)
                 If ActualLine IsNot Nothing Then
-                    If ActualLine.DispState = SwyxWareRelated.ChannelState.chAnswered Then
+                    If ActualLine.DispState = SwyxWareRelated.ChannelState.Active Then
                         ActualLine.DispHookOn()
                         Exit For
                     End If
@@ -345,7 +345,7 @@ Public Class Swyx_PhoneManager
             For i As Integer = 0 To LineManager.DispNumberOfLines - 1
                 Dim ActualLine As ClientLine = CType(LineManager.DispGetLine(i), ClientLine)
                 If ActualLine IsNot Nothing Then
-                    If ActualLine.DispState = SwyxWareRelated.ChannelState.chOnHold Then
+                    If ActualLine.DispState = SwyxWareRelated.ChannelState.OnHold Then
                         ActualLine.DispHookOn()
                         Exit For
                     End If
@@ -365,7 +365,7 @@ Public Class Swyx_PhoneManager
             For i As Integer = 0 To LineManager.DispNumberOfLines - 1
                 Dim ActualLine As ClientLine = CType(LineManager.DispGetLine(i), ClientLine)
                 If ActualLine IsNot Nothing Then
-                    If ActualLine.DispState = SwyxWareRelated.ChannelState.idleImmediate Then
+                    If ActualLine.DispState = SwyxWareRelated.ChannelState.Inactive Then
                         ActualLine.DispHookOff()
                         Exit For
                     End If
@@ -404,7 +404,7 @@ Public Class Swyx_PhoneManager
             If Not String.IsNullOrEmpty(PBX) Then
                 For i As Integer = 0 To LineManager.DispNumberOfLines - 1
                     Dim Line As ClientLine = CType(LineManager.DispGetLine(i), ClientLine)
-                    If Line.DispState <> SwyxWareRelated.ChannelState.idleImmediate Then
+                    If Line.DispState <> SwyxWareRelated.ChannelState.Inactive Then
                         Dim l As New SwyxPhoneManagerLine(Line)
                         l.ID = CStr(i)
                         l.ChannelState = CType(Line.DispState, SwyxWareRelated.ChannelState)
@@ -485,7 +485,7 @@ Public Class Swyx_PhoneManager
 
                             'Initialise
 
-                            RichPresence_DND = PresenceState() = GeneralEnums.RichPresenceState.DND
+                            RichPresence_DND = PresenceState() = GeneralEnums.RichPresenceState.DoNotDisturb
                             ' The presence flags are seeded here so that the first config-changed
                             ' message reports a correct PreviousState.
                             RichPresence_Away = PresenceState() = GeneralEnums.RichPresenceState.Away
@@ -727,7 +727,7 @@ Public Class Swyx_PhoneManager
                 If Not ReceivedMessage = SwyxWareRelated.LineMessage.ProviderLinePoolingFired Then Trace.Info(LineManagerVersion.dwMajorVersion, ".", LineManagerVersion.dwMinorVersion, ".", LineManagerVersion.dwBuildNumber, String.Format(" Linemanager Message: {0} with parameter: {1}", ReceivedMessage, param))
 
                 Select Case ReceivedMessage
-                    Case SwyxWareRelated.LineMessage.ProviderLineStateChanged 'Only valid for SwyxWare >= 6.20
+                    Case SwyxWareRelated.LineMessage.LineStateChangedMessage 'Only valid for SwyxWare >= 6.20
                         ' This message is acted on only when the major version is 6 and the minor
                         ' version is below 20. For any other version it is ignored, and
                         ' ProviderLineEx or ProviderLineStateChangedEx carry the state instead.
@@ -743,7 +743,7 @@ Public Class Swyx_PhoneManager
                             ChangeLineState(CurrentLineNumber, ChannelState)
                         End If
 
-                    Case SwyxWareRelated.LineMessage.ProviderLineEx 'Only valid for SwyxWare >= 6.20
+                    Case SwyxWareRelated.LineMessage.LineStateChangedMessageEx 'Only valid for SwyxWare >= 6.20
                         If LineManagerVersion.dwMajorVersion = 6 And LineManagerVersion.dwMinorVersion >= 20 Then
                             ' CUShort throws an OverflowException for a param outside 0..65535.
                             ' The outer Catch logs it, and that message changes no line.
@@ -756,7 +756,7 @@ Public Class Swyx_PhoneManager
                             ChangeLineState(CurrentLineNumber, ChannelState)
                         End If
 
-                    Case SwyxWareRelated.LineMessage.ProviderLineStateChangedEx        'Valid for SW7 and above, contructs LO-Word for Line and HI-Word for State
+                    Case SwyxWareRelated.LineMessage.LineStateChangedMessageEx2        'Valid for SW7 and above, contructs LO-Word for Line and HI-Word for State
                         If Not LineManagerVersion.dwMajorVersion < 7 Then
                             ' The same range rule applies here: a param outside 0..65535 is logged
                             ' by the outer Catch and dropped.
@@ -768,12 +768,12 @@ Public Class Swyx_PhoneManager
                             Dim TmpLine As ClientLine = LineManager.DispGetLine(CurrentLineNumber)
                             ChangeLineState(CurrentLineNumber, ChannelState)
                         End If
-                    Case SwyxWareRelated.LineMessage.ProviderPBXDown
+                    Case SwyxWareRelated.LineMessage.ServerDownMessage
                         Raise_PBXDown()
-                    Case SwyxWareRelated.LineMessage.ProviderPBXUp
+                    Case SwyxWareRelated.LineMessage.ServerUpMessage
                         Raise_PBXUp()
 
-                    Case SwyxWareRelated.LineMessage.ProviderLineRecordingStopped
+                    Case SwyxWareRelated.LineMessage.RecordingError
                         ' The message parameter is not used. The recording flag is cleared on the
                         ' line of the most recent state change.
                         PhoneLines.TryGetValue(CStr(CurrentLineNumber)).IsRecording = False
@@ -781,13 +781,13 @@ Public Class Swyx_PhoneManager
                     ' from the flags before they are overwritten. IsStateChangeRequestAnswere is
                     ' True only within the 5-second window opened by SetRichPresence, and the
                     ' window is closed after each report.
-                    Case SwyxWareRelated.LineMessage.ProviderCLRegisterChanged, SwyxWareRelated.LineMessage.ProviderUserConfigChanged
+                    Case SwyxWareRelated.LineMessage.UserDataChangedMessage
                         Dim ConfigEvent As New UserDataChangedEventArgs
                         If ClientConfig.DoNotDisturb = 0 AndAlso ClientConfig.Away = 0 Then
                             Dim PresenceChange As New RichPresenceStateChangeEventArgs
-                            PresenceChange.State = GeneralEnums.RichPresenceState.Online
+                            PresenceChange.State = GeneralEnums.RichPresenceState.Available
                             PresenceChange.IsStateChangeRequestAnswere = AwaitRichPresenceReplyTill >= ServerTime.Now
-                            PresenceChange.PreviousState = CType(IIf(RichPresence_DND, GeneralEnums.RichPresenceState.DND, IIf(RichPresence_Away, GeneralEnums.RichPresenceState.Away, GeneralEnums.RichPresenceState.Online)), GeneralEnums.RichPresenceState)
+                            PresenceChange.PreviousState = CType(IIf(RichPresence_DND, GeneralEnums.RichPresenceState.DoNotDisturb, IIf(RichPresence_Away, GeneralEnums.RichPresenceState.Away, GeneralEnums.RichPresenceState.Available)), GeneralEnums.RichPresenceState)
                             Dim args As RichPresenceStateChangeEventArgs = PresenceChange
                             Raise_RichPresenceChanged(args)
                             AwaitRichPresenceReplyTill = ServerTime.Now 'Immediate expiration on all awaited replies
@@ -795,9 +795,9 @@ Public Class Swyx_PhoneManager
                             RichPresence_DND = False
                         ElseIf ClientConfig.DoNotDisturb <> 0 Then
                             Dim PresenceChange As New RichPresenceStateChangeEventArgs
-                            PresenceChange.State = GeneralEnums.RichPresenceState.DND
+                            PresenceChange.State = GeneralEnums.RichPresenceState.DoNotDisturb
                             PresenceChange.IsStateChangeRequestAnswere = AwaitRichPresenceReplyTill >= ServerTime.Now
-                            PresenceChange.PreviousState = CType(IIf(RichPresence_DND, GeneralEnums.RichPresenceState.DND, IIf(RichPresence_Away, GeneralEnums.RichPresenceState.Away, GeneralEnums.RichPresenceState.Online)), GeneralEnums.RichPresenceState)
+                            PresenceChange.PreviousState = CType(IIf(RichPresence_DND, GeneralEnums.RichPresenceState.DoNotDisturb, IIf(RichPresence_Away, GeneralEnums.RichPresenceState.Away, GeneralEnums.RichPresenceState.Available)), GeneralEnums.RichPresenceState)
                             Dim args As RichPresenceStateChangeEventArgs = PresenceChange
                             Raise_RichPresenceChanged(args)
                             AwaitRichPresenceReplyTill = ServerTime.Now 'Immediate expiration on all awaited replies
@@ -807,7 +807,7 @@ Public Class Swyx_PhoneManager
                             Dim PresenceChange As New RichPresenceStateChangeEventArgs
                             PresenceChange.State = GeneralEnums.RichPresenceState.Away
                             PresenceChange.IsStateChangeRequestAnswere = AwaitRichPresenceReplyTill >= ServerTime.Now
-                            PresenceChange.PreviousState = CType(IIf(RichPresence_DND, GeneralEnums.RichPresenceState.DND, IIf(RichPresence_Away, GeneralEnums.RichPresenceState.Away, GeneralEnums.RichPresenceState.Online)), GeneralEnums.RichPresenceState)
+                            PresenceChange.PreviousState = CType(IIf(RichPresence_DND, GeneralEnums.RichPresenceState.DoNotDisturb, IIf(RichPresence_Away, GeneralEnums.RichPresenceState.Away, GeneralEnums.RichPresenceState.Available)), GeneralEnums.RichPresenceState)
 
                             Dim args As RichPresenceStateChangeEventArgs = PresenceChange
                             Raise_RichPresenceChanged(args)
@@ -819,21 +819,21 @@ Public Class Swyx_PhoneManager
                         ' Only one forwarding activity is reported, in the order busy, no answer,
                         ' unconditional, matching ForwardingState.
                         If ClientConfig.FwdOnBusy <> 0 Then
-                            ConfigEvent.Activity = GeneralEnums.SpecialActivity.Fwd_on_Busy_by_User
+                            ConfigEvent.Activity = GeneralEnums.SpecialActivity.ForwardOnBusy
                             Raise_PBXUserConfigChanged(ConfigEvent)
                         ElseIf ClientConfig.FwdOnNoAnswer <> 0 Then
-                            ConfigEvent.Activity = GeneralEnums.SpecialActivity.Fwd_on_No_Answer_by_User
+                            ConfigEvent.Activity = GeneralEnums.SpecialActivity.ForwardOnNoAnswer
                             Raise_PBXUserConfigChanged(ConfigEvent)
                         ElseIf ClientConfig.DefaultFwd <> 0 Then
-                            ConfigEvent.Activity = GeneralEnums.SpecialActivity.Fwd_Unconditional_by_User
+                            ConfigEvent.Activity = GeneralEnums.SpecialActivity.DefaultForward
                             Raise_PBXUserConfigChanged(ConfigEvent)
                         Else
-                            ConfigEvent.Activity = GeneralEnums.SpecialActivity.None
+                            ConfigEvent.Activity = GeneralEnums.SpecialActivity.Default
                             Raise_PBXUserConfigChanged(ConfigEvent)
                         End If
-                    Case SwyxWareRelated.LineMessage.ProviderTerminated
+                    Case SwyxWareRelated.LineMessage.ClientShutDownRequest
                         Raise_Terminated()
-                    Case SwyxWareRelated.LineMessage.ProviderSipStateChanged
+                    Case SwyxWareRelated.LineMessage.SIPRegistrationStateChanged
                         Trace.Info("SIP State: ", ReceivedMessage, "[", CType(param, SwyxWareRelated.SipRegistrationState), "]")
 
                         ClientConfig = LineManager.ClientConfig
@@ -842,7 +842,7 @@ Public Class Swyx_PhoneManager
                             ' The line count is set only when no softphone is running. CTIChanging
                             ' is cleared here, which ends the window in which RestartSwyxLogin
                             ' signals despite a running softphone.
-                            Case SwyxWareRelated.SipRegistrationState.registerd
+                            Case SwyxWareRelated.SipRegistrationState.Registered
                                 Trace.Info("Login with SIP Phone successful. Username: ", ClientConfig.Name, ", Server: ", LineManager.DispGetCurrentServer)
                                 IsPBXConnected = TriState.True
 
@@ -851,39 +851,39 @@ Public Class Swyx_PhoneManager
                                 CTIChanging = False
                             ' Failure and error both mark the connection down and wake the
                             ' register loop for a new attempt.
-                            Case SwyxWareRelated.SipRegistrationState.registrationFailed
+                            Case SwyxWareRelated.SipRegistrationState.Unregistered
                                 IsPBXConnected = TriState.False
                                 Raise_UnRegisteredEvent()
                                 'Restart Login
                                 RestartSwyxLogin()
-                            Case SwyxWareRelated.SipRegistrationState.SipError
+                            Case SwyxWareRelated.SipRegistrationState.Lost
                                 IsPBXConnected = TriState.False
                                 Raise_UnRegisteredEvent()
                                 'Restart Login
                                 RestartSwyxLogin()
                         End Select
-                    Case SwyxWareRelated.LineMessage.ProviderCtiPairingChanged 'CTI's
+                    Case SwyxWareRelated.LineMessage.CtiPairingStateChanged 'CTI's
                         Trace.Info("Line: ", ReceivedMessage, "[", CType(param, SwyxWareRelated.CTIPairingState), "] TerminalServer: ", TerminalServerDetection.IsTerminalServer)
                         Dim CTIState As SwyxWareRelated.CTIPairingState = CType(param, SwyxWareRelated.CTIPairingState)
                         Try
                             Select Case CTIState
-                                Case SwyxWareRelated.CTIPairingState.chanCTIPairInProgress 'CTI state = INPROGRESS = 4
+                                Case SwyxWareRelated.CTIPairingState.Paired 'CTI state = INPROGRESS = 4
                                     IsPBXConnected = TriState.True
                                     Raise_CTIStateChanged(GeneralEnums.CTIState.CTIMaster)
                                 ' Outside a terminal server and when not in CTI mode, CTIMaster is
                                 ' reset to 0, so the next RegisterUserEx does not request pairing.
-                                Case SwyxWareRelated.CTIPairingState.chanCTIPairWaiting 'CTI state = WAITING = 1
+                                Case SwyxWareRelated.CTIPairingState.Pairing 'CTI state = WAITING = 1
                                     If Not TerminalServerDetection.IsTerminalServer AndAlso Not UseInCTIMode Then
                                         CTIMaster = 0
                                     End If
-                                Case SwyxWareRelated.CTIPairingState.chanCTIPairFinished 'CTI state = FINISHED = 2
+                                Case SwyxWareRelated.CTIPairingState.LostPeer 'CTI state = FINISHED = 2
                                     If UseInCTIMode Then
                                         Raise_CTIStateChanged(GeneralEnums.CTIState.CTISlave)
                                     End If
                                 ' On a terminal server an unpaired state immediately starts
                                 ' pairing again. Elsewhere, a client that requested mastership
                                 ' becomes slave and stops pairing.
-                                Case SwyxWareRelated.CTIPairingState.chanCTIPairUnpaired 'CTI state = UNPAIRED = 0
+                                Case SwyxWareRelated.CTIPairingState.Unpaired 'CTI state = UNPAIRED = 0
                                     If TerminalServerDetection.IsTerminalServer Then
                                         Raise_CTIStateChanged(GeneralEnums.CTIState.Undefined)
                                         ActivateCTI()
@@ -891,18 +891,18 @@ Public Class Swyx_PhoneManager
                                         Raise_CTIStateChanged(GeneralEnums.CTIState.CTISlave)
                                         DeactivateCTI()
                                     Else
-                                        Raise_CTIStateChanged(GeneralEnums.CTIState.Inactive)
+                                        Raise_CTIStateChanged(GeneralEnums.CTIState.NotUsed)
                                     End If
                             End Select
 
 
                         Catch ex As Exception
                             Trace.Error(ex)
-                            Raise_CTIStateChanged(GeneralEnums.CTIState.Error)
+                            Raise_CTIStateChanged(GeneralEnums.CTIState.Failure)
                         End Try
                     ' The mute event fires only when the enabled state actually changed, while
                     ' AudioDeviceChanged is raised on every notification.
-                    Case SwyxWareRelated.LineMessage.ProviderMicroStateChanged
+                    Case SwyxWareRelated.LineMessage.WaveDeviceChanged
                         If Not _MicrophoneOpen = LineManager.DispMicroEnabled Then
                             _MicrophoneOpen = LineManager.DispMicroEnabled
                             Raise_MicrophoneMuteChanged(Not MicrophoneOpen)
@@ -911,7 +911,7 @@ Public Class Swyx_PhoneManager
                         Raise_AudioDeviceChanged() ' Us uns "unserem" Client wurde einmal ein Mikrofon Stilllegeungshack eingebaut.
                     ' The end of playback also stops play-to-RTP, so the announcement no longer
                     ' reaches the peer.
-                    Case SwyxWareRelated.LineMessage.ProviderPlayToHookoffFinished ' Playback stopped
+                    Case SwyxWareRelated.LineMessage.WaveFilePlayed ' Playback stopped
                         PlaybackSoundFile = False
                         LineManager.DispStopPlayToRtp()
                 End Select
@@ -944,7 +944,7 @@ Public Class Swyx_PhoneManager
             Trace.Error(ex)
 
         End Try
-        Return SwyxWareRelated.CTIPairingState.chanCTIPairUnpaired
+        Return SwyxWareRelated.CTIPairingState.Unpaired
 
     End Function
     ''' <summary>
@@ -960,7 +960,7 @@ Public Class Swyx_PhoneManager
         ' 4    INPROGRESS    = CTI pairing started, synchronitaion CTI data
 
         Try
-            If CTIPairingState() = SwyxWareRelated.CTIPairingState.chanCTIPairUnpaired Then
+            If CTIPairingState() = SwyxWareRelated.CTIPairingState.Unpaired Then
                 ' If the state is UNPAIRED and we have the focus, then the other softphone is not in focus
                 ' Ask this softphone to terminate in order to do the pairing
 
@@ -982,7 +982,7 @@ Public Class Swyx_PhoneManager
                 Else
                     RestartSwyxLogin()
                 End If
-            ElseIf CTIPairingState() = SwyxWareRelated.CTIPairingState.chanCTIPairWaiting Then
+            ElseIf CTIPairingState() = SwyxWareRelated.CTIPairingState.Pairing Then
                 ' Waiting for acknowledge
 
                 Dim ctiPeerIP, myIP As UInteger
@@ -1007,9 +1007,9 @@ Public Class Swyx_PhoneManager
             ' If the state is INPROGRESS or FINISHED then something is wrong. We stop the pairing
             ' If the state is WAITING then we are waiting for the other softphone to acknowlegde to close
 
-            If CTIPairingState() = SwyxWareRelated.CTIPairingState.chanCTIPairInProgress Then
+            If CTIPairingState() = SwyxWareRelated.CTIPairingState.Paired Then
                 LineManager.ReleaseUserEx()
-            ElseIf CTIPairingState() = SwyxWareRelated.CTIPairingState.chanCTIPairWaiting Then
+            ElseIf CTIPairingState() = SwyxWareRelated.CTIPairingState.Pairing Then
                 LineManager.CancelCtiPairing()
             End If
 
@@ -1051,20 +1051,20 @@ Public Class Swyx_PhoneManager
                     ' A line is tracked only once it leaves idle. It is first added with idle
                     ' state so that LineCreated fires before the state change below. An untracked
                     ' line that reports idle raises no line events.
-                    If CInt(NewLineState) <> SwyxWareRelated.ChannelState.idleImmediate Then
+                    If CInt(NewLineState) <> SwyxWareRelated.ChannelState.Inactive Then
                         Dim l As New SwyxPhoneManagerLine(CurrentLine)
                         l.ID = CStr(GUID)
-                        l.ChannelState = SwyxWareRelated.ChannelState.idleImmediate
+                        l.ChannelState = SwyxWareRelated.ChannelState.Inactive
                         Lines.Add(l)
                         Raise_LineCreated(l)
 
-                        LineState = SwyxWareRelated.ChannelState.idleImmediate
+                        LineState = SwyxWareRelated.ChannelState.Inactive
                     End If
                 End If
 
                 Trace.Info("Line ", GUID, ": ", LineState, " => ", NewLineState, "(", CType(CurrentLine.DispDiscReason, SwyxWareRelated.DisconnectReason).ToString, "), ", "CallId ", CurrentLine.DispCallId, " LastCallId ", CurrentLine.DispLastCallId)
 
-                If CInt(NewLineState) <> SwyxWareRelated.ChannelState.idleImmediate Then
+                If CInt(NewLineState) <> SwyxWareRelated.ChannelState.Inactive Then
                     Dim TargetLine As BasePhoneManagerLine = Lines.TryGetValue(GUID)
 
                     If TargetLine IsNot Nothing Then
@@ -1076,8 +1076,8 @@ Public Class Swyx_PhoneManager
 
                 ' Any line going idle resets IntrusionMode and raises PlaybackStopped, even if it
                 ' was never tracked, so monitoring state does not outlive the call it was made on.
-                If NewLineState = SwyxWareRelated.ChannelState.idleImmediate Then
-                    IntrusionMode = GeneralEnums.IntrusionMode.Idle
+                If NewLineState = SwyxWareRelated.ChannelState.Inactive Then
+                    IntrusionMode = GeneralEnums.IntrusionMode.None
 
                     Raise_PlaybackStopped()
                     If Lines.ContainsKey(GUID) Then
@@ -1085,7 +1085,7 @@ Public Class Swyx_PhoneManager
                         ' of LineStateChanged and LineRemoved no longer find it there.
                         Dim StaleLine As BasePhoneManagerLine = Lines.TryGetValue(GUID)
                         Lines.Remove(GUID)
-                        StaleLine.ChannelState = SwyxWareRelated.ChannelState.idleImmediate
+                        StaleLine.ChannelState = SwyxWareRelated.ChannelState.Inactive
                         RaiseLineStateChangedEvent(StaleLine)
                         Raise_LineRemoved(StaleLine)
                     End If
@@ -1156,7 +1156,7 @@ Public Class Swyx_PhoneManager
         If PairingState <> 0 Then
             CTIState = GeneralEnums.CTIState.CTIMaster
         Else
-            CTIState = GeneralEnums.CTIState.Inactive
+            CTIState = GeneralEnums.CTIState.NotUsed
         End If
 
     End Sub
@@ -1192,7 +1192,7 @@ Public Class Swyx_PhoneManager
             Try
 
                 For Each Line As BasePhoneManagerLine In Lines
-                    If Line.ChannelState <> SwyxWareRelated.ChannelState.idleImmediate Then
+                    If Line.ChannelState <> SwyxWareRelated.ChannelState.Inactive Then
                         Return True
                     End If
                 Next
@@ -1213,7 +1213,7 @@ Public Class Swyx_PhoneManager
                     SetMonitoring(Contact, "*24*3#")
                 Case GeneralEnums.IntrusionMode.Listen
                     SetMonitoring(Contact, "*24*2#")
-                Case GeneralEnums.IntrusionMode.Intrude
+                Case GeneralEnums.IntrusionMode.Full
                     SetMonitoring(Contact, "*24*1#")
                 Case Else
 
@@ -1244,7 +1244,7 @@ Public Class Swyx_PhoneManager
 
                         If Line IsNot Nothing Then
                             Dim ChannelState As SwyxWareRelated.ChannelState = CType(Line.DispState, SwyxWareRelated.ChannelState)
-                            If ChannelState <> SwyxWareRelated.ChannelState.idleImmediate And ChannelState <> SwyxWareRelated.ChannelState.chOnHold Then
+                            If ChannelState <> SwyxWareRelated.ChannelState.Inactive And ChannelState <> SwyxWareRelated.ChannelState.OnHold Then
 
                                 If Line.DispPeerNumber = conversation.Agent.Extension Then
                                     Line.DispHookOn()
@@ -1329,7 +1329,7 @@ Public Class Swyx_PhoneManager
                     Case GeneralEnums.RichPresenceState.Away
                         Cfg.SetRichPresenceStatus(1, 0, ServerTime.Now.Add(ExpirationTime))
                         Cfg.AwayText = RPText
-                    Case GeneralEnums.RichPresenceState.DND
+                    Case GeneralEnums.RichPresenceState.DoNotDisturb
                         Cfg.SetRichPresenceStatus(0, 1, ServerTime.Now.Add(ExpirationTime))
                         Cfg.AwayText = RPText
                     Case Else
@@ -1355,9 +1355,9 @@ Public Class Swyx_PhoneManager
             End If
 
             If ClientConfig.DoNotDisturb = 0 AndAlso ClientConfig.Away = 0 Then
-                Return GeneralEnums.RichPresenceState.Online
+                Return GeneralEnums.RichPresenceState.Available
             ElseIf ClientConfig.DoNotDisturb <> 0 Then
-                Return GeneralEnums.RichPresenceState.DND
+                Return GeneralEnums.RichPresenceState.DoNotDisturb
             ElseIf ClientConfig.Away <> 0 Then
                 Return GeneralEnums.RichPresenceState.Away
             End If
@@ -1367,7 +1367,7 @@ Public Class Swyx_PhoneManager
             Trace.Error(ex)
         End Try
 
-        Return GeneralEnums.RichPresenceState.Online
+        Return GeneralEnums.RichPresenceState.Available
     End Function
     Public Overrides Function ForwardingState() As GeneralEnums.SpecialActivity
         Try
@@ -1376,20 +1376,20 @@ Public Class Swyx_PhoneManager
             End If
 
             If ClientConfig.FwdOnBusy <> 0 Then
-                Return GeneralEnums.SpecialActivity.Fwd_on_Busy_by_User
+                Return GeneralEnums.SpecialActivity.ForwardOnBusy
             ElseIf ClientConfig.FwdOnNoAnswer <> 0 Then
-                Return GeneralEnums.SpecialActivity.Fwd_on_No_Answer_by_User
+                Return GeneralEnums.SpecialActivity.ForwardOnNoAnswer
             ElseIf ClientConfig.DefaultFwd <> 0 Then
-                Return GeneralEnums.SpecialActivity.Fwd_Unconditional_by_User
+                Return GeneralEnums.SpecialActivity.DefaultForward
             Else
-                Return GeneralEnums.SpecialActivity.None
+                Return GeneralEnums.SpecialActivity.Default
             End If
         Catch ex As Exception
             Trace.Error(ex)
 
         End Try
 
-        Return GeneralEnums.SpecialActivity.None
+        Return GeneralEnums.SpecialActivity.Default
     End Function
 
 #Region "Transfer"
@@ -1457,14 +1457,14 @@ Public Class Swyx_PhoneManager
     Public Overrides Sub Transfer(ByVal Target As String)
         Try
             ' Uses the first answered line. With none, Nothing is passed and no transfer is made.
-            Transfer(PhoneLines.Values.Where(Function(Line) Line.ChannelState = SwyxWareRelated.ChannelState.chAnswered).FirstOrDefault, Target)
+            Transfer(PhoneLines.Values.Where(Function(Line) Line.ChannelState = SwyxWareRelated.ChannelState.Active).FirstOrDefault, Target)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
     End Sub
     Private Sub TargetLine_ChannelStateChanged(sender As Object, e As LineStateChangedEventArgs) Handles TargetLine.ChannelStateChanged
         Try
-            If e.State = SwyxWareRelated.ChannelState.chAlerting Or e.State = SwyxWareRelated.ChannelState.chAnswered Then WaitForTargetAlerting.Set()
+            If e.State = SwyxWareRelated.ChannelState.Alerting Or e.State = SwyxWareRelated.ChannelState.Active Then WaitForTargetAlerting.Set()
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -1496,7 +1496,7 @@ Public Class Swyx_PhoneManager
     ''' are joined with a backslash.
     ''' </summary>
     Public Overrides Function PlaySoundFile(ByVal Path As String, ByVal Filename As String) As Boolean
-        If HasLineInState(SwyxWareRelated.ChannelState.chAnswered) Then
+        If HasLineInState(SwyxWareRelated.ChannelState.Active) Then
             Task.Factory.StartNew(Sub()
                                       Try
 

@@ -22,7 +22,7 @@ Private MyGreeting As New Greeting
 Private MyFinish As New Finish
 Private MyFileConfig As New FileParameters
 
-Private Reg As New VellaTo.RegistryManager(Microsoft.Win32.Registry.LocalMachine, VellaTo.RegistryPath.mySharedParameters)
+Private Reg As New VellaTo.RegistryManager(Microsoft.Win32.Registry.LocalMachine, VellaTo.RegistryPath.MCC)
 
     Private Enum BTNStates
         Both

@@ -32,7 +32,7 @@ Public Class CommandHandler
             ' Outside None and Supervisor modes, nothing is claimed and the incoming
             ' useNextHandler is returned.
             If DesignerMode = DesignerMode.None OrElse DesignerMode = DesignerMode.Supervisor Then
-                If _permission = Permission.Reports Then
+                If _permission = Permission.Full Then
                     Select Case command
                         Case ReportCommand.NewReport, ReportCommand.NewFile, ReportCommand.SaveFile, ReportCommand.SaveFileAs, ReportCommand.SaveAll, ReportCommand.Closing
                             useNextHandler = False
@@ -65,7 +65,7 @@ Public Class CommandHandler
     Public Sub HandleCommand(ByVal command As DevExpress.XtraReports.UserDesigner.ReportCommand, ByVal args() As Object) Implements DevExpress.XtraReports.UserDesigner.ICommandHandler.HandleCommand
         ' With no active panel the lookup throws; the error is only logged and no event is raised.
         Try
-            If _permission = Permission.Reports Then
+            If _permission = Permission.Full Then
                 Select Case command
                     Case ReportCommand.SaveFileAs
                         ' The layout is marked changed before the event, so handlers always see it

@@ -33,7 +33,7 @@ Partial Public Class AdminAPI
     End Sub
     ''' <summary>
     ''' Only TriState.True marks the logoff as the agent's own. False and UseDefault both fall
-    ''' through to AdminLogoff. The activator is Agent in either case.
+    ''' through to RequestByManager. The activator is Agent in either case.
     ''' </summary>
     Public Sub Request_Agent_SendLogoff(Agent As VellaTo.GeneralDefinitions.Struct_Agent, State As TriState)
         Try
@@ -42,7 +42,7 @@ Partial Public Class AdminAPI
                 With Message
                     .AgentID = Agent.ID
                     .Activator = VellaTo.GeneralEnums.ActionActivator.ByAgent
-                    .Reason = UnregisterReason.Agent
+                    .Reason = UnregisterReason.RequestByClient
                 End With
                 Me.SendMessage(Message)
             Else
@@ -50,7 +50,7 @@ Partial Public Class AdminAPI
                 With Message
                     .AgentID = Agent.ID
                     .Activator = VellaTo.GeneralEnums.ActionActivator.ByAgent
-                    .Reason = UnregisterReason.AdminLogoff
+                    .Reason = UnregisterReason.RequestByManager
                 End With
                 Me.SendMessage(Message)
             End If
@@ -65,6 +65,14 @@ Partial Public Class AdminAPI
     ''' message. A reply without conversations empties the local list rather than leaving stale
     ''' entries.
     ''' </summary>
+    ''' <summary>Raised when the control layouts of an agent arrive (MSG_Agent_ControlLayouts).</summary>
+    Public Event AgentControlLayoutsReceived As EventHandler(Of wellevex.Client.AgentControlLayoutEventArgs)
+
+    Public Sub HandleMessage(Message As VellaTo.AgentMessaging.MSG_Agent_ControlLayouts)
+        MyBase.HandleMessage(Message)
+        RaiseEvent AgentControlLayoutsReceived(Me, New wellevex.Client.AgentControlLayoutEventArgs With {.Agent = GetAgent(Message.AgentID), .Layout = Message.ControlLayouts, .ForceUpdate = Message.ForceUpdate})
+    End Sub
+
     Public Sub HandleMessage(Message As VellaTo.ConversationMessaging.MSG_Conversations)
         If Message.Conversations IsNot Nothing Then
             Conversations.Replace(Message.Conversations)
@@ -177,7 +185,7 @@ Partial Public Class AdminAPI
     ''' RequestingUser records three identities: the administrator logged into this API, the local
     ''' machine name and the Windows account running the process.
     ''' </summary>
-    Public Sub Request_ActivationRequest(reason As LicensingFramework.ActivationReason, LicensingMode As LicensingFramework.Mode, Customer As LicensingFramework.Customer, ServerType As ServerType)
+    Public Sub Request_ActivationRequest(reason As LicensingFramework.ActivationReason, LicensingMode As LicensingFramework.Mode, Customer As LicensingFramework.Customer, ServerType As LicensingFramework.ServerType)
         Try
             Dim message = New LicensingFramework.Messages.MSG_GetActivationRequest With
                     {
@@ -196,7 +204,7 @@ Partial Public Class AdminAPI
     ''' Callers that omit the server type request activation for ServerType.Admin.
     ''' </summary>
     Public Sub Request_ActivationRequest(reason As LicensingFramework.ActivationReason, LicensingMode As LicensingFramework.Mode, Customer As LicensingFramework.Customer)
-        Request_ActivationRequest(reason, LicensingMode, Customer, ServerType:=ServerType.Admin)
+        Request_ActivationRequest(reason, LicensingMode, Customer, ServerType:=LicensingFramework.ServerType.Admin)
     End Sub
     ''' <summary>
     ''' The key is forwarded as raw JSON text and is neither parsed nor checked on this side.
@@ -292,8 +300,8 @@ Partial Public Class AdminAPI
     End Sub
     Public Sub HandleMessage(Message As VellaTo.WallboardMessaging.MSG_Wallboard_LoggedinDevicesChanged)
         ' The collection is keyed by the configuration ID as a string, so the message's ID is
-        ' converted before lookup. Only LoggedInDevices is overwritten on the matching entry.
-        WallboardConfigurations.Update(Message.ID.ToString, Sub(c) c.LoggedInDevices = Message.LoggedInDevices)
+        ' converted before lookup. Only LoginDeviceIPAddress is overwritten on the matching entry.
+        WallboardConfigurations.Update(Message.ID.ToString, Sub(c) c.LoginDeviceIPAddress = Message.LoggedInDevices)
     End Sub
     Public Sub HandleMessage(Message As VellaTo.WallboardMessaging.MSG_Wallboard_Displays)
         WallboardDisplayConfigurations.Replace(Message.WallboardDisplays)

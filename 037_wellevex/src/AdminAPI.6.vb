@@ -75,6 +75,20 @@ Partial Public Class AdminAPI
         RoutingGroups.Fill(Message.RoutingGroups)
     End Sub
 
+    ''' <summary>The shared dictionaries of the spell checkers (UseSharedDictionaries).</summary>
+    Private Shared ReadOnly SharedDictionaries As New DevExpress.XtraSpellChecker.SharedDictionaryStorage
+
+    ''' <summary>Loads a received dictionary into the shared dictionaries of the spell checkers.</summary>
+    Private Sub LoadDictionary(Dictionary As Struct_SpellCheckerDictionary)
+        Try
+            Dim Hunspell As New DevExpress.XtraSpellChecker.HunspellDictionary With {.Culture = New Globalization.CultureInfo(Dictionary.Culture)}
+            Hunspell.LoadFromStream(New IO.MemoryStream(Dictionary.Dictionary), New IO.MemoryStream(Dictionary.Affix))
+            SharedDictionaries.Dictionaries.Add(Hunspell)
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Sub
+
     Public Sub HandleMessage(ByVal Message As MSG_ServerConfiguration)
         'set only failoverenabled
         'FailoverEnabled is private information for the server and is not transfered to a client
@@ -330,7 +344,8 @@ Partial Public Class AdminAPI
             ACDs.Clear()
             Campaigns.Clear()
             Alarms.Clear()
-            TimeStamps.Clear()
+            ' TimeStamps is created by the first MSG_RealtimeStatistics, so it can still be Nothing here.
+            TimeStamps?.Clear()
             SpellCheckerDictionaries.Clear()
             BoilerPlates.Clear()
             CrystalReports.Clear()
@@ -387,7 +402,7 @@ Partial Public Class AdminAPI
                         If APR IsNot Nothing Then
                             If APR.AdminID = LoggedinAdministrator.ID Then
 
-                                For Each SkillProfile As Struct_AdministratorProfile In From AD In AdministratorProfiles Where AD IsNot Nothing AndAlso AD.ID = APR.ProfileID
+                                For Each SkillProfile As Struct_AdministratorProfile In From AD In AdministratorProfiles Where AD IsNot Nothing AndAlso AD.ID = APR.SkillProfileID
                                     If SkillProfile IsNot Nothing Then
                                         LoggedinAdministrator.PermissionProfile.Add(SkillProfile.ACDPermissionSet, APR.SkillID)
                                         LoggedinAdministrator.PermissionProfile.Add(SkillProfile.CampaignPermissionSet, APR.SkillID)

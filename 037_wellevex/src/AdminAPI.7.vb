@@ -379,6 +379,55 @@ Partial Public Class AdminAPI
 
 #Region "BoilerPlates"
 
+    ''' <summary>The campaign this console holds in each campaign state, by name.</summary>
+    Private ReadOnly CampaignsInState As New System.Collections.Concurrent.ConcurrentDictionary(Of VellaTo.CampaignState, String)
+
+    ''' <summary>The name of the campaign this console holds in the state; Nothing when it holds none.</summary>
+    Public Function GetCampaignInState(State As VellaTo.CampaignState) As String
+        Dim Name As String = Nothing
+        CampaignsInState.TryGetValue(State, Name)
+        Return Name
+    End Function
+
+    ''' <summary>Releases the campaign that the given system holds in configuration.</summary>
+    Public Sub SetCampaignOutOfConfiguration(SystemID As String)
+        CampaignsInState.TryRemove(VellaTo.CampaignState.InConfiguration, Nothing)
+    End Sub
+
+    ''' <summary>Asks for one boilerplate with its contents.</summary>
+    Public Sub Request_GetBoilerPlate(ID As Integer)
+        Try
+            SendMessage(New VellaTo.BoilerPlateMessages.MSG_BoilerPlate_By_ID With {.ID = ID})
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Sub
+
+    ''' <summary>Asks for one spell-checker dictionary with its contents.</summary>
+    Public Sub Request_SpellCheckerDictionary(ID As Integer)
+        Try
+            SendMessage(New VellaTo.SpellCheckerDictionaryMessages.MSG_SpellCheckerDictionary_By_ID With {.ID = ID})
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Sub
+
+    Public Sub SendSaveSpellCheckerDictionaryMessage(Dictionary As Struct_SpellCheckerDictionary)
+        Try
+            SendMessage(New VellaTo.SpellCheckerDictionaryMessages.MSG_Save_SpellCheckerDictionary With {.SpellCheckerDictionary = Dictionary})
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Sub
+
+    Public Sub Request_DeleteSpellCheckerDictionary(Dictionary As Struct_SpellCheckerDictionary)
+        Try
+            SendMessage(New VellaTo.SpellCheckerDictionaryMessages.MSG_Delete_SpellCheckerDictionary With {.ID = Dictionary.ID})
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Sub
+
     Public Sub Request_Set_BoilerPlate(BoilerPlate As Struct_BoilerPlate)
         Try
             Dim Message As New MSG_Set_BoilerPlate()
@@ -599,12 +648,12 @@ Partial Public Class AdminAPI
 
                     If (Not settings.TraceSettings Is Nothing) Then
 
-                        ' The default, admin and reporting switches all take the tk_ADM level;
-                        ' only the messaging switch uses tk_CMM.
-                        Registry.UpdateTraceLevel(TraceSwitches.DefaultTraceSwitch, settings.TraceSettings(wellevex.Tracing.Administration_TraceKeys.tk_ADM))
-                        Registry.UpdateTraceLevel(TraceSwitches.AdminTraceSwitch, settings.TraceSettings(wellevex.Tracing.Administration_TraceKeys.tk_ADM))
-                        Registry.UpdateTraceLevel(TraceSwitches.AdminMessagingTraceSwitch, settings.TraceSettings(wellevex.Tracing.Administration_TraceKeys.tk_CMM))
-                        Registry.UpdateTraceLevel(TraceSwitches.ReportingTraceSwitch, settings.TraceSettings(wellevex.Tracing.Administration_TraceKeys.tk_ADM))
+                        ' The default, admin and reporting switches all take the Admin level;
+                        ' only the messaging switch uses Messaging.
+                        Registry.UpdateTraceLevel(TraceSwitches.DefaultTraceSwitch, settings.TraceSettings(wellevex.Tracing.Administration_TraceKeys.Admin))
+                        Registry.UpdateTraceLevel(TraceSwitches.AdminTraceSwitch, settings.TraceSettings(wellevex.Tracing.Administration_TraceKeys.Admin))
+                        Registry.UpdateTraceLevel(TraceSwitches.AdminMessagingTraceSwitch, settings.TraceSettings(wellevex.Tracing.Administration_TraceKeys.Messaging))
+                        Registry.UpdateTraceLevel(TraceSwitches.ReportingTraceSwitch, settings.TraceSettings(wellevex.Tracing.Administration_TraceKeys.Admin))
 
                         ' The host comparison ignores case, so a change only in letter case does
                         ' not reconnect. The writer is closed before Host changes and reconnected

@@ -119,7 +119,7 @@ Partial Public Class AdminAPI
         Return NewList
     End Function
 
-    Default Public ReadOnly Property AllowedACDs(ByVal Permissions As IEnumerable(Of VellaTo.Permissions.Base.ACD_PermissionElement), Optional ByVal WithHidden As Boolean = False, Optional ByVal WithDummy As Boolean = False) As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_Skill)
+    Public ReadOnly Property AllowedACDs(ByVal Permissions As IEnumerable(Of VellaTo.Permissions.Base.ACD_PermissionElement), Optional ByVal WithHidden As Boolean = False, Optional ByVal WithDummy As Boolean = False) As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_Skill)
         Get
             Dim NewList As New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_Skill)
 
@@ -128,7 +128,7 @@ Partial Public Class AdminAPI
                     ' A skill is kept when any one of the given permissions is Allow for it; an
                     ' empty Permissions gives an empty result.
                     For Each Permission As VellaTo.Permissions.Base.ACD_PermissionElement In Permissions
-                        If Me.LoggedinAdministrator.PermissionProfile.Permission(Permission, Skill.ID) = VellaTo.Permissions.Base.Permission.Allow Then
+                        If Me.LoggedinAdministrator.PermissionProfile.Permission(Permission, Skill.ID) = VellaTo.Permissions.Base.Permission.Full Then
                             Dim flag As Boolean = False
                             If Skill.Deleted Then
                                 If WithHidden Then
@@ -160,7 +160,7 @@ Partial Public Class AdminAPI
         End Get
     End Property
 
-    Default Public ReadOnly Property AllowedACDs(ByVal Permission As VellaTo.Permissions.Base.ACD_PermissionElement, Optional ByVal WithHidden As Boolean = False, Optional ByVal WithDummy As Boolean = False) As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_Skill)
+    Public ReadOnly Property AllowedACDs(ByVal Permission As VellaTo.Permissions.Base.ACD_PermissionElement, Optional ByVal WithHidden As Boolean = False, Optional ByVal WithDummy As Boolean = False) As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_Skill)
         Get
             ' Wraps the single permission in a one-element array and applies the same rules as the
             ' list form.
@@ -172,7 +172,7 @@ Partial Public Class AdminAPI
     ''' Checks every ACD_PermissionElement value, so a skill is kept if the administrator holds any
     ''' ACD permission on it.
     ''' </summary>
-    Default Public ReadOnly Property AllowedACDs(Optional ByVal WithHidden As Boolean = False, Optional ByVal WithDummy As Boolean = False) As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_Skill)
+    Public ReadOnly Property AllowedACDs(Optional ByVal WithHidden As Boolean = False, Optional ByVal WithDummy As Boolean = False) As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_Skill)
         Get
             Dim Permissions As New List(Of VellaTo.Permissions.Base.ACD_PermissionElement)
             For Each Permission As VellaTo.Permissions.Base.ACD_PermissionElement In System.Enum.GetValues(GetType(VellaTo.Permissions.Base.ACD_PermissionElement))
@@ -189,7 +189,7 @@ Partial Public Class AdminAPI
             If Not Skills Is Nothing AndAlso Skills.Count > 0 Then
                 For Each Skill As VellaTo.GeneralDefinitions.Struct_Skill In Skills.Values
                     For Each Permission As VellaTo.Permissions.Base.Campaign_PermissionElement In Permissions
-                        If Me.LoggedinAdministrator.PermissionProfile.Permission(Permission, Skill.ID) = VellaTo.Permissions.Base.Permission.Allow Then
+                        If Me.LoggedinAdministrator.PermissionProfile.Permission(Permission, Skill.ID) = VellaTo.Permissions.Base.Permission.Full Then
                             Dim flag As Boolean = False
                             If Skill.Deleted Then
                                 If WithHidden Then
@@ -261,28 +261,22 @@ Partial Public Class AdminAPI
 
                                 Dim flag As Boolean = False
 
-                                ' The first group is true when the entry has any of Member,
-                                ' Supervisor, Variable, QueryDBScript or Variables, or has
-                                ' BlockSkill; it counts only if the administrator also has
+                                ' The first group is true when the entry has any ACD
+                                ' qualification; it counts only if the administrator also has
                                 ' Agent_AdminACDs allowed on that skill.
-                                If (Not (Not SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.Member) AndAlso
-                                    Not SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.Supervisor) AndAlso
-                                    Not SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.Variable) AndAlso
-                                    Not SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.QueryDBScript) AndAlso
-                                    Not SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.Variables)) OrElse
-                                    SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.BlockSkill)) And
-                                    LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.ACD_PermissionElement.Agent_AdminACDs, SkillQualificationEntry.SkillID) = VellaTo.Permissions.Base.Permission.Allow Then
+                                If SkillQualificationEntry.HasAnyAcdQualification() And
+                                    LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.ACD_PermissionElement.Agent_AdminACDs, SkillQualificationEntry.SkillID) = VellaTo.Permissions.Base.Permission.Full Then
 
                                     flag = True
 
                                 Else
 
-                                    ' A Campaign qualification sets the flag with no permission
-                                    ' check; ChooseCampaign also needs
+                                    ' A PredictiveCall qualification sets the flag with no permission
+                                    ' check; PreviewCall also needs
                                     ' Agent_AdminTheCampaignsToBeProcessed allowed on the skill.
-                                    If SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.Campaign) OrElse
-                                        (SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.ChooseCampaign) And
-                                        LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.Campaign_PermissionElement.Agent_AdminTheCampaignsToBeProcessed, SkillQualificationEntry.SkillID) = VellaTo.Permissions.Base.Permission.Allow) Then
+                                    If SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.PredictiveCall) OrElse
+                                        (SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.PreviewCall) And
+                                        LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.Campaign_PermissionElement.Agent_AdminTheCampaignsToBeProcessed, SkillQualificationEntry.SkillID) = VellaTo.Permissions.Base.Permission.Full) Then
 
                                         flag = True
 
@@ -446,8 +440,8 @@ Partial Public Class AdminAPI
 
 
     ''' <summary>
-    ''' Returns the state of the first line in enumeration order whose state is not Undefined;
-    ''' Undefined when Agent or Lines is Nothing, no line qualifies, or an exception occurs.
+    ''' Returns the state of the first line in enumeration order whose state is not Unknown;
+    ''' Unknown when Agent or Lines is Nothing, no line qualifies, or an exception occurs.
     ''' </summary>
     Public Function EffectiveLineState(ByVal Agent As VellaTo.GeneralDefinitions.Struct_Agent) As VellaTo.SwyxWareRelated.ChannelState
 
@@ -455,10 +449,10 @@ Partial Public Class AdminAPI
 
             If Not Agent Is Nothing AndAlso Not Agent.Lines Is Nothing Then
                 For Each Line As VellaTo.GeneralDefinitions.Line In Agent.Lines.Values
-                    If Line.IsCurrentLine And Line.Linestate <> VellaTo.SwyxWareRelated.ChannelState.Undefined Then
+                    If Line.IsCurrentLine And Line.Linestate <> VellaTo.SwyxWareRelated.ChannelState.Unknown Then
                         Return Line.Linestate
                     Else
-                        If Line.Linestate <> VellaTo.SwyxWareRelated.ChannelState.Undefined Then
+                        If Line.Linestate <> VellaTo.SwyxWareRelated.ChannelState.Unknown Then
                             Return Line.Linestate
                         End If
                     End If
@@ -467,7 +461,7 @@ Partial Public Class AdminAPI
         Catch ex As Exception
             Trace.Error(ex)
         End Try
-        Return VellaTo.SwyxWareRelated.ChannelState.Undefined
+        Return VellaTo.SwyxWareRelated.ChannelState.Unknown
 
     End Function
 
@@ -480,7 +474,7 @@ Partial Public Class AdminAPI
                 ' Names follow the enumeration order of allSkills.Values, and deleted skills are
                 ' left out.
                 For Each skill As VellaTo.GeneralDefinitions.Struct_Skill In allSkills.Values
-                    If agent.HasSkillQualification(skill, VellaTo.GeneralEnums.SkillQualificationType.Campaign, Integer.MaxValue) Then
+                    If agent.HasSkillQualification(skill, VellaTo.GeneralEnums.SkillQualificationType.PredictiveCall, Integer.MaxValue) Then
                         If Not allSkills(skill.ID).Deleted Then
                             listOfCampaigns &= allSkills(skill.ID).Name & ","
                         End If
@@ -552,8 +546,8 @@ Partial Public Class AdminAPI
                     Dim isOK As Boolean = Me.LoggedinAdministrator.IsRootAdmin
                     ' OrElse skips the permission lookups once the administrator is root or an
                     ' earlier check has passed.
-                    isOK = isOK OrElse Me.LoggedinAdministrator?.PermissionProfile.Permission(VellaTo.Permissions.Base.ACD_PermissionElement.Agent_AdminACDs, skill.ID) = VellaTo.Permissions.Base.Permission.Allow
-                    isOK = isOK OrElse Me.LoggedinAdministrator?.PermissionProfile.Permission(VellaTo.Permissions.Base.Campaign_PermissionElement.Agent_AdminTheCampaignsToBeProcessed, skill.ID) = VellaTo.Permissions.Base.Permission.Allow
+                    isOK = isOK OrElse Me.LoggedinAdministrator?.PermissionProfile.Permission(VellaTo.Permissions.Base.ACD_PermissionElement.Agent_AdminACDs, skill.ID) = VellaTo.Permissions.Base.Permission.Full
+                    isOK = isOK OrElse Me.LoggedinAdministrator?.PermissionProfile.Permission(VellaTo.Permissions.Base.Campaign_PermissionElement.Agent_AdminTheCampaignsToBeProcessed, skill.ID) = VellaTo.Permissions.Base.Permission.Full
                     If isOK Then
                         returnList.Add(skill)
                     End If

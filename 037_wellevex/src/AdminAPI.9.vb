@@ -81,7 +81,7 @@ Partial Public Class AdminAPI
                     ' campaign permission set. If no administrator is signed in, every ?. yields
                     ' Nothing, which counts as False here. An agent with no skill qualification is
                     ' never visible, even to a root administrator.
-                    If (LoggedinAdministrator?.IsRootAdmin OrElse LoggedinAdministrator?.PermissionProfile?.ACD_PermissionSet(Sk.ID)?.Permission(ACD_PermissionElement.ACD_ViewAgents) = Permission.Enabled OrElse LoggedinAdministrator?.PermissionProfile?.Campaign_PermissionSet(Sk.ID)?.Permission(Campaign_PermissionElement.Campaign_ViewAgent) = Permission.Enabled) Then
+                    If (LoggedinAdministrator?.IsRootAdmin OrElse LoggedinAdministrator?.PermissionProfile?.ACD_PermissionSet(Sk.ID)?.Permission(ACD_PermissionElement.ACD_ViewAgents) = Permission.Full OrElse LoggedinAdministrator?.PermissionProfile?.Campaign_PermissionSet(Sk.ID)?.Permission(Campaign_PermissionElement.Campaign_ViewAgent) = Permission.Full) Then
                         Return True
                     End If
                 End If

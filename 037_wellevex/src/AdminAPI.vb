@@ -78,9 +78,9 @@ Partial Public Class AdminAPI
     ''' ConversationClassFilters compiles with an obsolete warning but still works.
     ''' </summary>
     <Obsolete("Use ConversationClasses instead")>
-    Friend WithEvents ConversationClassFilters As KeyedList(Of Struct_ConversationClassFilter)
+    Public WithEvents ConversationClassFilters As KeyedList(Of Struct_ConversationClassFilter)
     <Obsolete("Use ConversationClassFilters instead")>
-    Friend WithEvents ClosedAlarms As KeyedList(Of Struct_Alarm)
+    Public WithEvents ClosedAlarms As KeyedList(Of Struct_Alarm)
 
     Public LoggedinAdministrator As Struct_Administrator
 
@@ -120,16 +120,8 @@ Partial Public Class AdminAPI
     Private _alarms As KeyedList(Of Struct_Alarm)
     Private _skillGroups As KeyedList(Of Struct_SkillGroup)
     Private _languageGroups As KeyedList(Of Struct_LanguageGroup)
-    ''' <summary>
-    ''' UserProfiles has no initial value either and reads as Nothing until set.
-    ''' </summary>
-    Public Property UserProfiles As List(Of Struct_AgentProfile)
-    ''' <summary>
-    ''' Auto-properties only store the value. Setting isUpdating raises no UpdatingStateChanged by
-    ''' itself, so listeners hear of a change only if the setter's caller also raises that event.
-    ''' </summary>
-    Public Property isUpdating As Boolean
-    Public Property updateStartTime As DateTime
+    Private _isUpdating As Boolean
+    Private _updateStartTime As DateTime
 
     Private Const Offset As Integer = 12
     Private TraceSettingsHandler As TraceSettingsStore(Of MSG_Admin_TraceSettings)

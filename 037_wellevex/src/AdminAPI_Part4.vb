@@ -186,15 +186,15 @@ Partial Public Class AdminAPI
             For Each r In reports
                 ' Reports with a Nothing or empty OwnerID are skipped.
                 If Not String.IsNullOrEmpty(r.OwnerID) Then
-                    ' For AgentProductivity the owner is looked up among Administrators, and for
-                    ' AgentBreaks among Agents. Other report types keep whatever UserName they
+                    ' For Administrator reports the owner is looked up among Administrators, and for
+                    ' Supervisor reports among Agents. Other report types keep whatever UserName they
                     ' already had.
-                    If r.ReportType = ReportType.AgentProductivity Then
+                    If r.ReportType = ReportType.Administrator Then
                         Dim a = Me.Administrators.TryGetValue(r.OwnerID)
                         ' When the lookup yields Nothing, ?. sets UserName to Nothing instead of
                         ' throwing.
                         r.UserName = a?.Name
-                    ElseIf r.ReportType = ReportType.AgentBreaks Then
+                    ElseIf r.ReportType = ReportType.Supervisor Then
                         Dim a = CType(Me.Agents.TryGetValue(r.OwnerID), Struct_Agent)
                         r.UserName = a?.Name
                     End If

@@ -165,7 +165,7 @@ Public Class ChartFormula
                     FilterTable = New wellevex.MCCParser.ExpressionTable(Of VellaTo.ConversationType)(Me.ToString)
                 Case VellaTo.GeneralEnums.TableType.TimeStamp
                     FilterTable = New wellevex.MCCParser.ExpressionTable(Of VellaTo.TimeStamp)(Me.ToString)
-                Case VellaTo.GeneralEnums.TableType.Bin
+                Case VellaTo.GeneralEnums.TableType.Histogram
                     FilterTable = New wellevex.MCCParser.ExpressionTable(Of VellaTo.Bin)(Me.ToString)
             End Select
 

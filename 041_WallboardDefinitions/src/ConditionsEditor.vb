@@ -162,8 +162,8 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
                 Case GetType(TimeSpan)
                     ' Each span is added to today's date to fit the DateTime column; only the time
                     ' part is read back.
-                    DataRow(0) = Today.Add(LowerBound)
-                    DataRow(1) = Today.Add(UpperBound)
+                    DataRow(0) = Today.Add(CObj(LowerBound))
+                    DataRow(1) = Today.Add(CObj(UpperBound))
                     DataRow(2) = Color
                 Case GetType(Boolean), GetType(String)
                     DataRow(0) = LowerBound
@@ -214,8 +214,8 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
                                 ' TimeOfDay keeps only the time part, so whole days are lost:
                                 ' 08:30 is stored as today 08:30 and reads back as 08:30, but
                                 ' 1.02:00 reads back as 02:00.
-                                Condition.LowerBound = CDate(DataRow(0)).TimeOfDay
-                                Condition.UpperBound = CDate(DataRow(1)).TimeOfDay
+                                Condition.LowerBound = CObj(CDate(DataRow(0)).TimeOfDay)
+                                Condition.UpperBound = CObj(CDate(DataRow(1)).TimeOfDay)
                                 Try
                                     ' A missing or unconvertible colour becomes Red instead of
                                     ' dropping the row.
@@ -271,8 +271,8 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
 
                     Select Case GetType(ConditionType)
                         Case GetType(TimeSpan)
-                            DataRow(0) = Today.Add(Condition.LowerBound)
-                            DataRow(1) = Today.Add(Condition.UpperBound)
+                            DataRow(0) = Today.Add(CObj(Condition.LowerBound))
+                            DataRow(1) = Today.Add(CObj(Condition.UpperBound))
                             DataRow(2) = Condition.Color
                         Case GetType(Boolean), GetType(String)
                             DataRow(0) = Condition.LowerBound

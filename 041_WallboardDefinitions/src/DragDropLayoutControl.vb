@@ -117,7 +117,7 @@ Public Class DragDropLayoutControl
                 If (DragManager.DragItem.Owner Is Nothing OrElse DragManager.DragItem.Parent Is Nothing) AndAlso
                         DragManager.DragItem.GetType Is GetType(LayoutControlItem) Then
                     If CType(DragManager.DragItem, LayoutControlItem).Control.GetType = GetType(WallboardTableControl) Then
-                        If CType(CType(DragManager.DragItem, LayoutControlItem).Control, WallboardTableControl).TableType = VellaTo.GeneralEnums.TableType.NotAssigned Then
+                        If CType(CType(DragManager.DragItem, LayoutControlItem).Control, WallboardTableControl).TableType = VellaTo.GeneralEnums.TableType.Undefined Then
                             Dim SelectTableType = New SelectTableTypeForm
                             If CCAdministrationShared.SharedFunctions.ShowDialog(SelectTableType) = DialogResult.OK Then
                                 Dim RadioGroup = SelectTableType.RadioGroup1
@@ -138,7 +138,7 @@ Public Class DragDropLayoutControl
                         End If
                     End If
                     If CType(DragManager.DragItem, LayoutControlItem).Control.GetType = GetType(WallboardChartControl) Then
-                        If CType(CType(DragManager.DragItem, LayoutControlItem).Control, WallboardChartControl).TableType = VellaTo.GeneralEnums.TableType.NotAssigned Then
+                        If CType(CType(DragManager.DragItem, LayoutControlItem).Control, WallboardChartControl).TableType = VellaTo.GeneralEnums.TableType.Undefined Then
                             Dim SelectTableType = New SelectTableTypeForm
                             If CCAdministrationShared.SharedFunctions.ShowDialog(SelectTableType) = DialogResult.OK Then
                                 Dim RadioGroup = SelectTableType.RadioGroup1

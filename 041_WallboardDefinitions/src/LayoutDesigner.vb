@@ -57,7 +57,7 @@ Public Class LayoutDesigner
     ''' <summary>
     ''' A form starts fully enabled until a permission is assigned.
     ''' </summary>
-    Private _Permission As New VellaTo.Permissions.Permission With {.Permission = VellaTo.Permissions.Base.Permission.Enabled}
+    Private _Permission As New VellaTo.Permissions.Permission With {.Permission = VellaTo.Permissions.Base.Permission.Full}
 
 
     Public Property Permission As VellaTo.Permissions.Permission
@@ -67,17 +67,17 @@ Public Class LayoutDesigner
         Set(ByVal value As VellaTo.Permissions.Permission)
             _Permission = value
             Try
-                If Permission = VellaTo.Permissions.Base.Permission.Enabled Then
+                If Permission = VellaTo.Permissions.Base.Permission.Full Then
 
-                    SetControlState(Me, VellaTo.Permissions.Base.Permission.Enabled)
-                ElseIf Permission = VellaTo.Permissions.Base.Permission.ReadOnly Then
+                    SetControlState(Me, VellaTo.Permissions.Base.Permission.Full)
+                ElseIf Permission = VellaTo.Permissions.Base.Permission.Read Then
                     ' Read-only still leaves Cancel usable, so the form can be closed.
-                    SetControlState(Me, VellaTo.Permissions.Base.Permission.ReadOnly)
+                    SetControlState(Me, VellaTo.Permissions.Base.Permission.Read)
 
-                    SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.Enabled)
+                    SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.Full)
                 Else
-                    SetControlState(Me, VellaTo.Permissions.Base.Permission.Disabled)
-                    SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.Enabled)
+                    SetControlState(Me, VellaTo.Permissions.Base.Permission.None)
+                    SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.Full)
                 End If
             Catch ex As Exception
                 Trace.Error(ex)
@@ -131,12 +131,12 @@ Public Class LayoutDesigner
                    And Not Control.GetType Is GetType(DevExpress.XtraEditors.VScrollBar) _
                    And Not Control.GetType.BaseType Is GetType(DevExpress.XtraEditors.XtraForm) Then
                 Select Case State
-                    Case VellaTo.Permissions.Base.Permission.Enabled
+                    Case VellaTo.Permissions.Base.Permission.Full
                         Control.Enabled = True
-                    Case VellaTo.Permissions.Base.Permission.ReadOnly
+                    Case VellaTo.Permissions.Base.Permission.Read
                         Control.Enabled = False
-                    ' Disabled hides the control, while ReadOnly only disables it.
-                    Case VellaTo.Permissions.Base.Permission.Disabled
+                    ' None hides the control, while Read only disables it.
+                    Case VellaTo.Permissions.Base.Permission.None
                         Control.Enabled = False
                         Control.Visible = False
 
@@ -287,7 +287,7 @@ Public Class LayoutDesigner
 
             With WallboardDisplay.Filter
                 .ShowUnconfiguredUsers = Me.GeneralFilterForm.ShowUnconfiguredUsersCheckEdit.Checked
-                .ShowConversations(ChannelType.Phone) = Me.GeneralFilterForm.ShowPhoneCallsCheckEdit.Checked
+                .ShowConversations(ChannelType.PhoneCall) = Me.GeneralFilterForm.ShowPhoneCallsCheckEdit.Checked
                 .ShowConversations(ChannelType.Email) = Me.GeneralFilterForm.ShowEMailsCheckEdit.Checked
                 .ShowConversations(ChannelType.Fax) = Me.GeneralFilterForm.ShowFaxesCheckEdit.Checked
                 .ShowConversations(ChannelType.Webchat) = Me.GeneralFilterForm.ShowWebChatsCheckEdit.Checked
@@ -331,15 +331,15 @@ Public Class LayoutDesigner
                     Dim Qual As Integer = If(DirectCast(Me.SpecialFilterForm.MaxInboundQualificationValue.SelectedItem, Struct_SkillQualification)?.Qualification, Integer.MaxValue)
                     .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.InboundCall) = Qual
                     .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.Email) = Qual
-                    .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.FollowUp) = Qual
+                    .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.WebCallback) = Qual
                     .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.Fax) = Qual
-                    .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.History) = Qual
-                    .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.Chat) = Qual
+                    .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.VirtualCall) = Qual
+                    .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.WebChat) = Qual
 
 
                 End If
                 If Me.SpecialFilterForm.MaxOutboundQualificationValue.SelectedItem IsNot Nothing Then
-                    .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.OutboundCall) = If(DirectCast(Me.SpecialFilterForm.MaxOutboundQualificationValue.SelectedItem, Struct_SkillQualification)?.Qualification, Integer.MaxValue)
+                    .MaxSkillQualification.KnowledgeLevel(SkillQualificationType.PredictiveCall) = If(DirectCast(Me.SpecialFilterForm.MaxOutboundQualificationValue.SelectedItem, Struct_SkillQualification)?.Qualification, Integer.MaxValue)
                 End If
 
                 ' The parsed value is taken as seconds, so 90 becomes 00:01:30.
@@ -608,7 +608,7 @@ Public Class LayoutDesigner
                     .ShowManualConversationsCheckEdit.Checked = True
                 Else
                     .ShowUnconfiguredUsersCheckEdit.Checked = WallboardDisplay.Filter.ShowUnconfiguredUsers
-                    .ShowPhoneCallsCheckEdit.Checked = WallboardDisplay.Filter.ShowConversations(ChannelType.Phone)
+                    .ShowPhoneCallsCheckEdit.Checked = WallboardDisplay.Filter.ShowConversations(ChannelType.PhoneCall)
                     .ShowEMailsCheckEdit.Checked = WallboardDisplay.Filter.ShowConversations(ChannelType.Email)
                     .ShowFaxesCheckEdit.Checked = WallboardDisplay.Filter.ShowConversations(ChannelType.Fax)
                     .ShowWebChatsCheckEdit.Checked = WallboardDisplay.Filter.ShowConversations(ChannelType.Webchat)
@@ -713,7 +713,7 @@ Public Class LayoutDesigner
                     End If
                 Next
             End If
-            If WallboardDisplay.Filter.MaxSkillQualification.KnowledgeLevel(SkillQualificationType.OutboundCall) = Integer.MaxValue OrElse Not KnowledgeLevel.IsQualified(WallboardDisplay.Filter.MaxSkillQualification.KnowledgeLevel(SkillQualificationType.OutboundCall), Integer.MaxValue) Then
+            If WallboardDisplay.Filter.MaxSkillQualification.KnowledgeLevel(SkillQualificationType.PredictiveCall) = Integer.MaxValue OrElse Not KnowledgeLevel.IsQualified(WallboardDisplay.Filter.MaxSkillQualification.KnowledgeLevel(SkillQualificationType.PredictiveCall), Integer.MaxValue) Then
                 For Each item As Struct_SkillQualification In SpecialFilterForm.MaxOutboundQualificationValue.Properties.Items
                     If item.Name = "-" Then
                         SpecialFilterForm.MaxOutboundQualificationValue.SelectedItem = item
@@ -722,7 +722,7 @@ Public Class LayoutDesigner
                 Next
             Else
                 For Each item As Struct_SkillQualification In SpecialFilterForm.MaxOutboundQualificationValue.Properties.Items
-                    If item.Qualification = WallboardDisplay.Filter.MaxSkillQualification.KnowledgeLevel(SkillQualificationType.OutboundCall) Then
+                    If item.Qualification = WallboardDisplay.Filter.MaxSkillQualification.KnowledgeLevel(SkillQualificationType.PredictiveCall) Then
                         SpecialFilterForm.MaxOutboundQualificationValue.SelectedItem = item
                         Exit For
                     End If

@@ -113,7 +113,7 @@ Public Class WallboardChartControl
     End Property
 
 
-    Private _tableType As GeneralEnums.TableType = GeneralEnums.TableType.no_Valid_Table
+    Private _tableType As GeneralEnums.TableType = GeneralEnums.TableType.Undefined
 
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)>
     Public Property TableType As GeneralEnums.TableType
@@ -144,10 +144,10 @@ Public Class WallboardChartControl
                     ' present. The handler does nothing while filteredWallboardData or its
                     ' StatisticsConfiguration is Nothing.
                     WallboardChartControl_FilteredWallboardDataChanged(Nothing, Nothing)
-                Case GeneralEnums.TableType.Alarm_System
+                Case GeneralEnums.TableType.Alarm
                     ExprTable = New ExpressionTable(Of AlarmSystem.Struct_Alarm)(Me.ToString)
 
-                Case GeneralEnums.TableType.Bins
+                Case GeneralEnums.TableType.Histogram
                     ExprTable = New ExpressionTable(Of Bin)(Me.ToString)
 
             End Select
@@ -221,10 +221,10 @@ Public Class WallboardChartControl
                 Case GeneralEnums.TableType.TimeStamp
                     ExprTable.AddColumn(ArgumentColumnName, "TimeStamp")
 
-                Case GeneralEnums.TableType.Bins
+                Case GeneralEnums.TableType.Histogram
                     ExprTable.AddColumn(ArgumentColumnName, "Index")
 
-                Case GeneralEnums.TableType.Alarm_System
+                Case GeneralEnums.TableType.Alarm
                     If ScaleType = DevExpress.XtraCharts.ScaleType.Numerical Then
                         ExprTable.AddColumn(ArgumentColumnName, "BaseID")
                     Else
@@ -453,7 +453,7 @@ Public Class WallboardChartControl
             ' The empty Catch lets the wizard open without the Formula page if registering it
             ' fails.
             Try
-                Dim StatisticsPage As WizardPage = wizard.ConstructionGroup.RegisterPage(GetType(ChartFormula), "Formula".ToString, "Formula".ToString, "Formula".ToString, Me.IconManager.GetImage(ControlTypes.DynamicChart, ControlState.Normal, IconSize._16))
+                Dim StatisticsPage As WizardPage = wizard.ConstructionGroup.RegisterPage(GetType(ChartFormula), "Formula".ToString, "Formula".ToString, "Formula".ToString, Me.IconManager.GetImage(ControlTypes.Statistics, ControlState.GREEN, IconSize.Small))
 
 
                 AddHandler StatisticsPage.InitializePage, AddressOf FormulaPage_Initialize
@@ -695,7 +695,7 @@ Public Class WallboardChartControl
                         crosshairElement.HeaderElement.Text = Localization.Localizer.Localize(CType(element.SeriesPoint.Argument, GeneralEnums.ConversationState))
                     ElseIf TypeOf _ExprTable Is ExpressionTable(Of TimeStamp) Then
                         crosshairElement.HeaderElement.Text = CDate(Localization.Localizer.Localize(CDate(element.SeriesPoint.Argument))).ToString(axisLabelPattern)
-                    ElseIf TableType = GeneralEnums.TableType.Bins Then
+                    ElseIf TableType = GeneralEnums.TableType.Histogram Then
                         ' The header shows the matching bin's range; Lower 30 and Upper 60 give
                         ' "30s - 60s".
                         Dim index As Integer = element.SeriesPoint.Argument
@@ -965,7 +965,7 @@ Public Class WallboardChartControl
                             e.Item.Text = If(e.Item.AxisValue Is Nothing, String.Empty, Localization.Localizer.Localize(CType(CInt(e.Item.AxisValue), GeneralEnums.ConversationState)))
                         Case GeneralEnums.TableType.ConversationType
                             e.Item.Text = If(e.Item.AxisValue Is Nothing, String.Empty, Localization.Localizer.Localize(CType(CInt(e.Item.AxisValue), ConversationType)))
-                        Case GeneralEnums.TableType.Bins
+                        Case GeneralEnums.TableType.Histogram
                             Dim index As Integer
                             If Integer.TryParse(e.Item.AxisValue, index) Then
                                 Dim Bin As Bin = filteredWallboardData.Bins.Where(Function(b) b.Index = index).FirstOrDefault

@@ -11,7 +11,7 @@ Public Class WallboardDesigner
     ''' <summary>
     ''' Defaults to full access until a caller sets Permission.
     ''' </summary>
-    Private _Permission As New VellaTo.Permissions.Permission With {.Permission = VellaTo.Permissions.Base.Permission.FullAccess}
+    Private _Permission As New VellaTo.Permissions.Permission With {.Permission = VellaTo.Permissions.Base.Permission.Full}
 
     Public Property Permission As VellaTo.Permissions.Permission
         Get
@@ -20,16 +20,16 @@ Public Class WallboardDesigner
         Set(value As VellaTo.Permissions.Permission)
             _Permission = value
             Try
-                If Permission = VellaTo.Permissions.Base.Permission.FullAccess Then
-                    SetControlState(Me, VellaTo.Permissions.Base.Permission.FullAccess)
-                ElseIf Permission = VellaTo.Permissions.Base.Permission.ViewOnly Then
-                    SetControlState(Me, VellaTo.Permissions.Base.Permission.ViewOnly)
+                If Permission = VellaTo.Permissions.Base.Permission.Full Then
+                    SetControlState(Me, VellaTo.Permissions.Base.Permission.Full)
+                ElseIf Permission = VellaTo.Permissions.Base.Permission.Read Then
+                    SetControlState(Me, VellaTo.Permissions.Base.Permission.Read)
                     ' Cancel is re-enabled after the form-wide pass so a read-only or hidden
                     ' dialog can still be closed.
-                    SetControlState(BTNCancel, VellaTo.Permissions.Base.Permission.FullAccess)
+                    SetControlState(BTNCancel, VellaTo.Permissions.Base.Permission.Full)
                 Else
-                    SetControlState(Me, VellaTo.Permissions.Base.Permission.Hidden)
-                    SetControlState(BTNCancel, VellaTo.Permissions.Base.Permission.FullAccess)
+                    SetControlState(Me, VellaTo.Permissions.Base.Permission.None)
+                    SetControlState(BTNCancel, VellaTo.Permissions.Base.Permission.Full)
                 End If
             Catch ex As Exception
 
@@ -51,11 +51,11 @@ Public Class WallboardDesigner
                 Control.GetType.BaseType IsNot GetType(DevExpress.XtraEditors.XtraForm) Then
 
                 Select Case State
-                    Case VellaTo.Permissions.Base.Permission.FullAccess
+                    Case VellaTo.Permissions.Base.Permission.Full
                         Control.Enabled = True
-                    Case VellaTo.Permissions.Base.Permission.ViewOnly
+                    Case VellaTo.Permissions.Base.Permission.Read
                         Control.Enabled = False
-                    Case VellaTo.Permissions.Base.Permission.Hidden
+                    Case VellaTo.Permissions.Base.Permission.None
                         Control.Enabled = False
                         Control.Visible = False
                 End Select

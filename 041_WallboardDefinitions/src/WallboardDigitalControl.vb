@@ -64,7 +64,7 @@ Public Class WallboardDigitalControl
     ''' Maps evaluated values to digit colours; replaced wholesale when the ranges wizard page
     ''' is confirmed.
     ''' </summary>
-    <ProtoMember(103), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)> Public Conditions As New Conditions
+    <ProtoMember(103), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)> Public Conditions As ConditionsBase = New ConditionsBase
 
     Public Event OnFormulaChanged(ByVal Formula As String)
     <ProtoMember(100), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)> Public Property FormulaString As String Implements IFormula.FormulaString

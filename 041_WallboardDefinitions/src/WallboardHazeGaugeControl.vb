@@ -66,86 +66,86 @@ Public Class WallboardHazeGaugeControl
                 ' collection is cleared and the page is rebuilt from an empty array. The wizard
                 ' still opens, but the gauge loses those elements.
                 Try
-                    scalesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleComponent)(1, Localize("Scales"), CircularGauge1.Scales.ToArray(), CircularGauge1)
+                    scalesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleComponent)(1, wellevex.Localization.Localizer.Localize("Scales"), CircularGauge1.Scales.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.Scales.Clear()
-                    scalesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleComponent)(1, Localize("Scales"), CircularGauge1.Scales.ToArray(), CircularGauge1)
+                    scalesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleComponent)(1, wellevex.Localization.Localizer.Localize("Scales"), CircularGauge1.Scales.ToArray(), CircularGauge1)
                 End Try
                 Dim backgroundsPage As Object
                 Try
-                    backgroundsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleBackgroundLayerComponent)(2, Localize("Backgrounds"), CircularGauge1.BackgroundLayers.ToArray(), CircularGauge1)
+                    backgroundsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleBackgroundLayerComponent)(2, wellevex.Localization.Localizer.Localize("Backgrounds"), CircularGauge1.BackgroundLayers.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.BackgroundLayers.Clear()
-                    backgroundsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleBackgroundLayerComponent)(2, Localize("Backgrounds"), CircularGauge1.BackgroundLayers.ToArray(), CircularGauge1)
+                    backgroundsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleBackgroundLayerComponent)(2, wellevex.Localization.Localizer.Localize("Backgrounds"), CircularGauge1.BackgroundLayers.ToArray(), CircularGauge1)
                 End Try
                 Dim needlesPage As Object
                 Try
-                    needlesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent)(3, Localize("Needles"), CircularGauge1.Needles.ToArray(), CircularGauge1)
+                    needlesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent)(3, wellevex.Localization.Localizer.Localize("Needles"), CircularGauge1.Needles.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.Needles.Clear()
-                    needlesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent)(3, Localize("Needles"), CircularGauge1.Needles.ToArray(), CircularGauge1)
+                    needlesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleNeedleComponent)(3, wellevex.Localization.Localizer.Localize("Needles"), CircularGauge1.Needles.ToArray(), CircularGauge1)
                 End Try
                 Dim rangeBarsPage As Object
                 Try
-                    rangeBarsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleRangeBarComponent)(4, Localize("RangeBars"), CircularGauge1.RangeBars.ToArray(), CircularGauge1)
+                    rangeBarsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleRangeBarComponent)(4, wellevex.Localization.Localizer.Localize("RangeBars"), CircularGauge1.RangeBars.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.RangeBars.Clear()
-                    rangeBarsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleRangeBarComponent)(4, Localize("RangeBars"), CircularGauge1.RangeBars.ToArray(), CircularGauge1)
+                    rangeBarsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleRangeBarComponent)(4, wellevex.Localization.Localizer.Localize("RangeBars"), CircularGauge1.RangeBars.ToArray(), CircularGauge1)
                 End Try
                 Dim markersPage As Object
                 Try
-                    markersPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleMarkerComponent)(5, Localize("Markers"), CircularGauge1.Markers.ToArray(), CircularGauge1)
+                    markersPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleMarkerComponent)(5, wellevex.Localization.Localizer.Localize("Markers"), CircularGauge1.Markers.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.Markers.Clear()
-                    markersPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleMarkerComponent)(5, Localize("Markers"), CircularGauge1.Markers.ToArray(), CircularGauge1)
+                    markersPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleMarkerComponent)(5, wellevex.Localization.Localizer.Localize("Markers"), CircularGauge1.Markers.ToArray(), CircularGauge1)
                 End Try
                 Dim spindleCapsPage As Object
                 Try
-                    spindleCapsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleSpindleCapComponent)(6, Localize("SpindleCaps"), CircularGauge1.SpindleCaps.ToArray(), CircularGauge1)
+                    spindleCapsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleSpindleCapComponent)(6, wellevex.Localization.Localizer.Localize("SpindleCaps"), CircularGauge1.SpindleCaps.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.SpindleCaps.Clear()
-                    spindleCapsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleSpindleCapComponent)(6, Localize("SpindleCaps"), CircularGauge1.SpindleCaps.ToArray(), CircularGauge1)
+                    spindleCapsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleSpindleCapComponent)(6, wellevex.Localization.Localizer.Localize("SpindleCaps"), CircularGauge1.SpindleCaps.ToArray(), CircularGauge1)
                 End Try
                 Dim effectLayersPage As Object
                 Try
-                    effectLayersPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleEffectLayerComponent)(7, Localize("Effects"), Nothing, CircularGauge1.EffectLayers.ToArray(), CircularGauge1)
+                    effectLayersPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleEffectLayerComponent)(7, wellevex.Localization.Localizer.Localize("Effects"), Nothing, CircularGauge1.EffectLayers.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.EffectLayers.Clear()
-                    effectLayersPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleEffectLayerComponent)(7, Localize("Effects"), CircularGauge1.EffectLayers.ToArray(), CircularGauge1)
+                    effectLayersPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleEffectLayerComponent)(7, wellevex.Localization.Localizer.Localize("Effects"), CircularGauge1.EffectLayers.ToArray(), CircularGauge1)
                 End Try
                 Dim indicatorsPage As Object
                 Try
-                    indicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleStateIndicatorComponent)(8, Localize("StateIndicators"), CircularGauge1.Indicators.ToArray(), CircularGauge1)
+                    indicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleStateIndicatorComponent)(8, wellevex.Localization.Localizer.Localize("StateIndicators"), CircularGauge1.Indicators.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.Indicators.Clear()
-                    indicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleStateIndicatorComponent)(8, Localize("StateIndicators"), CircularGauge1.Indicators.ToArray(), CircularGauge1)
+                    indicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Gauges.Circular.ArcScaleStateIndicatorComponent)(8, wellevex.Localization.Localizer.Localize("StateIndicators"), CircularGauge1.Indicators.ToArray(), CircularGauge1)
                 End Try
                 Dim labelsPage As Object
                 Try
-                    labelsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.LabelComponent)(9, Localize("Labels"), CircularGauge1.Labels.ToArray(), CircularGauge1)
+                    labelsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.LabelComponent)(9, wellevex.Localization.Localizer.Localize("Labels"), CircularGauge1.Labels.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.Labels.Clear()
-                    labelsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.LabelComponent)(9, Localize("Labels"), CircularGauge1.Labels.ToArray(), CircularGauge1)
+                    labelsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.LabelComponent)(9, wellevex.Localization.Localizer.Localize("Labels"), CircularGauge1.Labels.ToArray(), CircularGauge1)
                 End Try
                 Dim imagesPage As Object
                 Try
-                    imagesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.ImageIndicatorComponent)(10, Localize("Images"), CircularGauge1.Images.ToArray(), CircularGauge1)
+                    imagesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.ImageIndicatorComponent)(10, wellevex.Localization.Localizer.Localize("Images"), CircularGauge1.Images.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.Labels.Clear()
-                    imagesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.ImageIndicatorComponent)(10, Localize("Images"), CircularGauge1.Images.ToArray(), CircularGauge1)
+                    imagesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.ImageIndicatorComponent)(10, wellevex.Localization.Localizer.Localize("Images"), CircularGauge1.Images.ToArray(), CircularGauge1)
                 End Try
                 Dim imageIndicatorsPage As Object
                 Try
-                    imageIndicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.StateImageIndicatorComponent)(11, Localize("ImageIndicators"), CircularGauge1.ImageIndicators.ToArray(), CircularGauge1)
+                    imageIndicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.StateImageIndicatorComponent)(11, wellevex.Localization.Localizer.Localize("ImageIndicators"), CircularGauge1.ImageIndicators.ToArray(), CircularGauge1)
                 Catch ex As Exception
                     CircularGauge1.Labels.Clear()
-                    imageIndicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.StateImageIndicatorComponent)(11, Localize("ImageIndicators"), CircularGauge1.ImageIndicators.ToArray(), CircularGauge1)
+                    imageIndicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.StateImageIndicatorComponent)(11, wellevex.Localization.Localizer.Localize("ImageIndicators"), CircularGauge1.ImageIndicators.ToArray(), CircularGauge1)
                 End Try
 
                 ' The first constructor argument of each page is its position in this array. New
                 ' pages must keep that numbering and the formula index above in step.
                 designerForm.Pages = New DevExpress.XtraGauges.Win.Wizard.BaseGaugeDesignerPage() {
-                    New DevExpress.XtraGauges.Win.Wizard.CircularGaugeOverviewDesignerPage(Localize("CircularGauge")),
+                    New DevExpress.XtraGauges.Win.Wizard.CircularGaugeOverviewDesignerPage(wellevex.Localization.Localizer.Localize("CircularGauge")),
                     CType(scalesPage, DevExpress.XtraGauges.Win.Wizard.BaseGaugeDesignerPage),
                     CType(backgroundsPage, DevExpress.XtraGauges.Win.Wizard.BaseGaugeDesignerPage),
                     CType(needlesPage, DevExpress.XtraGauges.Win.Wizard.BaseGaugeDesignerPage),
@@ -157,7 +157,7 @@ Public Class WallboardHazeGaugeControl
                     CType(labelsPage, DevExpress.XtraGauges.Win.Wizard.BaseGaugeDesignerPage),
                     CType(imagesPage, DevExpress.XtraGauges.Win.Wizard.BaseGaugeDesignerPage),
                     CType(imageIndicatorsPage, DevExpress.XtraGauges.Win.Wizard.BaseGaugeDesignerPage),
-                    New FormulaDesignerPage(1, 12, Localize("Formula"), Me)}
+                    New FormulaDesignerPage(1, 12, wellevex.Localization.Localizer.Localize("Formula"), Me)}
                 ' On any result other than OK, FormulaString is reset from the formula page's
                 ' OrgFormula, so an edited but cancelled formula does not stay in effect. This
                 ' must happen before End Using disposes the form and its pages.

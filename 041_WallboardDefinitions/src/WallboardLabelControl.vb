@@ -87,7 +87,7 @@ Public Class WallboardLabelControl
     ''' replaces the whole instance.
     ''' </summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), ProtoMember(103)>
-    Friend Conditions As New VellaTo.Wallboard.Conditions
+    Friend Conditions As VellaTo.Wallboard.ConditionsBase = New VellaTo.Wallboard.ConditionsBase
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), ProtoMember(104)>
     Public Property LabelFont As String

@@ -60,59 +60,59 @@ Public Class WallboardLinearVerticalGaugeControl
                     ' If a page cannot be built from the existing effect layers, they are cleared
                     ' and the page is rebuilt from the empty collection. Those elements are lost.
                     ' The same pattern repeats for each page below.
-                    EffectPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleEffectLayerComponent)(1, Localizer.Localize("Effects"), Enumerable.ToArray(gauge.EffectLayers), gauge)
+                    EffectPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleEffectLayerComponent)(1, Localizer.Localize("Effects"), System.Linq.Enumerable.ToArray(gauge.EffectLayers), gauge)
                 Catch ex As Exception
                     gauge.EffectLayers.Clear()
-                    EffectPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleEffectLayerComponent)(1, Localizer.Localize("Effects"), Enumerable.ToArray(gauge.EffectLayers), gauge)
+                    EffectPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleEffectLayerComponent)(1, Localizer.Localize("Effects"), System.Linq.Enumerable.ToArray(gauge.EffectLayers), gauge)
                 End Try
                 Dim BackgroundPage As PrimitiveCustomizationDesignerPage(Of LinearScaleBackgroundLayerComponent)
                 Try
-                    BackgroundPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleBackgroundLayerComponent)(2, Localizer.Localize("Backgrounds"), Enumerable.ToArray(gauge.BackgroundLayers), gauge)
+                    BackgroundPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleBackgroundLayerComponent)(2, Localizer.Localize("Backgrounds"), System.Linq.Enumerable.ToArray(gauge.BackgroundLayers), gauge)
                 Catch ex As Exception
                     gauge.BackgroundLayers.Clear()
-                    BackgroundPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleBackgroundLayerComponent)(2, Localizer.Localize("Backgrounds"), Enumerable.ToArray(gauge.BackgroundLayers), gauge)
+                    BackgroundPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleBackgroundLayerComponent)(2, Localizer.Localize("Backgrounds"), System.Linq.Enumerable.ToArray(gauge.BackgroundLayers), gauge)
                 End Try
                 Dim LevelPage As PrimitiveCustomizationDesignerPage(Of LinearScaleLevelComponent)
                 Try
-                    LevelPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleLevelComponent)(3, Localizer.Localize("Levels"), Enumerable.ToArray(gauge.Levels), gauge)
+                    LevelPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleLevelComponent)(3, Localizer.Localize("Levels"), System.Linq.Enumerable.ToArray(gauge.Levels), gauge)
                 Catch ex As Exception
                     gauge.Levels.Clear()
-                    LevelPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleLevelComponent)(3, Localizer.Localize("Levels"), Enumerable.ToArray(gauge.Levels), gauge)
+                    LevelPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleLevelComponent)(3, Localizer.Localize("Levels"), System.Linq.Enumerable.ToArray(gauge.Levels), gauge)
                 End Try
                 Dim MarkerPage As PrimitiveCustomizationDesignerPage(Of LinearScaleMarkerComponent)
                 Try
-                    MarkerPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleMarkerComponent)(4, Localizer.Localize("Markers"), Enumerable.ToArray(gauge.Markers), gauge)
+                    MarkerPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleMarkerComponent)(4, Localizer.Localize("Markers"), System.Linq.Enumerable.ToArray(gauge.Markers), gauge)
                 Catch ex As Exception
                     gauge.Markers.Clear()
-                    MarkerPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleMarkerComponent)(4, Localizer.Localize("Markers"), Enumerable.ToArray(gauge.Markers), gauge)
+                    MarkerPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleMarkerComponent)(4, Localizer.Localize("Markers"), System.Linq.Enumerable.ToArray(gauge.Markers), gauge)
                 End Try
                 Dim RangePage As PrimitiveCustomizationDesignerPage(Of LinearScaleRangeBarComponent)
                 Try
-                    RangePage = New PrimitiveCustomizationDesignerPage(Of LinearScaleRangeBarComponent)(5, Localizer.Localize("Ranges"), Enumerable.ToArray(gauge.RangeBars), gauge)
+                    RangePage = New PrimitiveCustomizationDesignerPage(Of LinearScaleRangeBarComponent)(5, Localizer.Localize("Ranges"), System.Linq.Enumerable.ToArray(gauge.RangeBars), gauge)
                 Catch ex As Exception
                     gauge.RangeBars.Clear()
-                    RangePage = New PrimitiveCustomizationDesignerPage(Of LinearScaleRangeBarComponent)(5, Localizer.Localize("Ranges"), Enumerable.ToArray(gauge.RangeBars), gauge)
+                    RangePage = New PrimitiveCustomizationDesignerPage(Of LinearScaleRangeBarComponent)(5, Localizer.Localize("Ranges"), System.Linq.Enumerable.ToArray(gauge.RangeBars), gauge)
                 End Try
                 Dim ScaleStateIndicatorPage As PrimitiveCustomizationDesignerPage(Of LinearScaleStateIndicatorComponent)
                 Try
-                    ScaleStateIndicatorPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleStateIndicatorComponent)(6, Localizer.Localize("StateIndicators"), Enumerable.ToArray(gauge.Indicators), gauge)
+                    ScaleStateIndicatorPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleStateIndicatorComponent)(6, Localizer.Localize("StateIndicators"), System.Linq.Enumerable.ToArray(gauge.Indicators), gauge)
                 Catch ex As Exception
                     gauge.Indicators.Clear()
-                    ScaleStateIndicatorPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleStateIndicatorComponent)(6, Localizer.Localize("StateIndicators"), Enumerable.ToArray(gauge.Indicators), gauge)
+                    ScaleStateIndicatorPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleStateIndicatorComponent)(6, Localizer.Localize("StateIndicators"), System.Linq.Enumerable.ToArray(gauge.Indicators), gauge)
                 End Try
                 Dim LabelsPage As PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.LabelComponent)
                 Try
-                    LabelsPage = New PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.LabelComponent)(7, Localizer.Localize("Labels"), Enumerable.ToArray(gauge.Labels), gauge)
+                    LabelsPage = New PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.LabelComponent)(7, Localizer.Localize("Labels"), System.Linq.Enumerable.ToArray(gauge.Labels), gauge)
                 Catch ex As Exception
                     gauge.Labels.Clear()
-                    LabelsPage = New PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.LabelComponent)(7, Localizer.Localize("Labels"), Enumerable.ToArray(gauge.Labels), gauge)
+                    LabelsPage = New PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.LabelComponent)(7, Localizer.Localize("Labels"), System.Linq.Enumerable.ToArray(gauge.Labels), gauge)
                 End Try
                 Dim ScalesPage As PrimitiveCustomizationDesignerPage(Of LinearScaleComponent)
                 Try
-                    ScalesPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleComponent)(8, Localizer.Localize("Scales"), Enumerable.ToArray(gauge.Scales), gauge)
+                    ScalesPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleComponent)(8, Localizer.Localize("Scales"), System.Linq.Enumerable.ToArray(gauge.Scales), gauge)
                 Catch ex As Exception
                     gauge.Scales.Clear()
-                    ScalesPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleComponent)(8, Localizer.Localize("Scales"), Enumerable.ToArray(gauge.Scales), gauge)
+                    ScalesPage = New PrimitiveCustomizationDesignerPage(Of LinearScaleComponent)(8, Localizer.Localize("Scales"), System.Linq.Enumerable.ToArray(gauge.Scales), gauge)
                 End Try
 
 
@@ -134,7 +134,7 @@ Public Class WallboardLinearVerticalGaugeControl
                 ' Only a result other than OK undoes formula edits. Styling changes made in the
                 ' designer are applied to the gauge directly and are not reverted here.
                 If SharedFunctions.ShowDialog(CType(form, DevExpress.XtraEditors.XtraForm)) <> DialogResult.OK Then
-                    Dim FormulaPage As FormulaDesignerPage = CType(Enumerable.ElementAt(form.Pages, 9), FormulaDesignerPage)
+                    Dim FormulaPage As FormulaDesignerPage = CType(System.Linq.Enumerable.ElementAt(form.Pages, 9), FormulaDesignerPage)
                     ' Restores the formula held when the editor opened, then recompiles so the
                     ' compiled expression matches the restored text again.
                     FormulaString = FormulaPage.FormulaEditior.OrgFormula

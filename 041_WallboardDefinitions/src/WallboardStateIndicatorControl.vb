@@ -104,7 +104,7 @@ Public Class WallboardStateIndicatorControl
     Public Overrides Sub UpdateData()
         Try
             If Parser IsNot Nothing AndAlso Parser.LamdaExpression IsNot Nothing Then
-                Value = Parser.LamdaExpression()
+                Value = Parser.LamdaExpression.Invoke()
 
                 ' The evaluated value is mapped to a state through the configured ranges. If this
                 ' throws, the catch below silently keeps the current state index.

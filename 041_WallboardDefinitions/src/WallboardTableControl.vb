@@ -67,7 +67,7 @@ Public Class WallboardTableControl
     <ProtoMember(105, IsRequired:=False)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     <Browsable(False)>
-    Public Conditions As Dictionary(Of String, Conditions) = New Dictionary(Of String, Conditions)
+    Public Conditions As Dictionary(Of String, ConditionsBase) = New Dictionary(Of String, ConditionsBase)
     Private _RowFilterFormula As String = String.Empty
     <ProtoMember(108, IsRequired:=False)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
@@ -523,74 +523,74 @@ Public Class WallboardTableControl
                 If cdForm.ConditionsEditor IsNot Nothing Then
                     Dim ConditionsType As Type = cdForm.ConditionsEditor.GetType
                     If ConditionsType = GetType(ConditionsEditor(Of Date)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of Date)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of Date)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of TimeSpan)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of TimeSpan)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of TimeSpan)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of Integer)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of Integer)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of Integer)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of Double)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of Double)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of Double)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of Boolean)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of Boolean)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of Boolean)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of String)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of String)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of String)).Conditions, ConditionsBase)
 
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of AlarmSystem.AlarmConsumer)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of AlarmSystem.AlarmConsumer)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of AlarmSystem.AlarmConsumer)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of AlarmSystem.AlarmState)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of AlarmSystem.AlarmState)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of AlarmSystem.AlarmState)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of AlarmSystem.PerformanceIndicatorType)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of AlarmSystem.PerformanceIndicatorType)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of AlarmSystem.PerformanceIndicatorType)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.AgentErrorType)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.AgentErrorType)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.AgentErrorType)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.IntrusionMode)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.IntrusionMode)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.IntrusionMode)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.ChannelType)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.ChannelType)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.ChannelType)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.ConversationState)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.ConversationState)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.ConversationState)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of ConversationType)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of ConversationType)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of ConversationType)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of SwyxWareRelated.ChannelState)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of SwyxWareRelated.ChannelState)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of SwyxWareRelated.ChannelState)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.MediastreamMode)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.MediastreamMode)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.MediastreamMode)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.DTMFMode)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.DTMFMode)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.DTMFMode)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.OutboundContactState)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.OutboundContactState)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.OutboundContactState)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.OutboundConversationSuccessState)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.OutboundConversationSuccessState)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.OutboundConversationSuccessState)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.PbxType)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.PbxType)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.PbxType)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.PickMode)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.PickMode)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.PickMode)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.ServerState)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.ServerState)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.ServerState)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of wellevex.ServerType)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of wellevex.ServerType)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of wellevex.ServerType)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.SpecialActivity)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SpecialActivity)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SpecialActivity)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of SwyxWareRelated.DisconnectReason)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of SwyxWareRelated.DisconnectReason)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of SwyxWareRelated.DisconnectReason)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.TransferState)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.TransferState)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.TransferState)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.VirtualQueueMode)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.VirtualQueueMode)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.VirtualQueueMode)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.CTIState)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.CTIState)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.CTIState)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.PBXLoginMode)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.PBXLoginMode)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.PBXLoginMode)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.SkillQualificationType)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SkillQualificationType)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SkillQualificationType)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.SpecialConversationAttachedDataType)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SpecialConversationAttachedDataType)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SpecialConversationAttachedDataType)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.SpecialPhoneClass)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SpecialPhoneClass)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SpecialPhoneClass)).Conditions, ConditionsBase)
                     ElseIf ConditionsType = GetType(ConditionsEditor(Of GeneralEnums.SpecialVIPClass)) Then
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SpecialVIPClass)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of GeneralEnums.SpecialVIPClass)).Conditions, ConditionsBase)
                     Else
-                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of String)).Conditions, Conditions)
+                        Conditions(ConditionName) = CType(CType(cdForm.ConditionsEditor, ConditionsEditor(Of String)).Conditions, ConditionsBase)
                     End If
                 End If
             End If

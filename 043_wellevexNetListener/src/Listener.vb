@@ -139,6 +139,8 @@ Public MustInherit Class TCPListener
         Try
 
             V6Listener = New Socket(AddressFamily.InterNetworkV6, SocketType.Stream, ProtocolType.Tcp)
+            ' IPv6 only, as on Windows: on Linux a wildcard IPv6 socket would also take the V4 listener's port.
+            V6Listener.SetSocketOption(SocketOptionLevel.IPv6, SocketOptionName.IPv6Only, True)
 
             Dim ServerEndPoint As IPEndPoint = New IPEndPoint(IPAddress.IPv6Any, PortToListen)
 
@@ -296,6 +298,7 @@ Public MustInherit Class UDPListener
             Try
                 Try
                     V6Listener = New Socket(AddressFamily.InterNetworkV6, SocketType.Dgram, ProtocolType.Udp)
+                    V6Listener.SetSocketOption(SocketOptionLevel.IPv6, SocketOptionName.IPv6Only, True)
                     V6Listener.Bind(ServerEndPoint)
                     V6Listener.Blocking = True
                     Trace.Info(Name, " Waiting for new UDP V6 connection")

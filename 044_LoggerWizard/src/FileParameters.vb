@@ -23,7 +23,7 @@ Public Class FileParameters
         Try
             ' Writing under LocalMachine needs administrator rights; failures only reach the event
             ' log.
-            regKey = Registry.LocalMachine.CreateSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Logger\Current\Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
+            regKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Logger\Current\Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
             regKey.SetValue("Path", Path)
             regKey.Close()
             regKey = Nothing
@@ -35,7 +35,7 @@ Public Class FileParameters
     Public Sub SetMaxMemory(ByVal Mem As Integer)
         Dim regKey As Microsoft.Win32.RegistryKey
         Try
-            regKey = Registry.LocalMachine.CreateSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Logger\Current\Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
+            regKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Logger\Current\Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
             regKey.SetValue("LogFileMemoryUsage", Mem)
             regKey.Close()
             regKey = Nothing
@@ -49,7 +49,7 @@ Public Class FileParameters
         Dim Output As Integer = 2000
         Dim regKey As Microsoft.Win32.RegistryKey
         Try
-            regKey = Registry.LocalMachine.OpenSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Logger\Current\Options")
+            regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Logger\Current\Options")
             Output = CInt(regKey.GetValue("LogFileMemoryUsage"))
             regKey.Close()
             regKey = Nothing

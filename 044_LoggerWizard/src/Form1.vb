@@ -2,7 +2,7 @@ Imports DevExpress.Utils
 Imports System.Security.AccessControl
 Imports System.Security.Principal
 Imports System.IO
-Imports wellevex = wellevex.Localization
+Imports wellevex.Localization
 Imports Microsoft.Win32
 Imports VellaTo
 
@@ -66,14 +66,14 @@ Public Class Form1
         HostPanel.Controls.Add(MyGreeting)
         ShowButtons(BTNStates.OnlyNext)
 
-        Me.Text = wellevex.Localizer.Localize("Wizard").Replace("%P%", "myContactCenter Logger")
-        BTNBack.Text = wellevex.Localizer.Localize("Back")
-        BTNNext.Text = wellevex.Localizer.Localize("Forward")
+        Me.Text = Localizer.Localize("Wizard").Replace("%P%", "myContactCenter Logger")
+        BTNBack.Text = Localizer.Localize("Back")
+        BTNNext.Text = Localizer.Localize("Forward")
         MyGreeting.Dock = DockStyle.Fill
         MyUsers.Dock = DockStyle.Fill
         MyFileConfig.Dock = DockStyle.Fill
         MyFinish.Dock = DockStyle.Fill
-        HeaderLBL.Text = wellevex.Localizer.Localize("Header").Replace("%P%", "myContactCenter Logger")
+        HeaderLBL.Text = Localizer.Localize("Header").Replace("%P%", "myContactCenter Logger")
         StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         HeaderLBL.Font = New Font("Tahoma", 16)
     End Sub
@@ -143,16 +143,16 @@ Public Class Form1
     ''' </summary>
     Private Sub Finish()
         Try
-            MyFinish.StateLBL.Text = wellevex.Localizer.Localize("ConfigFile") & " " & MyUsers.SelectedDomain & "\" & MyUsers.SelectedUser
+            MyFinish.StateLBL.Text = Localizer.Localize("ConfigFile") & " " & MyUsers.SelectedDomain & "\" & MyUsers.SelectedUser
             AddPathSecurity(Path(), MyUsers.SelectedDomain & "\" & MyUsers.SelectedUser, FileSystemRights.FullControl, AccessControlType.Allow)
             AddFileSecurity(Path() & "\myContactCenterLog.txt", MyUsers.SelectedDomain & "\" & MyUsers.SelectedUser, FileSystemRights.FullControl, AccessControlType.Allow)
 
-            MyFinish.StateLBL.Text = wellevex.Localizer.Localize("Stopping") & " myContactCenter Logger"
+            MyFinish.StateLBL.Text = Localizer.Localize("Stopping") & " myContactCenter Logger"
             ' With Wait set to True, Shell returns only after the command exits, so each step
             ' finishes before the next begins.
             Call Shell("net stop " & """" & "myContactCenter Logger" & """", AppWinStyle.Hide, True)
 
-            MyFinish.StateLBL.Text = wellevex.Localizer.Localize("ConfigPerms") & " " & MyUsers.SelectedDomain & "\" & MyUsers.SelectedUser
+            MyFinish.StateLBL.Text = Localizer.Localize("ConfigPerms") & " " & MyUsers.SelectedDomain & "\" & MyUsers.SelectedUser
             ' "." stands for the local machine, so only the bare user name is passed.
             If MyUsers.SelectedDomain = "." Then
                 MyFinish.StateLBL.Text = "-----> Run LSA As [" & MyUsers.SelectedUser & ", SeServiceLogonRight]"
@@ -162,11 +162,11 @@ Public Class Form1
                 LsaUtility.SetRight(MyUsers.SelectedDomain & "\" & MyUsers.SelectedUser, "SeServiceLogonRight")
             End If
 
-            MyFinish.StateLBL.Text = wellevex.Localizer.Localize("Configure") & " myContactCenter Logger"
+            MyFinish.StateLBL.Text = Localizer.Localize("Configure") & " myContactCenter Logger"
             SetRegPerms()
             Call Shell("sc config " & """" & "myContactCenter Logger" & """" & " obj= " & QuoteArgument(MyUsers.SelectedDomain & "\" & MyUsers.SelectedUser) & " password= " & QuoteArgument(MyUsers.SelectedPassword), AppWinStyle.Hide, True)
 
-            MyFinish.StateLBL.Text = wellevex.Localizer.Localize("Starting") & " myContactCenter  Logger"
+            MyFinish.StateLBL.Text = Localizer.Localize("Starting") & " myContactCenter  Logger"
             Call Shell("net start " & """" & "myContactCenter Logger" & """", AppWinStyle.Hide, True)
 
         Catch ex As Exception
@@ -204,7 +204,7 @@ Public Class Form1
     Private Sub SetRegPerms()
         Try
             Dim tmpkey As RegistryKey = Nothing
-            tmpkey = Registry.LocalMachine.OpenSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Logger\", True)
+            tmpkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Logger\", True)
             Dim RegSecurity As RegistrySecurity = tmpkey.GetAccessControl()
             ' ContainerInherit with InheritOnly makes this rule apply to subkeys only, not to the
             ' Logger key itself.
@@ -220,8 +220,8 @@ Public Class Form1
     Private Sub ShowButtons(ByVal State As BTNStates)
         ' The captions are reset on every call because only the Finish state changes the Next
         ' caption.
-        BTNNext.Text = wellevex.Localizer.Localize("Forward")
-        BTNBack.Text = wellevex.Localizer.Localize("Back")
+        BTNNext.Text = Localizer.Localize("Forward")
+        BTNBack.Text = Localizer.Localize("Back")
 
         Select Case State
             Case BTNStates.Both
@@ -236,7 +236,7 @@ Public Class Form1
             Case BTNStates.Finish
                 BTNNext.Visible = True
                 BTNBack.Visible = True
-                BTNNext.Text = wellevex.Localizer.Localize("Finish")
+                BTNNext.Text = Localizer.Localize("Finish")
         End Select
     End Sub
 

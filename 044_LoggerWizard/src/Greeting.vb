@@ -1,4 +1,4 @@
-Imports wellevex = wellevex.Localization
+Imports wellevex.Localization
 
 Public Class Greeting
 
@@ -16,6 +16,6 @@ Public Class Greeting
     ''' arguments.
     ''' </summary>
     Private Sub Greeting_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
-        WelcomeLBL.Text = wellevex.Localizer.Localize("Greeting").Replace("%P%", "myContactCenter Logger")
+        WelcomeLBL.Text = Localizer.Localize("Greeting").Replace("%P%", "myContactCenter Logger")
     End Sub
 End Class

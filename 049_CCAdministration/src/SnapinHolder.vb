@@ -54,7 +54,7 @@ Public Class SnapinHolder
         SharedFunctions.DefaultLookAndFeel.LookAndFeel.SetSkinStyle(SharedFunctions.Theme)
         Dim Ass As Reflection.Assembly
         Dim AsnName As Reflection.AssemblyName
-        SetEnvironmentVariable("COMPLUS_Version", "v4.0.30319")
+        Environment.SetEnvironmentVariable("COMPLUS_Version", "v4.0.30319")
         SharedFunctions.AdminTrace.Info("Create Component")
         ' This call is required by the Windows Form Designer.
         Me.InitializeComponent()
@@ -108,7 +108,7 @@ Public Class SnapinHolder
                 SharedFunctions.AdminTrace.Error(Exp)
             End Try
             SharedFunctions.AdminTrace.Info("Start")
-            SharedFunctions.MCCNotify.Icon = SnapinBitmapManager.GetAdminSmallIcon(AdminBitmapElementType.MyContactCenterAdmin, ElementSelectionState.Selected)
+            SharedFunctions.MCCNotify.Icon = SnapinBitmapManager.GetAdminSmallIcon(AdminBitmapElementType.myCC, ElementSelectionState.Selected)
 
         Catch Exp As Exception
             SharedFunctions.AdminTrace.Error(Exp)
@@ -217,8 +217,8 @@ Public Class SnapinHolder
         Try
             SharedFunctions.AdminTrace.Info("Searching for Call Center Servers")
             Try
-                MyBase.RootNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.MyContactCenterAdmin, ElementSelectionState.None)
-                MyBase.RootNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.MyContactCenterAdmin, ElementSelectionState.Selected)
+                MyBase.RootNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.myCC, ElementSelectionState.Unselected)
+                MyBase.RootNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.myCC, ElementSelectionState.Selected)
             Catch exp As Exception
                 SharedFunctions.AdminTrace.Error(exp)
             End Try
@@ -256,8 +256,8 @@ Public Class SnapinHolder
     Private Sub AddServer(ByVal ServerName As String)
         Try
             Dim NewNode As New CCAdministrationSnapin.AdministrationSnapin
-            NewNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerStatus, ElementSelectionState.None)
-            NewNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.ServerStatus, ElementSelectionState.Selected)
+            NewNode.ImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server, ElementSelectionState.Unselected)
+            NewNode.SelectedImageIndex = SnapinBitmapManager.GetSmallBitmapIndex(AdminBitmapElementType.Server, ElementSelectionState.Selected)
             ' The node is in the tree before ServerName and SnapinEvents are set. If those
             ' setters throw, it stays there without a name.
             RootNode.Children.Add(NewNode)

@@ -18,11 +18,11 @@ Public Class TopNode
         Try
             DisplayName = "myContactCenter Servers"
             ImageIndex = _
-                SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.MCCServer,
+                SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Server,
                                                         IconManager.ElementSelectionState.Selected)
             SelectedImageIndex =
-                SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.MCCServer,
-                                                        IconManager.ElementSelectionState.DeSelected)
+                SnapinBitmapManager.GetSmallBitmapIndex(IconManager.AdminBitmapElementType.Server,
+                                                        IconManager.ElementSelectionState.Unselected)
 
             'Definiert die zur Verfügung stehenden Server Actions
             Dim apiServerMenuItem = New Action With {.DisplayName = Localize("ConnectToServer")}

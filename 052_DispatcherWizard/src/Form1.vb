@@ -233,6 +233,9 @@ Public Class Form1
     ''' and no propagation flags covers the folder, its subfolders and its files.
     ''' </summary>
     Sub AddDirectorySecurity(ByVal DirectoryName As String, ByVal account As String)
+        ' Where ACLs can't be had (off Windows) the failure is logged and Finish goes on, as in the
+        ' server wizard.
+        Try
         Dim dSecurity As System.Security.AccessControl.DirectorySecurity = System.IO.Directory.GetAccessControl(DirectoryName)
 
         Dim accessRule As New System.Security.AccessControl.FileSystemAccessRule( _
@@ -245,6 +248,9 @@ Public Class Form1
 
         dSecurity.AddAccessRule(accessRule)
             System.IO.Directory.SetAccessControl(DirectoryName, dSecurity)
+        Catch ex As Exception
+            ADInformation.General.WriteInfo(ex.ToString)
+        End Try
 
     End Sub
 

@@ -79,7 +79,7 @@ Public Module SharedFunctions
     Public Function GetOptionsRegKey(Writeable As Boolean) As RegistryKey
         ' Only the last OpenSubKey honours Writeable. A missing key anywhere in the chain makes
         ' the next call throw, and every caller here catches that and falls back to its default.
-        Return Registry.CurrentUser.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Administration").OpenSubKey("Current").OpenSubKey("Options", Writeable)
+        Return Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Administration").OpenSubKey("Current").OpenSubKey("Options", Writeable)
     End Function
     ''' <summary>
     ''' Unlike GetOptionsRegKey, this creates any missing keys. It ends at Administration\Servers,
@@ -87,7 +87,7 @@ Public Module SharedFunctions
     ''' </summary>
     Public Function CreateRegKey() As RegistryKey
         Return _
-            Registry.CurrentUser.CreateSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree).
+            Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree).
                 CreateSubKey("wellevex Limited", RegistryKeyPermissionCheck.ReadWriteSubTree).
                 CreateSubKey("myContactCenter", RegistryKeyPermissionCheck.ReadWriteSubTree).
                 CreateSubKey("Administration", RegistryKeyPermissionCheck.ReadWriteSubTree).
@@ -234,8 +234,8 @@ Public Module SharedFunctions
             Dim Result As String = ""
             ' There is one subkey per processor entry. The result looks like "Processor: 0:
             ' <name>;Processor: 1: <name>;". A missing ProcessorNameString shows as "0".
-            For Each CPUKey As String In Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor").GetSubKeyNames
-                Using ProcessorKey As RegistryKey = Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor\" & CPUKey)
+            For Each CPUKey As String In Microsoft.Win32.Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor").GetSubKeyNames
+                Using ProcessorKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor\" & CPUKey)
                     Result = Result & "Processor: " & CPUKey & ": " & CStr(ProcessorKey.GetValue("ProcessorNameString", 0)) & ";"
                 End Using
             Next
@@ -332,7 +332,7 @@ Public Module SharedFunctions
             ' Existing values are never overwritten. The value is written, and the key path
             ' created, only when the option does not exist yet.
             If GetOption(KeyName) Is Nothing Then
-                Key = Registry.CurrentUser.OpenSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree)
+                Key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree)
                 Key = Key.CreateSubKey("wellevex Limited", RegistryKeyPermissionCheck.ReadWriteSubTree)
                 Key = Key.CreateSubKey("myContactCenter", RegistryKeyPermissionCheck.ReadWriteSubTree)
                 Key = Key.CreateSubKey("Administration", RegistryKeyPermissionCheck.ReadWriteSubTree)
@@ -353,7 +353,7 @@ Public Module SharedFunctions
     Public Sub SetRegistryPath(KeyName As String, KeyType As RegistryValueKind)
         Dim Key As RegistryKey = Nothing
         Try
-            Key = Registry.CurrentUser.OpenSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree)
+            Key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree)
             Key = Key.CreateSubKey("wellevex Limited", RegistryKeyPermissionCheck.ReadWriteSubTree)
             Key = Key.CreateSubKey("myContactCenter", RegistryKeyPermissionCheck.ReadWriteSubTree)
             Key = Key.CreateSubKey("Administration", RegistryKeyPermissionCheck.ReadWriteSubTree)

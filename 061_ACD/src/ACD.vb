@@ -346,7 +346,7 @@ Public Class ACD
     Private Sub TCPConnection_ConnectionAttemptFailedEvent() Handles TCPConnection.ConnectionAttemptFailedEvent
         Try
             ' Logs the server name and the call ID, or "-" once MyCall is gone.
-            WriteEventLog(LogSources.ECR, EventLogID.ServerConnectError, Me.ServerName, If(Me.MyCall IsNot Nothing, Me.MyCall.ConversationID, "-"))
+            WriteEventLog(LogSources.ECR, EventLogID.ServerUnreachable, Me.ServerName, additionalInfo:=If(Me.MyCall IsNot Nothing, Me.MyCall.ConversationID, "-"))
 
             Me.Connected = TriState.UseDefault
             GlobalElements.ECRTrace.Warning(Me.TraceHead, "Connection attempt failed")
@@ -384,8 +384,9 @@ Public Class ACD
         Try
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Dispatcher answer received: ", ServerName, " - ", ServerExternalName)
 
-            Me.ServerName = ServerName
-            Me.ServerExternalName = ServerExternalName
+            ' The dispatcher answers "host:port"; the ACD connects to the host on its own port (PortToUse).
+            Me.ServerName = Split(ServerName, ":")(0)
+            Me.ServerExternalName = Split(ServerExternalName, ":")(0)
             Me.PBXOffset = Offset
 
             ' Both names empty means the dispatcher knows no server. WaitServer is released at
@@ -415,7 +416,7 @@ Public Class ACD
             ' Records the failure, releases the constructor and marks the call ManualClosed, which
             ' is what the script then reads from State.
             Me.DPConnected = TriState.False
-            WriteEventLog(LogSources.ECR, EventLogID.DispatcherConnectError, "localhost", If(Me.MyCall IsNot Nothing, Me.MyCall.ConversationID, "-"))
+            WriteEventLog(LogSources.ECR, EventLogID.DispatcherUnreachable, "localhost", additionalInfo:=If(Me.MyCall IsNot Nothing, Me.MyCall.ConversationID, "-"))
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Connection to dispatcher failed. PhoneCallState: ManualClosed")
             Me.WaitServer.Set()
             Me.State = ConversationState.ManualClosed
@@ -657,7 +658,7 @@ Public Class ACD
                         GlobalElements.ECRTrace.Info(Me.TraceHead, Me.m_HasError)
                         ' Every accepted assignment writes the whole accumulated text to the event
                         ' log again, under the QueueEngine source.
-                        WriteEventLog(LogSources.QueueEngine, EventLogID.ECRError, Me.m_HasError, If(Me.MyCall IsNot Nothing, Me.MyCall.ConversationID, "-"))
+                        WriteEventLog(LogSources.QueueEngine, EventLogID.EngineECRError, Me.m_HasError, additionalInfo:=If(Me.MyCall IsNot Nothing, Me.MyCall.ConversationID, "-"))
                         GlobalElements.ECRTrace.Info(Me.TraceHead, "Error state set to ", Me.m_HasError)
                     End If
                 End If
@@ -939,8 +940,8 @@ Public Class ACD
     End Sub
 
     ''' <summary>
-    ''' Returns True only when the server's reply sets IsDialIn to Dialin. On a timeout IsDialIn
-    ''' keeps its earlier value (None on a fresh instance), and the result is False.
+    ''' Returns True only when the server's reply sets IsDialIn to Normal. On a timeout IsDialIn
+    ''' keeps its earlier value (UnKnown on a fresh instance), and the result is False.
     ''' </summary>
     Public Function RegisterEx(ByVal CallID As String, ByVal Sender As String) As Boolean
         Try
@@ -970,11 +971,11 @@ Public Class ACD
             GlobalElements.ECRTrace.Error(Me.TraceHead, ex)
         End Try
 
-        Return IsDialIn = RegistrationState.Dialin 'user want to be registered only for dialin calls
+        Return IsDialIn = RegistrationState.Normal 'user want to be registered only for dialin calls
     End Function
 
     ''' <summary>
-    ''' Same as RegisterEx, also sending Receiver, but returns the full RegistrationState; None
+    ''' Same as RegisterEx, also sending Receiver, but returns the full RegistrationState; UnKnown
     ''' after a timeout on a fresh instance.
     ''' </summary>
     Public Function RegisterEx2(ByVal CallID As String, ByVal Sender As String, ByVal Receiver As String) As RegistrationState
@@ -1064,7 +1065,7 @@ Public Class ACD
                         Reason = UnregisterReason.ErrorFromPBX
                     Case ConversationState.Connected, ConversationState.Dialing, ConversationState.Connecting, ConversationState.ManualClosed, ConversationState.WaitingRoutingQueue, ConversationState.Waiting, ConversationState.NoCallback
                         Reason = UnregisterReason.NormalUnregisterPBX
-                    Case ConversationState.Conferencing
+                    Case ConversationState.Conference
                         Reason = UnregisterReason.NormalUnregisterConference
                     Case Else
                         Reason = UnregisterReason.Notset
@@ -1200,7 +1201,7 @@ Public Class ACD
         End Set
     End Property
 
-    Private _IsDialIn As RegistrationState = RegistrationState.None
+    Private _IsDialIn As RegistrationState = RegistrationState.UnKnown
     ''' <summary>
     ''' Held on the instance rather than on MyCall, so CloseAll leaves it as it was.
     ''' </summary>

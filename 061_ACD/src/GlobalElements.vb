@@ -30,9 +30,9 @@ Module GlobalElements
                 CurrentSettings = Settings
 				'2020-04-30 #FD4579 - [Internal][Traces] add new tracelevel settings to PBX_Interface
                 If Not Settings.TraceSettings Is Nothing Then
-                    Registry.UpdateTraceLevel(TraceSwitches.DefaultTraceSwitch, Settings.TraceSettings(PBXScript_TraceKeys.ACDServiceTraceLevel))
-                    Registry.UpdateTraceLevel(TraceSwitches.CallTraceSwitch, Settings.TraceSettings(PBXScript_TraceKeys.ACDServiceTraceLevel))
-                    Registry.UpdateTraceLevel(TraceSwitches.ACDMessagingTraceSwitch, Settings.TraceSettings(PBXScript_TraceKeys.ACDCommunicationTraceLevel))
+                    Registry.UpdateTraceLevel(TraceSwitches.DefaultTraceSwitch, Settings.TraceSettings(PBXScript_TraceKeys.Calls))
+                    Registry.UpdateTraceLevel(TraceSwitches.CallTraceSwitch, Settings.TraceSettings(PBXScript_TraceKeys.Calls))
+                    Registry.UpdateTraceLevel(TraceSwitches.ACDMessagingTraceSwitch, Settings.TraceSettings(PBXScript_TraceKeys.Messaging))
 
 					' Host names are compared without regard to case. Close, set Host, then
 					' Connect, so the writer reconnects only when the host really changes.

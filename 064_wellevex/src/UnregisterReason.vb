@@ -73,4 +73,11 @@ Public Enum UnregisterReason
     AbortedWhileQueued
     DisconnectWithFarewell
     NotSet
+    ErrorFromPBX
+    NormalUnregisterPBX
+    NormalUnregisterConference
+    PartitionNotFound
+    QuitProcess
+    NoConnectionFromMonitoring
+    RegistrationFailedError
 End Enum

@@ -83,13 +83,13 @@ public class TicketService : IDisposable
 
             switch (GetSQLMonitoringDatabaseType())
             {
-                case DatabaseType.SQLServer:
-                    Trace.Info("Ticket Database Type is ", DatabaseType.SQLServer);
+                case DatabaseType.MsSql:
+                    Trace.Info("Ticket Database Type is ", DatabaseType.MsSql);
                     services.AddDbContextFactory<TicketContext>(options => options.UseSqlServer(GetSQLMonitoringConnectionString()));
                     break;
 
-                case DatabaseType.PostgreSQL:
-                    Trace.Info("Ticket Database Type is ", DatabaseType.PostgreSQL);
+                case DatabaseType.PostgreSql:
+                    Trace.Info("Ticket Database Type is ", DatabaseType.PostgreSql);
                     services.AddDbContextFactory<TicketContext>(options => options.UseNpgsql(GetPostgreSQLMonitoringConnectionString()));
                     break;
 
@@ -110,7 +110,7 @@ public class TicketService : IDisposable
         {
             Trace.Verbose("Read SQLMonitoringDatabaseType from registry");
 
-            var defaultValue = (int)VellaTo.DatabaseType.NONE;
+            var defaultValue = (int)VellaTo.DatabaseType.NotDefined;
             var dbType = (VellaTo.DatabaseType)_registryHelper.GetRegistryValue("MonitoringDatabaseType", defaultValue);
 
             return dbType;
@@ -120,7 +120,7 @@ public class TicketService : IDisposable
             Trace.Error(e);
         }
 
-        return VellaTo.DatabaseType.NONE;
+        return VellaTo.DatabaseType.NotDefined;
     }
 
     private string GetSQLMonitoringConnectionString()
@@ -132,7 +132,7 @@ public class TicketService : IDisposable
             var defaultValue = @"Integrated Security=SSPI;server=" + Environment.MachineName + @"\SQLEXPRESS;initial catalog=myContactCenter";
             var monitoringConnectionString = _registryHelper.GetRegistryValue("MonitoringConnectionString", string.Empty);
 
-            var connectionString = (string.IsNullOrEmpty(monitoringConnectionString) ? defaultValue : monitoringConnectionString) + ";Asynchronous Processing=true;MultipleActiveResultSets=True";
+            var connectionString = (string.IsNullOrEmpty(monitoringConnectionString) ? defaultValue : monitoringConnectionString) + ";MultipleActiveResultSets=True";
 
             return connectionString;
         }
@@ -152,7 +152,7 @@ public class TicketService : IDisposable
 
             var monitoringConnectionString = _registryHelper.GetRegistryValue("MonitoringConnectionString", string.Empty);
 
-            var connectionString = monitoringConnectionString + ";Username=myContactCenterTicket;Password='<password>'";
+            var connectionString = monitoringConnectionString + ";Username=myContactCenterTicket;Password='<PASSWORD>'";
 
             return connectionString;
         }

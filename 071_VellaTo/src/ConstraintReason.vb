@@ -41,6 +41,32 @@ Public Class ConstraintReason
     ''' </summary>
     <ProtoMember(5)>
     Public Property ThresholdType As ThresholdType
+    ''' <summary>
+    ''' The constraint as text (skill, threshold and its type).
+    ''' </summary>
+    Public ReadOnly Property Text As String
+        Get
+            Return ToString()
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' What the constraint is about: the threshold's type.
+    ''' </summary>
+    Public ReadOnly Property Reason As ThresholdType
+        Get
+            Return ThresholdType
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The change is rejected: the permission becomes Deny. Returns this constraint.
+    ''' </summary>
+    Public Function Reject() As ConstraintReason
+        Permission = ConstraintPermission.Deny
+        Return Me
+    End Function
+
     Public Overrides Function ToString() As String
         ' If Skill is Nothing, the name before the colon is empty.
         Return String.Format("{0}: T {1} {2}", Skill?.Name, Threshold, ThresholdType.ToString)

@@ -65,6 +65,28 @@ Public Enum ControlTypes
     Recent
     RelatedOutboundConversation
     SwitchDialogMode
+    BTN_MicroMute
+    Delete
+    Properties
+    SkillRecycling
+    Button
+    AgentLayout
+    ACD
+    ACDManualOpenClose
+    ActiveDirectory
+    AssociatedContextMenu
+    ClassificationEditor
+    Edit
+    Form
+    List_Errors
+    MoveToPosition
+    OK
+    PerformanceIndicators
+    SNMP
+    Severity
+    SpellCheckerDictionary
+    UserProfile
+    VIPClassFilter
 End Enum
 
 Public Enum RegistryPath
@@ -78,9 +100,16 @@ Public Enum RegistryPath
     UserExtendedSetting
 End Enum
 
+''' <summary>States in which the administration holds a campaign.</summary>
+Public Enum CampaignState
+    InConfiguration
+End Enum
+
 Public Enum ReportType
     Administrator
     Supervisor
+    Freezed
+    Predefined
 End Enum
 
 Public Enum ConstraintPermission
@@ -464,6 +493,7 @@ Public Enum LineMessage
     RegisteredSipDeviceListChanged
     DialerStartCallResult
     LineStateChangedMessageEx2
+    ProviderLinePoolingFired
 End Enum
 
 Public Enum ChannelState

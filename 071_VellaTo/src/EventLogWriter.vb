@@ -23,6 +23,8 @@ Public NotInheritable Class EventLogWriter
         CCLogger
         LoggerWizzardLogSource
         ApplicationEventLogSource
+        ECR
+        QueueEngine
     End Enum
 
     Private Sub New()

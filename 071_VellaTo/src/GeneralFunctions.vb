@@ -13,6 +13,13 @@ Imports VellaTo.GeneralDefinitions
 ''' DataTableToString, ContainsUnicodeCharacters and MergeImages, which throw to the caller.
 ''' </summary>
 Public Module GeneralFunctions
+    ''' <summary>Identifies this system (the machine name) towards the server.</summary>
+    Public ReadOnly Property SystemID As String
+        Get
+            Return Environment.MachineName
+        End Get
+    End Property
+
 
     Private _currentCulture As CultureInfo = Nothing
     Public Property CurrentCulture() As CultureInfo

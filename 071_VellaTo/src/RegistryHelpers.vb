@@ -64,6 +64,7 @@ Public Class RegistryManager
                     Dim Key As RegistryKey = StartPath.CreateSubKey("Software\" & "wellevex Limited" & "\" & "myContactCenter" & "\" & RegistryPath.ToString & "\Current\Options\", RegistryKeyPermissionCheck.ReadWriteSubTree)
                     If Key IsNot Nothing Then
                         Key.SetValue(ValueName, value)
+                        Key.Close()
                     End If
                 End If
             End If

@@ -60,6 +60,9 @@ Public Module TerminalServerDetection
 
         GetTerminalServerState()
 
+        ' Under Mono on Unix there is no kernel32.dll and no Terminal Services: session 0, as on failure.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Return 0
+
         iProcessID = GetCurrentProcessId()
         iRetCode = ProcessIdToSessionId(iProcessID, iSessionID)
         ' A zero API result means failure and also gives 0, which cannot be told apart from a real

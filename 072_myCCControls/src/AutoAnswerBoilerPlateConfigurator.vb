@@ -33,15 +33,15 @@ Public Class AutoAnswerBoilerPlateConfigurator
     Private Function getTemplateTypes() As IEnumerable(Of TemplateType)
         Dim rv As New List(Of TemplateType)
         Select Case ChannelType
-            ' Call and Chat get no rows, so Mapping is then an empty dictionary.
-            Case ChannelType.Call, ChannelType.Chat
+            ' Phone calls get no rows, so Mapping is then an empty dictionary.
+            Case ChannelType.PhoneCall
             Case ChannelType.eMail, ChannelType.Fax
                 rv.Add(TemplateType.[Default])
                 rv.Add(TemplateType.OutOfBusiness)
                 rv.Add(TemplateType.HolidayClosed)
                 rv.Add(TemplateType.ManualClosed)
                 rv.Add(TemplateType.Acknowledge)
-            Case ChannelType.SMS
+            Case ChannelType.WebChat
                 rv.Add(TemplateType.[Default])
                 rv.Add(TemplateType.OutOfBusiness)
                 rv.Add(TemplateType.HolidayClosed)

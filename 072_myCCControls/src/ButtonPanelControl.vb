@@ -51,4 +51,10 @@ Public Class ButtonPanelControl
                                 End Try
                             End Sub)
     End Sub
+    ''' <summary>
+    ''' The panel's button that holds the focus, or Nothing.
+    ''' </summary>
+    Public Function GetActiveButton() As SimpleButton
+        Return Me.Controls.OfType(Of SimpleButton)().FirstOrDefault(Function(b) b.ContainsFocus)
+    End Function
 End Class

@@ -7,4 +7,7 @@ Imports VellaTo
 Public Class CalendarControl_ACDConstraints
     Inherits BaseCalendarControl(Of GeneralDefinitions.Struct_SkillConstraints)
 
+    ''' <summary>The classifications the constraints are checked against; the ACD form clears it when none is left.</summary>
+    Public Property ConstraintsChecked As IEnumerable(Of Object)
+
 End Class

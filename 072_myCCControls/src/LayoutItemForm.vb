@@ -23,6 +23,15 @@ Partial Public Class LayoutItemForm
             End If
         End If
     End Sub
+    ''' <summary>
+    ''' Ends the item's floating: its form closes, which puts the item back into its layout, in the given group;
+    ''' with Hide the item stays hidden there.
+    ''' </summary>
+    Public Shared Sub DockBack(Item As myCCLayoutControlItem, Group As DevExpress.XtraLayout.LayoutControlGroup, Hide As Boolean)
+        CloseForm(Item)
+        Group.MoveItem(Item)
+        If Hide Then Item.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
+    End Sub
     Public Shared API As wellevex.Agent.AgentAPI
     Private WithEvents Item As myCCLayoutControlItem
     Private LastOwner As myCCDragDropLayoutControl

@@ -38,8 +38,8 @@ namespace IpPbx.CLMgrLib
         }
 
         /// <summary>
-        /// Signs on at the server as the user (mode 2: as the Windows user, no name given). The standby server is
-        /// not needed while the server is up. A nonzero ctiMaster asks for CTI pairing with another phone of the
+        /// Signs on at the server as the user (mode 2: as the Windows user, no name given) and posts the user's data and
+        /// the registration (SIP state registered). The standby server is not needed while the server is up. A nonzero ctiMaster asks for CTI pairing with another phone of the
         /// user; userNames returns the user signed on.
         /// </summary>
         public void RegisterUserEx(string server, string standby, string user, string password, int loginMode, int ctiMaster, out string userNames)
@@ -54,6 +54,7 @@ namespace IpPbx.CLMgrLib
                 Config = Server.Register(this, name);
                 lastUser = Config;
                 Notify(Msg.UserDataChanged, 0);
+                Notify(Msg.SIPRegistrationStateChanged, 0);
                 if (ctiMaster != 0) SetCtiPairing(1);
             });
             userNames = user;

@@ -1,15 +1,16 @@
-// Stands in for Crystal Reports: CrystalDecisions.CrystalReports.Engine, the report document and its definition (areas, sections, objects); no renderer.
+// Stands in for Crystal Reports: CrystalDecisions.CrystalReports.Engine, the report document and its definition (areas, sections, objects); exporting writes the report's title and parameters as a plain file (XtraReports.Export.cs), the Crystal formats copy the report file.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
+using System.Linq;
 using CrystalDecisions.Shared;
 
 namespace CrystalDecisions.CrystalReports.Engine
 {
     /// <summary>
     /// A report file loaded from disk with its parameters, data source logon, definition and subreports. The report
-    /// file's own design is not read and nothing is rendered: the lists start empty and exporting is refused.
+    /// file's own design is not read, so the lists start empty and an export holds no data rows.
     /// </summary>
     public class ReportDocument : IDisposable
     {
@@ -51,10 +52,27 @@ namespace CrystalDecisions.CrystalReports.Engine
                     throw new InvalidOperationException("Database logon failed: no server set.");
         }
 
+        /// <summary>Writes the report to the file in the format asked: its title (the report file's name) and parameters with their current values; the Crystal formats copy the report file.</summary>
         public void ExportToDisk(ExportFormatType formatType, string fileName)
         {
             if (!IsLoaded) throw new InvalidOperationException("Load report failed.");
-            throw new NotSupportedException("The Crystal Reports stand-in does not render reports (" + formatType + ").");
+            if (formatType == ExportFormatType.CrystalReport || formatType == ExportFormatType.RPTR) { File.Copy(FilePath, fileName, true); return; }
+            var document = new PlainReports.PlainReport(Path.GetFileNameWithoutExtension(FilePath));
+            foreach (var field in ParameterFields)
+                document.Parameters.Add(new KeyValuePair<string, string>(field.Name, string.Join(",", field.CurrentValues.OfType<ParameterDiscreteValue>().Select(v => PlainReports.PlainReport.Show(v.Value)))));
+            switch (formatType)
+            {
+                case ExportFormatType.PortableDocFormat: document.Write(fileName, PlainReports.PlainReport.Format.Pdf); break;
+                case ExportFormatType.RichText: case ExportFormatType.EditableRTF: case ExportFormatType.WordForWindows: document.Write(fileName, PlainReports.PlainReport.Format.Rtf); break;
+                case ExportFormatType.Excel: case ExportFormatType.ExcelRecord: document.Write(fileName, PlainReports.PlainReport.Format.Xls); break;
+                case ExportFormatType.ExcelWorkbook: document.Write(fileName, PlainReports.PlainReport.Format.Xlsx); break;
+                case ExportFormatType.HTML32: case ExportFormatType.HTML40: document.Write(fileName, PlainReports.PlainReport.Format.Html); break;
+                case ExportFormatType.CharacterSeparatedValues: document.Write(fileName, PlainReports.PlainReport.Format.Csv, ","); break;
+                case ExportFormatType.TabSeperatedText: document.Write(fileName, PlainReports.PlainReport.Format.Csv, "\t"); break;
+                case ExportFormatType.Text: document.Write(fileName, PlainReports.PlainReport.Format.Text); break;
+                case ExportFormatType.Xml: document.Write(fileName, PlainReports.PlainReport.Format.Xml); break;
+                default: throw new ArgumentException("No export format given: " + formatType, nameof(formatType));
+            }
         }
 
         public void Close() { IsLoaded = false; }

@@ -117,18 +117,24 @@ namespace DevExpress.DataAccess.ConnectionParameters
 
     public abstract class DataConnectionParametersBase { }
 
-    /// <summary>A SQL Server connection: server, database, login and password, or Windows authentication.</summary>
-    public class MsSqlConnectionParameters : DataConnectionParametersBase
+    /// <summary>The settings every SQL Server connection has: server, database, login and password, or Windows authentication.</summary>
+    public abstract partial class SqlServerConnectionParametersBase : DataConnectionParametersBase
     {
-        public MsSqlConnectionParameters(string serverName, string databaseName, string userName, string password, MsSqlAuthorizationType authorizationType)
-        {
-            ServerName = serverName; DatabaseName = databaseName; UserName = userName; Password = password; AuthorizationType = authorizationType;
-        }
         public string ServerName { get; set; }
         public string DatabaseName { get; set; }
         public string UserName { get; set; }
         public string Password { get; set; }
         public MsSqlAuthorizationType AuthorizationType { get; set; }
+    }
+
+    /// <summary>A SQL Server connection: server, database, login and password, or Windows authentication.</summary>
+    public partial class MsSqlConnectionParameters : SqlServerConnectionParametersBase
+    {
+        public MsSqlConnectionParameters() { }
+        public MsSqlConnectionParameters(string serverName, string databaseName, string userName, string password, MsSqlAuthorizationType authorizationType)
+        {
+            ServerName = serverName; DatabaseName = databaseName; UserName = userName; Password = password; AuthorizationType = authorizationType;
+        }
     }
 }
 

@@ -53,7 +53,7 @@ namespace DevExpress.XtraRichEdit
     }
 
     public class SpellCheckerOptions { public bool AutoDetectDocumentCulture { get; set; } = true; }
-    public class RulerOptions { public RichEditRulerVisibility Visibility { get; set; } }
+    public partial class RulerOptions { public RichEditRulerVisibility Visibility { get; set; } }
 
     public partial class CommentEditingEventArgs
     {

@@ -11,13 +11,14 @@ using DevExpress.XtraEditors.Repository;
 namespace DevExpress.XtraEditors
 {
     /// <summary>One radio button per item, side by side; SelectedIndex is the checked one, -1 before any is chosen.</summary>
-    public class RadioGroup : Panel
+    public partial class RadioGroup : Panel
     {
         int selectedIndex = -1;
 
         public RadioGroup() { Properties = new RepositoryItemRadioGroup(this); }
         public RepositoryItemRadioGroup Properties { get; }
         public event EventHandler SelectedIndexChanged;
+        public event EventHandler EditValueChanged;
 
         public int SelectedIndex
         {
@@ -28,6 +29,7 @@ namespace DevExpress.XtraEditors
                 selectedIndex = value;
                 for (int i = 0; i < Controls.Count; i++) ((RadioButton)Controls[i]).Checked = i == value;
                 SelectedIndexChanged?.Invoke(this, EventArgs.Empty);
+                EditValueChanged?.Invoke(this, EventArgs.Empty);
             }
         }
 

@@ -321,7 +321,7 @@ namespace DevExpress.XtraBars
         protected virtual ToolStripItem CreateToolStripItem() => new ToolStripButton();
     }
 
-    public partial class BarButtonItem : BarItem
+    public partial class BarButtonItem : BarBaseButtonItem
     {
         public BarButtonItem() { }
         public BarButtonItem(BarManager manager, string caption) { Caption = caption; manager?.Items.Add(this); }
@@ -400,7 +400,7 @@ namespace DevExpress.XtraBars
         public PopupMenu(IContainer container) { container?.Add(this); }
         public BarManager Manager { get; set; }
         readonly List<BarItem> items = new List<BarItem>();
-        public void AddItem(BarItem item) => items.Add(item);
+        public BarItemLink AddItem(BarItem item) { items.Add(item); return new BarItemLink(item); }
         public void AddItems(BarItem[] list) => items.AddRange(list);
         public void ClearLinks() => items.Clear();
         public void ShowPopup(Point screenPosition)
@@ -413,8 +413,10 @@ namespace DevExpress.XtraBars
                 shown.Click += (s, e) => target.PerformClick();
                 strip.Items.Add(shown);
             }
+            Shown(strip);
             if (RaiseBeforePopup()) strip.Show(screenPosition);
         }
+        partial void Shown(ContextMenuStrip strip);
     }
 }
 
@@ -431,16 +433,16 @@ namespace DevExpress.XtraBars.Ribbon
         bool minimized;
         public RibbonControl() { Dock = DockStyle.Top; }
         public BarItems Items { get; } = new BarItems();
-        public Collection<RibbonPage> Pages { get; } = new Collection<RibbonPage>();
+        public RibbonPageCollection Pages { get; } = new RibbonPageCollection();
         public bool Minimized { get { return minimized; } set { minimized = value; } }
         public int MaxItemId { get; set; }
         public void BeginInit() { }
         public void EndInit() { }
     }
 
-    public partial class RibbonPage : Component { public string Text { get; set; } public bool Visible { get; set; } = true; public Collection<RibbonPageGroup> Groups { get; } = new Collection<RibbonPageGroup>(); }
+    public partial class RibbonPage : Component { public string Text { get; set; } public bool Visible { get; set; } = true; public RibbonPageGroupCollection Groups { get; } = new RibbonPageGroupCollection(); }
     public partial class RibbonPageGroup : Component { public string Text { get; set; } public bool Visible { get; set; } = true; public BarItems ItemLinks { get; } = new BarItems(); }
-    public partial class RibbonPageCategory : Component { public string Text { get; set; } public bool Visible { get; set; } = true; public Collection<RibbonPage> Pages { get; } = new Collection<RibbonPage>(); }
+    public partial class RibbonPageCategory : Component { public string Text { get; set; } public bool Visible { get; set; } = true; public RibbonPageCollection Pages { get; } = new RibbonPageCollection(); }
 }
 
 namespace DevExpress.XtraBars.Navigation
@@ -512,7 +514,7 @@ namespace DevExpress.XtraGrid
         BaseView mainView;
         internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, AllowUserToAddRows = false, ReadOnly = true, SelectionMode = DataGridViewSelectionMode.FullRowSelect, RowHeadersVisible = false, AutoGenerateColumns = true };
         public GridControl() { Controls.Add(Grid); }
-        public object DataSource { get { return dataSource; } set { dataSource = value; Grid.DataSource = value; (mainView as ColumnView)?.Bind(); } }
+        public object DataSource { get { return dataSource; } set { dataSource = value; Grid.DataSource = value; if (mainView is ColumnView cv && cv.Columns.Count == 0) cv.PopulateColumns(); (mainView as ColumnView)?.Bind(); } }
         public string DataMember { get { return Grid.DataMember; } set { Grid.DataMember = value; } }
         public BaseView MainView { get { return mainView; } set { mainView = value; if (value != null) { value.GridControl = this; ViewSet(value); } } }
         public BaseView FocusedView => mainView;
@@ -669,7 +671,7 @@ namespace DevExpress.XtraGrid.Views.Base
             else (GridControl?.DataSource as IList)?.Remove(item);
             GridControl?.RefreshDataSource();
         }
-        public void DeleteSelectedRows() { foreach (var h in GetSelectedRows().Reverse()) DeleteRow(h); }
+        public void DeleteSelectedRows() { foreach (var h in Enumerable.Reverse(GetSelectedRows())) DeleteRow(h); }
     }
 
     public partial class RowCellCustomDrawEventArgs : EventArgs
@@ -1807,7 +1809,11 @@ namespace DevExpress.XtraGrid.Views.Grid
                 PopupMenuShowing(this, args);
                 if (args.Allow && args.Menu != null && args.Menu.Items.Count > 0) args.Menu.Show(grid, e.Location);
             };
+            AttachMore(grid);
+            AttachAdministration(grid);
         }
+        partial void AttachMore(DataGridView grid);
+        partial void AttachAdministration(DataGridView grid);
     }
 }
 
@@ -2336,11 +2342,10 @@ namespace DevExpress.XtraGrid
 
 namespace DevExpress.XtraEditors.Controls
 {
-    public partial class CheckedListBoxItem
+    public partial class CheckedListBoxItem : ListBoxItem
     {
         public CheckedListBoxItem() { }
         public CheckedListBoxItem(object value, string description = null, CheckState checkState = CheckState.Unchecked) { Value = value; Description = description; CheckState = checkState; }
-        public object Value { get; set; }
         public string Description { get; set; }
         public CheckState CheckState { get; set; }
         public bool Enabled { get; set; } = true;
@@ -3496,8 +3501,10 @@ namespace DevExpress.XtraGauges.Win
         {
             base.InsertItem(index, item);
             if (item is DevExpress.XtraGauges.Win.Gauges.Digital.DigitalGauge d) d.Owner = owner;
+            Attach(item);
             owner.Invalidate();
         }
+        partial void Attach(object item);
     }
 
     /// <summary>Draws its digital gauges' texts in their bounds.</summary>
@@ -3505,9 +3512,11 @@ namespace DevExpress.XtraGauges.Win
     {
         public GaugeControl() { Gauges = new GaugeCollection(this); SetStyle(ControlStyles.OptimizedDoubleBuffer | ControlStyles.AllPaintingInWmPaint | ControlStyles.UserPaint | ControlStyles.SupportsTransparentBackColor, true); }
         public DevExpress.XtraEditors.Controls.BorderStyles BorderStyle { get; set; }
+        partial void PaintGauges(PaintEventArgs e);
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
+            PaintGauges(e);
             foreach (var gauge in Gauges.OfType<DevExpress.XtraGauges.Win.Gauges.Digital.DigitalGauge>())
             {
                 var bounds = gauge.Bounds.IsEmpty ? ClientRectangle : gauge.Bounds;

@@ -78,14 +78,14 @@ namespace DevExpress.LookAndFeel
     {
         public UserLookAndFeel(Control owner) { Owner = owner; }
         public Control Owner { get; }
-        /// <summary>The look and feel of the nearest DevExpress parent control, or this one.</summary>
+        /// <summary>The look and feel of the nearest DevExpress parent control, else the application's default one.</summary>
         public UserLookAndFeel ParentLookAndFeel
         {
             get
             {
                 for (Control c = Owner?.Parent; c != null; c = c.Parent)
                     if (c is DevExpress.XtraEditors.XtraUserControl x) return x.LookAndFeel;
-                return this;
+                return Default;
             }
         }
     }

@@ -41,6 +41,8 @@ namespace SqlServerStandIn
             "create or replace function year(timestamp) returns integer language sql immutable as $$select date_part('year', $1)::int$$",
             "create or replace function month(timestamp) returns integer language sql immutable as $$select date_part('month', $1)::int$$",
             "create or replace function day(timestamp) returns integer language sql immutable as $$select date_part('day', $1)::int$$",
+            "create or replace function datefromparts(integer, integer, integer) returns timestamp language sql immutable as $$select make_date($1, $2, $3)::timestamp$$",
+            "create or replace function smalldatetimefromparts(integer, integer, integer, integer, integer) returns timestamp language sql immutable as $$select make_timestamp($1, $2, $3, $4, $5, 0)$$",
             "create or replace function scope_identity() returns numeric language plpgsql volatile as $$begin return lastval(); exception when others then return null; end$$",
             "create or replace function db_name() returns text language sql stable as $$select current_database()::text$$",
             "create or replace function db_id(text default null) returns integer language sql stable as $$select oid::int from pg_database where datname = coalesce(lower($1), current_database())$$",

@@ -1,7 +1,9 @@
 // Stands in for SQL Server: one client connection, its login and requests, run as T-SQL on PostgreSQL.
 using System;
+using System.Collections.Concurrent;
 using System.Collections.Generic;
 using System.Data;
+using System.Diagnostics;
 using System.Globalization;
 using System.IO;
 using System.Linq;
@@ -21,6 +23,9 @@ namespace SqlServerStandIn
     public class Session
     {
         static int spids = 50; static long tranIds;
+        static readonly ConcurrentDictionary<Session, bool> live = new ConcurrentDictionary<Session, bool>();
+        /// <summary>Databases set SINGLE_USER, with the session that did so (it keeps that one place until MULTI_USER, a RESTORE or its end).</summary>
+        static readonly ConcurrentDictionary<string, Session> singleUser = new ConcurrentDictionary<string, Session>(StringComparer.OrdinalIgnoreCase);
         readonly TcpClient client; readonly Stream net; readonly string pgBase, password; readonly int spid = Interlocked.Increment(ref spids);
         int packetSize = 4096, nextPacketSize, packetId, tranCount, rowCount, returnValue, depth, nextHandle = 1;
         long tranId; string loginDb = "master", db, isolation = ""; bool nocount, fmtonly, browse;
@@ -35,6 +40,7 @@ namespace SqlServerStandIn
 
         public void Run()
         {
+            live[this] = true;
             try
             {
                 while (true)
@@ -71,6 +77,8 @@ namespace SqlServerStandIn
             {
                 try { if (tranCount > 0) PgExec("ROLLBACK"); } catch { }
                 pg?.Dispose(); client.Close();
+                live.TryRemove(this, out _);
+                foreach (var d in singleUser.Where(e => e.Value == this).Select(e => e.Key).ToList()) singleUser.TryRemove(d, out _);
             }
         }
 
@@ -165,6 +173,8 @@ namespace SqlServerStandIn
 
         void Connect(string name)
         {
+            if (singleUser.TryGetValue(name, out var owner) && owner != this)
+                throw new TSqlException(924, "Database '" + name + "' is already open and can only have one user at a time.");
             var b = new NpgsqlConnectionStringBuilder(pgBase);
             b.Database = name.Equals("master", StringComparison.OrdinalIgnoreCase) ? b.Database ?? "postgres" : name.ToLowerInvariant();
             var c = new NpgsqlConnection(b.ToString());
@@ -443,9 +453,71 @@ namespace SqlServerStandIn
                     if (PgExec("delete from tds_procedures where name = @n", s.Name.ToLowerInvariant()) == 0 && s.Text == null)
                         throw new TSqlException(3701, "Cannot drop the procedure '" + s.Name + "', because it does not exist or you do not have permission.");
                     break;
-                case "ignore": break; // logins, users, roles, permissions and database options
+                case "ignore": break; // logins, users, roles and permissions
+                case "alterdb": AlterDatabase(s.Name, s.T.Where(x => x.IsName).Select(x => x.T.ToUpperInvariant()).ToList()); break;
+                case "backup": Backup(s.Name, Convert.ToString(Eval(s.T), CultureInfo.InvariantCulture)); break;
+                case "restore": Restore(s.Name, Convert.ToString(Eval(s.T), CultureInfo.InvariantCulture)); break;
             }
             return Flow.Next;
+        }
+
+        // ---------------------------------------------------------------- database options, backup and restore
+
+        IEnumerable<Session> Others(string database) => live.Keys.Where(x => x != this && database.Equals(x.db, StringComparison.OrdinalIgnoreCase));
+
+        /// <summary>SINGLE_USER (WITH ROLLBACK IMMEDIATE disconnects the database's other sessions) and MULTI_USER; other options change nothing here.</summary>
+        void AlterDatabase(string name, List<string> words)
+        {
+            if (words.Contains("MULTI_USER")) { singleUser.TryRemove(name, out _); return; }
+            if (!words.Contains("SINGLE_USER")) return;
+            if (words.Contains("ROLLBACK") && words.Contains("IMMEDIATE"))
+            {
+                foreach (var other in Others(name).ToList()) other.client.Close();
+                for (int wait = 0; wait < 100 && Others(name).Any(); wait++) Thread.Sleep(100);
+            }
+            if (Others(name).Any() || !singleUser.TryAdd(name, this) && singleUser[name] != this)
+                throw new TSqlException(5064, "Changes to the state or options of database '" + name + "' cannot be made at this time. The database is in single-user mode, and a user is currently connected to it.");
+        }
+
+        /// <summary>BACKUP DATABASE ... TO DISK: pg_dump writes the database to the file (a Windows path: backslashes become slashes).</summary>
+        void Backup(string name, string file)
+        {
+            if (tranCount > 0) throw new TSqlException(3021, "Cannot perform a backup or restore operation within a transaction.");
+            var path = file.Replace('\\', '/');
+            PgTool("pg_dump", "-Fc -f \"" + path + "\" " + TSql.Ident(name), "BACKUP DATABASE");
+        }
+
+        /// <summary>RESTORE DATABASE ... FROM DISK: pg_restore reads the file into a new database, which then takes the old one's place.</summary>
+        void Restore(string name, string file)
+        {
+            if (tranCount > 0) throw new TSqlException(3021, "Cannot perform a backup or restore operation within a transaction.");
+            if (name.Equals(db, StringComparison.OrdinalIgnoreCase)) throw new TSqlException(3102, "RESTORE cannot process database '" + name + "' because it is in use by this session. It is recommended that the master database be used when performing this operation.");
+            if (Others(name).Any()) throw new TSqlException(3101, "Exclusive access could not be obtained because the database is in use.");
+            var path = file.Replace('\\', '/');
+            if (!File.Exists(path)) throw new TSqlException(3201, "Cannot open backup device '" + file + "'. Operating system error 2(The system cannot find the file specified.).");
+            var temp = "tds_restore_" + Guid.NewGuid().ToString("N");
+            PgExec("CREATE DATABASE " + temp);
+            try { PgTool("pg_restore", "--no-owner --no-acl --exit-on-error -d " + temp + " \"" + path + "\"", "RESTORE DATABASE"); }
+            catch { PgExec("DROP DATABASE " + temp); throw; }
+            NpgsqlConnection.ClearAllPools();
+            PgExec("DROP DATABASE IF EXISTS " + TSql.Ident(name) + " WITH (FORCE)");
+            PgExec("ALTER DATABASE " + temp + " RENAME TO " + TSql.Ident(name));
+            singleUser.TryRemove(name, out _);
+            Pg.Forget();
+        }
+
+        /// <summary>Runs pg_dump or pg_restore against the PostgreSQL behind the stand-in.</summary>
+        void PgTool(string tool, string args, string what)
+        {
+            var b = new NpgsqlConnectionStringBuilder(pgBase);
+            var psi = new ProcessStartInfo(tool, "-h " + (b.Host ?? "localhost") + " -p " + b.Port + (b.Username != null ? " -U \"" + b.Username + "\"" : "") + " " + args)
+                { UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardError = true };
+            if (b.Password != null) psi.EnvironmentVariables["PGPASSWORD"] = b.Password;
+            using (var p = Process.Start(psi))
+            {
+                var err = p.StandardError.ReadToEndAsync(); p.StandardOutput.ReadToEnd(); p.WaitForExit();
+                if (p.ExitCode != 0) throw new TSqlException(3013, what + " is terminating abnormally. " + err.Result.Trim());
+            }
         }
 
         void SetOption(List<Tok> t)

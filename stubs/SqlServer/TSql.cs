@@ -138,6 +138,7 @@ namespace SqlServerStandIn
             {
                 while (P() != null && (P().K == K.Semi || P().Is("GO"))) i++;
                 if (P() == null) return null;
+                if (P().K == K.RP) throw new TSqlException(102, "Incorrect syntax near ')'.");
                 var f = P(); var s = new Stmt();
                 if (i == 0 && f.K == K.Word && !Starters.Contains(f.T) && !f.Is("WITH")) { s.Kind = "exec"; s.Name = NameText(); ExecArgs(s); return s; } // a procedure call opening a batch needs no EXEC
                 switch (f.U)
@@ -197,6 +198,13 @@ namespace SqlServerStandIn
                         return s;
                     case "SAVE": i++; if (AtWord("TRAN", "TRANSACTION")) i++; s.Kind = "save"; s.Name = P().T; i++; return s;
                     case "GRANT": case "DENY": case "REVOKE": s.Kind = "ignore"; s.T = Rest(); return s;
+                    case "BACKUP": case "RESTORE":
+                        // BACKUP DATABASE name TO DISK = 'file' / RESTORE DATABASE name FROM DISK = @file [WITH options, which change nothing here]
+                        i++; s.Kind = f.U.ToLowerInvariant(); if (AtWord("DATABASE")) i++; s.Name = NameText();
+                        if (AtWord("TO", "FROM")) i++; if (AtWord("DISK")) i++; if (P()?.T == "=") i++;
+                        while (P() != null && P().K != K.Semi && !AtWord("WITH") && !(P().K == K.Word && Starters.Contains(P().T))) { s.T.Add(P()); i++; }
+                        if (AtWord("WITH")) Rest();
+                        return s;
                     case "CREATE": case "ALTER": case "DROP":
                         {
                             int o = 1;
@@ -215,7 +223,13 @@ namespace SqlServerStandIn
                                 while (P() != null && !P().Is("GO")) i++;
                                 s.Def = Src.Substring(from, (P()?.Pos ?? Src.Length) - from); return s;
                             }
-                            if (w == "LOGIN" || w == "USER" || w == "ROLE" || w == "SCHEMA" && f.U != "DROP" || w == "AUTHORIZATION" || (w == "DATABASE" && f.U == "ALTER"))
+                            if (w == "DATABASE" && f.U == "ALTER" && o == 1)
+                            {
+                                i += 2; s.Kind = "alterdb"; s.Name = NameText();
+                                while (P() != null && P().K != K.Semi && !(P().K == K.Word && Starters.Contains(P().T) && !P().Is("SET", "ROLLBACK"))) { s.T.Add(P()); i++; }
+                                return s;
+                            }
+                            if (w == "LOGIN" || w == "USER" || w == "ROLE" || w == "SCHEMA" && f.U != "DROP" || w == "AUTHORIZATION")
                             { s.Kind = "ignore"; s.T = Rest(); return s; }
                             break;
                         }

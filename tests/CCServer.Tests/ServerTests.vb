@@ -4,65 +4,10 @@ Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports CCServer
-Imports DotNetty.Transport.Channels
+Imports ServerHost
+Imports ServerHostRunner
 Imports Microsoft.Win32
 Imports VellaTo.GeneralDefinitions
-
-''' <summary>
-''' The server's database on the SQL Server stand-in: the schema applied as the wizard (046) does it,
-''' and the server's settings in a private Mono registry (MONO_REGISTRY_PATH, read at the first
-''' registry access), so the machine's own server settings stay as they are.
-''' </summary>
-Public NotInheritable Class ServerDatabase
-    Implements IDisposable
-
-    Public ReadOnly StandIn As New StandInFixture()
-    Public ReadOnly Database As String = "CCServer" & Process.GetCurrentProcess().Id
-    Private ReadOnly _registry As String = Path.Combine(Path.GetTempPath(), "ccservertests-" & Guid.NewGuid().ToString("N"))
-
-    Public Sub New()
-        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", _registry)
-        StandIn.Execute("master", "CREATE DATABASE [" & Database & "]")
-        ' Like ServerWizardForm: the script split on every whole word GO, then the Version row.
-        Dim script = File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(ServerDatabase).Assembly.Location), "Sql", "Script9.6.0.0.sql"))
-        For Each batch In Regex.Split(script, "\bGO\b", RegexOptions.IgnoreCase).Where(Function(piece) Not String.IsNullOrWhiteSpace(piece))
-            StandIn.Execute(Database, batch.Trim())
-        Next
-        StandIn.Execute(Database, "INSERT INTO Version (Version) VALUES ('9.6.0.0')")
-        Using options = Registry.LocalMachine.CreateSubKey("Software\wellevex Limited\myContactCenter\Server\Current\Options")
-            options.SetValue("ConnectionString", ConnectionString)
-            options.SetValue("TraceRouteHost", "127.0.0.1")
-        End Using
-    End Sub
-
-    Public ReadOnly Property ConnectionString As String
-        Get
-            Return "Data Source=" & StandIn.Server & ";Initial Catalog=" & Database & ";User ID=sa;Password=unused"
-        End Get
-    End Property
-
-    ''' <summary>Each row of the query as its values joined by "|".</summary>
-    Public Function Rows(sql As String) As String()
-        Dim result As New List(Of String)
-        Using connection As New SqlConnection(ConnectionString)
-            connection.Open()
-            Using reader = New SqlCommand(sql, connection).ExecuteReader()
-                While reader.Read()
-                    result.Add(String.Join("|", Enumerable.Range(0, reader.FieldCount).Select(Function(i) CStr(reader(i)))))
-                End While
-            End Using
-        End Using
-        Return result.ToArray()
-    End Function
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        StandIn.Dispose()
-        Try
-            Directory.Delete(_registry, True)
-        Catch ex As Exception
-        End Try
-    End Sub
-End Class
 
 Public Class ServerTests
     Implements IClassFixture(Of ServerDatabase)
@@ -73,31 +18,14 @@ Public Class ServerTests
         _db = db
     End Sub
 
-    ''' <summary>The service with its start callable and its stop seen.</summary>
+    ''' <summary>The service with its stop seen.</summary>
     Private Class ObservedServer
-        Inherits Server
+        Inherits HostedServer
         Public Stopped As Boolean
-
-        Public Sub Start()
-            OnStart(New String() {})
-        End Sub
 
         Protected Overrides Sub OnStop()
             Stopped = True
             MyBase.OnStop()
-        End Sub
-
-        ''' <summary>
-        ''' A stopped service's process ends; here the NIPO listener's event loops are shut down
-        ''' instead (as StopMe does), else their threads keep the test domain from unloading.
-        ''' </summary>
-        Protected Overrides Sub Dispose(disposing As Boolean)
-            Dim nipo = GetType(Server).GetField("_nipoListener", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Me)
-            For Each name In {"_bossGroup", "_workerGroup"}
-                Dim group = CType(GetType(NipoListener).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(nipo), MultithreadEventLoopGroup)
-                group.ShutdownGracefullyAsync(TimeSpan.Zero, TimeSpan.FromSeconds(1)).Wait()
-            Next
-            MyBase.Dispose(disposing)
         End Sub
     End Class
 
@@ -148,6 +76,25 @@ Public Class ServerTests
         Using service As New ObservedServer
             service.Start()
             Assert.True(service.Stopped)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheNextStatisticsFillIsTheNextEntryBoundaryAtAnyTimeOfDay()
+        Dim start = GetType(Server).GetMethod("StartRealtimeStatisticsFillTimer", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim width = StatisticsConfiguration.EntryWidth
+        Using service As New ObservedServer
+            Dim timer = CType(GetType(Server).GetProperty("StatisticsFillTimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(service), Timers.Timer)
+            Try
+                For Each time In {"00:00:01", "00:20:00", "12:14:59", "23:59:58"}
+                    wellevex.ServerTime.TimeDiff = Date.UtcNow - Date.UtcNow.Date.Add(TimeSpan.Parse(time))
+                    start.Invoke(service, Nothing)
+                    timer.Stop()
+                    Assert.InRange(timer.Interval, 1, width * 1000 + 10)
+                Next
+            Finally
+                wellevex.ServerTime.TimeDiff = TimeSpan.Zero
+            End Try
         End Using
     End Sub
 

@@ -55,7 +55,10 @@ Public Class LicensingDatabaseTests
 
         Assert.True(online.Wait(60000), "licensing database did not come online")
         Assert.Equal(Mode.KeyUsage, licensing.LicensingState.Mode)
-        Assert.False(licensing.IsFullyLicensed())
+        ' The state written for a new server (as the wizard writes it) is one the key aggregator takes;
+        ' with no key it holds no licence.
+        Assert.NotNull(licensing.KeyAggregator)
+        Assert.False(licensing.KeyAggregator.HasServerKeyLicense())
         Assert.False(licensing.RequestLicense(FeatureType.SERVER_Key, New FeatureUser(UserType.Server, "host", "host")))
         Assert.Equal(0, booked)
         Assert.Equal(DeleteLicenseCodeResult.KeyDoesNotExist, licensing.DeleteLicenseCode(1))

@@ -13,6 +13,8 @@ Public NotInheritable Class StandInFixture
 
     Private ReadOnly _dir, _pgCtl, _asUser As String
     Private ReadOnly _tds As TdsServer
+    ''' <summary>The PostgreSQL behind the stand-in (its Npgsql connection string).</summary>
+    Public ReadOnly Postgres As String
 
     Public Sub New()
         Dim pg = Environment.GetEnvironmentVariable("SQLSERVER_STANDIN_PG")
@@ -30,6 +32,7 @@ Public NotInheritable Class StandInFixture
             Run(_pgCtl, "-D " & _dir & "/data -w -l " & _dir & "/log -o ""-p " & port & " -h 127.0.0.1 -k " & _dir & " -F"" start", _asUser)
             pg = "Host=127.0.0.1;Port=" & port & ";Username=postgres"
         End If
+        Postgres = pg
         _tds = New TdsServer(0, pg, "unused")
         _tds.Start()
     End Sub

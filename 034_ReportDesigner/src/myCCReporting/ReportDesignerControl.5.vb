@@ -35,19 +35,19 @@ Partial Public Class ReportDesignerControl
                 Me.ReportDesigner.SetCommandVisibility(CType(4, ReportCommand), CommandVisibility.All)
             End If
             ' commandHandler is WithEvents, so clearing it detaches the Handles subscriptions. A
-            ' permission other than ReadOnly or Partial therefore leaves no handler, and this
+            ' permission other than Full or Read therefore leaves no handler, and this
             ' control gets no new-report, closing or save-all events.
             If Not commandHandler Is Nothing Then
                 commandHandler = Nothing
             End If
-            ' ReadOnly shows command 3 again after it was hidden above, and also shows 25.
-            If Permission = Permission.ReadOnly Then
+            ' Full shows command 3 again after it was hidden above, and also shows 25.
+            If Permission = Permission.Full Then
                 commandHandler = New CommandHandler(Me.ReportDesigner, Permission, Me.DesignerMode)
                 Me.ReportDesigner.SetCommandVisibility(CType(3, ReportCommand), CommandVisibility.All)
                 Me.ReportDesigner.SetCommandVisibility(CType(25, ReportCommand), CommandVisibility.All)
                 Me.ReportDesigner.AddCommandHandler(commandHandler)
-            ElseIf Permission = Permission.Partial Then
-                ' Partial first hides every value the enum defines, which overrides the role rules
+            ElseIf Permission = Permission.Read Then
+                ' Read first hides every value the enum defines, which overrides the role rules
                 ' above, and then shows only command 25.
                 For Each command As ReportCommand In [Enum].GetValues(GetType(ReportCommand))
                     Me.ReportDesigner.SetCommandVisibility(command, CommandVisibility.None)
@@ -227,7 +227,7 @@ Partial Public Class ReportDesignerControl
 			Using reportstream As New MemoryStream
 				report.SaveLayout(reportstream)
 				reportstream.Position = 0
-				Dim unbound As New myCCReport.myccReport
+				Dim unbound As New myccReport
 				unbound.LoadLayout(reportstream)
 				reportstream.Flush()
 				reportstream.Close()
@@ -247,12 +247,12 @@ Partial Public Class ReportDesignerControl
 	''' instance. Position must be reset to 0 because SaveLayout leaves the stream at its end. On
 	''' failure the error is logged and Nothing is returned.
 	''' </summary>
-	Private Function convertToMyCCReport(ByVal report As XtraReport) As myCCReport.myccReport
+	Private Function convertToMyCCReport(ByVal report As XtraReport) As myccReport
 		Try
 			Using reportstream As New MemoryStream
 				report.SaveLayout(reportstream)
 				reportstream.Position = 0
-				Dim unbound As New myCCReport.myccReport
+				Dim unbound As New myccReport
 				unbound.LoadLayout(reportstream)
 				Return unbound
 			End Using

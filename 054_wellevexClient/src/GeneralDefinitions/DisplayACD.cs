@@ -12,6 +12,9 @@ namespace wellevex.Client.GeneralDefinitions
     /// <summary>
     /// This class is serializable.
     /// </summary>
+    /// <summary>State of an ACD or campaign as the admin API sets it from its skill.</summary>
+    public enum ACDStatus { Inactive, Active, Supervisor }
+
     [Serializable]
     public class DisplayACD : VellaTo.GeneralDefinitions.Struct_ACD
     {
@@ -27,6 +30,10 @@ namespace wellevex.Client.GeneralDefinitions
         /// Indicates whether there is currently a holiday.
         /// </summary>
         public bool Holiday { get; set; }
+
+        /// <summary>State and enabled flag the admin API takes from the ACD's skill (MSG_Skills).</summary>
+        public ACDStatus Status { get; set; }
+        public bool Enabled { get; set; }
 
         /// <summary>
         /// Returns the number of logged-in agents qualified for this skill

@@ -35,6 +35,10 @@ namespace wellevex.Client.GeneralDefinitions
 
         public bool Holiday { get; set; }
 
+        /// <summary>State and enabled flag the admin API takes from the campaign's skill (MSG_Skills).</summary>
+        public ACDStatus Status { get; set; }
+        public bool Enabled { get; set; }
+
         public int LoggedinAgents
         {
             get

@@ -22,11 +22,35 @@ Namespace Messaging
             SyncLock RegisterLock
                 If Registered Then Return
                 Registered = True
-                AddHandler AppDomain.CurrentDomain.AssemblyLoad, Sub(sender, e) RegisterAssembly(e.LoadedAssembly)
+                AddHandler AppDomain.CurrentDomain.AssemblyLoad, Sub(sender, e)
+                                                                      Loaded.Enqueue(e.LoadedAssembly)
+                                                                      RegisterLoaded()
+                                                                  End Sub
                 For Each Assembly In AppDomain.CurrentDomain.GetAssemblies()
                     RegisterAssembly(Assembly)
                 Next
             End SyncLock
+            RegisterLoaded()
+        End Sub
+
+        ''' <summary>
+        ''' Assemblies loaded after Register, waiting to be registered. A loading thread does not wait
+        ''' for the lock: its holder may itself wait for the runtime's loader, which the loading
+        ''' thread holds. Whoever holds the lock registers the waiting ones before letting go.
+        ''' </summary>
+        Private ReadOnly Loaded As New System.Collections.Concurrent.ConcurrentQueue(Of Assembly)
+
+        Private Sub RegisterLoaded()
+            Do While Not Loaded.IsEmpty AndAlso Threading.Monitor.TryEnter(RegisterLock)
+                Try
+                    Dim Assembly As Assembly = Nothing
+                    Do While Loaded.TryDequeue(Assembly)
+                        RegisterAssembly(Assembly)
+                    Loop
+                Finally
+                    Threading.Monitor.Exit(RegisterLock)
+                End Try
+            Loop
         End Sub
 
         Public Sub RegisterAssembly(assembly As Assembly)

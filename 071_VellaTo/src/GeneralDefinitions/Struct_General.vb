@@ -92,6 +92,10 @@ Namespace GeneralDefinitions
         <ProtoBuf.ProtoMember(5)>
         Public Property IsPrivate As Boolean
 
+        ''' <summary>Read by the admin API's MSG_Skills handler for the state of the skill's ACD and campaign.</summary>
+        Public Property IsEnabled As Boolean
+        Public Property IsSupervisor As Boolean
+
         Public ReadOnly Property IsQualified As Boolean
             Get
                 ' A skill is qualified exactly when it is not private.

@@ -227,6 +227,11 @@ Namespace GeneralEnums
         INCOMING
         EMAIL_COMPOSE
         EMAIL_IDLE
+        NoCallback
+        PostCall
+        PreCall
+        RequestAsAgent
+        WaitingRoutingQueue
 
         ''' <summary>
         ''' Explicit values start new bands, which leaves room for the implicit run below 1000 to
@@ -327,6 +332,11 @@ Namespace GeneralEnums
         Available
         NotAvailableDirectAgentHostDown
         CTI_INVALID
+        CTIMaster
+        CTISlave
+        Undefined
+        Starting
+        AFTERCALLWORK
     End Enum
 
     Public Enum InboundState
@@ -441,6 +451,8 @@ Namespace GeneralEnums
         Logoff = 2
         Skill = 3
         Language = 4
+        CallForwardingPermission = 5
+        DoNotDisturbPermission = 6
     End Enum
 
     Public Enum SkillQualificationType
@@ -638,6 +650,20 @@ Namespace GeneralEnums
         Swyx_2015
         Swyx_11
         Swyx_12
+        Ascotel
+        Avaya
+        Ericsson
+        EricssonCTI
+        Mitel
+        Nortel
+        PabxNec
+        Panasonic
+        Standard
+        StandardCTI
+        Suseo_Smartnode
+        Tenovis_Integral33
+        Tenovis_IntegralS
+        ZAP
     End Enum
 
     Public Enum ServerState
@@ -742,6 +768,10 @@ Namespace GeneralEnums
         InBand
         SIP_INFO
         RFC2833
+        Off
+        Relative
+        Absolute
+        RFC2833_OOB
     End Enum
 
 

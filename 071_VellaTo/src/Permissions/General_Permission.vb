@@ -66,6 +66,14 @@ Namespace Permissions
 			ReportDesign
 			ReportExecution
 			GDPR
+			RoutingGroups
+			GlobalElements
+			License
+			RecordsInstantConnectResponse
+			ServerConfiguration
+			WebUsers
+			WebUserSessions
+			WebPortalSessionsLogging
 		End Enum
 
 		''' <summary>
@@ -105,6 +113,8 @@ Namespace Permissions
 			DistributionStrategy
 			PostCallHandling
 			BroadcastAudioFiles
+			Agent_AdminTheCampaignsToBeProcessed
+			Campaign_ViewAgent
 		End Enum
 
 		''' <summary>
@@ -168,6 +178,8 @@ Namespace Permissions
 			EMailSignalingTime
 			VirtualQueue
 			WebChat
+			Agent_AdminACDs
+			ACD_ViewAgents
 		End Enum
 
 		''' <summary>

@@ -21,10 +21,10 @@ namespace IpPbx.Script.Migration
 		private static readonly Dictionary<string, TypeMapping> _typeMappings =
 			new List<TypeMapping>
 			{
-				new TypeMapping {VarName = "DTMF_INPUT", ParamType = EParamType.NumberRange},
-				new TypeMapping {VarName = "szPIN", ParamType = EParamType.String},
-				new TypeMapping {VarName = "bUsePINPrompt", ParamType = EParamType.Bool},
-                new TypeMapping {VarName = "bEnabled", ParamType = EParamType.Bool},
+				new TypeMapping {VarName = "DTMF_INPUT", ParamType = EParamType.eDTMFValue},
+				new TypeMapping {VarName = "szPIN", ParamType = EParamType.eString},
+				new TypeMapping {VarName = "bUsePINPrompt", ParamType = EParamType.eBool},
+                new TypeMapping {VarName = "bEnabled", ParamType = EParamType.eBool},
 			}.ToDictionary(x => x.VarName);
 
     	/// <summary>
@@ -36,7 +36,7 @@ namespace IpPbx.Script.Migration
     		TypeMapping typeMapping;
     		if (_typeMappings.TryGetValue(varname, out typeMapping))
     			return typeMapping.ParamType;
-    		return EParamType.String;
+    		return EParamType.eString;
     	}
 
     	/// <summary>

@@ -7,9 +7,7 @@ using IpPbx.Script.Model.Validation;
 using SWConfigDataSharedLib.Tracing;
 using System.Diagnostics;
 using IpPbx.Script.Model.Components;
-using IpPbx.Script.Model.Components.Entities;
 using IpPbx.Script.Model.Components.Parameters;
-using IpPbx.Script.Model.Components.Validations;
 
 namespace IpPbx.Script.Model
 {
@@ -396,7 +394,7 @@ namespace IpPbx.Script.Model
 				traceInfo.Trace("KSituations");
 				wizardcondition = new WizardCondition();
 				wizardcondition.Name = KSituations;
-				wizardcondition.EType = WizardCondition.EConditionType.Situation;
+				wizardcondition.EType = WizardCondition.EConditionType.Situations;
 				// Clone so each rule edits its own copy of the shared template parameters.
 				wizardcondition.ConditionParams = WizardRuleDeclaration.SituationConditions.Clone();
 
@@ -457,7 +455,7 @@ namespace IpPbx.Script.Model
 			{
 				traceInfo.Trace("KTimes");
 				wizardcondition = new WizardCondition();
-				wizardcondition.EType = WizardCondition.EConditionType.Time;
+				wizardcondition.EType = WizardCondition.EConditionType.Times;
 				wizardcondition.Name = KTimes;
 				wizardcondition.ConditionParams = WizardRuleDeclaration.TimeConditions.Clone();
 

@@ -258,7 +258,7 @@ namespace wellevex.Localization
         /// no entry, the control's ToString is used instead. The result is written to the cache on
         /// every call.
         /// </summary>
-        public static string Localize(this Control value)
+        public static string Localize(Control value)
         {
             string cacheValue;
             cacheValue = LookupTranslation(value, GeneralFunctions.CurrentCulture);
@@ -1060,7 +1060,7 @@ namespace wellevex.Localization
         /// Enum values go through the enum router, and any other object shows its ToString. A null
         /// value throws, because GetType is called on it.
         /// </summary>
-        public static string Localize(this object value)
+        public static string Localize(object value)
         {
             if (value.GetType().IsEnum) return Localize((Enum)value); else return value.ToString();
         }

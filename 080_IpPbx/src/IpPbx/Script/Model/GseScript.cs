@@ -238,15 +238,15 @@ namespace IpPbx.Script.Model
 
 		public List<ScriptVariableDeclaration> GetPrivateVariables()
 		{
-			// Scope is compared by enum order: everything at or below Private counts as private.
-			return ScriptVariables.Where(x => x.Scope <= EVariableScope.Private).ToList();
+			// Scope is compared by enum order: Script (and below) counts as private.
+			return ScriptVariables.Where(x => x.Scope <= EVariableScope.Script).ToList();
 		}
 
 		public List<ScriptVariableDeclaration> GetPublicParameters()
 		{
-			// Everything at or above Public is exposed as a script parameter;
+			// Everything at or above Call is exposed as a script parameter;
 			// GetScriptParameterList uses the same bound.
-			return ScriptVariables.Where(x => x.Scope >= EVariableScope.Public).ToList();
+			return ScriptVariables.Where(x => x.Scope >= EVariableScope.Call).ToList();
 		}
 
 		public ScriptVariableDeclaration GetVariable(string name)
@@ -257,7 +257,7 @@ namespace IpPbx.Script.Model
 		internal Params GetScriptParameterList()
 		{
 			var parameterList = new Params();
-			ScriptVariables.Where(x => x.Scope >= EVariableScope.Public).ToList().ForEach(x => { parameterList.Add(x.GetParameter()); });
+			ScriptVariables.Where(x => x.Scope >= EVariableScope.Call).ToList().ForEach(x => { parameterList.Add(x.GetParameter()); });
 			// Passing null makes these parameters top-level, with no parent context.
 			parameterList.CreateParentContextRelations(null);
 			return parameterList;

@@ -1,4 +1,4 @@
-namespace VelbeNo.Script.Model
+namespace IpPbx.Script.Model
 {
     /// <summary>
     /// The text encodings available for serialization

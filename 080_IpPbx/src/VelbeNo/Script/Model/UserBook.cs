@@ -4,9 +4,9 @@ using System.IO;
 using System.Linq;
 using System.Xml;
 using System.Xml.Serialization;
-using VelbeNo.Script.Model.Components;
+using IpPbx.Script.Model.Components;
 
-namespace VelbeNo.Script.Model
+namespace IpPbx.Script.Model
 {
     /// <summary>
     /// One enabled flag for one rule, matched to its declaration by Name holding the declaration's

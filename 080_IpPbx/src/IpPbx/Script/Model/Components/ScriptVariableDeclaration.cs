@@ -9,6 +9,7 @@ using System.ComponentModel.DataAnnotations;
 using System.Linq;
 using System.Xml.Serialization;
 using ValidationResult = IpPbx.Script.Model.Validation.ValidationResult;
+using ValidationContext = System.ComponentModel.DataAnnotations.ValidationContext;
 
 namespace IpPbx.Script.Model.Components
 {

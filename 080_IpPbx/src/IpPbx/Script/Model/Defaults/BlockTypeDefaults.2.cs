@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using IpPbx.Script.Model.Components.GseBlocks;
-using IpPbx.Script.Model.Components.GseBlocks.Blocks;
-using IpPbx.Script.Model.Components.GseBlocks.Blocks.Specials;
 using IpPbx.Script.Model.Components.Parameters;
 using IpPbx.Script.Model.Properties;
 

@@ -1,9 +1,6 @@
 using System;
-using IpPbx.Script.Model.Components.Blocks;
-using IpPbx.Script.Model.Components.Conditions;
 using IpPbx.Script.Model.Properties;
 using IpPbx.Script.Model.Components.Parameters;
-using IpPbx.Script.Model.Common;
 
 namespace IpPbx.Script.Model.Defaults
 {

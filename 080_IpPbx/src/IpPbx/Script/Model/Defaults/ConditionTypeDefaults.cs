@@ -1,7 +1,5 @@
 using System;
 using IpPbx.Script.Model.Components.Parameters;
-using IpPbx.Script.Model.Common;
-using IpPbx.Script.Model.Components.Conditions;
 using IpPbx.Script.Model.Properties;
 
 namespace IpPbx.Script.Model.Defaults

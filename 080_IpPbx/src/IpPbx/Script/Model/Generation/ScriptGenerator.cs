@@ -1031,7 +1031,7 @@ namespace IpPbx.Script.Model.Generation
 
       AddString("-- $$$LuaScript$$$");
 
-      if (gseScript.SchemeType == GseScript.EGseScriptType.eGseScriptTypeRule)
+      if (gseScript.SchemeType == ESchemeType.Rule)
       {
         szBuffer = string.Format("-- GSE rule: {0}; GSEVersion: {1}", gseScript.Name, gseScript.Version);
       }
@@ -1080,7 +1080,7 @@ namespace IpPbx.Script.Model.Generation
 
       IncOffset();
 
-      szBuffer = string.Format("PBXScript.OutputTrace(\"Begin GSE Script ({0}: {1})\")", (gseScript.SchemeType == GseScript.EGseScriptType.eGseScriptTypeRule ? "Rule" : "Action"), gseScript.Name);
+      szBuffer = string.Format("PBXScript.OutputTrace(\"Begin GSE Script ({0}: {1})\")", (gseScript.SchemeType == ESchemeType.Rule ? "Rule" : "Action"), gseScript.Name);
       AddString(szBuffer);
       szBuffer = string.Format("PBXScript.OutputTrace(\"GSEVersion: {0}\")", gseScript.Version);
       AddString(szBuffer);
@@ -1090,14 +1090,14 @@ namespace IpPbx.Script.Model.Generation
 
       // local vars
       szBuffer = string.Format("local ret{0}, {1}, retVal, rcDummy, bWasDisconnect, UseExit", gseScript.Name, VAR_SZSTATE);
-      if (gseScript.SchemeType == GseScript.EGseScriptType.eGseScriptTypeRule)
+      if (gseScript.SchemeType == ESchemeType.Rule)
       {
         szBuffer += ", bRuleResult";
       }
       AddString(szBuffer);
       AddString("");
 
-      if (gseScript.SchemeType == GseScript.EGseScriptType.eGseScriptTypeRule)
+      if (gseScript.SchemeType == ESchemeType.Rule)
       {
         AddString("bRuleResult = false");
       }
@@ -1272,7 +1272,7 @@ namespace IpPbx.Script.Model.Generation
         // The end block only records the result and leaves the loop. Rules return true, and
         // actions return their configured szReturnValue.
         case EBlockType.eBlockIdEnd:
-          if (gseScript.SchemeType == GseScript.EGseScriptType.eGseScriptTypeRule)
+          if (gseScript.SchemeType == ESchemeType.Rule)
           {
             AddString("bRuleResult = true");
           }
@@ -1299,7 +1299,7 @@ namespace IpPbx.Script.Model.Generation
         case EBlockType.eBlockIdSkip:
           // no need to do any further processing.
           // calling of the subsequent rules or actions is dependent on the returned values of the associated functions
-          if (gseScript.SchemeType == GseScript.EGseScriptType.eGseScriptTypeRule)
+          if (gseScript.SchemeType == ESchemeType.Rule)
           {
             AddString("bRuleResult = false");
           }
@@ -1325,7 +1325,7 @@ namespace IpPbx.Script.Model.Generation
               AddString("  bWasDisconnect = true");
               AddString("else");
               AddString("  PBXScript.OutputTrace(\"GSE anti-LOOP script executed\")");
-              if (gseScript.SchemeType == GseScript.EGseScriptType.eGseScriptTypeRule)
+              if (gseScript.SchemeType == ESchemeType.Rule)
               {
                 AddString("  bRuleResult = true");
               }
@@ -1571,7 +1571,7 @@ namespace IpPbx.Script.Model.Generation
         AddString("");
       }
 
-      if (gseScript.SchemeType == GseScript.EGseScriptType.eGseScriptTypeRule)
+      if (gseScript.SchemeType == ESchemeType.Rule)
       {
         szBuffer = string.Format("return {0}", VAR_RULERESULT);
         AddString(szBuffer);

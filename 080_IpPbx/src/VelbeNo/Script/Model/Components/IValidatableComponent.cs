@@ -1,5 +1,5 @@
-using VelbeNo.Script.Model.Components.GseBlocks;
-namespace VelbeNo.Script.Model.Components
+using IpPbx.Script.Model.Components.GseBlocks;
+namespace IpPbx.Script.Model.Components
 {
     /// <summary>
     /// An enum for target languages

@@ -1,4 +1,4 @@
-namespace VelbeNo.Script.Model.Properties {
+namespace IpPbx.Script.Model.Properties {
     
     
     [global::System.Runtime.CompilerServices.CompilerGeneratedAttribute()]

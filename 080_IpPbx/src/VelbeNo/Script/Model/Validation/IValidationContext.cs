@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
 using System.Globalization;
-using VelbeNo.Script.Model.Properties;
+using IpPbx.Script.Model.Properties;
 
-namespace VelbeNo.Script.Model.Validation
+namespace IpPbx.Script.Model.Validation
 {
     /// <summary>
     /// Checks a block's outputs for connections and reports missing or unreachable ones.

@@ -1,6 +1,6 @@
 using System;
 
-namespace VelbeNo.Script.Model.Validation
+namespace IpPbx.Script.Model.Validation
 {
     /// <summary>
     /// A Validation Result

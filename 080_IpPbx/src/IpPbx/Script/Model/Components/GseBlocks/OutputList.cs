@@ -16,6 +16,11 @@ namespace IpPbx.Script.Model.Components.GseBlocks
            
         }
 
+        internal OutputList(params Output[] list)
+            : base(list)
+        {
+        }
+
         /// <summary>
         /// Returns a plain List, not an OutputList, with each output cloned.
         /// </summary>

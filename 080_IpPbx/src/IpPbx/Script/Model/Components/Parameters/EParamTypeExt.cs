@@ -6,6 +6,7 @@ using System.ComponentModel.DataAnnotations;
 using System.Globalization;
 using System.IO;
 using System.Linq;
+using ValidationContext = IpPbx.Script.Model.Validation.ValidationContext;
 
 namespace IpPbx.Script.Model.Components.Parameters
 {

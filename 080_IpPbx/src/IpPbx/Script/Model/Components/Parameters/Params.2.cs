@@ -36,6 +36,10 @@ namespace IpPbx.Script.Model.Components.Parameters
             foreach (Param param in list) param.ParentContext = _paramContext;
         }
 
+        public Params(params Param[] list) : this((IEnumerable<Param>)list)
+        {
+        }
+
         /// <summary>
         /// Sets each member's context to this list's context and recurses so nested categories
         /// rewire their children, with the given parent as the owner.

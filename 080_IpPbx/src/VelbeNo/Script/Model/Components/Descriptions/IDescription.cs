@@ -1,4 +1,4 @@
-namespace VelbeNo.Script.Model.Components.Descriptions
+namespace IpPbx.Script.Model.Components.Descriptions
 {
     /// <summary>
     /// This is implemented by classes that can handle their own Description Nodes

@@ -1,9 +1,9 @@
 using System.Xml.Serialization;
-using VelbeNo.Script.Model.Components.Descriptions;
-using VelbeNo.Script.Model.Components.Parameters;
-using VelbeNo.Script.Model.Validation;
+using IpPbx.Script.Model.Components.Descriptions;
+using IpPbx.Script.Model.Components.Parameters;
+using IpPbx.Script.Model.Validation;
 
-namespace VelbeNo.Script.Model.Components.Expressions
+namespace IpPbx.Script.Model.Components.Expressions
 {
     /// <summary>
     /// Values start at 0 and the rest follow in declaration order, so inserting a member shifts the

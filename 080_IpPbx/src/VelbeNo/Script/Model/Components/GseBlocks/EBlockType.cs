@@ -1,6 +1,6 @@
 using System.Xml.Serialization;
 
-namespace VelbeNo.Script.Model.Components.GseBlocks
+namespace IpPbx.Script.Model.Components.GseBlocks
 {
     /// <summary>
     /// A list of block types to make it type save

@@ -1,4 +1,4 @@
-namespace VelbeNo.Script.Model.Components.Parameters
+namespace IpPbx.Script.Model.Components.Parameters
 {
     /// <summary>
     /// Values are explicit and not contiguous; DestinationBusy is 4 and Reject is 5 from the

@@ -1,4 +1,4 @@
-namespace VelbeNo.Script.Model.Components.Parameters
+namespace IpPbx.Script.Model.Components.Parameters
 {
     /// <summary>
     /// This enum is used to indicate where to allow an empty string because physical calls do not support a CalledAddress

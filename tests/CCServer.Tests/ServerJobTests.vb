@@ -1,0 +1,106 @@
+Imports System.IO
+Imports System.Reflection
+Imports CCServer
+Imports MailKit.Net.Smtp
+Imports Microsoft.AspNet.SignalR.Client
+Imports Microsoft.Extensions.DependencyInjection
+Imports MimeKit
+Imports VellaTo.GeneralDefinitions
+Imports VellaTo.GeneralEnums
+
+''' <summary>
+''' The jobs the server does on its own: the e-mail channel on the machine's mail servers (exim4 and
+''' dovecot on loopback with the mailbox mccmail, as .ci/mail-setup.sh sets them up), database backup
+''' and restore through the SQL Server stand-in, and a web chat visitor on the SignalR hubs.
+''' </summary>
+Partial Public Class ServerTests
+
+    ''' <summary>A new skill, and with it its ACD, loaded as the server loads its tables.</summary>
+    Private Shared Function NewACD(name As String) As ACD
+        SkillAdminTasks.Load_Skills()
+        SkillAdminTasks.Save_Skill(New Struct_Skill With {.Name = name, .Description = name}, False)
+        GlobalElements.RefreshTables()
+        Return ACDAdminTasks.GetACD(name)
+    End Function
+
+    <Fact>
+    Public Sub MailsInAnACDsMailboxAreFetchedIntoConversationsWithTheirTickets()
+        ' The ticket store as StartMe sets it, from the server's own services.
+        Using service As New ObservedServer
+            Dim services = CType(GetType(Server).GetField("_serviceProvider", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(service), IServiceProvider)
+            TicketAdminTasks.TicketService = services.GetService(Of wellevex.Tickets.TicketService)
+            TicketAdminTasks.TicketService.Migrate()
+            TicketAdminTasks.MailFaxTicketService = services.GetService(Of wellevex.Tickets.MailFaxService)
+        End Using
+        Dim acd = NewACD("Mail")
+        acd.EMail_Configuration.POPServer = New VellaTo.EMail.MailServerSettings With {.Host = "127.0.0.1", .Port = 110, .User = "mccmail", .Password = "mccmail", .UseSpecificSettings = True}
+        ACDAdminTasks.Save_ACD(acd, False)
+
+        Dim ids As New List(Of String)
+        Using smtp As New SmtpClient()
+            smtp.Connect("127.0.0.1", 25, MailKit.Security.SecureSocketOptions.None)
+            For Each subject In {"Order 4711", Nothing}
+                Dim mail As New MimeMessage With {.MessageId = MimeKit.Utils.MimeUtils.GenerateMessageId(), .Body = New TextPart("plain") With {.Text = "Please call me back."}}
+                If subject IsNot Nothing Then mail.Subject = subject
+                mail.From.Add(MailboxAddress.Parse("customer@localhost"))
+                mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
+                smtp.Send(mail)
+                ids.Add(mail.MessageId)
+            Next
+            smtp.Disconnect(True)
+        End Using
+
+        Dim retriever As New EMailRetriever()
+        Dim fetched As List(Of InboundConversation) = Nothing
+        For attempt = 1 To 50
+            retriever.RetrieveMail()
+            fetched = InboundConversationAdminTasks.InboundConversations.Values.Where(Function(c) ids.Contains(c.ConversationID)).ToList()
+            If fetched.Count = ids.Count Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.Equal(ids.Count, fetched.Count)
+        Assert.All(fetched, Sub(mail) Assert.Equal((VellaTo.ConversationType.InboundEMail, acd.ID), (mail.ConversationType, mail.ACD.ID)))
+        Dim stored = TicketAdminTasks.MailFaxTicketService.GetTicketMessages(ChannelType.Email).Where(Function(m) ids.Contains(m.ConversationID))
+        ' Each mail on a new ticket, its number added to the subject.
+        Dim tickets = ids.Select(Function(id) fetched.Single(Function(c) c.ConversationID = id).TicketID).ToArray()
+        Assert.Equal({"Order 4711 [" & tickets(0) & "]", "[" & tickets(1) & "]"}, stored.OrderBy(Function(m) ids.IndexOf(m.ConversationID)).Select(Function(m) m.Subject))
+    End Sub
+
+    <Fact>
+    Public Sub ABackupIsRestoredWithARowDeletedAfterIt()
+        ' The folder the installer makes; the stand-in writes the file there as SQL Server would.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "/wellevex Limited/myContactCenter/Server/Backup")
+        _db.StandIn.Execute(_db.Database, "INSERT INTO Languages (ID, Language, Deleted) VALUES (4711, 'Backed up', 0)")
+        Dim admin As New Administration(Nothing)
+        Dim args As Object() = {Nothing}
+        Assert.True(CBool(GetType(Administration).GetMethod("CreateBackup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(admin, args)))
+        Dim file = CStr(args(0)).Replace("\", "/")
+        Try
+            _db.StandIn.Execute(_db.Database, "DELETE FROM Languages WHERE ID = 4711")
+            Assert.True(CBool(GetType(Administration).GetMethod("RestoreBackup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(admin, {Path.GetFileName(file)})))
+            Assert.Equal({"Backed up"}, _db.Rows("SELECT Language FROM Languages WHERE ID = 4711"))
+        Finally
+            TCPListeners.ClosePorts(wellevex.UnregisterReason.ServerStopped)
+            System.IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AWebChatVisitorsRequestBecomesAConversationOfItsACD()
+        Dim acd = NewACD("Chat")
+        Dim web As New SignalR.SignalRWebApp()
+        web.Start()
+        Try
+            Using visitor As New HubConnection("http://127.0.0.1:6010/")
+                Dim hub = visitor.CreateHubProxy("chatHub")
+                visitor.Start().Wait()
+                Assert.True(hub.Invoke(Of Boolean)("Register", "Eve", "Chat", "").Result)
+                Dim chat = ConversationAdminTasks.GetWebChat(visitor.ConnectionId)
+                Assert.Equal(("Eve", acd.ID, VellaTo.ConversationType.WebChat), (chat.CustomerName, chat.ACD.ID, chat.ConversationType))
+                Assert.True(InboundConversationAdminTasks.InboundConversations.ContainsKey(chat.GUID))
+            End Using
+        Finally
+            web.Stop()
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,58 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Threading;
+using System.Windows.Forms;
+using Microsoft.Office.Interop.Outlook;
+using Xunit;
+
+namespace OutlookAddin.Tests
+{
+    public class DialTests
+    {
+        /// <summary>
+        /// Outlook (the host stand-in) with the add-in: the contact is selected, the contacts tab's button opens the dialer and
+        /// a click on the contact's number hands it as a tel: URL to the shell, which hands it to the PBX client's line manager.
+        /// </summary>
+        [Fact]
+        public void RibbonDialsTheContactsNumberOnTheLineManager()
+        {
+            // The shell's tel: registration of the PBX client, as Mono finds it: a program named like the URL on the PATH
+            // (stubs/CLMgr/shell/tel); the test's link keeps what the line manager prints.
+            string dir = Path.Combine(Path.GetTempPath(), "dial-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(dir);
+            string calls = Path.Combine(dir, "calls.txt");
+            string tel = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(typeof(DialTests).Assembly.Location), "../../../../../stubs/CLMgr/shell/tel"));
+            string link = Path.Combine(dir, "tel:" + Uri.EscapeUriString("+41 44 555 12 34"));
+            File.WriteAllText(link, "#!/bin/sh\nexec \"" + tel + "\" \"$(basename \"$0\")\" >> \"" + calls + "\" 2>&1\n");
+            System.Diagnostics.Process.Start("chmod", "+x \"" + link + "\"").WaitForExit();
+            Environment.SetEnvironmentVariable("PATH", dir + ":" + Environment.GetEnvironmentVariable("PATH"));
+
+            using (var host = new OutlookHost())
+            {
+                var contact = host.AddContact("Anna Berger", "+41 44 555 12 34");
+                host.Connect(typeof(IpPbxOutlookAddin.AddinModule).Assembly.Location);
+                host.Select(contact);
+                var button = host.RibbonButtons().Single();
+
+                // The user clicks the number in the dialer once it shows.
+                var timer = new System.Windows.Forms.Timer { Interval = 200 };
+                timer.Tick += (s, e) =>
+                {
+                    var dialer = System.Windows.Forms.Application.OpenForms.OfType<IpPbxOutlookAddin.PhoneDialerForm>().FirstOrDefault();
+                    var number = dialer?.Controls.OfType<Label>().FirstOrDefault(l => l.Text == "+41 44 555 12 34");
+                    if (number == null) return;
+                    timer.Stop();
+                    typeof(Control).GetMethod("OnClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(number, new object[] { EventArgs.Empty });
+                };
+                timer.Start();
+                host.Click(button);
+                timer.Dispose();
+            }
+
+            for (int i = 0; i < 300 && !(File.Exists(calls) && File.ReadAllText(calls).Contains("line ")); i++) Thread.Sleep(100);
+            Assert.Contains("dials +41 44 555 12 34 on line 0", File.ReadAllText(calls));
+        }
+    }
+}
