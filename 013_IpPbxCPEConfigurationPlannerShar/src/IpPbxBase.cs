@@ -38,7 +38,11 @@ namespace IpPbx.CPE.ConfigurationPlanner.Shared.Models
             PreferQualityInclHD,
             PreferQualityWithoutHD,
             PreferCompression,
-            OnlyCompressed
+            OnlyCompressed,
+            FastConnect,
+            HighQuality,
+            Number,
+            Budget
         }
 
         public enum DtmfMode
@@ -46,7 +50,8 @@ namespace IpPbx.CPE.ConfigurationPlanner.Shared.Models
             None,
             Rfc2833,
             SipInfo,
-            Inband
+            Inband,
+            Info
         }
 
         public enum EncryptionMode
@@ -120,7 +125,9 @@ namespace IpPbx.CPE.ConfigurationPlanner.Shared.Models
         {
             ServerDefault,
             None,
-            Always
+            Always,
+            Md5Digest,
+            Digest
         }
 
         public enum TransportType

@@ -407,7 +407,7 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
                 case T.IpPbxBase.EncryptionMode.None:
                     entry.MediaEncryptionType = ServerMediaEncryptionType.NoEncryption;
                     break;
-                case T.IpPbxBase.EncryptionMode.Optional:
+                case T.IpPbxBase.EncryptionMode.Preferred:
                     entry.MediaEncryptionType = ServerMediaEncryptionType.Optional;
                     break;
                 case T.IpPbxBase.EncryptionMode.Mandatory:
@@ -712,10 +712,10 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
                 case T.IpPbxBase.TrunkGroupType.Isdn:
                     entry.PortBundleType = PortBundleType.IsdnPort;
                     break;
-                case T.IpPbxBase.TrunkGroupType.SipTrunk:
+                case T.IpPbxBase.TrunkGroupType.Sip:
                     entry.PortBundleType = PortBundleType.SipPort;
                     break;
-                case T.IpPbxBase.TrunkGroupType.SipDevice:
+                case T.IpPbxBase.TrunkGroupType.SipGateway:
                     entry.PortBundleType = PortBundleType.SipClient;
                     break;
             }
@@ -732,7 +732,7 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
             entry.ProviderSettingsName = source.ProviderSettingsName ?? string.Empty;
             // A SIP trunk without a provider settings name gets "(Customized)"; other types keep
             // the empty name.
-            if (string.IsNullOrWhiteSpace(source.ProviderSettingsName) && source.Type == T.IpPbxBase.TrunkGroupType.SipTrunk) entry.ProviderSettingsName = "(Customized)";
+            if (string.IsNullOrWhiteSpace(source.ProviderSettingsName) && source.Type == T.IpPbxBase.TrunkGroupType.Sip) entry.ProviderSettingsName = "(Customized)";
 
             // SIP-only fields are cleared first so ISDN and SIP device groups never carry them.
             // SIP trunks set them again below.
@@ -740,7 +740,7 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
             entry.setProviderEncryptionModeNull();
             entry.setSIPRealmNull();
 
-            if (source.Type == T.IpPbxBase.TrunkGroupType.SipTrunk)
+            if (source.Type == T.IpPbxBase.TrunkGroupType.Sip)
             {
                 switch (source.SipTransportType)
                 {
@@ -765,7 +765,7 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
 
                 switch (source.SipDtmfMode)
                 {
-                    case T.IpPbxBase.DtmfMode.RfC2833:
+                    case T.IpPbxBase.DtmfMode.Rfc2833:
                         entry.DTMFMode = SIPDTMFMode.RFC2833;
                         break;
                     case T.IpPbxBase.DtmfMode.Inband:
@@ -864,7 +864,7 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
                 case T.IpPbxBase.EncryptionMode.None:
                     entry.MediaEncryptionType = SWConfigDataClientLib.Proxies.PortBundle.UserMediaEncryptionType.NoEncryption;
                     break;
-                case T.IpPbxBase.EncryptionMode.Optional:
+                case T.IpPbxBase.EncryptionMode.Preferred:
                     entry.MediaEncryptionType = SWConfigDataClientLib.Proxies.PortBundle.UserMediaEncryptionType.Optional;
                     break;
                 case T.IpPbxBase.EncryptionMode.Mandatory:
@@ -901,7 +901,7 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
                 if (source.IsdnCardPortId > -1) entry.CardPortID = source.IsdnCardPortId;
             }
             
-            if (parentTrunkGroup.Type == T.IpPbxBase.TrunkGroupType.SipTrunk || parentTrunkGroup.Type == T.IpPbxBase.TrunkGroupType.SipDevice)
+            if (parentTrunkGroup.Type == T.IpPbxBase.TrunkGroupType.Sip || parentTrunkGroup.Type == T.IpPbxBase.TrunkGroupType.SipGateway)
             {
                 entry.SIPUserID = source.SipUserID ?? string.Empty;
                 entry.SIPUserName = source.SipUserName ?? string.Empty;
@@ -1223,7 +1223,7 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
                 case T.IpPbxBase.EncryptionMode.None:
                     entry.MediaEncryptionType = SWConfigDataClientLib.Proxies.Users.UserMediaEncryptionType.NoEncryption;
                     break;
-                case T.IpPbxBase.EncryptionMode.Optional:
+                case T.IpPbxBase.EncryptionMode.Preferred:
                     entry.MediaEncryptionType = SWConfigDataClientLib.Proxies.Users.UserMediaEncryptionType.Optional;
                     break;
                 case T.IpPbxBase.EncryptionMode.Mandatory:
@@ -1560,13 +1560,13 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
                 case T.IpPbxBase.GroupType.Parallel:
                     entry.CallingType = GroupCallingType.ParallelSearch;
                     break;
-                case T.IpPbxBase.GroupType.TopDown:
+                case T.IpPbxBase.GroupType.Sequential:
                     entry.CallingType = GroupCallingType.TopDownSearch;
                     break;
-                case T.IpPbxBase.GroupType.RoundRobin:
+                case T.IpPbxBase.GroupType.Rotary:
                     entry.CallingType = GroupCallingType.RoundRobin;
                     break;
-                case T.IpPbxBase.GroupType.RandomisedRoundRobin:
+                case T.IpPbxBase.GroupType.Random:
                     entry.CallingType = GroupCallingType.RandomisedRoundRobin;
                     break;
             }

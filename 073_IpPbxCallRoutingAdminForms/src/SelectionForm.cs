@@ -98,8 +98,14 @@ namespace IpPbx.CallRoutingAdmin.Forms
 
             // 0x1501 is the Win32 EM_SETCUEBANNER message. It sets the grey placeholder text of
             // the search box, and wParam 1 keeps it shown while the box has focus and is still
-            // empty.
-            SendMessage(textBoxSearch.Handle, 0x1501, 1, Resources.TextSearch);
+            // empty. Where the system has no such call (no user32) the box stays without it.
+            try
+            {
+                SendMessage(textBoxSearch.Handle, 0x1501, 1, Resources.TextSearch);
+            }
+            catch (Exception ex) when (ex is DllNotFoundException || ex is EntryPointNotFoundException)
+            {
+            }
 
             bool hasResellerManagerRole = libManager.HasCurrentUserRole(WSConfigManager.BuildInRoles.ResellerManagerAdmin);
             bool hasTenantManagerRole = libManager.HasCurrentUserRole(WSConfigManager.BuildInRoles.TenantManagerAdmin);
@@ -483,9 +489,10 @@ namespace IpPbx.CallRoutingAdmin.Forms
             {
                 components.Dispose();
             }
-            // Releases the fonts and the service library after the designer components.
-            DisposeForm();
+            // Releases the fonts and the service library after the designer components and the controls that
+            // still draw with the fonts.
             base.Dispose(disposing);
+            DisposeForm();
         }
     }
 }

@@ -156,9 +156,10 @@ namespace DevExpress.XtraGauges.Core.Model
         protected ScaleBase() { Labels = new DevExpress.XtraGauges.Win.Base.ElementCollection<ILabel>(this); }
         /// <summary>Where Value lies between MinValue and MaxValue, 0 to 1.</summary>
         public float Percent => MaxValue == MinValue ? 0f : Math.Max(0f, Math.Min(1f, (Value - MinValue) / (MaxValue - MinValue)));
+        /// <summary>The value as the scale writes its tick values (the tickmark's format, {0} being the value).</summary>
         internal string ValueText(string format)
         {
-            try { return string.Format(string.IsNullOrEmpty(format) ? "{1}" : format, Percent * 100f, Value); }
+            try { return string.Format(string.IsNullOrEmpty(format) ? "{0}" : format, Value); }
             catch (FormatException) { return Value.ToString(CultureInfo.CurrentCulture); }
         }
     }
@@ -552,6 +553,9 @@ namespace DevExpress.XtraGauges.Win
         {
             foreach (var gauge in Gauges.OfType<DevExpress.XtraGauges.Win.Gauges.GaugeBase>())
                 gauge.Paint(e.Graphics, ClientRectangle, ForeColor);
+            // A digital gauge's background layers: a dark panel behind its digits.
+            foreach (var gauge in Gauges.OfType<DevExpress.XtraGauges.Win.Gauges.Digital.DigitalGauge>().Where(g => g.BackgroundLayers.Count > 0))
+                using (var back = new SolidBrush(Color.FromArgb(48, 48, 48))) e.Graphics.FillRectangle(back, Rectangle.Inflate(ClientRectangle, -6, -6));
         }
 
         /// <summary>Writes the gauges' parts and their plain settings (numbers, texts, flags, choices, points, sizes) as XML.</summary>

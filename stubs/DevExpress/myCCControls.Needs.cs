@@ -3519,7 +3519,8 @@ namespace DevExpress.XtraGauges.Win
             PaintGauges(e);
             foreach (var gauge in Gauges.OfType<DevExpress.XtraGauges.Win.Gauges.Digital.DigitalGauge>())
             {
-                var bounds = gauge.Bounds.IsEmpty ? ClientRectangle : gauge.Bounds;
+                // As the gauge control lays its gauge out: the client area less a margin of 6 (the designer's Bounds at design size).
+                var bounds = Rectangle.Inflate(ClientRectangle, -6, -6);
                 if (gauge.AppearanceOff.ContentBrush != null && !gauge.AppearanceOff.ContentBrush.Color.IsEmpty)
                     using (var back = new SolidBrush(gauge.AppearanceOff.ContentBrush.Color)) e.Graphics.FillRectangle(back, bounds);
                 var fore = gauge.AppearanceOn.ContentBrush?.Color ?? ForeColor;

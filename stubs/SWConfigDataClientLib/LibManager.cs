@@ -11,9 +11,9 @@ namespace SWConfigDataClientLib
 
     public class SProxyObject
     {
-        public enum BaseProtocol { Http }
+        public enum BaseProtocol { HTTP }
 
-        public enum AuthenticationMode { Windows, Plain }
+        public enum AuthenticationMode { Windows, Plain, Anonymous, Localhost, Credentials, Astaro }
     }
 
     /// <summary>
@@ -22,7 +22,7 @@ namespace SWConfigDataClientLib
     /// such a file is unreachable: every request to it throws. The file is read once per connection (ClearPool drops it).
     /// Any login is taken, as the stand-in keeps no accounts.
     /// </summary>
-    public class LibManager : IDisposable
+    public partial class LibManager : IDisposable
     {
         private XElement configuration;
 

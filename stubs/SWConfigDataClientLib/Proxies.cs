@@ -34,7 +34,7 @@ namespace SWConfigDataClientLib.Proxies.Admin
     using System.Collections.Generic;
     using System.Linq;
 
-    public class AdminFacade
+    public partial class AdminFacade
     {
         private readonly LibManager manager;
 
@@ -57,7 +57,7 @@ namespace SWConfigDataClientLib.Proxies.Users
 {
     using System.Linq;
 
-    public class UserEnum
+    public partial class UserEnum
     {
         private readonly LibManager manager;
 
@@ -88,12 +88,12 @@ namespace SWConfigDataClientLib.Proxies.InternalNumbers
     using System.Linq;
     using SWConfigDataClientLib.Data;
 
-    public class PublicNumberEntry
+    public partial class PublicNumberEntry
     {
         public string Number { get; set; }
     }
 
-    public class InternalNumberEntry
+    public partial class InternalNumberEntry
     {
         public int UserID { get; set; }
         public string Number { get; set; }
@@ -101,7 +101,7 @@ namespace SWConfigDataClientLib.Proxies.InternalNumbers
         public List<PublicNumberEntry> PublicNumberEntryCollection { get; } = new List<PublicNumberEntry>();
     }
 
-    public class InternalNumberEnum
+    public partial class InternalNumberEnum
     {
         private readonly LibManager manager;
 

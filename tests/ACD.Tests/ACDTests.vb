@@ -1,55 +1,66 @@
-Imports CCServer
+Imports System.Data.SqlClient
 Imports ServerHost
 Imports VellaTo
-Imports VellaTo.GeneralDefinitions
-Imports VellaTo.GeneralEnums
 
-''' <summary>
-''' The ACD as the PBX's call-routing script uses it, one instance per call, against the server (002)
-''' in this process: first without its licence, then behind the licence check (the test host).
-''' </summary>
-Public Class ACDTests
+''' <summary>The server behind its licence check (test host) with the skill Sales (7) and the language English (3).</summary>
+Public Class SalesServer
+    Inherits LicensedServer
 
-    Private Shared ReadOnly Loopback As String = Net.IPAddress.Loopback.ToString()
-
-    <Fact>
-    Public Sub WithoutLicenceTheCallIsNotRegistered_BehindTheCheckTheServerQueuesItWithSkillAndLanguage()
-        Using db As New ServerDatabase, service As New HostedServer
-            service.Start()
-            Assert.True(HostedServer.WaitForPort(6001, 60), "the admin port did not open")
-            ' No server answers on the ACD port: the call is not registered and goes to the script's fallback.
-            Dim unanswered As New Global.ACD.ACD(Loopback)
-            Assert.Equal(RegistrationState.UnKnown, unanswered.RegisterEx3("4710", "0301234", "200", "Sales", "English"))
-            Assert.False(unanswered.IsRegistered)
-
-            HostedServer.GrantLicence()
-            Assert.True(HostedServer.WaitForPort(6002, 60), "the licensed server did not open its ACD port")
-            AddSkillAndLanguage("Sales", "English")
-            Dim acd As New Global.ACD.ACD(Loopback)
-            acd.RegisterEx3("4711", "0301234", "200", "Sales", "English")
-            Assert.True(acd.IsRegistered)
-            acd.QueueCall()
-            Assert.Equal("Sales English", QueuedCall("4711"))
-            acd.Unregister()
-            service.StopServer()
+    Protected Overrides Sub Prepare()
+        Using connection As New SqlConnection(ConnectionString)
+            connection.Open()
+            Dim skill As New SqlCommand("INSERT INTO Skills (ID, Name, Deleted, IsDummy) VALUES (@ID, @Name, 0, 0)", connection)
+            skill.Parameters.AddWithValue("@ID", 7)
+            skill.Parameters.AddWithValue("@Name", "Sales")
+            skill.ExecuteNonQuery()
+            Dim language As New SqlCommand("INSERT INTO Languages (ID, Language, Deleted, IsDummy) VALUES (@ID, @Name, 0, 0)", connection)
+            language.Parameters.AddWithValue("@ID", 3)
+            language.Parameters.AddWithValue("@Name", "English")
+            language.ExecuteNonQuery()
         End Using
     End Sub
+End Class
 
-    ''' <summary>The server's modules are reached only here, after the test host has set the server's settings.</summary>
-    Private Shared Sub AddSkillAndLanguage(skill As String, language As String)
-        SkillAdminTasks.Save_Skill(New Struct_Skill With {.Name = skill}, False)
-        LanguageAdminTasks.Save_Language(New Struct_Language With {.Name = language}, False)
+''' <summary>
+''' The ACD as the PBX's call-routing script uses it, one instance per call. The test host's server is
+''' started before any ACD code runs (its settings are in the test's own registry).
+''' </summary>
+Public Class ACDTests
+    Implements IClassFixture(Of SalesServer)
+
+    Private ReadOnly _server As SalesServer
+
+    Public Sub New(server As SalesServer)
+        _server = server
     End Sub
 
-    ''' <summary>Skill and language of the server's inbound conversation once it is queued (no agent to take it).</summary>
-    Private Shared Function QueuedCall(conversationID As String) As String
+    <Fact>
+    Public Sub BehindTheLicenceCheck_TheServerQueuesTheCallWithItsSkillAndLanguage()
+        Dim acd As New Global.ACD.ACD(Net.IPAddress.Loopback.ToString())
+        acd.RegisterEx3("4711", "0301234", "200", "Sales", "English")
+        Assert.True(acd.IsRegistered)
+        ' The script opens the call's skill, which a new skill's configuration leaves manually closed.
+        acd.ManualOpen = True
+        acd.CalendarOpen = True
+        acd.QueueCall()
+        Assert.Equal(1, acd.GetNumberOfCalls("Sales"))
+        acd.Unregister()
+
+        Dim tracked As String() = {}
         For attempt = 1 To 50
-            Dim queued = ConversationAdminTasks.Conversations.Values.OfType(Of InboundConversation).FirstOrDefault(
-                Function(c) c.ConversationID = conversationID AndAlso c.State = ConversationState.NoAgentAvailable)
-            If queued IsNot Nothing Then Return queued.ACD.Name & " " & queued.Language.Name
+            tracked = _server.Rows("SELECT DISTINCT ConversationID, SkillID, LanguageID FROM ConversationTrackingDetails")
+            If tracked.Length > 0 Then Exit For
             Threading.Thread.Sleep(200)
         Next
-        Return Nothing
-    End Function
+        Assert.Equal({"4711|7|3"}, tracked)
+    End Sub
+
+    <Fact>
+    Public Sub NoServerAnswers_TheCallIsNotRegisteredAndGoesToTheScriptsFallback()
+        ' As the PBX's script creates it: by ProgId, asking this machine's dispatcher, which no server stands behind.
+        Dim acd = CreateObject("ACD.ACD")
+        Assert.Equal(RegistrationState.UnKnown, acd.RegisterEx3("4710", "0301234", "200", "Sales", "English"))
+        Assert.False(acd.IsRegistered)
+    End Sub
 
 End Class

@@ -2,9 +2,28 @@ Imports ServerHost
 Imports VellaTo.GeneralEnums
 
 ''' <summary>
+''' One licensed server (tests/ServerHost) for all tests here. It is started before any test touches
+''' the registry, so the server's private Mono registry (MONO_REGISTRY_PATH) is this process's too.
+''' </summary>
+<CollectionDefinition(ServerCollection.Name)>
+Public Class ServerCollection
+    Implements ICollectionFixture(Of ServerCollection.Server)
+    Public Const Name As String = "LicensedServer"
+
+    ''' <summary>The licensed server, with the one constructor xunit needs in a fixture.</summary>
+    Public Class Server
+        Inherits LicensedServer
+        Public Sub New()
+            MyBase.New(True)
+        End Sub
+    End Class
+End Class
+
+''' <summary>
 ''' AdminAPI (037) as the console uses it: ServerName connects to the admin port, Request_Admin_Register
 ''' sends name and password, Registered carries the server's answer.
 ''' </summary>
+<Collection(ServerCollection.Name)>
 Public Class AdminApiLoginTests
 
     Private Shared Function Login(password As String) As LoginResult
@@ -31,9 +50,7 @@ Public Class AdminApiLoginTests
 
     <Fact>
     Public Sub TheAdministratorLogsInAndAWrongPasswordIsRefused()
-        Using server As New LicensedServer
-            Assert.Equal(LoginResult.WrongUserOrPassword, Login("wrong"))
-            Assert.Equal(LoginResult.LoginOK, Login(ServerDatabase.AdministratorPassword))
-        End Using
+        Assert.Equal(LoginResult.WrongUserOrPassword, Login("wrong"))
+        Assert.Equal(LoginResult.LoginOK, Login(ServerDatabase.AdministratorPassword))
     End Sub
 End Class

@@ -3,9 +3,10 @@ Imports System.Reflection
 ''' <summary>
 ''' The agent's form when its connection to the server ends.
 ''' </summary>
+<Collection("Agent")>
 Public Class AgentFormTests
 
-    Private Shared Function Field(Of T)(form As Agent, name As String) As T
+    Friend Shared Function Field(Of T)(form As Agent, name As String) As T
         Return CType(GetType(Agent).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), T)
     End Function
 

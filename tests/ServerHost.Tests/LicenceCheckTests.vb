@@ -14,6 +14,10 @@ Public Class LicenceCheckTests
 
     Private ReadOnly _answers As New Concurrent.BlockingCollection(Of MSG_Admin_Register)
 
+    Shared Sub New()
+        Serializer.MessageSerializer.Initalize(Mappings.CombinedMessages.CombinedMessageMapping)
+    End Sub
+
     Public Function HandleMessage(Message As MessageBase, Optional localOnly As Boolean = False) As Object Implements IHandleMessage.HandleMessage
         If TypeOf Message Is MSG_Admin_Register Then _answers.Add(CType(Message, MSG_Admin_Register))
         Return Nothing

@@ -19,6 +19,7 @@ Public Class LicensedServer
     Public Sub New(licensed As Boolean)
         Dim tests = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(LicensedServer).Assembly.Location), "..", "..", "..", ".."))
         Dim exe = Path.Combine(tests, "ServerHostRunner", "bin", "Debug", "net48", "ServerHostRunner.exe")
+        Prepare()
         ' One server at a time owns the ports on this machine: wait for another's to end.
         For attempt = 1 To 300
             If Not WaitForPort(6001, 0) Then Exit For
@@ -31,6 +32,10 @@ Public Class LicensedServer
             Dispose()
             Throw New TimeoutException("the server did not open its " & If(licensed, "agent", "admin") & " port")
         End If
+    End Sub
+
+    ''' <summary>Rows a test needs in the database before the server reads its tables at its start.</summary>
+    Protected Overridable Sub Prepare()
     End Sub
 
     ''' <summary>Waits until something accepts on the loopback port.</summary>

@@ -9,7 +9,17 @@ Public Class ServerDatabase
 
     Public ReadOnly StandIn As New StandInFixture()
     Public ReadOnly Database As String = "CCServer" & Process.GetCurrentProcess().Id
-    Private ReadOnly _registry As String = Path.Combine(Path.GetTempPath(), "ccservertests-" & Guid.NewGuid().ToString("N"))
+    ''' <summary>One per process: Mono reads MONO_REGISTRY_PATH once, at the first registry access.</summary>
+    Private Shared ReadOnly _registry As String = Path.Combine(Path.GetTempPath(), "ccservertests-" & Guid.NewGuid().ToString("N"))
+
+    Shared Sub New()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub(sender, e)
+                                                             Try
+                                                                 Directory.Delete(_registry, True)
+                                                             Catch ex As Exception
+                                                             End Try
+                                                         End Sub
+    End Sub
 
     Public Sub New()
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", _registry)
@@ -67,10 +77,5 @@ Public Class ServerDatabase
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         StandIn.Dispose()
-        Try
-            Directory.Delete(_registry, True)
-        Catch ex As Exception
-        End Try
     End Sub
 End Class
-

@@ -50,5 +50,19 @@ Public Class HostedServer
             If feature IsNot Nothing Then total.SetValue(feature, 1000)
         Next
     End Sub
-End Class
 
+    ''' <summary>
+    ''' TEST ONLY, besides GrantLicence. Gives the server's licensing the server type a standby licence
+    ''' gives (the key's Workstation, which the server takes as wellevex.ServerType.Standby) as soon as
+    ''' the licensing has read its state from the database, before the server takes its role from it;
+    ''' started with the server. No key is made.
+    ''' </summary>
+    Public Shared Sub GrantStandbyServerType()
+        Dim deadline = Date.Now.AddSeconds(60)
+        While MCCLicensingModule.Licensing Is Nothing OrElse MCCLicensingModule.Licensing.LicensingState Is Nothing
+            If Date.Now > deadline Then Throw New TimeoutException("the server's licensing did not come online")
+            Threading.Thread.Sleep(1)
+        End While
+        MCCLicensingModule.Licensing.LicensingState.ServerType = wellevex.LicensingFramework.ServerType.Workstation
+    End Sub
+End Class

@@ -82,7 +82,7 @@ Public Class WBAPIServerTests
         Try
             Dim api As New WBAPI.WBAPI("WB-TEST")
             Dim dispatcher As New Dispatcher
-            dispatcher.Connection = New TCPConnection("MSG-Disp-Test:", New TraceSwitch("WallboardTest", "", "Off"), "Dispatcher: ", listener.AcceptSocket())
+            dispatcher.Connection = New TCPConnection("MSG-Disp-Test:", New TraceSwitch("WallboardTest", "", "4"), "Dispatcher: ", listener.AcceptSocket())
             dispatcher.Connection.StartMessaging(dispatcher)
 
             Dim deadline = Date.Now.AddSeconds(60)

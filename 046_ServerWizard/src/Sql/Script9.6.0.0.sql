@@ -1068,6 +1068,16 @@ CREATE TABLE [dbo].[ConversationTrackingDetails] (
     [Mode] nvarchar(50) NULL,
     [EventStarted] bit NULL,
     [FirstOccurred] bit NULL,
+    [isInternalConversation] int NULL,
+    [isPBXPick] int NULL,
+    [isPBXPush] int NULL,
+    [isMyCCPick] int NULL,
+    [isAgentDispatch] int NULL,
+    [isManagerDispatch] int NULL,
+    [isInternalTransfer] int NULL,
+    [isExternalTransfer] int NULL,
+    [isWaitForInformation] int NULL,
+    [UnregisterReason] nvarchar(50) NULL,
     CONSTRAINT [PK_ConversationTrackingDetails] PRIMARY KEY ([ID])
 )
 GO

@@ -7,5 +7,6 @@ namespace IpPbx.Web.Model
 	{
 		public int UserId { get; set; }
 		public string AccessToken { get; set; }
+		public string RefreshToken { get; set; }
 	}
 }

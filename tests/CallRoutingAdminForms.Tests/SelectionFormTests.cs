@@ -1,0 +1,85 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Text;
+using System.Windows.Forms;
+using IpPbx.CallRoutingAdmin.Classes;
+using IpPbx.CallRoutingAdmin.Forms;
+using IpPbx.Web.Model;
+using Xunit;
+
+namespace CallRoutingAdminForms.Tests
+{
+    /// <summary>The selection of the user whose call routing is edited, on the PBX stand-in's configuration (IPPBX_CONFIG_DIR/pbx.xml).</summary>
+    public class SelectionFormTests : IDisposable
+    {
+        private readonly string dir = Path.Combine(Path.GetTempPath(), "cra-" + Guid.NewGuid().ToString("N"));
+
+        public SelectionFormTests()
+        {
+            Directory.CreateDirectory(dir);
+            Environment.SetEnvironmentVariable("IPPBX_CONFIG_DIR", dir);
+            File.WriteAllText(Path.Combine(dir, "pbx.xml"),
+                "<IpPbx><Reseller ID='1' Name='Resell'/><Tenant ID='1' Name='Alpha' Domain='alpha.test' ResellerID='1'/><Tenant ID='2' Name='Beta' Domain='beta.test' ResellerID='1'/>" +
+                "<User ID='1' Name='Admin' Upn='admin@alpha.test' TenantID='1' Roles='CallRoutingAdmin'/>" +
+                "<User ID='2' Name='Manager' Upn='manager@alpha.test' TenantID='1' Roles='TenantManagerAdmin CallRoutingAdmin'/>" +
+                "<User ID='3' Name='Carla' Upn='carla@beta.test' TenantID='2'/><User ID='4' Name='operator' Shortname='operator' TenantID='2'/></IpPbx>");
+            CommonLoginWrapper.TunnelEndpointAddress = "pbx";
+        }
+
+        public void Dispose()
+        {
+            Environment.SetEnvironmentVariable("IPPBX_CONFIG_DIR", null);
+            Directory.Delete(dir, true);
+        }
+
+        private static string Token(string upn) =>
+            B64("{\"alg\":\"none\"}") + "." + B64("{\"upn\":\"" + upn + "\"}") + ".";
+
+        private static string B64(string text) => Convert.ToBase64String(Encoding.UTF8.GetBytes(text)).TrimEnd('=').Replace('+', '-').Replace('/', '_');
+
+        private static T Field<T>(SelectionForm form, string name) =>
+            (T)typeof(SelectionForm).GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form);
+
+        private static string[] Names(DataGridView grid) => grid.Rows.Cast<DataGridViewRow>().Select(r => (string)r.Cells["Name"].Value).ToArray();
+
+        [Fact]
+        public void CallRoutingAdmin_PicksAUserOfTheOwnTenant()
+        {
+            using (var form = new SelectionForm(new AuthenticationResult { AccessToken = Token("admin@alpha.test") }))
+            {
+                form.Show();
+                var grid = Field<DataGridView>(form, "dataGridView");
+                Assert.Equal(new[] { "Admin", "Manager" }, Names(grid));
+
+                grid.ClearSelection();
+                grid.Rows[1].Selected = true;
+                Field<Button>(form, "buttonStartCRM").PerformClick();
+
+                Assert.Equal(DialogResult.OK, form.DialogResult);
+                Assert.Equal(2, form.SelectedUserId);
+                Assert.Equal("manager@alpha.test", form.SelectedUpn);
+            }
+        }
+
+        [Fact]
+        public void TenantManager_ChoosesATenantThenSeesItsUsersWithoutSystemUsers()
+        {
+            using (var form = new SelectionForm(new AuthenticationResult { AccessToken = Token("manager@alpha.test") }))
+            {
+                form.Show();
+                var grid = Field<DataGridView>(form, "dataGridView");
+                Assert.Equal(new[] { "Alpha", "Beta" }, Names(grid));
+
+                grid.ClearSelection();
+                grid.Rows[1].Selected = true;
+                typeof(SelectionForm).GetMethod("dataGridView_CellClick", BindingFlags.NonPublic | BindingFlags.Instance)
+                    .Invoke(form, new object[] { grid, new DataGridViewCellEventArgs(0, 1) });
+
+                Assert.Equal(2, form.SelectedTenantId);
+                Assert.Equal(new[] { "Carla" }, Names(grid));
+            }
+        }
+    }
+}
