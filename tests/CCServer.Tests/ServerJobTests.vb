@@ -11,7 +11,8 @@ Imports VellaTo.GeneralEnums
 ''' <summary>
 ''' The jobs the server does on its own: the e-mail channel on the machine's mail servers (exim4 and
 ''' dovecot on loopback with the mailbox mccmail, as .ci/mail-setup.sh sets them up), database backup
-''' and restore through the SQL Server stand-in, and a web chat visitor on the SignalR hubs.
+''' and restore through the SQL Server stand-in, a web chat visitor on the SignalR hubs, and an alarm
+''' mailed to that mailbox and sent as an SNMP trap.
 ''' </summary>
 Partial Public Class ServerTests
 
@@ -102,5 +103,48 @@ Partial Public Class ServerTests
         Finally
             web.Stop()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnIndicatorOverItsThresholdRaisesAnAlarmThatIsMailedAndTrapped()
+        GlobalElements.RefreshTables()
+        Using manager As New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Loopback, 0))
+            With ServerDataAdminTasks.MCCServerData
+                .EMailConfiguration.SMTPServer = New VellaTo.SMTPServerSettings With {.Host = "127.0.0.1", .Port = 25, .SenderEmail = "mcc@localhost", .TrustAllCertificates = True, .UseSpecificSettings = True}
+                .SNMPServer = "127.0.0.1"
+                .SNMPPort = CType(manager.Client.LocalEndPoint, Net.IPEndPoint).Port
+                .SNMPVersion = VellaTo.SNMP.SNMPVersion.V2
+            End With
+            SeverityAdminTasks.SaveSeverity(New VellaTo.AlarmSystem.Severity With {.Severity = 1, .Name = "Critical", .SendEMail = True, .SendSnmp = True}, False)
+            Dim severity = SeverityAdminTasks.GetSeverityList().Single(Function(s) s.Name = "Critical")
+            Dim indicator As New wellevex.PerformanceIndicators.GeneralPerformanceIndicator With {.Name = "Queue " & Guid.NewGuid().ToString("N"), .Formula = "1", .Order = VellaTo.AlarmSystem.ValueOrder.Ascending}
+            PerformanceIndicatorAdminTasks.SavePerformanceIndicator(indicator, False)
+            Dim mapping As New VellaTo.SeverityMapping(Of Integer)(VellaTo.AlarmSystem.ValueOrder.Ascending) With {.ID = indicator.ID, .EMailAddresses = "mccmail@localhost", .SNMPTrap = True, .RaiseOnPassiveServer = True}
+            mapping.AddOrUpdate(severity, 1)
+            SeverityMappingAdminTasks.SaveSeverityMapping(mapping, False)
+
+            IndicatorEvaluatorAdminTasks.GeneralEvaluators.Evaluate()
+
+            manager.Client.ReceiveTimeout = 10000
+            Assert.Contains(indicator.Name, System.Text.Encoding.ASCII.GetString(manager.Receive(Nothing)))
+            Dim subject As String = Nothing
+            Using pop As New MailKit.Net.Pop3.Pop3Client()
+                For attempt = 1 To 50
+                    pop.Connect("127.0.0.1", 110, MailKit.Security.SecureSocketOptions.None)
+                    pop.Authenticate("mccmail", "mccmail")
+                    For index = 0 To pop.Count - 1
+                        Dim mail = pop.GetMessage(index)
+                        If mail.Subject?.Contains(indicator.Name) Then
+                            subject = mail.Subject
+                            pop.DeleteMessage(index)
+                        End If
+                    Next
+                    pop.Disconnect(True)
+                    If subject IsNot Nothing Then Exit For
+                    Threading.Thread.Sleep(200)
+                Next
+            End Using
+            Assert.StartsWith("Alarm: " & indicator.Name, subject)
+        End Using
     End Sub
 End Class

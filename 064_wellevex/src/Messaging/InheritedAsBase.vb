@@ -86,8 +86,22 @@ Namespace Messaging
                 If Model.IsDefined(type) AndAlso Model(type).BaseType IsNot Nothing Then Return
                 Model.Add(type, False)
                 Model(Base).AddSubType(SubTypeTag(Model(Base), type), type)
+                ' A reader that knows the type but can't construct it makes it as its base is made.
+                If type.GetConstructor(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, System.Type.EmptyTypes, Nothing) Is Nothing Then
+                    Model(type).SetFactory(GetType(InheritedAsBase).GetMethod(NameOf(CreateAsBase)))
+                End If
             End SyncLock
         End Sub
+
+        ''' <summary>
+        ''' The instance a reader gets for a marked type without a parameterless constructor: the type
+        ''' with the parameterless constructor of the base it is written as run on it.
+        ''' </summary>
+        Public Function CreateAsBase(type As Type) As Object
+            Dim Instance = Runtime.Serialization.FormatterServices.GetUninitializedObject(type)
+            SerializedAs(type).GetConstructor(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, System.Type.EmptyTypes, Nothing).Invoke(Instance, Nothing)
+            Return Instance
+        End Function
 
         ''' <summary>
         ''' The contract base a marked type is written as, or Nothing where it has none.
