@@ -138,25 +138,6 @@ Partial Public Class AdministrationSnapin
 
 #End Region
 
-    Private Sub API_TrackingDataSyncCompleted(ByVal progress As Integer, ByVal total As Integer)
-        Try
-            ' All balloons share the one tray icon, so a new balloon replaces any one still
-            ' showing.
-            Dim notify = MCCNotify
-            notify.BalloonTipIcon = ToolTipIcon.Info
-            notify.BalloonTipTitle = Localizer.Localize("SyncCompleted")
-            ' Integer division is not used: progress / total is a Double that CInt rounds to
-            ' nearest even. When total is 0 the result is Infinity or NaN, CInt throws
-            ' OverflowException, the Catch logs it and no balloon appears.
-            Dim s As String = String.Format("{0}: {1} %", Localizer.Localize("Synchronized"), CInt(progress / total))
-            notify.BalloonTipText = s
-            ' The timeout is in milliseconds; Windows may use its own display time instead.
-            notify.ShowBalloonTip(60000)
-        Catch ex As Exception
-            Trace.Error(ex)
-        End Try
-    End Sub
-
     Private Sub API_DatabaseClean(sender As Object, e As wellevex.DatabaseCleanResultEventArgs)
         Try
             Dim frm = New InfoForm(API, 300)

@@ -56,6 +56,7 @@ Partial Public Class AdministrationSnapin
         AddHandler API.Administrators.ValueChanged, AddressOf SetServerStrings
         AddHandler API.Administrators.ValueAdded, AddressOf SetServerStrings
         AddHandler API.Administrators.Reset, AddressOf ResetServerStrings
+        JoinServerMessageHandlers()
 
     End Sub
 

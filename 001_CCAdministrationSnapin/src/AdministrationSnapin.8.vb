@@ -143,19 +143,6 @@ Partial Public Class AdministrationSnapin
         End Try
     End Sub
 
-    Private Sub Server_OnConfigSyncCount(ByVal sender As Object, ByVal e As wellevex.SynchronizationElementCountEventArgs) Handles API.SynchronizationElementCountReceived
-        Try
-            SnapIn.BeginInvokeIfRequired(Sub()
-                                             ShowSyncCountToolTip(0, e.Count)
-                                         End Sub)
-            ' SetServerStrings is queued after the percentage update, so the node text reads the
-            ' new value.
-            SetServerStrings()
-        Catch ex As Exception
-            AdminTrace.Error(ex)
-        End Try
-    End Sub
-
     Private Sub Server_OnServerDataReceived(ByVal sender As Object, ByVal e As wellevex.ServerDataEventArgs) Handles API.ServerConfigurationReceived
         Try
             SnapIn.BeginInvokeIfRequired(Sub()
@@ -174,28 +161,6 @@ Partial Public Class AdministrationSnapin
         End Try
     End Sub
 
-    Private Sub Server_OnStandbyLicensingError(ByVal sender As Object, ByVal e As wellevex.StandbyLicensingErrorEventArgs) Handles API.StandbyLicensingErrorReceived
-        Try
-            SnapIn.BeginInvokeIfRequired(Sub()
-                                             ' The message reads "<server type> <NoLicense>!", then
-                                             ' the missing features, then a blank line and the CheckLicense
-                                             ' text. Only a Yes answer starts CCAdministrator.exe
-                                             ' from the master path with the argument "Server".
-                                             If (MsgBox(String.Format("{0} {1}!{2}{3}{2}{2}{4}", e.ServerType, Localizer.Localize("NoLicense"), vbNewLine, String.Join(", ", e.Missing_Licenses.Keys.Select(Function(f) f.FeatureType.ToString)), Localizer.Localize("CheckLicense")), MsgBoxStyle.Critical Or MsgBoxStyle.YesNo,
-                                             "NoLicense") = MsgBoxResult.Yes) Then
-                                                 Dim tmpProcess As New Process
-                                                 tmpProcess.StartInfo.FileName = Path() & "\CCAdministrator.exe"
-                                                 tmpProcess.StartInfo.CreateNoWindow = True
-                                                 tmpProcess.StartInfo.UseShellExecute = True
-                                                 tmpProcess.StartInfo.Arguments = "Server"
-                                                 tmpProcess.Start()
-                                             End If
-                                         End Sub)
-        Catch ex As Exception
-            AdminTrace.Error(ex)
-        End Try
-    End Sub
-
     Private Sub Server_OnConnectionLost() Handles API.Disconnected
         Try
             SetServerStrings()
@@ -204,45 +169,6 @@ Partial Public Class AdministrationSnapin
         End Try
     End Sub
 
-    Private Sub Server_OnUnregister(ByVal sender As Object, ByVal e As wellevex.UnregisterEventArgs) Handles API.Unregistered
-        Try
-            ' Only a failed registration shows a box. Every unregister reason still refreshes the
-            ' node, which then shows the disconnected state.
-            If e.UnregisterReason = wellevex.UnregisterReason.RegistrationTimeOut Then
-                SnapIn.BeginInvokeIfRequired(Sub()
-                                                 MsgBox(Localizer.Localize("RegistraionFailed"), MsgBoxStyle.OkOnly, Localizer.Localize("LoginError"))
-                                             End Sub)
-            End If
-            SetServerStrings()
-        Catch ex As Exception
-            AdminTrace.Error(ex)
-        End Try
-    End Sub
-
-
-    Private Sub Server_OnBackupCreated(ByVal sender As Object, ByVal e As wellevex.DatabaseBackupEventArgs) Handles API.DatabaseBackupCreated
-        SnapIn.BeginInvokeIfRequired(Sub()
-                                         MsgBox(String.Format("{0}:{2}{1}", Localizer.Localize("DatabaseBackupCreated"), e.BackupFile, vbNewLine),
-                                                MsgBoxStyle.OkOnly, Localizer.Localize("Password"))
-                                     End Sub)
-    End Sub
-
-    Private Sub server_OnBackupDeleted(ByVal sender As Object, ByVal e As wellevex.DatabaseBackupEventArgs) Handles API.DatabaseBackupDeleted
-        SnapIn.BeginInvokeIfRequired(Sub()
-                                         MsgBox(String.Format("{0}:{2}{1}", Localizer.Localize("DatabaseBackupDeleted"), e.BackupFile, vbNewLine),
-                                                MsgBoxStyle.OkOnly, Localizer.Localize("Password"))
-                                     End Sub)
-    End Sub
-
-    Private Sub server_OnBackupRestored(ByVal sender As Object, ByVal e As wellevex.DatabaseBackupEventArgs) Handles API.DatabaseBackupRestored
-        SnapIn.BeginInvokeIfRequired(Sub()
-                                         ' Here {0} is the line break, so the text starts on a new
-                                         ' line and leaves a blank line before the
-                                         ' ServiceMustRestart notice.
-                                         MsgBox(String.Format("{0}:{1}{0}{0}{2}", vbNewLine, Localizer.Localize("DatabaseBackupRestored"), Localizer.Localize("ServiceMustRestart")),
-                                                MsgBoxStyle.OkOnly, Localizer.Localize("Password"))
-                                     End Sub)
-    End Sub
 
     Private Sub ShowSyncCountToolTip(ByVal Synchronized As Integer,
                                                    ByVal AllSynchronizationMessages As Integer)
@@ -376,23 +302,6 @@ Partial Public Class AdministrationSnapin
 
 #End Region
 
-#Region "Database Cleaning"
-    Private Sub Server_OnDatabaseCleanResult(sender As Object, e As wellevex.DatabaseCleanResultEventArgs) Handles API.DatabaseCleanResultReceived
-        Try
-            SnapIn.BeginInvokeIfRequired(Sub()
-                                             ' Nothing cleaned shows nothing; otherwise the number
-                                             ' of removed entries is shown.
-                                             If e.Total = 0 Then
-                                             Else
-                                                 MsgBox(String.Format("{0}: {1}", Localizer.Localize("DatabaseCleanTotal"), e.Total), MsgBoxStyle.Information)
-                                             End If
-                                         End Sub)
-        Catch ex As Exception
-            AdminTrace.Error(ex)
-        End Try
-    End Sub
-#End Region
-
     Private Sub OnSkillProfileRelations(ByVal sender As Object, ByVal e As wellevex.ProfileRelationEventArgs) Handles API.SkillProfileRelationsReceived
         ' Only relations for the logged-in administrator's own ID rebuild the tree. Nodes are only
         ' created once licensing data has arrived.
@@ -452,67 +361,4 @@ Partial Public Class AdministrationSnapin
         SetServerStrings()
     End Sub
 
-#Region "Alarms"
-
-    ''' <summary>Alarm pop-ups that are open, by alarm ID; a resolved alarm closes its pop-up.</summary>
-    Private ReadOnly InfoPopups As New System.Collections.Concurrent.ConcurrentDictionary(Of String, InfoForm)
-
-    ''' <summary>Index of the form among the application's open forms; -1 when it is no longer open.</summary>
-    Private Function GetInfoFormComponentIndex(form As Control) As Integer
-        Return Application.OpenForms.Cast(Of Form)().ToList().IndexOf(TryCast(form, Form))
-    End Function
-
-    Private Sub API_AlarmResolved(ByVal sender As Object, ByVal e As AlarmResolvedEvent) Handles API.AlarmResolved
-        Try
-            SnapIn.BeginInvokeIfRequired(Sub()
-                                             ' A popup is only closed if it is still registered
-                                             ' for this alarm ID and still found among the info
-                                             ' form components. Exceptions raised while closing
-                                             ' are ignored.
-                                             If InfoPopups.ContainsKey(e.Alarm.ID) Then
-                                                 Try
-                                                     If Not InfoPopups(e.Alarm.ID) Is Nothing AndAlso
-                                                GetInfoFormComponentIndex(CType(InfoPopups(e.Alarm.ID), Control)) > -1 Then
-                                                         InfoPopups(e.Alarm.ID).Close()
-                                                     End If
-                                                 Catch ex As Exception
-
-                                                 End Try
-
-                                             End If
-                                         End Sub)
-        Catch ex As Exception
-            AdminTrace.Error(ex)
-        End Try
-    End Sub
-
-    Private Sub API_AlarmsReceived(ByVal sender As Object, ByVal e As AlarmsReceivedEvent) Handles API.AlarmsReceived
-        Try
-            SnapIn.BeginInvokeIfRequired(Sub()
-
-                                         End Sub)
-        Catch ex As Exception
-            AdminTrace.Error(ex)
-        End Try
-    End Sub
-
-    Private Sub API_AlarmUpdated(ByVal sender As Object, ByVal e As AlarmUpdatedEvent) Handles API.AlarmUpdated
-        Try
-            SnapIn.BeginInvokeIfRequired(Sub()
-
-                                         End Sub)
-        Catch ex As Exception
-            AdminTrace.Error(ex)
-        End Try
-    End Sub
-    Private Sub API_AlarmOccurred(ByVal sender As Object, ByVal e As AlarmOccurredEvent) Handles API.AlarmOccurred
-        Try
-            SnapIn.BeginInvokeIfRequired(Sub()
-
-                                         End Sub)
-        Catch ex As Exception
-            AdminTrace.Error(ex)
-        End Try
-    End Sub
-#End Region
 End Class

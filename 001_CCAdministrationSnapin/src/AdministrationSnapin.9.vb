@@ -22,6 +22,7 @@ Partial Public Class AdministrationSnapin
     Inherits ScopeNode
 
 #Region " Attributes & Properties "
+    Private ReadOnly OnAdminEventLockObject As New Object
 
 #End Region
 
@@ -30,182 +31,15 @@ Partial Public Class AdministrationSnapin
 
 #Region " Client Connection "
     ''' <summary>
-    ''' Dispatches server notifications by their EventType string. The lock only covers choosing the
+    ''' Dispatches server notifications by the type of their event data. The lock only covers choosing the
     ''' case and queuing the work. Each queued item runs later on a thread-pool thread, after the
     ''' lock is released, so two pop-ups can be built at the same time.
+    ''' The wrap-up, logoff, chat, login, admin error and synchronization events are handled in .4 and .8.
     ''' </summary>
-    Private Sub ClsAdmin_AdminEvent(sender As Object, e As AdminEventArgs)
+    Private Sub ClsAdmin_AdminEvent(sender As Object, e As EventArgs) Handles API.CampaignExceptionReceived, API.PowerDialerInfoReceived, API.GeneralInfoReceived
         SyncLock OnAdminEventLockObject
-        Select Case e.EventType
-            Case "SETWRAPUPTIMER"
-                ' The conversion to the derived event-args type runs here, before queuing and
-                ' outside any Try. An args object of another type raises InvalidCastException on
-                ' the raising thread instead of being traced.
-                Dim evt As AgentEventArgs = e
-
-                ' Each pop-up is built on a thread-pool thread, and this handler returns as soon
-                ' as the work is queued.
-                System.Threading.ThreadPool.QueueUserWorkItem(Sub()
-                                                                  Try
-                                                                      Dim frm As New WrapupRequest(API) With {
-                                                                          .Agent = evt.Agent
-                                                                      }
-                                                                      ShowTopMostForm(frm)
-                                                                  Catch ex As Exception
-                                                                      AdminTrace.Error(ex)
-                                                                  End Try
-                                                              End Sub)
-            Case "LOGOFFREQUEST"
-                Dim evt As AgentEventArgs = e
-
-                System.Threading.ThreadPool.QueueUserWorkItem(Sub()
-                                                                  Try
-                                                                      Dim frm As New LogoffRequest(API) With {
-                                                                          .Agent = evt.Agent
-                                                                      }
-                                                                      ShowTopMostForm(frm)
-                                                                  Catch ex As Exception
-                                                                      AdminTrace.Error(ex)
-                                                                  End Try
-                                                              End Sub)
-            ' Chat messages are routed three ways. A Close action closes the agent's window, an
-            ' agent-authored message goes to the open window, and anything else opens a new
-            ' window.
-            Case GeneralDefinitions.SV_EventType.ToString
-                Dim evt As InternalChatMessageEventArgs = e
-                Select Case evt.Message.Type
-                    Case GeneralDefinitions.Chat_Type.Discuss, GeneralDefinitions.Chat_Type.Request
-                        If evt.Message.Action = GeneralDefinitions.Chat_Action.Close Then
-                            Dim agentEvt As AgentEventArgs = evt
-
-                            System.Threading.ThreadPool.QueueUserWorkItem(Sub()
-                                                                              Try
-                                                                                  ' A Close action for an agent without an open window
-                                                                                  ' does nothing.
-                                                                                  If Chat.ChatWindows.ContainsKey(agentEvt.Agent.ID) Then
-                                                                                      Dim frm As ChatForm = Chat.ChatWindows(agentEvt.Agent.ID)
-                                                                                      ' TryRemove writes the removed window into frm,
-                                                                                      ' which is then closed.
-                                                                                      Chat.ChatWindows.TryRemove(agentEvt.Agent.ID, frm)
-                                                                                      frm.Close()
-                                                                                  End If
-                                                                              Catch excoa As Exception
-                                                                                  AdminTrace.Error(excoa)
-                                                                              End Try
-                                                                          End Sub)
-                        ElseIf evt.Message.Author = GeneralDefinitions.Chat_Author.Agent Then
-                            System.Threading.ThreadPool.QueueUserWorkItem(Sub()
-                                                                              Try
-                                                                                  ' An agent's message is only added to a window that
-                                                                                  ' is already registered. With none, the lookup
-                                                                                  ' throws, the Catch traces it and the message is not
-                                                                                  ' shown.
-                                                                                  Dim frm As ChatForm = Chat.ChatWindows(evt.Agent.ID)
-                                                                                  frm.AddMessage(evt.Message)
-
-                                                                                  frm.Activate()
-                                                                                  frm.Show()
-                                                                                  frm.Visible = True
-                                                                                  ' TopMost is set last, after the window has been
-                                                                                  ' shown and activated, so it stays above non-topmost
-                                                                                  ' windows such as the console.
-                                                                                  frm.TopMost = True
-                                                                              Catch exoa As Exception
-                                                                                  GeneralTrace.Trace.Error(exoa)
-                                                                              End Try
-                                                                          End Sub)
-                        Else
-                            System.Threading.ThreadPool.QueueUserWorkItem(Sub()
-                                                                              Try
-                                                                                  ' Agents is keyed by the agent ID as a string, while
-                                                                                  ' ChatWindows uses the numeric ID.
-                                                                                  Dim frm As New ChatForm(evt.Message, evt.Agent.ID, API.Agents.TryGetValue(evt.Agent.ID.ToString).Name, API)
-                                                                                  Chat.ChatWindows.TryAdd(evt.Agent.ID, frm)
-                                                                                  ' OnChatClosed, run on ChatClosed, removes the entry
-                                                                                  ' and asks the server to close the chat.
-                                                                                  AddHandler frm.ChatClosed, AddressOf OnChatClosed
-                                                                                  frm.Show()
-                                                                                  frm.Activate()
-                                                                                  frm.TopMost = True
-                                                                              Catch exoa As Exception
-                                                                                  GeneralTrace.Trace.Error(exoa)
-                                                                              End Try
-                                                                          End Sub)
-                        End If
-                End Select
-
-            Case AdminEventType.Register.ToString
-                Dim evt As RegisterEventArgs = e
-
-                System.Threading.ThreadPool.QueueUserWorkItem(Sub()
-                                                                  Try
-
-                                                                      ' Both branches call RealRegister and then
-                                                                      ' TimeChanged; they differ only in how the culture
-                                                                      ' is applied. From version 5.2 on, the help callback
-                                                                      ' is registered and the current culture is reapplied
-                                                                      ' by name. Below it, CurrentCulture is first
-                                                                      ' replaced by the administrator's culture.
-                                                                      If OSVersion >= New OSVersionLib.OSVersionInfo("5.2") Then
-                                                                          RealRegister(evt.Administrator, evt.State, evt.LoginResult, evt.LicensingOK, evt.LoggedinHost)
-                                                                          ' Culture handling is skipped when nobody is logged
-                                                                          ' in or the administrator has no culture.
-                                                                          ' TimeChanged, UpdateAdministrator and the trace
-                                                                          ' prefix still run.
-                                                                          If Not API.LoggedinAdministrator Is Nothing AndAlso Not evt.Administrator.Culture Is Nothing Then
-                                                                              SnapInCallbackService.RegisterSnapInHelpTopicCallback(SnapIn, AddressOf DisplayHelp)
-                                                                              Call SetCulture(GeneralFunctions.CurrentCulture.Name)
-                                                                          End If
-                                                                          TimeChanged(Me, New EventArgs)
-                                                                      Else
-                                                                          RealRegister(evt.Administrator, evt.State, evt.LoginResult, evt.LicensingOK, evt.LoggedinHost)
-                                                                          If Not API.LoggedinAdministrator Is Nothing AndAlso Not evt.Administrator.Culture Is Nothing Then
-                                                                              GeneralFunctions.CurrentCulture = New CultureInfo(evt.Administrator.Culture)
-                                                                              Call SetCulture(evt.Administrator.Culture)
-                                                                          End If
-                                                                          TimeChanged(Me, New EventArgs)
-                                                                      End If
-                                                                      API.UpdateAdministrator()
-                                                                      ' Prefixes trace output with the server name; a name
-                                                                      ' of Srv1 gives "Srv1: ".
-                                                                      AdminTrace.Head = String.Format("{0}: ", API.Name)
-                                                                  Catch ex As Exception
-                                                                      AdminTrace.Error(ex)
-                                                                  End Try
-                                                              End Sub)
-
-            Case AdminEventType.RegistrationDuplicate.ToString
-                Dim evt As RegisterEventArgs = e
-
-                System.Threading.ThreadPool.QueueUserWorkItem(Sub()
-                                                                  Try
-                                                                      Dim Form As New InfoForm(API, 300)
-                                                                      ' A LoginResult not listed here leaves the form
-                                                                      ' title at its default, and that default is then
-                                                                      ' copied into the text below.
-                                                                      Select Case evt.LoginResult
-                                                                          Case GeneralEnums.LoginResult.WrongPass
-                                                                              Form.Text = Localizer.Localize("WrongUserOrPassword")
-                                                                          Case GeneralEnums.LoginResult.NoLicense
-                                                                              Form.Text = Localizer.Localize("NoLicense")
-                                                                              ' Only the NoLicense outcome changes the actions
-                                                                              ' pane, by adding a LicManager action.
-                                                                              ActionsPaneItems.Add(Helpers.CreateAction("LicManager"))
-                                                                          Case GeneralEnums.LoginResult.LoginNotPossible
-                                                                              Form.Text = Localizer.Localize("LoginImpossible")
-                                                                          Case GeneralEnums.LoginResult.SecondLogin
-                                                                              ' Shows which host holds the existing session, as
-                                                                              ' "<localized SecondLogin> (<host>)".
-                                                                              Form.Text = String.Format("{0} ({1})", Localizer.Localize("SecondLogin"), evt.LoggedinHost)
-                                                                      End Select
-                                                                      Form.InfoText.Text = Form.Text
-                                                                      ShowForm(Form)
-                                                                  Catch ex As Exception
-                                                                      GeneralTrace.Trace.Error(ex)
-                                                                  End Try
-                                                              End Sub)
-
-            Case GeneralDefinitions.CampaignExceptionMessage.ToString
+        Select Case e.GetType
+            Case GetType(CampaignExceptionEventArgs)
                 Dim evt As CampaignExceptionEventArgs = e
 
                 System.Threading.ThreadPool.QueueUserWorkItem(Sub()
@@ -240,7 +74,7 @@ Partial Public Class AdministrationSnapin
                                                                       GeneralTrace.Trace.Error(ex)
                                                                   End Try
                                                               End Sub)
-            Case AdminEventType.PowerDialerInfo.ToString
+            Case GetType(PowerDialerInfoEventArgs)
                 Dim evt As PowerDialerInfoEventArgs = e
 
                 System.Threading.ThreadPool.QueueUserWorkItem(Sub()
@@ -262,7 +96,7 @@ Partial Public Class AdministrationSnapin
                                                                   End Try
                                                               End Sub)
 
-            Case AdminEventType.GeneralInfo.ToString
+            Case GetType(GeneralInfoEventArgs)
                 Dim evt As GeneralInfoEventArgs = e
 
                 System.Threading.ThreadPool.QueueUserWorkItem(Sub()
@@ -314,112 +148,6 @@ Partial Public Class AdministrationSnapin
                                                                       GeneralTrace.Trace.Error(ex)
                                                                   End Try
                                                               End Sub)
-
-            Case AdminEventType.AdminError.ToString
-                Dim evt As AdminErrorEventArgs = e
-
-                System.Threading.ThreadPool.QueueUserWorkItem(Sub()
-                                                                  Try
-                                                                      Dim Form As New InfoForm(API, 300)
-                                                                      ' The localized severity is upper-cased in the
-                                                                      ' title, so a severity localized as "Warning" gives
-                                                                      ' a title starting "WARNING: ".
-                                                                      Form.Text = $"{Localizer.Localize(evt.ErrorSeverity.ToString).ToUpper}: {Localizer.Localize(evt.ErrorType.ToString)}"
-
-                                                                      With Form
-                                                                          .InfoText.Text = Localizer.Localize(evt.ErrorType.ToString)
-
-                                                                          Select Case evt.ErrorType
-                                                                              Case GeneralEnums.AdminErrorType.FailureSynchronizingDispositionCodes
-                                                                                  ' New Collection(Of String)(list) wraps ErrorText
-                                                                                  ' rather than copying it, and is only used to reach
-                                                                                  ' ToCommaSeparatedString. ErrorText must not be
-                                                                                  ' Nothing, since Count is read first.
-                                                                                  If evt.ErrorText.Count > 0 Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorAgentList")} {(New Collection(Of String)(evt.ErrorText)).ToCommaSeparatedString}"
-                                                                                  End If
-                                                                              Case GeneralEnums.AdminErrorType.LineVoicemailDetection
-                                                                                  If Not String.IsNullOrEmpty(evt.ErrorIdentifier) Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorAgent")}: {evt.ErrorIdentifier}"
-                                                                                  End If
-                                                                                  If evt.ErrorText.Count > 0 Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorDisconnectReasons")}: {New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
-                                                                                  End If
-                                                                                  If evt.AdditionalInfoAboutLastOccurence.Count > 0 Then
-                                                                                      ' The last-occurrence value at index 0 is printed
-                                                                                      ' only when it differs from the joined ErrorText, so
-                                                                                      ' a single reason equal to it is not listed twice.
-                                                                                      ' Indexes 1 and 2 are optional.
-                                                                                      If Not New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString = evt.AdditionalInfoAboutLastOccurence.Item(0) Then
-                                                                                          .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorLastDisconnectReason")}: {evt.AdditionalInfoAboutLastOccurence.Item(0)}"
-                                                                                      End If
-                                                                                      ' %C takes index 1 and %D takes index 2 passed
-                                                                                      ' through OTOS. A missing index yields "-". With two
-                                                                                      ' items, %C gets the second item and %D becomes "-".
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{(Localizer.Localize("AdminErrorLineFailureAdditonalInfo")).Replace("%C", If(evt.AdditionalInfoAboutLastOccurence.Count > 1, evt.AdditionalInfoAboutLastOccurence.Item(1), "-")).Replace("%D", If(evt.AdditionalInfoAboutLastOccurence.Count > 2, GeneralFunctions.OTOS(evt.AdditionalInfoAboutLastOccurence.Item(2)), "-"))}"
-                                                                                  End If
-
-                                                                              Case GeneralEnums.AdminErrorType.MailNotParsed
-                                                                                  If Not String.IsNullOrEmpty(evt.ErrorIdentifier) Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorMailMessageID")}: {evt.ErrorIdentifier}"
-                                                                                  End If
-                                                                                  If evt.ErrorText.Count > 0 Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorMailHeaders")}:"
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
-                                                                                  End If
-
-                                                                              Case GeneralEnums.AdminErrorType.NoSMTPInfo, GeneralEnums.AdminErrorType.FailureSendingEMail
-                                                                                  If evt.ErrorText.Count > 0 Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorExceptions")}{New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
-                                                                                  End If
-
-                                                                              Case GeneralEnums.AdminErrorType.ParsingError
-                                                                                  If Not String.IsNullOrEmpty(evt.ErrorIdentifier) Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorMailMessageID")}: {evt.ErrorIdentifier}"
-                                                                                  End If
-                                                                                  If evt.ErrorText.Count > 0 Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorExceptions")}: {New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
-                                                                                  End If
-                                                                                  If evt.AdditionalInfoAboutLastOccurence.Count > 0 Then
-                                                                                      If Not New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString = evt.AdditionalInfoAboutLastOccurence.Item(0) Then
-                                                                                          .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorLastException")}: {evt.AdditionalInfoAboutLastOccurence.Item(0)}"
-                                                                                      End If
-                                                                                      ' Same layout as the line-failure case: %T takes
-                                                                                      ' index 1 and %H takes OTOS of index 2, each falling
-                                                                                      ' back to "-".
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{(Localizer.Localize("AdminErrorParsingMailAdditonalInfo")).Replace("%T", If(evt.AdditionalInfoAboutLastOccurence.Count > 1, evt.AdditionalInfoAboutLastOccurence.Item(1), "-")).Replace("%H", If(evt.AdditionalInfoAboutLastOccurence.Count > 2, GeneralFunctions.OTOS(evt.AdditionalInfoAboutLastOccurence.Item(2)), "-"))}"
-                                                                                  End If
-
-                                                                              Case Else
-                                                                                  If Not String.IsNullOrEmpty(evt.ErrorIdentifier) Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{evt.ErrorIdentifier}"
-                                                                                  End If
-                                                                                  If evt.ErrorText.Count > 0 Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
-                                                                                  End If
-                                                                                  If evt.AdditionalInfoAboutLastOccurence.Count > 0 Then
-                                                                                      .InfoText.Text &= $"{Environment.NewLine}{evt.AdditionalInfoAboutLastOccurence}"
-                                                                                  End If
-                                                                          End Select
-                                                                          ' The first timestamp is always shown. The last
-                                                                          ' timestamp and the count appear only when the error
-                                                                          ' occurred more than once since the previous
-                                                                          ' message.
-                                                                          .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("FirstOccurrenceTimeStamp")}: {evt.FirstOccurrenceTimeStamp}"
-                                                                          If evt.NumberOfOccurrences > 1 Then
-                                                                              .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("LastOccurrenceTimeStamp")}: {evt.LastOccurrenceTimeStamp}"
-                                                                              .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("NumberOfOccurrencesSinceLastMessage")}: {evt.NumberOfOccurrences}"
-                                                                          End If
-                                                                          ShowTopMostForm(Form)
-                                                                      End With
-                                                                  Catch ex As Exception
-                                                                      GeneralTrace.Trace.Error(ex)
-                                                                  End Try
-                                                              End Sub)
-
-            Case AdminEventType.SynchronizationElementCount.ToString
-                Dim evt As SynchronizationElementCountEventArgs = e
-
 
         End Select
         End SyncLock

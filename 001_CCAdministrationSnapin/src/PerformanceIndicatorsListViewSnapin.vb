@@ -40,7 +40,7 @@ Public Class PerformanceIndicatorsListViewSnapin
     ''' </summary>
     Protected Friend Overrides Sub ContextMenuClicked(sender As System.Object, e As System.EventArgs)
 
-        Dim item As Utils.Menu.DXMenuItem = CType(sender, Utils.Menu.DXMenuItem)
+        Dim item As DevExpress.Utils.Menu.DXMenuItem = CType(sender, DevExpress.Utils.Menu.DXMenuItem)
         ' The tag is upper-cased because every case in executeMenuClick compares against an
         ' upper-cased literal.
         executeMenuClick(item.Tag.ToString.ToUpper)
@@ -74,7 +74,7 @@ Public Class PerformanceIndicatorsListViewSnapin
                         SnapIn.BeginInvokeIfRequired(Sub()
                                                          Try
                                                              Dim s As New SaveForm(AdminAPI)
-                                                             s.InfoText.Text = Localization.Localizer.Localize("DeletePerformanceIndicator") & ": " & PerformanceIndicator.Name
+                                                             s.InfoText.Text = wellevex.Localization.Localizer.Localize("DeletePerformanceIndicator") & ": " & PerformanceIndicator.Name
                                                              ' Deletion is requested only after OK. The row
                                                              ' disappears when the collection raises
                                                              ' ValueRemoved, which repaints through CountChanged.
@@ -120,11 +120,11 @@ Public Class PerformanceIndicatorsListViewSnapin
             ' named enum, or the cast throws and the cell keeps its default text.
             Select Case e.Column.FieldName.ToUpper
                 Case "Order".ToUpper
-                    e.DisplayText = Localization.Localizer.Localize(CType(e.CellValue, ValueOrder))
+                    e.DisplayText = wellevex.Localization.Localizer.Localize(CType(e.CellValue, ValueOrder))
                 Case "PerformanceIndicatorType".ToUpper
-                    e.DisplayText = Localization.Localizer.Localize(CType(e.CellValue, PerformanceIndicatorType))
+                    e.DisplayText = wellevex.Localization.Localizer.Localize(CType(e.CellValue, PerformanceIndicatorType))
                 Case "State".ToUpper
-                    e.DisplayText = Localization.Localizer.Localize(CType(e.CellValue, VellaTo.PerformanceIndicatorState))
+                    e.DisplayText = wellevex.Localization.Localizer.Localize(CType(e.CellValue, VellaTo.PerformanceIndicatorState))
             End Select
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -167,19 +167,19 @@ Public Class PerformanceIndicatorsListViewSnapin
                 'Show context menu for the owner
 
                 If PerformanceIndicatorFiredContext IsNot Nothing Then
-                    ' Properties and Delete need full Performance_Indicators permission. Add and
+                    ' Properties and Delete need full PerformanceCounters permission. Add and
                     ' Export are offered to anyone who right-clicks a row.
-                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Performance_Indicators) = Permission.Full Then
-                        AddContextMenuEntry(ContextMenu, Localization.Localizer.Localize("Properties"), "PROPERTIES", BitmapManager.GetImage(VellaTo.ControlTypes.PerformanceIndicators))
-                        AddContextMenuEntry(ContextMenu, Localization.Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete))
+                    If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.PerformanceCounters) = VellaTo.Permissions.Base.Permission.Full Then
+                        AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Properties"), "PROPERTIES", BitmapManager.GetImage(VellaTo.ControlTypes.PerformanceIndicators))
+                        AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("Delete"), "DELETE", BitmapManager.GetImage(ControlTypes.Delete))
                     End If
-                    AddContextMenuEntry(ContextMenu, Localization.Localizer.Localize("AddAgentPerformanceIndicator"), "AddAgentPerformanceIndicator".ToUpper, True, BitmapManager.GetImage(New AgentPerformanceIndicator))
-                    AddContextMenuEntry(ContextMenu, Localization.Localizer.Localize("AddContactPerformanceIndicator"), "AddContactPerformanceIndicator".ToUpper, BitmapManager.GetImage(New ConversationPerformanceIndicator))
-                    AddContextMenuEntry(ContextMenu, Localization.Localizer.Localize("AddACDPerformanceIndicator"), "AddACDPerformanceIndicator".ToUpper, BitmapManager.GetImage(New ACDPerformanceIndicator))
-                    AddContextMenuEntry(ContextMenu, Localization.Localizer.Localize("AddCampaignPerformanceIndicator"), "AddCampaignPerformanceIndicator".ToUpper, BitmapManager.GetImage(New CampaignPerformanceIndicator))
-                    AddContextMenuEntry(ContextMenu, Localization.Localizer.Localize("AddGeneralPerformanceIndicator"), "AddGeneralPerformanceIndicator".ToUpper, BitmapManager.GetImage(New GeneralPerformanceIndicator))
-                    AddContextMenuEntry(ContextMenu, Localization.Localizer.Localize("ExportToMIB"), "ExportToMIB".ToUpper, True, BitmapManager.GetImage(ControlTypes.SNMP))
-                    AddContextMenuEntry(ContextMenu, Localization.Localizer.Localize("ExportToMIBOIDsOnly"), "ExportToMIBOIDsOnly".ToUpper, BitmapManager.GetImage(ControlTypes.SNMP, 1))
+                    AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("AddAgentPerformanceIndicator"), "AddAgentPerformanceIndicator".ToUpper, True, BitmapManager.GetImage(New AgentPerformanceIndicator))
+                    AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("AddContactPerformanceIndicator"), "AddContactPerformanceIndicator".ToUpper, BitmapManager.GetImage(New ConversationPerformanceIndicator))
+                    AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("AddACDPerformanceIndicator"), "AddACDPerformanceIndicator".ToUpper, BitmapManager.GetImage(New ACDPerformanceIndicator))
+                    AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("AddCampaignPerformanceIndicator"), "AddCampaignPerformanceIndicator".ToUpper, BitmapManager.GetImage(New CampaignPerformanceIndicator))
+                    AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("AddGeneralPerformanceIndicator"), "AddGeneralPerformanceIndicator".ToUpper, BitmapManager.GetImage(New GeneralPerformanceIndicator))
+                    AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("ExportToMIB"), "ExportToMIB".ToUpper, True, BitmapManager.GetImage(ControlTypes.SNMP))
+                    AddContextMenuEntry(ContextMenu, wellevex.Localization.Localizer.Localize("ExportToMIBOIDsOnly"), "ExportToMIBOIDsOnly".ToUpper, BitmapManager.GetImage(ControlTypes.SNMP, IconManager.ControlState.GREENyellow))
 
                 End If
             End If
@@ -290,39 +290,39 @@ Public Class PerformanceIndicatorsListViewSnapin
         ' These toolbar-style popup entries are built only for the root administrator. Other
         ' administrators reach Add and Export through the row context menu only.
         If AdminAPI.LoggedinAdministrator.IsRootAdmin Then
-            Menu_AddAgentPerformanceIndicator.Caption = Localization.Localizer.Localize("AddAgentPerformanceIndicator")
+            Menu_AddAgentPerformanceIndicator.Caption = wellevex.Localization.Localizer.Localize("AddAgentPerformanceIndicator")
             Menu_AddAgentPerformanceIndicator.Name = "AddAgentPerformanceIndicator"
             Menu_AddAgentPerformanceIndicator.Glyph = BitmapManager.GetImage(New AgentPerformanceIndicator)
             AddContextMenuItem(Menu_AddAgentPerformanceIndicator)
 
-            Menu_AddContactPerformanceIndicator.Caption = Localization.Localizer.Localize("AddContactPerformanceIndicator")
+            Menu_AddContactPerformanceIndicator.Caption = wellevex.Localization.Localizer.Localize("AddContactPerformanceIndicator")
             Menu_AddContactPerformanceIndicator.Name = "AddContactPerformanceIndicator"
             Menu_AddContactPerformanceIndicator.Glyph = BitmapManager.GetImage(New ConversationPerformanceIndicator)
             AddContextMenuItem(Menu_AddContactPerformanceIndicator)
 
-            Menu_AddACDPerformanceIndicator.Caption = Localization.Localizer.Localize("AddACDPerformanceIndicator")
+            Menu_AddACDPerformanceIndicator.Caption = wellevex.Localization.Localizer.Localize("AddACDPerformanceIndicator")
             Menu_AddACDPerformanceIndicator.Name = "AddACDPerformanceIndicator"
             Menu_AddACDPerformanceIndicator.Glyph = BitmapManager.GetImage(New ACDPerformanceIndicator)
             AddContextMenuItem(Menu_AddACDPerformanceIndicator)
 
-            Menu_AddCampaignPerformanceIndicator.Caption = Localization.Localizer.Localize("AddCampaignPerformanceIndicator")
+            Menu_AddCampaignPerformanceIndicator.Caption = wellevex.Localization.Localizer.Localize("AddCampaignPerformanceIndicator")
             Menu_AddCampaignPerformanceIndicator.Name = "AddCampaignPerformanceIndicator"
             Menu_AddCampaignPerformanceIndicator.Glyph = BitmapManager.GetImage(New CampaignPerformanceIndicator)
             AddContextMenuItem(Menu_AddCampaignPerformanceIndicator)
 
-            Menu_AddGeneralPerformanceIndicator.Caption = Localization.Localizer.Localize("AddGeneralPerformanceIndicator")
+            Menu_AddGeneralPerformanceIndicator.Caption = wellevex.Localization.Localizer.Localize("AddGeneralPerformanceIndicator")
             Menu_AddGeneralPerformanceIndicator.Name = "AddGeneralPerformanceIndicator"
             Menu_AddGeneralPerformanceIndicator.Glyph = BitmapManager.GetImage(New GeneralPerformanceIndicator)
             AddContextMenuItem(Menu_AddGeneralPerformanceIndicator)
 
-            Menu_ExportToMIB.Caption = Localization.Localizer.Localize("ExportToMIB")
+            Menu_ExportToMIB.Caption = wellevex.Localization.Localizer.Localize("ExportToMIB")
             Menu_ExportToMIB.Name = "ExportToMIB"
             Menu_ExportToMIB.Glyph = BitmapManager.GetImage(ControlTypes.SNMP)
             AddContextMenuItem(Menu_ExportToMIB, True)
 
-            Menu_ExportToMIBOIDsOnly.Caption = Localization.Localizer.Localize("ExportToMIBOIDsOnly")
+            Menu_ExportToMIBOIDsOnly.Caption = wellevex.Localization.Localizer.Localize("ExportToMIBOIDsOnly")
             Menu_ExportToMIBOIDsOnly.Name = "ExportToMIBOIDsOnly"
-            Menu_ExportToMIBOIDsOnly.Glyph = BitmapManager.GetImage(ControlTypes.SNMP, 1)
+            Menu_ExportToMIBOIDsOnly.Glyph = BitmapManager.GetImage(ControlTypes.SNMP, IconManager.ControlState.GREENyellow)
             AddContextMenuItem(Menu_ExportToMIBOIDsOnly)
         End If
 
@@ -335,7 +335,7 @@ Public Class PerformanceIndicatorsListViewSnapin
                     Try
                         ' Each Add handler passes the form a type that matches the new instance it
                         ' assigns. The two must stay paired when a new kind is added.
-                        Dim f As New PerformanceIndicatorForm(AdminAPI, AlarmSystem.PerformanceIndicatorType.ACDStatistic)
+                        Dim f As New PerformanceIndicatorForm(AdminAPI, AlarmSystem.PerformanceIndicatorType.ACD)
                         f.PerformanceIndicator = New ACDPerformanceIndicator
                         ShowForm(f)
                     Catch ex As Exception
@@ -457,7 +457,7 @@ Public Class PerformanceIndicatorsListViewSnapin
             .DefaultExt = ".mib"
             .SupportMultiDottedExtensions = False
             .AutoUpgradeEnabled = True
-            .Title = Localization.Localizer.Localize("SaveMIB")
+            .Title = wellevex.Localization.Localizer.Localize("SaveMIB")
         End With
         If f.ShowDialog() = DialogResult.OK Then
             Dim m As New SNMP.MIBBase

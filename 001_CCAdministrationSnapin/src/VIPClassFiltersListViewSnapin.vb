@@ -99,7 +99,7 @@ Public Class VIPClassFiltersListViewSnapin
 
     Protected Friend Overrides Sub ListViewControl_PopupMenuShowing(sender As Object, e As PopupMenuShowingEventArgs)
         Try
-            Dim hi As GridHitInfo = Me.ListViewControl.CalcHitInfo(CType(e, DevExpress.Utils.Menu.BasePopupMenuShowingEventArgs).Point)
+            Dim hi As GridHitInfo = Me.ListViewControl.CalcHitInfo(e.Point)
             ' Cleared on every popup so that filters from an earlier popup are never acted on.
             ContextMenu_SelectedVIPClassFilters.Clear()
             Me.ContextMenu = e.Menu

@@ -724,7 +724,10 @@ Partial Public Class Agent
                     Next
 
                     'Allgemeine von Buttons
-                    CreateSuperTip_Reporting()
+                    UpdateReportingSuperTip() : UpdateChartsSuperTip() : UpdateAlarmsSuperTip() : UpdateAgentsSuperTip()
+                    SetControlConfigurationToolTips() : SetConversationAttachedDataToolTips() : SetControlContactsToolTips() : SetControlInformationBarsToolTips()
+                    SetLanguageSettingsToolTips() : SetSkillSettingsToolTips() : SetControlExtendedPhoneCallSwitchBoardToolTips() : SetSoftPhoneToolTips()
+                    SetInternalChatToolTips() : SetBrowserToolTips()
                     CreateSuperTip_ClearLayout()
                     CreateSuperTip_OpenLayout()
 

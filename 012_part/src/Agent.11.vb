@@ -86,6 +86,7 @@ Partial Public Class Agent
 			' preview-dialable, and for presenting ones that are.
 			If (Conversation.State = ConversationState.Alerting AndAlso Not Conversation.IsPreviewDialableCall) Or Conversation.State = ConversationState.OnHold Or (Conversation.State = ConversationState.Presenting And Conversation.IsPreviewDialableCall) Or Conversation.State = ConversationState.Waiting Then
 				Me.InvokeIfRequired(Sub()
+					SetEnteringConversatioPopMenu(Conversation)
 				End Sub)
 			End If
 		End If
@@ -213,7 +214,7 @@ Partial Public Class Agent
 		If ClassificationAvailable Then
 
 			Me.BeginInvokeIfRequired(Sub()
-
+										OpenClassification(conversation, ClassificationMandatory)
 									 End Sub)
 		End If
 	End Sub
@@ -234,7 +235,7 @@ Partial Public Class Agent
 		Try
 			Me.InvokeIfRequired(
 				Sub()
-
+					HandleConversationStateChanged(e)
 				End Sub)
 
 
@@ -291,6 +292,7 @@ Partial Public Class Agent
 
 					Me.InvokeIfRequired(
 						Sub()
+							ConversationPopupControl(conversation)
 						End Sub)
 				End If
 			End If
@@ -371,7 +373,7 @@ Partial Public Class Agent
 
 		Me.InvokeIfRequired(
 			Sub()
-
+				OnWrapupPermissionRequest(e)
 			End Sub)
 
 	End Sub
@@ -407,8 +409,7 @@ Partial Public Class Agent
 
 		Me.InvokeIfRequired(
 			Sub()
-
-
+				OnActivityPermissionRequest(e)
 			End Sub)
 
 	End Sub
@@ -418,22 +419,21 @@ Partial Public Class Agent
 
 		Me.InvokeIfRequired(
 			Sub()
-
-
+				OnLogoffPermissionRequest(e)
 			End Sub)
 
 	End Sub
 	Private Sub OnAgent_ConversationRecipientNotReachableError(ByVal sender As Object, ByVal e As ConversationAgentEventArgs) Handles API.MyAgent_ConversationRecipientNotReachableError
 		Me.InvokeIfRequired(
 			Sub()
-
+				ConversationSendenBlocked(e)
 			End Sub)
 
 	End Sub
 	Private Sub On_MailRecipients(ByVal sender As Object, ByVal e As ConversationMailRecipientsEventArgs) Handles API.My_MailRecipients
 		Me.InvokeIfRequired(
 			Sub()
-
+				MailRecipientEmailAdress(e)
 			End Sub)
 
 	End Sub
@@ -467,14 +467,14 @@ Partial Public Class Agent
 			End If
 			If ChatForm.ChatWindows.ContainsKey(e.Peer) Then
 				BeginInvokeIfRequired(Sub()
-
+									  	Agent_AgentInternalChatMessage(e)
 									  End Sub)
 			Else
 				' Agents is looked up by the peer's string form. A peer with no open window that
 				' is not in Agents gets no window from this handler.
 				If API.Agents.ContainsKey(e.Peer.ToString) Then
 					BeginInvokeIfRequired(Sub()
-
+										  	Agent_AgentInternalChatMessage(e)
 										  End Sub)
 				End If
 			End If
@@ -516,6 +516,7 @@ Partial Public Class Agent
 		Try
 			Me.InvokeIfRequired(
 				Sub()
+					OnAgentGetMime(e)
 				End Sub)
 		Catch ex As Exception
 			trace.Error(ex)
@@ -526,7 +527,7 @@ Partial Public Class Agent
 	Private Sub API_MailFaxContentReceived(ByVal sender As Object, ByVal e As MailFaxContentReceiveEventArgs) Handles API.MailFaxContentReceived
 		Me.InvokeIfRequired(
 			Sub()
-
+				OnAgentGetMime(e)
 			End Sub)
 
 
@@ -535,7 +536,7 @@ Partial Public Class Agent
 	Private Sub API_ChatContentReceived(ByVal sender As Object, ByVal e As ChatContentReceiveEventArgs) Handles API.ChatContentReceived
 		Me.InvokeIfRequired(
 			Sub()
-
+				Agent_OnAgentChatContentReceive(e)
 			End Sub)
 
 
@@ -544,7 +545,7 @@ Partial Public Class Agent
 	Private Sub API_PhonecallContentReceived(ByVal sender As Object, ByVal e As PhonecallContentReceiveEventArgs) Handles API.PhonecallContentReceived
 		Me.InvokeIfRequired(
 			Sub()
-
+				Agent_OnAgentPhoneCallReceive(e)
 			End Sub)
 
 
@@ -567,7 +568,7 @@ Partial Public Class Agent
 
 				BeginInvokeIfRequired(
 				Sub()
-
+					Me.VersionCheck()
 				End Sub)
 			ElseIf (API.SusExpiryDate - wellevex.ServerTime.Now).Days <= 90 Then
 				' TimeSpan.Days truncates, so 90 days and 23 hours counts as 90 and the notice
@@ -702,8 +703,7 @@ Partial Public Class Agent
 	Private Sub API_my_AgentManualCreateResultReceived(sender As Object, e As ManualCreateConversationResultReceivedEventArgs) Handles API.my_AgentManualCreateResultReceived
 		Me.InvokeIfRequired(
 			Sub()
-
-
+				OnManualCreateConversationResultReceived(e)
 			End Sub)
 
 

@@ -496,6 +496,7 @@ Partial Public Class Agent
                 Sub()
                     Try
                         Icons_UpdaterEvent.[Set]()
+                        AlarmOccurred_MaxHandlingTime(sender, e)
                     Catch ex As Exception
                         trace.[Error](ex)
                     End Try
@@ -511,6 +512,7 @@ Partial Public Class Agent
                 Sub()
                     Try
                         Icons_UpdaterEvent.[Set]()
+                        AlarmOccurred_WarnHandlingTime(sender, e)
                     Catch ex As Exception
                         trace.[Error](ex)
                     End Try

@@ -706,7 +706,7 @@ Partial Public Class Agent
         VellaTo.ControlExtensions.InvokeIfRequired(
             Me,
             Sub()
-
+                UpdateContactCounts()
             End Sub
         )
     End Sub

@@ -348,10 +348,12 @@ Partial Public Class Agent
           Case ChannelType.WebChat
             Me.InvokeIfRequired(
             Sub()
+              ShowWebChatTextForm(sender, NC)
             End Sub)
           Case ChannelType.EMail, ChannelType.EMail
             Me.InvokeIfRequired(
             Sub()
+              ShowEmailForm(sender, NC)
             End Sub)
         End Select
       End If

@@ -302,6 +302,7 @@ Partial Public Class Agent
         ' The active button is read from a UI control, so the read and the transmit happen on the
         ' UI thread.
         Me.InvokeIfRequired(Sub()
+                                SetLayout(sender, e)
                                 API.TransmitButtonSelection(LayoutButtonPanel.GetActiveButton)
                             End Sub)
     End Sub

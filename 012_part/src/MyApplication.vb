@@ -7,7 +7,7 @@ Namespace My
 
         Public ReadOnly Property OpenForms As FormCollection
             Get
-                Return Application.OpenForms
+                Return System.Windows.Forms.Application.OpenForms
             End Get
         End Property
 

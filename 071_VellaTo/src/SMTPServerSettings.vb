@@ -22,7 +22,7 @@ Public Class SMTPServerSettings
 
 
     ''' <summary>
-    ''' Host, port, credentials, receivers and SSL come from the base merge. The sender name and
+    ''' Host, port, credentials, receivers, SSL and certificate trust come from the base merge. The sender name and
     ''' email come from SpecificSettings, falling back to this instance when they are empty.
     ''' SpecificSettings must not be Nothing.
     ''' </summary>
@@ -37,6 +37,7 @@ Public Class SMTPServerSettings
             .Receivers = BaseSettings.Receivers
             .User = BaseSettings.User
             .EnableSSL = BaseSettings.EnableSSL
+            .TrustAllCertificates = BaseSettings.TrustAllCertificates
         End With
         'specific Settings
         If String.IsNullOrEmpty(SpecificSettings.SenderDisplayName) Then

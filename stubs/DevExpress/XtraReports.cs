@@ -708,7 +708,9 @@ namespace DevExpress.XtraReports.Parameters
     {
         public string Name { get; set; } = string.Empty;
         public string Description { get; set; } = string.Empty;
-        public object Value { get; set; }
+        private object value;
+        /// <summary>The value; a multi-value parameter without one holds an empty array of its type.</summary>
+        public object Value { get => value ?? (MultiValue ? Array.CreateInstance(Type ?? typeof(string), 0) : null); set => this.value = value; }
         public Type Type { get; set; } = typeof(string);
         public bool MultiValue { get; set; }
         public LookUpSettings LookUpSettings { get; set; }

@@ -4,21 +4,28 @@ Imports ServerHost
 
 ''' <summary>
 ''' The console host (stubs/ManagementConsole) with the snap-in (049 SnapinHolder, 001 per server):
-''' the registered server gets its node, the login dialog is answered, and the server's branches
-''' appear in the host's scope tree.
+''' the registered server gets its node, the login dialog is answered, the server's branches
+''' appear in the host's scope tree and the server node's actions run.
 ''' </summary>
 <Collection(ServerCollection.Name)>
 Public Class ConsoleHostTests
 
-    <Fact>
-    Public Sub AfterTheLoginTheServerNodeShowsTheAdministrationBranches()
+    Private ReadOnly Server As ServerCollection.Server
+
+    Public Sub New(server As ServerCollection.Server)
+        Me.Server = server
+    End Sub
+
+    ''' <summary>
+    ''' Opens the console on 127.0.0.1, logs in and runs the job once the server node shows its
+    ''' branches. Dialogs the snap-in opens (the login; the version/warranty notice) are answered
+    ''' from a timer, which also runs inside a modal dialog's loop.
+    ''' </summary>
+    Private Sub WithConsole(job As Action(Of ConsoleWindow, TreeNode))
         Dim wasRegistered = SharedFunctions.Servers.Any(Function(s) s.Server = "127.0.0.1")
         SharedFunctions.AddServer("127.0.0.1")
         Dim window As New ConsoleWindow(GetType(CCAdministration.SnapinHolder))
-        Dim closed As New List(Of String)
         Dim loginAnswered = False
-        ' Dialogs the snap-in opens (the login; the version/warranty notice) are answered from a
-        ' timer, which also runs inside a modal dialog's loop.
         Dim dialogs As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler dialogs.Tick, Sub()
                                      For Each form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -28,8 +35,7 @@ Public Class ConsoleHostTests
                                              form.Controls.Find("UserNameValue", True).Single().Text = ServerDatabase.AdministratorName
                                              form.Controls.Find("PasswordValue", True).Single().Text = ServerDatabase.AdministratorPassword
                                              Call CType(form.Controls.Find("BTNOK", True).Single(), Button).PerformClick()
-                                         ElseIf TypeOf form Is myCCControls.VersionInfo OrElse TypeOf form Is CCAdministrationSnapin.InfoForm Then
-                                             closed.Add(form.Text)
+                                         ElseIf TypeOf form Is myCCControls.VersionInfo Then
                                              form.Close()
                                          End If
                                      Next
@@ -38,29 +44,79 @@ Public Class ConsoleHostTests
             dialogs.Start()
             window.Show()
             Dim serverNode As TreeNode = Nothing
-            Dim deadline = DateTime.Now.AddSeconds(120)
-            Do While DateTime.Now < deadline
-                Application.DoEvents()
-                Thread.Sleep(50)
-                serverNode = window.ScopeTree.Nodes.Cast(Of TreeNode)().SelectMany(Function(root) root.Nodes.Cast(Of TreeNode)()).
-                    FirstOrDefault(Function(n) n.Text.StartsWith("127.0.0.1"))
-                If serverNode IsNot Nothing AndAlso serverNode.Nodes.Cast(Of TreeNode)().Any(Function(n) n.Text = "AdministratorProfiles") Then Exit Do
-            Loop
+            Pump(Function()
+                     serverNode = window.ScopeTree.Nodes.Cast(Of TreeNode)().SelectMany(Function(root) root.Nodes.Cast(Of TreeNode)()).
+                        FirstOrDefault(Function(n) n.Text.StartsWith("127.0.0.1"))
+                     Return serverNode IsNot Nothing AndAlso serverNode.Nodes.Cast(Of TreeNode)().Any(Function(n) n.Text = "Agents")
+                 End Function, 120)
             Assert.True(loginAnswered, "no login dialog appeared")
             Assert.NotNull(serverNode)
-            Dim branches = serverNode.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToList()
-            Assert.True(branches.Contains("Administrators") AndAlso branches.Contains("AdministratorProfiles"),
-                        "server node children: " & String.Join(", ", branches) & "; dialogs closed: " & String.Join(", ", closed))
-            Assert.Contains("Master", serverNode.Text)
+            job(window, serverNode)
         Finally
             dialogs.Stop()
+            For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot window).ToList()
+                form.Close()
+            Next
             ' Each server node unregisters and stops its AdminAPI. The window is hidden, not closed:
             ' closing shuts the snap-in down, and SnapinHolder.OnShutdown ends the process.
             For Each node In window.SnapIn.RootNode.Children.OfType(Of CCAdministrationSnapin.AdministrationSnapin)().ToList()
                 node.Shutdown()
             Next
             window.Hide()
-            If Not wasRegistered Then SharedFunctions.RemoveServer("127.0.0.1")
+            If wasRegistered Then SharedFunctions.AddServer("127.0.0.1") Else SharedFunctions.RemoveServer("127.0.0.1")
         End Try
+    End Sub
+
+    ''' <summary>Runs the window's messages until the condition holds or the seconds have passed.</summary>
+    Private Shared Function Pump(condition As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
+        Dim deadline = DateTime.Now.AddSeconds(seconds)
+        Do Until condition()
+            If DateTime.Now > deadline Then Return False
+            Application.DoEvents()
+            Thread.Sleep(50)
+        Loop
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub AfterTheLoginTheServerNodeShowsTheAdministrationBranches()
+        WithConsole(Sub(window, serverNode)
+                        Dim branches = serverNode.Nodes.Cast(Of TreeNode)().ToDictionary(Function(n) n.Text, Function(n) n.Nodes.Cast(Of TreeNode)().Select(Function(c) c.Text).ToList())
+                        Assert.Subset(branches.Keys.ToHashSet(), {"Administrators", "AdministratorProfiles", "Agents", "ACDs", "Campaigns", "Contacts"}.ToHashSet())
+                        Assert.Contains("Master", serverNode.Text)
+                        ' The node builders of the global elements, the monitoring and the wallboard branches.
+                        Assert.Subset(branches.Values.SelectMany(Function(c) c).ToHashSet(), {"VIPClasses", "VIPClass_Filters", "ContactClass_Filters", "RoutingGroups", "PerformanceIndicators", "Alarms", "AlarmHistory", "AlarmConfiguration", "WallboardDisplays", "WallboardConfigurations", "AgentProfiles"}.ToHashSet())
+                    End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The server node's actions (CreateActionItems) as the console runs them: Config and Show open
+    ''' the server settings editable and read-only, the licence manager opens, the activity-answer
+    ''' state is stored with the administrator, a backup request is answered, Disconnect removes
+    ''' the server.
+    ''' </summary>
+    <Fact>
+    Public Sub TheServerNodeActionsOpenTheirFormsAndSendTheirRequests()
+        WithConsole(Sub(window, serverNode)
+                        Dim node = DirectCast(serverNode.Tag, CCAdministrationSnapin.AdministrationSnapin)
+                        Dim run = Sub(tag As String)
+                                      Dim items = node.ActionsPaneItems.SelectMany(Function(i) If(TypeOf i Is ActionGroup, DirectCast(i, ActionGroup).Items.AsEnumerable(), {i}))
+                                      Dim action = items.OfType(Of Action)().Single(Function(a) CStr(a.Tag) = tag)
+                                      GetType(ScopeNode).GetMethod("DoAction", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(node, {action})
+                                  End Sub
+                        Dim saveShown = Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.ServerDataForm)().Select(Function(f) f.Controls.Find("BTNSave", True).Single().Visible).ToList()
+                        run("CONFIG")
+                        run("SHOW")
+                        Assert.Equal({True, False}, saveShown())
+                        run("LICMANAGER")
+                        Assert.Single(Application.OpenForms.OfType(Of CCAdministrationSnapin.LicenseManager)())
+                        run("ACTIVITYANSWERESTATE")
+                        Assert.True(Pump(Function() Server.Rows("SELECT PauseAnswereState FROM Managers WHERE ID = 1").SequenceEqual({"True"})), "the state was not stored")
+                        run("CREATEBACKUP")
+                        Assert.True(Pump(Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.InfoForm)().Any(Function(f) f.Text = wellevex.Localization.Localizer.Localize("Backup"))), "no answer to the backup")
+                        run("DISCONNECT")
+                        Assert.DoesNotContain(node, window.SnapIn.RootNode.Children)
+                        Assert.DoesNotContain(SharedFunctions.Servers, Function(s) s.Server = "127.0.0.1")
+                    End Sub)
     End Sub
 End Class

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Threading
 Imports ServerHost
 
@@ -14,9 +15,9 @@ Public Class AgentSession
 
     Public ReadOnly Dispatcher As Global.Dispatcher.DispatcherMessaging
     Public Form As Agent
+    Private _ending As Boolean
 
     Public Sub New()
-        For Each f In GetType(wellevex.Tracing.TraceSwitches).GetFields() : CType(f.GetValue(Nothing), TraceSwitch).Level = TraceLevel.Verbose : Next 'DEBUG
         For attempt = 1 To 300
             If Not WaitForPort(6004, 0) Then Exit For
             Thread.Sleep(1000)
@@ -24,16 +25,18 @@ Public Class AgentSession
         wellevex.Messaging.Serializer.MessageSerializer.Initalize(wellevex.Messaging.Mappings.CombinedMessages.CombinedMessageMapping)
         Dispatcher = New Global.Dispatcher.DispatcherMessaging(6004)
         Dispatcher.StartListening()
-        Dim created As New ManualResetEventSlim
+        ' The form's thread: as the start does it, Application.Run of a new form; again after each close (Restart).
         Dim ui As New Thread(Sub()
-                                 Form = New Agent()
-                                 wellevex.PhoneManager.UserManager.PBXMaster = "127.0.0.1"
-                                 created.Set()
-                                 Application.Run(Form)
+                                 Do
+                                     Dim started = New Agent()
+                                     wellevex.PhoneManager.UserManager.PBXMaster = "127.0.0.1"
+                                     Form = started
+                                     Application.Run(started)
+                                 Loop Until _ending
                              End Sub) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        created.Wait()
+        Until(Function() Form IsNot Nothing)
     End Sub
 
     Protected Overrides Sub Prepare()
@@ -44,25 +47,70 @@ Public Class AgentSession
 
     Public ReadOnly Property API As wellevex.Agent.AgentAPI
         Get
-            Return AgentFormTests.Field(Of wellevex.Agent.AgentAPI)(Form, "_API")
+            Return Field(Of wellevex.Agent.AgentAPI)("_API")
+        End Get
+    End Property
+
+    ''' <summary>A private field of the form.</summary>
+    Public Function Field(Of T)(name As String) As T
+        Return CType(GetType(Agent).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form), T)
+    End Function
+
+    Public ReadOnly Property LoggedOn As Boolean
+        Get
+            Dim agent = API?.Agent
+            Return agent IsNot Nothing AndAlso agent.Login
         End Get
     End Property
 
     ''' <summary>Runs on the form's thread, as the form's own handlers do.</summary>
     Public Sub OnForm(action As Action)
-        Form.Invoke(action)
+        Dim target = Form
+        Until(Function() target.IsHandleCreated)
+        target.Invoke(action)
     End Sub
+
+    ''' <summary>The open windows of the given type.</summary>
+    Public Function Open(Of T As Form)() As List(Of T)
+        Dim forms As List(Of T) = Nothing
+        OnForm(Sub() forms = Application.OpenForms.OfType(Of T)().ToList())
+        Return forms
+    End Function
 
     ''' <summary>Waits up to the given seconds for the condition.</summary>
     Public Shared Function Until(condition As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
         Return SpinWait.SpinUntil(condition, seconds * 1000)
     End Function
 
+    ''' <summary>
+    ''' Closes the agent's window as the agent does: the other windows first; while it is logged on, the window asks
+    ''' the server for the logoff permission and closes with it.
+    ''' </summary>
+    Public Function CloseForm() As Boolean
+        Dim closing = Form
+        Return Until(Function()
+                         OnForm(Sub()
+                                    Dim others = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot closing).ToList()
+                                    others.ForEach(Sub(f) f.Close())
+                                    If others.Count = 0 Then closing.Close()
+                                End Sub)
+                         Return closing.IsDisposed
+                     End Function, 60)
+    End Function
+
+    ''' <summary>Closes the agent's window and starts the client again, until it is logged on.</summary>
+    Public Sub Restart()
+        Dim closed = Form
+        Assert.True(CloseForm(), "the agent's window did not close")
+        Assert.True(Until(Function() Form IsNot closed AndAlso LoggedOn, 120), "the agent did not log on again")
+    End Sub
+
     Public Overrides Sub Dispose()
-        ' The server ends first: without its connection the form closes without asking for a logoff permission.
+        ' The server ends first: without its connection the window closes without asking for a logoff permission.
+        _ending = True
         MyBase.Dispose()
         Until(Function() API.IsMCCConnected <> TriState.True)
-        OnForm(Sub() Form.Close())
+        CloseForm()
         Dispatcher.StopListening(wellevex.UnregisterReason.ServerStopped)
     End Sub
 End Class

@@ -6,6 +6,7 @@ Imports DevExpress.XtraReports.UserDesigner
 Imports ReportDesigner
 Imports ReportDesigner.myCCReporting
 Imports ReportTemplates
+Imports ServerHost
 Imports VellaTo.GeneralDefinitions
 Imports VellaTo.Permissions.Base
 
@@ -50,11 +51,11 @@ Public Class ReportTests
     End Function
 
     ''' <summary>The design the designer's Save command hands to its host, as the agent client and the console store it.</summary>
-    Private Function SavedThroughDesigner(template As myccReport) As ReportLayoutSerializedEventArgs
+    Private Shared Function SavedThroughDesigner(template As myccReport, connection As MsSqlConnectionParameters) As ReportLayoutSerializedEventArgs
         Using designer As New ReportDesignerControl
             designer.DesignerMode = DesignerMode.designer
             designer.Init(Permission.Full)
-            designer.setSqlParameters(_db.Connection())
+            designer.setSqlParameters(connection)
             designer.setReportDesign(New Struct_ReportDesign With {.Design = Layout(template), .Name = "Calls", .Description = "Calls per day", .ID = 7})
             Dim saved As ReportLayoutSerializedEventArgs = Nothing
             AddHandler designer.onReportSerialized, Sub(sender, e) saved = e
@@ -66,7 +67,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub DesignSavedInTheDesignerLoadsBackWithItsQueryAndParameters()
-        Dim saved = SavedThroughDesigner(New ConversationTrackingReport)
+        Dim saved = SavedThroughDesigner(New ConversationTrackingReport, _db.Connection())
         Assert.Equal({"Calls", "Calls per day", "7"}, {saved.Name, saved.Description, saved.ID.ToString})
 
         Dim report As New myccReport
@@ -108,22 +109,86 @@ Public Class ReportTests
         Assert.StartsWith("GroupTime;", header)
     End Sub
 
+    ''' <summary>
+    ''' The server behind its licence check (the test host runner) on a database holding a design saved in the
+    ''' designer, a report on it scheduled every minute (the last day, as CSV, mailed to the mailbox of
+    ''' .ci/mail-setup.sh), the server's SMTP server and report folder, and two conversations.
+    ''' </summary>
+    Private Class ScheduledReportServer
+        Inherits LicensedServer
+        Public Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "reports" & Guid.NewGuid().ToString("N"))
+        Public Shared ReadOnly ReportName As String = "Calls " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        ''' <summary>A stand-in on the same database taking any login, as a server where the report's login exists.</summary>
+        Private _anyLogin As SqlServerStandIn.TdsServer
+
+        Protected Overrides Sub Prepare()
+            _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)
+            _anyLogin.Start()
+            Dim database = "Data Source=127.0.0.1," & _anyLogin.Port & ";Initial Catalog=" & Me.Database & ";User ID=sa;Password=unused"
+            Using options = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\wellevex Limited\myContactCenter\Server\Current\Options")
+                options.SetValue("ConnectionString", database)
+            End Using
+            Dim design = SavedThroughDesigner(New ConversationRawDataReport, New MsSqlConnectionParameters(StandIn.Server, Me.Database, "sa", "unused", MsSqlAuthorizationType.SqlServer))
+            Using calendar As New RentaRen.RentaRen(Of Struct_Report_AutoRenderConfig)
+                Dim schedule = calendar.CreateAppointment(DevExpress.XtraScheduler.AppointmentType.Pattern)
+                schedule.Start = Date.Now
+                schedule.End = schedule.Start.AddSeconds(20)
+                schedule.RecurrenceInfo.Type = DevExpress.XtraScheduler.RecurrenceType.Minutely
+                schedule.CustomFields("DataTag") = New Struct_Report_AutoRenderConfig With {.Report_Group_Time_Type = "Day", .Report_Group_Time_Count = 1,
+                    .Render_Receivers_SMTPServer_ExportFormat = DevExpress.XtraPrinting.ExportFormat.Csv, .TextFileSeperator = ";", .Render_SMTPServer = New VellaTo.SMTPServerSettings,
+                    .Subject = "%REPORTNAME% (%REPORTID%)", .Body = "%REPORTSTARTTIME% - %REPORTENDTIME%", .Render_Receivers = "mccmail@localhost"}
+                calendar.Appointments.Add(schedule)
+                Dim period As New List(Of VellaTo.ReportParameter) From {New VellaTo.ReportSingleValueParameter(Of Date) With {.Name = "StartTime"}, New VellaTo.ReportSingleValueParameter(Of Date) With {.Name = "EndTime"}}
+                Using connection As New SqlClient.SqlConnection(database)
+                    connection.Open()
+                    Dim insert As New SqlClient.SqlCommand("INSERT INTO ReportDesigns (ID, Name, Design) VALUES (1, @Name, @Design); " &
+                        "INSERT INTO ReportDefinitions (ID, Name, DesignID, ReportType, Parameters, AutoRunCalendar) VALUES (1, @Name, 1, 0, @Parameters, @Calendar); " &
+                        "INSERT INTO ServerConfiguration (ID, MAILSMTPServer, MAILSMTPPort, MAILSenderEmail, ReportLocation, ReportFileNameTemplate) VALUES (1, '127.0.0.1', 25, 'mcc@localhost', @Folder, '%REPORTNAME%'); " &
+                        "INSERT INTO ConversationTrackingDetails (ConversationID, ConversationType, StartTime, EndTime, ConversationStart) VALUES ('inside', 'InboundCall', @Yesterday, @Yesterday, @Yesterday), ('outside', 'InboundCall', @Before, @Before, @Before)", connection)
+                    insert.Parameters.AddWithValue("@Name", ReportName)
+                    insert.Parameters.AddWithValue("@Design", design.serializedReport)
+                    insert.Parameters.AddWithValue("@Parameters", wellevex.Serializer.ProtoBufSerializer.Serialize(period))
+                    insert.Parameters.AddWithValue("@Calendar", wellevex.Serializer.ProtoBufSerializer.Serialize(calendar))
+                    insert.Parameters.AddWithValue("@Folder", Folder)
+                    insert.Parameters.AddWithValue("@Yesterday", Date.Today.AddDays(-1).AddHours(12))
+                    insert.Parameters.AddWithValue("@Before", Date.Today.AddDays(-3))
+                    insert.ExecuteNonQuery()
+                End Using
+            End Using
+        End Sub
+
+        Public Overrides Sub Dispose()
+            MyBase.Dispose()
+            _anyLogin.Stop()
+        End Sub
+    End Class
+
     <Fact>
-    Public Sub ScheduledRenderOfAStoredDesignWritesTheExportFile()
-        _db.StandIn.Execute(_db.Database, "INSERT INTO ConversationTrackingDetails (ConversationID, ConversationType, StartTime, EndTime, ConversationStart, SkillID, LanguageID) VALUES ('inside', 'Call', '2026-03-02 10:00', '2026-03-02 10:05', '2026-03-02 10:00', 1, 1), ('outside', 'Call', '2026-03-04 10:00', '2026-03-04 10:05', '2026-03-04 10:00', 1, 1)")
-        Dim design = SavedThroughDesigner(New ConversationRawDataReport).serializedReport
-        ' As the server's Report.RenderReport does it: the stored design loaded, pointed at the database, given the period.
-        Using report As New myccReport With {.HourOffset = 0, .MinuteOffset = 0}
-            report.LoadLayout(New MemoryStream(design))
-            CType(report.DataSource, SqlDataSource).ConnectionParameters = _db.Connection()
-            report.Parameters("StartTime").Value = #2026-03-02#
-            report.Parameters("EndTime").Value = #2026-03-03#
-            Dim file = Path.Combine(Path.GetTempPath(), "Report_" & Guid.NewGuid().ToString("N") & ".pdf")
-            report.ExportToPdf(file)
-            Dim text = System.Text.Encoding.GetEncoding(28591).GetString(System.IO.File.ReadAllBytes(file))
-            Assert.StartsWith("%PDF", text)
-            Assert.Contains("inside", text)
-            Assert.DoesNotContain("outside", text)
+    Public Sub TheServerRendersAStoredDesignOnItsScheduleFilesItAndMailsIt()
+        Using server As New ScheduledReportServer
+            Dim attachment As String = Nothing
+            Using pop As New MailKit.Net.Pop3.Pop3Client()
+                For attempt = 1 To 150
+                    pop.Connect("127.0.0.1", 110, MailKit.Security.SecureSocketOptions.None)
+                    pop.Authenticate("mccmail", "mccmail")
+                    For index = 0 To pop.Count - 1
+                        Dim mail = pop.GetMessage(index)
+                        If mail.Subject = ScheduledReportServer.ReportName & " (1)" Then
+                            Using content As New StreamReader(CType(mail.Attachments.Single(), MimeKit.MimePart).Content.Open())
+                                attachment = content.ReadToEnd()
+                            End Using
+                            pop.DeleteMessage(index)
+                        End If
+                    Next
+                    pop.Disconnect(True)
+                    If attachment IsNot Nothing Then Exit For
+                    Threading.Thread.Sleep(1000)
+                Next
+            End Using
+            Assert.Contains("inside", attachment)
+            Assert.DoesNotContain("outside", attachment)
+            ' The file filed in the report folder is the one mailed (the mail carries its lines with CR LF).
+            Assert.Equal(attachment.Replace(vbCr, ""), System.IO.File.ReadAllText(Path.Combine(ScheduledReportServer.Folder, ScheduledReportServer.ReportName, ScheduledReportServer.ReportName & ".csv")).Replace(vbCr, ""))
         End Using
     End Sub
 

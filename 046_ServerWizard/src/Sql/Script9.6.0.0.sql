@@ -1095,7 +1095,7 @@ CREATE TABLE [dbo].[ConversationTrackingStatistics] (
     [LanguageID] int NULL,
     [SkillQualification] int NULL,
     [LanguageQualification] int NULL,
-    [ConversationType] int NULL,
+    [ConversationType] nvarchar(50) NULL,
     [TotalConversationDuration] float NULL,
     [TotalWaitDuration] float NULL,
     [TotalConnectDuration] float NULL,
