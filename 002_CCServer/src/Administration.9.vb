@@ -155,7 +155,7 @@ Partial Public Class Administration : Inherits Struct_Administrator
 
                 If Not AdministrationAdminTasks.LoggedinAdmins.ContainsKey(ID) Then
 
-                    AdminFeatureSetRequester.RequestFeatureSet(New FeatureType() {FeatureType.ADMINISTRATION_Key, FeatureType.ADMINISTRATION_OEMConfiguration})
+                    AdminFeatureSetRequester.RequestFeatureSet(New FeatureType() {FeatureType.ADMINISTRATION_Key, FeatureType.ADMINISTRATION_OEMConfiguration, FeatureType.ADMINISTRATION_ReportModule})
                     If Not AdminFeatureSetRequester.BookedFeatures.Contains(FeatureType.ADMINISTRATION_Key) And IsRootAdmin Then
                         ' search for an admin to unregister due to missing license
                         For Each ad As Administration In AdministrationAdminTasks.LoggedinAdmins.Values
