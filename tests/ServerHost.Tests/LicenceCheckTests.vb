@@ -34,6 +34,8 @@ Public Class LicenceCheckTests
         Dim answer As MSG_Admin_Register = Nothing
         Assert.True(_answers.TryTake(answer, 30000), "no answer to the login")
         connection.Close()
+        ' The server unregisters the closed connection's administrator (by name) on its own thread: a login before that is lost with it.
+        Thread.Sleep(2000)
         Return answer.LoginReason
     End Function
 

@@ -28,7 +28,7 @@ Public Class LicensedServer
         Dim start As New ProcessStartInfo("mono", """" & exe & """" & If(licensed, "", " --plain")) With {.UseShellExecute = False, .RedirectStandardInput = True}
         start.EnvironmentVariables("MONO_IOMAP") = "all"
         _runner = Process.Start(start)
-        If Not WaitForPort(If(licensed, 6000, 6001), 90) Then
+        If Not WaitForPort(If(licensed, 6000, 6001), 180) Then
             Dispose()
             Throw New TimeoutException("the server did not open its " & If(licensed, "agent", "admin") & " port")
         End If

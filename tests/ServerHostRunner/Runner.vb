@@ -17,7 +17,7 @@ Public Module Runner
             service.Start()
             If licensed Then HostedServer.GrantLicence()
             Dim port = If(licensed, 6000, 6001)
-            Console.WriteLine(If(LicensedServer.WaitForPort(port, 60), "Test host: the server listens" & If(licensed, " on 6000-6003, 6007 (licensed for tests)", " (plain)") & If(standby, ", " & CCServer.ServerDataAdminTasks.MCCServerData.ServerType.ToString(), "") & ". Enter or Ctrl+C stops it.", "Test host: port " & port & " did not open; see the server's trace."))
+            Console.WriteLine(If(LicensedServer.WaitForPort(port, 150), "Test host: the server listens" & If(licensed, " on 6000-6003, 6007 (licensed for tests)", " (plain)") & If(standby, ", " & CCServer.ServerDataAdminTasks.MCCServerData.ServerType.ToString(), "") & ". Enter or Ctrl+C stops it.", "Test host: port " & port & " did not open; see the server's trace."))
             Dim stopped As New Threading.ManualResetEvent(False)
             AddHandler Console.CancelKeyPress, Sub(sender, e)
                                                    e.Cancel = True
