@@ -229,8 +229,8 @@ Public Class Wallboard
         Try
             InvokeIfRequired(Me, New Action(Sub()
                                                 Try
-                                                    'Remove hintLBL
-                                                    HintLBL.Visible = False
+                                                    'Remove hintLBL when there is a display to show
+                                                    If Displays.Count > 0 Then HintLBL.Visible = False
                                                 Catch ex As Exception
                                                     trace.Error(ex)
                                                 End Try

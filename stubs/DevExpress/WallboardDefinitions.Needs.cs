@@ -488,6 +488,8 @@ namespace DevExpress.XtraBars
         public void SetPopupContextMenu(Control control, PopupMenu menu)
         {
             control.MouseUp += (s, e) => { if (e.Button == MouseButtons.Right) menu.ShowPopup(Control.MousePosition); };
+            // A right click on a control inside the container shows the menu too.
+            foreach (Control child in control.Controls) SetPopupContextMenu(child, menu);
         }
     }
 }

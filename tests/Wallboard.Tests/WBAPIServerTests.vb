@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading
@@ -8,47 +7,19 @@ Imports VellaTo.DispatcherMessaging
 Imports wellevex.Messaging
 
 ''' <summary>
-''' The server behind its licence check as the test host runs it (its database, the runner, the
-''' licensed state), with a wallboard configuration for WB-TEST and two displays in its database
-''' before the server reads its tables at its start, and Dispatcher1 (127.0.0.1) as the wizard
-''' writes it. LicensedServer starts the runner in its constructor, before rows could be added, so
-''' this starts it the same way after them.
+''' The server behind its licence check (the test host), with a wallboard configuration for WB-TEST and
+''' two displays in its database, and Dispatcher1 (127.0.0.1) as the wizard writes it.
 ''' </summary>
 Public Class WallboardServer
-    Inherits ServerDatabase
+    Inherits LicensedServer
 
-    Private ReadOnly _runner As Process
-
-    Public Sub New()
+    Protected Overrides Sub Prepare()
         StandIn.Execute(Database, "INSERT INTO WallboardDisplays (ID, Name, hasTexts, Culture) VALUES (1, 'Agents', 1, 'en')")
         StandIn.Execute(Database, "INSERT INTO WallboardDisplays (ID, Name, hasGauges, Culture) VALUES (2, 'Calls', 1, 'en')")
         StandIn.Execute(Database, "INSERT INTO WallboardConfiguration (ID, Name, Description, Displays, PCs, CycleTime) VALUES (1, 'Hall', 'Hall', '1,2', 'WB-OTHER, wb-test', '1900-01-01 00:00:05')")
         Using options = Registry.LocalMachine.CreateSubKey("Software\wellevex Limited\myContactCenter\MCC\Current\Options")
             options.SetValue("Dispatcher1", "127.0.0.1")
         End Using
-        ' One server (and one dispatcher) at a time owns the ports on this machine: wait for others to end.
-        For attempt = 1 To 300
-            If Not LicensedServer.WaitForPort(6001, 0) AndAlso Not LicensedServer.WaitForPort(6004, 0) Then Exit For
-            Thread.Sleep(1000)
-        Next
-        Dim tests = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(LicensedServer).Assembly.Location), "..", "..", "..", ".."))
-        Dim exe = Path.Combine(tests, "ServerHostRunner", "bin", "Debug", "net48", "ServerHostRunner.exe")
-        Dim start As New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False, .RedirectStandardInput = True}
-        start.EnvironmentVariables("MONO_IOMAP") = "all"
-        _runner = Process.Start(start)
-        If Not LicensedServer.WaitForPort(6003, 90) Then
-            Dispose()
-            Throw New TimeoutException("the licensed server did not open its wallboard port")
-        End If
-    End Sub
-
-    Public Overrides Sub Dispose()
-        Try
-            _runner.StandardInput.WriteLine()
-            If Not _runner.WaitForExit(60000) Then _runner.Kill()
-        Catch ex As Exception
-        End Try
-        MyBase.Dispose()
     End Sub
 End Class
 
@@ -82,7 +53,7 @@ Public Class WBAPIServerTests
         Try
             Dim api As New WBAPI.WBAPI("WB-TEST")
             Dim dispatcher As New Dispatcher
-            dispatcher.Connection = New TCPConnection("MSG-Disp-Test:", New TraceSwitch("WallboardTest", "", "4"), "Dispatcher: ", listener.AcceptSocket())
+            dispatcher.Connection = New TCPConnection("MSG-Disp-Test:", New TraceSwitch("WallboardTest", "", "Off"), "Dispatcher: ", listener.AcceptSocket())
             dispatcher.Connection.StartMessaging(dispatcher)
 
             Dim deadline = Date.Now.AddSeconds(60)
