@@ -38,9 +38,12 @@ Public Class HostedServer
     ''' the next licensing update (a key, an activation, its 4-hour timer) takes the totals back.
     ''' </summary>
     Public Shared Sub GrantLicence()
-        Dim deadline = Date.Now.AddSeconds(60)
-        ' The first update (after the licensing database came online) sets the keys' totals; this comes after it.
-        While MCCLicensingModule.Licensing Is Nothing OrElse MCCLicensingModule.Licensing.KeyAggregator Is Nothing
+        Dim deadline = Date.Now.AddSeconds(120)
+        ' The first update (after the licensing database came online) sets the keys' totals; this comes after it,
+        ' and after the server asked for its SERVER_Key: a request booked at once raises no BookedFeatureSetChanged,
+        ' so the server would keep its ports closed.
+        While MCCLicensingModule.Licensing Is Nothing OrElse MCCLicensingModule.Licensing.KeyAggregator Is Nothing OrElse
+            ServerDataAdminTasks.ServerFeatureSetRequester Is Nothing OrElse Not ServerDataAdminTasks.ServerFeatureSetRequester.RequestedFeatures.Contains(FeatureType.SERVER_Key)
             If Date.Now > deadline Then Throw New TimeoutException("the server's licensing did not come online")
             Threading.Thread.Sleep(100)
         End While
