@@ -186,6 +186,7 @@ Partial Public Class AdministrationSnapin
                     'moved relevant nodes to GDPR-Node, changings to other nodes may cause changes of GDPR Tool aswell.
                     Me.CreateGDPRElementsNode()
                     Me.CreateTicketFindAndExportNode()
+                    Me.CreatePersonalDataNode()
                 Else 'remove GDPR Tool
                     Me.RemoveGDPRNode()
                 End If

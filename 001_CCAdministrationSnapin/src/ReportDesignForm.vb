@@ -19,6 +19,7 @@ Public Class ReportDesignForm
         Me.Text = wellevex.Localization.Localizer.Localize("ReportDesigner")
         ReportDesignerControl.Init(Permission)
         ReportDesignerControl.DesignerMode = ReportDesigner.DesignerMode.designer
+        ReportDesignerControl.setSqlParameters(New DevExpress.DataAccess.ConnectionParameters.MsSqlConnectionParameters(api.ServerConfiguration.DatabaseServer, api.ServerConfiguration.DatabaseName, "myContactCenterReport", "<database-password>", DevExpress.DataAccess.ConnectionParameters.MsSqlAuthorizationType.SqlServer))
     End Sub
 
     ''' <summary>Opens the design in the designer.</summary>

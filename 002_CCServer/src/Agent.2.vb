@@ -185,8 +185,8 @@ Partial Class Agent
 
 			If channelType = ChannelType.PhoneCall Then
 				' The Voice branch checks line and CTI state but never MaxChannels. Only the total
-				' limit applies to voice.
-				If CInt(EffectiveLineState) <> 0 OrElse (CInt(Me.CTIState) <> CTIState.Available AndAlso CInt(Me.CTIState) <> CTIState.NotAvailableDirectAgentHostDown) Then Return 0
+				' limit applies to voice. The client reports NotUsed (its own phone, no CTI) or CTIMaster (it drives the paired phone).
+				If CInt(EffectiveLineState) <> 0 OrElse (CInt(Me.CTIState) <> CTIState.NotUsed AndAlso CInt(Me.CTIState) <> CTIState.CTIMaster) Then Return 0
 			Else
 				Dim activeChannels As Integer = (From _channel In Me.Channels.Values Where _channel.ChannelType = channelType).Count
 

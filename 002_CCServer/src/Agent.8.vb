@@ -640,18 +640,18 @@ Partial Public Class Agent
                For Each line As GeneralDefinitions.Line In Lines.Values
                   ' The first line not in None wins, in dictionary order. No lines, or only None
                   ' lines, give None.
-                  If (line.Linestate <> SwyxWareRelated.ChannelState.Unknown) Then
+                  If (line.Linestate <> SwyxWareRelated.ChannelState.Inactive) Then
                      Return line.Linestate
                   End If
                Next
             Else
-               Return SwyxWareRelated.ChannelState.Unknown
+               Return SwyxWareRelated.ChannelState.Inactive
             End If
          Catch ex As Exception
             Trace.Error(ex)
          End Try
 
-         Return SwyxWareRelated.ChannelState.Unknown
+         Return SwyxWareRelated.ChannelState.Inactive
       End Get
    End Property
 

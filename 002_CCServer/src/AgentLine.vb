@@ -431,7 +431,7 @@ Public Class AgentLine
         Case ChannelState.Inactive
             StateToInactive(newLineData)
 
-        Case ChannelState.ConferenceActive
+        Case ChannelState.Active, ChannelState.ConferenceActive
             StateToActive(newLineData)
 
         Case ChannelState.ActiveOnSecondPhone

@@ -182,7 +182,8 @@ Public MustInherit Class InboundConversation
 
     ''' <summary>
     ''' A repeated state is ignored. Statistics are taken while State still holds the state being
-    ''' left; every client is told of the new state, then the subclass reacts in OnStateChanged.
+    ''' left; every client and the conversation's own connection (the PBX's ACD) are told of the new state, then
+    ''' the subclass reacts in OnStateChanged.
     ''' </summary>
     Public Overrides Sub SetState(ByVal newState As ConversationState, ByVal changeTime As DateTime)
         Dim oldState As ConversationState
@@ -195,6 +196,7 @@ Public MustInherit Class InboundConversation
         End SyncLock
         UpdateTraceHead()
         SendMessagesToAll.SendAll(New MSG_Conversation_State() With {.GUID = GUID, .State = newState, .ChangeTime = changeTime})
+        SendState(newState, changeTime)
         OnStateChanged(oldState, newState)
     End Sub
 

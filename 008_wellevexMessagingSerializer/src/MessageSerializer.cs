@@ -62,6 +62,8 @@ namespace wellevex.Messaging.Serializer
         {
           if (!IsIntialized)
           {
+            // The model must know the ProtoSerializeInheritedAsBase sub-types before the serializers are prepared below.
+            wellevex.Messaging.InheritedAsBase.Register();
 
             foreach (List<wellevex.Messaging.Mappings.MessageMapping> MappingList in MappingArray) // Load the mapping lists from each assembly
             {

@@ -158,7 +158,7 @@ Partial Public Class AgentAPI
 		' Priority order: alerting calls are accepted first, then active or held calls are
 		' ended or transferred, and only then is a supervision-group or consulting line
 		' dropped.
-		If Me.PhoneManager.HasLineInState(ChannelState.Alerting) Then
+		If Me.PhoneManager.HasLineInState(ChannelState.Ringing) Then
 			AcceptAlertingPhoneCall()
 		ElseIf Me.PhoneManager.HasLineInState(ChannelState.Active) Or Me.PhoneManager.HasLineInState(ChannelState.OnHold) Then
 			TerminateOrPostCallActivePhoneCall()
@@ -180,7 +180,7 @@ Partial Public Class AgentAPI
 
 
 	Private Sub AcceptAlertingPhoneCall()
-		If Me.PhoneManager.HasLineInState(ChannelState.Alerting) Then
+		If Me.PhoneManager.HasLineInState(ChannelState.Ringing) Then
 			Me.PhoneManager.AcceptSignalledLine()
 		End If
 	End Sub
@@ -193,7 +193,7 @@ Partial Public Class AgentAPI
 			Dim _phoneLine As BasePhoneManagerLine
 			_phoneLine = Me.PhoneManager.PhoneLines.TryGetValue(_Line.PBXLineID)
 			If _phoneLine IsNot Nothing Then
-				If _phoneLine.ChannelState = ChannelState.Alerting Then
+				If _phoneLine.ChannelState = ChannelState.Ringing Then
 					_phoneLine.HookOffLine()
 				End If
 			End If
@@ -370,8 +370,8 @@ Partial Public Class AgentAPI
 						' All alerting lines are rejected, not only this conversation's.
 						' Supervision-group lines are rejected only when no line is alerting
 						' directly.
-						If Me.PhoneManager.HasLineInState(ChannelState.Alerting) Then
-							For Each _Line As BasePhoneManagerLine In Me.PhoneManager.GetLinesInState(ChannelState.Alerting)
+						If Me.PhoneManager.HasLineInState(ChannelState.Ringing) Then
+							For Each _Line As BasePhoneManagerLine In Me.PhoneManager.GetLinesInState(ChannelState.Ringing)
 								_Line.Reject()
 							Next
 						ElseIf Me.PhoneManager.HasLineInState(ChannelState.SignalledInSupervisionGroup) Then

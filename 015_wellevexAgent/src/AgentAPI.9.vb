@@ -452,6 +452,7 @@ Partial Public Class AgentAPI
         If Message.AgentID = ID Then
             Agents.Update(CStr(Message.AgentID),
                           Sub(A As DisplayAgent)
+                              A.Channels(Message.ChannelID) = New ClientChannel(Me, Message.ChannelType, Message.ChannelID)
                           End Sub)
         Else
             MyBase.HandleMessage(Message)

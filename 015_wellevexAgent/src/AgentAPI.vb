@@ -191,12 +191,12 @@ Private activityRequested As Boolean
     ''' String keys compare case-sensitively by default, so two keys differing only in case are
     ''' separate entries.
     ''' </summary>
-    Public CommentedCorrespondingMimeMessages As Concurrent.ConcurrentDictionary(Of String, CommentedMimeMessage)
+    Public CommentedCorrespondingMimeMessages As New Concurrent.ConcurrentDictionary(Of String, CommentedMimeMessage)
     ''' <summary>
     ''' Same concurrency and case-sensitive key rules as the dictionary above. Being a public field,
     ''' a caller can replace the whole dictionary, and nothing here is told when that happens.
     ''' </summary>
-    Public CommentedOriginalMimeMessges As Concurrent.ConcurrentDictionary(Of String, CommentedMimeMessage)
+    Public CommentedOriginalMimeMessges As New Concurrent.ConcurrentDictionary(Of String, CommentedMimeMessage)
 ''' <summary>
 ''' Starts False; no logoff request counts as pending until it is set.
 ''' </summary>

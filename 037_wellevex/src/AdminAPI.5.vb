@@ -73,6 +73,15 @@ Partial Public Class AdminAPI
     End Sub
 #End Region
 #Region "Activities"
+    ''' <summary>Handles the <see cref="MSG_All_Activities"/> (the answer to a request and the server's broadcast after a save or delete) and updates <see cref="Activities"/>.</summary>
+    Public Sub HandleMessage(Message As MSG_All_Activities)
+        ' An empty dictionary arrives as Nothing: no activities are left.
+        If Not Message.Activities Is Nothing Then
+            Activities.Replace(Message.Activities.Values)
+        Else
+            Activities.Clear()
+        End If
+    End Sub
     ''' <summary>Send a request to add/update a <see cref="Struct_Activity"/>.</summary>
     Public Sub Request_Admin_Save_Activity(ByVal Activity As Struct_Activity)
         Try

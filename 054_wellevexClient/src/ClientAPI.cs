@@ -567,6 +567,11 @@ namespace wellevex.Client
             Raise(AgentsReplaced, new AgentsReplacedEventArgs { Agents = Agents.ToList() });
         }
 
+        public void HandleMessage(MSG_Agent_Activities message)
+        {
+            if (!(message.Activities is null)) Activities.Replace(message.Activities.Values);
+        }
+
         public void HandleMessage(MSG_LoggedinAgents message)
         {
             if (message.Agents is null) return;

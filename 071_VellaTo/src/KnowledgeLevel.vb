@@ -29,7 +29,10 @@ Public Module KnowledgeLevel
         Return levelA = levelB
     End Function
 
+    ''' <summary>The better of two levels; a level without qualification never wins over a qualified one.</summary>
     Public Function GetBetter(levelA As Integer, levelB As Integer) As Integer
+        If Not IsQualified(levelA, Integer.MaxValue) Then Return levelB
+        If Not IsQualified(levelB, Integer.MaxValue) Then Return levelA
         Return If(IsBetter(levelA, levelB), levelA, levelB)
     End Function
 

@@ -54,6 +54,17 @@ Namespace Global.wellevex.VersionCheck
             End Get
         End Property
 
+        ''' <summary>The console's notice of the new version, with the warranty state of its server.</summary>
+        Public Sub ShowNewVersionPopup()
+            Try
+                Using Info As New Global.myCCControls.VersionInfo(LatestVersion, API.IsSusValid, API.SusExpiryDate)
+                    Info.ShowDialog()
+                End Using
+            Catch ex As Exception
+                VellaTo.GeneralTrace.Trace.Error(ex)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace

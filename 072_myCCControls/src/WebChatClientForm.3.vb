@@ -24,7 +24,7 @@ Partial Public Class WebChatClientForm
     Private IsClosing As Boolean = False
     Private RequestID As String = System.Guid.NewGuid().ToString()
 
-    Public Shared WebChatClientForms As Dictionary(Of String, WebChatClientForm)
+    Public Shared WebChatClientForms As New Dictionary(Of String, WebChatClientForm)
 
 #End Region
 
@@ -56,8 +56,7 @@ Partial Public Class WebChatClientForm
         PrepareChat()
 
         If Not conversation Is Nothing Then
-            ' The Shared dictionary must exist beforehand. A second form for the same GUID makes
-            ' Add throw, so the constructor fails.
+            ' A second form for the same GUID makes Add throw, so the constructor fails.
             WebChatClientForms.Add(conversation.GUID, Me)
             PrepareConversationData()
         End If

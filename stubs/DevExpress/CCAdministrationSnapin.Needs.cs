@@ -47,8 +47,10 @@ namespace DevExpress.XtraSpellChecker
 namespace DevExpress.XtraEditors
 {
     /// <summary>A list with a check box per item; Items holds the values, CheckedItems the checked ones.</summary>
-    public partial class CheckedListBoxControl : CheckedListBox
+    public partial class CheckedListBoxControl : CheckedListBox, ISupportInitialize
     {
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
         private SortOrder sortOrder;
         public SortOrder SortOrder { get { return sortOrder; } set { sortOrder = value; Sorted = value == SortOrder.Ascending; } }
         public void CheckAll() { for (int i = 0; i < Items.Count; i++) SetItemChecked(i, true); }
@@ -500,7 +502,7 @@ namespace DevExpress.XtraCharts
     }
 
     /// <summary>A Gantt view: each point a bar from its first date value to its second.</summary>
-    public partial class OverlappedGanttSeriesView : SeriesViewBase { }
+    public partial class OverlappedGanttSeriesView : SeriesViewBase, ISupportInitialize { void ISupportInitialize.BeginInit() { } void ISupportInitialize.EndInit() { } }
 
     public abstract partial class AxisXBase : Axis2D { }
 
@@ -530,6 +532,9 @@ namespace DevExpress.XtraCharts
     public partial class Legend { public DevExpress.Utils.DefaultBoolean Visibility { get; set; } = DevExpress.Utils.DefaultBoolean.Default; }
 
     public partial class Series { public ScaleType ValueScaleType { get; set; } = ScaleType.Numerical; }
+
+    /// <summary>The series by name (Nothing where none has it).</summary>
+    public partial class SeriesCollection { public Series this[string name] => this.FirstOrDefault(s => s.Name == name); }
 
     public partial class SeriesPoint
     {
@@ -631,5 +636,20 @@ namespace DevExpress.XtraEditors
         /// <summary>The form's background image as the designer stores it.</summary>
         public System.Drawing.Image BackgroundImageStore { get { return BackgroundImage; } set { BackgroundImage = value; } }
         public ImageLayout BackgroundImageLayoutStore { get { return BackgroundImageLayout; } set { BackgroundImageLayout = value; } }
+    }
+}
+
+namespace DevExpress.XtraTab
+{
+    public partial class XtraTabControl
+    {
+        protected override Control.ControlCollection CreateControlsInstance() { return new PageCollection(this); }
+
+        /// <summary>Adding a page the control already holds leaves it where it is (WinForms would hide the shown page).</summary>
+        class PageCollection : TabControl.ControlCollection
+        {
+            public PageCollection(TabControl owner) : base(owner) { }
+            public override void Add(Control value) { if (!Contains(value)) base.Add(value); }
+        }
     }
 }

@@ -472,10 +472,16 @@ namespace DevExpress.XtraGrid.Views.Base
 {
     public partial class ColumnView
     {
-        /// <summary>A column for each field of the grid's data source (a table or view); a view without columns gets them when the data source is set.</summary>
+        /// <summary>A column for each field of the grid's data source (a table or view, or the properties of a list's items); a view without columns gets them when the data source is set.</summary>
         public void PopulateColumns()
         {
             var table = GridControl?.DataSource as System.Data.DataTable ?? (GridControl?.DataSource as System.Data.DataView)?.Table;
+            if (table == null && GridControl?.DataSource != null)
+            {
+                foreach (PropertyDescriptor p in ListBindingHelper.GetListItemProperties(GridControl.DataSource))
+                    if (Columns[p.Name] == null) Columns.Add(new DevExpress.XtraGrid.Columns.GridColumn { FieldName = p.Name, Caption = p.DisplayName, Name = "col" + p.Name, Visible = true });
+                return;
+            }
             if (table == null) return;
             foreach (System.Data.DataColumn c in table.Columns)
                 if (Columns[c.ColumnName] == null) Columns.Add(new DevExpress.XtraGrid.Columns.GridColumn { FieldName = c.ColumnName, Caption = c.Caption, Name = "col" + c.ColumnName, Visible = true });

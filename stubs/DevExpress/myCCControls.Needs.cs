@@ -405,6 +405,8 @@ namespace DevExpress.XtraBars
         public void ClearLinks() => items.Clear();
         public void ShowPopup(Point screenPosition)
         {
+            // BeforePopup comes first: its handlers fill or clear the menu's links.
+            if (!RaiseBeforePopup() || items.Count == 0) return;
             var strip = new ContextMenuStrip();
             foreach (var item in items)
             {
@@ -414,7 +416,7 @@ namespace DevExpress.XtraBars
                 strip.Items.Add(shown);
             }
             Shown(strip);
-            if (RaiseBeforePopup()) strip.Show(screenPosition);
+            strip.Show(screenPosition);
         }
         partial void Shown(ContextMenuStrip strip);
     }
@@ -514,7 +516,7 @@ namespace DevExpress.XtraGrid
         BaseView mainView;
         internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, AllowUserToAddRows = false, ReadOnly = true, SelectionMode = DataGridViewSelectionMode.FullRowSelect, RowHeadersVisible = false, AutoGenerateColumns = true };
         public GridControl() { Controls.Add(Grid); }
-        public object DataSource { get { return dataSource; } set { dataSource = value; Grid.DataSource = value; if (mainView is ColumnView cv && cv.Columns.Count == 0) cv.PopulateColumns(); (mainView as ColumnView)?.Bind(); } }
+        public object DataSource { get { return dataSource; } set { dataSource = value; if (mainView is ColumnView cv && cv.Columns.Count == 0) cv.PopulateColumns(); Grid.DataSource = value; (mainView as ColumnView)?.Bind(); } }
         public string DataMember { get { return Grid.DataMember; } set { Grid.DataMember = value; } }
         public BaseView MainView { get { return mainView; } set { mainView = value; if (value != null) { value.GridControl = this; ViewSet(value); } } }
         public BaseView FocusedView => mainView;

@@ -37,6 +37,11 @@ Public Class ConsoleHostTests
                                              Call CType(form.Controls.Find("BTNOK", True).Single(), Button).PerformClick()
                                          ElseIf TypeOf form Is myCCControls.VersionInfo Then
                                              form.Close()
+                                         ElseIf (TypeOf form Is CCAdministrationSnapin.CleanDatabaseForm OrElse TypeOf form Is CCAdministrationSnapin.SaveForm) AndAlso form.Visible AndAlso form.Tag Is Nothing Then
+                                             ' Database maintenance with its defaults, and its question: OK, once the tick has returned.
+                                             form.Tag = True
+                                             Dim ok = CType(form.Controls.Find("BTN_OK", True).Single(), Button)
+                                             form.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
                                          End If
                                      Next
                                  End Sub
@@ -54,7 +59,7 @@ Public Class ConsoleHostTests
             job(window, serverNode)
         Finally
             dialogs.Stop()
-            For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot window).ToList()
+            For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f IsNot ConsoleWindow).ToList()
                 form.Close()
             Next
             ' Each server node unregisters and stops its AdminAPI. The window is hidden, not closed:
@@ -82,38 +87,40 @@ Public Class ConsoleHostTests
     Public Sub AfterTheLoginTheServerNodeShowsTheAdministrationBranches()
         WithConsole(Sub(window, serverNode)
                         Dim branches = serverNode.Nodes.Cast(Of TreeNode)().ToDictionary(Function(n) n.Text, Function(n) n.Nodes.Cast(Of TreeNode)().Select(Function(c) c.Text).ToList())
-                        Assert.Subset(branches.Keys.ToHashSet(), {"Administrators", "AdministratorProfiles", "Agents", "ACDs", "Campaigns", "Contacts"}.ToHashSet())
+                        Assert.Superset({"Administrators", "AdministratorProfiles", "Agents", "ACDs", "Campaigns", "Contacts"}.ToHashSet(), branches.Keys.ToHashSet())
                         Assert.Contains("Master", serverNode.Text)
                         ' The node builders of the global elements, the monitoring and the wallboard branches.
-                        Assert.Subset(branches.Values.SelectMany(Function(c) c).ToHashSet(), {"VIPClasses", "VIPClass_Filters", "ContactClass_Filters", "RoutingGroups", "PerformanceIndicators", "Alarms", "AlarmHistory", "AlarmConfiguration", "WallboardDisplays", "WallboardConfigurations", "AgentProfiles"}.ToHashSet())
+                        Assert.Empty({"VIPClasses", "VIPClass_Filters", "ContactClass_Filters", "RoutingGroups", "PerformanceIndicators", "Alarms", "AlarmHistory", "AlarmConfiguration", "WallboardDisplays", "WallboardConfigurations", "AgentProfiles"}.Select(AddressOf wellevex.Localization.Localizer.Localize).Except(branches.Values.SelectMany(Function(c) c)))
                     End Sub)
     End Sub
 
     ''' <summary>
     ''' The server node's actions (CreateActionItems) as the console runs them: Config and Show open
     ''' the server settings editable and read-only, the licence manager opens, the activity-answer
-    ''' state is stored with the administrator, a backup request is answered, Disconnect removes
-    ''' the server.
+    ''' state is stored with the administrator, a backup request is answered, the backup list opens,
+    ''' the database maintenance is answered, Disconnect removes the server.
     ''' </summary>
     <Fact>
     Public Sub TheServerNodeActionsOpenTheirFormsAndSendTheirRequests()
         WithConsole(Sub(window, serverNode)
                         Dim node = DirectCast(serverNode.Tag, CCAdministrationSnapin.AdministrationSnapin)
-                        Dim run = Sub(tag As String)
-                                      Dim items = node.ActionsPaneItems.SelectMany(Function(i) If(TypeOf i Is ActionGroup, DirectCast(i, ActionGroup).Items.AsEnumerable(), {i}))
-                                      Dim action = items.OfType(Of Action)().Single(Function(a) CStr(a.Tag) = tag)
-                                      GetType(ScopeNode).GetMethod("DoAction", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(node, {action})
-                                  End Sub
+                        ' The pane offers the actions once the server's data is in (Show only to a read-only administrator).
+                        Assert.True(Pump(Function() node.ActionsPaneItems.OfType(Of Action)().Any(Function(a) CStr(a.Tag) = "CONFIG")), "no server actions")
+                        Dim run = Sub(tag As String) GetType(ScopeNode).GetMethod("DoAction", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(node, {New Action With {.Tag = tag}})
                         Dim saveShown = Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.ServerDataForm)().Select(Function(f) f.Controls.Find("BTNSave", True).Single().Visible).ToList()
                         run("CONFIG")
                         run("SHOW")
                         Assert.Equal({True, False}, saveShown())
                         run("LICMANAGER")
-                        Assert.Single(Application.OpenForms.OfType(Of CCAdministrationSnapin.LicenseManager)())
+                        Assert.True(Pump(Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.LicenseManager)().Single().Controls.Find("FeatureGridControl", True).Single().Visible), "the licence manager shows no features")
                         run("ACTIVITYANSWERESTATE")
-                        Assert.True(Pump(Function() Server.Rows("SELECT PauseAnswereState FROM Managers WHERE ID = 1").SequenceEqual({"True"})), "the state was not stored")
+                        Assert.True(Pump(Function() Server.Rows("SELECT COUNT(*) FROM Managers WHERE ID = 1 AND PauseAnswereState = 1").SequenceEqual({"1"})), "the state was not stored")
                         run("CREATEBACKUP")
                         Assert.True(Pump(Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.InfoForm)().Any(Function(f) f.Text = wellevex.Localization.Localizer.Localize("Backup"))), "no answer to the backup")
+                        run("BACKUP")
+                        Assert.Single(Application.OpenForms.OfType(Of CCAdministrationSnapin.Backup)())
+                        run("MAINTENANCE")
+                        Assert.True(Pump(Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.InfoForm)().Any(Function(f) f.Text = wellevex.Localization.Localizer.Localize("DatabaseCleanResult"))), "no answer to the maintenance")
                         run("DISCONNECT")
                         Assert.DoesNotContain(node, window.SnapIn.RootNode.Children)
                         Assert.DoesNotContain(SharedFunctions.Servers, Function(s) s.Server = "127.0.0.1")

@@ -5,33 +5,40 @@ Imports VellaTo.GeneralEnums
 ''' <summary>
 ''' The jobs of the console's nodes as their forms and list views send them through AdminAPI (037) to
 ''' the licensed server: each element is created, renamed and deleted; every step reaches the
-''' database and comes back in the API's list the node shows.
+''' database and comes back in the API's list the node shows, the rename also after a reconnect.
 ''' </summary>
 <Collection(ServerCollection.Name)>
 Public Class NodeJobTests
     Implements IDisposable
 
     Private ReadOnly Server As ServerCollection.Server
-    Private ReadOnly API As New wellevex.AdminAPI
+    Private API As wellevex.AdminAPI
 
     Public Sub New(server As ServerCollection.Server)
         Me.Server = server
+        API = LoggedIn()
+    End Sub
+
+    ''' <summary>An AdminAPI logged in as the wizard's administrator, once its lists have come.</summary>
+    Private Shared Function LoggedIn() As wellevex.AdminAPI
+        Dim api As New wellevex.AdminAPI
         Dim registered As New ManualResetEventSlim
         Dim result As LoginResult
-        AddHandler API.Registered, Sub(s, e)
+        AddHandler api.Registered, Sub(s, e)
                                        result = e.LoginResult
                                        registered.Set()
                                    End Sub
-        AddHandler API.Connected, Sub(s, e)
-                                      API.AdminName = ServerDatabase.AdministratorName
-                                      API.Password = ServerDatabase.AdministratorPassword
-                                      API.Request_Admin_Register()
+        AddHandler api.Connected, Sub(s, e)
+                                      api.AdminName = ServerDatabase.AdministratorName
+                                      api.Password = ServerDatabase.AdministratorPassword
+                                      api.Request_Admin_Register()
                                   End Sub
-        API.ServerName = "127.0.0.1"
+        api.ServerName = "127.0.0.1"
         Assert.True(registered.Wait(30000), "no answer to the login")
         Assert.Equal(LoginResult.LoginOK, result)
-        WaitFor(Function() API.Administrators.Count > 0 AndAlso API.ACDs.Count > 0)
-    End Sub
+        WaitFor(Function() api.Administrators.Count > 0 AndAlso api.ACDs.Count > 0)
+        Return api
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         API.Request_Admin_Unregister()
@@ -50,7 +57,8 @@ Public Class NodeJobTests
 
     ''' <summary>
     ''' Creates the element "T22 &lt;table&gt;", renames it to "... 2" and deletes it; after each step the
-    ''' API's list shows it and the table holds it (a deleted skill or language stays, marked Deleted).
+    ''' API's list shows it and the table holds it (a deleted skill or language stays, marked Deleted);
+    ''' the renamed element is listed again after a reconnect.
     ''' </summary>
     Private Sub CreateRenameDelete(Of T As Class)(list As Func(Of IEnumerable(Of T)), name As Func(Of T, String), create As Action(Of String),
                                                   rename As Action(Of T, String), delete As Action(Of T), table As String, Optional column As String = "Name")
@@ -60,6 +68,9 @@ Public Class NodeJobTests
         rename(item, second)
         item = WaitFor(Function() shown(second))
         Assert.Single(Server.Rows("SELECT ID FROM " & table & " WHERE " & column & " = '" & second & "'"))
+        Dispose()
+        API = LoggedIn()
+        WaitFor(Function() shown(second))
         delete(item)
         WaitFor(Function() shown(second) Is Nothing)
         Assert.Empty(Server.Rows("SELECT ID FROM " & table & " WHERE " & column & " = '" & second & "'" & If(table = "Skills" OrElse table = "Languages", " AND Deleted = 0", "")))
@@ -69,54 +80,44 @@ Public Class NodeJobTests
         Return If(TryCast(item, Struct_Skill)?.Deleted, If(TryCast(item, Struct_Language)?.Deleted, False))
     End Function
 
+    ''' <summary>The global elements: skill, language, holiday and activity (their forms send the whole element).</summary>
     <Fact>
-    Public Sub ASkillIsCreatedRenamedAndDeleted()
-        CreateRenameDelete(Function() API.Skills, Function(s) s.Name, Sub(n) API.Request_Admin_Save_Skill(New Struct_Skill With {.Name = n}),
-                           Sub(s, n) API.Request_Admin_Save_Skill(New Struct_Skill With {.ID = s.ID, .Name = n}), AddressOf API.Request_Admin_Delete_Skill, "Skills")
-    End Sub
-
-    <Fact>
-    Public Sub ALanguageIsCreatedRenamedAndDeleted()
-        CreateRenameDelete(Function() API.Languages, Function(l) l.Name, Sub(n) API.Request_Admin_Save_Language(New Struct_Language With {.Name = n}),
-                           Sub(l, n) API.Request_Admin_Save_Language(New Struct_Language With {.ID = l.ID, .Name = n}), AddressOf API.Request_Admin_Delete_Language, "Languages", "Language")
-    End Sub
-
-    <Fact>
-    Public Sub AHolidayIsCreatedRenamedAndDeleted()
+    Public Sub TheGlobalElementsAreCreatedRenamedAndDeleted()
+        CreateRenameDelete(Function() API.Skills, Function(s) s.Name, Sub(n) API.Request_Admin_Save_Skill(New Struct_Skill With {.ID = -1, .Name = n}),
+                           Sub(s, n) API.Request_Admin_Save_Skill(New Struct_Skill With {.ID = s.ID, .Name = n}), Sub(x) API.Request_Admin_Delete_Skill(x), "Skills")
+        CreateRenameDelete(Function() API.Languages, Function(l) l.Name, Sub(n) API.Request_Admin_Save_Language(New Struct_Language With {.ID = -1, .Name = n}),
+                           Sub(l, n) API.Request_Admin_Save_Language(New Struct_Language With {.ID = l.ID, .Name = n}), Sub(x) API.Request_Admin_Delete_Language(x), "Languages", "Language")
         CreateRenameDelete(Function() API.Holidays, Function(h) h.Name, Sub(n) API.Request_Admin_Save_Holiday(New Struct_HolidayCalendar With {.Name = n}),
-                           Sub(h, n) API.Request_Admin_Save_Holiday(New Struct_HolidayCalendar With {.ID = h.ID, .Name = n}), AddressOf API.Request_Admin_Delete_Holiday, "Holidays", "Description")
-    End Sub
-
-    <Fact>
-    Public Sub AnActivityIsCreatedRenamedAndDeleted()
+                           Sub(h, n) API.Request_Admin_Save_Holiday(New Struct_HolidayCalendar With {.ID = h.ID, .Name = n}), Sub(x) API.Request_Admin_Delete_Holiday(x), "Holidays", "Description")
         CreateRenameDelete(Function() API.Activities, Function(a) a.Name, Sub(n) API.Request_Admin_Save_Activity(New Struct_Activity With {.Name = n, .Description = ""}),
-                           Sub(a, n) API.Request_Admin_Save_Activity(New Struct_Activity With {.ID = a.ID, .Name = n, .Description = ""}), AddressOf API.Request_Admin_Delete_Activity, "PauseTypes")
+                           Sub(a, n) API.Request_Admin_Save_Activity(New Struct_Activity With {.ID = a.ID, .Name = n, .Description = ""}), Sub(x) API.Request_Admin_Delete_Activity(x), "PauseTypes")
     End Sub
 
+    ''' <summary>The groups an agent belongs to (skill group, language group, user profile) and an administrator.</summary>
     <Fact>
-    Public Sub ASkillGroupIsCreatedRenamedAndDeleted()
+    Public Sub TheGroupsProfilesAndAdministratorsAreCreatedRenamedAndDeleted()
         Dim none As New Dictionary(Of Long, Struct_Agent)
         CreateRenameDelete(Function() API.SkillGroups, Function(g) g.Name, Sub(n) API.Request_Admin_Save_SkillGroup(New Struct_SkillGroup With {.Name = n}, none),
-                           Sub(g, n) API.Request_Admin_Save_SkillGroup(New Struct_SkillGroup With {.ID = g.ID, .Name = n}, none), AddressOf API.Request_Admin_Delete_SkillGroup, "SkillGroup")
-    End Sub
-
-    <Fact>
-    Public Sub ALanguageGroupIsCreatedRenamedAndDeleted()
-        Dim none As New Dictionary(Of Long, Struct_Agent)
+                           Sub(g, n) API.Request_Admin_Save_SkillGroup(New Struct_SkillGroup With {.ID = g.ID, .Name = n}, none), Sub(x) API.Request_Admin_Delete_SkillGroup(x), "SkillGroup")
         CreateRenameDelete(Function() API.LanguageGroups, Function(g) g.Name, Sub(n) API.Request_Admin_Save_LanguageGroup(New Struct_LanguageGroup With {.Name = n}, none),
-                           Sub(g, n) API.Request_Admin_Save_LanguageGroup(New Struct_LanguageGroup With {.ID = g.ID, .Name = n}, none), AddressOf API.Request_Admin_Delete_LanguageGroup, "LanguageGroup")
-    End Sub
-
-    <Fact>
-    Public Sub AUserProfileIsCreatedRenamedAndDeleted()
+                           Sub(g, n) API.Request_Admin_Save_LanguageGroup(New Struct_LanguageGroup With {.ID = g.ID, .Name = n}, none), Sub(x) API.Request_Admin_Delete_LanguageGroup(x), "LanguageGroup")
         CreateRenameDelete(Function() API.UserProfileGroups, Function(p) p.Name, Sub(n) API.Request_Admin_Save_AgentProfile(New Struct_UserProfileGroup With {.Name = n}),
-                           Sub(p, n) API.Request_Admin_Save_AgentProfile(New Struct_UserProfileGroup With {.ID = p.ID, .Name = n}), AddressOf API.Request_Admin_Delete_AgentProfile, "AgentProfiles")
+                           Sub(p, n) API.Request_Admin_Save_AgentProfile(New Struct_UserProfileGroup With {.ID = p.ID, .Name = n}), Sub(x) API.Request_Admin_Delete_AgentProfile(x), "AgentProfiles")
+        CreateRenameDelete(Function() API.Administrators, Function(a) a.Name, Sub(n) API.RequestSaveAdministrator(New Struct_Administrator With {.Name = n, .Password = "pw", .IsLoginAllowed = True}),
+                           Sub(a, n) API.RequestSaveAdministrator(New Struct_Administrator With {.ID = a.ID, .Name = n, .Password = "pw", .IsLoginAllowed = True}), Sub(x) API.RequestDeleteAdministrator(x), "Managers")
     End Sub
 
+    ''' <summary>
+    ''' Agents come from the PBX sync of the Agents node (all PBX users in one save; an agent whose
+    ''' user the PBX no longer has is removed) and are edited in the agent form.
+    ''' </summary>
     <Fact>
-    Public Sub AnAdministratorIsCreatedRenamedAndDeleted()
-        CreateRenameDelete(Function() API.Administrators, Function(a) a.Name, Sub(n) API.RequestSaveAdministrator(New Struct_Administrator With {.Name = n, .Password = "pw", .IsLoginAllowed = True}),
-                           Sub(a, n) API.RequestSaveAdministrator(New Struct_Administrator With {.ID = a.ID, .Name = n, .Password = "pw", .IsLoginAllowed = True}), AddressOf API.RequestDeleteAdministrator, "Managers")
+    Public Sub AnAgentIsSyncedEditedAndRemoved()
+        Dim pbxUser = Function(id As Long, n As String) New Struct_Agent With {.ID = id, .Name = n, .Profile = New Struct_AgentProfile, .ProfileGroups = "", .SkillGroups = "", .LanguageGroups = "",
+                                                                               .Active = True, .LastSkin = "Whiteprint", .LastState = TriState.UseDefault, .LastHeight = 300, .LastWidth = 600}
+        Dim others = Function(id As Long) API.Agents.Where(Function(a) a.ID <> id AndAlso a.ID <> 22021).Cast(Of Struct_Agent)().Concat({pbxUser(22021, "T22 PBX user")})
+        CreateRenameDelete(Function() API.Agents, Function(a) a.Name, Sub(n) API.Request_Admin_Save_Agents(others(22022).Concat({pbxUser(22022, n)})),
+                           Sub(a, n) API.Request_Admin_Save_Agent(pbxUser(a.ID, n)), Sub(a) API.Request_Admin_Save_Agents(others(a.ID)), "Agents")
     End Sub
 
     ''' <summary>
@@ -133,5 +134,27 @@ Public Class NodeJobTests
         campaign.ManualOpen = True
         API.Request_Admin_Save_Campaign(campaign)
         WaitFor(Function() API.Campaigns.Any(Function(c) c.ID = campaign.ID AndAlso c.ManualOpen) AndAlso Server.Rows("SELECT ManualOpen FROM CampaignConfiguration WHERE ID = " & campaign.ID).SequenceEqual({"True"}))
+    End Sub
+
+    ''' <summary>
+    ''' The monitoring nodes: the lists of performance indicators and closed alarms are answered, the
+    ''' active alarms and contacts (live ones, none without agents) stay empty; a wallboard display
+    ''' saved by the designer is listed.
+    ''' </summary>
+    <Fact>
+    Public Sub TheMonitoringListsAreAnswered()
+        Dim answered As New Concurrent.ConcurrentQueue(Of String)
+        AddHandler API.PerformanceIndicators.Reset, Sub() answered.Enqueue("indicators")
+        AddHandler API.ClosedAlarms.Reset, Sub() answered.Enqueue("closed alarms")
+        API.Request_PerformanceIndicators()
+        API.Request_Closed_Alarms(100)
+        API.Request_Admin_All_PhoneCalls()
+        API.Request_All_ActiveAlarms()
+        SpinWait.SpinUntil(Function() answered.Count >= 2, 15000)
+        Assert.Equal({"closed alarms", "indicators"}, answered.OrderBy(Function(a) a))
+        Assert.Empty(API.Conversations)
+        Assert.Empty(API.Alarms)
+        CreateRenameDelete(Function() API.WallboardDisplayConfigurations, Function(d) d.Name, Sub(n) API.Request_Save_Wallboard_Display(New VellaTo.Struct_WallboardDisplayConfiguration With {.Name = n}),
+                           Sub(d, n) API.Request_Save_Wallboard_Display(New VellaTo.Struct_WallboardDisplayConfiguration With {.ID = d.ID, .Name = n}), Sub(x) API.Request_Delete_Wallboard_Display(x), "WallboardDisplays")
     End Sub
 End Class

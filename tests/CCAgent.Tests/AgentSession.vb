@@ -28,6 +28,8 @@ Public Class AgentSession
         ' The form's thread: as the start does it, Application.Run of a new form; again after each close (Restart).
         Dim ui As New Thread(Sub()
                                  Do
+                                     ' A new process starts with the window's updaters running; the closed window stopped them (Shared).
+                                     GetType(Agent).GetField("UpdaterEventsRunning", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, True)
                                      Dim started = New Agent()
                                      wellevex.PhoneManager.UserManager.PBXMaster = "127.0.0.1"
                                      Form = started
@@ -40,10 +42,38 @@ Public Class AgentSession
     End Sub
 
     Protected Overrides Sub Prepare()
-        StandIn.Execute(Database, "INSERT INTO Agents (ID, Name, InternalNumbers, PBX) VALUES (1, 'Alice', '100', '127.0.0.1')")
+        ' Alice, the window's agent, is a supervisor who answers other agents' requests; Bob (the PBX's second user) is
+        ' her colleague. Both take the skill Sales (an ACD) in English; Lunch is an activity.
+        StandIn.Execute(Database, "INSERT INTO Agents (ID, Name, InternalNumbers, PBX, IsSupervisor, AnswerAgentRequests, AllowChat, PermitClassification, ShowSignallingPOPUP) VALUES (1, 'Alice', '100', '127.0.0.1', 1, 1, 1, 1, 1)")
+        StandIn.Execute(Database, "INSERT INTO Agents (ID, Name, InternalNumbers, PBX, AllowChat) VALUES (2, 'Bob', '101', '127.0.0.1', 1)")
+        StandIn.Execute(Database, "INSERT INTO Skills (ID, Name, Description, Deleted, IsDummy) VALUES (1, 'Sales', 'Sales', 0, 0)")
+        StandIn.Execute(Database, "INSERT INTO SkillConfigurations (ID, Name, Description) VALUES (1, 'Sales', 'Sales')")
+        StandIn.Execute(Database, "INSERT INTO Languages (ID, Language, Description, Deleted, IsDummy) VALUES (1, 'English', 'English', 0, 0)")
+        For Each id In {1, 2}
+            StandIn.Execute(Database, $"INSERT INTO AgentSkills (ID, AgentID, SkillID, SkillLevel, SkillLevelChat, SkillLevelEMail) VALUES ({id}, {id}, 1, 1, 1, 1)")
+            StandIn.Execute(Database, $"INSERT INTO AgentLanguages (ID, AgentID, LanguageID, LanguageLevel) VALUES ({id}, {id}, 1, 1)")
+        Next
+        StandIn.Execute(Database, "INSERT INTO PauseTypes (ID, Name, Description, Duration, AllowCalls, IsBusyTime, AnswerBySupervisor, AutomaticRelease, SkipInEscalation) VALUES (1, 'Lunch', 'Lunch break', 1800, 0, 0, 0, 0, 0)")
         StandIn.Execute(Database, "INSERT INTO PBXClusterMembers (Offset, PBXServer) VALUES (0, '127.0.0.1')")
         StandIn.Execute(Database, "INSERT INTO ServerConfiguration (ID, MasterServer, StandbyServer) VALUES (1, '127.0.0.1', '127.0.0.1')")
     End Sub
+
+    Private _bob As wellevex.Agent.AgentAPI
+
+    ''' <summary>
+    ''' A second agent, Bob (agent 2), as the agent API runs without a window and a phone (whose PBX user, kept in
+    ''' the user's registry, is the window's): it asks the dispatcher on the PBX host for the server and logs on.
+    ''' </summary>
+    Public ReadOnly Property Bob As wellevex.Agent.AgentAPI
+        Get
+            If _bob Is Nothing Then
+                _bob = New wellevex.Agent.AgentAPI() With {.ID = 2, .PBXMaster = "127.0.0.1"}
+                _bob.ConnectToDispatcher()
+                Assert.True(Until(Function() _bob.Agent IsNot Nothing AndAlso _bob.Agent.Login, 60), "Bob did not log on")
+            End If
+            Return _bob
+        End Get
+    End Property
 
     Public ReadOnly Property API As wellevex.Agent.AgentAPI
         Get
@@ -77,6 +107,23 @@ Public Class AgentSession
         Return forms
     End Function
 
+    ''' <summary>The first window of the type, once it is open.</summary>
+    Public Function Opens(Of T As Form)() As T
+        Assert.True(Until(Function() Open(Of T)().Any()), GetType(T).Name & " did not open")
+        Return Open(Of T)().First()
+    End Function
+
+    ''' <summary>Clicks a button of the window (its field) or of another form (its control's name), as the agent does.</summary>
+    Public Sub Click(button As String, Optional owner As Form = Nothing)
+        Dim target As Object = If(owner Is Nothing, Field(Of Object)("_" & button), owner.Controls.Find(button, True).Single())
+        OnForm(Sub() target.PerformClick())
+    End Sub
+
+    ''' <summary>The state line of a button's tip, its last.</summary>
+    Public Function Tip(button As String) As String
+        Return Field(Of DevExpress.XtraEditors.SimpleButton)("_" & button).SuperTip?.Items.LastOrDefault()
+    End Function
+
     ''' <summary>Waits up to the given seconds for the condition.</summary>
     Public Shared Function Until(condition As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
         Return SpinWait.SpinUntil(condition, seconds * 1000)
@@ -108,6 +155,7 @@ Public Class AgentSession
     Public Overrides Sub Dispose()
         ' The server ends first: without its connection the window closes without asking for a logoff permission.
         _ending = True
+        _bob?.Stop()
         MyBase.Dispose()
         Until(Function() API.IsMCCConnected <> TriState.True)
         CloseForm()

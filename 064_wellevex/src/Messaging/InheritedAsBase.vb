@@ -65,7 +65,7 @@ Namespace Messaging
             End Try
             SyncLock RegisterLock
                 For Each Type In Types
-                    If Type.IsClass AndAlso Not Type.IsGenericTypeDefinition AndAlso Type.IsDefined(GetType(ProtoSerializeInheritedAsBaseAttribute), True) Then
+                    If Type.IsClass AndAlso Not Type.IsAbstract AndAlso Not Type.IsGenericTypeDefinition AndAlso Type.IsDefined(GetType(ProtoSerializeInheritedAsBaseAttribute), True) Then
                         RegisterType(Type)
                     End If
                 Next
