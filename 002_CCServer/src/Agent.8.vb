@@ -577,9 +577,9 @@ Partial Public Class Agent
    Public Function GetChannelWithInboundConversation(inboundConversation As InboundConversation) As Channel
       Try
          If (inboundConversation IsNot Nothing) Then
-            ' Lines are matched by reference. The first channel found wins, and a missing
-            ' conversation gives Nothing.
-            Dim channel = ChannelValues.Where(Function(ch) ch.Lineinstances IsNot Nothing AndAlso
+            ' Lines are matched by reference, a mail's channel (no line) by its conversation. The first channel
+            ' found wins, and a missing conversation gives Nothing.
+            Dim channel = ChannelValues.Where(Function(ch) ch.Conversation Is inboundConversation OrElse ch.Lineinstances IsNot Nothing AndAlso
                                                             (From li In ch.Lineinstances.Values
                                                           Let line = TryCast(li, AgentLine)
                                                           Where line.Conversation Is inboundConversation

@@ -29,6 +29,8 @@ Public Class Channel
                 InitChannel(agent, GeneralEnums.ChannelType.EMail)
             Case ConversationType.InboundFax
                 InitChannel(agent, GeneralEnums.ChannelType.Fax)
+            Case ConversationType.WebChat
+                InitChannel(agent, GeneralEnums.ChannelType.WebChat)
         End Select
     End Sub
 

@@ -231,6 +231,7 @@ Public MustInherit Class InboundConversation
             ElseIf ACDAdminTasks.AllACDs.ContainsKey(skillID) Then
                 ACD = ACDAdminTasks.AllACDs(skillID)
                 Trace.Info("Skill set to ", ACD.Name)
+                SendAll(New MSG_Conversation_Skill With {.GUID = ID, .ConversationID = ConversationID, .SkillID = ACD.ID})
                 UpdateTraceHead()
             Else
                 Trace.Info("AddSkill: unknown skill ", skillID)
@@ -584,7 +585,7 @@ Public MustInherit Class InboundConversation
     End Function
 
     ''' <summary>
-    ''' Mail and chat: the conversation is offered to the agent's client directly.
+    ''' Mail and chat: the conversation is offered to the agent's client on a new channel of the agent.
     ''' </summary>
     Public Overridable Function TryDispatchToAgent(ByVal TargetAgent As Agent) As Boolean
         Try
@@ -594,7 +595,9 @@ Public MustInherit Class InboundConversation
                     Agent = TargetAgent
                     DispatchToAgentCount += 1
                     SetState(ConversationState.Alerting, ServerTime.Now)
-                    TargetAgent.SendAgentConversationMessage(Me)
+                    Dim offered As Channel = TargetAgent.AddChannel(ConversationType)
+                    offered.Conversation = Me
+                    offered.SetState(SwyxWareRelated.ChannelState.Alerting, ServerTime.Now)
                     Return True
                 End If
             End SyncLock

@@ -32,6 +32,10 @@ Partial Public Class AgentAPI
 
     Public Overloads Sub HandleMessage(message As MSG_RealtimeStatistics)
         MyBase.HandleMessage(message)
+        ' The agents and conversations count into the statistics received, as the server's do into its own.
+        Struct_Agent.RealtimeAgentStatistics = RealtimeAgentStatistics
+        Struct_Conversation.RealtimeAgentStatistics = RealtimeAgentStatistics
+        Struct_Conversation.RealtimeConversationStatistics = RealtimeConversationStatistics
 
         If message.RealtimeAgentStatistics IsNot Nothing Then
             'Raise event first for agent realtime statistics

@@ -248,9 +248,10 @@ Partial Public Class AgentAPI
                      ConversationType.WebChat,
                      ConversationType.SMS
                     ' Conversations of these types are dispatched only when assigned to this
-                    ' agent. They are never bound to a channel here.
+                    ' agent, and bound to the agent's channel when the server names one.
                     If currentConversation.Agent = Agent Then
                         Try
+                            If Message.ChannelID IsNot Nothing AndAlso Agent.Channels.ContainsKey(Message.ChannelID) Then CType(Agent.Channels(Message.ChannelID), ClientChannel).Conversation = currentConversation
                             OnContactDispatched(currentConversation)
                             RaiseEvent my_AgentConversationDispatched(Me, New ConversationEventArgs() With {.Conversation = currentConversation})
                         Catch ex As Exception

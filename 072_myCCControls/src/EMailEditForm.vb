@@ -822,7 +822,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
     Private Sub api_my_ConversationStateChanged(sender As Object, e As ConversationStateChangedEventArgs) Handles api.my_ConversationStateChanged
         Try
             If e.Conversation.GUID = conversationGUID Then
-                If e.State = ConversationState.Finished Then
+                If e.State = ConversationState.Finished OrElse e.State = ConversationState.Finalized Then
                     _conversationHandled = True
                     InvokeIfRequired(Me, Sub() Close())
                 End If

@@ -29,7 +29,7 @@ Partial Public Class WebChatClientForm
 
 #Region "Properties"
 
-    Private WithEvents commentsTable As DataTable
+    Private WithEvents commentsTable As New DataTable
     <Browsable(False)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property Comments As IEnumerable(Of Struct_Comment)

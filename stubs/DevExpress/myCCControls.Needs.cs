@@ -1739,7 +1739,8 @@ namespace DevExpress.XtraGrid.Views.Base
             grid.DefaultValuesNeeded += (s, e) => InitNewRow?.Invoke(this, new InitNewRowEventArgs(e.Row.Index));
             grid.Scroll += (s, e) => TopRowChanged?.Invoke(this, EventArgs.Empty);
             grid.Sorted += (s, e) => EndSorting?.Invoke(this, EventArgs.Empty);
-            grid.DataSourceChanged += (s, e) => DataSourceChanged?.Invoke(this, EventArgs.Empty);
+            // The view tells of the data source it is bound to; unbinding (Nothing) is not a new data source.
+            grid.DataSourceChanged += (s, e) => { if (grid.DataSource != null) DataSourceChanged?.Invoke(this, EventArgs.Empty); };
             grid.Layout += (s, e) => Layout?.Invoke(this, EventArgs.Empty);
             grid.MouseMove += (s, e) => MouseMove?.Invoke(this, e);
             grid.MouseDown += (s, e) => MouseDown?.Invoke(this, e);
@@ -1779,7 +1780,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             base.Attach(grid);
             grid.CellMouseClick += (s, e) =>
             {
-                if (e.RowIndex < 0) return;
+                // Views of one grid share its DataGridView: only the main view takes the clicks.
+                if (e.RowIndex < 0 || GridControl?.MainView != this) return;
                 var column = e.ColumnIndex < 0 ? null : Columns.FirstOrDefault(c => c.Shown == grid.Columns[e.ColumnIndex]);
                 RowClick?.Invoke(this, new RowClickEventArgs(e, e.RowIndex));
                 RowCellClick?.Invoke(this, new RowCellClickEventArgs(e, e.RowIndex, column, column == null ? null : GetRowCellValue(e.RowIndex, column)));
@@ -1831,7 +1833,7 @@ namespace DevExpress.XtraGrid.Views.Layout
         protected override void Attach(DataGridView grid)
         {
             base.Attach(grid);
-            grid.CellMouseClick += (s, e) => { if (e.RowIndex >= 0) CardClick?.Invoke(this, new DevExpress.XtraGrid.Views.Layout.Events.CardClickEventArgs { RowHandle = e.RowIndex, Button = e.Button, Clicks = e.Clicks }); };
+            grid.CellMouseClick += (s, e) => { if (e.RowIndex >= 0 && GridControl?.MainView == this) CardClick?.Invoke(this, new DevExpress.XtraGrid.Views.Layout.Events.CardClickEventArgs { RowHandle = e.RowIndex, Button = e.Button, Clicks = e.Clicks }); };
         }
     }
 }

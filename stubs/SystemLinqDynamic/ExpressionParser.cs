@@ -136,7 +136,8 @@ namespace System.Linq.Dynamic
         {
             foreach (ParameterExpression pe in parameters)
                 if (!string.IsNullOrEmpty(pe.Name)) AddSymbol(pe.Name, pe);
-            if (parameters.Length == 1 && string.IsNullOrEmpty(parameters[0].Name)) it = parameters[0];
+            // A single parameter, named or not, is also the implicit it: a bare member name is the parameter's member.
+            if (parameters.Length == 1) it = parameters[0];
         }
 
         void ProcessValues(object[] values)

@@ -53,9 +53,24 @@ Public Class AgentSession
             StandIn.Execute(Database, $"INSERT INTO AgentSkills (ID, AgentID, SkillID, SkillLevel, SkillLevelChat, SkillLevelEMail) VALUES ({id}, {id}, 1, 1, 1, 1)")
             StandIn.Execute(Database, $"INSERT INTO AgentLanguages (ID, AgentID, LanguageID, LanguageLevel) VALUES ({id}, {id}, 1, 1)")
         Next
+        StandIn.Execute(Database, "INSERT INTO SkillLevels (ID, Description, Level) VALUES (1, 'Expert', 1), (2, 'Basic', 2)")
+        StandIn.Execute(Database, "INSERT INTO LanguageLevels (ID, Description, Level) VALUES (1, 'Native', 1), (2, 'Fluent', 2)")
         StandIn.Execute(Database, "INSERT INTO PauseTypes (ID, Name, Description, Duration, AllowCalls, IsBusyTime, AnswerBySupervisor, AutomaticRelease, SkipInEscalation) VALUES (1, 'Lunch', 'Lunch break', 1800, 0, 0, 0, 0, 0)")
         StandIn.Execute(Database, "INSERT INTO PBXClusterMembers (Offset, PBXServer) VALUES (0, '127.0.0.1')")
         StandIn.Execute(Database, "INSERT INTO ServerConfiguration (ID, MasterServer, StandbyServer) VALUES (1, '127.0.0.1', '127.0.0.1')")
+        ' Sales, open by hand and by its business hours these days, offers a chat to an agent for a minute and fetches its
+        ' mails (English by default) from the machine's mailbox (.ci/mail-setup.sh); answers go out by its SMTP server.
+        StandIn.Execute(Database, "UPDATE ServerConfiguration SET MAILSMTPServer = '127.0.0.1', MAILSMTPPort = 25, MAILSenderEmail = 'mcc@localhost', DefaultLanguageEMail = 1 WHERE ID = 1")
+        Using hours As New RentaRen.RentaRen(Of String), connection As New SqlClient.SqlConnection(ConnectionString)
+            Dim open = hours.CreateAppointment(DevExpress.XtraScheduler.AppointmentType.Normal)
+            open.Start = Today.AddDays(-1)
+            open.End = Today.AddDays(2)
+            hours.Appointments.Add(open)
+            connection.Open()
+            Dim update As New SqlClient.SqlCommand("UPDATE SkillConfigurations SET ManualOpen = 1, WebChatSignallingTime = 60, Business_Hours = @Hours, MAILPOPServer = '127.0.0.1', MAILPOPPort = 110, MAILPOPUser = 'mccmail', MAILPOPPassword = 'mccmail', MAILPOPSSL = 0, UseSpecificMAILPOPSettings = 1 WHERE ID = 1", connection)
+            update.Parameters.AddWithValue("@Hours", wellevex.Serializer.ProtoBufSerializer.Serialize(hours))
+            update.ExecuteNonQuery()
+        End Using
     End Sub
 
     Private _bob As wellevex.Agent.AgentAPI
@@ -80,6 +95,16 @@ Public Class AgentSession
             Return Field(Of wellevex.Agent.AgentAPI)("_API")
         End Get
     End Property
+
+    ''' <summary>The agent's channels as they are now (the API's connection changes them meanwhile).</summary>
+    Public Function Channels() As List(Of wellevex.Agent.ClientChannel)
+        Do
+            Try
+                Return API.Agent.Channels.Values.OfType(Of wellevex.Agent.ClientChannel)().ToList()
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
+    End Function
 
     ''' <summary>A private field of the form.</summary>
     Public Function Field(Of T)(name As String) As T

@@ -1157,7 +1157,7 @@ CREATE TABLE [dbo].[ConversationTrackingStatistics] (
     [isTransferredExternally] int NULL,
     [TransferredExternallyCount] int NULL,
     [TotalTransferredExternallyDuration] float NULL,
-    [UnregisterReason] int NULL,
+    [UnregisterReason] nvarchar(50) NULL,
     CONSTRAINT [PK_ConversationTrackingStatistics] PRIMARY KEY ([ID])
 )
 GO

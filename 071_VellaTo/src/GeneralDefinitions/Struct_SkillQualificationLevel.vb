@@ -4,7 +4,7 @@ Namespace GeneralDefinitions
 
     ''' <summary>
     ''' Qualification level of one skill for each channel type. A type never set has no
-    ''' qualification (Integer.MaxValue), as KnowledgeLevel reads it.
+    ''' qualification (-1, SkillQualification.Unknown), as KnowledgeLevel reads it.
     ''' </summary>
     <ProtoContract()>
     Public Class Struct_SkillQualificationLevel
@@ -15,7 +15,7 @@ Namespace GeneralDefinitions
             Get
                 Dim level As Integer
                 If Levels IsNot Nothing AndAlso Levels.TryGetValue(skillQualificationType, level) Then Return level
-                Return Integer.MaxValue
+                Return GeneralEnums.SkillQualification.Unknown
             End Get
             Set(value As Integer)
                 If Levels Is Nothing Then Levels = New Dictionary(Of GeneralEnums.SkillQualificationType, Integer)
@@ -38,7 +38,7 @@ Namespace GeneralDefinitions
             End Set
         End Property
 
-        ''' <summary>Equal when every type has the same level (an unset type counts as Integer.MaxValue); two Nothing are equal.</summary>
+        ''' <summary>Equal when every type has the same level (an unset type counts as SkillQualification.Unknown); two Nothing are equal.</summary>
         Public Shared Operator =(A As Struct_SkillQualificationLevel, B As Struct_SkillQualificationLevel) As Boolean
             If A Is Nothing OrElse B Is Nothing Then Return A Is B
             Dim types = If(A.Levels, New Dictionary(Of GeneralEnums.SkillQualificationType, Integer)).Keys.Union(If(B.Levels, New Dictionary(Of GeneralEnums.SkillQualificationType, Integer)).Keys)

@@ -784,7 +784,7 @@ Namespace GeneralEnums
     ''' Unknown is the level of a skill without qualification, as KnowledgeLevel reads an unset type.
     ''' </summary>
     Public Enum SkillQualification
-        Unknown = Integer.MaxValue
+        Unknown = -1
     End Enum
 
 End Namespace

@@ -1,0 +1,88 @@
+Imports System.Reflection
+Imports VellaTo.GeneralDefinitions
+
+''' <summary>
+''' The agent's realtime statistics, as the server computes them and sends them with the logon, in the window's
+''' statistics panel; her skill and language levels changed in the window's skill and language sets, answered by
+''' the server.
+''' </summary>
+<Collection("Agent")>
+Public Class StatisticsJobTests
+
+    Private ReadOnly Session As AgentSession
+
+    Public Sub New(session As AgentSession)
+        Me.Session = session
+        Assert.True(AgentSession.Until(Function() session.LoggedOn, 120), "the agent is not logged on")
+    End Sub
+
+    ''' <summary>A private field of the object, as the given type declares it.</summary>
+    Private Shared Function Member(Of T)(owner As Object, type As Type, name As String) As T
+        Return CType(type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), T)
+    End Function
+
+    <Fact>
+    Public Sub AWrapupIsInTheStatisticsOfTheNextLogon()
+        Dim api = Session.API
+        Assert.True(AgentSession.Until(Function() api.RealtimeAgentStatistics IsNot Nothing))
+        Dim before = api.RealtimeAgentStatistics.WrapupDuration(api.Agent)
+        If Not api.Agent.Wrapup Then Session.Click("BTN_Wrapup")
+        Assert.True(AgentSession.Until(Function() api.Agent.Wrapup))
+        Threading.Thread.Sleep(2000)
+        Session.Click("BTN_Wrapup")
+        Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
+        ' The server's statistics, with her wrap-up, come with the next logon.
+        Session.Restart()
+        api = Session.API
+        Assert.True(AgentSession.Until(Function() api.RealtimeAgentStatistics IsNot Nothing AndAlso api.RealtimeAgentStatistics.WrapupDuration(api.Agent) >= before + TimeSpan.FromSeconds(2)))
+        ' The panel's wrap-up bar: her wrap-up time of all her time.
+        Dim panel = Session.Field(Of myCCControls.ShortStatisticsControl)("_StatisticsShortControl")
+        Dim bar = Member(Of myCCControls.InformationProgressElementControl)(panel, GetType(myCCControls.ShortStatisticsControl), "Bar_WrapupTime")
+        Dim shown = wellevex.Localization.Localizer.Localize(api.RealtimeAgentStatistics.WrapupDuration(api.Agent))
+        Assert.True(AgentSession.Until(Function() bar.BarText.Contains(" " & shown & " / ")), bar.BarText & " " & shown)
+    End Sub
+
+    ''' <summary>
+    ''' The agent picks a level in the column of a set's only row and leaves the row, once the set shows her
+    ''' current level and would lose none of her qualifications.
+    ''' </summary>
+    Private Sub Pick(field As String, declaring As Type, column As String, current As String, lost As Func(Of Object, Boolean), level As String)
+        Dim control = Session.Field(Of Object)(field)
+        Dim view = Member(Of DevExpress.XtraGrid.Views.Grid.GridView)(control, declaring, "_GridView")
+        Dim grid = GetType(DevExpress.XtraGrid.Views.Base.ColumnView).GetProperty("Grid", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(view)
+        Assert.True(AgentSession.Until(Function()
+                                           Dim shown = False
+                                           Session.OnForm(Sub() shown = view.RowCount = 1 AndAlso view.GetRowCellValue(0, column)?.ToString() = current AndAlso Not lost(control))
+                                           Return shown
+                                       End Function), field & " " & view.GetRowCellValue(0, column)?.ToString())
+        Session.OnForm(Sub()
+                           view.SetRowCellValue(0, column, level)
+                           GetType(DataGridView).GetMethod("OnRowValidated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(0, 0)})
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SkillAndLanguageLevelsAreChangedInTheirSetsAndTheServerAnswers()
+        Dim api = Session.API
+        Dim skills = api.Agent.EffectiveSkills
+        Dim languages = api.Agent.EffectiveLanguages
+        Dim lostSkills = Function(control) VellaTo.CollectionExtensions.HasLostAnyQualification(api.Agent.EffectiveSkills, control.GetSkillQualificationEntries())
+        Dim lostLanguages = Function(control) VellaTo.CollectionExtensions.HasLostAnyQualification(api.Agent.EffectiveLanguages, control.GetLanguageQualificationEntries())
+        ' The server's answers: her level for inbound calls in Sales, then for English.
+        Dim answers As New Concurrent.ConcurrentQueue(Of String)
+        Dim answered As EventHandler(Of wellevex.Client.AgentEventArgs) = Sub(sender, e) answers.Enqueue(e.Agent.EffectiveSkills(1).Qualification.KnowledgeLevel(VellaTo.GeneralEnums.SkillQualificationType.InboundCall) & e.Agent.EffectiveLanguages(1).Qualification)
+        AddHandler api.my_AgentConfigChanged, answered
+        Try
+            Pick("_SkillSettingsControl", GetType(myCCControls.SkillSetCreatorControl), "InboundCall", "Expert", lostSkills, "Basic")
+            Assert.True(AgentSession.Until(Function() answers.Contains("21")), String.Join(",", answers))
+            Pick("_LanguageSettingsControl", GetType(myCCControls.LanguageSetCreatorControl), "Qualification", "Native", lostLanguages, "Fluent")
+            Assert.True(AgentSession.Until(Function() answers.Any(Function(answer) answer.EndsWith("2"))), String.Join(",", answers))
+        Finally
+            api.ChangeSkills(skills)
+            api.ChangeLanguages(languages)
+            AgentSession.Until(Function() answers.LastOrDefault() = "11", 10)
+            RemoveHandler api.my_AgentConfigChanged, answered
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,73 @@
+Imports Microsoft.AspNet.SignalR.Client
+
+''' <summary>
+''' A web chat: a visitor on the server's SignalR hub (chatHub, as the served SignalR client) asks for Sales in
+''' English; the server offers it to Alice on a channel of hers, and she answers it from the chat window.
+''' </summary>
+<Collection("Agent")>
+Public Class WebChatJobTests
+
+    Private ReadOnly Session As AgentSession
+
+    Public Sub New(session As AgentSession)
+        Me.Session = session
+        Assert.True(AgentSession.Until(Function() session.LoggedOn, 120), "the agent is not logged on")
+    End Sub
+
+    ''' <summary>The text of the chat window's control.</summary>
+    Private Function Text(chat As Form, control As String) As String
+        Dim shown As String = Nothing
+        Session.OnForm(Sub() shown = chat.Controls.Find(control, True).Single().Text)
+        Return shown
+    End Function
+
+    ''' <summary>Closes the chat window as the agent does and answers its question whether to end the chat.</summary>
+    Private Sub Close(chat As Form, answer As String)
+        Session.Form.BeginInvoke(New Action(Sub() chat.Close()))
+        Dim question As Form = Nothing
+        Assert.True(AgentSession.Until(Function()
+                                           question = Session.Open(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                                           Return question IsNot Nothing
+                                       End Function), "the chat window did not ask")
+        Dim button = question.Controls.OfType(Of Button)().Single(Function(b) b.Text.Replace("&", "") = answer)
+        Session.OnForm(Sub() button.PerformClick())
+        ' The window's closing has ended once it has cleared its flag (or it is gone).
+        Dim closing = GetType(myCCControls.WebChatClientForm).GetField("IsClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.True(AgentSession.Until(Function() chat.IsDisposed OrElse Not CBool(closing.GetValue(chat))))
+    End Sub
+
+    <Fact>
+    Public Sub AVisitorsWebChatIsAnsweredFromTheChatWindow()
+        Dim api = Session.API
+        ' After a logon the server may hold her in wrap-up: she ends it, so the chat may reach her.
+        If AgentSession.Until(Function() api.Agent.Wrapup, 5) Then api.Request_Wrapup(False)
+        Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
+        Dim answers As New Concurrent.ConcurrentQueue(Of String)
+        Using visitor As New HubConnection("http://127.0.0.1:6010/")
+            Dim hub = visitor.CreateHubProxy("chatHub")
+            hub.On(Of String, String)("AddMessage", Sub(participant, html) answers.Enqueue(participant & ": " & html))
+            visitor.Start().Wait()
+            Assert.True(hub.Invoke(Of Boolean)("Register", "Eve", "Sales", "English").Result)
+            ' The chat is offered on a channel of Alice's; she accepts it and the chat window opens.
+            Assert.True(AgentSession.Until(Function() Session.Channels().Any(Function(c) c.State = VellaTo.SwyxWareRelated.ChannelState.Alerting AndAlso c.Conversation?.Sender = "Eve")), "no chat was offered")
+            Session.Click("BTN_AcceptTextbasedContact")
+            Dim chat = Session.Opens(Of myCCControls.WebChatClientForm)()
+            Assert.Equal("Eve", chat.WebChat.Sender)
+            ' The visitor's text shows there; Alice's answer, typed there, reaches the visitor.
+            hub.Invoke("AddMessage", "Is anyone there?").Wait()
+            Assert.True(AgentSession.Until(Function() Text(chat, "RichEditFeed").Contains("Is anyone there?")))
+            Session.OnForm(Sub()
+                               Dim box = chat.Controls.Find("RichEditMyText", True).Single()
+                               box.Text = "Alice here, how can I help?"
+                               GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Return)})
+                           End Sub)
+            Assert.True(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("Alice here, how can I help?"))), String.Join(" | ", answers))
+            ' Closing the window asks whether to end the chat: No keeps it open, Yes ends Alice's channel.
+            Close(chat, "No")
+            Assert.False(chat.IsDisposed)
+            Close(chat, "Yes")
+            Assert.True(AgentSession.Until(Function() chat.IsDisposed AndAlso Not Session.Channels().Any(Function(c) c.Conversation?.Sender = "Eve")), "the chat's channel did not end")
+        End Using
+    End Sub
+
+End Class
