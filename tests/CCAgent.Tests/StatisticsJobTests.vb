@@ -40,6 +40,10 @@ Public Class StatisticsJobTests
         Dim bar = Member(Of myCCControls.InformationProgressElementControl)(panel, GetType(myCCControls.ShortStatisticsControl), "Bar_WrapupTime")
         Dim shown = wellevex.Localization.Localizer.Localize(api.RealtimeAgentStatistics.WrapupDuration(api.Agent))
         Assert.True(AgentSession.Until(Function() bar.BarText.Contains(" " & shown & " / ")), bar.BarText & " " & shown)
+        ' The chart: a point for each conversation type she was presented (the calls and mails of the other tests).
+        Dim presented = [Enum].GetValues(GetType(VellaTo.ConversationType)).Cast(Of VellaTo.ConversationType)().Count(Function(type) api.RealtimeAgentStatistics.UniquePresented(api.Agent, type) > 0)
+        Dim points = Function() Member(Of IList)(Session.Field(Of Object)("_StatisticsChartControl"), GetType(myCCControls.StatisticsChartsControl), "Points").Count
+        Assert.True(AgentSession.Until(Function() points() = presented), points() & " of " & presented)
     End Sub
 
     ''' <summary>
