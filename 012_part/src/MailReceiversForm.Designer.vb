@@ -45,8 +45,8 @@ Partial Class MailReceiversForm
         '
         'TextBox_CC, TextBox_BCC
         '
-        Me.TextBox_CC = New myCCControls.MailAddressListEditControl() With {.Name = "TextBox_CC", .Location = New System.Drawing.Point(50, 89), .Size = New System.Drawing.Size(287, 20), .TabIndex = 1}
-        Me.TextBox_BCC = New myCCControls.MailAddressListEditControl() With {.Name = "TextBox_BCC", .Location = New System.Drawing.Point(50, 123), .Size = New System.Drawing.Size(287, 20), .TabIndex = 2}
+        Me.TextBox_CC = New myCCControls.MailAddressListEditControl() With {.Name = "TextBox_CC", .MinNumberOfAddresses = 0, .Location = New System.Drawing.Point(50, 89), .Size = New System.Drawing.Size(287, 20), .TabIndex = 1}
+        Me.TextBox_BCC = New myCCControls.MailAddressListEditControl() With {.Name = "TextBox_BCC", .MinNumberOfAddresses = 0, .Location = New System.Drawing.Point(50, 123), .Size = New System.Drawing.Size(287, 20), .TabIndex = 2}
         Me.Controls.Add(Me.TextBox_CC)
         Me.Controls.Add(Me.TextBox_BCC)
         '

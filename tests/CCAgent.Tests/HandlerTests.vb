@@ -55,6 +55,9 @@ Public Class HandlerTests
         Session.API.HandleMessage(New MSG_Conversation_InvalidMailFaxRecipients With {.ID = mail.GUID, .AgentID = Session.API.ID})
         Assert.Contains("InboundEMail can not be sent.", Shown(Of myCCControls.AgentConversationInfoForm)("InfoLabel"))
         Session.API.HandleMessage(New MSG_Conversation_MailFaxRecipients With {.ID = mail.GUID, .To = "anna@example.org", .Bcc = "boss@example.org"})
+        ' No Cc is a valid list: OK may be pressed.
+        Dim ok = Session.Opens(Of MailReceiversForm)().Controls.Find("Button_OK", True).Single()
+        Assert.True(AgentSession.Until(Function() ok.Enabled), "OK stays disabled")
         Assert.Equal("anna@example.org", Shown(Of MailReceiversForm)("TextBox_To"))
         Session.API.HandleMessage(New VellaTo.AgentMessaging.MSG_Agent_Invoke_ClassifierSelection With {.ConversationID = mail.GUID})
         Assert.Same(mail.GUID, Opens(Of ClassificationForm)().ConversationToClassify.GUID)
