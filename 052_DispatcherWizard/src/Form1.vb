@@ -176,6 +176,7 @@ Public Class Form1
                     KEY.SetValue("SkipSubstituteNumberCheck", 0)
                 End If
             End If
+            KEY.Close()
         Catch ex As Exception
 
         End Try
@@ -191,6 +192,7 @@ Public Class Form1
                     KEY.SetValue("SkipSubstituteNumberCheck", 0)
                 End If
             End If
+            KEY.Close()
         Catch ex As Exception
 
         End Try

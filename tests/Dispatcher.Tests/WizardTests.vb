@@ -1,0 +1,51 @@
+Imports System.IO
+Imports System.Xml.Linq
+
+Public Class WizardTests
+
+    ''' <summary>
+    ''' The wizard ends its process when it finishes, so it runs in a child process (the csharp
+    ''' shell) on a registry of its own, as a user goes through it: Next, a local service account
+    ''' and its password, Next, Finish. The Windows commands it calls are the stand-ins that fail.
+    ''' </summary>
+    <Fact>
+    Public Sub FinishLeavesSkipSubstituteNumberCheckInTheRegistry()
+        Dim store = Path.Combine(Path.GetTempPath(), "dispwizard-" & Guid.NewGuid().ToString("N"))
+        Dim account = "mccwiz" & Process.GetCurrentProcess().Id
+        Dim script = Path.Combine(store, "run.cs")
+        Directory.CreateDirectory(store)
+        File.WriteAllText(script, String.Join(vbLf,
+            "using System.Windows.Forms;",
+            "var f = new Dispatcher_Wizard.Form1();",
+            "f.Show(); Application.DoEvents();",
+            "Func<Control, IEnumerable<Control>> all = null;",
+            "all = c => c.Controls.Cast<Control>().SelectMany(x => new[] { x }.Concat(all(x)));",
+            "Action next = () => { ((Button)all(f).First(c => c.Name == ""BTNNext"")).PerformClick(); Application.DoEvents(); };",
+            "Action<string, string> type = (name, text) => { var c = all(f).First(x => x.Name == name); c.Focus(); Application.DoEvents(); c.Text = text; };",
+            "next();",
+            $"type(""UserTXT"", @"".\{account}""); type(""PasswordTXT"", ""Wizard-1"");",
+            "next();",
+            "next();"))
+        Dim wizard = GetType(Dispatcher_Wizard.Form1).Assembly.Location
+        Dim commands = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(wizard), "..", "..", "..", "..", "..", "stubs", "WindowsCommands"))
+        Dim start As New ProcessStartInfo("csharp", $"-r:""{wizard}"" -r:System.Windows.Forms ""{script}""") With {
+            .UseShellExecute = False, .WorkingDirectory = Path.GetDirectoryName(wizard)}
+        start.EnvironmentVariables("MONO_REGISTRY_PATH") = store
+        start.EnvironmentVariables("PATH") = commands & ":" & Environment.GetEnvironmentVariable("PATH")
+        Process.Start("sh", $"-c ""useradd -M {account} && echo {account}:Wizard-1 | chpasswd""").WaitForExit()
+        Try
+            Using child = Process.Start(start)
+                Assert.True(child.WaitForExit(120000))
+            End Using
+        Finally
+            Process.Start("userdel", account).WaitForExit()
+        End Try
+
+        For Each vendor In {"swyx", "t-com"}
+            Dim values = XElement.Load(Path.Combine(store, "LocalMachine", "software", vendor, "ippbxsrv", "currentversion", "options", "values.xml"))
+            Assert.Equal("0", values.Elements("value").Single(Function(v) CStr(v.Attribute("name")) = "SkipSubstituteNumberCheck").Value)
+        Next
+        Directory.Delete(store, True)
+    End Sub
+
+End Class
