@@ -165,12 +165,14 @@ Public Class Server
                 Dim VersionInDatabase As VersionNumber
                 VersionInDatabase = GetVersionInDatabase()
                 ' On a mismatch MyBase.OnStart is never called, and none of the threads below are
-                ' started.
+                ' started: Stop ends those that run already, then the process ends (under
+                ' mono-service Stop only runs OnStop, and the host would wait for a signal).
                 If ServerVersion <> VersionInDatabase Then
                     message = String.Format("Server version {0} is NOT version in database {1} -> STOP.", ServerVersion, VersionInDatabase)
                     ServerTrace.Error(message)
                     VellaTo.EventLogWriter.WriteEventLog(VellaTo.GeneralEnums.EventLogID.StartFailure, message, VellaTo.EventLogWriter.LogSources.Server, AlarmSystem.EventLogType.Information)
                     Me.Stop()
+                    Environment.Exit(1)
                     Exit Sub
                 End If
 
@@ -403,8 +405,9 @@ Public Class Server
 
     Protected Overrides Sub OnStop()
         ' StartMe is skipped when the database can't be reached or the version doesn't match. In
-        ' that case there is nothing to stop, and the event is set directly so nothing waits for
-        ' it.
+        ' that case only what runs before it is stopped (the NIPO listener's event loops, the SQL
+        ' writer, the log writer), so the process can end, and the event is set directly so
+        ' nothing waits for it.
         If _startMeWasInvoked Then
             Task.Factory.StartNew(Sub()
                                       Try
@@ -415,6 +418,10 @@ Public Class Server
                                   End Sub)
             _stopWait.WaitOne(WaitTimeOutInMilliseconds)
         Else
+            StopNipoListener()
+            ServerStopped = True
+            SQLBuilder.StopSQLWriter()
+            StopLogging()
             _stopWait.Set()
         End If
         MyBase.OnStop()

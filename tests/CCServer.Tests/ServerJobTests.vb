@@ -27,7 +27,7 @@ Partial Public Class ServerTests
     <Fact>
     Public Sub MailsInAnACDsMailboxAreFetchedIntoConversationsWithTheirTickets()
         ' The ticket store as StartMe sets it, from the server's own services.
-        Using service As New ObservedServer
+        Using service As New ServerHostRunner.HostedServer
             Dim services = CType(GetType(Server).GetField("_serviceProvider", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(service), IServiceProvider)
             TicketAdminTasks.TicketService = services.GetService(Of wellevex.Tickets.TicketService)
             TicketAdminTasks.TicketService.Migrate()

@@ -18,17 +18,6 @@ Public Class ServerTests
         _db = db
     End Sub
 
-    ''' <summary>The service with its stop seen.</summary>
-    Private Class ObservedServer
-        Inherits HostedServer
-        Public Stopped As Boolean
-
-        Protected Overrides Sub OnStop()
-            Stopped = True
-            MyBase.OnStop()
-        End Sub
-    End Class
-
     <Fact>
     Public Sub AdminTasksCreateChangeAndDeleteASkillAndAnAgent()
         SkillAdminTasks.Load_Skills()
@@ -70,20 +59,30 @@ Public Class ServerTests
         Assert.False(Connects(6000), "6000 still accepts after ClosePorts")
     End Sub
 
+    ''' <summary>
+    ''' The server started as the README does (mono-service calls its OnStart) on this database and
+    ''' registry: another version in the database stops it, and its process ends.
+    ''' </summary>
     <Fact>
     Public Sub TheServiceStopsWhenTheDatabaseHoldsAnotherVersion()
         _db.StandIn.Execute(_db.Database, "UPDATE Version SET Version = '9.5.0.0'")
-        Using service As New ObservedServer
-            service.Start()
-            Assert.True(service.Stopped)
+        Dim exe = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(ServerTests).Assembly.Location), "..", "..", "..", "..", "..", "002_CCServer", "src", "bin", "Debug", "net48", "CCServer.exe"))
+        Dim lock = Path.Combine(Path.GetTempPath(), "ccserver-" & Guid.NewGuid().ToString("N") & ".lock")
+        Dim start As New ProcessStartInfo("mono-service", $"--debug -d:""{Path.GetDirectoryName(exe)}"" -l:""{lock}"" ""{exe}""") With {.UseShellExecute = False}
+        start.EnvironmentVariables("MONO_IOMAP") = "all"
+        Using service = Process.Start(start)
+            Dim ended = service.WaitForExit(120000)
+            If Not ended Then service.Kill()
+            Assert.True(ended, "the server's process still runs")
         End Using
+        File.Delete(lock)
     End Sub
 
     <Fact>
     Public Sub TheNextStatisticsFillIsTheNextEntryBoundaryAtAnyTimeOfDay()
         Dim start = GetType(Server).GetMethod("StartRealtimeStatisticsFillTimer", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim width = StatisticsConfiguration.EntryWidth
-        Using service As New ObservedServer
+        Using service As New HostedServer
             Dim timer = CType(GetType(Server).GetProperty("StatisticsFillTimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(service), Timers.Timer)
             Try
                 For Each time In {"00:00:01", "00:20:00", "12:14:59", "23:59:58"}
