@@ -12,7 +12,7 @@ Partial Public Class Agent
 
   ''' <summary>
   ''' Decides whether this agent may change skills right now. It scans every ACD and then every
-  ''' campaign, and returns the strictest permission found. A Restricted result is returned the
+  ''' campaign, and returns the strictest permission found. A Deny result is returned the
   ''' moment it is found. A Warning result is kept while the scan goes on, because a later queue or
   ''' campaign may still deny.
   ''' </summary>
@@ -55,7 +55,7 @@ Partial Public Class Agent
                 Reason.Skill = mACD.Skill
                 Reason.Threshold = mACD.Constraint.SkillChangeDenyThreshold
                 Reason.ThresholdType = ThresholdType.AvailableAgents
-                ' A Restricted result ends the whole method here. The remaining checks, ACDs and
+                ' A Deny result ends the whole method here. The remaining checks, ACDs and
                 ' campaigns are not evaluated, so the returned Skill and Threshold always belong
                 ' to the check that denied.
                 If Reason.Permission = ConstraintPermission.Deny Then
