@@ -125,6 +125,11 @@ namespace AddinExpress.MSO
         {
             StatusChanged?.Invoke(this, EventArgs.Empty);
         }
+
+        protected override void OnLoad(EventArgs e)
+        {
+            ADXAddinModule.Guarded("Load", () => base.OnLoad(e));
+        }
     }
 
     /// <summary>The events of one Outlook item: the derived class connects to an item and drops the connection again.</summary>

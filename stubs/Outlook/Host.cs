@@ -161,10 +161,14 @@ namespace Microsoft.Office.Interop.Outlook
                 };
                 tabs.SelectedIndexChanged += place;
                 dialog.Shown += place;
-                var ok = new Button { Text = "OK", Dock = DockStyle.Bottom, DialogResult = DialogResult.OK };
+                // OK applies the pages while they are shown, then closes the dialog, as Outlook does.
+                var ok = new Button { Text = "OK", Dock = DockStyle.Bottom };
+                ok.Click += (s, e) => { ApplyPages(pages); dialog.DialogResult = DialogResult.OK; };
                 dialog.Controls.Add(tabs);
                 dialog.Controls.Add(ok);
-                if (dialog.ShowDialog(this) == DialogResult.OK) ApplyPages(pages);
+                dialog.ShowDialog(this);
+                // Closing the dialog hides its pages, as Outlook's does (Mono tells no control that its form was hidden).
+                foreach (var page in pages.Pages.Select(p => p.Item1).OfType<Control>()) page.Hide();
             }
         }
 
