@@ -1,10 +1,12 @@
+using System;
 using System.Diagnostics;
 
 namespace FenreZo
 {
     /// <summary>
     /// Base of the trace listeners: every Write, WriteLine, TraceEvent and TraceData call reaches the
-    /// listener once, as Write or WriteLine with its category, message and data object.
+    /// listener once, as Write or WriteLine with its category, message and data object. TraceEvent and
+    /// TraceData hand their event type on as the level of a TracingInformation (a given one as it is).
     /// </summary>
     public abstract class TraceListenerBase : TraceListener
     {
@@ -33,19 +35,34 @@ namespace FenreZo
         public override void TraceEvent(TraceEventCache eventCache, string source, TraceEventType eventType, int id, string message)
         {
             if (Filter == null || Filter.ShouldTrace(eventCache, source, eventType, id, message, null, null, null))
-                WriteLine(source, message, null);
+                WriteLine(source, message, Entry(eventType, message));
         }
 
         public override void TraceEvent(TraceEventCache eventCache, string source, TraceEventType eventType, int id, string format, params object[] args)
         {
             if (Filter == null || Filter.ShouldTrace(eventCache, source, eventType, id, format, args, null, null))
-                WriteLine(source, args != null && args.Length > 0 ? string.Format(format, args) : format, null);
+            {
+                var message = args != null && args.Length > 0 ? string.Format(format, args) : format;
+                WriteLine(source, message, Entry(eventType, message));
+            }
         }
 
         public override void TraceData(TraceEventCache eventCache, string source, TraceEventType eventType, int id, object data)
         {
             if (Filter == null || Filter.ShouldTrace(eventCache, source, eventType, id, null, null, data, null))
-                WriteLine(source, data?.ToString(), data);
+                WriteLine(source, data?.ToString(), data as TracingInformation ?? Entry(eventType, data?.ToString()));
+        }
+
+        private static TracingInformation Entry(TraceEventType eventType, string message)
+        {
+            return new TracingInformation
+            {
+                TracingMessage = message,
+                Date = DateTime.UtcNow,
+                ProcessId = Process.GetCurrentProcess().ProcessName,
+                TraceLevel = eventType <= TraceEventType.Error ? TraceLevel.Error : eventType == TraceEventType.Warning ? TraceLevel.Warning
+                    : eventType == TraceEventType.Verbose ? TraceLevel.Verbose : TraceLevel.Info,
+            };
         }
     }
 }

@@ -1,3 +1,4 @@
+using System.Diagnostics;
 using System.Net;
 using System.Net.Sockets;
 using System.Text;
@@ -26,6 +27,32 @@ namespace FenreZo.Tests
                 }
                 finally
                 {
+                    listener.Close();
+                }
+            }
+        }
+
+        [Fact]
+        public void TraceErrorArrivesWithErrorSeverity()
+        {
+            using (var server = new UdpClient(new IPEndPoint(IPAddress.Loopback, 51514)))
+            {
+                server.Client.ReceiveTimeout = 10000;
+                var listener = new SysLogTraceListener("sysLogConfiguration");
+                Trace.Listeners.Add(listener);
+                try
+                {
+                    Trace.TraceError("disk full");
+
+                    var from = new IPEndPoint(IPAddress.Any, 0);
+                    var text = Encoding.UTF8.GetString(server.Receive(ref from));
+
+                    Assert.StartsWith("<11>1 ", text);
+                    Assert.EndsWith("\uFEFFdisk full", text);
+                }
+                finally
+                {
+                    Trace.Listeners.Remove(listener);
                     listener.Close();
                 }
             }
