@@ -724,8 +724,13 @@ namespace wellevex.Client
         {
             DisplayAgent agent = GetAgent(message.AgentID);
             if (agent is null || message.Line is null) return;
-            agent.Lines.AddOrUpdate(message.Line);
-            Raise(AgentLineStateChanged, new AgentLineStateChangeEventArgs { Agent = agent, line = message.Line });
+            // A known line takes the new state itself (its holders, such as the agent's soft phone line, see the
+            // change); a line gone idle leaves the agent.
+            Line line = agent.Lines.TryGetValue(message.Line.ID);
+            if (line is null) agent.Lines.AddOrUpdate(line = message.Line);
+            else line.Update(message.Line);
+            if (line.Linestate == VellaTo.SwyxWareRelated.ChannelState.Inactive) agent.Lines.Remove(line);
+            Raise(AgentLineStateChanged, new AgentLineStateChangeEventArgs { Agent = agent, line = line });
         }
 
         public void HandleMessage(MSG_Agent_MissedConversations message)
