@@ -89,11 +89,11 @@ Public Class SoftPhoneLineControl
                 Select Case ClientLine.Linestate
                     Case ChannelState.Inactive
                         ClientLine.HookOffLine()
-                    Case ChannelState.Active
+                    Case ChannelState.OnHold
                         ClientLine.ActivateLine()
                     Case ChannelState.Dialing, ChannelState.Ringing, ChannelState.HookOffInternal
                         ClientLine.HookOnLine()
-                    Case ChannelState.OnHold
+                    Case ChannelState.Active
                         ClientLine.HoldLine()
                     Case ChannelState.Knocking : ClientLine.HookOnLine()
                     Case ChannelState.Calling
@@ -132,7 +132,7 @@ Public Class SoftPhoneLineControl
                                                 End With
                                                 LineContextMenu.MenuItems.Add(M2)
 
-                                            Case ChannelState.OnHold
+                                            Case ChannelState.Active
                                                 Dim MHookON As New MenuItem(wellevex.Localization.Localizer.Localize("HookOn"))
                                                 MHookON.Tag = "HOOKON"
                                                 With MHookON
@@ -148,11 +148,11 @@ Public Class SoftPhoneLineControl
                                                 LineContextMenu.MenuItems.Add(MHOLD)
 
                                                 ' Transfer is offered only when the opposite state
-                                                ' exists: a held line needs a LineOn line, and an
-                                                ' active line needs a held one. This is checked only
+                                                ' exists: an active line needs a held line, and a
+                                                ' held line needs an active one. This is checked only
                                                 ' when this line's own state changes. A later change
                                                 ' on another line does not update this menu.
-                                                If API.PhoneManager.HasLineInState(ChannelState.Active) Then
+                                                If API.PhoneManager.HasLineInState(ChannelState.OnHold) Then
                                                     Dim MHOLDTransfer As New MenuItem(wellevex.Localization.Localizer.Localize("Transfer"))
                                                     MHOLDTransfer.Tag = "TRANSFER"
                                                     With MHOLDTransfer
@@ -169,7 +169,7 @@ Public Class SoftPhoneLineControl
                                                 End With
                                                 LineContextMenu.MenuItems.Add(M5)
 
-                                            Case ChannelState.Active
+                                            Case ChannelState.OnHold
                                                 Dim MHookON As New MenuItem(wellevex.Localization.Localizer.Localize("Activate"))
                                                 MHookON.Tag = "ACTIVATE"
                                                 With MHookON
@@ -177,7 +177,7 @@ Public Class SoftPhoneLineControl
                                                 End With
                                                 LineContextMenu.MenuItems.Add(MHookON)
 
-                                                If API.PhoneManager.HasLineInState(ChannelState.OnHold) Then
+                                                If API.PhoneManager.HasLineInState(ChannelState.Active) Then
                                                     Dim MHOLDTransfer As New MenuItem(wellevex.Localization.Localizer.Localize("Transfer"))
                                                     MHOLDTransfer.Tag = "TRANSFER"
                                                     With MHOLDTransfer
