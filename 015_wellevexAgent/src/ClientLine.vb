@@ -372,6 +372,8 @@ Public Class ClientLine
 
                 ' While intrusion mode is active, no manual conversation is registered.
                 If Api.PhoneManager.IntrusionMode <> GeneralEnums.IntrusionMode.None Then Exit Sub
+                ' A call that rang in on this line is no outbound call.
+                If ChangedLine.PastChannelStates.Any(Function(Entry) Entry.State = ChannelState.Ringing) Then Exit Sub
                 ' Uses the dialed target when the PBX supplies no peer number.
                 TryCreateManualOutboundCall(ChangedLine, If(String.IsNullOrEmpty(ChangedLine.PeerNumber), Target, ChangedLine.PeerNumber))
             ElseIf ChangedLine.Linestate = ChannelState.Inactive Then
