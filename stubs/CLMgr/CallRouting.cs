@@ -54,7 +54,8 @@ namespace IpPbx.CLMgrLib
                     last = state;
                     string agent = acd.Agent;
                     if ((state == "Alerting" || state == "Connected") && !string.IsNullOrEmpty(agent)) return agent;
-                    if (state != "Initialized" && state != "Waiting" && state != "Alerting") return null;
+                    // A queued call without a free agent stays queued at the server: the routing keeps waiting.
+                    if (state != "Initialized" && state != "Waiting" && state != "Alerting" && state != "NoAgentAvailable") return null;
                 }
                 return null;
             }
