@@ -1703,7 +1703,7 @@ namespace DevExpress.XtraGrid.Views.Base
 {
     public partial class ColumnView
     {
-        int lastFocused = InvalidRowHandle;
+        int lastFocused = InvalidRowHandle, editedRow = InvalidRowHandle;
         public event EventHandler<FocusedRowChangedEventArgs> FocusedRowChanged;
         public event EventHandler<CustomColumnDisplayTextEventArgs> CustomColumnDisplayText;
         public event EventHandler<CustomColumnDataEventArgs> CustomUnboundColumnData;
@@ -1735,7 +1735,10 @@ namespace DevExpress.XtraGrid.Views.Base
                 e.Value = args.DisplayText; e.FormattingApplied = true;
             };
             grid.CellBeginEdit += (s, e) => { if (ShowingEditor != null) { var args = new CancelEventArgs(); ShowingEditor(this, args); e.Cancel = args.Cancel; } };
-            grid.RowValidated += (s, e) => RowUpdated?.Invoke(this, new RowObjectEventArgs(e.RowIndex, GetRow(e.RowIndex)));
+            // A row whose values were changed is saved and reported once it is left: for another row or out of the grid.
+            grid.CellValueChanged += (s, e) => editedRow = e.RowIndex;
+            grid.RowLeave += (s, e) => UpdateRow(e.RowIndex);
+            grid.Validated += (s, e) => UpdateRow(editedRow);
             grid.DefaultValuesNeeded += (s, e) => InitNewRow?.Invoke(this, new InitNewRowEventArgs(e.Row.Index));
             grid.Scroll += (s, e) => TopRowChanged?.Invoke(this, EventArgs.Empty);
             grid.Sorted += (s, e) => EndSorting?.Invoke(this, EventArgs.Empty);
@@ -1745,6 +1748,14 @@ namespace DevExpress.XtraGrid.Views.Base
             grid.MouseMove += (s, e) => MouseMove?.Invoke(this, e);
             grid.MouseDown += (s, e) => MouseDown?.Invoke(this, e);
             grid.Leave += (s, e) => Leave?.Invoke(this, e);
+        }
+        /// <summary>The changed row, once left, is saved to its data source and reported as updated.</summary>
+        void UpdateRow(int rowHandle)
+        {
+            if (rowHandle != editedRow || !IsValidRowHandle(rowHandle)) return;
+            editedRow = InvalidRowHandle;
+            (GetRow(rowHandle) as IEditableObject)?.EndEdit();
+            RowUpdated?.Invoke(this, new RowObjectEventArgs(rowHandle, GetRow(rowHandle)));
         }
         internal void AttachTo(GridControl control) => Attach(control.Grid);
     }

@@ -47,21 +47,26 @@ Public Class StatisticsJobTests
     End Sub
 
     ''' <summary>
-    ''' The agent picks a level in the column of a set's only row and leaves the row, once the set shows her
-    ''' current level and would lose none of her qualifications.
+    ''' The agent types a level into the column of a set's only row, presses Enter and leaves the grid (for the window's
+    ''' wrap-up button), once the set shows her current level and would lose none of her qualifications.
     ''' </summary>
     Private Sub Pick(field As String, declaring As Type, column As String, current As String, lost As Func(Of Object, Boolean), level As String)
         Dim control = Session.Field(Of Object)(field)
         Dim view = Member(Of DevExpress.XtraGrid.Views.Grid.GridView)(control, declaring, "_GridView")
-        Dim grid = GetType(DevExpress.XtraGrid.Views.Base.ColumnView).GetProperty("Grid", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(view)
+        Dim grid = view.GridControl.Controls.OfType(Of DataGridView)().Single()
         Assert.True(AgentSession.Until(Function()
                                            Dim shown = False
                                            Session.OnForm(Sub() shown = view.RowCount = 1 AndAlso view.GetRowCellValue(0, column)?.ToString() = current AndAlso Not lost(control))
                                            Return shown
                                        End Function), field & " " & view.GetRowCellValue(0, column)?.ToString())
         Session.OnForm(Sub()
-                           view.SetRowCellValue(0, column, level)
-                           GetType(DataGridView).GetMethod("OnRowValidated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(0, 0)})
+                           grid.Focus()
+                           grid.CurrentCell = grid.Rows(0).Cells.Cast(Of DataGridViewCell)().Single(Function(cell) cell.OwningColumn.DataPropertyName = column)
+                           grid.BeginEdit(True)
+                           grid.EditingControl.Text = level
+                           Dim enter = Message.Create(grid.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+                           grid.EditingControl.PreProcessMessage(enter)
+                           Session.Field(Of Control)("_BTN_Wrapup").Focus()
                        End Sub)
     End Sub
 
