@@ -1270,7 +1270,7 @@ namespace DevExpress.XtraRichEdit
     {
         public string HtmlText
         {
-            get { return "<html><body>" + System.Net.WebUtility.HtmlEncode(Text).Replace("\n", "<br>") + "</body></html>"; }
+            get { return Text.Length == 0 ? string.Empty : "<html><body>" + System.Net.WebUtility.HtmlEncode(Text).Replace("\n", "<br>") + "</body></html>"; }
             set { var server = new RichEditDocumentServer { HtmlText = value }; Text = server.Text; }
         }
         public string RtfText { get { return Rtf; } set { if (string.IsNullOrEmpty(value)) Text = string.Empty; else Rtf = value; } }

@@ -36,37 +36,65 @@ Public Class WebChatJobTests
         Assert.True(AgentSession.Until(Function() chat.IsDisposed OrElse Not CBool(closing.GetValue(chat))))
     End Sub
 
-    <Fact>
-    Public Sub AVisitorsWebChatIsAnsweredFromTheChatWindow()
+    ''' <summary>
+    ''' The visitor asks for a chat; it is offered on a channel of Alice's, she accepts it and the chat window opens.
+    ''' What the visitor is sent is kept in answers.
+    ''' </summary>
+    Private Function Accept(visitor As HubConnection, name As String, answers As Concurrent.ConcurrentQueue(Of String)) As IHubProxy
         Dim api = Session.API
         ' After a logon the server may hold her in wrap-up: she ends it, so the chat may reach her.
         If AgentSession.Until(Function() api.Agent.Wrapup, 5) Then api.Request_Wrapup(False)
         Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
+        Dim hub = visitor.CreateHubProxy("chatHub")
+        hub.On(Of String, String)("AddMessage", Sub(participant, html) answers.Enqueue(participant & ": " & html))
+        visitor.Start().Wait()
+        Assert.True(hub.Invoke(Of Boolean)("Register", name, "Sales", "English").Result)
+        Assert.True(AgentSession.Until(Function() Session.Channels().Any(Function(c) c.State = VellaTo.SwyxWareRelated.ChannelState.Alerting AndAlso c.Conversation?.Sender = name)), "no chat was offered")
+        Session.Click("BTN_AcceptTextbasedContact")
+        Return hub
+    End Function
+
+    ''' <summary>Alice types the text into the chat window's answer box and presses Enter.</summary>
+    Private Sub Answer(chat As Form, typed As String)
+        Session.OnForm(Sub()
+                           Dim box = chat.Controls.Find("RichEditMyText", True).Single()
+                           box.Text = typed
+                           GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Return)})
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AVisitorsWebChatIsAnsweredFromTheChatWindow()
         Dim answers As New Concurrent.ConcurrentQueue(Of String)
         Using visitor As New HubConnection("http://127.0.0.1:6010/")
-            Dim hub = visitor.CreateHubProxy("chatHub")
-            hub.On(Of String, String)("AddMessage", Sub(participant, html) answers.Enqueue(participant & ": " & html))
-            visitor.Start().Wait()
-            Assert.True(hub.Invoke(Of Boolean)("Register", "Eve", "Sales", "English").Result)
-            ' The chat is offered on a channel of Alice's; she accepts it and the chat window opens.
-            Assert.True(AgentSession.Until(Function() Session.Channels().Any(Function(c) c.State = VellaTo.SwyxWareRelated.ChannelState.Alerting AndAlso c.Conversation?.Sender = "Eve")), "no chat was offered")
-            Session.Click("BTN_AcceptTextbasedContact")
+            Dim hub = Accept(visitor, "Eve", answers)
             Dim chat = Session.Opens(Of myCCControls.WebChatClientForm)()
             Assert.Equal("Eve", chat.WebChat.Sender)
             ' The visitor's text shows there; Alice's answer, typed there, reaches the visitor.
             hub.Invoke("AddMessage", "Is anyone there?").Wait()
             Assert.True(AgentSession.Until(Function() Text(chat, "RichEditFeed").Contains("Is anyone there?")))
-            Session.OnForm(Sub()
-                               Dim box = chat.Controls.Find("RichEditMyText", True).Single()
-                               box.Text = "Alice here, how can I help?"
-                               GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Return)})
-                           End Sub)
+            Answer(chat, "Alice here, how can I help?")
             Assert.True(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("Alice here, how can I help?"))), String.Join(" | ", answers))
             ' Closing the window asks whether to end the chat: No keeps it open, Yes ends Alice's channel.
             Close(chat, "No")
             Assert.False(chat.IsDisposed)
             Close(chat, "Yes")
             Assert.True(AgentSession.Until(Function() chat.IsDisposed AndAlso Not Session.Channels().Any(Function(c) c.Conversation?.Sender = "Eve")), "the chat's channel did not end")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyAnswerIsNotSent()
+        Dim answers As New Concurrent.ConcurrentQueue(Of String)
+        Using visitor As New HubConnection("http://127.0.0.1:6010/")
+            Accept(visitor, "Mallory", answers)
+            Dim chat = Session.Opens(Of myCCControls.WebChatClientForm)()
+            ' Enter with nothing typed sends nothing: the visitor gets only the answer typed after it.
+            Answer(chat, "")
+            Answer(chat, "Hello")
+            Assert.True(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("Hello"))), String.Join(" | ", answers))
+            Assert.Single(answers.Where(Function(a) a.StartsWith("Alice: ")))
+            Close(chat, "Yes")
         End Using
     End Sub
 
