@@ -367,7 +367,7 @@ Partial Public Class WebChatClientForm
 
     Private Sub _API_ConversationIntrusionModeChanged(ByVal sender As Object, ByVal e As ConversationIntrusionModeEventArgs) Handles _API.ConversationIntrusionModeChanged
         Me.InvokeIfRequired(Sub()
-                                Me.RichEditFeed.Document.HtmlText.Insert(0, e.Timestamp & vbTab & e.Conversation.Sender & vbTab & e.IntrusionMode.ToString & vbTab & e.Message.ToString & vbCrLf)
+                                Me.RichEditFeed.Document.InsertText(Me.RichEditFeed.Document.Range.Start, e.Timestamp & vbTab & e.Conversation.Sender & vbTab & e.IntrusionMode.ToString & vbTab & e.Message.ToString & vbCrLf)
                                 Me.RichEditFeed.ScrollToCaret()
                             End Sub)
     End Sub
