@@ -129,8 +129,8 @@ Partial Public Class WebChatClientForm
         Try
             If Not String.IsNullOrEmpty(MessageText) Then
 
-                ' Without intrusion, or when this agent is the assigned one, the message goes out
-                ' as Agent. Only a supervisor who is not the assigned agent sends as AgentIM.
+                ' Every branch sends as Agent: there is no AgentIM participant type, so a supervisor
+                ' who intrudes without being the assigned agent sends as Agent too.
                 If WebChat.IntrusionMode = IntrusionMode.none Then
                     'Normal conversation
                     API.SendMessage(New ConversationMessaging.MSG_WebChat_Message With {.GUID = Me.GUID, .ChatMessage = New ChatMessage(API.Agent.Name, ParticipantType.Agent, MessageText)})

@@ -2,7 +2,7 @@ Imports VellaTo.ConversationMessaging
 Imports VellaTo.GeneralDefinitions
 
 ''' <summary>
-''' The window's joined handlers (issue 23): a message of the server comes in through the agent API, and the window
+''' The window's joined handlers: a message of the server comes in through the agent API, and the window
 ''' shows it: the form it is for, an alert, a button's tip or menu.
 ''' </summary>
 <Collection("Agent")>
