@@ -623,7 +623,7 @@ namespace DevExpress.XtraGrid.Views.Base
             get { return Grid?.CurrentRow?.Index ?? InvalidRowHandle; }
             set { var g = Grid; if (g != null && value >= 0 && value < g.Rows.Count) { var col = g.Columns.Cast<DataGridViewColumn>().FirstOrDefault(x => x.Visible); if (col != null) g.CurrentCell = g.Rows[value].Cells[col.Index]; } }
         }
-        public GridColumn FocusedColumn { get; set; }
+        public GridColumn FocusedColumn => Grid?.CurrentCell == null ? null : Columns.FirstOrDefault(c => c.Shown == Grid.CurrentCell.OwningColumn);
         public bool IsValidRowHandle(int rowHandle) => rowHandle >= 0 && rowHandle < RowCount;
         public object GetRow(int rowHandle) => IsValidRowHandle(rowHandle) ? Grid.Rows[rowHandle].DataBoundItem : null;
         public object GetFocusedRow() => GetRow(FocusedRowHandle);

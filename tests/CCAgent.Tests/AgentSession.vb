@@ -70,6 +70,12 @@ Public Class AgentSession
             Dim update As New SqlClient.SqlCommand("UPDATE SkillConfigurations SET ManualOpen = 1, WebChatSignallingTime = 60, Business_Hours = @Hours, MAILPOPServer = '127.0.0.1', MAILPOPPort = 110, MAILPOPUser = 'mccmail', MAILPOPPassword = 'mccmail', MAILPOPSSL = 0, UseSpecificMAILPOPSettings = 1 WHERE ID = 1", connection)
             update.Parameters.AddWithValue("@Hours", wellevex.Serializer.ProtoBufSerializer.Serialize(hours))
             update.ExecuteNonQuery()
+            ' Alice may change her skill levels: her profile's change permissions as the console stores a new profile's.
+            Dim profile As New VellaTo.GeneralDefinitions.Struct_AgentProfile
+            profile.Initialize()
+            Dim permissions As New SqlClient.SqlCommand("UPDATE Agents SET SkillQualificationChangePermissions = @Permissions WHERE ID = 1", connection)
+            permissions.Parameters.AddWithValue("@Permissions", wellevex.Serializer.ProtoBufSerializer.Serialize(profile.SkillQualificationChangePermissions))
+            permissions.ExecuteNonQuery()
         End Using
     End Sub
 

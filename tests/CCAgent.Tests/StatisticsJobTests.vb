@@ -48,9 +48,10 @@ Public Class StatisticsJobTests
 
     ''' <summary>
     ''' The agent types a level into the column of a set's only row, presses Enter and leaves the grid (for the window's
-    ''' wrap-up button), once the set shows her current level and would lose none of her qualifications.
+    ''' wrap-up button), once the set shows her current level and would lose none of her qualifications. False: the
+    ''' cell's editor did not open.
     ''' </summary>
-    Private Sub Pick(field As String, declaring As Type, column As String, current As String, lost As Func(Of Object, Boolean), level As String)
+    Private Function Pick(field As String, declaring As Type, column As String, current As String, lost As Func(Of Object, Boolean), level As String) As Boolean
         Dim control = Session.Field(Of Object)(field)
         Dim view = Member(Of DevExpress.XtraGrid.Views.Grid.GridView)(control, declaring, "_GridView")
         Dim grid = view.GridControl.Controls.OfType(Of DataGridView)().Single()
@@ -59,16 +60,19 @@ Public Class StatisticsJobTests
                                            Session.OnForm(Sub() shown = view.RowCount = 1 AndAlso view.GetRowCellValue(0, column)?.ToString() = current AndAlso Not lost(control))
                                            Return shown
                                        End Function), field & " " & view.GetRowCellValue(0, column)?.ToString())
+        Dim opened = False
         Session.OnForm(Sub()
                            grid.Focus()
                            grid.CurrentCell = grid.Rows(0).Cells.Cast(Of DataGridViewCell)().Single(Function(cell) cell.OwningColumn.DataPropertyName = column)
-                           grid.BeginEdit(True)
+                           opened = grid.BeginEdit(True)
+                           If Not opened Then Return
                            grid.EditingControl.Text = level
                            Dim enter = Message.Create(grid.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
                            grid.EditingControl.PreProcessMessage(enter)
                            Session.Field(Of Control)("_BTN_Wrapup").Focus()
                        End Sub)
-    End Sub
+        Return opened
+    End Function
 
     <Fact>
     Public Sub SkillAndLanguageLevelsAreChangedInTheirSetsAndTheServerAnswers()
@@ -82,9 +86,11 @@ Public Class StatisticsJobTests
         Dim answered As EventHandler(Of wellevex.Client.AgentEventArgs) = Sub(sender, e) answers.Enqueue(e.Agent.EffectiveSkills(1).Qualification.KnowledgeLevel(VellaTo.GeneralEnums.SkillQualificationType.InboundCall) & e.Agent.EffectiveLanguages(1).Qualification)
         AddHandler api.my_AgentConfigChanged, answered
         Try
-            Pick("_SkillSettingsControl", GetType(myCCControls.SkillSetCreatorControl), "InboundCall", "Expert", lostSkills, "Basic")
+            Assert.True(Pick("_SkillSettingsControl", GetType(myCCControls.SkillSetCreatorControl), "InboundCall", "Expert", lostSkills, "Basic"))
             Assert.True(AgentSession.Until(Function() answers.Contains("21")), String.Join(",", answers))
-            Pick("_LanguageSettingsControl", GetType(myCCControls.LanguageSetCreatorControl), "Qualification", "Native", lostLanguages, "Fluent")
+            ' The language's name is not hers to change.
+            Assert.False(Pick("_LanguageSettingsControl", GetType(myCCControls.LanguageSetCreatorControl), "Language", "English", lostLanguages, "German"))
+            Assert.True(Pick("_LanguageSettingsControl", GetType(myCCControls.LanguageSetCreatorControl), "Qualification", "Native", lostLanguages, "Fluent"))
             Assert.True(AgentSession.Until(Function() answers.Any(Function(answer) answer.EndsWith("2"))), String.Join(",", answers))
         Finally
             api.ChangeSkills(skills)
