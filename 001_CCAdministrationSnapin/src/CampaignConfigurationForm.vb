@@ -75,15 +75,14 @@ Imports VellaTo.GeneralEnums
     Private Const ODBCKeyPassword As String = "Pwd"
 
     ''' <summary>
-    ''' Both DataTable fields are Nothing until assigned, so any member access before that throws
-    ''' NullReferenceException.
+    ''' Both DataTable fields start empty; the constructor adds their columns.
     ''' </summary>
-    Private DTMFActionsTable As DataTable
+    Private DTMFActionsTable As New DataTable
     ''' <summary>
     ''' Info is Nothing until an InfoForm is assigned to it.
     ''' </summary>
     Private Info As InfoForm
-    Private FieldsTable As DataTable
+    Private FieldsTable As New DataTable
     ''' <summary>
     ''' Point is a value type, so this starts at (0, 0), which is also a legal screen position and
     ''' cannot mark that no mouse-down has been recorded.
