@@ -247,13 +247,12 @@ Partial Public Class AdministrationSnapin
 #End Region
 
     ''' <summary>
-    ''' Registration is handled entirely on the snap-in thread, because RealRegister touches forms
-    ''' and the splash screen.
+    ''' Registration runs in .9's Register case: RealRegister (which takes its form and splash
+    ''' screen work to the snap-in thread), then the culture, the help callback, the server time and
+    ''' the trace heads.
     ''' </summary>
     Private Sub Server_OnRegister(sender As Object, e As wellevex.RegisterEventArgs) Handles API.Registered
-        SnapInExtensions.BeginInvokeIfRequired(Me.SnapIn, Sub()
-                                                              RealRegister(e.Administrator, e.State, e.LoginResult, e.LicensingOK, e.LoggedinHost)
-                                                          End Sub)
+        ClsAdmin_AdminEvent(sender, e)
     End Sub
 
     Private Sub RealRegister(ManagerData As VellaTo.GeneralDefinitions.Struct_Administrator, State As TriState, LoginReason As VellaTo.GeneralEnums.LoginResult, LicensingOK As Boolean, LoggedinHost As String)

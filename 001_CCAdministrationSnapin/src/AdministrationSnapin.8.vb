@@ -46,12 +46,12 @@ Partial Public Class AdministrationSnapin
             Dim ErrorSeverity As AdminSeverity = CType(e.Severity, AdminSeverity)
             AdminTrace.Verbose("AdminErrorReceived: ", ErrorType.ToString, ", ", ErrorSeverity.ToString)
             SnapIn.BeginInvokeIfRequired(Sub()
-                                             ' License errors are traced but show no message box
-                                             ' here. Every other error type shows its localized
-                                             ' text.
+                                             ' License errors are traced but show no error form
+                                             ' here. Every other error type opens .9's error form
+                                             ' with its details.
                                              If ErrorType = AdminErrorType.LicenseLimitSaveFailed Then
                                              Else
-                                                 MsgBox(Localizer.Localize(ErrorType), MsgBoxStyle.Exclamation, Application.ProductName)
+                                                 ClsAdmin_AdminEvent(sender, e)
 
                                              End If
                                          End Sub)

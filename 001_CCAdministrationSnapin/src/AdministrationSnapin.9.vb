@@ -34,11 +34,53 @@ Partial Public Class AdministrationSnapin
     ''' Dispatches server notifications by the type of their event data. The lock only covers choosing the
     ''' case and queuing the work. Each queued item runs later on a thread-pool thread, after the
     ''' lock is released, so two pop-ups can be built at the same time.
-    ''' The wrap-up, logoff, chat, login, admin error and synchronization events are handled in .4 and .8.
+    ''' The login and admin error cases run from .4's Server_OnRegister and .8's Server_OnAdminErrorReceived;
+    ''' the error form is built on the snap-in's thread, whose message loop shows it. The wrap-up,
+    ''' logoff, chat and synchronization events are handled in .4 and .8.
     ''' </summary>
     Private Sub ClsAdmin_AdminEvent(sender As Object, e As EventArgs) Handles API.CampaignExceptionReceived, API.PowerDialerInfoReceived, API.GeneralInfoReceived
         SyncLock OnAdminEventLockObject
         Select Case e.GetType
+            Case GetType(RegisterEventArgs)
+                Dim evt As RegisterEventArgs = e
+
+                System.Threading.ThreadPool.QueueUserWorkItem(Sub()
+                                                                  Try
+
+                                                                      ' Both branches call RealRegister and then
+                                                                      ' TimeChanged; they differ only in how the culture
+                                                                      ' is applied. From version 5.2 on, the help callback
+                                                                      ' is registered and the current culture is reapplied
+                                                                      ' by name. Below it, CurrentCulture is first
+                                                                      ' replaced by the administrator's culture.
+                                                                      If OSVersion >= New OSVersionLib.OSVersionInfo("5.2") Then
+                                                                          RealRegister(evt.Administrator, evt.State, evt.LoginResult, evt.LicensingOK, evt.LoggedinHost)
+                                                                          ' Culture handling is skipped when nobody is logged
+                                                                          ' in or the administrator has no culture.
+                                                                          ' TimeChanged, UpdateAdministrator and the trace
+                                                                          ' prefix still run.
+                                                                          If Not API.LoggedinAdministrator Is Nothing AndAlso Not evt.Administrator.Culture Is Nothing Then
+                                                                              SnapInCallbackService.RegisterSnapInHelpTopicCallback(SnapIn, AddressOf DisplayHelp)
+                                                                              Call SetCulture(GeneralFunctions.CurrentCulture.Name)
+                                                                          End If
+                                                                          TimeChanged(Me, New EventArgs)
+                                                                      Else
+                                                                          RealRegister(evt.Administrator, evt.State, evt.LoginResult, evt.LicensingOK, evt.LoggedinHost)
+                                                                          If Not API.LoggedinAdministrator Is Nothing AndAlso Not evt.Administrator.Culture Is Nothing Then
+                                                                              GeneralFunctions.CurrentCulture = New CultureInfo(evt.Administrator.Culture)
+                                                                              Call SetCulture(evt.Administrator.Culture)
+                                                                          End If
+                                                                          TimeChanged(Me, New EventArgs)
+                                                                      End If
+                                                                      API.UpdateAdministrator()
+                                                                      ' Prefixes trace output with the server name; a name
+                                                                      ' of Srv1 gives "Srv1: ".
+                                                                      AdminTrace.Head = String.Format("{0}: ", API.Name)
+                                                                  Catch ex As Exception
+                                                                      AdminTrace.Error(ex)
+                                                                  End Try
+                                                              End Sub)
+
             Case GetType(CampaignExceptionEventArgs)
                 Dim evt As CampaignExceptionEventArgs = e
 
@@ -144,6 +186,108 @@ Partial Public Class AdministrationSnapin
                                                                       End If
 
                                                                       ShowTopMostForm(Form)
+                                                                  Catch ex As Exception
+                                                                      GeneralTrace.Trace.Error(ex)
+                                                                  End Try
+                                                              End Sub)
+
+            Case GetType(AdminErrorEventArgs)
+                Dim evt As AdminErrorEventArgs = e
+
+                SnapIn.BeginInvokeIfRequired(Sub()
+                                                                  Try
+                                                                      Dim Form As New InfoForm(API, 300)
+                                                                      ' The localized severity is upper-cased in the
+                                                                      ' title, so a severity localized as "Warning" gives
+                                                                      ' a title starting "WARNING: ".
+                                                                      Form.Text = $"{Localizer.Localize(CType(evt.Severity, GeneralEnums.AdminSeverity).ToString).ToUpper}: {Localizer.Localize(CType(evt.ErrorType, GeneralEnums.AdminErrorType).ToString)}"
+
+                                                                      With Form
+                                                                          .InfoText.Text = Localizer.Localize(CType(evt.ErrorType, GeneralEnums.AdminErrorType).ToString)
+
+                                                                          Select Case evt.ErrorType
+                                                                              Case GeneralEnums.AdminErrorType.FailureSynchronizingDispositionCodes
+                                                                                  ' New Collection(Of String)(list) wraps ErrorText
+                                                                                  ' rather than copying it, and is only used to reach
+                                                                                  ' ToCommaSeparatedString. ErrorText must not be
+                                                                                  ' Nothing, since Count is read first.
+                                                                                  If evt.ErrorText.Count > 0 Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorAgentList")} {(New Collection(Of String)(evt.ErrorText)).ToCommaSeparatedString}"
+                                                                                  End If
+                                                                              Case GeneralEnums.AdminErrorType.LineFailure
+                                                                                  If Not String.IsNullOrEmpty(evt.ErrorIdentifier) Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorAgent")}: {evt.ErrorIdentifier}"
+                                                                                  End If
+                                                                                  If evt.ErrorText.Count > 0 Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorDisconnectReasons")}: {New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
+                                                                                  End If
+                                                                                  If evt.AdditionalInfoAboutLastOccurence.Count > 0 Then
+                                                                                      ' The last-occurrence value at index 0 is printed
+                                                                                      ' only when it differs from the joined ErrorText, so
+                                                                                      ' a single reason equal to it is not listed twice.
+                                                                                      ' Indexes 1 and 2 are optional.
+                                                                                      If Not New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString = evt.AdditionalInfoAboutLastOccurence.Item(0) Then
+                                                                                          .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorLastDisconnectReason")}: {evt.AdditionalInfoAboutLastOccurence.Item(0)}"
+                                                                                      End If
+                                                                                      ' %C takes index 1 and %D takes index 2 passed
+                                                                                      ' through OTOS. A missing index yields "-". With two
+                                                                                      ' items, %C gets the second item and %D becomes "-".
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{(Localizer.Localize("AdminErrorLineFailureAdditonalInfo")).Replace("%C", If(evt.AdditionalInfoAboutLastOccurence.Count > 1, evt.AdditionalInfoAboutLastOccurence.Item(1), "-")).Replace("%D", If(evt.AdditionalInfoAboutLastOccurence.Count > 2, GeneralFunctions.OTOS(evt.AdditionalInfoAboutLastOccurence.Item(2)), "-"))}"
+                                                                                  End If
+
+                                                                              Case GeneralEnums.AdminErrorType.ErrorMailSizeToBig
+                                                                                  If Not String.IsNullOrEmpty(evt.ErrorIdentifier) Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorMailMessageID")}: {evt.ErrorIdentifier}"
+                                                                                  End If
+                                                                                  If evt.ErrorText.Count > 0 Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorMailHeaders")}:"
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
+                                                                                  End If
+
+                                                                              Case GeneralEnums.AdminErrorType.NoSMTPInfo, GeneralEnums.AdminErrorType.FailureSendingEMail
+                                                                                  If evt.ErrorText.Count > 0 Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorExceptions")}{New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
+                                                                                  End If
+
+                                                                              Case GeneralEnums.AdminErrorType.ParsingMail
+                                                                                  If Not String.IsNullOrEmpty(evt.ErrorIdentifier) Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorMailMessageID")}: {evt.ErrorIdentifier}"
+                                                                                  End If
+                                                                                  If evt.ErrorText.Count > 0 Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorExceptions")}: {New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
+                                                                                  End If
+                                                                                  If evt.AdditionalInfoAboutLastOccurence.Count > 0 Then
+                                                                                      If Not New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString = evt.AdditionalInfoAboutLastOccurence.Item(0) Then
+                                                                                          .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("AdminErrorLastException")}: {evt.AdditionalInfoAboutLastOccurence.Item(0)}"
+                                                                                      End If
+                                                                                      ' Same layout as the line-failure case: %T takes
+                                                                                      ' index 1 and %H takes OTOS of index 2, each falling
+                                                                                      ' back to "-".
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{(Localizer.Localize("AdminErrorParsingMailAdditonalInfo")).Replace("%T", If(evt.AdditionalInfoAboutLastOccurence.Count > 1, evt.AdditionalInfoAboutLastOccurence.Item(1), "-")).Replace("%H", If(evt.AdditionalInfoAboutLastOccurence.Count > 2, GeneralFunctions.OTOS(evt.AdditionalInfoAboutLastOccurence.Item(2)), "-"))}"
+                                                                                  End If
+
+                                                                              Case Else
+                                                                                  If Not String.IsNullOrEmpty(evt.ErrorIdentifier) Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{evt.ErrorIdentifier}"
+                                                                                  End If
+                                                                                  If evt.ErrorText.Count > 0 Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{New Collection(Of String)(evt.ErrorText).ToCommaSeparatedString}"
+                                                                                  End If
+                                                                                  If evt.AdditionalInfoAboutLastOccurence.Count > 0 Then
+                                                                                      .InfoText.Text &= $"{Environment.NewLine}{evt.AdditionalInfoAboutLastOccurence}"
+                                                                                  End If
+                                                                          End Select
+                                                                          ' The first timestamp is always shown. The last
+                                                                          ' timestamp and the count appear only when the error
+                                                                          ' occurred more than once since the previous
+                                                                          ' message.
+                                                                          .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("FirstOccurrenceTimeStamp")}: {evt.FirstOccurrenceTimeStamp}"
+                                                                          If evt.NumberOfOccurrences > 1 Then
+                                                                              .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("LastOccurrenceTimeStamp")}: {evt.LastOccurrenceTimeStamp}"
+                                                                              .InfoText.Text &= $"{Environment.NewLine}{Localizer.Localize("NumberOfOccurrencesSinceLastMessage")}: {evt.NumberOfOccurrences}"
+                                                                          End If
+                                                                          ShowTopMostForm(Form)
+                                                                      End With
                                                                   Catch ex As Exception
                                                                       GeneralTrace.Trace.Error(ex)
                                                                   End Try

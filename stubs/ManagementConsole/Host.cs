@@ -95,6 +95,14 @@ namespace Microsoft.ManagementConsole
             if (ScopeTree.Nodes.Count > 0) ScopeTree.SelectedNode = ScopeTree.Nodes[0];
         }
 
+        /// <summary>F1 is the console's help: a snap-in's registered help callback, else nothing.</summary>
+        protected override bool ProcessCmdKey(ref Message msg, Keys keyData)
+        {
+            if (keyData != Keys.F1 || SnapIn?.HelpTopicCallback == null) return base.ProcessCmdKey(ref msg, keyData);
+            SnapIn.HelpTopicCallback(ScopeTree.SelectedNode?.Tag);
+            return true;
+        }
+
         protected override void OnFormClosing(FormClosingEventArgs e)
         {
             CloseView();

@@ -1,4 +1,4 @@
-// Stands in for MMC 3.0 (Microsoft.ManagementConsole): the snap-in base classes, their attributes and image lists.
+// Stands in for MMC 3.0 (Microsoft.ManagementConsole): the snap-in base classes, their attributes, image lists and help callback.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -50,9 +50,22 @@ namespace Microsoft.ManagementConsole
         protected virtual void OnShutdown(AsyncStatus status) { }
         protected virtual bool OnShowInitializationWizard() => false;
 
+        /// <summary>What the console runs when the user asks for help (SnapInCallbackService).</summary>
+        internal SnapInHelpTopicCallback HelpTopicCallback { get; set; }
+
         internal void Initialize() => OnInitialize();
         internal void Shutdown() => OnShutdown(new AsyncStatus());
         internal void NotifyTreeChanged() => TreeChanged?.Invoke(this, EventArgs.Empty);
+    }
+
+    /// <summary>Runs the snap-in's own help; given the scope node that was selected when help was asked for.</summary>
+    public delegate void SnapInHelpTopicCallback(object helpTopic);
+
+    /// <summary>The callbacks a snap-in hands to the console.</summary>
+    public static class SnapInCallbackService
+    {
+        /// <summary>The console's help (F1) runs the callback instead of its own help.</summary>
+        public static void RegisterSnapInHelpTopicCallback(NamespaceSnapInBase snapIn, SnapInHelpTopicCallback callback) => snapIn.HelpTopicCallback = callback;
     }
 
     /// <summary>The class MMC creates for a snap-in.</summary>

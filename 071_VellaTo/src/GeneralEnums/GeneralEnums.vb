@@ -399,6 +399,9 @@ Namespace GeneralEnums
         RetreivingMailCommandException
         ParsingMail
         LicenseLimitSaveFailed
+        FailureSynchronizingDispositionCodes
+        NoSMTPInfo
+        FailureSendingEMail
     End Enum
 
     Public Enum AdminSeverity
