@@ -121,8 +121,9 @@ Public Class DispatcherInstance
    End Sub
 
    ''' <summary>
-   ''' A server reports its state: it is registered under its type with what it reports, and the
-   ''' licensings of master and standby are compared.
+   ''' A server reports its state: it is registered under its type with what it reports, the
+   ''' licensings of master and standby are compared, and the state is sent back to that server,
+   ''' which takes it as its own (a state it already has changes nothing there).
    ''' </summary>
    Public Sub HandleMessage(ByVal Message As MSG_Dispatcher_ServerState)
       Try
@@ -134,6 +135,7 @@ Public Class DispatcherInstance
          MCCServers(Message.ServerType) = Server
          GlobalElements.TraceServers(Header)
          GetFailoverState(MCCServer(wellevex.ServerType.Master)?.Licensing, MCCServer(wellevex.ServerType.Standby)?.Licensing)
+         SendMessage(Message)
       Catch Ex As Exception
          DispatcherTrace.Error(Ex)
       End Try
