@@ -21,7 +21,7 @@ Public Class ConsoleHostTests
     ''' branches. Dialogs the snap-in opens (the login; the version/warranty notice) are answered
     ''' from a timer, which also runs inside a modal dialog's loop.
     ''' </summary>
-    Private Sub WithConsole(job As Action(Of ConsoleWindow, TreeNode))
+    Friend Shared Sub WithConsole(job As Action(Of ConsoleWindow, TreeNode))
         Dim wasRegistered = SharedFunctions.Servers.Any(Function(s) s.Server = "127.0.0.1")
         SharedFunctions.AddServer("127.0.0.1")
         Dim window As New ConsoleWindow(GetType(CCAdministration.SnapinHolder))
@@ -59,6 +59,8 @@ Public Class ConsoleHostTests
             job(window, serverNode)
         Finally
             dialogs.Stop()
+            ' A list the job showed is closed, which ends its updater.
+            window.ScopeTree.SelectedNode = window.ScopeTree.Nodes(0)
             For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f IsNot ConsoleWindow).ToList()
                 form.Close()
             Next
@@ -73,7 +75,7 @@ Public Class ConsoleHostTests
     End Sub
 
     ''' <summary>Runs the window's messages until the condition holds or the seconds have passed.</summary>
-    Private Shared Function Pump(condition As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
+    Friend Shared Function Pump(condition As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
         Dim deadline = DateTime.Now.AddSeconds(seconds)
         Do Until condition()
             If DateTime.Now > deadline Then Return False

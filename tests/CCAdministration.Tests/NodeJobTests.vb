@@ -20,7 +20,7 @@ Public Class NodeJobTests
     End Sub
 
     ''' <summary>An AdminAPI logged in as the wizard's administrator, once its lists have come.</summary>
-    Private Shared Function LoggedIn() As wellevex.AdminAPI
+    Friend Shared Function LoggedIn() As wellevex.AdminAPI
         Dim api As New wellevex.AdminAPI
         Dim registered As New ManualResetEventSlim
         Dim result As LoginResult

@@ -1,0 +1,127 @@
+Imports DevExpress.XtraGrid.Views.Grid
+Imports Microsoft.ManagementConsole
+Imports ServerHost
+Imports VellaTo.GeneralEnums
+Imports wellevex.Localization
+
+''' <summary>
+''' The forms the console's lists open (administrator, skill group, ACD) saved through the
+''' server, and the server node's Passive/Active, which the server takes from its dispatcher.
+''' </summary>
+<Collection(ServerCollection.Name)>
+Public Class ConsoleFormTests
+
+    Private ReadOnly Server As ServerCollection.Server
+
+    Public Sub New(server As ServerCollection.Server)
+        Me.Server = server
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(parent As Control) As IEnumerable(Of T)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, Enumerable.Empty(Of T)()).Concat(Find(Of T)(c)))
+    End Function
+
+    ''' <summary>
+    ''' Shows the node's list and right-clicks it as the mouse does (the grid's mouse-up): on the first
+    ''' row showing the text, then the row menu's entry with the tag is clicked; with no row, below the
+    ''' rows, then the list's own menu entry with that caption. Returns the form that opens.
+    ''' </summary>
+    Private Shared Function Open(Of TForm As Form)(window As ConsoleWindow, serverNode As TreeNode, node As String, row As String, entry As String) As TForm
+        window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).First(Function(n) n.Text = Localizer.Localize(node))
+        Dim list As DevExpress.XtraGrid.GridControl = Nothing, grid As DataGridView = Nothing, index = -1
+        Assert.True(ConsoleHostTests.Pump(Function()
+                                              list = Find(Of DevExpress.XtraGrid.GridControl)(window).FirstOrDefault()
+                                              grid = If(list Is Nothing, Nothing, Find(Of DataGridView)(list).Single())
+                                              index = If(grid Is Nothing OrElse row Is Nothing, -1, If(grid.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) r.Visible AndAlso r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) CStr(c.FormattedValue) = row))?.Index, -1))
+                                              Return grid IsNot Nothing AndAlso (row Is Nothing OrElse index >= 0)
+                                          End Function), $"{node} lists no {row}")
+        Dim rowMenu As DevExpress.Utils.Menu.DXPopupMenu = Nothing
+        Dim view = CType(list.MainView, GridView)
+        Dim shown As EventHandler(Of PopupMenuShowingEventArgs) = Sub(s, e) rowMenu = e.Menu
+        AddHandler view.PopupMenuShowing, shown
+        Dim at = If(index >= 0, grid.GetRowDisplayRectangle(index, False).Location + New Drawing.Size(5, 5), New Drawing.Point(5, grid.Height - 5))
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0)})
+        RemoveHandler view.PopupMenuShowing, shown
+        If index >= 0 Then
+            rowMenu.HidePopup()
+            rowMenu.Items.First(Function(i) CStr(i.Tag) = entry).PerformClick()
+        Else
+            Dim listMenu = CType(list.MenuManager, ComponentModel.Component).Container.Components.OfType(Of DevExpress.XtraBars.PopupMenu)().Single()
+            Dim strip = CType(GetType(DevExpress.XtraBars.PopupMenu).GetField("shownStrip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(listMenu), ContextMenuStrip)
+            strip.Close()
+            strip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = Localizer.Localize(entry)).PerformClick()
+        End If
+        Dim form As TForm = Nothing
+        Assert.True(ConsoleHostTests.Pump(Function()
+                                              form = Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible)
+                                              Return form IsNot Nothing
+                                          End Function), $"{node}: {entry} opened no {GetType(TForm).Name}")
+        Return form
+    End Function
+
+    Private Shared Sub Type(form As Form, field As String, text As String)
+        form.Controls.Find(field, True).Single().Text = text
+    End Sub
+
+    Private Function Stored(sql As String) As Boolean
+        Return ConsoleHostTests.Pump(Function() Server.Rows(sql).SequenceEqual({"1"}))
+    End Function
+
+    ''' <summary>
+    ''' An administrator (Add on the Administrator row), a skill group (Add in the empty list's menu), a
+    ''' skill and the ACD that comes with it (Properties on its row), each saved in its form (the
+    ''' administrator's save question answered OK), are in the database.
+    ''' </summary>
+    <Fact>
+    Public Sub TheListsFormsOpenAndSaveThroughTheServer()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim admin = Open(Of CCAdministrationSnapin.AdministratorForm)(window, serverNode, "Administrators", ServerDatabase.AdministratorName, "ADD")
+                Type(admin, "NameValue", "T29 Admin")
+                Type(admin, "Password1Value", "pw")
+                Type(admin, "Password2Value", "pw")
+                CType(admin.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                Assert.True(Stored("SELECT COUNT(*) FROM Managers WHERE Name = 'T29 Admin'"), "no administrator")
+
+                Dim group = Open(Of CCAdministrationSnapin.SkillGroupForm)(window, serverNode, "SkillGroups", Nothing, "Add")
+                Type(group, "NameValue", "T29 Group")
+                CType(group.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                Assert.True(Stored("SELECT COUNT(*) FROM SkillGroup WHERE Name = 'T29 Group'"), "no skill group")
+
+                Dim skill = Open(Of CCAdministrationSnapin.SkillForm)(window, serverNode, "Skills", "PRIVATE", "ADD")
+                Type(skill, "NameValue", "T29 Skill")
+                CType(skill.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                Dim acd = Open(Of CCAdministrationSnapin.ACDConfigurationForm)(window, serverNode, "ACDs", "T29 Skill", "PROPERTY")
+                CType(acd.Controls.Find("KeepConversationsAliveCheckEdit", True).Single(), CheckBox).Checked = True
+                CType(acd.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                Assert.True(Stored("SELECT COUNT(*) FROM SkillConfigurations WHERE Name = 'T29 Skill' AND KeepConversationsAliveWhenACDisClosed = 1"), "the ACD's configuration is not stored")
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Passive, then Active, as the server node's actions send them: the server (its PBX cluster member
+    ''' 127.0.0.1 saved as Config → PBX cluster does) reports each to the dispatcher there, which sends it
+    ''' back; the server takes it as its own state and tells the console.
+    ''' </summary>
+    <Fact>
+    Public Sub PassiveAndActiveBecomeTheServersState()
+        Dim dispatcher As New Global.Dispatcher.DispatcherMessaging(6004)
+        dispatcher.StartListening()
+        Dim api = NodeJobTests.LoggedIn()
+        Try
+            api.ServerConfiguration.PBXClusterMembers.Add(New VellaTo.GeneralDefinitions.Struct_PBXClusterMember With {.PBXServer = "127.0.0.1", .PBXType = PbxType.Swyx_11})
+            api.Request_Admin_Set_ServerData(api.ServerConfiguration)
+            Assert.True(SpinWait.SpinUntil(Function() Global.Dispatcher.GlobalElements.MCCServer(wellevex.ServerType.Master) IsNot Nothing, 60000), "the server did not report to the dispatcher")
+            For Each state In {ServerState.Passive, ServerState.Active}
+                api.SendMessage(New VellaTo.DispatcherMessaging.MSG_Dispatcher_ServerState With {.ServerAddress = api.ServerName, .State = state})
+                Assert.True(SpinWait.SpinUntil(Function() api.ServerConfiguration.State = state, 60000), $"the server's state is not {state}")
+            Next
+        Finally
+            dispatcher.StopListening(wellevex.UnregisterReason.ServerStopped)
+            api.ServerConfiguration.PBXClusterMembers.Clear()
+            api.Request_Admin_Set_ServerData(api.ServerConfiguration)
+            api.Request_Admin_Unregister()
+            api.Stop()
+        End Try
+    End Sub
+End Class
