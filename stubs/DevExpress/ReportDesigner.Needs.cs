@@ -88,6 +88,10 @@ namespace DevExpress.XtraReports.UserDesigner
             preview.Visible = false; tree.Visible = true;
             tree.Nodes.Clear();
             if (report == null) return;
+            // In one update: an expand outside it makes the tree's window (before its form is shown) and scrolls it. Mono's
+            // scroll waits for the X server's answer, which another thread's message loop (the console's, on the same
+            // connection) can take first, and the designer's thread would wait for ever.
+            tree.BeginUpdate();
             var root = tree.Nodes.Add(report.Name + " (" + report.GetType().Name + ")");
             var bands = root.Nodes.Add("Bands");
             foreach (var band in report.Bands) bands.Nodes.Add(Node(band));
@@ -99,6 +103,7 @@ namespace DevExpress.XtraReports.UserDesigner
                 foreach (var q in sql.Queries) source.Nodes.Add(q.Name + (q is DevExpress.DataAccess.Sql.CustomSqlQuery c ? ": " + c.Sql.Replace(Environment.NewLine, " ").Replace("\n", " ") : string.Empty));
             }
             root.ExpandAll();
+            tree.EndUpdate();
         }
 
         private static TreeNode Node(XRControl control)
@@ -113,6 +118,8 @@ namespace DevExpress.XtraReports.UserDesigner
         {
             report.CreateDocument();
             preview.Text = string.Join(Environment.NewLine, report.Document.Lines());
+            // Made at the size it is shown in: made smaller (as laid out while hidden), it scrolls to its caret (see ShowDesign).
+            preview.Bounds = tree.Bounds;
             tree.Visible = false; preview.Visible = true;
         }
     }
