@@ -276,6 +276,8 @@ namespace DevExpress.XtraReports.UserDesigner
                     var document = XtraTabbedMdiManager.View.Documents.FirstOrDefault(d => d.DesignPanel == panel);
                     if (document == null) break;
                     XtraTabbedMdiManager.View.Documents.Remove(document);
+                    // The focus leaves the page first: taken out with it, it would go to the tabs while they still select the page.
+                    tabs.Focus();
                     tabs.TabPages.Remove(document.Page);
                     ActiveDesignPanel = null;
                     if (tabs.SelectedTab?.Tag is BaseDocument next) Activate(next);
