@@ -324,11 +324,12 @@ namespace DevExpress.XtraReports.UserDesigner
     public partial class GroupAndSortDockPanel : DesignDockPanel { }
     public partial class ErrorListDockPanel : DesignDockPanel { }
 
-    /// <summary>A ribbon button that runs a report command.</summary>
+    /// <summary>A ribbon button that runs a report command; shown as a menu item, which can carry its shortcut.</summary>
     public partial class CommandBarItem : BarButtonItem, ICommandItem
     {
         public ReportCommand Command { get; set; }
         public string Description { get; set; } = string.Empty;
+        protected override ToolStripItem CreateToolStripItem() => new ToolStripMenuItem();
     }
 
     public partial class CommandColorBarItem : CommandBarItem
@@ -579,18 +580,28 @@ namespace DevExpress.XtraBars.Ribbon
         public bool ShowItemCaptionsInPageHeader { get; set; }
         public DevExpress.Utils.DefaultBoolean TransparentEditorsMode { get; set; }
 
-        /// <summary>Shows the application menu and each visible page as a top menu holding its groups' items.</summary>
+        /// <summary>
+        /// Shows the application menu, the page header's items and each visible page as a top menu holding its groups' items;
+        /// an item's shortcut runs it.
+        /// </summary>
         protected override void OnCreateControl()
         {
             base.OnCreateControl();
             var used = new HashSet<BarItem>();
+            ToolStripItem Shown(BarItem item)
+            {
+                if (item is BarBaseButtonItem button && button.ItemShortcut != null && item.ToolStripItem is ToolStripMenuItem shown) shown.ShortcutKeys = button.ItemShortcut.Key;
+                return item.ToolStripItem;
+            }
             ToolStripMenuItem Menu(string text, IEnumerable<BarItem> items)
             {
                 var menu = new ToolStripMenuItem(text);
-                foreach (var item in items.Where(used.Add)) menu.DropDownItems.Add(item.ToolStripItem);
+                foreach (var item in items.Where(used.Add)) menu.DropDownItems.Add(Shown(item));
                 return menu;
             }
             if (ApplicationButtonDropDownControl is ApplicationMenu app) base.Items.Add(Menu("File", app.ItemLinks));
+            // The page header's items next: the items a strip too narrow for all hides are its last ones, the page menus.
+            foreach (var item in PageHeaderItemLinks.Where(used.Add)) base.Items.Add(Shown(item));
             foreach (var page in Pages.Where(p => p.Visible)) base.Items.Add(Menu(page.Text, page.Groups.SelectMany(g => g.ItemLinks)));
         }
     }
