@@ -88,6 +88,10 @@ namespace DevExpress.XtraReports.UserDesigner
             preview.Visible = false; tree.Visible = true;
             tree.Nodes.Clear();
             if (report == null) return;
+            // In one update: an expand outside it makes the tree's window (before its form is shown) and scrolls it. Mono's
+            // scroll waits for the X server's answer, which another thread's message loop (the console's, on the same
+            // connection) can take first, and the designer's thread would wait for ever.
+            tree.BeginUpdate();
             var root = tree.Nodes.Add(report.Name + " (" + report.GetType().Name + ")");
             var bands = root.Nodes.Add("Bands");
             foreach (var band in report.Bands) bands.Nodes.Add(Node(band));
@@ -99,6 +103,7 @@ namespace DevExpress.XtraReports.UserDesigner
                 foreach (var q in sql.Queries) source.Nodes.Add(q.Name + (q is DevExpress.DataAccess.Sql.CustomSqlQuery c ? ": " + c.Sql.Replace(Environment.NewLine, " ").Replace("\n", " ") : string.Empty));
             }
             root.ExpandAll();
+            tree.EndUpdate();
         }
 
         private static TreeNode Node(XRControl control)
@@ -113,6 +118,8 @@ namespace DevExpress.XtraReports.UserDesigner
         {
             report.CreateDocument();
             preview.Text = string.Join(Environment.NewLine, report.Document.Lines());
+            // Made at the size it is shown in: made smaller (as laid out while hidden), it scrolls to its caret (see ShowDesign).
+            preview.Bounds = tree.Bounds;
             tree.Visible = false; preview.Visible = true;
         }
     }
@@ -269,6 +276,8 @@ namespace DevExpress.XtraReports.UserDesigner
                     var document = XtraTabbedMdiManager.View.Documents.FirstOrDefault(d => d.DesignPanel == panel);
                     if (document == null) break;
                     XtraTabbedMdiManager.View.Documents.Remove(document);
+                    // The focus leaves the page first: taken out with it, it would go to the tabs while they still select the page.
+                    tabs.Focus();
                     tabs.TabPages.Remove(document.Page);
                     ActiveDesignPanel = null;
                     if (tabs.SelectedTab?.Tag is BaseDocument next) Activate(next);
@@ -315,11 +324,12 @@ namespace DevExpress.XtraReports.UserDesigner
     public partial class GroupAndSortDockPanel : DesignDockPanel { }
     public partial class ErrorListDockPanel : DesignDockPanel { }
 
-    /// <summary>A ribbon button that runs a report command.</summary>
+    /// <summary>A ribbon button that runs a report command; shown as a menu item, which can carry its shortcut.</summary>
     public partial class CommandBarItem : BarButtonItem, ICommandItem
     {
         public ReportCommand Command { get; set; }
         public string Description { get; set; } = string.Empty;
+        protected override ToolStripItem CreateToolStripItem() => new ToolStripMenuItem();
     }
 
     public partial class CommandColorBarItem : CommandBarItem
@@ -570,18 +580,28 @@ namespace DevExpress.XtraBars.Ribbon
         public bool ShowItemCaptionsInPageHeader { get; set; }
         public DevExpress.Utils.DefaultBoolean TransparentEditorsMode { get; set; }
 
-        /// <summary>Shows the application menu and each visible page as a top menu holding its groups' items.</summary>
+        /// <summary>
+        /// Shows the application menu, the page header's items and each visible page as a top menu holding its groups' items;
+        /// an item's shortcut runs it.
+        /// </summary>
         protected override void OnCreateControl()
         {
             base.OnCreateControl();
             var used = new HashSet<BarItem>();
+            ToolStripItem Shown(BarItem item)
+            {
+                if (item is BarBaseButtonItem button && button.ItemShortcut != null && item.ToolStripItem is ToolStripMenuItem shown) shown.ShortcutKeys = button.ItemShortcut.Key;
+                return item.ToolStripItem;
+            }
             ToolStripMenuItem Menu(string text, IEnumerable<BarItem> items)
             {
                 var menu = new ToolStripMenuItem(text);
-                foreach (var item in items.Where(used.Add)) menu.DropDownItems.Add(item.ToolStripItem);
+                foreach (var item in items.Where(used.Add)) menu.DropDownItems.Add(Shown(item));
                 return menu;
             }
             if (ApplicationButtonDropDownControl is ApplicationMenu app) base.Items.Add(Menu("File", app.ItemLinks));
+            // The page header's items next: the items a strip too narrow for all hides are its last ones, the page menus.
+            foreach (var item in PageHeaderItemLinks.Where(used.Add)) base.Items.Add(Shown(item));
             foreach (var page in Pages.Where(p => p.Visible)) base.Items.Add(Menu(page.Text, page.Groups.SelectMany(g => g.ItemLinks)));
         }
     }
