@@ -1032,6 +1032,14 @@ namespace wellevex.Client
         }
         #endregion
 
+        #region campaigns
+        public void HandleMessage(VellaTo.CampaignMessaging.MSG_Campaign message)
+        {
+            if (message.Campaign is null) return;
+            Campaigns.AddOrUpdate(new DisplayCampaign(message.Campaign));
+        }
+        #endregion
+
         #region alarms
         public void HandleMessage(MSG_Alarms message)
         {

@@ -5,7 +5,7 @@ Imports VellaTo.GeneralEnums
 Imports wellevex.Localization
 
 ''' <summary>
-''' The forms the console's lists open (administrator, skill group, ACD) saved through the
+''' The forms the console's lists open (administrator, skill group, ACD, campaign) saved through the
 ''' server, and the server node's Passive/Active, which the server takes from its dispatcher.
 ''' </summary>
 <Collection(ServerCollection.Name)>
@@ -69,8 +69,8 @@ Public Class ConsoleFormTests
 
     ''' <summary>
     ''' An administrator (Add on the Administrator row), a skill group (Add in the empty list's menu), a
-    ''' skill and the ACD that comes with it (Properties on its row), each saved in its form (the
-    ''' administrator's save question answered OK), are in the database.
+    ''' skill and the ACD and campaign that come with it (Properties on their rows), each saved in its
+    ''' form (the administrator's save question answered OK), are in the database.
     ''' </summary>
     <Fact>
     Public Sub TheListsFormsOpenAndSaveThroughTheServer()
@@ -95,6 +95,10 @@ Public Class ConsoleFormTests
                 CType(acd.Controls.Find("KeepConversationsAliveCheckEdit", True).Single(), CheckBox).Checked = True
                 CType(acd.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
                 Assert.True(Stored("SELECT COUNT(*) FROM SkillConfigurations WHERE Name = 'T29 Skill' AND KeepConversationsAliveWhenACDisClosed = 1"), "the ACD's configuration is not stored")
+                Dim campaign = Open(Of CCAdministrationSnapin.CampaignConfigurationForm)(window, serverNode, "Campaigns", "T29 Skill", "PROPERTY")
+                CType(campaign.Controls.Find("DropCallOnNoAgentCB", True).Single(), CheckBox).Checked = True
+                CType(campaign.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                Assert.True(Stored("SELECT COUNT(*) FROM CampaignConfiguration WHERE CampaignName = 'T29 Skill' AND DropCallOnNoAgent = 1"), "the campaign's configuration is not stored")
             End Sub)
     End Sub
 

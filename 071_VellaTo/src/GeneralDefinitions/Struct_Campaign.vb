@@ -48,8 +48,9 @@ Public Class Struct_Campaign
     Public Property AllowManualRecordings As Boolean
 
     ''' <summary>
-    ''' Name has no ProtoMember attribute, so protobuf-net does not carry it.
+    ''' Name is carried as tag 6, so the server's campaign names reach the clients and come back.
     ''' </summary>
+    <ProtoBuf.ProtoMember(6)>
     Public Property Name As String Implements wellevex.IHasName.Name
     <ProtoBuf.ProtoMember(7)>
     Public Property Description As String
