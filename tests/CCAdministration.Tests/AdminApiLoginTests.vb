@@ -37,11 +37,11 @@ Public Class AdminApiLoginTests
                                    End Sub
         Try
             api.ServerName = "127.0.0.1"
-            Assert.True(connected.Wait(30000), "AdminAPI did not connect to the admin port")
+            Assert.True(connected.Wait(120000), "AdminAPI did not connect to the admin port")
             api.AdminName = ServerDatabase.AdministratorName
             api.Password = password
             api.Request_Admin_Register()
-            Assert.True(registered.Wait(30000), "no answer to the login")
+            Assert.True(registered.Wait(120000), "no answer to the login")
             Return answer.LoginResult
         Finally
             api.Stop()

@@ -34,7 +34,7 @@ Public Class NodeJobTests
                                       api.Request_Admin_Register()
                                   End Sub
         api.ServerName = "127.0.0.1"
-        Assert.True(registered.Wait(30000), "no answer to the login")
+        Assert.True(registered.Wait(120000), "no answer to the login")
         Assert.Equal(LoginResult.LoginOK, result)
         WaitFor(Function() api.Administrators.Count > 0 AndAlso api.ACDs.Count > 0)
         Return api

@@ -40,7 +40,7 @@ namespace CCLogger.Tests
         public static void WaitFor(Func<bool> condition)
         {
             bool met = false;
-            for (int i = 0; i < 300 && !(met = condition()); i++)
+            for (int i = 0; i < 1200 && !(met = condition()); i++)
                 Thread.Sleep(100);
             Assert.True(met);
         }

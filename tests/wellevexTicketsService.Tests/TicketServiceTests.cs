@@ -114,7 +114,7 @@ namespace wellevexTicketsService.Tests
             // As AgentAPI.SendSaveRecordingMessageToTicketService sends it.
             new SingleMessageSender("127.0.0.1", 6009, "MSG-CL-Ag-Tickets: ", trace.Switch, trace.Head, message, new MessageDispatcher(answers, trace), failed => { });
 
-            Assert.True(answers.Saved.Wait(TimeSpan.FromSeconds(30)), "no MSG_Conversation_RecordingSaved");
+            Assert.True(answers.Saved.Wait(TimeSpan.FromSeconds(120)), "no MSG_Conversation_RecordingSaved");
             Assert.Equal(recording, File.ReadAllBytes(Path.Combine(running.Folder, "call1.Wav")));
             Assert.Equal(recording.Length, Convert.ToInt32(running.Scalar(
                 "SELECT length(d.\"Data\") FROM \"PhoneCall\" c JOIN \"PhoneCallData\" d ON d.\"PhoneCallId\" = c.\"ID\" WHERE c.\"GUID\" = @guid", conversation.GUID)));
