@@ -2,12 +2,14 @@
 Public Class DesignerServer
     Inherits ServerHost.LicensedServer
     Private _anyLogin As SqlServerStandIn.TdsServer
+    Protected ConnectionString As String
 
     Protected Overrides Sub Prepare()
         _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)
         _anyLogin.Start()
+        ConnectionString = "Data Source=127.0.0.1," & _anyLogin.Port & ";Initial Catalog=" & Database & ";User ID=sa;Password=unused"
         Using options = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\wellevex Limited\myContactCenter\Server\Current\Options")
-            options.SetValue("ConnectionString", "Data Source=127.0.0.1," & _anyLogin.Port & ";Initial Catalog=" & Database & ";User ID=sa;Password=unused")
+            options.SetValue("ConnectionString", ConnectionString)
         End Using
     End Sub
 

@@ -115,19 +115,12 @@ Public Class ReportTests
     ''' .ci/mail-setup.sh), the server's SMTP server and report folder, and two conversations.
     ''' </summary>
     Private Class ScheduledReportServer
-        Inherits LicensedServer
+        Inherits DesignerServer
         Public Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "reports" & Guid.NewGuid().ToString("N"))
         Public Shared ReadOnly ReportName As String = "Calls " & Guid.NewGuid().ToString("N").Substring(0, 8)
-        ''' <summary>A stand-in on the same database taking any login, as a server where the report's login exists.</summary>
-        Private _anyLogin As SqlServerStandIn.TdsServer
-
         Protected Overrides Sub Prepare()
-            _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)
-            _anyLogin.Start()
-            Dim database = "Data Source=127.0.0.1," & _anyLogin.Port & ";Initial Catalog=" & Me.Database & ";User ID=sa;Password=unused"
-            Using options = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\wellevex Limited\myContactCenter\Server\Current\Options")
-                options.SetValue("ConnectionString", database)
-            End Using
+            MyBase.Prepare()
+            Dim database = ConnectionString
             Dim design = SavedThroughDesigner(New ConversationRawDataReport, New MsSqlConnectionParameters(StandIn.Server, Me.Database, "sa", "unused", MsSqlAuthorizationType.SqlServer))
             Using calendar As New RentaRen.RentaRen(Of Struct_Report_AutoRenderConfig)
                 Dim schedule = calendar.CreateAppointment(DevExpress.XtraScheduler.AppointmentType.Pattern)
@@ -155,11 +148,6 @@ Public Class ReportTests
                     insert.ExecuteNonQuery()
                 End Using
             End Using
-        End Sub
-
-        Public Overrides Sub Dispose()
-            MyBase.Dispose()
-            _anyLogin.Stop()
         End Sub
     End Class
 
