@@ -250,11 +250,12 @@ namespace IpPbx.CallRoutingAdmin.Forms
 
         private void dataGridView_CellClick(object sender, DataGridViewCellEventArgs e)
         {
-            // Exactly one selected row is needed, and header clicks (row index -1) are ignored.
-            if (dataGridView.SelectedRows.Count != 1 || (e != null && e.RowIndex < 0))
+            // A click takes its own row (under Mono the selection moves only after CellClick), and header
+            // clicks (row index -1) are ignored. Without a click (Return key) exactly one selected row is needed.
+            if (e == null ? dataGridView.SelectedRows.Count != 1 : e.RowIndex < 0)
                 return;
 
-            DataGridViewRow dataGridRow = dataGridView.SelectedRows[0];
+            DataGridViewRow dataGridRow = (e != null ? dataGridView.Rows[e.RowIndex] : dataGridView.SelectedRows[0]);
 
             switch (activeDataGrid)
             {

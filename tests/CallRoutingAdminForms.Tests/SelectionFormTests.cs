@@ -1,7 +1,9 @@
 using System;
+using System.Drawing;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Runtime.InteropServices;
 using System.Text;
 using System.Windows.Forms;
 using IpPbx.CallRoutingAdmin.Classes;
@@ -59,6 +61,40 @@ namespace CallRoutingAdminForms.Tests
 
                 Assert.Equal(DialogResult.OK, form.DialogResult);
                 Assert.Equal(2, form.SelectedUserId);
+                Assert.Equal("manager@alpha.test", form.SelectedUpn);
+            }
+        }
+
+        [DllImport("libX11")] private static extern IntPtr XOpenDisplay(IntPtr name);
+        [DllImport("libX11")] private static extern int XFlush(IntPtr display);
+        [DllImport("libXtst.so.6")] private static extern int XTestFakeMotionEvent(IntPtr display, int screen, int x, int y, UIntPtr delay);
+        [DllImport("libXtst.so.6")] private static extern int XTestFakeButtonEvent(IntPtr display, uint button, bool press, UIntPtr delay);
+        private static readonly IntPtr X = XOpenDisplay(IntPtr.Zero);
+
+        /// <summary>Moves the pointer onto the control's point and clicks there through the X server, then waits for done.</summary>
+        private static void ClickAt(Control control, Point point, Func<bool> done)
+        {
+            Point at = control.PointToScreen(point);
+            XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero);
+            XTestFakeButtonEvent(X, 1, true, UIntPtr.Zero);
+            XTestFakeButtonEvent(X, 1, false, UIntPtr.Zero);
+            XFlush(X);
+            for (DateTime limit = DateTime.Now.AddMinutes(2); !done() && DateTime.Now < limit; ) Application.DoEvents();
+        }
+
+        [Fact]
+        public void ClickOnAUserRow_ThenStart_TakesTheClickedUser()
+        {
+            using (var form = new SelectionForm(new AuthenticationResult { AccessToken = Token("admin@alpha.test") }))
+            {
+                form.Show();
+                var grid = Field<DataGridView>(form, "dataGridView");
+                var start = Field<Button>(form, "buttonStartCRM");
+                Rectangle cell = grid.GetCellDisplayRectangle(1, 1, false);
+                ClickAt(grid, new Point(cell.X + cell.Width / 2, cell.Y + cell.Height / 2), () => grid.CurrentCell.RowIndex == 1 && start.Enabled);
+                ClickAt(start, new Point(start.Width / 2, start.Height / 2), () => form.DialogResult == DialogResult.OK);
+
+                Assert.Equal(DialogResult.OK, form.DialogResult);
                 Assert.Equal("manager@alpha.test", form.SelectedUpn);
             }
         }
