@@ -46,25 +46,6 @@ namespace CallRoutingAdminForms.Tests
 
         private static string[] Names(DataGridView grid) => grid.Rows.Cast<DataGridViewRow>().Select(r => (string)r.Cells["Name"].Value).ToArray();
 
-        [Fact]
-        public void CallRoutingAdmin_PicksAUserOfTheOwnTenant()
-        {
-            using (var form = new SelectionForm(new AuthenticationResult { AccessToken = Token("admin@alpha.test") }))
-            {
-                form.Show();
-                var grid = Field<DataGridView>(form, "dataGridView");
-                Assert.Equal(new[] { "Admin", "Manager" }, Names(grid));
-
-                grid.ClearSelection();
-                grid.Rows[1].Selected = true;
-                Field<Button>(form, "buttonStartCRM").PerformClick();
-
-                Assert.Equal(DialogResult.OK, form.DialogResult);
-                Assert.Equal(2, form.SelectedUserId);
-                Assert.Equal("manager@alpha.test", form.SelectedUpn);
-            }
-        }
-
         [DllImport("libX11")] private static extern IntPtr XOpenDisplay(IntPtr name);
         [DllImport("libX11")] private static extern int XFlush(IntPtr display);
         [DllImport("libXtst.so.6")] private static extern int XTestFakeMotionEvent(IntPtr display, int screen, int x, int y, UIntPtr delay);
@@ -83,18 +64,20 @@ namespace CallRoutingAdminForms.Tests
         }
 
         [Fact]
-        public void ClickOnAUserRow_ThenStart_TakesTheClickedUser()
+        public void CallRoutingAdmin_ClicksAUserOfTheOwnTenant_ThenStart_TakesTheClickedUser()
         {
             using (var form = new SelectionForm(new AuthenticationResult { AccessToken = Token("admin@alpha.test") }))
             {
                 form.Show();
                 var grid = Field<DataGridView>(form, "dataGridView");
+                Assert.Equal(new[] { "Admin", "Manager" }, Names(grid));
                 var start = Field<Button>(form, "buttonStartCRM");
                 Rectangle cell = grid.GetCellDisplayRectangle(1, 1, false);
                 ClickAt(grid, new Point(cell.X + cell.Width / 2, cell.Y + cell.Height / 2), () => grid.CurrentCell.RowIndex == 1 && start.Enabled);
                 ClickAt(start, new Point(start.Width / 2, start.Height / 2), () => form.DialogResult == DialogResult.OK);
 
                 Assert.Equal(DialogResult.OK, form.DialogResult);
+                Assert.Equal(2, form.SelectedUserId);
                 Assert.Equal("manager@alpha.test", form.SelectedUpn);
             }
         }
@@ -108,10 +91,8 @@ namespace CallRoutingAdminForms.Tests
                 var grid = Field<DataGridView>(form, "dataGridView");
                 Assert.Equal(new[] { "Alpha", "Beta" }, Names(grid));
 
-                grid.ClearSelection();
-                grid.Rows[1].Selected = true;
-                typeof(SelectionForm).GetMethod("dataGridView_CellClick", BindingFlags.NonPublic | BindingFlags.Instance)
-                    .Invoke(form, new object[] { grid, new DataGridViewCellEventArgs(0, 1) });
+                Rectangle cell = grid.GetCellDisplayRectangle(1, 1, false);
+                ClickAt(grid, new Point(cell.X + cell.Width / 2, cell.Y + cell.Height / 2), () => form.SelectedTenantId == 2);
 
                 Assert.Equal(2, form.SelectedTenantId);
                 Assert.Equal(new[] { "Carla" }, Names(grid));
