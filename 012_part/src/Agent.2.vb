@@ -295,8 +295,10 @@ Partial Public Class Agent
     ''' </summary>
     Private Sub UpdateUI(Culture As CultureInfo)
 
+        ' The pass below gives this form its own culture back: taken already, it starts no further pass.
+        If Culture.Name = VellaTo.GeneralFunctions.CurrentCulture.Name Then Return
         Me.InvokeIfRequired(Sub()
-
+                                VellaTo.GeneralFunctions.CurrentCulture = Culture
                             End Sub)
 
         ' Enumerating OpenForms throws InvalidOperationException if a form opens or closes

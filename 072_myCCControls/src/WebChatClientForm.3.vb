@@ -389,6 +389,8 @@ Partial Public Class WebChatClientForm
             ' State changes are applied on the form's thread. States not listed here leave
             ' WebChat.State unchanged.
             Me.BeginInvokeIfRequired(New Action(Sub()
+                                                    ' The feed of this window's conversation (what was written before it opened) goes into the window.
+                                                    If e.GUID = Me.GUID AndAlso e.Feed IsNot Nothing Then AddMessages(e.Feed.Select(Function(m) New wellevex.Tickets.ChatData With {.Time = m.Time, .PeerName = m.ParticipantName, .Message = m.HtmlMessage, .IntrusionMode = m.IntrusionMode}))
                                                     Select Case e.ConversationState
                                                         Case VellaTo.GeneralEnums.ConversationState.ACW_Finished
                                                             Me.WebChat.SetState(e.ConversationState, wellevex.ServerTime.Now)
