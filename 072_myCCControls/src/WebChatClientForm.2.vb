@@ -363,7 +363,8 @@ Partial Public Class WebChatClientForm
     End Sub
     Public Sub DisplayOnlyFeed(chat As Chat)
         Me.InvokeIfRequired(Sub()
-
+                                AddMessages(chat.ChatData)
+                                AddComments(chat.ChatComments)
                             End Sub)
 
     End Sub
