@@ -43,13 +43,18 @@ Public Class StoredChatTests
                                        End Function, 120), "the chat is not found")
         ' A double click on the chat asks the server for its content; a web chat window opens with its line and comment.
         Session.OnForm(Sub() grid.GetType().GetMethod("OnCellMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellMouseEventArgs(0, row, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0))}))
+        Dim window As myCCControls.WebChatClientForm = Nothing
         Dim shown = Function()
-                        Dim found = False
-                        Session.OnForm(Sub() found = Application.OpenForms.OfType(Of myCCControls.WebChatClientForm)().Any(Function(f) f.Controls.Find("RichEditFeed", True).Single().Text.Contains("Where is order 4711?") AndAlso f.Comments.Any(Function(c) c.Comment.Contains("Sent on Monday"))))
-                        Return found
+                        Session.OnForm(Sub() window = Application.OpenForms.OfType(Of myCCControls.WebChatClientForm)().FirstOrDefault(Function(f) f.Controls.Find("RichEditFeed", True).Single().Text.Contains("Where is order 4711?") AndAlso f.Comments.Any(Function(c) c.Comment.Contains("Sent on Monday"))))
+                        Return window IsNot Nothing
                     End Function
         Assert.True(AgentSession.Until(shown, 120), "the chat's line and comment are not shown")
-        Session.OnForm(Sub() find.Close())
+        ' The agent closes the window (it stands for no conversation of hers) and the search window.
+        Session.OnForm(Sub()
+                           window.Close()
+                           find.Close()
+                       End Sub)
+        Assert.True(window.IsDisposed, "the chat's window did not close")
     End Sub
 
 End Class
