@@ -434,8 +434,10 @@ Partial Public Class Agent
         End If
         conversation.Agent = Me
         CType(conversation, Conversation).PBXClusterMember = PBXClusterMember
-        ' The conversation state follows the line state. A DROP line closes it at once. A line
-        ' in any other state not listed leaves the state unchanged, and so does a new line.
+        ' The conversation state follows the line state. A DROP line closes it at once; an active
+        ' line, already answered, connects it after the offer, as the e-mail path's active channel
+        ' does. A line in any other state not listed leaves the state unchanged, and so does a new
+        ' line.
         If Lines.ContainsKey(channelID) Then
             CType(Lines.TryGetValue(channelID), AgentLine).Conversation = conversation
             Select Case CType(Lines.TryGetValue(channelID), AgentLine).Linestate
@@ -443,6 +445,7 @@ Partial Public Class Agent
                     CType(conversation, InboundConversation).SetState(ConversationState.ClosedByMother, startDateTimeConversation)
                 Case ChannelState.ACTIVE
                     CType(conversation, InboundConversation).SetState(ConversationState.Offered, startDateTimeConversation)
+                    CType(conversation, InboundConversation).SetState(ConversationState.Connected, startDateTimeConversation)
                 Case ChannelState.RINGING
                     CType(conversation, InboundConversation).SetState(ConversationState.Registered, startDateTimeConversation)
                 Case ChannelState.Inactive

@@ -1462,6 +1462,7 @@ Public Module AgentAdminTasks
                         .WarnOnRichPresenceState = Not IsDBNull(row("WarnOnRichPresenceState")) AndAlso CBool(row("WarnOnRichPresenceState"))
                         .BreakOnScreenSave = IsDBNull(row("BreakOnScreenSave")) OrElse CBool(row("BreakOnScreenSave"))
                         .BreakOnSessionLock = IsDBNull(row("BreakOnSessionLock")) OrElse CBool(row("BreakOnSessionLock"))
+                        .AllowCallRecording = IsDBNull(row("AllowQualifiedCallRecording")) OrElse CBool(row("AllowQualifiedCallRecording"))
                         If Not IsDBNull(row("QualifiedContactMatrix")) Then
                             .QualifiedContactMatrix = ProtoBufSerializer.Deserialize(Of Dictionary(Of Integer, Struct_QualifiedContactMatrixEntry))(CType(row("QualifiedContactMatrix"), Byte()))
                         Else
@@ -1493,6 +1494,9 @@ Public Module AgentAdminTasks
                         .IgnoreWrapupConstraints = Not IsDBNull(row("OverruleAfterWork")) AndAlso CBool(row("OverruleAfterWork"))
                         .IgnoreActivityConstraints = Not IsDBNull(row("OverrulePause")) AndAlso CBool(row("OverrulePause"))
                         .AllowInternalChat = IsDBNull(row("AllowChat")) OrElse CBool(row("AllowChat"))
+                        .LanguageChangePermission = If(IsDBNull(row("LanguageChangePermission")), Permission.Full, CType(row("LanguageChangePermission"), Permission))
+                        .AgentTimeUsageStatisticsVisibility = IsDBNull(row("AgentTimeUsageStatisticsVisibility")) OrElse CBool(row("AgentTimeUsageStatisticsVisibility"))
+                        .ShowPresenceInformation = IsDBNull(row("SeeOtherAgents")) OrElse CBool(row("SeeOtherAgents"))
                         .TrayNotifyOn = IsDBNull(row("TrayNotifyOn")) OrElse CBool(row("TrayNotifyOn"))
                         .AllowChangeTrayNotify = IsDBNull(row("AllowChangeTrayNotify")) OrElse CBool(row("AllowChangeTrayNotify"))
                         .TrayNotifyOn = IsDBNull(row("TrayNotifyOn")) OrElse CBool(row("TrayNotifyOn"))

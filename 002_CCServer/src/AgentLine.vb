@@ -1581,7 +1581,8 @@ Public Class AgentLine
             Trace.Info("Unregister ", Conversation)
             Conversation.Unregister(wellevex.UnregisterReason.Normal)
           End If
-        ElseIf HasAcdCall AndAlso CallUnregisterAllowed AndAlso Agent Is Conversation.Agent AndAlso Conversation.State <> ConversationState.PostCallHandling Then
+        ' A manual call ends with its line as an ACD call does, unless its delayed unregister task runs.
+        ElseIf (HasAcdCall OrElse HasManualConversation AndAlso Not Conversation.UnregisterTaskStarted) AndAlso CallUnregisterAllowed AndAlso Agent Is Conversation.Agent AndAlso Conversation.State <> ConversationState.PostCallHandling Then
           Trace.Info("Unregister ", Conversation)
           Conversation.Unregister(wellevex.UnregisterReason.Normal)
         ElseIf HasCallBackCall Then

@@ -96,11 +96,11 @@ Public MustInherit Class InboundConversation
     End Property
 
     ''' <summary>
-    ''' Registered, not unregistered, not suspended and still waiting for an agent.
+    ''' Registered, not unregistered, not made by an agent by hand, not suspended and still waiting for an agent.
     ''' </summary>
     Public ReadOnly Property IsForDistribution As Boolean
         Get
-            Return IsRegistered AndAlso Not isUnregistered AndAlso Not DistributionSuspended AndAlso
+            Return IsRegistered AndAlso Not isUnregistered AndAlso Not IsManuallyCreated AndAlso Not DistributionSuspended AndAlso
                    Not SenderIsBanned AndAlso InboundConversationDistribution.ConversationInWaiting(Me)
         End Get
     End Property

@@ -534,6 +534,14 @@ namespace wellevex.Client
             Licensing = message.Licensing;
             Raise(LicensingReceived, new LicensingEventArgs { Licensing = message.Licensing });
         }
+
+        /// <summary>
+        /// Sent on request and to all when the server's clock changes: local UTC minus the server's time.
+        /// </summary>
+        public void HandleMessage(MSG_ServerTime message)
+        {
+            ServerTime.TimeDiff = DateTime.Now.ToUniversalTime() - message.Time;
+        }
         #endregion
 
         #region administrators
