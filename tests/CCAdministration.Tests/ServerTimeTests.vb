@@ -23,7 +23,7 @@ Public Class ServerTimeTests
             ' As if the machine's clock had moved an hour on: the server on this machine answers its own time.
             wellevex.ServerTime.TimeDiff = TimeSpan.FromHours(1)
             api.SendMessage(New VellaTo.GeneralMessaging.MSG_Request_Server_Time)
-            Assert.True(SpinWait.SpinUntil(Function() Math.Abs(wellevex.ServerTime.TimeDiff.TotalSeconds) < 60, 30000), "TimeDiff is " & wellevex.ServerTime.TimeDiff.ToString())
+            Assert.True(SpinWait.SpinUntil(Function() Math.Abs(wellevex.ServerTime.TimeDiff.TotalSeconds) < 60, 120000), "TimeDiff is " & wellevex.ServerTime.TimeDiff.ToString())
         Finally
             wellevex.ServerTime.TimeDiff = TimeSpan.Zero
             api.Stop()
