@@ -43,6 +43,12 @@ namespace DevExpress.XtraEditors
             set { this.value = value; ShowValue(); RaiseEditValueChanged(); }
         }
         public DateTime Time { get { return value is DateTime d ? d : DateTime.Today; } set { EditValue = value; } }
+        /// <summary>Text in the mask's format becomes the value; other text is refused and the editor keeps what it shows, as a masked editor does.</summary>
+        public override string Text
+        {
+            get { return base.Text; }
+            set { if (DateTime.TryParseExact(value, Properties?.Mask.EditMask ?? "HH:mm:ss", null, System.Globalization.DateTimeStyles.None, out var parsed)) EditValue = DateTime.Today.Add(parsed.TimeOfDay); else if (string.IsNullOrEmpty(value)) base.Text = value; }
+        }
         internal void ShowValue()
         {
             string format = Properties.Mask.EditMask ?? "HH:mm:ss";
@@ -1167,10 +1173,11 @@ namespace DevExpress.XtraScheduler.UI
             Row(null, chkAllDay); Row(lblResource, edtResource); Row(null, edtResources); Row(chkReminder, cbReminder);
             progressPanel.Controls.Add(tbProgress); tbProgress.Dock = DockStyle.Fill; Row(lblPercentComplete, progressPanel); Row(lblPercentCompleteValue, new Label());
             tbDescription.Height = 120; table.Controls.Add(tbDescription); table.SetColumnSpan(tbDescription, 2); tbDescription.Dock = DockStyle.Fill;
-            var buttons = new FlowLayoutPanel { Dock = DockStyle.Bottom, FlowDirection = FlowDirection.RightToLeft, AutoSize = true };
-            buttons.Controls.AddRange(new Control[] { btnCancel, btnOk, btnDelete, btnRecurrence });
+            // The buttons sit on the form itself, in a row below the editors' panel.
+            Padding = new Padding(0, 0, 0, 40);
+            var x = 16; foreach (var button in new Control[] { btnOk, btnCancel, btnDelete, btnRecurrence }) { button.Location = new Point(x, ClientSize.Height - 35); x += 88; Controls.Add(button); }
             panel1.Dock = DockStyle.Fill; panel1.Controls.Add(table);
-            Controls.Add(panel1); Controls.Add(buttons);
+            Controls.Add(panel1);
             AcceptButton = btnOk; CancelButton = btnCancel;
             btnOk.Click += (s, e) => OnOkButton();
             btnDelete.Click += (s, e) => OnDeleteButton();
@@ -2573,7 +2580,7 @@ namespace DevExpress.XtraScheduler.UI
     {
         public AppointmentResourcesEdit() { Properties = new DevExpress.XtraEditors.Repository.RepositoryItem(this); Controls.Add(ResourcesCheckedListBoxControl); }
         public DevExpress.XtraEditors.Repository.RepositoryItem Properties { get; }
-        public CheckedListBox ResourcesCheckedListBoxControl { get; } = new CheckedListBox { Dock = DockStyle.Fill };
+        public DevExpress.XtraEditors.CheckedListBoxControl ResourcesCheckedListBoxControl { get; } = new DevExpress.XtraEditors.CheckedListBoxControl { Dock = DockStyle.Fill };
     }
 }
 

@@ -17,7 +17,7 @@ Public Class ConsoleFormTests
         Me.Server = server
     End Sub
 
-    Private Shared Function Find(Of T As Control)(parent As Control) As IEnumerable(Of T)
+    Friend Shared Function Find(Of T As Control)(parent As Control) As IEnumerable(Of T)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, Enumerable.Empty(Of T)()).Concat(Find(Of T)(c)))
     End Function
 
@@ -26,7 +26,7 @@ Public Class ConsoleFormTests
     ''' row showing the text, then the row menu's entry with the tag is clicked; with no row, below the
     ''' rows, then the list's own menu entry with that caption. Returns the form that opens.
     ''' </summary>
-    Private Shared Function Open(Of TForm As Form)(window As ConsoleWindow, serverNode As TreeNode, node As String, row As String, entry As String) As TForm
+    Friend Shared Function Open(Of TForm As Form)(window As ConsoleWindow, serverNode As TreeNode, node As String, row As String, entry As String) As TForm
         window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).First(Function(n) n.Text = Localizer.Localize(node))
         Dim list As DevExpress.XtraGrid.GridControl = Nothing, grid As DataGridView = Nothing, index = -1
         Assert.True(ConsoleHostTests.Pump(Function()
@@ -59,7 +59,7 @@ Public Class ConsoleFormTests
         Return form
     End Function
 
-    Private Shared Sub Type(form As Form, field As String, text As String)
+    Friend Shared Sub Type(form As Form, field As String, text As String)
         form.Controls.Find(field, True).Single().Text = text
     End Sub
 

@@ -58,12 +58,13 @@ Public Class ConsoleHostTests
             Assert.NotNull(serverNode)
             job(window, serverNode)
         Finally
-            dialogs.Stop()
-            ' A list the job showed is closed, which ends its updater.
+            ' A list the job showed is closed, which ends its updater; a form left open is closed
+            ' while the timer still answers its save question.
             window.ScopeTree.SelectedNode = window.ScopeTree.Nodes(0)
             For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(f) TypeOf f IsNot ConsoleWindow).ToList()
                 form.Close()
             Next
+            dialogs.Stop()
             ' Each server node unregisters and stops its AdminAPI. The window is hidden, not closed:
             ' closing shuts the snap-in down, and SnapinHolder.OnShutdown ends the process.
             For Each node In window.SnapIn.RootNode.Children.OfType(Of CCAdministrationSnapin.AdministrationSnapin)().ToList()
