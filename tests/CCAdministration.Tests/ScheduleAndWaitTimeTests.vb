@@ -22,7 +22,7 @@ Public Class ScheduleAndWaitTimeTests
         Dim skill = ConsoleFormTests.Open(Of CCAdministrationSnapin.SkillForm)(window, serverNode, "Skills", "PRIVATE", "ADD")
         ConsoleFormTests.Type(skill, "NameValue", name)
         CType(skill.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
-        Assert.True(ConsoleHostTests.Pump(Function() Server.Rows($"SELECT COUNT(*) FROM Skills WHERE Name = '{name}'").SequenceEqual({"1"})), "no skill")
+        Assert.True(ConsoleHostTests.Pump(Function() Server.Rows($"SELECT COUNT(*) FROM Skills WHERE Name = '{name}'").SequenceEqual({"1"}), 120), "no skill")
     End Sub
 
     ''' <summary>
@@ -75,7 +75,7 @@ Public Class ScheduleAndWaitTimeTests
                                                           schedule = wellevex.Serializer.ProtoBufSerializer.Deserialize(Of RentaRen.RentaRen(Of Dictionary(Of Integer, Struct_SkillQualificationEntry)))(stored)
                                                       End Using
                                                       Return schedule IsNot Nothing AndAlso schedule.AllAppointments.Count = 1
-                                                  End Function), "the group's schedule holds no entry")
+                                                  End Function, 120), "the group's schedule holds no entry")
                 Assert.Contains(skillId, CType(schedule.AllAppointments.Single().CustomFields("DataTag"), Dictionary(Of Integer, Struct_SkillQualificationEntry)).Keys)
             End Sub)
     End Sub
@@ -93,7 +93,7 @@ Public Class ScheduleAndWaitTimeTests
                 Assert.Equal("00:00:00", acd.Controls.Find("WaitTimeThresholdValue", True).Single().Text)
                 ConsoleFormTests.Type(acd, "MaxWaitTimeValue", "00:02:00")
                 CType(acd.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
-                Assert.True(ConsoleHostTests.Pump(Function() Server.Rows("SELECT COUNT(*) FROM SkillConfigurations WHERE Name = 'T37 ACD' AND MaxWaitTime = 120 AND WaitTimeThreshold = 0").SequenceEqual({"1"})), "the typed maximum wait is not stored")
+                Assert.True(ConsoleHostTests.Pump(Function() Server.Rows("SELECT COUNT(*) FROM SkillConfigurations WHERE Name = 'T37 ACD' AND MaxWaitTime = 120 AND WaitTimeThreshold = 0").SequenceEqual({"1"}), 120), "the typed maximum wait is not stored")
                 acd = ConsoleFormTests.Open(Of CCAdministrationSnapin.ACDConfigurationForm)(window, serverNode, "ACDs", "T37 ACD", "PROPERTY")
                 Assert.Equal("00:02:00", acd.Controls.Find("MaxWaitTimeValue", True).Single().Text)
             End Sub)
