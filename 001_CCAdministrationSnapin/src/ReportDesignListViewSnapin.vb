@@ -178,33 +178,27 @@ Public Class ReportDesignListViewSnapin
     End Sub
 
     Private Sub showDesigner(ByVal ReportDesign As Struct_ReportDesign, ByVal Permission As VellaTo.Permissions.Base.Permission)
-        ' Only one designer form exists at a time, and it lives on DesignerUIThread. A new
-        ' thread is started only when there is no thread yet or the form has no live handle.
-        ' Otherwise the design is handed to the running form.
+        ' Only one designer form exists at a time, and it lives on DesignerUIThread: the console's
+        ' thread, the one Mono's X11 driver serves (on a thread with a message loop of its own, a
+        ' scroll in the designer waits for an X event that the console's loop takes, and both
+        ' hang). That thread takes the administrator's culture. The form is made when there is
+        ' none or it has no live handle; otherwise the design is handed to the running form.
         If DesignerUIThread Is Nothing OrElse (ReportDesignForm Is Nothing OrElse ReportDesignForm.IsHandleCreated = False) Then
-            If DesignerUIThread IsNot Nothing Then DesignerUIThread = Nothing
-            DesignerUIThread = New Thread(
-                Sub()
-                    Try
-                        ' This check runs again on the new thread. The form is rebuilt if it
-                        ' was disposed or never got a handle, and Application.Run then gives
-                        ' it its own message loop.
-                        If ReportDesignForm Is Nothing OrElse ReportDesignForm.IsDisposed OrElse ReportDesignForm.IsHandleCreated = False Then
-                            ReportDesignForm = New ReportDesignForm(AdminAPI, Permission, Path())
-                            ReportDesignForm.AddReportInDesigner(ReportDesign)
-                            Application.Run(ReportDesignForm)
-                        Else
-                            ReportDesignForm.AddReportInDesigner(ReportDesign)
-                        End If
-                    Catch ex As Exception
-                        GeneralTrace.Trace.Error(ex)
-                    End Try
-                End Sub
-                                                 )
-            DesignerUIThread.SetApartmentState(ApartmentState.STA)
+            DesignerUIThread = Thread.CurrentThread
             DesignerUIThread.CurrentCulture = New Global.System.Globalization.CultureInfo(AdminAPI.LoggedinAdministrator.Culture)
             DesignerUIThread.CurrentUICulture = New Global.System.Globalization.CultureInfo(AdminAPI.LoggedinAdministrator.Culture)
-            DesignerUIThread.Start()
+            Try
+                ' The form is rebuilt if it was disposed or never got a handle.
+                If ReportDesignForm Is Nothing OrElse ReportDesignForm.IsDisposed OrElse ReportDesignForm.IsHandleCreated = False Then
+                    ReportDesignForm = New ReportDesignForm(AdminAPI, Permission, Path())
+                    ReportDesignForm.AddReportInDesigner(ReportDesign)
+                    ReportDesignForm.Show()
+                Else
+                    ReportDesignForm.AddReportInDesigner(ReportDesign)
+                End If
+            Catch ex As Exception
+                GeneralTrace.Trace.Error(ex)
+            End Try
         Else
             ' The form belongs to the designer thread, so the design is added through Invoke
             ' on that thread rather than from the caller's thread.

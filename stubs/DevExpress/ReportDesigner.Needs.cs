@@ -88,9 +88,7 @@ namespace DevExpress.XtraReports.UserDesigner
             preview.Visible = false; tree.Visible = true;
             tree.Nodes.Clear();
             if (report == null) return;
-            // In one update: an expand outside it makes the tree's window (before its form is shown) and scrolls it. Mono's
-            // scroll waits for the X server's answer, which another thread's message loop (the console's, on the same
-            // connection) can take first, and the designer's thread would wait for ever.
+            // In one update: an expand outside it makes the tree's window (before its form is shown) and scrolls it.
             tree.BeginUpdate();
             var root = tree.Nodes.Add(report.Name + " (" + report.GetType().Name + ")");
             var bands = root.Nodes.Add("Bands");
@@ -113,12 +111,18 @@ namespace DevExpress.XtraReports.UserDesigner
             return node;
         }
 
-        /// <summary>Builds the report and shows its text.</summary>
+        /// <summary>
+        /// Builds a copy of the report (its layout loaded into a new report of its type, on its connection) and shows its
+        /// text: building runs the report's handlers, which may change it, and the preview leaves the design as it is.
+        /// </summary>
         internal void ShowPreview()
         {
-            report.CreateDocument();
-            preview.Text = string.Join(Environment.NewLine, report.Document.Lines());
-            // Made at the size it is shown in: made smaller (as laid out while hidden), it scrolls to its caret (see ShowDesign).
+            var copy = (XtraReport)Activator.CreateInstance(report.GetType());
+            using (var layout = new System.IO.MemoryStream()) { report.SaveLayout(layout); layout.Position = 0; copy.LoadLayout(layout); }
+            if (report.DataSource is DevExpress.DataAccess.Sql.SqlDataSource sql && copy.DataSource is DevExpress.DataAccess.Sql.SqlDataSource copied) copied.ConnectionParameters = sql.ConnectionParameters;
+            copy.CreateDocument();
+            preview.Text = string.Join(Environment.NewLine, copy.Document.Lines());
+            // Made at the size it is shown in: made smaller (as laid out while hidden), it scrolls to its caret.
             preview.Bounds = tree.Bounds;
             tree.Visible = false; preview.Visible = true;
         }

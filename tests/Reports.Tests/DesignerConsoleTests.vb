@@ -26,7 +26,10 @@ End Class
 Public Class DesignerConsoleTests
     Implements IClassFixture(Of DesignerServer)
 
+    Private ReadOnly _server As DesignerServer
+
     Public Sub New(server As DesignerServer)
+        _server = server
     End Sub
 
     ''' <summary>Runs the console's messages (as its own loop does, with short pauses) until the condition holds.</summary>
@@ -48,6 +51,8 @@ Public Class DesignerConsoleTests
     <DllImport("libX11")> Private Shared Function XOpenDisplay(name As IntPtr) As IntPtr
     End Function
     <DllImport("libX11")> Private Shared Function XSendEvent(display As IntPtr, window As IntPtr, propagate As Boolean, mask As IntPtr, ByRef e As XButtonEvent) As Integer
+    End Function
+    <DllImport("libX11")> Private Shared Function XKeysymToKeycode(display As IntPtr, keysym As IntPtr) As Byte
     End Function
     <DllImport("libX11")> Private Shared Function XFlush(display As IntPtr) As Integer
     End Function
@@ -72,6 +77,17 @@ Public Class DesignerConsoleTests
         For Each type In {6, 4, 5}
             Dim e As New XButtonEvent With {.Type = type, .Display = X, .Window = control.Handle, .X = at.X, .Y = at.Y, .Button = If(type = 6, 0UI, button), .SameScreen = 1}
             XSendEvent(X, control.Handle, False, New IntPtr(If(type = 6, 64, If(type = 4, 4, 8))), e)
+            XFlush(X)
+            Dim pause = Date.Now.AddMilliseconds(100)
+            Pump(Function() Date.Now > pause)
+        Next
+    End Sub
+
+    ''' <summary>Holds Ctrl down and presses the key (an X keysym) at the control's window, as the keyboard does.</summary>
+    Private Shared Sub PressWithControl(control As Control, keysym As Integer)
+        For Each key In {(2, &HFFE3, 0UI), (2, keysym, 4UI), (3, keysym, 4UI), (3, &HFFE3, 4UI)}
+            Dim e As New XButtonEvent With {.Type = key.Item1, .Display = X, .Window = control.Handle, .State = key.Item3, .Button = XKeysymToKeycode(X, New IntPtr(key.Item2)), .SameScreen = 1}
+            XSendEvent(X, control.Handle, False, New IntPtr(If(key.Item1 = 2, 1, 2)), e)
             XFlush(X)
             Dim pause = Date.Now.AddMilliseconds(100)
             Pump(Function() Date.Now > pause)
@@ -135,6 +151,21 @@ Public Class DesignerConsoleTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Does the job on the dialog once it shows, from a timer: the designer's dialogs run their own loop on the console's
+    ''' thread, which holds the test's click until they close.
+    ''' </summary>
+    Private Shared Sub Answer(Of T As Form)(job As Action(Of T))
+        Dim timer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog = Shown(Of T)()
+                                   If dialog Is Nothing Then Return
+                                   timer.Dispose()
+                                   job(dialog)
+                               End Sub
+        timer.Start()
+    End Sub
+
     ''' <summary>Clicks the middle of a menu or strip item.</summary>
     Private Shared Sub Click(item As ToolStripItem)
         Click(item.Owner, New Drawing.Point(item.Bounds.X + item.Width \ 2, item.Bounds.Y + item.Height \ 2))
@@ -152,13 +183,11 @@ Public Class DesignerConsoleTests
                              menu = TopWindows().Select(AddressOf Control.FromHandle).OfType(Of ToolStripDropDown)().FirstOrDefault(Function(m) m.Visible)
                              Return menu IsNot Nothing
                          End Function), "no menu")
+        Answer(Of ReportDesigner.ReportSelector)(Sub(selector)
+                                                     Dim templates = selector.Controls.Find("ReportRadioGroup", True).Single()
+                                                     If Pump(Function() templates.Controls.Count = 5) Then Click(templates.Controls(1), New Drawing.Point(8, 8))
+                                                 End Sub)
         Click(menu.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = wellevex.Localization.Localizer.Localize("Add")))
-        Dim selector As Form = Nothing
-        Assert.True(Pump(Function()
-                             selector = Shown(Of ReportDesigner.ReportSelector)()
-                             Return selector IsNot Nothing AndAlso selector.Controls.Find("ReportRadioGroup", True).Single().Controls.Count = 5
-                         End Function), "no template selector")
-        Click(selector.Controls.Find("ReportRadioGroup", True).Single().Controls(1), New Drawing.Point(8, 8))
         Dim designer As CCAdministrationSnapin.ReportDesignForm = Nothing
         Assert.True(Pump(Function()
                              designer = Shown(Of CCAdministrationSnapin.ReportDesignForm)()
@@ -229,6 +258,70 @@ Public Class DesignerConsoleTests
                            Assert.True(Pump(Function() shown.Visible), "no preview")
                            Assert.StartsWith("ConversationTrackingReport", shown.Text)
                            Assert.Contains("GroupTime" & vbTab & "ConversationStartTime", shown.Text)
+                       End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Ctrl+End in the preview (clicked into first) scrolls it to the end of its last line; the designer and the console
+    ''' go on answering.
+    ''' </summary>
+    <Fact>
+    Public Sub ScrollingThePreviewLeavesTheConsoleAnswering()
+        WithDesignList(Sub(grid)
+                           Dim designer = AddDesign(grid)
+                           Click(Ribbon(designer).Items.OfType(Of ToolStripMenuItem)().Single(Function(i) i.ShortcutKeys = Keys.F5))
+                           Dim shown = Panels(designer).Single().Controls.OfType(Of TextBox)().Single()
+                           Assert.True(Pump(Function() shown.Visible), "no preview")
+                           Click(shown, New Drawing.Point(20, 8))
+                           Assert.True(Pump(Function() shown.Focused), "the preview took no focus")
+                           PressWithControl(shown, &HFF57)
+                           Assert.True(Pump(Function() shown.SelectionStart = shown.TextLength), "the preview did not go to its end")
+                           Dim answered = {designer.BeginInvoke(New Func(Of Boolean)(Function() designer.Visible)), grid.BeginInvoke(New Func(Of Boolean)(Function() grid.Visible))}
+                           Assert.True(Pump(Function() answered.All(Function(a) a.IsCompleted)), "the designer or the console does not answer")
+                       End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Previewed twice (F5, back to the outline with F4 between) and saved (File, Save, a name for the new design), the
+    ''' design keeps its template's query: both previews show the same columns, and the stored design holds its SQL.
+    ''' </summary>
+    <Fact>
+    Public Sub ADesignPreviewedTwiceAndSavedKeepsItsSqlAndColumns()
+        WithDesignList(Sub(grid)
+                           Dim designer = AddDesign(grid)
+                           Dim items = Ribbon(designer).Items.OfType(Of ToolStripMenuItem)()
+                           Dim shown = Panels(designer).Single().Controls.OfType(Of TextBox)().Single()
+                           Dim previews As New List(Of String)
+                           For run = 1 To 2
+                               Click(items.Single(Function(i) i.ShortcutKeys = Keys.F5))
+                               Assert.True(Pump(Function() shown.Visible), "no preview")
+                               previews.Add(shown.Text)
+                               Click(items.Single(Function(i) i.ShortcutKeys = Keys.F4))
+                               Assert.True(Pump(Function() Not shown.Visible), "no outline")
+                           Next
+                           Assert.Equal(previews(0), previews(1))
+                           Dim name = "Previewed " & Guid.NewGuid().ToString("N")
+                           Answer(Of ReportDesigner.SaveReportDesignForm)(Sub(save)
+                                                                              save.Controls.Find("DesignNameEditControl", True).Single().Text = name
+                                                                              Click(save.Controls.Find("BTN_Save", True).Single(), New Drawing.Point(8, 8))
+                                                                          End Sub)
+                           Dim file = CType(Ribbon(designer).Items(0), ToolStripMenuItem)
+                           Click(file)
+                           Assert.True(Pump(Function() file.DropDown.Visible), "the File menu did not open")
+                           Click(file.DropDownItems.OfType(Of ToolStripMenuItem)().Single(Function(i) i.Text.EndsWith("_SaveFile_Caption")))
+                           Dim stored As Byte() = Nothing
+                           Assert.True(Pump(Function()
+                                                Using connection As New SqlClient.SqlConnection(_server.ConnectionString), command As New SqlClient.SqlCommand("SELECT Design FROM ReportDesigns WHERE Name = @Name", connection)
+                                                    command.Parameters.AddWithValue("@Name", name)
+                                                    connection.Open()
+                                                    stored = TryCast(command.ExecuteScalar(), Byte())
+                                                End Using
+                                                Return stored IsNot Nothing
+                                            End Function, 120), "the design was not stored")
+                           Dim report As New myccReport
+                           report.LoadLayout(New MemoryStream(stored))
+                           Dim sql = Function(r As DevExpress.XtraReports.UI.XtraReport) CType(CType(r.DataSource, DevExpress.DataAccess.Sql.SqlDataSource).Queries.Single(), DevExpress.DataAccess.Sql.CustomSqlQuery).Sql
+                           Assert.Equal(sql(New ReportTemplates.ConversationTrackingReport), sql(report))
                        End Sub)
     End Sub
 End Class
