@@ -262,8 +262,8 @@ Public Class DesignerConsoleTests
     End Sub
 
     ''' <summary>
-    ''' Ctrl+End in the preview (clicked into first) scrolls it to the end of its last line; the designer and the console
-    ''' go on answering.
+    ''' Ctrl+Home and Ctrl+End in the preview (clicked into first) scroll it to its start and its end; the designer and the
+    ''' console go on answering.
     ''' </summary>
     <Fact>
     Public Sub ScrollingThePreviewLeavesTheConsoleAnswering()
@@ -274,7 +274,11 @@ Public Class DesignerConsoleTests
                            Assert.True(Pump(Function() shown.Visible), "no preview")
                            Click(shown, New Drawing.Point(20, 8))
                            Assert.True(Pump(Function() shown.Focused), "the preview took no focus")
-                           PressWithControl(shown, &HFF57)
+                           ' Ten times to its start (Home) and end: its last line is wider than the box, so each one scrolls.
+                           For run = 1 To 10
+                               PressWithControl(shown, &HFF50)
+                               PressWithControl(shown, &HFF57)
+                           Next
                            Assert.True(Pump(Function() shown.SelectionStart = shown.TextLength), "the preview did not go to its end")
                            Dim answered = {designer.BeginInvoke(New Func(Of Boolean)(Function() designer.Visible)), grid.BeginInvoke(New Func(Of Boolean)(Function() grid.Visible))}
                            Assert.True(Pump(Function() answered.All(Function(a) a.IsCompleted)), "the designer or the console does not answer")
