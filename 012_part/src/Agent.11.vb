@@ -628,54 +628,40 @@ Partial Public Class Agent
 	Private Sub BTN_Reports_Click(sender As Object, e As EventArgs) Handles BTN_Reporting.Click
 
 
-		' The reporting window runs on its own thread with its own message loop. A click while it
-		' is open closes it instead.
+		' The reporting window runs on the toolbar's thread, the one Mono's X11 driver serves (on a
+		' thread with a message loop of its own, a scroll in it waits for an X event that the
+		' toolbar's loop takes, and both hang). It shows after this click is handled. A click
+		' while it is open closes it instead.
 		If ReportingForm Is Nothing OrElse ReportingForm.IsDisposed OrElse Not ReportingForm.IsHandleCreated Then
-			If ReportingThread IsNot Nothing Then
-				ReportingThread.Abort()
+			' The thread takes the toolbar's culture to show reports in the same language.
+			Thread.CurrentThread.CurrentUICulture = CurrentCulture
+			Thread.CurrentThread.CurrentCulture = CurrentCulture
+			If API.Agent.EffectiveAgentProfile.PermitReportDesigner Then
+				myccReport.API = API
+				ReportingForm = New ReportDesignerForm(API, VellaTo.Permissions.Base.Permission.Read) With {.Dock = DockStyle.Fill}
+			ElseIf API.Agent.EffectiveAgentProfile.PermitReportExecution Then
+				ReportingForm = New AgentReportForm(API)
 			End If
-			ReportingThread = New Thread(New ThreadStart(
-								 Sub()
-									 ' The new thread does not take the toolbar's culture, so it
-									 ' is copied here to show reports in the same language.
-									 Thread.CurrentThread.CurrentUICulture = CurrentCulture
-									 Thread.CurrentThread.CurrentCulture = CurrentCulture
-									 If API.Agent.EffectiveAgentProfile.PermitReportDesigner Then
-										 myccReport.API = API
-										 ReportingForm = New ReportDesignerForm(API, VellaTo.Permissions.Base.Permission.Read) With {.Dock = DockStyle.Fill}
-									 ElseIf API.Agent.EffectiveAgentProfile.PermitReportExecution Then
-										 ReportingForm = New AgentReportForm(API)
-									 End If
 
-									 Application.Run(ReportingForm)
-									 Try
-										 ' This runs after the report window's loop has ended. The
-										 ' button image is set on the toolbar's thread, and the
-										 ' button is checked because the toolbar may already be
-										 ' disposed.
-										 Invoke(New MethodInvoker(
-										   Sub()
-											   If Not BTN_Reporting.IsDisposed Then
-												   BTN_Reporting.Image = AgentImageManager.GetImage(Nothing, IconManager.ControlState.GREEN, IconManager.IconSize.Medium)
-											   End If
-										   End Sub))
-									 Catch ex As Exception
-										 trace.Error(ex)
-									 End Try
-									 ' The field is cleared so that the next click creates a fresh
-									 ' window.
-									 ReportingForm.Dispose()
-									 ReportingForm = Nothing
-								 End Sub))
-
-
-			' Windows Forms requires a single-threaded apartment for the thread that runs a form's
-			' message loop.
-			ReportingThread.SetApartmentState(ApartmentState.STA)
-			ReportingThread.Name = "ReportingThread"
-			ReportingThread.Start()
+			AddHandler ReportingForm.FormClosed,
+				Sub()
+					Try
+						' This runs after the click that closed the report window is handled. The
+						' button is checked because the toolbar may already be disposed.
+						BeginInvoke(New MethodInvoker(
+						  Sub()
+							  If Not BTN_Reporting.IsDisposed Then
+								  BTN_Reporting.Image = AgentImageManager.GetImage(Nothing, IconManager.ControlState.GREEN, IconManager.IconSize.Medium)
+							  End If
+						  End Sub))
+					Catch ex As Exception
+						trace.Error(ex)
+					End Try
+					' The field is cleared so that the next click creates a fresh window.
+					ReportingForm = Nothing
+				End Sub
+			BeginInvoke(New MethodInvoker(AddressOf ReportingForm.Show))
 		Else
-			' The form belongs to the reporting thread, so Close is marshalled to that thread.
 			ReportingForm.Invoke(New MethodInvoker(
 								 Sub()
 									 ReportingForm.Close()

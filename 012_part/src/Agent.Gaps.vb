@@ -28,7 +28,6 @@ Partial Public Class Agent
     ''' Plays the signal tone of a conversation.
     ''' </summary>
     Private NAudioPlayer As NAudio.Wave.WaveOutEvent
-    Private ReportingThread As Thread
     Private InfoPopupForm As DevExpress.XtraBars.Alerter.AlertForm
     Private SignallingPOPUP As SignallingPOPUPForm
     ''' <summary>
