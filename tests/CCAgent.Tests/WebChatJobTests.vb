@@ -37,10 +37,10 @@ Public Class WebChatJobTests
     End Sub
 
     ''' <summary>
-    ''' The visitor asks for a chat; it is offered on a channel of Alice's, she accepts it and the chat window opens.
-    ''' What the visitor is sent is kept in answers.
+    ''' The visitor asks for a chat (and writes the first line, if given); it is offered on a channel of Alice's, she
+    ''' accepts it and the chat window opens. What the visitor is sent is kept in answers.
     ''' </summary>
-    Private Function Accept(visitor As HubConnection, name As String, answers As Concurrent.ConcurrentQueue(Of String)) As IHubProxy
+    Private Function Accept(visitor As HubConnection, name As String, answers As Concurrent.ConcurrentQueue(Of String), Optional firstLine As String = Nothing) As IHubProxy
         Dim api = Session.API
         ' After a logon the server may hold her in wrap-up: she ends it, so the chat may reach her.
         If AgentSession.Until(Function() api.Agent.Wrapup, 5) Then api.Request_Wrapup(False)
@@ -49,6 +49,7 @@ Public Class WebChatJobTests
         hub.On(Of String, String)("AddMessage", Sub(participant, html) answers.Enqueue(participant & ": " & html))
         visitor.Start().Wait()
         Assert.True(hub.Invoke(Of Boolean)("Register", name, "Sales", "English").Result)
+        If firstLine IsNot Nothing Then hub.Invoke("AddMessage", firstLine).Wait()
         Assert.True(AgentSession.Until(Function() Session.Channels().Any(Function(c) c.State = VellaTo.SwyxWareRelated.ChannelState.Alerting AndAlso c.Conversation?.Sender = name)), "no chat was offered")
         Session.Click("BTN_AcceptTextbasedContact")
         Return hub
@@ -94,6 +95,16 @@ Public Class WebChatJobTests
             Answer(chat, "Hello")
             Assert.True(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("Hello"))), String.Join(" | ", answers))
             Assert.Single(answers.Where(Function(a) a.StartsWith("Alice: ")))
+            Close(chat, "Yes")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AVisitorsLineBeforeTheAcceptIsInTheChatWindow()
+        Using visitor As New HubConnection("http://127.0.0.1:6010/")
+            Accept(visitor, "Trent", New Concurrent.ConcurrentQueue(Of String), "Is anyone there?")
+            Dim chat = Session.Opens(Of myCCControls.WebChatClientForm)()
+            Assert.True(AgentSession.Until(Function() Text(chat, "RichEditFeed").Contains("Is anyone there?")))
             Close(chat, "Yes")
         End Using
     End Sub
