@@ -1193,7 +1193,7 @@ namespace DevExpress.XtraScheduler.UI
             return time is DateTime t ? d.Add(t.TimeOfDay) : time is TimeSpan ts ? d.Add(ts) : d;
         }
 
-        /// <summary>OK: writes the editors back to the appointment and closes the form with DialogResult OK.</summary>
+        /// <summary>OK: writes the editors back to the appointment, puts a new one into the scheduler's storage and closes the form with DialogResult OK.</summary>
         protected virtual void OnOkButton()
         {
             if (Appointment != null)
@@ -1204,6 +1204,7 @@ namespace DevExpress.XtraScheduler.UI
                 if (end < start) { MessageBox.Show(this, "The end date you entered occurs before the start date.", Text); return; }
                 Appointment.Subject = tbSubject.Text; Appointment.Description = tbDescription.Text; Appointment.AllDay = chkAllDay.Checked;
                 Appointment.Start = start; Appointment.End = end;
+                if (Control?.Storage != null && !Control.Storage.Appointments.Items.Contains(Appointment)) Control.Storage.Appointments.Add(Appointment);
             }
             DialogResult = DialogResult.OK;
         }
@@ -2013,7 +2014,7 @@ namespace DevExpress.XtraScheduler
                 case SchedulerMenuItemId.NewAllDayEvent:
                 case SchedulerMenuItemId.NewRecurringAppointment:
                     var apt = Storage.CreateAppointment(AppointmentType.Normal); apt.Start = Start.Date.AddHours(DateTime.Now.Hour); apt.Duration = TimeSpan.FromMinutes(30); apt.AllDay = id == SchedulerMenuItemId.NewAllDayEvent;
-                    if (ShowEditForm(apt) == DialogResult.OK) { Storage.Appointments.Add(apt); RefreshData(); }
+                    ShowEditForm(apt); // the form's OK puts it into the storage; a cancelled one stays out
                     break;
             }
         }

@@ -50,12 +50,13 @@ Public Class MailJobTests
         Click(window, "BTN_SendOrReview")
         ' Sent, the conversation ends: its window closes and Alice's mail channel is free again.
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not mails().Any()), String.Join(",", mails().Select(Function(c) c.State)))
-        ' The ticket holds the answer as sent (the server stores it once its SMTP server took it).
+        ' The ticket holds the answer as sent (the server stores it once its SMTP server took it); the tickets of
+        ' other tests' calls and chats hold no e-mails.
         Dim found As wellevex.Tickets.Ticket() = Nothing
         AddHandler api.TicketsReceived, Sub(sender, e) If e.RequestID = "answered" Then found = e.Tickets.ToArray()
         api.FindTickets(0, "answered")
         Assert.True(AgentSession.Until(Function() found IsNot Nothing))
-        Assert.Contains(found.SelectMany(Function(t) t.EMails), Function(m) m.SenderType = VellaTo.SenderType.Agent AndAlso m.State = wellevex.Tickets.WorkingState.Closed AndAlso m.PlainText.Contains("on its way"))
+        Assert.Contains(found.Where(Function(t) t.EMails IsNot Nothing).SelectMany(Function(t) t.EMails), Function(m) m.SenderType = VellaTo.SenderType.Agent AndAlso m.State = wellevex.Tickets.WorkingState.Closed AndAlso m.PlainText.Contains("on its way"))
     End Sub
 
 End Class
