@@ -24,7 +24,7 @@ Public Class ConsoleFormTests
     ''' <summary>
     ''' Shows the node's list and right-clicks it as the mouse does (the grid's mouse-up): on the first
     ''' row showing the text, then the row menu's entry with the tag is clicked; with no row, below the
-    ''' rows, then the list's own menu entry with that caption. Returns the form that opens.
+    ''' rows, then the list's own menu entry with that caption. Returns the form that opens (not one open before).
     ''' </summary>
     Friend Shared Function Open(Of TForm As Form)(window As ConsoleWindow, serverNode As TreeNode, node As String, row As String, entry As String) As TForm
         window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).First(Function(n) n.Text = Localizer.Localize(node))
@@ -40,6 +40,7 @@ Public Class ConsoleFormTests
         Dim shown As EventHandler(Of PopupMenuShowingEventArgs) = Sub(s, e) rowMenu = e.Menu
         AddHandler view.PopupMenuShowing, shown
         Dim at = If(index >= 0, grid.GetRowDisplayRectangle(index, False).Location + New Drawing.Size(5, 5), New Drawing.Point(5, grid.Height - 5))
+        Dim before = Application.OpenForms.OfType(Of TForm)().ToList()
         GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0)})
         RemoveHandler view.PopupMenuShowing, shown
         If index >= 0 Then
@@ -53,7 +54,7 @@ Public Class ConsoleFormTests
         End If
         Dim form As TForm = Nothing
         Assert.True(ConsoleHostTests.Pump(Function()
-                                              form = Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible)
+                                              form = Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible AndAlso Not before.Contains(f))
                                               Return form IsNot Nothing
                                           End Function), $"{node}: {entry} opened no {GetType(TForm).Name}")
         Return form

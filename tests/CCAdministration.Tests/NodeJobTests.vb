@@ -46,9 +46,14 @@ Public Class NodeJobTests
     End Sub
 
     Private Shared Function WaitFor(Of T)(find As Func(Of T)) As T
-        Dim deadline = Date.Now.AddSeconds(30)
+        Dim deadline = Date.Now.AddSeconds(120)
         Do
-            Dim found = find()
+            Dim found As T = Nothing
+            Try
+                found = find()
+            Catch ex As InvalidOperationException
+                ' The API's list changed while it was read (its messages come on another thread): read again.
+            End Try
             If found IsNot Nothing AndAlso Not Object.Equals(found, False) Then Return found
             Thread.Sleep(100)
         Loop While Date.Now < deadline

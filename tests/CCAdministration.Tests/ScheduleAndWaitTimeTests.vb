@@ -91,9 +91,18 @@ Public Class ScheduleAndWaitTimeTests
                 AddSkill(window, serverNode, "T37 ACD")
                 Dim acd = ConsoleFormTests.Open(Of CCAdministrationSnapin.ACDConfigurationForm)(window, serverNode, "ACDs", "T37 ACD", "PROPERTY")
                 Assert.Equal("00:00:00", acd.Controls.Find("WaitTimeThresholdValue", True).Single().Text)
+                Dim api = CType(acd.GetType().GetField("_API", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(acd), wellevex.AdminAPI)
                 ConsoleFormTests.Type(acd, "MaxWaitTimeValue", "00:02:00")
                 CType(acd.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
                 Assert.True(ConsoleHostTests.Pump(Function() Server.Rows("SELECT COUNT(*) FROM SkillConfigurations WHERE Name = 'T37 ACD' AND MaxWaitTime = 120 AND WaitTimeThreshold = 0").SequenceEqual({"1"}), 120), "the typed maximum wait is not stored")
+                ' Reopened once the console's list took the server's saved ACD (its messages come on another thread).
+                Assert.True(ConsoleHostTests.Pump(Function()
+                                                      Try
+                                                          Return api.ACDs.Any(Function(a) a.Name = "T37 ACD" AndAlso a.MaxWaitTime = 120)
+                                                      Catch ex As InvalidOperationException
+                                                          Return False
+                                                      End Try
+                                                  End Function, 120), "the console did not take the saved ACD")
                 acd = ConsoleFormTests.Open(Of CCAdministrationSnapin.ACDConfigurationForm)(window, serverNode, "ACDs", "T37 ACD", "PROPERTY")
                 Assert.Equal("00:02:00", acd.Controls.Find("MaxWaitTimeValue", True).Single().Text)
             End Sub)
