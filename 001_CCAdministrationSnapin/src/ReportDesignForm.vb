@@ -31,6 +31,11 @@ Public Class ReportDesignForm
         AdminAPI.Request_Admin_Save_ReportDesign(New VellaTo.GeneralDefinitions.Struct_ReportDesign With {.ID = e.ID, .Name = e.Name, .Description = e.Description, .Design = e.serializedReport, .Owner = e.Owner})
     End Sub
 
+    ''' <summary>A new design comes back with its ID: the open report of its name and description takes it, so its next save updates it.</summary>
+    Private Sub AdminAPI_ReportDesignAdded(sender As Object, e As wellevex.Client.ReportDesignAddEventArgs) Handles AdminAPI.ReportDesignAdded
+        BeginInvokeIfRequired(Me, Sub() ReportDesignerControl.updateCurrentReport(e.Design.Name, e.Design.Description, e.Design.ID))
+    End Sub
+
     Private Sub ReportDesignForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ReportDesignerControl.StopPageBuilding()
     End Sub

@@ -210,6 +210,38 @@ Public Class DesignerConsoleTests
         Return inside(designer).OfType(Of DevExpress.XtraReports.UserDesigner.XRDesignPanel)().ToList()
     End Function
 
+    ''' <summary>Gives the save form the design's name and clicks its Save, once the form shows.</summary>
+    Private Shared Sub AnswerSave(name As String)
+        Answer(Of ReportDesigner.SaveReportDesignForm)(Sub(save)
+                                                           save.Controls.Find("DesignNameEditControl", True).Single().Text = name
+                                                           Click(save.Controls.Find("BTN_Save", True).Single(), New Drawing.Point(8, 8))
+                                                       End Sub)
+    End Sub
+
+    ''' <summary>File, Save (a design without a name asks for one in the save form).</summary>
+    Private Shared Sub SaveThroughFileMenu(designer As Form)
+        Dim file = CType(Ribbon(designer).Items(0), ToolStripMenuItem)
+        Click(file)
+        Assert.True(Pump(Function() file.DropDown.Visible), "the File menu did not open")
+        Click(file.DropDownItems.OfType(Of ToolStripMenuItem)().Single(Function(i) i.Text.EndsWith("_SaveFile_Caption")))
+    End Sub
+
+    ''' <summary>The designs stored under the name, read back as reports.</summary>
+    Private Function Stored(name As String) As List(Of myccReport)
+        Dim reports As New List(Of myccReport)
+        Using connection As New SqlClient.SqlConnection(_server.ConnectionString), command As New SqlClient.SqlCommand("SELECT Design FROM ReportDesigns WHERE Name = @Name", connection)
+            command.Parameters.AddWithValue("@Name", name)
+            connection.Open()
+            Using reader = command.ExecuteReader()
+                While reader.Read()
+                    reports.Add(New myccReport)
+                    reports.Last().LoadLayout(New MemoryStream(CType(reader(0), Byte())))
+                End While
+            End Using
+        End Using
+        Return reports
+    End Function
+
     <Fact>
     Public Sub TheDesignerOpensFromTheConsolesAddTenTimesInARow()
         WithDesignList(Sub(grid)
@@ -305,27 +337,36 @@ Public Class DesignerConsoleTests
                            Next
                            Assert.Equal(previews(0), previews(1))
                            Dim name = "Previewed " & Guid.NewGuid().ToString("N")
-                           Answer(Of ReportDesigner.SaveReportDesignForm)(Sub(save)
-                                                                              save.Controls.Find("DesignNameEditControl", True).Single().Text = name
-                                                                              Click(save.Controls.Find("BTN_Save", True).Single(), New Drawing.Point(8, 8))
-                                                                          End Sub)
-                           Dim file = CType(Ribbon(designer).Items(0), ToolStripMenuItem)
-                           Click(file)
-                           Assert.True(Pump(Function() file.DropDown.Visible), "the File menu did not open")
-                           Click(file.DropDownItems.OfType(Of ToolStripMenuItem)().Single(Function(i) i.Text.EndsWith("_SaveFile_Caption")))
-                           Dim stored As Byte() = Nothing
+                           AnswerSave(name)
+                           SaveThroughFileMenu(designer)
+                           Dim report As myccReport = Nothing
                            Assert.True(Pump(Function()
-                                                Using connection As New SqlClient.SqlConnection(_server.ConnectionString), command As New SqlClient.SqlCommand("SELECT Design FROM ReportDesigns WHERE Name = @Name", connection)
-                                                    command.Parameters.AddWithValue("@Name", name)
-                                                    connection.Open()
-                                                    stored = TryCast(command.ExecuteScalar(), Byte())
-                                                End Using
-                                                Return stored IsNot Nothing
+                                                report = Stored(name).FirstOrDefault()
+                                                Return report IsNot Nothing
                                             End Function, 120), "the design was not stored")
-                           Dim report As New myccReport
-                           report.LoadLayout(New MemoryStream(stored))
                            Dim sql = Function(r As DevExpress.XtraReports.UI.XtraReport) CType(CType(r.DataSource, DevExpress.DataAccess.Sql.SqlDataSource).Queries.Single(), DevExpress.DataAccess.Sql.CustomSqlQuery).Sql
                            Assert.Equal(sql(New ReportTemplates.ConversationTrackingReport), sql(report))
+                       End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A new design saved under a name (File, Save and the save form), changed (a label put into its detail band: the
+    ''' designer stand-in has no editor) and saved again (File, Save) once the console's list shows it, is one row
+    ''' that holds the change.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewDesignSavedTwiceIsOneRow()
+        WithDesignList(Sub(grid)
+                           Dim designer = AddDesign(grid)
+                           Dim name = "Twice " & Guid.NewGuid().ToString("N")
+                           AnswerSave(name)
+                           SaveThroughFileMenu(designer)
+                           Assert.True(Pump(Function() CType(grid, DataGridView).Rows.Cast(Of DataGridViewRow)().Any(Function(r) r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) Equals(c.Value, name))), 120), "the list does not show the design")
+                           Panels(designer).Single().Report.Bands.OfType(Of DevExpress.XtraReports.UI.DetailBand)().First().Controls.Add(New DevExpress.XtraReports.UI.XRLabel With {.Name = "Changed"})
+                           SaveThroughFileMenu(designer)
+                           Dim changed = Function(r As myccReport) r.Bands.OfType(Of DevExpress.XtraReports.UI.DetailBand)().Any(Function(b) b.Controls.Cast(Of DevExpress.XtraReports.UI.XRControl)().Any(Function(c) c.Name = "Changed"))
+                           Assert.True(Pump(Function() Stored(name).Any(changed), 120), "the change was not stored")
+                           Assert.True(changed(Stored(name).Single()))
                        End Sub)
     End Sub
 End Class
