@@ -1742,6 +1742,13 @@ namespace DevExpress.XtraGrid.Views.Base
                 CustomColumnDisplayText(this, args);
                 e.Value = args.DisplayText; e.FormattingApplied = true;
             };
+            // A rich text editor's cell shows the text of its RTF, as the in-place editor does.
+            grid.CellFormatting += (s, e) =>
+            {
+                if (e.RowIndex < 0 || e.ColumnIndex < 0 || !(e.Value is string rtf) || !rtf.StartsWith(@"{\rtf")) return;
+                if (Columns.FirstOrDefault(c => c.Shown == grid.Columns[e.ColumnIndex])?.ColumnEdit is RepositoryItemRichTextEdit edit)
+                { var box = (RichTextBox)edit.OwnerEdit; box.Rtf = rtf; e.Value = box.Text; e.FormattingApplied = true; }
+            };
             grid.CellBeginEdit += (s, e) => { if (ShowingEditor != null) { var args = new CancelEventArgs(); ShowingEditor(this, args); e.Cancel = args.Cancel; } };
             // A row whose values were changed is saved and reported once it is left: for another row or out of the grid.
             grid.CellValueChanged += (s, e) => editedRow = e.RowIndex;
@@ -3625,6 +3632,8 @@ namespace DevExpress.XtraGrid.Views.Grid
                 var result = form.ShowDialog(GridControl?.FindForm());
                 form.Controls.Remove(layout);
                 oldParent?.Controls.Add(layout);
+                // The grid takes the focus back, also where no window manager activates the owner again.
+                Grid?.Focus();
                 if (result == DialogResult.OK)
                 {
                     if (bound != null)
