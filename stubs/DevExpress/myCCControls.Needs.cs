@@ -1797,7 +1797,8 @@ namespace DevExpress.XtraGrid.Views.Grid
         protected override void Attach(DataGridView grid)
         {
             base.Attach(grid);
-            grid.CellMouseClick += (s, e) =>
+            // A double click comes as a click (Clicks 1), then a double click (Clicks 2): both are row clicks.
+            DataGridViewCellMouseEventHandler click = (s, e) =>
             {
                 // Views of one grid share its DataGridView: only the main view takes the clicks.
                 if (e.RowIndex < 0 || GridControl?.MainView != this) return;
@@ -1805,6 +1806,8 @@ namespace DevExpress.XtraGrid.Views.Grid
                 RowClick?.Invoke(this, new RowClickEventArgs(e, e.RowIndex));
                 RowCellClick?.Invoke(this, new RowCellClickEventArgs(e, e.RowIndex, column, column == null ? null : GetRowCellValue(e.RowIndex, column)));
             };
+            grid.CellMouseClick += click;
+            grid.CellMouseDoubleClick += click;
             grid.CellFormatting += (s, e) =>
             {
                 if (e.RowIndex < 0 || RowStyle == null) return;
@@ -1852,7 +1855,9 @@ namespace DevExpress.XtraGrid.Views.Layout
         protected override void Attach(DataGridView grid)
         {
             base.Attach(grid);
-            grid.CellMouseClick += (s, e) => { if (e.RowIndex >= 0 && GridControl?.MainView == this) CardClick?.Invoke(this, new DevExpress.XtraGrid.Views.Layout.Events.CardClickEventArgs { RowHandle = e.RowIndex, Button = e.Button, Clicks = e.Clicks }); };
+            DataGridViewCellMouseEventHandler click = (s, e) => { if (e.RowIndex >= 0 && GridControl?.MainView == this) CardClick?.Invoke(this, new DevExpress.XtraGrid.Views.Layout.Events.CardClickEventArgs { RowHandle = e.RowIndex, Button = e.Button, Clicks = e.Clicks }); };
+            grid.CellMouseClick += click;
+            grid.CellMouseDoubleClick += click;
         }
     }
 }

@@ -24,7 +24,8 @@ Public Class ConsoleFormTests
     ''' <summary>
     ''' Shows the node's list and right-clicks it as the mouse does (the grid's mouse-up): on the first
     ''' row showing the text, then the row menu's entry with the tag is clicked; with no row, below the
-    ''' rows, then the list's own menu entry with that caption. Returns the form that opens (not one open before).
+    ''' rows, then the list's own menu entry with that caption. With no entry, the row is double-clicked
+    ''' through the X server instead. Returns the form that opens (not one open before).
     ''' </summary>
     Friend Shared Function Open(Of TForm As Form)(window As ConsoleWindow, serverNode As TreeNode, node As String, row As String, entry As String) As TForm
         window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).First(Function(n) n.Text = Localizer.Localize(node))
@@ -35,22 +36,28 @@ Public Class ConsoleFormTests
                                               index = If(grid Is Nothing OrElse row Is Nothing, -1, If(grid.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) r.Visible AndAlso r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) CStr(c.FormattedValue) = row))?.Index, -1))
                                               Return grid IsNot Nothing AndAlso (row Is Nothing OrElse index >= 0)
                                           End Function), $"{node} lists no {row}")
-        Dim rowMenu As DevExpress.Utils.Menu.DXPopupMenu = Nothing
-        Dim view = CType(list.MainView, GridView)
-        Dim shown As EventHandler(Of PopupMenuShowingEventArgs) = Sub(s, e) rowMenu = e.Menu
-        AddHandler view.PopupMenuShowing, shown
         Dim at = If(index >= 0, grid.GetRowDisplayRectangle(index, False).Location + New Drawing.Size(5, 5), New Drawing.Point(5, grid.Height - 5))
         Dim before = Application.OpenForms.OfType(Of TForm)().ToList()
-        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0)})
-        RemoveHandler view.PopupMenuShowing, shown
-        If index >= 0 Then
-            rowMenu.HidePopup()
-            rowMenu.Items.First(Function(i) CStr(i.Tag) = entry).PerformClick()
+        If entry Is Nothing Then
+            ' A double click on the row's cell, through the X server.
+            Dim cell = grid.GetCellDisplayRectangle(grid.Rows(index).Cells.Cast(Of DataGridViewCell)().First(Function(c) CStr(c.FormattedValue) = row).ColumnIndex, index, True)
+            DoubleClick(grid.PointToScreen(cell.Location + New Drawing.Size(cell.Width \ 2, cell.Height \ 2)))
         Else
-            Dim listMenu = CType(list.MenuManager, ComponentModel.Component).Container.Components.OfType(Of DevExpress.XtraBars.PopupMenu)().Single()
-            Dim strip = CType(GetType(DevExpress.XtraBars.PopupMenu).GetField("shownStrip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(listMenu), ContextMenuStrip)
-            strip.Close()
-            strip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = Localizer.Localize(entry)).PerformClick()
+            Dim rowMenu As DevExpress.Utils.Menu.DXPopupMenu = Nothing
+            Dim view = CType(list.MainView, GridView)
+            Dim shown As EventHandler(Of PopupMenuShowingEventArgs) = Sub(s, e) rowMenu = e.Menu
+            AddHandler view.PopupMenuShowing, shown
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0)})
+            RemoveHandler view.PopupMenuShowing, shown
+            If index >= 0 Then
+                rowMenu.HidePopup()
+                rowMenu.Items.First(Function(i) CStr(i.Tag) = entry).PerformClick()
+            Else
+                Dim listMenu = CType(list.MenuManager, ComponentModel.Component).Container.Components.OfType(Of DevExpress.XtraBars.PopupMenu)().Single()
+                Dim strip = CType(GetType(DevExpress.XtraBars.PopupMenu).GetField("shownStrip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(listMenu), ContextMenuStrip)
+                strip.Close()
+                strip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = Localizer.Localize(entry)).PerformClick()
+            End If
         End If
         Dim form As TForm = Nothing
         Assert.True(ConsoleHostTests.Pump(Function()
@@ -59,6 +66,22 @@ Public Class ConsoleFormTests
                                           End Function), $"{node}: {entry} opened no {GetType(TForm).Name}")
         Return form
     End Function
+
+    Private Declare Function XOpenDisplay Lib "libX11" (name As IntPtr) As IntPtr
+    Private Declare Function XFlush Lib "libX11" (display As IntPtr) As Integer
+    Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (display As IntPtr, screen As Integer, x As Integer, y As Integer, delay As UIntPtr) As Integer
+    Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
+    Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
+
+    ''' <summary>Double-clicks the screen point with the left button through the X server, as the mouse does.</summary>
+    Friend Shared Sub DoubleClick(at As Drawing.Point)
+        XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
+        For press = 1 To 2
+            XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)
+            XTestFakeButtonEvent(X, 1, False, UIntPtr.Zero)
+        Next
+        XFlush(X)
+    End Sub
 
     Friend Shared Sub Type(form As Form, field As String, text As String)
         form.Controls.Find(field, True).Single().Text = text
@@ -100,6 +123,21 @@ Public Class ConsoleFormTests
                 CType(campaign.Controls.Find("DropCallOnNoAgentCB", True).Single(), CheckBox).Checked = True
                 CType(campaign.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
                 Assert.True(Stored("SELECT COUNT(*) FROM CampaignConfiguration WHERE CampaignName = 'T29 Skill' AND DropCallOnNoAgent = 1"), "the campaign's configuration is not stored")
+            End Sub)
+    End Sub
+
+    ''' <summary>A double click on an ACD's row in the ACDs list (through the X server) opens the ACD's form.</summary>
+    <Fact>
+    Public Sub ADoubleClickOnAnACDsRowOpensItsForm()
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Admin_Save_Skill(New VellaTo.GeneralDefinitions.Struct_Skill With {.ID = -1, .Name = "T43 Skill"})
+        NodeJobTests.WaitFor(Function() api.ACDs.Any(Function(a) a.Name = "T43 Skill"))
+        api.Request_Admin_Unregister()
+        api.Stop()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim acd = Open(Of CCAdministrationSnapin.ACDConfigurationForm)(window, serverNode, "ACDs", "T43 Skill", Nothing)
+                Assert.Equal("T43 Skill", acd.SkillConfiguration.Name)
             End Sub)
     End Sub
 

@@ -45,7 +45,7 @@ Public Class NodeJobTests
         API.Stop()
     End Sub
 
-    Private Shared Function WaitFor(Of T)(find As Func(Of T)) As T
+    Friend Shared Function WaitFor(Of T)(find As Func(Of T)) As T
         Dim deadline = Date.Now.AddSeconds(120)
         Do
             Dim found As T = Nothing

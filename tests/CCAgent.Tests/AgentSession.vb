@@ -150,6 +150,22 @@ Public Class AgentSession
         OnForm(Sub() target.PerformClick())
     End Sub
 
+    Private Declare Function XOpenDisplay Lib "libX11" (name As IntPtr) As IntPtr
+    Private Declare Function XFlush Lib "libX11" (display As IntPtr) As Integer
+    Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (display As IntPtr, screen As Integer, x As Integer, y As Integer, delay As UIntPtr) As Integer
+    Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
+    Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
+
+    ''' <summary>Double-clicks the screen point with the left button through the X server, as the agent's mouse does.</summary>
+    Public Shared Sub DoubleClick(at As Drawing.Point)
+        XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
+        For press = 1 To 2
+            XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)
+            XTestFakeButtonEvent(X, 1, False, UIntPtr.Zero)
+        Next
+        XFlush(X)
+    End Sub
+
     ''' <summary>The state line of a button's tip, its last.</summary>
     Public Function Tip(button As String) As String
         Return Field(Of DevExpress.XtraEditors.SimpleButton)("_" & button).SuperTip?.Items.LastOrDefault()

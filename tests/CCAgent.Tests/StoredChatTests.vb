@@ -41,8 +41,13 @@ Public Class StoredChatTests
                                            Session.OnForm(Sub() row = grid.Rows.Cast(Of DataGridViewRow)().ToList().FindIndex(Function(r) r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) conversation.Equals(c.Value))))
                                            Return row >= 0
                                        End Function, 120), "the chat is not found")
-        ' A double click on the chat asks the server for its content; a web chat window opens with its line and comment.
-        Session.OnForm(Sub() grid.GetType().GetMethod("OnCellMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellMouseEventArgs(0, row, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0))}))
+        ' A double click on the chat's row asks the server for its content; a web chat window opens with its line and comment.
+        Dim at As Drawing.Point
+        Session.OnForm(Sub()
+                           Dim cell = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First().Index, row, True)
+                           at = grid.PointToScreen(cell.Location + New Drawing.Size(cell.Width \ 2, cell.Height \ 2))
+                       End Sub)
+        AgentSession.DoubleClick(at)
         Dim window As myCCControls.WebChatClientForm = Nothing
         Dim shown = Function()
                         Session.OnForm(Sub() window = Application.OpenForms.OfType(Of myCCControls.WebChatClientForm)().FirstOrDefault(Function(f) f.Controls.Find("RichEditFeed", True).Single().Text.Contains("Where is order 4711?") AndAlso f.Comments.Any(Function(c) c.Comment.Contains("Sent on Monday"))))
