@@ -156,8 +156,13 @@ Public Class AgentSession
     Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
     Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
 
-    ''' <summary>Double-clicks the screen point with the left button through the X server, as the agent's mouse does.</summary>
-    Public Shared Sub DoubleClick(at As Drawing.Point)
+    ''' <summary>Double-clicks the grid's row (its first shown cell) with the left button through the X server, as the agent's mouse does.</summary>
+    Public Sub DoubleClick(grid As DataGridView, row As Integer)
+        Dim at As Drawing.Point
+        OnForm(Sub()
+                   Dim cell = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First().Index, row, True)
+                   at = grid.PointToScreen(cell.Location + New Drawing.Size(cell.Width \ 2, cell.Height \ 2))
+               End Sub)
         XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
         For press = 1 To 2
             XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)

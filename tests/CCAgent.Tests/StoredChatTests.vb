@@ -42,12 +42,7 @@ Public Class StoredChatTests
                                            Return row >= 0
                                        End Function, 120), "the chat is not found")
         ' A double click on the chat's row asks the server for its content; a web chat window opens with its line and comment.
-        Dim at As Drawing.Point
-        Session.OnForm(Sub()
-                           Dim cell = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First().Index, row, True)
-                           at = grid.PointToScreen(cell.Location + New Drawing.Size(cell.Width \ 2, cell.Height \ 2))
-                       End Sub)
-        AgentSession.DoubleClick(at)
+        Session.DoubleClick(grid, row)
         Dim window As myCCControls.WebChatClientForm = Nothing
         Dim shown = Function()
                         Session.OnForm(Sub() window = Application.OpenForms.OfType(Of myCCControls.WebChatClientForm)().FirstOrDefault(Function(f) f.Controls.Find("RichEditFeed", True).Single().Text.Contains("Where is order 4711?") AndAlso f.Comments.Any(Function(c) c.Comment.Contains("Sent on Monday"))))

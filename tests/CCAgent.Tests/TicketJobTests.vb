@@ -70,7 +70,7 @@ Public Class TicketJobTests
         Dim found = control("TicketGrid")
         Assert.True(AgentSession.Until(Function() Rows(found).Any(Function(r) r.Contains(recorded))), String.Join(Environment.NewLine, Rows(found)))
         ' A double click on the call asks the server for its recording; the player opens with it and plays it.
-        Raise(found.Controls.OfType(Of DataGridView)().Single(), "OnCellMouseClick", New DataGridViewCellMouseEventArgs(0, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 2, 1, 1, 0)))
+        Session.DoubleClick(found.Controls.OfType(Of DataGridView)().Single(), 0)
         Dim player = Session.Opens(Of PlayerForm)()
         Session.Click("BTN_PlayToMe", player)
         Dim position = CType(player.Controls.Find("TrackBarControl", True).Single(), DevExpress.XtraEditors.TrackBarControl)
