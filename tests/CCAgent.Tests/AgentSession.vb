@@ -150,6 +150,27 @@ Public Class AgentSession
         OnForm(Sub() target.PerformClick())
     End Sub
 
+    Private Declare Function XOpenDisplay Lib "libX11" (name As IntPtr) As IntPtr
+    Private Declare Function XFlush Lib "libX11" (display As IntPtr) As Integer
+    Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (display As IntPtr, screen As Integer, x As Integer, y As Integer, delay As UIntPtr) As Integer
+    Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
+    Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
+
+    ''' <summary>Double-clicks the grid's row (its first shown cell) with the left button through the X server, as the agent's mouse does.</summary>
+    Public Sub DoubleClick(grid As DataGridView, row As Integer)
+        Dim at As Drawing.Point
+        OnForm(Sub()
+                   Dim cell = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First().Index, row, True)
+                   at = grid.PointToScreen(cell.Location + New Drawing.Size(cell.Width \ 2, cell.Height \ 2))
+               End Sub)
+        XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
+        For press = 1 To 2
+            XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)
+            XTestFakeButtonEvent(X, 1, False, UIntPtr.Zero)
+        Next
+        XFlush(X)
+    End Sub
+
     ''' <summary>The state line of a button's tip, its last.</summary>
     Public Function Tip(button As String) As String
         Return Field(Of DevExpress.XtraEditors.SimpleButton)("_" & button).SuperTip?.Items.LastOrDefault()
