@@ -14,12 +14,17 @@ using DevExpress.XtraReports.UI;
 
 namespace DevExpress.XtraReports.UserDesigner
 {
+    /// <summary>
+    /// The designer's commands. The numbers 034's ReportDesignerControl.Init names are the commands it means there: 3 and 25
+    /// the Designer and Preview tabs (Full keeps both, Read the preview only), 4 the Scripts tab (an administrator's), and
+    /// 15, 26, 31, 34, 35 the wizard, a new data source, opening a file, saving all and exit, hidden for everyone.
+    /// </summary>
     public enum ReportCommand
     {
-        None, NewReport, OpenFile, SaveFile, SaveAll, Close, Exit, ShowDesignerTab, ShowPreviewTab, ShowScriptsTab, Undo, Redo, NewReportWizard,
-        SaveFileAs, Paste, Cut, Copy, FontBold, FontItalic, FontUnderline, ForeColor, BackColor, JustifyLeft, JustifyCenter, JustifyRight,
-        JustifyJustify, AddNewDataSource, BottomBorder, BorderColor, BorderWidth, AlignToGrid, AlignLeft, AlignVerticalCenters, AlignRight, AlignTop,
-        AlignHorizontalCenters, AlignBottom, SizeToControlWidth, SizeToGrid, SizeToControlHeight, SizeToControl, HorizSpaceMakeEqual,
+        None, NewReport, SaveFile, ShowDesignerTab = 3, ShowScriptsTab = 4, Close, Cut, JustifyJustify, AlignLeft, AlignTop, Undo, Redo,
+        AlignHorizontalCenters, SaveFileAs, Paste, NewReportWizard = 15, Copy, FontBold, FontItalic, FontUnderline, ForeColor, BackColor, JustifyLeft,
+        JustifyCenter, JustifyRight, ShowPreviewTab = 25, AddNewDataSource = 26, BottomBorder, BorderColor, BorderWidth, AlignToGrid, OpenFile = 31,
+        AlignVerticalCenters, AlignRight, SaveAll = 34, Exit = 35, AlignBottom, SizeToControlWidth, SizeToGrid, SizeToControlHeight, SizeToControl, HorizSpaceMakeEqual,
         HorizSpaceIncrease, HorizSpaceDecrease, HorizSpaceConcatenate, VertSpaceMakeEqual, VertSpaceIncrease, VertSpaceDecrease,
         VertSpaceConcatenate, CenterHorizontally, CenterVertically, BringToFront, SendToBack, ToggleSnapToGrid, ToggleSnapLines, SizeSnapToControl,
         PaperKind, PageOrientation, Margins, SelectReportPageColor, Watermark, ToggleShowPrintingWarnings, ToggleShowExportWarnings, ToggleWatermark,
@@ -66,6 +71,9 @@ namespace DevExpress.XtraReports.UserDesigner
         private XtraReport report;
         private ReportState reportState = ReportState.Opened;
 
+        /// <summary>Whether the panel shows its preview (else its design).</summary>
+        internal bool Previewing { get; private set; }
+
         public XRDesignPanel() { Controls.Add(preview); Controls.Add(tree); }
 
         public XtraReport Report
@@ -85,6 +93,7 @@ namespace DevExpress.XtraReports.UserDesigner
         /// <summary>Shows the report's object model as a tree.</summary>
         internal void ShowDesign()
         {
+            Previewing = false;
             preview.Visible = false; tree.Visible = true;
             tree.Nodes.Clear();
             if (report == null) return;
@@ -125,6 +134,7 @@ namespace DevExpress.XtraReports.UserDesigner
             // Made at the size it is shown in: made smaller (as laid out while hidden), it scrolls to its caret.
             preview.Bounds = tree.Bounds;
             tree.Visible = false; preview.Visible = true;
+            Previewing = true;
         }
     }
 
@@ -159,6 +169,7 @@ namespace DevExpress.XtraReports.UserDesigner
         private readonly List<ICommandHandler> handlers = new List<ICommandHandler>();
         private readonly Dictionary<ReportCommand, CommandVisibility> visibility = new Dictionary<ReportCommand, CommandVisibility>();
         private readonly List<BarItem> commandItems = new List<BarItem>();
+        private readonly List<XRDesignDockManager> dockManagers = new List<XRDesignDockManager>();
         private TabControl tabs;
 
         public XRDesignMdiController()
@@ -191,6 +202,7 @@ namespace DevExpress.XtraReports.UserDesigner
 
         private void Listen(XRDesignPanelListener listener)
         {
+            if (listener.DesignControl is XRDesignDockManager dockManager) dockManagers.Add(dockManager);
             if (!(listener.DesignControl is XRDesignRibbonController ribbon) || ribbon.RibbonControl == null) return;
             foreach (var item in ribbon.RibbonControl.Items.Where(i => i is ICommandItem))
             {
@@ -209,11 +221,15 @@ namespace DevExpress.XtraReports.UserDesigner
             OpenReport(report);
         }
 
-        /// <summary>Opens the report in a document, or activates the document that already shows it.</summary>
+        /// <summary>
+        /// Opens the report in a document, or activates the document that already shows it. A new document shows its design;
+        /// with the Designer tab hidden and the Preview tab shown, the one tab left, its preview.
+        /// </summary>
         public void OpenReport(XtraReport report)
         {
             var document = XtraTabbedMdiManager.View.Documents.FirstOrDefault(d => d.DesignPanel?.Report == report);
-            if (document == null)
+            var opened = document == null;
+            if (opened)
             {
                 if (tabs == null)
                 {
@@ -231,13 +247,28 @@ namespace DevExpress.XtraReports.UserDesigner
             }
             tabs.SelectedTab = document.Page;
             Activate(document);
+            if (opened && !Visible(ReportCommand.ShowDesignerTab) && Visible(ReportCommand.ShowPreviewTab)) Show(document.DesignPanel, true);
         }
 
         private void Activate(BaseDocument document)
         {
             ActiveDesignPanel = document.DesignPanel;
             foreach (var item in commandItems) item.Enabled = true;
+            ShowDockPanels(!document.DesignPanel.Previewing);
             AnyDocumentActivated?.Invoke(this, new DocumentEventArgs(document));
+        }
+
+        /// <summary>Shows the dock panels (field list, properties, explorer, group and sort), which work on a design, or hides them.</summary>
+        private void ShowDockPanels(bool shown)
+        {
+            foreach (var panel in dockManagers.SelectMany(m => m.RootPanels)) panel.Visible = shown;
+        }
+
+        /// <summary>Shows the panel's preview (the dock panels hidden first, so the preview is made at the room it gets) or its design.</summary>
+        private void Show(XRDesignPanel panel, bool preview)
+        {
+            ShowDockPanels(!preview);
+            if (preview) panel.ShowPreview(); else panel.ShowDesign();
         }
 
         /// <summary>
@@ -284,13 +315,13 @@ namespace DevExpress.XtraReports.UserDesigner
                     tabs.Focus();
                     tabs.TabPages.Remove(document.Page);
                     ActiveDesignPanel = null;
-                    if (tabs.SelectedTab?.Tag is BaseDocument next) Activate(next);
+                    if (tabs.SelectedTab?.Tag is BaseDocument next) Activate(next); else ShowDockPanels(true);
                     break;
                 case ReportCommand.ShowPreviewTab:
-                    panel?.ShowPreview();
+                    if (panel != null) Show(panel, true);
                     break;
                 case ReportCommand.ShowDesignerTab:
-                    panel?.ShowDesign();
+                    if (panel != null) Show(panel, false);
                     break;
             }
         }

@@ -52,6 +52,10 @@ Namespace GeneralDefinitions
                 Return CStr(ID)
             End Get
         End Property
+        ''' <summary>The design's name, as the agent's report lists show it.</summary>
+        Public Overrides Function ToString() As String
+            Return Name
+        End Function
     End Class
 
     ''' <summary>
