@@ -16,6 +16,7 @@ Public Class AgentSession
     Public ReadOnly Dispatcher As Global.Dispatcher.DispatcherMessaging
     Public Form As Agent
     Private _ending As Boolean
+    Private _anyLogin As SqlServerStandIn.TdsServer
 
     Public Sub New()
         For attempt = 1 To 300
@@ -76,6 +77,22 @@ Public Class AgentSession
             Dim permissions As New SqlClient.SqlCommand("UPDATE Agents SET SkillQualificationChangePermissions = @Permissions WHERE ID = 1", connection)
             permissions.Parameters.AddWithValue("@Permissions", wellevex.Serializer.ProtoBufSerializer.Serialize(profile.SkillQualificationChangePermissions))
             permissions.ExecuteNonQuery()
+            ' Three report designs (a template's layout): one shared, Alice's and Bob's; two conversations in the
+            ' templates' default period (July 2015).
+            Dim layout As New IO.MemoryStream
+            Call New ReportTemplates.ConversationRawDataReport().SaveLayout(layout)
+            Dim designs As New SqlClient.SqlCommand("INSERT INTO ReportDesigns (ID, Name, Design, Owner) VALUES (1, 'Shared calls', @Design, NULL), (2, 'Alice''s calls', @Design, 1), (3, 'Bob''s calls', @Design, 2); " &
+                "INSERT INTO ConversationTrackingDetails (ConversationID, ConversationType, StartTime, EndTime, ConversationStart) VALUES ('july-first', 'InboundCall', '2015-07-10 12:00', '2015-07-10 12:05', '2015-07-10 12:00'), ('july-second', 'InboundCall', '2015-07-20 12:00', '2015-07-20 12:05', '2015-07-20 12:00')", connection)
+            designs.Parameters.AddWithValue("@Design", layout.ToArray())
+            designs.ExecuteNonQuery()
+            ' Alice's window as she left it: as wide as the screen, so its button panel shows every button.
+            Call New SqlClient.SqlCommand("UPDATE Agents SET LastLocationX = 0, LastLocationY = 0, LastWidth = 1280, LastHeight = 400 WHERE ID = 1", connection).ExecuteNonQuery()
+        End Using
+        ' The server's database takes any login: the agent's reports log in as myContactCenterReport.
+        _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)
+        _anyLogin.Start()
+        Using options = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\wellevex Limited\myContactCenter\Server\Current\Options")
+            options.SetValue("ConnectionString", "Data Source=127.0.0.1," & _anyLogin.Port & ";Initial Catalog=" & Database & ";User ID=sa;Password=unused")
         End Using
     End Sub
 
@@ -191,6 +208,7 @@ Public Class AgentSession
         Until(Function() API.IsMCCConnected <> TriState.True)
         CloseForm()
         Dispatcher.StopListening(wellevex.UnregisterReason.ServerStopped)
+        _anyLogin.Stop()
     End Sub
 End Class
 

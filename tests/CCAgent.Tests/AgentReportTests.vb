@@ -1,0 +1,135 @@
+''' <summary>
+''' The agent's reporting windows: the designs Alice may see, by name, and a design's preview with the rows of its
+''' query. Clicks go to the windows through the X server (XTest), as a user's do.
+''' </summary>
+<Collection("Agent")>
+Public Class AgentReportTests
+
+    Private ReadOnly Session As AgentSession
+
+    Public Sub New(session As AgentSession)
+        Me.Session = session
+    End Sub
+
+    <DllImport("libX11")> Private Shared Function XOpenDisplay(name As IntPtr) As IntPtr
+    End Function
+    <DllImport("libX11")> Private Shared Function XFlush(display As IntPtr) As Integer
+    End Function
+    <DllImport("libXtst.so.6")> Private Shared Function XTestFakeMotionEvent(display As IntPtr, screen As Integer, x As Integer, y As Integer, delay As UIntPtr) As Integer
+    End Function
+    <DllImport("libXtst.so.6")> Private Shared Function XTestFakeButtonEvent(display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
+    End Function
+    Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
+
+    ''' <summary>Moves the pointer onto the middle of the control's area and clicks there the given times.</summary>
+    Private Sub Click(control As Control, area As Drawing.Rectangle, Optional times As Integer = 1)
+        Dim at As Drawing.Point
+        Session.OnForm(Sub() at = control.PointToScreen(New Drawing.Point(area.X + area.Width \ 2, area.Y + area.Height \ 2)))
+        XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
+        For press = 1 To times
+            XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)
+            XTestFakeButtonEvent(X, 1, False, UIntPtr.Zero)
+        Next
+        XFlush(X)
+    End Sub
+
+    ''' <summary>Double-clicks the design in the window's list; returns the preview of its report once it shows rows.</summary>
+    Private Function Preview(window As Form, design As String) As TextBox
+        Dim designs As ListBox = Nothing, area As Drawing.Rectangle
+        Session.OnForm(Sub()
+                           designs = Inside(window).OfType(Of ListBox)().Single()
+                           area = designs.GetItemRectangle(Enumerable.Range(0, designs.Items.Count).Single(Function(i) designs.GetItemText(designs.Items(i)) = design))
+                       End Sub)
+        Click(designs, area, 2)
+        Dim shown As TextBox = Nothing
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub() shown = Inside(window).OfType(Of DevExpress.XtraReports.UserDesigner.XRDesignPanel)().SelectMany(Function(p) p.Controls.OfType(Of TextBox)()).FirstOrDefault(Function(t) t.Visible))
+                                           Return shown IsNot Nothing
+                                       End Function, 120), "no preview of " & design)
+        Return shown
+    End Function
+
+    ''' <summary>
+    ''' The Reports button, once the logon has shown the window's buttons (the same step brings the window to the front,
+    ''' before the reporting windows open).
+    ''' </summary>
+    Private Function ReportsButton() As DevExpress.XtraEditors.SimpleButton
+        Assert.True(AgentSession.Until(Function() Session.LoggedOn, 120), "the agent did not log on")
+        Dim button = Session.Field(Of DevExpress.XtraEditors.SimpleButton)("_BTN_Reporting")
+        Dim shown = False
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub() shown = button.Visible)
+                                           Return shown
+                                       End Function), "no Reports button")
+        ' The server's data names the database the reports run on.
+        Assert.True(AgentSession.Until(Function() Session.API.DatabaseServer IsNot Nothing), "no database server")
+        Return button
+    End Function
+
+    Private Shared Function Inside(control As Control) As IEnumerable(Of Control)
+        Return control.Controls.Cast(Of Control)().SelectMany(Function(child) {child}.Concat(Inside(child)))
+    End Function
+
+    ''' <summary>
+    ''' Alice (a supervisor with report execution and designer rights) clicks Reports: her window lists the shared
+    ''' design and hers by name, not Bob's; a double click opens a design in its preview, which shows its query's rows.
+    ''' </summary>
+    <Fact>
+    Public Sub ReportsListsTheDesignsByNameAndPreviewsTheOpenedOne()
+        Dim button = ReportsButton()
+        Click(button, button.ClientRectangle)
+        Dim window = Session.Opens(Of ReportDesignerForm)()
+        Try
+            Dim names As String() = Nothing
+            Assert.True(AgentSession.Until(Function()
+                                               Session.OnForm(Sub()
+                                                                  Dim designs = Inside(window).OfType(Of ListBox)().Single()
+                                                                  names = designs.Items.Cast(Of Object)().Select(AddressOf designs.GetItemText).ToArray()
+                                                              End Sub)
+                                               Return names.Length = 2
+                                           End Function), "the designs are not listed")
+            Assert.Equal({"Shared calls", "Alice's calls"}, names)
+            Dim shown = Preview(window, "Alice's calls")
+            Dim text As String = Nothing
+            Session.OnForm(Sub() text = shown.Text)
+            Assert.Contains("july-first", text)
+            Assert.Contains("july-second", text)
+        Finally
+            Session.OnForm(AddressOf window.Close)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The report list of an agent who may run reports but not design them (AgentReportForm at its designed size, shown
+    ''' as the Reports button shows it for such an agent): a design opened there shows its preview in the form, every
+    ''' line of it, its rows too, in sight.
+    ''' </summary>
+    <Fact>
+    Public Sub TheReportListShowsAnOpenedDesignsPreviewInItsRoom()
+        ReportsButton()
+        Dim window As AgentReportForm = Nothing
+        Session.OnForm(Sub()
+                           window = New AgentReportForm(Session.API)
+                           window.Show()
+                       End Sub)
+        Try
+            Assert.True(AgentSession.Until(Function()
+                                               Dim count = 0
+                                               Session.OnForm(Sub() count = Inside(window).OfType(Of ListBox)().Single().Items.Count)
+                                               Return count = 2
+                                           End Function), "the designs are not listed")
+            Dim shown = Preview(window, "Shared calls")
+            Dim text As String = Nothing, room, size As Drawing.Rectangle, line As Integer
+            Session.OnForm(Sub()
+                               text = shown.Text
+                               room = window.ClientRectangle
+                               size = window.RectangleToClient(shown.RectangleToScreen(shown.ClientRectangle))
+                               line = shown.Font.Height
+                           End Sub)
+            Assert.Contains("july-first", text)
+            Assert.True(room.Contains(size) AndAlso text.Split({vbLf}, StringSplitOptions.None).Length * line <= size.Height, "the preview has " & size.ToString())
+        Finally
+            Session.OnForm(AddressOf window.Close)
+        End Try
+    End Sub
+End Class
