@@ -11,28 +11,6 @@ Public Class AgentReportTests
         Me.Session = session
     End Sub
 
-    <DllImport("libX11")> Private Shared Function XOpenDisplay(name As IntPtr) As IntPtr
-    End Function
-    <DllImport("libX11")> Private Shared Function XFlush(display As IntPtr) As Integer
-    End Function
-    <DllImport("libXtst.so.6")> Private Shared Function XTestFakeMotionEvent(display As IntPtr, screen As Integer, x As Integer, y As Integer, delay As UIntPtr) As Integer
-    End Function
-    <DllImport("libXtst.so.6")> Private Shared Function XTestFakeButtonEvent(display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
-    End Function
-    Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
-
-    ''' <summary>Moves the pointer onto the middle of the control's area and clicks there the given times.</summary>
-    Private Sub Click(control As Control, area As Drawing.Rectangle, Optional times As Integer = 1)
-        Dim at As Drawing.Point
-        Session.OnForm(Sub() at = control.PointToScreen(New Drawing.Point(area.X + area.Width \ 2, area.Y + area.Height \ 2)))
-        XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
-        For press = 1 To times
-            XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)
-            XTestFakeButtonEvent(X, 1, False, UIntPtr.Zero)
-        Next
-        XFlush(X)
-    End Sub
-
     ''' <summary>Double-clicks the design in the window's list; returns the preview of its report once it shows rows.</summary>
     Private Function Preview(window As Form, design As String) As TextBox
         Dim designs As ListBox = Nothing, area As Drawing.Rectangle
@@ -40,7 +18,7 @@ Public Class AgentReportTests
                            designs = Inside(window).OfType(Of ListBox)().Single()
                            area = designs.GetItemRectangle(Enumerable.Range(0, designs.Items.Count).Single(Function(i) designs.GetItemText(designs.Items(i)) = design))
                        End Sub)
-        Click(designs, area, 2)
+        Session.ClickAt(designs, area, 2)
         Dim shown As TextBox = Nothing
         Assert.True(AgentSession.Until(Function()
                                            Session.OnForm(Sub() shown = Inside(window).OfType(Of DevExpress.XtraReports.UserDesigner.XRDesignPanel)().SelectMany(Function(p) p.Controls.OfType(Of TextBox)()).FirstOrDefault(Function(t) t.Visible))
@@ -77,7 +55,7 @@ Public Class AgentReportTests
     <Fact>
     Public Sub ReportsListsTheDesignsByNameAndPreviewsTheOpenedOne()
         Dim button = ReportsButton()
-        Click(button, button.ClientRectangle)
+        Session.ClickAt(button, button.ClientRectangle)
         Dim window = Session.Opens(Of ReportDesignerForm)()
         Try
             Dim names As String() = Nothing
@@ -100,19 +78,19 @@ Public Class AgentReportTests
     End Sub
 
     ''' <summary>
-    ''' The report list of an agent who may run reports but not design them (AgentReportForm at its designed size, shown
-    ''' as the Reports button shows it for such an agent): a design opened there shows its preview in the form, every
+    ''' The report list of an agent who may run reports but not design them (AgentReportForm at its designed size, as
+    ''' the Reports button shows it for such an agent): a design opened there shows its preview in the form, every
     ''' line of it, its rows too, in sight.
     ''' </summary>
     <Fact>
     Public Sub TheReportListShowsAnOpenedDesignsPreviewInItsRoom()
-        ReportsButton()
+        Dim button = ReportsButton()
+        Dim profile = Session.API.Agent.EffectiveAgentProfile
+        profile.PermitReportDesigner = False
+        Session.ClickAt(button, button.ClientRectangle)
         Dim window As AgentReportForm = Nothing
-        Session.OnForm(Sub()
-                           window = New AgentReportForm(Session.API)
-                           window.Show()
-                       End Sub)
         Try
+            window = Session.Opens(Of AgentReportForm)()
             Assert.True(AgentSession.Until(Function()
                                                Dim count = 0
                                                Session.OnForm(Sub() count = Inside(window).OfType(Of ListBox)().Single().Items.Count)
@@ -129,7 +107,8 @@ Public Class AgentReportTests
             Assert.Contains("july-first", text)
             Assert.True(room.Contains(size) AndAlso text.Split({vbLf}, StringSplitOptions.None).Length * line <= size.Height, "the preview has " & size.ToString())
         Finally
-            Session.OnForm(AddressOf window.Close)
+            If window IsNot Nothing Then Session.OnForm(AddressOf window.Close)
+            profile.PermitReportDesigner = True
         End Try
     End Sub
 End Class

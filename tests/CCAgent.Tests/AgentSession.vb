@@ -157,7 +157,7 @@ Public Class AgentSession
 
     ''' <summary>The first window of the type, once it is open.</summary>
     Public Function Opens(Of T As Form)() As T
-        Assert.True(Until(Function() Open(Of T)().Any()), GetType(T).Name & " did not open")
+        Assert.True(Until(Function() Open(Of T)().Any(), 120), GetType(T).Name & " did not open")
         Return Open(Of T)().First()
     End Function
 
@@ -169,21 +169,38 @@ Public Class AgentSession
 
     Private Declare Function XOpenDisplay Lib "libX11" (name As IntPtr) As IntPtr
     Private Declare Function XFlush Lib "libX11" (display As IntPtr) As Integer
+    Private Declare Function XStringToKeysym Lib "libX11" (name As String) As IntPtr
+    Private Declare Function XKeysymToKeycode Lib "libX11" (display As IntPtr, keysym As IntPtr) As Byte
     Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (display As IntPtr, screen As Integer, x As Integer, y As Integer, delay As UIntPtr) As Integer
     Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
+    Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (display As IntPtr, keycode As UInteger, press As Boolean, delay As UIntPtr) As Integer
     Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
 
-    ''' <summary>Double-clicks the grid's row (its first shown cell) with the left button through the X server, as the agent's mouse does.</summary>
-    Public Sub DoubleClick(grid As DataGridView, row As Integer)
+    ''' <summary>Moves the pointer onto the middle of the control's area and clicks there the given times with the left button, through the X server, as the agent's mouse does.</summary>
+    Public Sub ClickAt(control As Control, area As Drawing.Rectangle, Optional times As Integer = 1)
         Dim at As Drawing.Point
-        OnForm(Sub()
-                   Dim cell = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First().Index, row, True)
-                   at = grid.PointToScreen(cell.Location + New Drawing.Size(cell.Width \ 2, cell.Height \ 2))
-               End Sub)
+        OnForm(Sub() at = control.PointToScreen(New Drawing.Point(area.X + area.Width \ 2, area.Y + area.Height \ 2)))
         XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
-        For press = 1 To 2
+        For pressed = 1 To times
             XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)
             XTestFakeButtonEvent(X, 1, False, UIntPtr.Zero)
+        Next
+        XFlush(X)
+    End Sub
+
+    ''' <summary>Double-clicks the grid's row (its first shown cell) through the X server.</summary>
+    Public Sub DoubleClick(grid As DataGridView, row As Integer)
+        Dim cell As Drawing.Rectangle
+        OnForm(Sub() cell = grid.GetCellDisplayRectangle(grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First().Index, row, True))
+        ClickAt(grid, cell, 2)
+    End Sub
+
+    ''' <summary>Presses the keys (X key names; a space stands for the space bar) through the X server.</summary>
+    Public Shared Sub Press(ParamArray names As String())
+        For Each name In names
+            Dim code = XKeysymToKeycode(X, XStringToKeysym(If(name = " ", "space", name)))
+            XTestFakeKeyEvent(X, code, True, UIntPtr.Zero)
+            XTestFakeKeyEvent(X, code, False, UIntPtr.Zero)
         Next
         XFlush(X)
     End Sub

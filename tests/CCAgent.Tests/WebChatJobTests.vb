@@ -64,40 +64,9 @@ Public Class WebChatJobTests
                        End Sub)
     End Sub
 
-    <Runtime.InteropServices.DllImport("libX11")> Private Shared Function XOpenDisplay(name As IntPtr) As IntPtr
-    End Function
-    <Runtime.InteropServices.DllImport("libX11")> Private Shared Function XFlush(display As IntPtr) As Integer
-    End Function
-    <Runtime.InteropServices.DllImport("libX11")> Private Shared Function XStringToKeysym(name As String) As IntPtr
-    End Function
-    <Runtime.InteropServices.DllImport("libX11")> Private Shared Function XKeysymToKeycode(display As IntPtr, keysym As IntPtr) As Byte
-    End Function
-    <Runtime.InteropServices.DllImport("libXtst.so.6")> Private Shared Function XTestFakeMotionEvent(display As IntPtr, screen As Integer, x As Integer, y As Integer, delay As UIntPtr) As Integer
-    End Function
-    <Runtime.InteropServices.DllImport("libXtst.so.6")> Private Shared Function XTestFakeButtonEvent(display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
-    End Function
-    <Runtime.InteropServices.DllImport("libXtst.so.6")> Private Shared Function XTestFakeKeyEvent(display As IntPtr, keycode As UInteger, press As Boolean, delay As UIntPtr) As Integer
-    End Function
-    Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
-
     ''' <summary>Clicks the middle of the control (or of its tool strip item) through the X server.</summary>
     Private Sub ClickOn(control As Control, Optional item As ToolStripItem = Nothing)
-        Dim at As Drawing.Point
-        Session.OnForm(Sub() at = If(item Is Nothing, control.PointToScreen(New Drawing.Point(control.Width \ 2, control.Height \ 2)), item.Owner.PointToScreen(New Drawing.Point(item.Bounds.X + item.Bounds.Width \ 2, item.Bounds.Y + item.Bounds.Height \ 2))))
-        XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
-        XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)
-        XTestFakeButtonEvent(X, 1, False, UIntPtr.Zero)
-        XFlush(X)
-    End Sub
-
-    ''' <summary>Presses the keys (X key names; a space stands for the space bar) through the X server.</summary>
-    Private Shared Sub Press(ParamArray names As String())
-        For Each name In names
-            Dim code = XKeysymToKeycode(X, XStringToKeysym(If(name = " ", "space", name)))
-            XTestFakeKeyEvent(X, code, True, UIntPtr.Zero)
-            XTestFakeKeyEvent(X, code, False, UIntPtr.Zero)
-        Next
-        XFlush(X)
+        If item Is Nothing Then Session.ClickAt(control, control.ClientRectangle) Else Session.ClickAt(item.Owner, item.Bounds)
     End Sub
 
     <Fact>
@@ -167,7 +136,7 @@ Public Class WebChatJobTests
                                                Return edit IsNot Nothing AndAlso edit.Visible
                                            End Function), "the comment's edit form did not open")
             ClickOn(edit.Controls.Find("CommentRichEdit", True).Single())
-            Press("c", "a", "l", "l", " ", "b", "a", "c", "k")
+            AgentSession.Press("c", "a", "l", "l", " ", "b", "a", "c", "k")
             Assert.True(AgentSession.Until(Function() Text(edit, "CommentRichEdit") = "call back"))
             ClickOn(edit.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of Button)().Single(Function(b) b.Text = "OK"))
             Assert.True(AgentSession.Until(Function() Not edit.Visible), "the edit form did not close")
@@ -177,7 +146,7 @@ Public Class WebChatJobTests
             Session.OnForm(Sub() shown = CStr(grid.Rows(0).Cells(grid.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) c.DataPropertyName = "Comment").Index).FormattedValue))
             Assert.Equal("call back", shown.Trim())
             ClickOn(chat.Controls.Find("RichEditMyText", True).Single())
-            Press("h", "e", "l", "l", "o", "Return")
+            AgentSession.Press("h", "e", "l", "l", "o", "Return")
             Assert.True(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("hello"))), String.Join(" | ", answers))
             Close(chat, "Yes")
         End Using
