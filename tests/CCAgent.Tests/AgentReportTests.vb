@@ -85,8 +85,10 @@ Public Class AgentReportTests
     <Fact>
     Public Sub TheReportListShowsAnOpenedDesignsPreviewInItsRoom()
         Dim button = ReportsButton()
-        Dim profile = Session.API.Agent.EffectiveAgentProfile
-        profile.PermitReportDesigner = False
+        ' Her profile without the designer right, also in the configurations the server sends meanwhile.
+        Dim withoutDesigner As EventHandler(Of wellevex.Client.AgentEventArgs) = Sub(sender, e) e.Agent.EffectiveAgentProfile.PermitReportDesigner = False
+        AddHandler Session.API.my_AgentConfigChanged, withoutDesigner
+        Session.OnForm(Sub() Session.API.Agent.EffectiveAgentProfile.PermitReportDesigner = False)
         Session.ClickAt(button, button.ClientRectangle)
         Dim window As AgentReportForm = Nothing
         Try
@@ -108,7 +110,8 @@ Public Class AgentReportTests
             Assert.True(room.Contains(size) AndAlso text.Split({vbLf}, StringSplitOptions.None).Length * line <= size.Height, "the preview has " & size.ToString())
         Finally
             If window IsNot Nothing Then Session.OnForm(AddressOf window.Close)
-            profile.PermitReportDesigner = True
+            RemoveHandler Session.API.my_AgentConfigChanged, withoutDesigner
+            Session.OnForm(Sub() Session.API.Agent.EffectiveAgentProfile.PermitReportDesigner = True)
         End Try
     End Sub
 End Class
