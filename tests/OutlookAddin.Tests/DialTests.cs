@@ -1,7 +1,6 @@
 using System;
 using System.IO;
 using System.Linq;
-using System.Reflection;
 using System.Threading;
 using System.Windows.Forms;
 using Microsoft.Office.Interop.Outlook;
@@ -34,20 +33,26 @@ namespace OutlookAddin.Tests
                 var contact = host.AddContact("Anna Berger", "+41 44 555 12 34");
                 host.Connect(typeof(IpPbxOutlookAddin.AddinModule).Assembly.Location);
                 host.Select(contact);
-                var button = host.RibbonButtons().Single();
+                host.Show();
+                var ribbon = host.Controls.OfType<ToolStrip>().Single();
+                var call = host.RibbonButtons().Single();
+                var button = ribbon.Items.Cast<ToolStripItem>().Single(b => b.Text == ((string)call.Attribute("label") ?? (string)call.Attribute("id")));
 
                 // The user clicks the number in the dialer once it shows.
+                bool clicked = false;
                 var timer = new System.Windows.Forms.Timer { Interval = 200 };
                 timer.Tick += (s, e) =>
                 {
                     var dialer = System.Windows.Forms.Application.OpenForms.OfType<IpPbxOutlookAddin.PhoneDialerForm>().FirstOrDefault();
                     var number = dialer?.Controls.OfType<Label>().FirstOrDefault(l => l.Text == "+41 44 555 12 34");
-                    if (number == null) return;
+                    if (number == null || !dialer.Visible) return;
                     timer.Stop();
-                    typeof(Control).GetMethod("OnClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(number, new object[] { EventArgs.Empty });
+                    XClick.At(number, number.ClientRectangle);
+                    clicked = true;
                 };
                 timer.Start();
-                host.Click(button);
+                XClick.At(ribbon, button.Bounds);
+                for (DateTime limit = DateTime.Now.AddMinutes(2); !(clicked && !System.Windows.Forms.Application.OpenForms.OfType<IpPbxOutlookAddin.PhoneDialerForm>().Any()) && DateTime.Now < limit; ) System.Windows.Forms.Application.DoEvents();
                 timer.Dispose();
             }
 
