@@ -22,10 +22,10 @@ Public Class ConsoleFormTests
     End Function
 
     ''' <summary>
-    ''' Shows the node's list and right-clicks it as the mouse does (the grid's mouse-up): on the first
-    ''' row showing the text, then the row menu's entry with the tag is clicked; with no row, below the
-    ''' rows, then the list's own menu entry with that caption. With no entry, the row is double-clicked
-    ''' through the X server instead. Returns the form that opens (not one open before).
+    ''' Shows the node's list and right-clicks it through the X server: on the first row showing the
+    ''' text, then the row menu's entry with the tag is clicked; with no row, below the rows, then the
+    ''' list's own menu entry with that caption. With no entry, the row is double-clicked through the
+    ''' X server instead. Returns the form that opens (not one open before).
     ''' </summary>
     Friend Shared Function Open(Of TForm As Form)(window As ConsoleWindow, serverNode As TreeNode, node As String, row As String, entry As String) As TForm
         window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).First(Function(n) n.Text = Localizer.Localize(node))
@@ -41,13 +41,14 @@ Public Class ConsoleFormTests
         If entry Is Nothing Then
             ' A double click on the row's cell, through the X server.
             Dim cell = grid.GetCellDisplayRectangle(grid.Rows(index).Cells.Cast(Of DataGridViewCell)().First(Function(c) CStr(c.FormattedValue) = row).ColumnIndex, index, True)
-            DoubleClick(grid.PointToScreen(cell.Location + New Drawing.Size(cell.Width \ 2, cell.Height \ 2)))
+            Click(grid.PointToScreen(cell.Location + New Drawing.Size(cell.Width \ 2, cell.Height \ 2)), 1, 2)
         Else
             Dim rowMenu As DevExpress.Utils.Menu.DXPopupMenu = Nothing
             Dim view = CType(list.MainView, GridView)
             Dim shown As EventHandler(Of PopupMenuShowingEventArgs) = Sub(s, e) rowMenu = e.Menu
             AddHandler view.PopupMenuShowing, shown
-            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0)})
+            Click(grid.PointToScreen(at), 3)
+            Assert.True(ConsoleHostTests.Pump(Function() rowMenu IsNot Nothing), $"{node}: the right click showed no menu")
             RemoveHandler view.PopupMenuShowing, shown
             If index >= 0 Then
                 rowMenu.HidePopup()
@@ -73,12 +74,12 @@ Public Class ConsoleFormTests
     Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
     Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
 
-    ''' <summary>Double-clicks the screen point with the left button through the X server, as the mouse does.</summary>
-    Friend Shared Sub DoubleClick(at As Drawing.Point)
+    ''' <summary>Clicks the screen point the given times with the button (1 left, 3 right) through the X server, as the mouse does.</summary>
+    Friend Shared Sub Click(at As Drawing.Point, button As UInteger, Optional times As Integer = 1)
         XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
-        For press = 1 To 2
-            XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)
-            XTestFakeButtonEvent(X, 1, False, UIntPtr.Zero)
+        For press = 1 To times
+            XTestFakeButtonEvent(X, button, True, UIntPtr.Zero)
+            XTestFakeButtonEvent(X, button, False, UIntPtr.Zero)
         Next
         XFlush(X)
     End Sub

@@ -46,7 +46,8 @@ Public Class ScheduleAndWaitTimeTests
                                                   End Function), "the schedule shows no list")
                 Dim menu As SchedulerPopupMenu = Nothing
                 AddHandler scheduler.PopupMenuShowing, Sub(s, e) menu = e.Menu
-                GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {New MouseEventArgs(MouseButtons.Right, 1, 5, list.Height - 5, 0)})
+                ConsoleFormTests.Click(list.PointToScreen(New Drawing.Point(5, list.Height - 5)), 3)
+                Assert.True(ConsoleHostTests.Pump(Function() menu IsNot Nothing), "the right click showed no menu")
                 menu.HidePopup()
 
                 ' The entry form is modal: a timer works in it, as the user would.
