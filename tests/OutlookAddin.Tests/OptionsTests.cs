@@ -20,7 +20,9 @@ namespace OutlookAddin.Tests
             using (var host = new OutlookHost())
             {
                 host.Connect(typeof(IpPbxOutlookAddin.AddinModule).Assembly.Location);
-                Options(host, showContact => showContact.SelectedIndex = 3);
+                host.Show();
+                // A click into the box, then Down to its last entry (external and internal callers).
+                Options(host, showContact => { XClick.At(showContact, showContact.ClientRectangle); XClick.Press("Down", "Down", "Down", "Down"); });
                 using (var key = Registry.CurrentUser.OpenSubKey(AddinOptionsProvider.KeyPath))
                 {
                     Assert.Equal(1, key.GetValue("IdentifyExternalCall"));
@@ -33,9 +35,12 @@ namespace OutlookAddin.Tests
             }
         }
 
-        /// <summary>Opens the Options dialog, works on the page's caller lookup box once it shows, and presses OK.</summary>
+        /// <summary>Clicks the host's Options… button, works on the page's caller lookup box once it shows, and clicks OK.</summary>
         private static void Options(OutlookHost host, Action<ComboBox> work)
         {
+            var ribbon = host.Controls.OfType<ToolStrip>().Single();
+            var options = ribbon.Items.Cast<ToolStripItem>().Single(b => b.Text == "Options…");
+            bool pressed = false;
             var timer = new Timer { Interval = 200 };
             timer.Tick += (s, e) =>
             {
@@ -44,10 +49,14 @@ namespace OutlookAddin.Tests
                 if (showContact == null || !showContact.Visible) return;
                 timer.Stop();
                 work(showContact);
-                dialog.Controls.OfType<Button>().Single(b => b.Text == "OK").PerformClick();
+                var ok = dialog.Controls.OfType<Button>().Single(b => b.Text == "OK");
+                XClick.At(ok, ok.ClientRectangle);
+                pressed = true;
             };
             timer.Start();
-            host.ShowOptions();
+            XClick.At(ribbon, options.Bounds);
+            Func<bool> open = () => System.Windows.Forms.Application.OpenForms.Cast<Form>().Any(f => f.Text == "Options");
+            for (DateTime limit = DateTime.Now.AddMinutes(2); !(pressed && !open()) && DateTime.Now < limit; ) System.Windows.Forms.Application.DoEvents();
             timer.Dispose();
         }
     }
