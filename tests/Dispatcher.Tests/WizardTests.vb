@@ -20,7 +20,8 @@ Public Class WizardTests
             "f.Show(); Application.DoEvents();",
             "Func<Control, IEnumerable<Control>> all = null;",
             "all = c => c.Controls.Cast<Control>().SelectMany(x => new[] { x }.Concat(all(x)));",
-            "Action next = () => { ((Button)all(f).First(c => c.Name == ""BTNNext"")).PerformClick(); Application.DoEvents(); };",
+            "Action next = () => { var page = all(f).First(c => c.Name == ""HostPanel"").Controls[0]; Dispatcher.Tests.XClick.At(all(f).First(c => c.Name == ""BTNNext""));",
+            "  for (var limit = DateTime.Now.AddMinutes(2); !f.IsDisposed && page.Parent != null && DateTime.Now < limit; ) Application.DoEvents(); };",
             "Action<string, string> type = (name, text) => { var c = all(f).First(x => x.Name == name); c.Focus(); Application.DoEvents(); c.Text = text; };",
             "next();",
             $"type(""UserTXT"", @"".\{account}""); type(""PasswordTXT"", ""Wizard-1"");",
@@ -28,7 +29,7 @@ Public Class WizardTests
             "next();"))
         Dim wizard = GetType(Dispatcher_Wizard.Form1).Assembly.Location
         Dim commands = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(wizard), "..", "..", "..", "..", "..", "stubs", "WindowsCommands"))
-        Dim start As New ProcessStartInfo("csharp", $"-r:""{wizard}"" -r:System.Windows.Forms ""{script}""") With {
+        Dim start As New ProcessStartInfo("csharp", $"-r:""{wizard}"" -r:""{GetType(XClick).Assembly.Location}"" -r:System.Windows.Forms ""{script}""") With {
             .UseShellExecute = False, .WorkingDirectory = Path.GetDirectoryName(wizard)}
         start.EnvironmentVariables("MONO_REGISTRY_PATH") = store
         start.EnvironmentVariables("PATH") = commands & ":" & Environment.GetEnvironmentVariable("PATH")

@@ -22,14 +22,15 @@ Public Class WizardTests
             "f.Show(); Application.DoEvents();",
             "Func<Control, IEnumerable<Control>> all = null;",
             "all = c => c.Controls.Cast<Control>().SelectMany(x => new[] { x }.Concat(all(x)));",
-            "Action next = () => { ((Button)all(f).First(c => c.Name == ""BTNNext"")).PerformClick(); Application.DoEvents(); };",
+            "Action next = () => { var page = all(f).First(c => c.Name == ""HostPanel"").Controls[0]; Wallboard.Tests.XClick.At(all(f).First(c => c.Name == ""BTNNext""));",
+            "  for (var limit = DateTime.Now.AddMinutes(2); !f.IsDisposed && page.Parent != null && DateTime.Now < limit; ) Application.DoEvents(); };",
             "next();",
             "all(f).First(c => c.Name == ""Dispatcher1"").Text = ""127.0.0.1"";",
             "all(f).First(c => c.Name == ""Dispatcher2"").Text = """";",
             "next();",
             "next();"))
         Dim wizard = GetType(WallboardWizard.Form1).Assembly.Location
-        Dim start As New ProcessStartInfo("csharp", $"-r:""{wizard}"" -r:System.Windows.Forms ""{script}""") With {
+        Dim start As New ProcessStartInfo("csharp", $"-r:""{wizard}"" -r:""{GetType(XClick).Assembly.Location}"" -r:System.Windows.Forms ""{script}""") With {
             .UseShellExecute = False, .WorkingDirectory = Path.GetDirectoryName(wizard)}
         start.EnvironmentVariables("MONO_REGISTRY_PATH") = store
         Using child = Process.Start(start)
