@@ -114,7 +114,8 @@ Public Class DesignerConsoleTests
                                          login.Tag = True
                                          login.Controls.Find("UserNameValue", True).Single().Text = ServerHost.ServerDatabase.AdministratorName
                                          login.Controls.Find("PasswordValue", True).Single().Text = ServerHost.ServerDatabase.AdministratorPassword
-                                         Call CType(login.Controls.Find("BTNOK", True).Single(), Button).PerformClick()
+                                         Dim ok = login.Controls.Find("BTNOK", True).Single()
+                                         Click(ok, New Drawing.Point(ok.Width \ 2, ok.Height \ 2))
                                      End If
                                      Shown(Of myCCControls.VersionInfo)()?.Close()
                                  End Sub
