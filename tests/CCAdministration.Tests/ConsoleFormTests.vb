@@ -50,15 +50,7 @@ Public Class ConsoleFormTests
             Click(grid.PointToScreen(at), 3)
             Assert.True(ConsoleHostTests.Pump(Function() rowMenu IsNot Nothing), $"{node}: the right click showed no menu")
             RemoveHandler view.PopupMenuShowing, shown
-            If index >= 0 Then
-                rowMenu.HidePopup()
-                rowMenu.Items.First(Function(i) CStr(i.Tag) = entry).PerformClick()
-            Else
-                Dim listMenu = CType(list.MenuManager, ComponentModel.Component).Container.Components.OfType(Of DevExpress.XtraBars.PopupMenu)().Single()
-                Dim strip = CType(GetType(DevExpress.XtraBars.PopupMenu).GetField("shownStrip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(listMenu), ContextMenuStrip)
-                strip.Close()
-                strip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = Localizer.Localize(entry)).PerformClick()
-            End If
+            ClickMenuItem(If(index >= 0, rowMenu.Items.First(Function(i) CStr(i.Tag) = entry).Caption, Localizer.Localize(entry)))
         End If
         Dim form As TForm = Nothing
         Assert.True(ConsoleHostTests.Pump(Function()
@@ -72,6 +64,8 @@ Public Class ConsoleFormTests
     Private Declare Function XFlush Lib "libX11" (display As IntPtr) As Integer
     Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (display As IntPtr, screen As Integer, x As Integer, y As Integer, delay As UIntPtr) As Integer
     Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
+    Private Declare Function XDefaultRootWindow Lib "libX11" (display As IntPtr) As IntPtr
+    Private Declare Function XQueryPointer Lib "libX11" (display As IntPtr, window As IntPtr, ByRef root As IntPtr, ByRef child As IntPtr, ByRef rootX As Integer, ByRef rootY As Integer, ByRef winX As Integer, ByRef winY As Integer, ByRef mask As UInteger) As Boolean
     Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
 
     ''' <summary>Clicks the screen point the given times with the button (1 left, 3 right) through the X server, as the mouse does.</summary>
@@ -82,6 +76,29 @@ Public Class ConsoleFormTests
             XTestFakeButtonEvent(X, button, False, UIntPtr.Zero)
         Next
         XFlush(X)
+    End Sub
+
+    ''' <summary>Clicks the button in its middle through the X server.</summary>
+    Friend Shared Sub ClickButton(button As Control)
+        Click(button.PointToScreen(New Drawing.Point(button.Width \ 2, button.Height \ 2)), 1)
+    End Sub
+
+    ''' <summary>Clicks the entry with the caption in the menu under the pointer (where a right click opens it) through the X server.</summary>
+    Friend Shared Sub ClickMenuItem(caption As String)
+        Dim menu As ToolStripDropDown = Nothing
+        Assert.True(ConsoleHostTests.Pump(Function()
+                                              ' The innermost window under the pointer is the menu's client window.
+                                              Dim root, under, child As IntPtr, rootX, rootY, winX, winY As Integer, mask As UInteger
+                                              child = XDefaultRootWindow(X)
+                                              Do Until child = IntPtr.Zero
+                                                  under = child
+                                                  XQueryPointer(X, under, root, child, rootX, rootY, winX, winY, mask)
+                                              Loop
+                                              menu = TryCast(Control.FromChildHandle(under), ToolStripDropDown)
+                                              Return menu IsNot Nothing
+                                          End Function, 3), "no menu under the pointer")
+        Dim item = menu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = caption)
+        Click(menu.PointToScreen(item.Bounds.Location + New Drawing.Size(item.Width \ 2, item.Height \ 2)), 1)
     End Sub
 
     Friend Shared Sub Type(form As Form, field As String, text As String)
@@ -105,24 +122,24 @@ Public Class ConsoleFormTests
                 Type(admin, "NameValue", "T29 Admin")
                 Type(admin, "Password1Value", "pw")
                 Type(admin, "Password2Value", "pw")
-                CType(admin.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                ClickButton(admin.Controls.Find("BTNSave", True).Single())
                 Assert.True(Stored("SELECT COUNT(*) FROM Managers WHERE Name = 'T29 Admin'"), "no administrator")
 
                 Dim group = Open(Of CCAdministrationSnapin.SkillGroupForm)(window, serverNode, "SkillGroups", Nothing, "Add")
                 Type(group, "NameValue", "T29 Group")
-                CType(group.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                ClickButton(group.Controls.Find("BTNSave", True).Single())
                 Assert.True(Stored("SELECT COUNT(*) FROM SkillGroup WHERE Name = 'T29 Group'"), "no skill group")
 
                 Dim skill = Open(Of CCAdministrationSnapin.SkillForm)(window, serverNode, "Skills", "PRIVATE", "ADD")
                 Type(skill, "NameValue", "T29 Skill")
-                CType(skill.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                ClickButton(skill.Controls.Find("BTNSave", True).Single())
                 Dim acd = Open(Of CCAdministrationSnapin.ACDConfigurationForm)(window, serverNode, "ACDs", "T29 Skill", "PROPERTY")
                 CType(acd.Controls.Find("KeepConversationsAliveCheckEdit", True).Single(), CheckBox).Checked = True
-                CType(acd.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                ClickButton(acd.Controls.Find("BTNSave", True).Single())
                 Assert.True(Stored("SELECT COUNT(*) FROM SkillConfigurations WHERE Name = 'T29 Skill' AND KeepConversationsAliveWhenACDisClosed = 1"), "the ACD's configuration is not stored")
                 Dim campaign = Open(Of CCAdministrationSnapin.CampaignConfigurationForm)(window, serverNode, "Campaigns", "T29 Skill", "PROPERTY")
                 CType(campaign.Controls.Find("DropCallOnNoAgentCB", True).Single(), CheckBox).Checked = True
-                CType(campaign.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                ClickButton(campaign.Controls.Find("BTNSave", True).Single())
                 Assert.True(Stored("SELECT COUNT(*) FROM CampaignConfiguration WHERE CampaignName = 'T29 Skill' AND DropCallOnNoAgent = 1"), "the campaign's configuration is not stored")
             End Sub)
     End Sub

@@ -34,14 +34,13 @@ Public Class ConsoleHostTests
                                              loginAnswered = True
                                              form.Controls.Find("UserNameValue", True).Single().Text = ServerDatabase.AdministratorName
                                              form.Controls.Find("PasswordValue", True).Single().Text = ServerDatabase.AdministratorPassword
-                                             Call CType(form.Controls.Find("BTNOK", True).Single(), Button).PerformClick()
+                                             ConsoleFormTests.ClickButton(form.Controls.Find("BTNOK", True).Single())
                                          ElseIf TypeOf form Is myCCControls.VersionInfo Then
                                              form.Close()
                                          ElseIf (TypeOf form Is CCAdministrationSnapin.CleanDatabaseForm OrElse TypeOf form Is CCAdministrationSnapin.SaveForm) AndAlso form.Visible AndAlso form.Tag Is Nothing Then
-                                             ' Database maintenance with its defaults, and its question: OK, once the tick has returned.
+                                             ' Database maintenance with its defaults, and its question: OK.
                                              form.Tag = True
-                                             Dim ok = CType(form.Controls.Find("BTN_OK", True).Single(), Button)
-                                             form.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
+                                             ConsoleFormTests.ClickButton(form.Controls.Find("BTN_OK", True).Single())
                                          End If
                                      Next
                                  End Sub
@@ -98,8 +97,8 @@ Public Class ConsoleHostTests
     End Sub
 
     ''' <summary>
-    ''' The server node's actions (CreateActionItems) as the console runs them: Config and Show open
-    ''' the server settings editable and read-only, the licence manager opens, the activity-answer
+    ''' The server node's actions (CreateActionItems), clicked in the actions pane: Config opens the
+    ''' server settings editable, the licence manager opens, the activity-answer
     ''' state is stored with the administrator, a backup request is answered, the backup list opens,
     ''' the database maintenance is answered, Disconnect removes the server.
     ''' </summary>
@@ -109,23 +108,30 @@ Public Class ConsoleHostTests
                         Dim node = DirectCast(serverNode.Tag, CCAdministrationSnapin.AdministrationSnapin)
                         ' The pane offers the actions once the server's data is in (Show only to a read-only administrator).
                         Assert.True(Pump(Function() node.ActionsPaneItems.OfType(Of Action)().Any(Function(a) CStr(a.Tag) = "CONFIG")), "no server actions")
-                        Dim run = Sub(tag As String) GetType(ScopeNode).GetMethod("DoAction", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(node, {New Action With {.Tag = tag}})
-                        Dim saveShown = Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.ServerDataForm)().Select(Function(f) f.Controls.Find("BTNSave", True).Single().Visible).ToList()
-                        run("CONFIG")
-                        run("SHOW")
-                        Assert.Equal({True, False}, saveShown())
-                        run("LICMANAGER")
-                        Assert.True(Pump(Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.LicenseManager)().Single().Controls.Find("FeatureGridControl", True).Single().Visible), "the licence manager shows no features")
-                        run("ACTIVITYANSWERESTATE")
-                        Assert.True(Pump(Function() Server.Rows("SELECT COUNT(*) FROM Managers WHERE ID = 1 AND PauseAnswereState = 1").SequenceEqual({"1"})), "the state was not stored")
-                        run("CREATEBACKUP")
-                        Assert.True(Pump(Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.InfoForm)().Any(Function(f) f.Text = wellevex.Localization.Localizer.Localize("Backup"))), "no answer to the backup")
-                        run("BACKUP")
+                        ' The root double-clicked in the scope tree opens; the server node clicked there shows its actions as links in the host's actions pane.
+                        Dim clickNode = Sub(treeNode As TreeNode, times As Integer) ConsoleFormTests.Click(window.ScopeTree.PointToScreen(treeNode.Bounds.Location + New Drawing.Size(5, treeNode.Bounds.Height \ 2)), 1, times)
+                        If Not serverNode.IsVisible Then clickNode(serverNode.Parent, 2)
+                        Assert.True(Pump(Function() serverNode.IsVisible), "the scope tree's root did not open")
+                        clickNode(serverNode, 1)
+                        Dim run = Sub(action As String, done As Func(Of Boolean), failure As String)
+                                      ' The server's answers to the last action rebuild the pane; a click in a rebuild is lost, so the link must have stood a second.
+                                      Dim link As LinkLabel = Nothing, since = DateTime.Now
+                                      Assert.True(Pump(Function()
+                                                           Dim shown = ConsoleFormTests.Find(Of LinkLabel)(window).SingleOrDefault(Function(l) l.Text = wellevex.Localization.Localizer.Localize(action))
+                                                           If shown IsNot link Then link = shown : since = DateTime.Now
+                                                           Return link IsNot Nothing AndAlso DateTime.Now > since.AddSeconds(1)
+                                                       End Function), $"the actions pane shows no {action}")
+                                      ConsoleFormTests.Click(link.PointToScreen(New Drawing.Point(5, link.Height \ 2)), 1)
+                                      Assert.True(Pump(done), failure)
+                                  End Sub
+                        run("Config", Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.ServerDataForm)().Any(Function(f) f.Controls.Find("BTNSave", True).Single().Visible), "Config opened no editable server settings")
+                        run("LicManager", Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.LicenseManager)().Any(Function(f) f.Controls.Find("FeatureGridControl", True).Single().Visible), "the licence manager shows no features")
+                        run("ActivityAnswereState", Function() Server.Rows("SELECT COUNT(*) FROM Managers WHERE ID = 1 AND PauseAnswereState = 1").SequenceEqual({"1"}), "the state was not stored")
+                        run("CreateBackup", Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.InfoForm)().Any(Function(f) f.Text = wellevex.Localization.Localizer.Localize("Backup")), "no answer to the backup")
+                        run("Backup", Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.Backup)().Any(), "the backup list did not open")
                         Assert.Single(Application.OpenForms.OfType(Of CCAdministrationSnapin.Backup)())
-                        run("MAINTENANCE")
-                        Assert.True(Pump(Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.InfoForm)().Any(Function(f) f.Text = wellevex.Localization.Localizer.Localize("DatabaseCleanResult"))), "no answer to the maintenance")
-                        run("DISCONNECT")
-                        Assert.DoesNotContain(node, window.SnapIn.RootNode.Children)
+                        run("MAINTENANCE", Function() Application.OpenForms.OfType(Of CCAdministrationSnapin.InfoForm)().Any(Function(f) f.Text = wellevex.Localization.Localizer.Localize("DatabaseCleanResult")), "no answer to the maintenance")
+                        run("Disconnect", Function() Not window.SnapIn.RootNode.Children.Contains(node), "the server was not removed")
                         Assert.DoesNotContain(SharedFunctions.Servers, Function(s) s.Server = "127.0.0.1")
                     End Sub)
     End Sub

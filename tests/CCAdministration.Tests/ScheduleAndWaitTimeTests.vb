@@ -21,7 +21,7 @@ Public Class ScheduleAndWaitTimeTests
     Private Sub AddSkill(window As ConsoleWindow, serverNode As TreeNode, name As String)
         Dim skill = ConsoleFormTests.Open(Of CCAdministrationSnapin.SkillForm)(window, serverNode, "Skills", "PRIVATE", "ADD")
         ConsoleFormTests.Type(skill, "NameValue", name)
-        CType(skill.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+        ConsoleFormTests.ClickButton(skill.Controls.Find("BTNSave", True).Single())
         Assert.True(ConsoleHostTests.Pump(Function() Server.Rows($"SELECT COUNT(*) FROM Skills WHERE Name = '{name}'").SequenceEqual({"1"}), 120), "no skill")
     End Sub
 
@@ -48,7 +48,6 @@ Public Class ScheduleAndWaitTimeTests
                 AddHandler scheduler.PopupMenuShowing, Sub(s, e) menu = e.Menu
                 ConsoleFormTests.Click(list.PointToScreen(New Drawing.Point(5, list.Height - 5)), 3)
                 Assert.True(ConsoleHostTests.Pump(Function() menu IsNot Nothing), "the right click showed no menu")
-                menu.HidePopup()
 
                 ' The entry form is modal: a timer works in it, as the user would.
                 Dim listed As String() = Nothing
@@ -60,12 +59,13 @@ Public Class ScheduleAndWaitTimeTests
                                                entryForm.Stop()
                                                CType(page.Parent, TabControl).SelectedTab = page
                                                listed = ConsoleFormTests.Find(Of DataGridView)(page).Single().Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).FormattedValue)).ToArray()
-                                               CType(form.AcceptButton, Button).PerformClick()
+                                               ConsoleFormTests.ClickButton(form.AcceptButton)
                                            End Sub
                 entryForm.Start()
-                menu.Items.First(Function(i) i.Caption = Localizer.Localize("CalendarNewEntry")).PerformClick()
+                ConsoleFormTests.ClickMenuItem(Localizer.Localize("CalendarNewEntry"))
+                Assert.True(ConsoleHostTests.Pump(Function() listed IsNot Nothing), "no entry form")
                 Assert.Contains("T37 Skill", listed)
-                CType(group.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                ConsoleFormTests.ClickButton(group.Controls.Find("BTNSave", True).Single())
 
                 Dim skillId = CInt(Server.Rows("SELECT ID FROM Skills WHERE Name = 'T37 Skill'").Single())
                 Dim schedule As RentaRen.RentaRen(Of Dictionary(Of Integer, Struct_SkillQualificationEntry)) = Nothing
@@ -94,7 +94,7 @@ Public Class ScheduleAndWaitTimeTests
                 Assert.Equal("00:00:00", acd.Controls.Find("WaitTimeThresholdValue", True).Single().Text)
                 Dim api = CType(acd.GetType().GetField("_API", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(acd), wellevex.AdminAPI)
                 ConsoleFormTests.Type(acd, "MaxWaitTimeValue", "00:02:00")
-                CType(acd.Controls.Find("BTNSave", True).Single(), Button).PerformClick()
+                ConsoleFormTests.ClickButton(acd.Controls.Find("BTNSave", True).Single())
                 Assert.True(ConsoleHostTests.Pump(Function() Server.Rows("SELECT COUNT(*) FROM SkillConfigurations WHERE Name = 'T37 ACD' AND MaxWaitTime = 120 AND WaitTimeThreshold = 0").SequenceEqual({"1"}), 120), "the typed maximum wait is not stored")
                 ' Reopened once the console's list took the server's saved ACD (its messages come on another thread).
                 Assert.True(ConsoleHostTests.Pump(Function()
