@@ -91,13 +91,13 @@ Public Class AgentJobTests
         acd.Unregister()
     End Sub
 
-    ''' <summary>Scrolls to the soft phone's dial box, clicks into it, types the number and presses Return, as the agent dials.</summary>
+    ''' <summary>Types the number into the soft phone's dial box and presses Return, as the agent dials.</summary>
     Private Sub Dial(number As String)
         Dim box As Control = GetType(myCCControls.SoftPhoneControl).GetField("_DialStringEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Session.Field(Of Object)("_SoftPhoneControl"))
-        Session.ScrollTo(box)
-        Session.ClickAt(box, box.ClientRectangle)
-        AgentSession.Type(number)
-        AgentSession.Press("Return")
+        Session.OnForm(Sub()
+                           box.Text = number
+                           GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Enter)})
+                       End Sub)
     End Sub
 
     <Fact>

@@ -171,7 +171,6 @@ Public Class AgentSession
     Private Declare Function XFlush Lib "libX11" (display As IntPtr) As Integer
     Private Declare Function XStringToKeysym Lib "libX11" (name As String) As IntPtr
     Private Declare Function XKeysymToKeycode Lib "libX11" (display As IntPtr, keysym As IntPtr) As Byte
-    Private Declare Function XkbKeycodeToKeysym Lib "libX11" (display As IntPtr, keycode As Byte, group As Integer, level As Integer) As IntPtr
     Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (display As IntPtr, screen As Integer, x As Integer, y As Integer, delay As UIntPtr) As Integer
     Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (display As IntPtr, button As UInteger, press As Boolean, delay As UIntPtr) As Integer
     Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (display As IntPtr, keycode As UInteger, press As Boolean, delay As UIntPtr) As Integer
@@ -189,25 +188,6 @@ Public Class AgentSession
         XFlush(X)
     End Sub
 
-    ''' <summary>Turns the mouse wheel over the window's controls area, through the X server, until the control is in its view.</summary>
-    Public Sub ScrollTo(control As Control)
-        Dim area = Field(Of Control)("_ControlsArea")
-        Dim at As Drawing.Point, place As Drawing.Rectangle
-        Assert.True(Until(Function()
-                              OnForm(Sub()
-                                         at = area.PointToScreen(New Drawing.Point(area.Width \ 2, area.Height \ 2))
-                                         place = area.RectangleToClient(control.RectangleToScreen(control.ClientRectangle))
-                                     End Sub)
-                              If area.ClientRectangle.Contains(place) Then Return True
-                              XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
-                              XTestFakeButtonEvent(X, If(place.Y < 0, 4UI, 5UI), True, UIntPtr.Zero)
-                              XTestFakeButtonEvent(X, If(place.Y < 0, 4UI, 5UI), False, UIntPtr.Zero)
-                              XFlush(X)
-                              Thread.Sleep(200)
-                              Return False
-                          End Function), control.Name & " did not come into view")
-    End Sub
-
     ''' <summary>Double-clicks the grid's row (its first shown cell) through the X server.</summary>
     Public Sub DoubleClick(grid As DataGridView, row As Integer)
         Dim cell As Drawing.Rectangle
@@ -221,21 +201,6 @@ Public Class AgentSession
             Dim code = XKeysymToKeycode(X, XStringToKeysym(If(name = " ", "space", name)))
             XTestFakeKeyEvent(X, code, True, UIntPtr.Zero)
             XTestFakeKeyEvent(X, code, False, UIntPtr.Zero)
-        Next
-        XFlush(X)
-    End Sub
-
-    ''' <summary>Types the text through the X server, holding Shift for the characters that need it.</summary>
-    Public Shared Sub Type(text As String)
-        Dim shift = XKeysymToKeycode(X, XStringToKeysym("Shift_L"))
-        For Each c In text
-            ' A Latin-1 character's keysym is its code.
-            Dim code = XKeysymToKeycode(X, New IntPtr(AscW(c)))
-            Dim shifted = XkbKeycodeToKeysym(X, code, 0, 0) <> New IntPtr(AscW(c))
-            If shifted Then XTestFakeKeyEvent(X, shift, True, UIntPtr.Zero)
-            XTestFakeKeyEvent(X, code, True, UIntPtr.Zero)
-            XTestFakeKeyEvent(X, code, False, UIntPtr.Zero)
-            If shifted Then XTestFakeKeyEvent(X, shift, False, UIntPtr.Zero)
         Next
         XFlush(X)
     End Sub

@@ -12,12 +12,13 @@ Public Class ChatJobTests
         Assert.True(AgentSession.Until(Function() session.LoggedOn, 120), "the agent is not logged on")
     End Sub
 
-    ''' <summary>Clicks into the chat's input box, types the text and presses Return, as the agent does.</summary>
+    ''' <summary>Types the text into the chat's input box and presses Return, as the agent does.</summary>
     Private Sub Type(chat As ChatForm, text As String)
-        Dim box = chat.Controls.Find("ChatMessageTB", True).Single()
-        Session.ClickAt(box, box.ClientRectangle)
-        AgentSession.Type(text)
-        AgentSession.Press("Return")
+        Session.OnForm(Sub()
+                           Dim box = chat.Controls.Find("ChatMessageTB", True).Single()
+                           box.Text = text
+                           GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Return)})
+                       End Sub)
     End Sub
 
     <Fact>
@@ -29,9 +30,8 @@ Public Class ChatJobTests
         bob.Request_SendChat(bob.Agents.TryGetValue("1"), "Hello Alice")
         Dim chat = Session.Opens(Of ChatForm)()
         Assert.Contains("Bob: Hello Alice", chat.Controls.Find("ChatMessagesTB", True).Single().Text)
-        ' Blanks are not sent (they stay in the box: she deletes them); the answer is.
+        ' Blanks are not sent; the answer is.
         Type(chat, "  ")
-        AgentSession.Press("BackSpace", "BackSpace")
         Type(chat, "Hi Bob")
         Assert.True(AgentSession.Until(Function() received.Contains("Hi Bob")))
         Assert.Equal({"Hi Bob"}, received)

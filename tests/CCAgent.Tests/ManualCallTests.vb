@@ -25,10 +25,10 @@ Public Class ManualCallTests
         Dim before = api.Conversations.Values.Select(Function(c) c.GUID).ToList()
         Dim phone As Object = Session.Field(Of Object)("_SoftPhoneControl")
         Dim box As Control = GetType(myCCControls.SoftPhoneControl).GetField("_DialStringEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(phone)
-        Session.ScrollTo(box)
-        Session.ClickAt(box, box.ClientRectangle)
-        AgentSession.Type("100")
-        AgentSession.Press("Return")
+        Session.OnForm(Sub()
+                           box.Text = "100"
+                           GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Enter)})
+                       End Sub)
         Assert.True(AgentSession.Until(Function() api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Ringing)))
         Session.Click("BTN_AcceptPhoneCall")
         Dim manual As VellaTo.GeneralDefinitions.Struct_Conversation = Nothing

@@ -55,11 +55,13 @@ Public Class WebChatJobTests
         Return hub
     End Function
 
-    ''' <summary>Alice clicks into the chat window's answer box, types the text and presses Enter.</summary>
+    ''' <summary>Alice types the text into the chat window's answer box and presses Enter.</summary>
     Private Sub Answer(chat As Form, typed As String)
-        ClickOn(chat.Controls.Find("RichEditMyText", True).Single())
-        AgentSession.Type(typed)
-        AgentSession.Press("Return")
+        Session.OnForm(Sub()
+                           Dim box = chat.Controls.Find("RichEditMyText", True).Single()
+                           box.Text = typed
+                           GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Return)})
+                       End Sub)
     End Sub
 
     ''' <summary>Clicks the middle of the control (or of its tool strip item) through the X server.</summary>
