@@ -394,6 +394,15 @@ Partial Public Class AdminAPI
         CampaignsInState.TryRemove(VellaTo.CampaignState.InConfiguration, Nothing)
     End Sub
 
+    ''' <summary>Handles <see cref="MSG_BoilerPlate"/> (sent after a save) and updates or adds it in <see cref="BoilerPlates"/>.</summary>
+    Public Sub HandleMessage(Message As MSG_BoilerPlate)
+        BoilerPlates.AddOrUpdate(Message.BoilerPlate)
+    End Sub
+    ''' <summary>Handles <see cref="MSG_BoilerPlate_By_ID"/> (the answer to <see cref="Request_GetBoilerPlate"/>) and updates or adds it in <see cref="BoilerPlates"/>.</summary>
+    Public Sub HandleMessage(Message As MSG_BoilerPlate_By_ID)
+        BoilerPlates.AddOrUpdate(Message.BoilerPlate)
+    End Sub
+
     ''' <summary>Asks for one boilerplate with its contents.</summary>
     Public Sub Request_GetBoilerPlate(ID As Integer)
         Try

@@ -160,6 +160,28 @@ Public Class ConsoleFormTests
     End Sub
 
     ''' <summary>
+    ''' A boilerplate saved in its form (Add in the list's menu, a text for a language) is listed at
+    ''' once; its form, opened again by a double click on its row, shows the saved text.
+    ''' </summary>
+    <Fact>
+    Public Sub ASavedBoilerplateIsListedAndItsFormShowsItsText()
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Admin_Save_Language(New VellaTo.GeneralDefinitions.Struct_Language With {.ID = -1, .Name = "T47 English"})
+        NodeJobTests.WaitFor(Function() api.Languages.Any(Function(l) l.Name = "T47 English"))
+        api.Request_Admin_Unregister()
+        api.Stop()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim form = Open(Of CCAdministrationSnapin.BoilerPlateForm)(window, serverNode, "BoilerPlates", Nothing, "Add")
+                Type(form, "NameEdit", "T47 Greeting")
+                Find(Of DevExpress.XtraRichEdit.RichEditControl)(form).Single().Text = "Hello %AGENTNAME%"
+                ClickButton(form.Controls.Find("BTNSave", True).Single())
+                form = Open(Of CCAdministrationSnapin.BoilerPlateForm)(window, serverNode, "BoilerPlates", "T47 Greeting", Nothing)
+                Assert.True(ConsoleHostTests.Pump(Function() Find(Of DevExpress.XtraRichEdit.RichEditControl)(form).Single().Text = "Hello %AGENTNAME%"), "the form shows no saved text")
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Passive, then Active, as the server node's actions send them: the server (its PBX cluster member
     ''' 127.0.0.1 saved as Config → PBX cluster does) reports each to the dispatcher there, which sends it
     ''' back; the server takes it as its own state and tells the console.
