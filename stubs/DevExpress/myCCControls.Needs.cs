@@ -521,7 +521,7 @@ namespace DevExpress.XtraGrid
         object dataSource;
         BaseView mainView;
         internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, AllowUserToAddRows = false, ReadOnly = true, SelectionMode = DataGridViewSelectionMode.FullRowSelect, RowHeadersVisible = false, AutoGenerateColumns = true };
-        public GridControl() { Controls.Add(Grid); }
+        public GridControl() { Controls.Add(Grid); AddFilterPanel(); }
         public object DataSource { get { return dataSource; } set { dataSource = value; if (mainView is ColumnView cv && cv.Columns.Count == 0) cv.PopulateColumns(); Grid.DataSource = value; (mainView as ColumnView)?.Bind(); } }
         public string DataMember { get { return Grid.DataMember; } set { Grid.DataMember = value; } }
         public BaseView MainView { get { return mainView; } set { mainView = value; if (value != null) { value.GridControl = this; ViewSet(value); } } }
@@ -1833,15 +1833,19 @@ namespace DevExpress.XtraGrid.Views.Grid
                 e.Handled = args.Handled;
             };
             grid.RowPrePaint += (s, e) => { if (CalcRowHeight != null) { var args = new RowHeightEventArgs(e.RowIndex, grid.Rows[e.RowIndex].Height); CalcRowHeight(this, args); if (args.RowHeight > 0 && args.RowHeight != grid.Rows[e.RowIndex].Height) grid.Rows[e.RowIndex].Height = args.RowHeight; } };
-            grid.MouseUp += (s, e) =>
+            // A right click on the rows or on the grid's filter panel (in the grid's points).
+            MouseEventHandler popup = (s, e) =>
             {
                 if (e.Button != MouseButtons.Right || PopupMenuShowing == null) return;
-                var hit = grid.HitTest(e.X, e.Y);
-                var info = new DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo { HitPoint = e.Location, RowHandle = hit.RowIndex >= 0 ? hit.RowIndex : ColumnView.InvalidRowHandle, InColumn = hit.Type == DataGridViewHitTestType.ColumnHeader };
+                var at = s == grid ? e.Location : grid.PointToClient(((Control)s).PointToScreen(e.Location));
+                var hit = grid.HitTest(at.X, at.Y);
+                var info = new DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo { HitPoint = at, RowHandle = hit.RowIndex >= 0 ? hit.RowIndex : ColumnView.InvalidRowHandle, InColumn = hit.Type == DataGridViewHitTestType.ColumnHeader, InFilterPanel = s != grid };
                 var args = new PopupMenuShowingEventArgs(info, new DevExpress.XtraGrid.Menu.GridViewMenu(this));
                 PopupMenuShowing(this, args);
-                if (args.Allow && args.Menu != null && args.Menu.Items.Count > 0) args.Menu.Show(grid, e.Location);
+                if (args.Allow && args.Menu != null && args.Menu.Items.Count > 0) args.Menu.Show(grid, at);
             };
+            grid.MouseUp += popup;
+            GridControl.FilterPanel.MouseUp += popup;
             AttachMore(grid);
             AttachAdministration(grid);
         }
@@ -2317,7 +2321,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public string ActiveFilterString
         {
             get { return (Grid?.DataSource as DataTable)?.DefaultView.RowFilter ?? (Grid?.DataSource as DataView)?.RowFilter ?? string.Empty; }
-            set { if (Grid?.DataSource is DataTable t) t.DefaultView.RowFilter = value ?? string.Empty; else if (Grid?.DataSource is DataView v) v.RowFilter = value ?? string.Empty; }
+            set { if (Grid?.DataSource is DataTable t) t.DefaultView.RowFilter = value ?? string.Empty; else if (Grid?.DataSource is DataView v) v.RowFilter = value ?? string.Empty; ShowFilterPanel(); }
         }
 
         public int ViewRowHandleToDataSourceIndex(int rowHandle) => GetDataSourceRowIndex(rowHandle);
@@ -3021,7 +3025,25 @@ namespace DevExpress.XtraGrid.Views.Base
                 activeFilterEnabled = value;
                 if (!value) { disabledFilter = ActiveFilterString; ActiveFilterString = string.Empty; }
                 else if (disabledFilter != null) { ActiveFilterString = disabledFilter; disabledFilter = null; }
+                ShowFilterPanel();
             }
+        }
+
+        /// <summary>The grid's filter panel shows the main view's filter while one is set (on or off), unless ShowFilterPanelMode is Never.</summary>
+        void ShowFilterPanel()
+        {
+            if (GridControl?.MainView != this) return;
+            var filter = activeFilterEnabled ? ActiveFilterString : disabledFilter;
+            GridControl.FilterPanel.Visible = !string.IsNullOrEmpty(filter) && OptionsView.ShowFilterPanelMode != ShowFilterPanelMode.Never;
+            GridControl.FilterEnabled.Checked = activeFilterEnabled;
+            GridControl.FilterText.Text = filter;
+        }
+
+        /// <summary>The filter panel's check box turns the filter off and on.</summary>
+        internal void FilterEnabledClicked(bool enabled)
+        {
+            ActiveFilterEnabled = enabled;
+            ColumnFilterChanged?.Invoke(this, EventArgs.Empty);
         }
 
         GridColumnSortInfoCollection sortInfo;
@@ -3057,6 +3079,17 @@ namespace DevExpress.XtraGrid
     public partial class GridControl
     {
         public object MenuManager { get; set; }
+
+        /// <summary>The filter panel below the rows: the main view's filter text and a check box that turns the filter off and on.</summary>
+        internal readonly Panel FilterPanel = new Panel { Dock = DockStyle.Bottom, Height = 24, Visible = false };
+        internal readonly CheckBox FilterEnabled = new CheckBox { AutoSize = true, Location = new Point(4, 4) };
+        internal readonly Label FilterText = new Label { AutoSize = true, Location = new Point(24, 5) };
+        void AddFilterPanel()
+        {
+            FilterPanel.Controls.AddRange(new Control[] { FilterEnabled, FilterText });
+            Controls.Add(FilterPanel);
+            FilterEnabled.Click += (s, e) => (mainView as ColumnView)?.FilterEnabledClicked(FilterEnabled.Checked);
+        }
     }
 }
 

@@ -160,6 +160,33 @@ Public Class ConsoleFormTests
     End Sub
 
     ''' <summary>
+    ''' The Agents list shows logged-on agents only; once its filter panel's check box is cleared
+    ''' (through the X server) an agent who is not logged on is listed, and a double click opens its form.
+    ''' </summary>
+    <Fact>
+    Public Sub AnAgentNotLoggedOnIsShownOnceTheFilterIsTurnedOff()
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Admin_Save_Agents(api.Agents.Cast(Of VellaTo.GeneralDefinitions.Struct_Agent)().Concat({New VellaTo.GeneralDefinitions.Struct_Agent With {
+            .ID = 48001, .Name = "T48 Agent", .Profile = New VellaTo.GeneralDefinitions.Struct_AgentProfile, .ProfileGroups = "", .SkillGroups = "", .LanguageGroups = "",
+            .Active = True, .LastSkin = "Whiteprint", .LastState = TriState.UseDefault, .LastHeight = 300, .LastWidth = 600}}))
+        NodeJobTests.WaitFor(Function() api.Agents.Any(Function(a) a.Name = "T48 Agent"))
+        api.Request_Admin_Unregister()
+        api.Stop()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = Localizer.Localize("Agents"))
+                Dim filterOn As CheckBox = Nothing
+                Assert.True(ConsoleHostTests.Pump(Function()
+                                                      filterOn = Find(Of CheckBox)(window).FirstOrDefault(Function(c) TypeOf c.Parent.Parent Is DevExpress.XtraGrid.GridControl AndAlso c.Visible AndAlso c.Checked)
+                                                      Return filterOn IsNot Nothing
+                                                  End Function), "the Agents list shows no filter panel")
+                ClickButton(filterOn)
+                Dim agent = Open(Of CCAdministrationSnapin.UsersForm)(window, serverNode, "Agents", "T48 Agent", Nothing)
+                Assert.Equal("T48 Agent", agent.Agent.Name)
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Passive, then Active, as the server node's actions send them: the server (its PBX cluster member
     ''' 127.0.0.1 saved as Config → PBX cluster does) reports each to the dispatcher there, which sends it
     ''' back; the server takes it as its own state and tells the console.
