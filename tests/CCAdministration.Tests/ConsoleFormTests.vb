@@ -183,6 +183,9 @@ Public Class ConsoleFormTests
                 ClickButton(filterOn)
                 Dim agent = Open(Of CCAdministrationSnapin.UsersForm)(window, serverNode, "Agents", "T48 Agent", Nothing)
                 Assert.Equal("T48 Agent", agent.Agent.Name)
+                ' Cancel closes it unsaved: another close asks to save, and the save would delay the console's logoff past the next test's login.
+                ClickButton(agent.Controls.Find("BTNCancel", True).Single())
+                Assert.True(ConsoleHostTests.Pump(Function() Not agent.Visible), "Cancel left the agent's form open")
             End Sub)
     End Sub
 
