@@ -160,6 +160,33 @@ Public Class ConsoleFormTests
     End Sub
 
     ''' <summary>
+    ''' Passive, then Active, as the server node's actions send them: the server (its PBX cluster member
+    ''' 127.0.0.1 saved as Config → PBX cluster does) reports each to the dispatcher there, which sends it
+    ''' back; the server takes it as its own state and tells the console.
+    ''' </summary>
+    <Fact>
+    Public Sub PassiveAndActiveBecomeTheServersState()
+        Dim dispatcher As New Global.Dispatcher.DispatcherMessaging(6004)
+        dispatcher.StartListening()
+        Dim api = NodeJobTests.LoggedIn()
+        Try
+            api.ServerConfiguration.PBXClusterMembers.Add(New VellaTo.GeneralDefinitions.Struct_PBXClusterMember With {.PBXServer = "127.0.0.1", .PBXType = PbxType.Swyx_11})
+            api.Request_Admin_Set_ServerData(api.ServerConfiguration)
+            Assert.True(SpinWait.SpinUntil(Function() Global.Dispatcher.GlobalElements.MCCServer(wellevex.ServerType.Master) IsNot Nothing, 60000), "the server did not report to the dispatcher")
+            For Each state In {ServerState.Passive, ServerState.Active}
+                api.SendMessage(New VellaTo.DispatcherMessaging.MSG_Dispatcher_ServerState With {.ServerAddress = api.ServerName, .State = state})
+                Assert.True(SpinWait.SpinUntil(Function() api.ServerConfiguration.State = state, 60000), $"the server's state is not {state}")
+            Next
+        Finally
+            dispatcher.StopListening(wellevex.UnregisterReason.ServerStopped)
+            api.ServerConfiguration.PBXClusterMembers.Clear()
+            api.Request_Admin_Set_ServerData(api.ServerConfiguration)
+            api.Request_Admin_Unregister()
+            api.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The Agents list shows logged-on agents only; once its filter panel's check box is cleared
     ''' (through the X server) an agent who is not logged on is listed, and a double click opens its form.
     ''' </summary>
@@ -187,32 +214,5 @@ Public Class ConsoleFormTests
                 ClickButton(agent.Controls.Find("BTNCancel", True).Single())
                 Assert.True(ConsoleHostTests.Pump(Function() Not agent.Visible), "Cancel left the agent's form open")
             End Sub)
-    End Sub
-
-    ''' <summary>
-    ''' Passive, then Active, as the server node's actions send them: the server (its PBX cluster member
-    ''' 127.0.0.1 saved as Config → PBX cluster does) reports each to the dispatcher there, which sends it
-    ''' back; the server takes it as its own state and tells the console.
-    ''' </summary>
-    <Fact>
-    Public Sub PassiveAndActiveBecomeTheServersState()
-        Dim dispatcher As New Global.Dispatcher.DispatcherMessaging(6004)
-        dispatcher.StartListening()
-        Dim api = NodeJobTests.LoggedIn()
-        Try
-            api.ServerConfiguration.PBXClusterMembers.Add(New VellaTo.GeneralDefinitions.Struct_PBXClusterMember With {.PBXServer = "127.0.0.1", .PBXType = PbxType.Swyx_11})
-            api.Request_Admin_Set_ServerData(api.ServerConfiguration)
-            Assert.True(SpinWait.SpinUntil(Function() Global.Dispatcher.GlobalElements.MCCServer(wellevex.ServerType.Master) IsNot Nothing, 60000), "the server did not report to the dispatcher")
-            For Each state In {ServerState.Passive, ServerState.Active}
-                api.SendMessage(New VellaTo.DispatcherMessaging.MSG_Dispatcher_ServerState With {.ServerAddress = api.ServerName, .State = state})
-                Assert.True(SpinWait.SpinUntil(Function() api.ServerConfiguration.State = state, 60000), $"the server's state is not {state}")
-            Next
-        Finally
-            dispatcher.StopListening(wellevex.UnregisterReason.ServerStopped)
-            api.ServerConfiguration.PBXClusterMembers.Clear()
-            api.Request_Admin_Set_ServerData(api.ServerConfiguration)
-            api.Request_Admin_Unregister()
-            api.Stop()
-        End Try
     End Sub
 End Class
