@@ -47,6 +47,20 @@ namespace DevExpress.XtraEditors
 
     public partial class ListBoxControl : ListBox, ISupportInitialize
     {
+        protected override ObjectCollection CreateItemCollection() => new ItemCollection(this);
+        public new ItemCollection Items => (ItemCollection)base.Items;
+
+        /// <summary>The list's items: once it has items, one of them is selected (the first, when none was).</summary>
+        public class ItemCollection : ObjectCollection
+        {
+            private readonly ListBoxControl owner;
+            public ItemCollection(ListBoxControl owner) : base(owner) { this.owner = owner; }
+            public new int Add(object item) { var index = base.Add(item); owner.SelectFirst(); return index; }
+            public new void AddRange(object[] items) { base.AddRange(items); owner.SelectFirst(); }
+        }
+
+        private void SelectFirst() { if (SelectedIndex < 0 && SelectionMode != SelectionMode.None && Items.Count > 0) SelectedIndex = 0; }
+
         SortOrder sortOrder;
         /// <summary>Ascending sorts the items; WinForms' list box knows no descending order, which leaves them unsorted.</summary>
         public SortOrder SortOrder { get { return sortOrder; } set { sortOrder = value; Sorted = value == SortOrder.Ascending; } }

@@ -11,12 +11,17 @@ Public Class AgentReportTests
         Me.Session = session
     End Sub
 
-    ''' <summary>Double-clicks the design in the window's list; returns the preview of its report once it shows rows.</summary>
+    ''' <summary>Double-clicks the design in the window's list (Nothing: the list below its designs); returns the preview of the report it opens once it shows rows.</summary>
     Private Function Preview(window As Form, design As String) As TextBox
         Dim designs As ListBox = Nothing, area As Drawing.Rectangle
         Session.OnForm(Sub()
                            designs = Inside(window).OfType(Of ListBox)().Single()
-                           area = designs.GetItemRectangle(Enumerable.Range(0, designs.Items.Count).Single(Function(i) designs.GetItemText(designs.Items(i)) = design))
+                           If design Is Nothing Then
+                               Dim last = designs.GetItemRectangle(designs.Items.Count - 1)
+                               area = Drawing.Rectangle.FromLTRB(0, last.Bottom, designs.ClientSize.Width, designs.ClientSize.Height)
+                           Else
+                               area = designs.GetItemRectangle(Enumerable.Range(0, designs.Items.Count).Single(Function(i) designs.GetItemText(designs.Items(i)) = design))
+                           End If
                        End Sub)
         Session.ClickAt(designs, area, 2)
         Dim shown As TextBox = Nothing
@@ -72,6 +77,30 @@ Public Class AgentReportTests
             Session.OnForm(Sub() text = shown.Text)
             Assert.Contains("july-first", text)
             Assert.Contains("july-second", text)
+        Finally
+            Session.OnForm(AddressOf window.Close)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A double click below the designs of Alice's fresh designer window opens the design its list has selected, the
+    ''' first, and the client goes on.
+    ''' </summary>
+    <Fact>
+    Public Sub ADoubleClickBelowTheDesignsOpensTheSelectedFirstOne()
+        Dim button = ReportsButton()
+        Session.ClickAt(button, button.ClientRectangle)
+        Dim window = Session.Opens(Of ReportDesignerForm)()
+        Try
+            Assert.True(AgentSession.Until(Function()
+                                               Dim count = 0
+                                               Session.OnForm(Sub() count = Inside(window).OfType(Of ListBox)().Single().Items.Count)
+                                               Return count = 2
+                                           End Function), "the designs are not listed")
+            Dim shown = Preview(window, Nothing)
+            Dim opened As String = Nothing
+            Session.OnForm(Sub() opened = shown.Parent.Name)
+            Assert.Equal("Shared calls", opened)
         Finally
             Session.OnForm(AddressOf window.Close)
         End Try
