@@ -8,8 +8,24 @@ using DevExpress.XtraEditors.Repository;
 
 namespace DevExpress.XtraEditors
 {
-    public partial class XtraForm : Form { }
-    public partial class XtraUserControl : UserControl { }
+    public partial class XtraForm : Form
+    {
+        private bool scaled;
+
+        /// <summary>
+        /// Mono scales a form before its controls (.NET after them), so the form's SizeChanged of its scaling comes while
+        /// they have their old size: it comes again at the form's next layout, when they are scaled.
+        /// </summary>
+        protected override void ScaleControl(System.Drawing.SizeF factor, BoundsSpecified specified) { base.ScaleControl(factor, specified); scaled = true; }
+        protected override void OnLayout(LayoutEventArgs e) { base.OnLayout(e); if (scaled) { scaled = false; OnSizeChanged(EventArgs.Empty); } }
+    }
+
+    public partial class XtraUserControl : UserControl
+    {
+        /// <summary>Scaled with its form, in size too, as in .NET (Mono moves a container control only, leaving its size as set for the unscaled form).</summary>
+        protected override void ScaleControl(System.Drawing.SizeF factor, BoundsSpecified specified) => base.ScaleControl(factor, specified == BoundsSpecified.Location ? BoundsSpecified.All : specified);
+    }
+
     public partial class XtraScrollableControl : ScrollableControl { }
     public partial class SimpleButton : Button { }
 

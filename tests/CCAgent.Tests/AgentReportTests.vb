@@ -55,7 +55,8 @@ Public Class AgentReportTests
 
     ''' <summary>
     ''' Alice (a supervisor with report execution and designer rights) clicks Reports: her window lists the shared
-    ''' design and hers by name, not Bob's; a double click opens a design in its preview, which shows its query's rows.
+    ''' design and hers by name, not Bob's; a double click opens a design in its preview, which shows its query's rows
+    ''' and lies inside the window, at the size the window opens in.
     ''' </summary>
     <Fact>
     Public Sub ReportsListsTheDesignsByNameAndPreviewsTheOpenedOne()
@@ -73,10 +74,15 @@ Public Class AgentReportTests
                                            End Function), "the designs are not listed")
             Assert.Equal({"Shared calls", "Alice's calls"}, names)
             Dim shown = Preview(window, "Alice's calls")
-            Dim text As String = Nothing
-            Session.OnForm(Sub() text = shown.Text)
+            Dim text As String = Nothing, room, size As Drawing.Rectangle
+            Session.OnForm(Sub()
+                               text = shown.Text
+                               room = window.ClientRectangle
+                               size = window.RectangleToClient(shown.RectangleToScreen(shown.ClientRectangle))
+                           End Sub)
             Assert.Contains("july-first", text)
             Assert.Contains("july-second", text)
+            Assert.True(room.Contains(size), "the preview has " & size.ToString())
         Finally
             Session.OnForm(AddressOf window.Close)
         End Try
