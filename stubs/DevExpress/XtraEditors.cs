@@ -8,8 +8,24 @@ using DevExpress.XtraEditors.Repository;
 
 namespace DevExpress.XtraEditors
 {
-    public partial class XtraForm : Form { }
-    public partial class XtraUserControl : UserControl { }
+    public partial class XtraForm : Form
+    {
+        private bool scaled;
+
+        /// <summary>
+        /// Mono scales a form before its controls (.NET after them), so the form's SizeChanged of its scaling comes while
+        /// they have their old size: it comes again at the form's next layout, when they are scaled.
+        /// </summary>
+        protected override void ScaleControl(System.Drawing.SizeF factor, BoundsSpecified specified) { base.ScaleControl(factor, specified); scaled = true; }
+        protected override void OnLayout(LayoutEventArgs e) { base.OnLayout(e); if (scaled) { scaled = false; OnSizeChanged(EventArgs.Empty); } }
+    }
+
+    public partial class XtraUserControl : UserControl
+    {
+        /// <summary>Scaled with its form, in size too, as in .NET (Mono moves a container control only, leaving its size as set for the unscaled form).</summary>
+        protected override void ScaleControl(System.Drawing.SizeF factor, BoundsSpecified specified) => base.ScaleControl(factor, specified == BoundsSpecified.Location ? BoundsSpecified.All : specified);
+    }
+
     public partial class XtraScrollableControl : ScrollableControl { }
     public partial class SimpleButton : Button { }
 
@@ -47,6 +63,20 @@ namespace DevExpress.XtraEditors
 
     public partial class ListBoxControl : ListBox, ISupportInitialize
     {
+        protected override ObjectCollection CreateItemCollection() => new ItemCollection(this);
+        public new ItemCollection Items => (ItemCollection)base.Items;
+
+        /// <summary>The list's items: once it has items, one of them is selected (the first, when none was).</summary>
+        public class ItemCollection : ObjectCollection
+        {
+            private readonly ListBoxControl owner;
+            public ItemCollection(ListBoxControl owner) : base(owner) { this.owner = owner; }
+            public new int Add(object item) { var index = base.Add(item); owner.SelectFirst(); return index; }
+            public new void AddRange(object[] items) { base.AddRange(items); owner.SelectFirst(); }
+        }
+
+        private void SelectFirst() { if (SelectedIndex < 0 && SelectionMode != SelectionMode.None && Items.Count > 0) SelectedIndex = 0; }
+
         SortOrder sortOrder;
         /// <summary>Ascending sorts the items; WinForms' list box knows no descending order, which leaves them unsorted.</summary>
         public SortOrder SortOrder { get { return sortOrder; } set { sortOrder = value; Sorted = value == SortOrder.Ascending; } }

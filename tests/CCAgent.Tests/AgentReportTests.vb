@@ -11,12 +11,17 @@ Public Class AgentReportTests
         Me.Session = session
     End Sub
 
-    ''' <summary>Double-clicks the design in the window's list; returns the preview of its report once it shows rows.</summary>
+    ''' <summary>Double-clicks the design in the window's list (Nothing: the list below its designs); returns the preview of the report it opens once it shows rows.</summary>
     Private Function Preview(window As Form, design As String) As TextBox
         Dim designs As ListBox = Nothing, area As Drawing.Rectangle
         Session.OnForm(Sub()
                            designs = Inside(window).OfType(Of ListBox)().Single()
-                           area = designs.GetItemRectangle(Enumerable.Range(0, designs.Items.Count).Single(Function(i) designs.GetItemText(designs.Items(i)) = design))
+                           If design Is Nothing Then
+                               Dim last = designs.GetItemRectangle(designs.Items.Count - 1)
+                               area = Drawing.Rectangle.FromLTRB(0, last.Bottom, designs.ClientSize.Width, designs.ClientSize.Height)
+                           Else
+                               area = designs.GetItemRectangle(Enumerable.Range(0, designs.Items.Count).Single(Function(i) designs.GetItemText(designs.Items(i)) = design))
+                           End If
                        End Sub)
         Session.ClickAt(designs, area, 2)
         Dim shown As TextBox = Nothing
@@ -50,7 +55,8 @@ Public Class AgentReportTests
 
     ''' <summary>
     ''' Alice (a supervisor with report execution and designer rights) clicks Reports: her window lists the shared
-    ''' design and hers by name, not Bob's; a double click opens a design in its preview, which shows its query's rows.
+    ''' design and hers by name, not Bob's; a double click opens a design in its preview, which shows its query's rows
+    ''' and lies inside the window, at the size the window opens in.
     ''' </summary>
     <Fact>
     Public Sub ReportsListsTheDesignsByNameAndPreviewsTheOpenedOne()
@@ -68,10 +74,39 @@ Public Class AgentReportTests
                                            End Function), "the designs are not listed")
             Assert.Equal({"Shared calls", "Alice's calls"}, names)
             Dim shown = Preview(window, "Alice's calls")
-            Dim text As String = Nothing
-            Session.OnForm(Sub() text = shown.Text)
+            Dim text As String = Nothing, room, size As Drawing.Rectangle
+            Session.OnForm(Sub()
+                               text = shown.Text
+                               room = window.ClientRectangle
+                               size = window.RectangleToClient(shown.RectangleToScreen(shown.ClientRectangle))
+                           End Sub)
             Assert.Contains("july-first", text)
             Assert.Contains("july-second", text)
+            Assert.True(room.Contains(size), "the preview has " & size.ToString())
+        Finally
+            Session.OnForm(AddressOf window.Close)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A double click below the designs of Alice's fresh designer window opens the design its list has selected, the
+    ''' first, and the client goes on.
+    ''' </summary>
+    <Fact>
+    Public Sub ADoubleClickBelowTheDesignsOpensTheSelectedFirstOne()
+        Dim button = ReportsButton()
+        Session.ClickAt(button, button.ClientRectangle)
+        Dim window = Session.Opens(Of ReportDesignerForm)()
+        Try
+            Assert.True(AgentSession.Until(Function()
+                                               Dim count = 0
+                                               Session.OnForm(Sub() count = Inside(window).OfType(Of ListBox)().Single().Items.Count)
+                                               Return count = 2
+                                           End Function), "the designs are not listed")
+            Dim shown = Preview(window, Nothing)
+            Dim opened As String = Nothing
+            Session.OnForm(Sub() opened = shown.Parent.Name)
+            Assert.Equal("Shared calls", opened)
         Finally
             Session.OnForm(AddressOf window.Close)
         End Try
