@@ -204,6 +204,14 @@ Partial Public Class AgentAPI
     SendMessage(New BoilerPlateMessages.MSG_BoilerPlate_By_ID With {.ID = ID})
   End Sub
 
+  Public Overloads Sub HandleMessage(Message As BoilerPlateMessages.MSG_BoilerPlates_WithoutContents)
+    BoilerPlates.Replace(Message.BoilerPlates)
+  End Sub
+
+  Public Overloads Sub HandleMessage(Message As BoilerPlateMessages.MSG_BoilerPlate_By_ID)
+    BoilerPlates.AddOrUpdate(Message.BoilerPlate)
+  End Sub
+
   ''' <summary>
   ''' Sends one message on its own connection to the general port 6007; if that fails it goes
   ''' over the agent connection.
