@@ -71,11 +71,11 @@ Public Class WebChat
             HolidayCloseOverrule = TriState.UseDefault
             WrapupTimeOverrule = -1
             MaxWaitTimeOverrule = -1
+            SendMessagesToAll.SendAll_InboundContactRegisterMessage(Me)
             AddSkill(skill)
             AddLanguage(language)
             AttachedData.AddOrUpdate(wellevex.Localization.Localizer.Localize("Name"), CustomerName)
             SetState(ConversationState.Waiting, StartTime)
-            SendMessagesToAll.SendAll_InboundContactRegisterMessage(Me)
             IsRegistered = True
             Registered = True
             Trace.Info("Successfully registered")
