@@ -206,7 +206,18 @@ Partial Public Class WebChatClientForm
     End Sub
     Public Sub UpdateMissingContent(sender As Object, e As ValueEventArgs(Of Struct_BoilerPlate))
         Me.BeginInvokeIfRequired(Sub()
-
+                                     Try
+                                         If AwaitContent Then
+                                             Dim BoilerPlate As Struct_BoilerPlate = API.BoilerPlates.TryGetValue(e.Value.ID)
+                                             If BoilerPlate IsNot Nothing AndAlso BoilerPlate.Content IsNot Nothing AndAlso BoilerPlate.Content.ContainsKey(WebChat.Language) Then
+                                                 RichEditMyText.Document.InsertHtmlText(RichEditMyText.Document.CaretPosition, ReplaceTemplateVariables(BoilerPlate.Content(WebChat.Language)), InsertOptions.MatchDestinationFormatting)
+                                                 RichEditMyText.Focus()
+                                             End If
+                                             AwaitContent = False
+                                         End If
+                                     Catch ex As Exception
+                                         Trace.Error(ex)
+                                     End Try
                                  End Sub)
     End Sub
 
