@@ -30,6 +30,16 @@ Public Class BoilerPlateListControl
             End If
         End Set
     End Property
+    Private Sub BoilerPlateListControl_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        ' A disposed list follows the boilerplates no more; its handler would invoke onto a control
+        ' without a window and stop the handlers after it.
+        If Not Me.API Is Nothing Then
+            RemoveHandler Me.API.BoilerPlates.ValueAdded, AddressOf OnBoilerPlatesUpdated
+            RemoveHandler Me.API.BoilerPlates.ValueChanged, AddressOf OnBoilerPlatesUpdated
+            RemoveHandler Me.API.BoilerPlates.ValueRemoved, AddressOf OnBoilerPlatesUpdated
+            RemoveHandler Me.API.BoilerPlates.Reset, AddressOf OnBoilerPlatesUpdated
+        End If
+    End Sub
     Public Event MouseMoved(ByVal sender As System.Object, ByVal e As MouseEventArgs)
     Public Event MouseButtonDown(ByVal sender As Object, ByVal e As MouseEventArgs)
     ''' <summary>

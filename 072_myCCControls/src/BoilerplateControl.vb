@@ -24,7 +24,7 @@ Public Class BoilerplateControl
                 AddHandler API.BoilerPlates.ValueAdded, AddressOf updateDataSource
                 AddHandler API.BoilerPlates.ValueChanged, AddressOf updateDataSource
                 AddHandler API.BoilerPlates.ValueRemoved, AddressOf updateDataSource
-                AddHandler API.BoilerPlates.ValueRemoved, AddressOf updateDataSource
+                AddHandler API.BoilerPlates.Reset, AddressOf updateDataSource
                 ' The conversation is resolved only here, when API is assigned: the agent's first
                 ' conversation that is connected, on hold, or in state 6103. Without one,
                 ' fillBoilerPlateView does nothing.
@@ -111,6 +111,17 @@ Public Class BoilerplateControl
     End Sub
 
     Public Event BoilerplateSelected As EventHandler(Of Struct_BoilerPlate)
+
+    Private Sub BoilerplateControl_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        ' A disposed list follows the templates no more; its handler would invoke onto a control
+        ' without a window and stop the handlers after it.
+        If Not API Is Nothing Then
+            RemoveHandler API.BoilerPlates.ValueAdded, AddressOf updateDataSource
+            RemoveHandler API.BoilerPlates.ValueChanged, AddressOf updateDataSource
+            RemoveHandler API.BoilerPlates.ValueRemoved, AddressOf updateDataSource
+            RemoveHandler API.BoilerPlates.Reset, AddressOf updateDataSource
+        End If
+    End Sub
 
     Private Sub view_MouseDown(sender As Object, e As MouseEventArgs) Handles LayoutView.MouseDown
         Dim view As DevExpress.XtraGrid.Views.Layout.LayoutView = TryCast(sender, DevExpress.XtraGrid.Views.Layout.LayoutView)

@@ -305,6 +305,12 @@ Partial Public Class EMailRichEditor
         SplitContainerControl.SplitterPosition = My.Settings.EditRelativeSplitterPosition
     End Sub
 
+    Private Sub EMailRichEditor_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        ' A closed editor awaits no boilerplate; its handler would invoke onto a control without a
+        ' window and stop the handlers after it.
+        If Not API Is Nothing Then RemoveHandler API.BoilerPlates.ValueChanged, AddressOf UpdateMissingContent
+    End Sub
+
     Private Sub EMailRichEditor_HandleDestroyed(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
         ' The handle can also be destroyed when it is recreated, so the position may be saved
         ' before the control closes.
