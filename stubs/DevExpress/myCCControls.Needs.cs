@@ -522,7 +522,13 @@ namespace DevExpress.XtraGrid
         BaseView mainView;
         internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, AllowUserToAddRows = false, ReadOnly = true, SelectionMode = DataGridViewSelectionMode.FullRowSelect, RowHeadersVisible = false, AutoGenerateColumns = true };
         public GridControl() { Controls.Add(Grid); AddFilterPanel(); }
-        public object DataSource { get { return dataSource; } set { dataSource = value; if (mainView is ColumnView cv && cv.Columns.Count == 0) cv.PopulateColumns(); Grid.DataSource = value; (mainView as ColumnView)?.Bind(); } }
+        public object DataSource { get { return dataSource; } set { dataSource = value; if (mainView is ColumnView cv && cv.Columns.Count == 0) cv.PopulateColumns(); Grid.DataSource = Bindable(value); (mainView as ColumnView)?.Bind(); } }
+        /// <summary>A query (a plain IEnumerable of T, which DataGridView cannot bind) is shown as a list of its items when set.</summary>
+        static object Bindable(object value)
+        {
+            var items = value is IList || value is IListSource ? null : value?.GetType().GetInterfaces().FirstOrDefault(i => i.IsGenericType && i.GetGenericTypeDefinition() == typeof(IEnumerable<>));
+            return items == null ? value : Activator.CreateInstance(typeof(List<>).MakeGenericType(items.GetGenericArguments()), value);
+        }
         public string DataMember { get { return Grid.DataMember; } set { Grid.DataMember = value; } }
         public BaseView MainView { get { return mainView; } set { mainView = value; if (value != null) { value.GridControl = this; ViewSet(value); } } }
         public BaseView FocusedView => mainView;
