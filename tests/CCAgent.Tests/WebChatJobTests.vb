@@ -152,4 +152,36 @@ Public Class WebChatJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ABoilerplateChosenInTheChatWindowReachesTheVisitor()
+        Dim answers As New Concurrent.ConcurrentQueue(Of String)
+        Using visitor As New HubConnection("http://127.0.0.1:6010/")
+            Accept(visitor, "Victor", answers)
+            Dim chat = Session.Opens(Of myCCControls.WebChatClientForm)()
+            ' The title names the chat's skill and language; the list shows the two boilerplates of Sales's web chats.
+            Dim title As String = Nothing
+            Session.OnForm(Sub() title = chat.Text)
+            Assert.EndsWith("Victor[ Sales, English]", title)
+            Dim grid = chat.Controls.Find("BoilerPlateGrid", True).Single().Controls.OfType(Of DataGridView)().Single()
+            Dim greeting = Function()
+                               Dim row = -1
+                               Assert.True(AgentSession.Until(Function()
+                                                                  Session.OnForm(Sub() row = If(grid.Rows.Count = 2, grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells(grid.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) c.DataPropertyName = "Boilerplate").Index).FormattedValue.ToString() = "Greeting").Index, -1))
+                                                                  Return row >= 0
+                                                              End Function), "the boilerplates are not listed")
+                               Return row
+                           End Function
+            ' A double click puts the greeting's text, her name filled in, once into the answer box (fetched the first
+            ' time, at hand the second); in the box, Return sends it.
+            For Each time In {1, 2}
+                Session.DoubleClick(grid, greeting())
+                Assert.True(AgentSession.Until(Function() Text(chat, "RichEditMyText").Trim() = "Hello, this is Alice."), Text(chat, "RichEditMyText"))
+                ClickOn(chat.Controls.Find("RichEditMyText", True).Single())
+                AgentSession.Press("Return")
+                Assert.True(AgentSession.Until(Function() answers.Where(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("Hello, this is Alice.")).Count() = time), String.Join(" | ", answers))
+            Next
+            Close(chat, "Yes")
+        End Using
+    End Sub
+
 End Class
