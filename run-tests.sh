@@ -9,7 +9,14 @@ runner="$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9
 passed=0; failed=0; out=$(mktemp -d)
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  timeout 900 xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none -xml "$out/$name.xml" | tail -n 30
+  # No test domain is unloaded (Mono's timers can end the runner as one is, before it writes the result file),
+  # except for an assembly with its own App.config, which only its own domain reads.
+  domains="-appdomains denied"; [ -f "tests/$name/App.config" ] && domains=""
+  timeout 900 xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none $domains -xml "$out/$name.xml" >"$out/$name.log" &
+  # Threads the tests leave running keep the runner from ending after it wrote the result file: it is ended then.
+  while kill -0 $! 2>/dev/null && [ ! -s "$out/$name.xml" ]; do sleep 1; done
+  sleep 2; pkill -f -- "^mono .*-xml $out/$name.xml"; wait $!
+  tail -n 30 "$out/$name.log"
   if [ -f "$out/$name.xml" ]; then
     p=$(grep -o 'passed="[0-9]*"' "$out/$name.xml" | head -1 | tr -dc 0-9)
     f=$(grep -o 'failed="[0-9]*"' "$out/$name.xml" | head -1 | tr -dc 0-9)

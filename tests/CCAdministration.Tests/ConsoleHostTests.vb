@@ -24,7 +24,7 @@ Public Class ConsoleHostTests
     Friend Shared Sub WithConsole(job As Action(Of ConsoleWindow, TreeNode))
         Dim wasRegistered = SharedFunctions.Servers.Any(Function(s) s.Server = "127.0.0.1")
         SharedFunctions.AddServer("127.0.0.1")
-        Dim window As New ConsoleWindow(GetType(CCAdministration.SnapinHolder))
+        Dim window As New ConsoleWindow(GetType(CCAdministration.SnapinHolder)) With {.StartPosition = FormStartPosition.Manual} ' at the screen's corner: the windows of the tests before would cascade it past the screen's edge
         Dim loginAnswered = False
         Dim dialogs As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler dialogs.Tick, Sub()

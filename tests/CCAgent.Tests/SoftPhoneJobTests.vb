@@ -68,7 +68,7 @@ Public Class SoftPhoneJobTests
         If Not api.Agent.Wrapup Then api.Request_Wrapup(True)
         Assert.True(AgentSession.Until(Function() api.Agent.Wrapup))
         ' A call for Sales while Alice is in wrap-up (Bob is never free here); the script waits at most 6 s.
-        Dim start As New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CLMgr.exe") & """ 213 300 Sales English voicemail 6") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim start As New ProcessStartInfo("mono", """" & IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SoftPhoneJobTests).Assembly.Location), "CLMgr.exe") & """ 213 300 Sales English voicemail 6") With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using routing = Process.Start(start)
             Dim line As String
             Do
