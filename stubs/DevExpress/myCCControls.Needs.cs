@@ -1839,19 +1839,15 @@ namespace DevExpress.XtraGrid.Views.Grid
                 e.Handled = args.Handled;
             };
             grid.RowPrePaint += (s, e) => { if (CalcRowHeight != null) { var args = new RowHeightEventArgs(e.RowIndex, grid.Rows[e.RowIndex].Height); CalcRowHeight(this, args); if (args.RowHeight > 0 && args.RowHeight != grid.Rows[e.RowIndex].Height) grid.Rows[e.RowIndex].Height = args.RowHeight; } };
-            // A right click on the rows or on the grid's filter panel (in the grid's points).
-            MouseEventHandler popup = (s, e) =>
+            grid.MouseUp += (s, e) =>
             {
                 if (e.Button != MouseButtons.Right || PopupMenuShowing == null) return;
-                var at = s == grid ? e.Location : grid.PointToClient(((Control)s).PointToScreen(e.Location));
-                var hit = grid.HitTest(at.X, at.Y);
-                var info = new DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo { HitPoint = at, RowHandle = hit.RowIndex >= 0 ? hit.RowIndex : ColumnView.InvalidRowHandle, InColumn = hit.Type == DataGridViewHitTestType.ColumnHeader, InFilterPanel = s != grid };
+                var hit = grid.HitTest(e.X, e.Y);
+                var info = new DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo { HitPoint = e.Location, RowHandle = hit.RowIndex >= 0 ? hit.RowIndex : ColumnView.InvalidRowHandle, InColumn = hit.Type == DataGridViewHitTestType.ColumnHeader };
                 var args = new PopupMenuShowingEventArgs(info, new DevExpress.XtraGrid.Menu.GridViewMenu(this));
                 PopupMenuShowing(this, args);
-                if (args.Allow && args.Menu != null && args.Menu.Items.Count > 0) args.Menu.Show(grid, at);
+                if (args.Allow && args.Menu != null && args.Menu.Items.Count > 0) args.Menu.Show(grid, e.Location);
             };
-            grid.MouseUp += popup;
-            GridControl.FilterPanel.MouseUp += popup;
             AttachMore(grid);
             AttachAdministration(grid);
         }
