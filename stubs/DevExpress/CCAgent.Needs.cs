@@ -454,7 +454,8 @@ namespace DevExpress.XtraBars
 
 namespace DevExpress.XtraBars.Navigation
 {
-    public partial class AccordionControl : ISupportInitialize { void ISupportInitialize.BeginInit() { } void ISupportInitialize.EndInit() { } }
+    /// <summary>The designer's EndInit, called through the interface, makes the nodes as the public one does.</summary>
+    public partial class AccordionControl : ISupportInitialize { void ISupportInitialize.BeginInit() => BeginInit(); void ISupportInitialize.EndInit() => EndInit(); }
 }
 
 namespace DevExpress.XtraEditors

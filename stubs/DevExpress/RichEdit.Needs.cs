@@ -200,9 +200,14 @@ namespace DevExpress.XtraRichEdit.API.Native
         public DocumentRange InsertSingleLineText(DocumentPosition position, string text) =>
             InsertText(position, (text ?? string.Empty).Replace("\r\n", " ").Replace('\n', ' ').Replace('\r', ' ').Replace('\t', ' '));
 
-        /// <summary>Inserts the HTML's text (one paragraph a block); its formatting is not kept, so both insert options give the same text.</summary>
-        public DocumentRange InsertHtmlText(DocumentPosition position, string html, InsertOptions options = InsertOptions.KeepSourceFormatting) =>
-            InsertText(position, new DevExpress.XtraRichEdit.RichEditDocumentServer { HtmlText = html ?? string.Empty }.Text);
+        /// <summary>Inserts the HTML's text (one paragraph a block), its last paragraph ended by a break as the others; its formatting is not kept, so both insert options give the same text.</summary>
+        public DocumentRange InsertHtmlText(DocumentPosition position, string html, InsertOptions options = InsertOptions.KeepSourceFormatting)
+        {
+            string text = HtmlToText(html);
+            return InsertText(position, text.Length == 0 ? text : text + "\n");
+        }
+
+        internal static string HtmlToText(string html) => new DevExpress.XtraRichEdit.RichEditDocumentServer { HtmlText = html ?? string.Empty }.Text;
 
         public DocumentRange AppendText(string text) => InsertText(Range.End, text);
         public DocumentRange AppendHtmlText(string html, InsertOptions options = InsertOptions.KeepSourceFormatting) => InsertHtmlText(Range.End, html, options);
@@ -323,7 +328,7 @@ namespace DevExpress.XtraRichEdit.API.Native
         public string HtmlText
         {
             get { return Html; }
-            set { Delete(Range); if (!string.IsNullOrEmpty(value)) InsertHtmlText(Range.Start, value); }
+            set { Delete(Range); InsertText(Range.Start, HtmlToText(value)); }
         }
 
         public DevExpress.Office.DocumentUnit Unit { get; set; } = DevExpress.Office.DocumentUnit.Document;

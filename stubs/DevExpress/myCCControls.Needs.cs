@@ -464,26 +464,38 @@ namespace DevExpress.XtraBars.Navigation
     }
     public delegate void ExpandStateChangedEventHandler(object sender, ExpandStateChangedEventArgs e);
 
+    /// <summary>An accordion's or a group's elements: an element added belongs to the accordion from then on; one removed leaves it, and its node goes.</summary>
     public partial class AccordionControlElementCollection : Collection<AccordionControlElement>
     {
+        internal AccordionControl Accordion;
+        internal AccordionControlElement Group;
+        internal AccordionControl Owner => Accordion ?? Group?.Owner;
         public void AddRange(AccordionControlElement[] items) { foreach (var i in items) Add(i); }
+        protected override void InsertItem(int index, AccordionControlElement item) { base.InsertItem(index, item); item.Holder = this; }
+        protected override void RemoveItem(int index) { this[index].Node?.Remove(); this[index].Holder = null; base.RemoveItem(index); }
     }
 
     /// <summary>A group or item of an accordion: a node of the tree the accordion shows.</summary>
     public partial class AccordionControlElement : Component
     {
         bool expanded;
-        public string Text { get; set; }
+        string text;
+        public string Text { get { return text; } set { text = value; if (Node != null) Node.Text = value; } }
         public string Name { get; set; }
         public object Tag { get; set; }
         public bool Visible { get; set; } = true;
         public bool Enabled { get; set; } = true;
         public ElementStyle Style { get; set; }
         public Control ContentContainer { get; set; }
-        public AccordionControlElementCollection Elements { get; } = new AccordionControlElementCollection();
+        public AccordionControlElement() { Elements = new AccordionControlElementCollection { Group = this }; }
+        public AccordionControlElementCollection Elements { get; }
         public DevExpress.XtraEditors.ImageOptions ImageOptions { get; } = new DevExpress.XtraEditors.ImageOptions();
-        internal AccordionControl Owner { get; set; }
-        public bool Expanded { get { return expanded; } set { if (expanded == value) return; expanded = value; Owner?.RaiseExpandStateChanged(this); } }
+        internal AccordionControlElementCollection Holder { get; set; }
+        internal AccordionControl Owner => Holder?.Owner;
+        /// <summary>The node that shows the element, once the accordion's EndInit made it.</summary>
+        internal TreeNode Node { get; set; }
+        public bool Expanded { get { return expanded; } set { if (expanded == value) return; expanded = value; ShowExpanded(); Owner?.RaiseExpandStateChanged(this); } }
+        internal void ShowExpanded() { if (Node == null) return; if (expanded) Node.Expand(); else Node.Collapse(); foreach (var child in Elements) child.ShowExpanded(); }
         public event EventHandler Click;
         internal void PerformClick() => Click?.Invoke(this, EventArgs.Empty);
     }
@@ -491,17 +503,16 @@ namespace DevExpress.XtraBars.Navigation
     /// <summary>An accordion navigation pane: its elements as nodes of a TreeView.</summary>
     public partial class AccordionControl : TreeView
     {
-        public AccordionControl() { AfterExpand += (s, e) => Sync(e.Node, true); AfterCollapse += (s, e) => Sync(e.Node, false); NodeMouseClick += (s, e) => (e.Node.Tag as AccordionControlElement)?.PerformClick(); }
-        public AccordionControlElementCollection Elements { get; } = new AccordionControlElementCollection();
+        public AccordionControl() { Elements = new AccordionControlElementCollection { Accordion = this }; AfterExpand += (s, e) => Sync(e.Node, true); AfterCollapse += (s, e) => Sync(e.Node, false); NodeMouseClick += (s, e) => (e.Node.Tag as AccordionControlElement)?.PerformClick(); }
+        public AccordionControlElementCollection Elements { get; }
         public event ExpandStateChangedEventHandler ExpandStateChanged;
         internal void RaiseExpandStateChanged(AccordionControlElement element) => ExpandStateChanged?.Invoke(this, new ExpandStateChangedEventArgs(element));
         void Sync(TreeNode node, bool expanded) { if (node.Tag is AccordionControlElement el) el.Expanded = expanded; }
         public void BeginInit() { }
-        public void EndInit() { Nodes.Clear(); foreach (var el in Elements) Nodes.Add(ToNode(el)); }
+        public void EndInit() { Nodes.Clear(); foreach (var el in Elements) Nodes.Add(ToNode(el)); foreach (var el in Elements) el.ShowExpanded(); }
         TreeNode ToNode(AccordionControlElement element)
         {
-            element.Owner = this;
-            var node = new TreeNode(element.Text) { Tag = element };
+            var node = element.Node = new TreeNode(element.Text) { Tag = element };
             foreach (var child in element.Elements) node.Nodes.Add(ToNode(child));
             return node;
         }
@@ -1871,6 +1882,31 @@ namespace DevExpress.XtraGrid.Views.Layout
             DataGridViewCellMouseEventHandler click = (s, e) => { if (e.RowIndex >= 0 && GridControl?.MainView == this) CardClick?.Invoke(this, new DevExpress.XtraGrid.Views.Layout.Events.CardClickEventArgs { RowHandle = e.RowIndex, Button = e.Button, Clicks = e.Clicks }); };
             grid.CellMouseClick += click;
             grid.CellMouseDoubleClick += click;
+            // A card is a row: its caption, as the handlers give it, shows in the row's header (widened to fit it).
+            grid.RowPrePaint += (s, e) =>
+            {
+                if (e.RowIndex < 0 || GridControl?.MainView != this) return;
+                var args = new DevExpress.XtraGrid.Views.Layout.Events.LayoutViewCustomDrawCardCaptionEventArgs { RowHandle = e.RowIndex, CardCaption = string.Empty };
+                CustomDrawCardCaption?.Invoke(this, args);
+                var header = grid.Rows[e.RowIndex].HeaderCell;
+                string caption = args.Handled ? string.Empty : args.CardCaption ?? string.Empty;
+                if (!Equals(header.Value, caption)) header.Value = caption;
+                int width = TextRenderer.MeasureText(caption, grid.RowHeadersDefaultCellStyle.Font ?? grid.Font).Width + 24;
+                if (width > grid.RowHeadersWidth) grid.RowHeadersWidth = width;
+            };
+            // A field's value shows as its cell's text, as the handlers give it (formatting has no graphics to draw on; a handled value is left blank).
+            grid.CellFormatting += (s, e) =>
+            {
+                if (e.RowIndex < 0 || e.ColumnIndex < 0 || GridControl?.MainView != this || CustomDrawCardFieldValue == null) return;
+                var column = Columns.FirstOrDefault(c => c.Shown == grid.Columns[e.ColumnIndex]);
+                if (column == null) return;
+                string shown = e.Value == null ? string.Empty : TypeDescriptor.GetConverter(e.Value).ConvertToString(e.Value);
+                var args = new RowCellCustomDrawEventArgs(e.RowIndex, column, GetRowCellValue(e.RowIndex, column), null, Rectangle.Empty) { DisplayText = shown };
+                CustomDrawCardFieldValue(this, args);
+                if (!args.Handled && args.DisplayText == shown) return;
+                e.Value = args.Handled ? string.Empty : args.DisplayText;
+                e.FormattingApplied = true;
+            };
         }
     }
 }

@@ -85,12 +85,12 @@ Public Class AgentSession
                 "INSERT INTO ConversationTrackingDetails (ConversationID, ConversationType, StartTime, EndTime, ConversationStart) VALUES ('july-first', 'InboundCall', '2015-07-10 12:00', '2015-07-10 12:05', '2015-07-10 12:00'), ('july-second', 'InboundCall', '2015-07-20 12:00', '2015-07-20 12:05', '2015-07-20 12:00')", connection)
             designs.Parameters.AddWithValue("@Design", layout.ToArray())
             designs.ExecuteNonQuery()
-            ' Two boilerplates for Sales's web chats, in English, as the console stores them (its editor's HTML).
+            ' Two boilerplates for Sales's web chats and e-mails, in English, as the console stores them (its editor's HTML).
             Dim english As New VellaTo.GeneralDefinitions.Struct_Language With {.ID = 1, .Name = "English", .Description = "English"}
             Dim plates As New SqlClient.SqlCommand("INSERT INTO BoilerPlates (ID, Name, Description, Content, Skills) VALUES (1, 'Greeting', '', @Greeting, @Skills), (2, 'Goodbye', '', @Goodbye, @Skills)", connection)
             plates.Parameters.AddWithValue("@Greeting", wellevex.Serializer.ProtoBufSerializer.Serialize(New Dictionary(Of VellaTo.GeneralDefinitions.Struct_Language, String) From {{english, "<html><body>Hello, this is %AGENTNAME%.</body></html>"}}))
             plates.Parameters.AddWithValue("@Goodbye", wellevex.Serializer.ProtoBufSerializer.Serialize(New Dictionary(Of VellaTo.GeneralDefinitions.Struct_Language, String) From {{english, "<html><body>Goodbye!</body></html>"}}))
-            plates.Parameters.AddWithValue("@Skills", wellevex.Serializer.ProtoBufSerializer.Serialize(New Dictionary(Of VellaTo.GeneralEnums.ChannelType, List(Of VellaTo.GeneralDefinitions.Struct_Skill)) From {{VellaTo.GeneralEnums.ChannelType.WebChat, New List(Of VellaTo.GeneralDefinitions.Struct_Skill) From {New VellaTo.GeneralDefinitions.Struct_Skill With {.ID = 1, .Name = "Sales", .Description = "Sales"}}}}))
+            plates.Parameters.AddWithValue("@Skills", wellevex.Serializer.ProtoBufSerializer.Serialize(New Dictionary(Of VellaTo.GeneralEnums.ChannelType, List(Of VellaTo.GeneralDefinitions.Struct_Skill)) From {{VellaTo.GeneralEnums.ChannelType.WebChat, New List(Of VellaTo.GeneralDefinitions.Struct_Skill) From {New VellaTo.GeneralDefinitions.Struct_Skill With {.ID = 1, .Name = "Sales", .Description = "Sales"}}}, {VellaTo.GeneralEnums.ChannelType.EMail, New List(Of VellaTo.GeneralDefinitions.Struct_Skill) From {New VellaTo.GeneralDefinitions.Struct_Skill With {.ID = 1, .Name = "Sales", .Description = "Sales"}}}}))
             plates.ExecuteNonQuery()
             ' Alice's window as she left it: as wide as the screen, so its button panel shows every button.
             Call New SqlClient.SqlCommand("UPDATE Agents SET LastLocationX = 0, LastLocationY = 0, LastWidth = 1280, LastHeight = 400 WHERE ID = 1", connection).ExecuteNonQuery()

@@ -22,14 +22,19 @@ Public Class MailJobTests
         Session.OnForm(Sub() target.GetType().GetMethod("PerformClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, Nothing))
     End Sub
 
-    <Fact>
-    Public Sub ACustomersMailReachesAliceWhoAnswersIt()
+    ''' <summary>Alice's mail channels.</summary>
+    Private Function Mails() As IEnumerable(Of wellevex.Agent.ClientChannel)
+        Return Session.Channels().Where(Function(c) c.ChannelType = VellaTo.GeneralEnums.ChannelType.EMail)
+    End Function
+
+    ''' <summary>A customer's mail to Sales's mailbox, accepted by Alice: its window, once it shows the mail.</summary>
+    Private Function Accept(subject As String) As myCCControls.EMailEditForm
         Dim api = Session.API
         ' Out of the wrap-up she logs on to, Alice is free for the ACD's mails.
         AgentSession.Until(Function() api.Agent.Wrapup, 5)
         api.Request_Wrapup(False)
         Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
-        Dim mail As New MimeMessage With {.Subject = "Order 4711", .Body = New TextPart("plain") With {.Text = "Where is my order?"}}
+        Dim mail As New MimeMessage With {.Subject = subject, .Body = New TextPart("plain") With {.Text = "Where is my order?"}}
         mail.From.Add(MailboxAddress.Parse("customer@localhost"))
         mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
         Using smtp As New MailKit.Net.Smtp.SmtpClient()
@@ -38,18 +43,24 @@ Public Class MailJobTests
             smtp.Disconnect(True)
         End Using
         ' The server polls the mailbox every 30 s; the mail alerts on a mail channel of Alice's, which she accepts.
-        Dim mails = Function() Session.Channels().Where(Function(c) c.ChannelType = VellaTo.GeneralEnums.ChannelType.EMail)
-        Assert.True(AgentSession.Until(Function() mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing), 120), "the mail did not reach Alice")
+        Assert.True(AgentSession.Until(Function() Mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing), 120), "the mail did not reach Alice")
         Session.Click("BTN_AcceptTextbasedContact")
         Dim window = Session.Opens(Of myCCControls.EMailEditForm)()
-        Assert.True(AgentSession.Until(Function() window.Text.Contains("customer@localhost [Order 4711")), window.Text)
+        Assert.True(AgentSession.Until(Function() window.Text.Contains("customer@localhost [" & subject)), window.Text)
+        Return window
+    End Function
+
+    <Fact>
+    Public Sub ACustomersMailReachesAliceWhoAnswersIt()
+        Dim api = Session.API
+        Dim window = Accept("Order 4711")
         ' Sending an empty answer sends nothing: the window stays.
         Click(window, "BTN_SendOrReview")
         Assert.False(AgentSession.Until(Function() window.IsDisposed, 3))
         Session.OnForm(Sub() window.Controls.Find("ReplyRichEdit", True).Single().Text = "Your order is on its way.")
         Click(window, "BTN_SendOrReview")
         ' Sent, the conversation ends: its window closes and Alice's mail channel is free again.
-        Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not mails().Any()), String.Join(",", mails().Select(Function(c) c.State)))
+        Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
         ' The ticket holds the answer as sent (the server stores it once its SMTP server took it); the tickets of
         ' other tests' calls and chats hold no e-mails.
         Dim found As wellevex.Tickets.Ticket() = Nothing
@@ -57,6 +68,40 @@ Public Class MailJobTests
         api.FindTickets(0, "answered")
         Assert.True(AgentSession.Until(Function() found IsNot Nothing))
         Assert.Contains(found.Where(Function(t) t.EMails IsNot Nothing).SelectMany(Function(t) t.EMails), Function(m) m.SenderType = VellaTo.SenderType.Agent AndAlso m.State = wellevex.Tickets.WorkingState.Closed AndAlso m.PlainText.Contains("on its way"))
+    End Sub
+
+    <Fact>
+    Public Sub AliceAnswersAMailWithTwoBoilerplates()
+        Dim window = Accept("Order 4712")
+        ' The window's accordion shows its elements, the mail's expanded (Send among them); its reply editor shows, beside
+        ' it Sales's boilerplates for e-mails: each card's caption is the boilerplate's name, its field the text.
+        Dim accordion = window.Controls.Find("AccordionControl", True).OfType(Of TreeView)().Single()
+        Dim reply = window.Controls.Find("ReplyRichEdit", True).Single()
+        Dim grid = window.Controls.Find("BoilerplateGridControl", True).Single().Controls.OfType(Of DataGridView)().Single()
+        Dim send As TreeNode = Nothing, shown = False, cards As String() = {}, text As String = Nothing
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub()
+                                                              send = accordion.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).FirstOrDefault(Function(n) n.Text = "Send")
+                                                              shown = reply.Visible AndAlso send IsNot Nothing AndAlso send.IsVisible
+                                                              cards = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) $"{r.HeaderCell.Value}: {r.Cells.Cast(Of DataGridViewCell)().Single(Function(c) c.Visible).FormattedValue}").ToArray()
+                                                          End Sub)
+                                           Return shown AndAlso cards.OrderBy(Function(c) c).SequenceEqual({"Goodbye: Goodbye!", "Greeting: Hello, this is Alice."})
+                                       End Function), $"editor shown {shown}, cards {String.Join(" | ", cards)}")
+        ' Chosen one after the other (a double click), the two stand on paragraphs of their own.
+        For Each name In {"Greeting", "Goodbye"}
+            Dim card = Array.FindIndex(cards, Function(c) c.StartsWith(name & ": "))
+            Session.DoubleClick(grid, card)
+            Assert.True(AgentSession.Until(Function()
+                                               Session.OnForm(Sub() text = reply.Text)
+                                               Return text.Contains(cards(card).Substring(name.Length + 2))
+                                           End Function), text)
+        Next
+        Assert.Contains("Hello, this is Alice." & vbLf & "Goodbye!" & vbLf, text)
+        ' Sent by its element: the window closes.
+        Dim bounds As Drawing.Rectangle
+        Session.OnForm(Sub() bounds = send.Bounds)
+        Session.ClickAt(accordion, bounds)
+        Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
     End Sub
 
 End Class
