@@ -95,10 +95,13 @@ Public Class WebChatJobTests
         Using visitor As New HubConnection("http://127.0.0.1:6010/")
             Accept(visitor, "Mallory", answers)
             Dim chat = Session.Opens(Of myCCControls.WebChatClientForm)()
-            ' Enter with nothing typed sends nothing: the visitor gets only the answer typed after it.
-            Answer(chat, "")
-            Answer(chat, "Hello")
-            Assert.True(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("Hello"))), String.Join(" | ", answers))
+            ' Return with nothing typed sends nothing and leaves the box focused: the visitor gets only the answer
+            ' typed after it, without a new click.
+            ClickOn(chat.Controls.Find("RichEditMyText", True).Single())
+            AgentSession.Press("Return")
+            Assert.False(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ")), 3), String.Join(" | ", answers))
+            AgentSession.Press("h", "e", "l", "l", "o", "Return")
+            Assert.True(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("hello"))), String.Join(" | ", answers))
             Assert.Single(answers.Where(Function(a) a.StartsWith("Alice: ")))
             Close(chat, "Yes")
         End Using
