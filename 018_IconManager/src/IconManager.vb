@@ -1425,7 +1425,7 @@ Public Class IconManager
     ''' <summary>
     ''' ControlTypes is matched against raw integers. Several values share an image: 15 and 22 use
     ''' trash, 2 and 16 use forward, 11 and 17 use channel_list, 4, 12 and 31 use agent_list, and 13
-    ''' and 30 use contacts. A value with no case leaves both bitmaps Nothing.
+    ''' and 30 use contacts. A value with no case of its own gets blank placeholders.
     ''' </summary>
     Public Function GetImage(Control As ControlTypes, Optional State As ControlState = ControlState.GREEN, Optional size As IconSize = IconSize.Small) As Bitmap
         Dim BitmapSmall As Bitmap = Nothing
@@ -1571,6 +1571,11 @@ Public Class IconManager
             Case 34
                 BitmapSmall = CType(My.Resources.Icons16.tag_white, Bitmap)
                 BitmapMedium = CType(My.Resources.Icons32.tag_white, Bitmap)
+
+            Case Else
+                ' No art of its own: blank placeholders of the asked sizes.
+                BitmapSmall = New Bitmap(16, 16)
+                BitmapMedium = New Bitmap(32, 32)
 
         End Select
 

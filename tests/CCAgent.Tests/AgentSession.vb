@@ -94,6 +94,8 @@ Public Class AgentSession
             plates.ExecuteNonQuery()
             ' Alice's window as she left it: as wide as the screen, so its button panel shows every button.
             Call New SqlClient.SqlCommand("UPDATE Agents SET LastLocationX = 0, LastLocationY = 0, LastWidth = 1280, LastHeight = 400 WHERE ID = 1", connection).ExecuteNonQuery()
+            ' She may customise her window's layout (the Layout button).
+            Call New SqlClient.SqlCommand("UPDATE Agents SET PermitLayoutModule = 1 WHERE ID = 1", connection).ExecuteNonQuery()
         End Using
         ' The server's database takes any login: the agent's reports log in as myContactCenterReport.
         _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)

@@ -26,6 +26,16 @@ Public Class IconManagerTests
     End Sub
 
     <Fact>
+    Public Sub EveryControlTypeHasAnImageInTheLayoutTreesStates()
+        ' The layout customisation window's tree asks every value in gray and in green with the yellow badge.
+        Dim icons As New IconManager()
+        For Each control As VellaTo.ControlTypes In [Enum].GetValues(GetType(VellaTo.ControlTypes))
+            Assert.Equal(New Size(16, 16), icons.GetImage(control, ControlState.GRAY, IconSize.Small)?.Size)
+            Assert.Equal(New Size(16, 16), icons.GetImage(control, ControlState.GREENyellow, IconSize.Small)?.Size)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AdminBitmapsAreCachedAndIndexed()
         Dim admin As New AdminBitmapManager()
         Dim small = admin.GetAdminSmallBitmap(AdminBitmapElementType.Server, ElementSelectionState.Selected)

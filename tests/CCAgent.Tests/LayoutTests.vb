@@ -1,0 +1,47 @@
+''' <summary>
+''' The agent's layout customisation window, opened by the window's Layout button (clicks through the X server).
+''' </summary>
+<Collection("Agent")>
+Public Class LayoutTests
+
+    Private ReadOnly Session As AgentSession
+
+    Public Sub New(session As AgentSession)
+        Me.Session = session
+    End Sub
+
+    ''' <summary>
+    ''' Alice puts her internal chat panel into her window's layout (its button) and clicks Layout: the customisation
+    ''' window shows, its tree holding the layout's items, the internal chat among them.
+    ''' </summary>
+    <Fact>
+    Public Sub LayoutOpensTheCustomisationWindowWithTheLayoutsTree()
+        Assert.True(AgentSession.Until(Function() Session.LoggedOn AndAlso Session.Field(Of Boolean)("LayoutReceived"), 120), "the agent's layout did not come")
+        Dim chat = Session.Field(Of DevExpress.XtraEditors.SimpleButton)("_BTN_InternalChat")
+        Dim button = Session.Field(Of DevExpress.XtraEditors.SimpleButton)("_BTN_OpenLayout")
+        Dim shown = False
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub() shown = button.Visible AndAlso chat.Visible)
+                                           Return shown
+                                       End Function), "no Layout button")
+        Session.ClickAt(chat, chat.ClientRectangle)
+        Dim item = Session.Field(Of DevExpress.XtraLayout.BaseLayoutItem)("_InternalChatLayoutItem")
+        Assert.True(AgentSession.Until(Function() item.Parent IsNot Nothing), "the internal chat is not in the layout")
+        Session.ClickAt(button, button.ClientRectangle)
+        Dim window = Session.Opens(Of LayoutCustomisationForm)()
+        Try
+            Dim visible = False, nodes As TreeNode() = Nothing, layout As List(Of DevExpress.XtraLayout.BaseLayoutItem) = Nothing
+            Session.OnForm(Sub()
+                               visible = window.Visible
+                               nodes = window.Controls.OfType(Of myCCLayoutTreeview)().Single().Nodes(0).Nodes.Cast(Of TreeNode)().ToArray()
+                               layout = Session.Field(Of DevExpress.XtraLayout.LayoutControl)("_ControlsArea").Items.ToList()
+                           End Sub)
+            Assert.True(visible)
+            Assert.All(nodes, Sub(node) Assert.Contains(node.Tag, layout))
+            Assert.Contains(item, nodes.Select(Function(node) node.Tag))
+        Finally
+            Session.OnForm(AddressOf window.Close)
+        End Try
+    End Sub
+
+End Class
