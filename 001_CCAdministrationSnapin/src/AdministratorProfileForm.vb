@@ -120,8 +120,8 @@ Public Class AdministratorProfileForm
     End Sub
     Private Sub _ApplyProfile()
         Try
-            ' With ClearAllowed the controls stay as the designer left them, fully editable.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_ProfileConfiguration) = VellaTo.Permissions.Base.Permission.None Then Exit Sub
+            ' With full rights the controls stay as the designer left them, fully editable.
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_ProfileConfiguration) = VellaTo.Permissions.Base.Permission.Full Then Exit Sub
             CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_ProfileConfiguration).Permission)
 
             ' In read-only mode Cancel must stay usable so the dialog can still be closed, while

@@ -109,7 +109,18 @@ Public Class ContactClassFiltersListViewSnapin
     End Sub
     Protected Friend Overrides Sub OnColumnFilterChanged()
     End Sub
+    Private WithEvents Menu_New As New DevExpress.XtraBars.BarStaticItem
+
+    ''' <summary>The list's own menu (a right click off the rows) offers Add, as the VIP class filter list does.</summary>
     Protected Friend Overrides Sub PopupMenu_BeforePopup(sender As Object, e As CancelEventArgs)
+        If MayWrite Then
+            Menu_New.Caption = Localizer.Localize("Add")
+            AddContextMenuItem(Menu_New)
+        End If
+    End Sub
+
+    Private Sub Menu_New_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles Menu_New.ItemClick
+        OpenForm(Nothing)
     End Sub
     Protected Friend Overrides Sub ListViewMenu_BeforePopup(sender As Object, e As CancelEventArgs)
     End Sub

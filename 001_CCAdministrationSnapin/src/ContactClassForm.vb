@@ -41,8 +41,8 @@ Public Class ContactClassForm
     End Sub
     Private Sub _ApplyProfile()
         Try
-            ' With NoAccess the controls keep their designer state, and Save is not disabled.
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) = Permission.None Then
+            ' With full rights the controls keep their designer state, and Save is not disabled.
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) = Permission.Full Then
                 Exit Sub
             End If
             Call SetControlState(Me.DataTAB, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration).Permission)

@@ -95,8 +95,8 @@ Public Class SeverityMappingView
                                     ' of raising an error.
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of Boolean)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, Boolean) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of Boolean))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -106,8 +106,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(Short) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of Short)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, Short) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of Short))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -117,8 +117,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(Integer) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of Integer)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, Integer) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of Integer))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -128,8 +128,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(Long) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of Long)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, Long) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of Long))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -139,8 +139,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(Integer) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of Integer)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, Integer) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of Integer))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -150,8 +150,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(UShort) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of UShort)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, UShort) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of UShort))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -161,8 +161,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(UInteger) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of UInteger)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, UInteger) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of UInteger))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -172,8 +172,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(ULong) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of ULong)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, ULong) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of ULong))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -183,8 +183,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(UInteger) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of UInteger)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, UInteger) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of UInteger))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -194,8 +194,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(TimeSpan) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of TimeSpan)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, TimeSpan) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of TimeSpan))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -205,8 +205,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(DateTime) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of DateTime)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, DateTime) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of DateTime))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -216,8 +216,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType = GetType(DateTime) Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of DateTime)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, DateTime) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of DateTime))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -227,8 +227,8 @@ Public Class SeverityMappingView
                                 ElseIf PI.ResultType IsNot Nothing AndAlso PI.ResultType.IsEnum Then
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of String)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, String) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of String))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If
@@ -238,8 +238,8 @@ Public Class SeverityMappingView
                                 Else
                                     If AdminAPI.SeverityMappings.TryGetValue(PI.ID).GetType Is GetType(SeverityMapping(Of String)) Then
                                         Dim Thresholds As ConcurrentDictionary(Of Integer, String) = (CType(AdminAPI.SeverityMappings.TryGetValue(PI.ID), SeverityMapping(Of String))).Thresholds
-                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Severity) Then
-                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Severity)
+                                        If Thresholds IsNot Nothing AndAlso Thresholds.ContainsKey(S.Index) Then
+                                            NewDataRow.Item(S.Name) = Thresholds.Item(S.Index)
                                         Else
                                             NewDataRow.Item(S.Name) = Nothing
                                         End If

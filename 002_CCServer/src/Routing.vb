@@ -140,6 +140,7 @@ Module RoutingGroupAdminTasks
                 Next
                 RoutingGroup_DataAdapter.Update(RoutingGroup_Table)
                 RoutingGroup_Table.AcceptChanges()
+                RoutingGroups.TryRemove(RoutingGroup.ID, Nothing)
 
             End SyncLock
             If MasterStandby_PeerServer IsNot Nothing Then

@@ -537,7 +537,13 @@ namespace DevExpress.XtraGrid
         public bool UseEmbeddedNavigator { get; set; }
         public void BeginInit() => SuspendLayout();
         public void EndInit() => ResumeLayout();
-        public void RefreshDataSource() { Grid.Refresh(); (mainView as ColumnView)?.Bind(); }
+        /// <summary>Shows the data source's rows again; the rows selected stay selected (found by their items), as in DevExpress.</summary>
+        public void RefreshDataSource()
+        {
+            var selected = Grid.Rows.Count == 0 ? null : Grid.SelectedRows.Cast<DataGridViewRow>().Select(r => r.DataBoundItem).ToList();
+            Grid.Refresh(); (mainView as ColumnView)?.Bind();
+            if (selected != null) foreach (DataGridViewRow row in Grid.Rows) row.Selected = selected.Contains(row.DataBoundItem);
+        }
         public void BeginUpdate() => SuspendLayout();
         public void EndUpdate() => ResumeLayout();
     }

@@ -101,6 +101,20 @@ Public Class ConsoleFormTests
         Click(menu.PointToScreen(item.Bounds.Location + New Drawing.Size(item.Width \ 2, item.Height \ 2)), 1)
     End Sub
 
+    Private Declare Function XStringToKeysym Lib "libX11" (name As String) As IntPtr
+    Private Declare Function XKeysymToKeycode Lib "libX11" (display As IntPtr, keysym As IntPtr) As Byte
+    Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (display As IntPtr, keycode As UInteger, press As Boolean, delay As UIntPtr) As Integer
+
+    ''' <summary>Presses the keys (X key names) through the X server, as the keyboard does.</summary>
+    Friend Shared Sub PressKeys(ParamArray names As String())
+        For Each name In names
+            Dim code = XKeysymToKeycode(X, XStringToKeysym(name))
+            XTestFakeKeyEvent(X, code, True, UIntPtr.Zero)
+            XTestFakeKeyEvent(X, code, False, UIntPtr.Zero)
+        Next
+        XFlush(X)
+    End Sub
+
     Friend Shared Sub Type(form As Form, field As String, text As String)
         form.Controls.Find(field, True).Single().Text = text
     End Sub
@@ -235,6 +249,156 @@ Public Class ConsoleFormTests
                 ' Cancel closes it unsaved: another close asks to save, and the save would delay the console's logoff past the next test's login.
                 ClickButton(agent.Controls.Find("BTNCancel", True).Single())
                 Assert.True(ConsoleHostTests.Pump(Function() Not agent.Visible), "Cancel left the agent's form open")
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A contact class saved in its form (Add in the list's menu: name, level) is stored and listed
+    ''' at once, and opened by a double click shows its level; its first filter (for a skill), added
+    ''' in the empty filter list's menu, is stored for it and listed.
+    ''' </summary>
+    <Fact>
+    Public Sub AContactClassAndItsFirstFilterAreSavedAndListed()
+        ' A filter is set per skill: its form wants one.
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Admin_Save_Skill(New VellaTo.GeneralDefinitions.Struct_Skill With {.ID = -1, .Name = "T54 Skill"})
+        NodeJobTests.WaitFor(Function() api.Skills.Any(Function(k) k.Name = "T54 Skill"))
+        api.Request_Admin_Unregister()
+        api.Stop()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim form = Open(Of CCAdministrationSnapin.ContactClassForm)(window, serverNode, "ContactClasses", Nothing, "Add")
+                Type(form, "NameValue", "T54 Class")
+                Type(form, "LevelValue", "7")
+                ClickButton(form.Controls.Find("BTNSave", True).Single())
+                Assert.True(Stored("SELECT COUNT(*) FROM PhoneClasses WHERE PhoneClass = 'T54 Class' AND PhoneClassLevel = 7"), "no contact class")
+                form = Open(Of CCAdministrationSnapin.ContactClassForm)(window, serverNode, "ContactClasses", "T54 Class", Nothing)
+                Assert.True(ConsoleHostTests.Pump(Function() form.Controls.Find("LevelValue", True).Single().Text = "7"), "the form shows no saved level")
+                ClickButton(form.Controls.Find("BTNCancel", True).Single())
+
+                Dim filter = Open(Of CCAdministrationSnapin.ContactClassFilterForm)(window, serverNode, "ContactClass_Filters", Nothing, "Add")
+                Type(filter, "NameValue", "T54 Filter")
+                Type(filter, "NumberFilter", "^0049")
+                ClickButton(filter.Controls.Find("BTNSave", True).Single())
+                Assert.True(Stored("SELECT COUNT(*) FROM PhoneNumbers n JOIN PhoneClasses c ON c.ID = n.PhoneClass WHERE n.PhoneName = 'T54 Filter' AND c.PhoneClass = 'T54 Class'"), "no filter for the class")
+                filter = Open(Of CCAdministrationSnapin.ContactClassFilterForm)(window, serverNode, "ContactClass_Filters", "T54 Filter", Nothing)
+                ClickButton(filter.Controls.Find("BTNCancel", True).Single())
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' An administrator profile saved in its form (Add in the list's menu: name, description) is
+    ''' stored and listed at once; opened by a double click it shows its description.
+    ''' </summary>
+    <Fact>
+    Public Sub ASavedAdministratorProfileIsListedAndShowsItsValues()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim form = Open(Of CCAdministrationSnapin.AdministratorProfileForm)(window, serverNode, "AdministratorProfiles", Nothing, "Add")
+                ' The form fills its placeholder texts after it is shown.
+                Assert.True(ConsoleHostTests.Pump(Function() form.Controls.Find("NameValue", True).Single().Text = Localizer.Localize("ManagerProfile")), "the form shows no placeholder")
+                Type(form, "NameValue", "T54 Profile")
+                Type(form, "DescriptionValue", "T54 Description")
+                ClickButton(form.Controls.Find("BTNSave", True).Single())
+                Assert.True(Stored("SELECT COUNT(*) FROM SkillProfile WHERE Name = 'T54 Profile' AND Description = 'T54 Description'"), "no administrator profile")
+                form = Open(Of CCAdministrationSnapin.AdministratorProfileForm)(window, serverNode, "AdministratorProfiles", "T54 Profile", Nothing)
+                Assert.True(ConsoleHostTests.Pump(Function() form.Controls.Find("DescriptionValue", True).Single().Text = "T54 Description"), "the form shows no saved description")
+                ClickButton(form.Controls.Find("BTNCancel", True).Single())
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A routing group's row clicked and the Delete key pressed (through the X server): once the
+    ''' question is answered OK the group leaves the list and the table.
+    ''' </summary>
+    <Fact>
+    Public Sub TheDeleteKeyDeletesTheSelectedRoutingGroup()
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Save_RoutingGroup(New VellaTo.struct_RoutingGroup With {.ID = -1, .Name = "T54 Group", .Description = ""})
+        NodeJobTests.WaitFor(Function() api.RoutingGroups.Any(Function(g) g.Name = "T54 Group"))
+        api.Request_Admin_Unregister()
+        api.Stop()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = Localizer.Localize("RoutingGroups"))
+                Dim grid As DataGridView = Nothing, listed = Function() grid.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) CStr(c.FormattedValue) = "T54 Group"))
+                Assert.True(ConsoleHostTests.Pump(Function()
+                                                      grid = Find(Of DevExpress.XtraGrid.GridControl)(window).Select(Function(g) Find(Of DataGridView)(g).Single()).FirstOrDefault()
+                                                      Return grid IsNot Nothing AndAlso listed() IsNot Nothing
+                                                  End Function), "the routing group is not listed")
+                ' Xvfb has no window manager to give the clicked window the keyboard: the test does.
+                window.Focus()
+                Dim bounds = grid.GetRowDisplayRectangle(listed().Index, False)
+                Click(grid.PointToScreen(bounds.Location + New Drawing.Size(5, bounds.Height \ 2)), 1)
+                Assert.True(ConsoleHostTests.Pump(Function() grid.Focused AndAlso listed().Selected), "the click selected no row")
+                ' A user's pause: the list is refreshed every second meanwhile.
+                ConsoleHostTests.Pump(Function() False, 2)
+                PressKeys("Delete")
+                Assert.True(ConsoleHostTests.Pump(Function() Server.Rows("SELECT COUNT(*) FROM RoutingGroups WHERE Name = 'T54 Group'").SequenceEqual({"0"})), "the routing group is still stored")
+                Assert.True(ConsoleHostTests.Pump(Function() listed() Is Nothing), "the routing group is still listed")
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A threshold typed into an indicator's severity cell of the alarm configuration (a click, F2,
+    ''' 5 through the X server; the row left, the save question answered OK) is shown in the cell,
+    ''' also after a new login (read back from the server).
+    ''' </summary>
+    <Fact>
+    Public Sub ASeverityMappingEnteredIsShownInTheGrid()
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Save_Severity(New VellaTo.AlarmSystem.Severity With {.Severity = 54, .Name = "T54 Critical", .Description = ""})
+        api.Request_Save_PerformanceIndicator(New wellevex.PerformanceIndicators.GeneralPerformanceIndicator With {.Name = "T54 Indicator", .Description = "", .Formula = "1"})
+        api.Request_PerformanceIndicators()
+        NodeJobTests.WaitFor(Function() api.Severities.Any(Function(s) s.Name = "T54 Critical") AndAlso api.PerformanceIndicators.Any(Function(i) i.Name = "T54 Indicator"))
+        api.Request_Admin_Unregister()
+        api.Stop()
+        Dim shown = Function(window As ConsoleWindow, serverNode As TreeNode) As DataGridViewCell
+                        window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = Localizer.Localize("AlarmConfiguration"))
+                        Dim cell As DataGridViewCell = Nothing
+                        Assert.True(ConsoleHostTests.Pump(Function()
+                                                              Dim grid = Find(Of CCAdministrationSnapin.SeverityMappingViewControl)(window).SelectMany(AddressOf Find(Of DataGridView)).FirstOrDefault()
+                                                              Dim column = Function(field As String) grid.Columns.Cast(Of DataGridViewColumn)().FirstOrDefault(Function(c) c.DataPropertyName = field)
+                                                              Dim row = If(grid Is Nothing OrElse column("Indicator") Is Nothing, Nothing, grid.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) CStr(r.Cells(column("Indicator").Index).FormattedValue) = "T54 Indicator"))
+                                                              cell = If(row Is Nothing OrElse column("T54 Critical") Is Nothing, Nothing, row.Cells(column("T54 Critical").Index))
+                                                              Return cell IsNot Nothing
+                                                          End Function), "the alarm configuration lists no indicator")
+                        Return cell
+                    End Function
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim cell = shown(window, serverNode)
+                window.Focus() ' as the window manager would, which Xvfb lacks
+                Dim bounds = cell.DataGridView.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, True)
+                Click(cell.DataGridView.PointToScreen(bounds.Location + New Drawing.Size(bounds.Width \ 2, bounds.Height \ 2)), 1)
+                Assert.True(ConsoleHostTests.Pump(Function() cell.DataGridView.CurrentCell Is cell), "the click chose no cell")
+                ' The save question (a modal message box) is answered OK, its default button, from a timer, which also runs inside its loop.
+                Dim asked = 0, answer As New Windows.Forms.Timer With {.Interval = 200}
+                AddHandler answer.Tick, Sub()
+                                            Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Text = Localizer.Localize("Save"))
+                                            If box Is Nothing Then Return
+                                            If box.Tag Is Nothing Then asked += 1
+                                            box.Tag = True
+                                            ClickButton(CType(box.AcceptButton, Control))
+                                        End Sub
+                Try
+                    answer.Start()
+                    PressKeys("F2")
+                    Assert.True(ConsoleHostTests.Pump(Function() cell.DataGridView.IsCurrentCellInEditMode), "F2 opened no editor")
+                    PressKeys("5")
+                    ' The row is left by a click on its node in the scope tree (the test's pump, DoEvents, does
+                    ' not pre-process dialog keys such as Return as the console's message loop does).
+                    Dim node = window.ScopeTree.SelectedNode
+                    Click(window.ScopeTree.PointToScreen(node.Bounds.Location + New Drawing.Size(5, node.Bounds.Height \ 2)), 1)
+                    Assert.True(ConsoleHostTests.Pump(Function() asked = 1), "no save question")
+                    Assert.True(ConsoleHostTests.Pump(Function() CStr(shown(window, serverNode).FormattedValue) = "5"), "the cell shows no 5")
+                Finally
+                    answer.Dispose()
+                End Try
+            End Sub)
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Assert.True(ConsoleHostTests.Pump(Function() CStr(shown(window, serverNode).FormattedValue) = "5"), "after a new login the cell shows no 5")
             End Sub)
     End Sub
 End Class

@@ -795,7 +795,7 @@ CREATE TABLE [dbo].[PhoneClasses] (
     [ID] int NOT NULL,
     [Description] nvarchar(255) NULL,
     [PhoneClassLevel] int NULL,
-    [PhoneClass] int NULL,
+    [PhoneClass] nvarchar(255) NULL,
     CONSTRAINT [PK_PhoneClasses] PRIMARY KEY ([ID])
 )
 GO
