@@ -240,6 +240,14 @@ Partial Public Class AgentAPI
     SendMessage(New SpellCheckerDictionaryMessages.MSG_SpellCheckerDictionaries_WithoutContents)
   End Sub
 
+  ''' <summary>
+  ''' The dictionaries without their contents: the answer to the logon's request, and sent to all agents after a
+  ''' console saved one.
+  ''' </summary>
+  Public Overloads Sub HandleMessage(Message As SpellCheckerDictionaryMessages.MSG_SpellCheckerDictionaries_WithoutContents)
+    SpellCheckerDictionaries.Replace(Message.SpellCheckerDictionaries)
+  End Sub
+
   Public Sub Request_ReportDesigns()
     Dim Request_ReportDesigns_Message As New ReportMessaging.MSG_ReportDesigns
     SendMessage(Request_ReportDesigns_Message)

@@ -423,6 +423,10 @@ Partial Public Class AdminAPI
             RaiseEvent CampaignCacheUpdateReceived(Me, New EventArgs)
         End If
     End Sub
+    ''' <summary>The campaign's ManualOpen, sent to all consoles when it changes.</summary>
+    Public Sub HandleMessage(Message As VellaTo.CampaignMessaging.MSG_Campaign_ManualOpenState)
+        Campaigns.Update(Message.CampaignID.ToString, Sub(Campaign) Campaign.ManualOpen = Message.State)
+    End Sub
     Public Sub HandleMessage(Message As VellaTo.CampaignMessaging.MSG_Campaign_Exception)
         ' Unlike the overdial and cache handlers, this raises its event whether or not the
         ' campaign is held locally.

@@ -402,6 +402,10 @@ Partial Public Class AdminAPI
     Public Sub HandleMessage(Message As MSG_BoilerPlate_By_ID)
         BoilerPlates.AddOrUpdate(Message.BoilerPlate)
     End Sub
+    ''' <summary>Handles <see cref="MSG_Delete_BoilerPlate"/> (sent to all consoles after a delete) and removes it from <see cref="BoilerPlates"/>.</summary>
+    Public Sub HandleMessage(Message As MSG_Delete_BoilerPlate)
+        BoilerPlates.Remove(Message.ID.ToString)
+    End Sub
 
     ''' <summary>Asks for one boilerplate with its contents.</summary>
     Public Sub Request_GetBoilerPlate(ID As Integer)
@@ -410,6 +414,20 @@ Partial Public Class AdminAPI
         Catch ex As Exception
             Trace.Error(ex)
         End Try
+    End Sub
+
+    ''' <summary>Handles MSG_SpellCheckerDictionary (sent to all consoles after a save): adds or updates it in <see cref="SpellCheckerDictionaries"/> and loads it as the login's dictionaries are.</summary>
+    Public Sub HandleMessage(Message As VellaTo.SpellCheckerDictionaryMessages.MSG_SpellCheckerDictionary)
+        SpellCheckerDictionaries.AddOrUpdate(Message.SpellCheckerDictionary)
+        If Message.SpellCheckerDictionary IsNot Nothing Then LoadDictionary(Message.SpellCheckerDictionary)
+    End Sub
+    ''' <summary>Handles MSG_SpellCheckerDictionary_By_ID (the answer to <see cref="Request_SpellCheckerDictionary"/>) and updates or adds it in <see cref="SpellCheckerDictionaries"/>.</summary>
+    Public Sub HandleMessage(Message As VellaTo.SpellCheckerDictionaryMessages.MSG_SpellCheckerDictionary_By_ID)
+        SpellCheckerDictionaries.AddOrUpdate(Message.SpellCheckerDictionary)
+    End Sub
+    ''' <summary>Handles MSG_Delete_SpellCheckerDictionary (sent to all consoles after a delete) and removes it from <see cref="SpellCheckerDictionaries"/>.</summary>
+    Public Sub HandleMessage(Message As VellaTo.SpellCheckerDictionaryMessages.MSG_Delete_SpellCheckerDictionary)
+        SpellCheckerDictionaries.Remove(Message.ID.ToString)
     End Sub
 
     ''' <summary>Asks for one spell-checker dictionary with its contents.</summary>

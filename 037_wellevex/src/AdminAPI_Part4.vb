@@ -181,6 +181,13 @@ Partial Public Class AdminAPI
         End Try
     End Sub
 
+    ''' <summary>One report (sent to all consoles when its auto-run state changes, or asked for): added or updated in Reports.</summary>
+    Public Sub HandleMessage(Message As VellaTo.ReportMessaging.MSG_Report)
+        If Message.Report Is Nothing Then Exit Sub
+        updateReportUsername({Message.Report})
+        Reports.AddOrUpdate(Message.Report)
+    End Sub
+
     Private Sub updateReportUsername(reports As IEnumerable(Of Struct_Report))
         If reports IsNot Nothing AndAlso reports.Count > 0 Then
             For Each r In reports

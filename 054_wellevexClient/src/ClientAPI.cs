@@ -747,6 +747,12 @@ namespace wellevex.Client
             if (!(agent is null)) agent.MissedConversations = message.Count;
         }
 
+        public void HandleMessage(MSG_Agent_RejectedConversations message)
+        {
+            DisplayAgent agent = GetAgent(message.AgentID);
+            if (!(agent is null)) agent.RejectedConversations = message.Count;
+        }
+
         public void HandleMessage(MSG_Agent_Set_IsEMailSupervised message)
         {
             DisplayAgent agent = GetAgent(message.AgentID);
@@ -997,6 +1003,30 @@ namespace wellevex.Client
             Raise(ConversationIntrusionModeChanged, new ConversationIntrusionModeEventArgs { Conversation = conversation, IntrusionMode = message.IntrusionMode, Timestamp = ServerTime.Now, Message = message.TraceString });
         }
 
+        /// <summary>
+        /// Agent ID 0 (none) leaves the conversation without a parking agent.
+        /// </summary>
+        public void HandleMessage(MSG_Conversation_ParkingAgent message)
+        {
+            Struct_Conversation conversation = GetConversation(message.GUID);
+            if (!(conversation is null)) conversation.ParkingAgent = GetAgent(message.AgentID);
+        }
+
+        /// <summary>
+        /// Agent ID 0 (none) leaves the conversation without an answering agent.
+        /// </summary>
+        public void HandleMessage(MSG_Conversation_AnsweringAgent message)
+        {
+            Struct_Conversation conversation = GetConversation(message.GUID);
+            if (!(conversation is null)) conversation.AnsweringAgent = GetAgent(message.AgentID);
+        }
+
+        public void HandleMessage(MSG_Conversation_Change_ManuallyCreatedState message)
+        {
+            Struct_Conversation conversation = GetConversation(message.GUID);
+            if (!(conversation is null)) conversation.IsManuallyCreated = message.isManuallyCrated;
+        }
+
         public void HandleMessage(MSG_Conversation_ConversationAttachedData message)
         {
             Struct_Conversation conversation = GetConversation(message.GUID);
@@ -1021,6 +1051,21 @@ namespace wellevex.Client
             ContactDataElement element = conversation.AttachedData.DataElement(message.Key);
             conversation.AttachedData.TryRemove(message.Key);
             Raise(ConversationAttachedDataElementRemoved, new ConversationAttachedDataElementRemoveEventArgs { Conversation = conversation, AttachedData = conversation.AttachedData, Element = element });
+        }
+        #endregion
+
+        #region qualifications
+        /// <summary>
+        /// The whole list, sent to all clients after a qualification level is saved or deleted; an empty list arrives as none.
+        /// </summary>
+        public void HandleMessage(VellaTo.SkillMessaging.MSG_SkillQualifications message)
+        {
+            SkillQualifications.Replace(message.Qualifications?.Values);
+        }
+
+        public void HandleMessage(VellaTo.LanguageMessaging.MSG_LanguageQualifications message)
+        {
+            LanguageQualifications.Replace(message.LanguageQualifications?.Values);
         }
         #endregion
 
@@ -1118,6 +1163,14 @@ namespace wellevex.Client
             if (message.Reports is null) return;
             Reports.Replace(message.Reports);
             Raise(ReportsReceived, new ReportsReceivedEventArgs { Reports = message.Reports });
+        }
+
+        /// <summary>
+        /// The whole list, sent to all clients after a Crystal report is saved or deleted; an empty list arrives as none.
+        /// </summary>
+        public void HandleMessage(MSG_CrystalReports message)
+        {
+            CrystalReports.Replace(message.Reports?.Values);
         }
         #endregion
 
