@@ -95,9 +95,10 @@ Partial Public Class EMailRichEditor
 
                 ' Conversation must only be set after API, because this loop reads
                 ' API.SpellCheckerDictionaries. When several dictionaries match the language, the
-                ' last match sets the culture.
+                ' last match sets the culture; a conversation without a language (content of a ticket whose
+                ' language is unknown) matches none.
                 For Each Dict As GeneralDefinitions.Struct_SpellCheckerDictionary In API.SpellCheckerDictionaries
-                    If Dict.DictionaryOriginalName = Conversation.Language.DictionaryName Then
+                    If Dict.DictionaryOriginalName = Conversation.Language?.DictionaryName Then
                         SpellCheckDictionary(New CultureInfo(Dict.CultureInfo.Name))
                     End If
                 Next
