@@ -56,6 +56,8 @@ Public Class AgentSession
         Next
         StandIn.Execute(Database, "INSERT INTO SkillLevels (ID, Description, Level) VALUES (1, 'Expert', 1), (2, 'Basic', 2)")
         StandIn.Execute(Database, "INSERT INTO LanguageLevels (ID, Description, Level) VALUES (1, 'Native', 1), (2, 'Fluent', 2)")
+        ' A spell checker dictionary as the console stores one (its word list and affixes left out).
+        StandIn.Execute(Database, "INSERT INTO SpellCheckerDictionaries (ID, Name, Culture, WordCount, DictionaryOriginalName) VALUES (1, 'English (US)', 'en-US', 0, 'en_US_t52')")
         StandIn.Execute(Database, "INSERT INTO PauseTypes (ID, Name, Description, Duration, AllowCalls, IsBusyTime, AnswerBySupervisor, AutomaticRelease, SkipInEscalation) VALUES (1, 'Lunch', 'Lunch break', 1800, 0, 0, 0, 0, 0)")
         StandIn.Execute(Database, "INSERT INTO PBXClusterMembers (Offset, PBXServer) VALUES (0, '127.0.0.1')")
         StandIn.Execute(Database, "INSERT INTO ServerConfiguration (ID, MasterServer, StandbyServer) VALUES (1, '127.0.0.1', '127.0.0.1')")
