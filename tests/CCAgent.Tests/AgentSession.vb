@@ -35,11 +35,31 @@ Public Class AgentSession
                                      wellevex.PhoneManager.UserManager.PBXMaster = "127.0.0.1"
                                      Form = started
                                      Application.Run(started)
+                                     EndUpdaters()
                                  Loop Until _ending
                              End Sub) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         Until(Function() Form IsNot Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' The closed window's updaters end before the next window sets their Shared flag again, as in the product's
+    ''' process (one window a process): woken by their Shared events, each runs once more (its call queued on the
+    ''' form's thread runs here) and ends on the flag the window cleared. Done once no updater has taken the set
+    ''' events for a second.
+    ''' </summary>
+    Private Shared Sub EndUpdaters()
+        Dim events = {"Icons_UpdaterEvent", "AgentStatusBarText_UpdaterEvent", "ContactStatusBarText_UpdaterEvent", "StatisticsStatusBarText_UpdaterEvent"}.
+            Select(Function(name) CType(GetType(Agent).GetField(name, BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), EventWaitHandle)).ToList()
+        Do
+            events.ForEach(Sub(e) e.Set())
+            Dim waited = Stopwatch.StartNew()
+            Do
+                Application.DoEvents()
+                Thread.Sleep(50)
+            Loop While waited.ElapsedMilliseconds < 1000
+        Loop Until events.All(Function(e) e.WaitOne(0))
     End Sub
 
     Protected Overrides Sub Prepare()
@@ -223,17 +243,20 @@ Public Class AgentSession
     End Function
 
     ''' <summary>
-    ''' Closes the agent's window as the agent does: the other windows first; while it is logged on, the window asks
-    ''' the server for the logoff permission and closes with it.
+    ''' Closes the agent's window as the agent does: the other windows first, then the window, once; while it is
+    ''' logged on, the window asks the server for the logoff permission and closes with it. Nothing more is sent to
+    ''' the window while it closes: a call queued then would run on the form's thread in the next window's start.
     ''' </summary>
     Public Function CloseForm() As Boolean
         Dim closing = Form
+        Dim asked = False
         Return Until(Function()
-                         OnForm(Sub()
-                                    Dim others = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot closing).ToList()
-                                    others.ForEach(Sub(f) f.Close())
-                                    If others.Count = 0 Then closing.Close()
-                                End Sub)
+                         If Not asked Then OnForm(Sub()
+                                                      Dim others = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot closing).ToList()
+                                                      others.ForEach(Sub(f) f.Close())
+                                                      asked = others.Count = 0
+                                                      If asked Then closing.Close()
+                                                  End Sub)
                          Return closing.IsDisposed
                      End Function, 60)
     End Function
