@@ -98,6 +98,11 @@ namespace DevExpress.XtraEditors
 
     public partial class SplitContainerControl : SplitContainer
     {
+        /// <summary>
+        /// The control focused in a panel is its form's active control, so the form keeps the focus there when it selects
+        /// its active control again (as Mono's form does when another window closes); Mono's container gave it to itself.
+        /// </summary>
+        public SplitContainerControl() { SetStyle(ControlStyles.ContainerControl, false); }
         public SplitterPanel Panel1Control => Panel1;
         public SplitterPanel Panel2Control => Panel2;
         /// <summary>The splitter's distance from the fixed panel's side.</summary>
