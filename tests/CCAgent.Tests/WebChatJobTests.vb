@@ -69,6 +69,19 @@ Public Class WebChatJobTests
         If item Is Nothing Then Session.ClickAt(control, control.ClientRectangle) Else Session.ClickAt(item.Owner, item.Bounds)
     End Sub
 
+    Private Declare Function XOpenDisplay Lib "libX11" (name As IntPtr) As IntPtr
+    Private Declare Function XSetInputFocus Lib "libX11" (display As IntPtr, window As IntPtr, revertTo As Integer, time As IntPtr) As Integer
+    Private Declare Function XFlush Lib "libX11" (display As IntPtr) As Integer
+    Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
+
+    ''' <summary>Gives the window the keyboard through the X server (RevertToParent, now), as a window manager does on a click into it.</summary>
+    Private Sub GiveKeyboard(window As Form)
+        Dim handle As IntPtr
+        Session.OnForm(Sub() handle = window.Handle)
+        XSetInputFocus(X, handle, 2, IntPtr.Zero)
+        XFlush(X)
+    End Sub
+
     <Fact>
     Public Sub AVisitorsWebChatIsAnsweredFromTheChatWindow()
         Dim answers As New Concurrent.ConcurrentQueue(Of String)
@@ -95,11 +108,14 @@ Public Class WebChatJobTests
         Using visitor As New HubConnection("http://127.0.0.1:6010/")
             Accept(visitor, "Mallory", answers)
             Dim chat = Session.Opens(Of myCCControls.WebChatClientForm)()
-            ' Return with nothing typed sends nothing and leaves the box focused: the visitor gets only the answer
-            ' typed after it, without a new click.
+            ' The window has the keyboard, as a window manager gives it on the click into the box. Return with nothing typed
+            ' sends nothing and leaves the box focused, also when the chat's signalling popup closes by itself meanwhile:
+            ' the visitor gets only the answer typed after it, without a new click.
+            GiveKeyboard(chat)
             ClickOn(chat.Controls.Find("RichEditMyText", True).Single())
             AgentSession.Press("Return")
             Assert.False(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ")), 3), String.Join(" | ", answers))
+            Assert.True(AgentSession.Until(Function() Not Session.Open(Of DevExpress.XtraBars.Alerter.AlertForm)().Any()), "the signalling popup did not close")
             AgentSession.Press("h", "e", "l", "l", "o", "Return")
             Assert.True(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("hello"))), String.Join(" | ", answers))
             Assert.Single(answers.Where(Function(a) a.StartsWith("Alice: ")))
