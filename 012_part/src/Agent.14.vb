@@ -56,10 +56,12 @@ Partial Public Class Agent
             ' The layout is applied only when no connection loss was flagged, a layout is present
             ' and none has been received yet. ForceUpdate overrides all three checks. Each part
             ' below has its own Try, so a missing or failing part is logged and the rest are still
-            ' applied. With ForceUpdate and no layout, every part is just logged as failed.
+            ' applied; a missing controls layout (a new agent's) takes the default one that
+            ' SerializedLayout holds. With ForceUpdate and no layout, every part is just logged as
+            ' failed.
             If (Not Me.ConnectionLostOccurred AndAlso e.Layout IsNot Nothing AndAlso Not Me.LayoutReceived) Or e.ForceUpdate Then
                 Try
-                    trace.Verbose("Received ControlsLayout with byte count: ", e.Layout.ControlsLayout.Length)
+                    trace.Verbose("Received ControlsLayout with byte count: ", e.Layout.ControlsLayout?.Length)
                     Me.SerializedLayout = e.Layout.ControlsLayout
                 Catch ex As Exception
                     trace.Error("Deserializing failed for ControlsLayout. ", ex)

@@ -364,9 +364,28 @@ Partial Public Class Agent
         TranslateUI()
     End Sub
 
+    ''' <summary>
+    ''' Puts every known layout item (those InitLayoutControls made) that is not in the layout yet
+    ''' into the hidden items (Hidden True) or into ControlsLayoutGroup at its default place, shown
+    ''' (False). The default places are the ones InitLayoutControls gave, noted at the first call.
+    ''' </summary>
     Private Sub InsertKnownLayoutItems(ByVal Hidden As Boolean)
         Me.invokeIfRequired(Sub()
-
+                                Dim knownItems = {StatisticsChartControlLayoutItem, InternalChatLayoutItem, ExtendedPhoneCallSwitchBoardLayoutItem, LanguageSettingsControlLayoutItem, SkillSettingsControlLayoutItem, AlarmsControlLayoutItem, StatisticsShortControlLayoutItem, BrowserControlLayoutItem, SoftPhoneControlLayoutItem, ConversationsControlLayoutItem, ConversationAttachedDataControlLayoutItem, AgentsControlLayoutItem, ConfigurationControlLayoutItem}
+                                If KnownLayoutItemPlaces Is Nothing Then KnownLayoutItemPlaces = knownItems.ToDictionary(Function(item) item, Function(item) New Rectangle(item.Location, item.Size))
+                                For Each item In knownItems
+                                    If ControlsArea.Items.Contains(item) Then Continue For
+                                    If Hidden Then
+                                        ControlsArea.HiddenItems.Add(item)
+                                    Else
+                                        item.Location = KnownLayoutItemPlaces(item).Location
+                                        item.Size = KnownLayoutItemPlaces(item).Size
+                                        item.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Always
+                                        ControlsLayoutGroup.AddItem(item)
+                                    End If
+                                Next
                             End Sub)
     End Sub
+
+    Private KnownLayoutItemPlaces As Dictionary(Of myCCLayoutControlItem, Rectangle)
 End Class

@@ -213,6 +213,19 @@ namespace DevExpress.XtraLayout
         }
     }
 
+    /// <summary>A layout's hidden items: an item added belongs to the layout, and its control is not shown.</summary>
+    public partial class HiddenItemsCollection : BaseItemCollection
+    {
+        readonly LayoutControl owner;
+        internal HiddenItemsCollection(LayoutControl owner) { this.owner = owner; }
+        protected override void InsertItem(int index, BaseLayoutItem item)
+        {
+            item.Owner = owner;
+            if (item is LayoutControlItem c && c.Control != null) c.Control.Visible = false;
+            base.InsertItem(index, item);
+        }
+    }
+
     public partial class LayoutControl
     {
         Type customizationFormType;
@@ -221,18 +234,30 @@ namespace DevExpress.XtraLayout
         public event PopupMenuShowingEventHandler LayoutTreeViewPopupMenuShowing;
         public event EventHandler HideCustomization;
         public LayoutControlOptionsView OptionsView { get; } = new LayoutControlOptionsView();
+        HiddenItemsCollection hiddenItems;
         /// <summary>Items taken out of the layout by the user; the customization form lists them.</summary>
-        public BaseItemCollection HiddenItems { get; } = new BaseItemCollection();
+        public HiddenItemsCollection HiddenItems => hiddenItems ?? (hiddenItems = new HiddenItemsCollection(this));
         /// <summary>Every item of the layout, in its groups, and the hidden ones.</summary>
         public IEnumerable<BaseLayoutItem> Items => AllItems(Root).Concat(HiddenItems).ToList();
+
+        /// <summary>
+        /// The layout arranges its items whenever they change, as the real one does: WinForms' suspension is not taken, since
+        /// its callers leave it suspended (the agent's SerializedLayout) and rely on the items being arranged afterwards.
+        /// </summary>
+        public new void SuspendLayout() { }
 
         /// <summary>The form ShowCustomizationForm opens (made with the layout control as its argument, or without one).</summary>
         public void RegisterUserCustomizationForm(Type formType) { customizationFormType = formType; }
 
-        /// <summary>Opens the customization form; closing it ends customization (HideCustomization).</summary>
+        /// <summary>Opens the customization form (an open one shows the layout as it is now); closing it ends customization (HideCustomization).</summary>
         public void ShowCustomizationForm()
         {
-            if (customizationForm != null && !customizationForm.IsDisposed) { customizationForm.Activate(); return; }
+            if (customizationForm != null && !customizationForm.IsDisposed)
+            {
+                if (customizationForm is DevExpress.XtraLayout.Customization.CustomizationForm open) open.LayoutControl = this;
+                customizationForm.Activate();
+                return;
+            }
             var type = customizationFormType ?? typeof(DevExpress.XtraLayout.Customization.CustomizationForm);
             customizationForm = (Form)Activator.CreateInstance(type);
             if (customizationForm is DevExpress.XtraLayout.Customization.CustomizationForm cf) cf.LayoutControl = this;
@@ -292,9 +317,10 @@ namespace DevExpress.XtraLayout.Customization.Controls
 {
     using System.Linq;
 
-    /// <summary>The customization form's tree of the layout: its items under the root group, and the hidden items.</summary>
+    /// <summary>The customization form's tree of the layout: its items under the root group, and the hidden items (after the items every layout offers).</summary>
     public partial class LayoutTreeView : TreeView
     {
+        static readonly string[] DefaultItems = { "Empty Space Item", "Label", "Separator", "Splitter" };
         public LayoutTreeView() { ImageList = new ImageList(); }
         public DevExpress.XtraLayout.LayoutControl LayoutControl { get; set; }
 
@@ -310,6 +336,7 @@ namespace DevExpress.XtraLayout.Customization.Controls
             if (includeHiddenItems && LayoutControl != null)
             {
                 var hidden = Nodes.Add("Hidden Items");
+                foreach (var name in DefaultItems) hidden.Nodes.Add(name);
                 foreach (var item in LayoutControl.HiddenItems) hidden.Nodes.Add(Caption(item)).Tag = item;
             }
             ExpandAll();
@@ -389,6 +416,7 @@ namespace DevExpress.XtraBars
 namespace DevExpress.XtraLayout
 {
     using System.Linq;
+    using DevExpress.XtraLayout.Utils;
 
     public partial class LayoutControlItem
     {
@@ -413,6 +441,7 @@ namespace DevExpress.XtraLayout
             item.Parent?.Items.Remove(item);
             Owner?.HiddenItems.Remove(item);
             AddItem(item);
+            item.Visibility = LayoutVisibility.Always;
         }
 
         /// <summary>Moves the item to just after the base item of this group, and lays the layout out again.</summary>
