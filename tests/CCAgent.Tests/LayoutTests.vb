@@ -44,4 +44,35 @@ Public Class LayoutTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A new agent: Alice's stored layout is emptied and her window starts again (the closing window saves none of
+    ''' its own). A click on Layout: the customisation window's tree lists every panel of her window, under Root or
+    ''' Hidden Items.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewAgentsLayoutWindowListsEveryPanel()
+        Assert.True(AgentSession.Until(Function() Session.LoggedOn AndAlso Session.Field(Of Boolean)("LayoutReceived"), 120), "the agent's layout did not come")
+        Session.API.SendMessage(New VellaTo.AgentMessaging.MSG_Agent_ControlLayouts With {.AgentID = Session.API.ID, .ControlLayouts = New VellaTo.GeneralDefinitions.Struct_AgentControlLayouts})
+        Session.OnForm(Sub() GetType(Agent).GetField("LayoutReceived", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Session.Form, False))
+        Session.Restart()
+        Assert.True(AgentSession.Until(Function() Session.Field(Of Boolean)("LayoutReceived"), 120), "the agent's layout did not come")
+        Dim button = Session.Field(Of DevExpress.XtraEditors.SimpleButton)("_BTN_OpenLayout")
+        Dim shown = False
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub() shown = button.Visible)
+                                           Return shown
+                                       End Function), "no Layout button")
+        Session.ClickAt(button, button.ClientRectangle)
+        Dim window = Session.Opens(Of LayoutCustomisationForm)()
+        Try
+            Dim listed As Object() = Nothing
+            Session.OnForm(Sub() listed = window.Controls.OfType(Of myCCLayoutTreeview)().Single().Nodes.Cast(Of TreeNode)().SelectMany(Function(root) root.Nodes.Cast(Of TreeNode)()).Select(Function(node) node.Tag).ToArray())
+            Dim panels = GetType(Agent).GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(f) f.FieldType Is GetType(myCCControls.myCCLayoutControlItem)).Select(Function(f) f.GetValue(Session.Form)).ToList()
+            Assert.Equal(13, panels.Count)
+            Assert.All(panels, Sub(panel) Assert.Contains(panel, listed))
+        Finally
+            Session.OnForm(AddressOf window.Close)
+        End Try
+    End Sub
+
 End Class
