@@ -10,6 +10,13 @@ Public Class LayoutTests
         Me.Session = session
     End Sub
 
+    ''' <summary>Whether the window's control shows (read on the window's thread).</summary>
+    Private Function Shows(control As Control) As Boolean
+        Dim shown = False
+        Session.OnForm(Sub() shown = control.Visible)
+        Return shown
+    End Function
+
     ''' <summary>
     ''' Alice puts her internal chat panel into her window's layout (its button) and clicks Layout: the customisation
     ''' window shows, its tree holding the layout's items, the internal chat among them.
@@ -19,11 +26,7 @@ Public Class LayoutTests
         Assert.True(AgentSession.Until(Function() Session.LoggedOn AndAlso Session.Field(Of Boolean)("LayoutReceived"), 120), "the agent's layout did not come")
         Dim chat = Session.Field(Of DevExpress.XtraEditors.SimpleButton)("_BTN_InternalChat")
         Dim button = Session.Field(Of DevExpress.XtraEditors.SimpleButton)("_BTN_OpenLayout")
-        Dim shown = False
-        Assert.True(AgentSession.Until(Function()
-                                           Session.OnForm(Sub() shown = button.Visible AndAlso chat.Visible)
-                                           Return shown
-                                       End Function), "no Layout button")
+        Assert.True(AgentSession.Until(Function() Shows(button) AndAlso Shows(chat)), "no Layout button")
         Session.ClickAt(chat, chat.ClientRectangle)
         Dim item = Session.Field(Of DevExpress.XtraLayout.BaseLayoutItem)("_InternalChatLayoutItem")
         Assert.True(AgentSession.Until(Function() item.Parent IsNot Nothing), "the internal chat is not in the layout")
@@ -57,11 +60,7 @@ Public Class LayoutTests
         Session.Restart()
         Assert.True(AgentSession.Until(Function() Session.Field(Of Boolean)("LayoutReceived"), 120), "the agent's layout did not come")
         Dim button = Session.Field(Of DevExpress.XtraEditors.SimpleButton)("_BTN_OpenLayout")
-        Dim shown = False
-        Assert.True(AgentSession.Until(Function()
-                                           Session.OnForm(Sub() shown = button.Visible)
-                                           Return shown
-                                       End Function), "no Layout button")
+        Assert.True(AgentSession.Until(Function() Shows(button)), "no Layout button")
         Session.ClickAt(button, button.ClientRectangle)
         Dim window = Session.Opens(Of LayoutCustomisationForm)()
         Try
