@@ -531,9 +531,11 @@ namespace DevExpress.XtraGrid
     {
         object dataSource;
         BaseView mainView;
+        /// <summary>What the grid shows the rows of, unfiltered: the data source, a query as the list of its items.</summary>
+        internal object Bound;
         internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, AllowUserToAddRows = false, ReadOnly = true, SelectionMode = DataGridViewSelectionMode.FullRowSelect, RowHeadersVisible = false, AutoGenerateColumns = true };
         public GridControl() { Controls.Add(Grid); AddFilterPanel(); }
-        public object DataSource { get { return dataSource; } set { dataSource = value; if (mainView is ColumnView cv && cv.Columns.Count == 0) cv.PopulateColumns(); Grid.DataSource = Bindable(value); (mainView as ColumnView)?.Bind(); } }
+        public object DataSource { get { return dataSource; } set { dataSource = value; if (mainView is ColumnView cv && cv.Columns.Count == 0) cv.PopulateColumns(); Bound = Bindable(value); Grid.DataSource = (mainView as ColumnView)?.Filtered(Bound) ?? Bound; (mainView as ColumnView)?.Bind(); } }
         /// <summary>A query (a plain IEnumerable of T, which DataGridView cannot bind) is shown as a list of its items when set.</summary>
         static object Bindable(object value)
         {
@@ -548,10 +550,18 @@ namespace DevExpress.XtraGrid
         public bool UseEmbeddedNavigator { get; set; }
         public void BeginInit() => SuspendLayout();
         public void EndInit() => ResumeLayout();
-        /// <summary>Shows the data source's rows again; the rows selected stay selected (found by their items), as in DevExpress.</summary>
+        /// <summary>
+        /// Shows the data source's rows again (a list's as its view's filter lets them through); the rows selected stay selected
+        /// (found by their items), as in DevExpress.
+        /// </summary>
         public void RefreshDataSource()
         {
             var selected = Grid.Rows.Count == 0 ? null : Grid.SelectedRows.Cast<DataGridViewRow>().Select(r => r.DataBoundItem).ToList();
+            var shown = (mainView as ColumnView)?.Filtered(Bound) ?? Bound;
+            // A list that tells no changes (as the API's collections) keeps its position (the current row) where a row gone
+            // was, past its end, where the rows read again would put the current row: a new binding context starts it anew.
+            if (Grid.DataSource != null && Grid.BindingContext?[Grid.DataSource, Grid.DataMember] is BindingManagerBase manager && manager.Position >= manager.Count) Grid.BindingContext = new BindingContext();
+            if (shown != Grid.DataSource) Grid.DataSource = shown;
             Grid.Refresh(); (mainView as ColumnView)?.Bind();
             if (selected != null) foreach (DataGridViewRow row in Grid.Rows) row.Selected = selected.Contains(row.DataBoundItem);
         }
@@ -663,7 +673,7 @@ namespace DevExpress.XtraGrid.Views.Base
             var item = GetRow(rowHandle);
             if (item == null) return -1;
             if (item is DataRowView rv) return rv.Row.Table.Rows.IndexOf(rv.Row);
-            var list = (GridControl?.DataSource as IList);
+            var list = (GridControl?.Bound as IList);
             return list?.IndexOf(item) ?? rowHandle;
         }
         public int GetRowHandle(int dataSourceIndex)
@@ -2361,11 +2371,33 @@ namespace DevExpress.XtraGrid.Views.Base
         public ColumnViewAppearances Appearance { get; } = new ColumnViewAppearances();
         public int RowHeight { get { return Grid?.RowTemplate.Height ?? -1; } set { if (Grid != null && value > 0) Grid.RowTemplate.Height = value; } }
 
-        /// <summary>The row filter of the bound table's view, in DataView syntax.</summary>
+        string listFilter;
+        IList filtered;
+        /// <summary>The row filter, in DataView syntax: of the bound table's view, or of a list's items (see Filtered).</summary>
         public string ActiveFilterString
         {
-            get { return (Grid?.DataSource as DataTable)?.DefaultView.RowFilter ?? (Grid?.DataSource as DataView)?.RowFilter ?? string.Empty; }
-            set { if (Grid?.DataSource is DataTable t) t.DefaultView.RowFilter = value ?? string.Empty; else if (Grid?.DataSource is DataView v) v.RowFilter = value ?? string.Empty; ShowFilterPanel(); }
+            get { return (Grid?.DataSource as DataTable)?.DefaultView.RowFilter ?? (Grid?.DataSource as DataView)?.RowFilter ?? listFilter ?? string.Empty; }
+            set { if (Grid?.DataSource is DataTable t) t.DefaultView.RowFilter = value ?? string.Empty; else if (Grid?.DataSource is DataView v) v.RowFilter = value ?? string.Empty; else { listFilter = value; GridControl?.RefreshDataSource(); } ShowFilterPanel(); }
+        }
+
+        /// <summary>
+        /// Under a filter, the list of a list's items (not a table's rows) that it lets through, in their order, filled anew on
+        /// each call: as for a table, the filter selects from a table that holds each item's properties as a row. Null without one.
+        /// </summary>
+        internal IList Filtered(object source)
+        {
+            if (string.IsNullOrEmpty(listFilter) || !(source is IList items) || source is DataView) return null;
+            var all = items.Cast<object>().ToList();
+            var type = source.GetType().GetInterfaces().FirstOrDefault(i => i.IsGenericType && i.GetGenericTypeDefinition() == typeof(IEnumerable<>))?.GetGenericArguments()[0] ?? typeof(object);
+            var properties = TypeDescriptor.GetProperties(type).Cast<PropertyDescriptor>().ToList();
+            var table = new DataTable();
+            foreach (var p in properties) table.Columns.Add(p.Name, Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType);
+            foreach (var item in all) table.Rows.Add(properties.Select(p => p.GetValue(item) ?? DBNull.Value).ToArray());
+            var passed = new HashSet<DataRow>(table.Select(listFilter));
+            if (filtered?.GetType().GetGenericArguments()[0] != type) filtered = (IList)Activator.CreateInstance(typeof(List<>).MakeGenericType(type));
+            filtered.Clear();
+            for (int i = 0; i < all.Count; i++) if (passed.Contains(table.Rows[i])) filtered.Add(all[i]);
+            return filtered;
         }
 
         public int ViewRowHandleToDataSourceIndex(int rowHandle) => GetDataSourceRowIndex(rowHandle);
