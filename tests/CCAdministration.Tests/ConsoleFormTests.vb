@@ -125,8 +125,8 @@ Public Class ConsoleFormTests
 
     ''' <summary>
     ''' An administrator (Add on the Administrator row), a skill group (Add in the empty list's menu), a
-    ''' skill and the ACD and campaign that come with it (Properties on their rows), each saved in its
-    ''' form (the administrator's save question answered OK), are in the database.
+    ''' skill (Add in the list's menu) and the ACD and campaign that come with it (Properties on their
+    ''' rows), each saved in its form (the administrator's save question answered OK), are in the database.
     ''' </summary>
     <Fact>
     Public Sub TheListsFormsOpenAndSaveThroughTheServer()
@@ -144,7 +144,7 @@ Public Class ConsoleFormTests
                 ClickButton(group.Controls.Find("BTNSave", True).Single())
                 Assert.True(Stored("SELECT COUNT(*) FROM SkillGroup WHERE Name = 'T29 Group'"), "no skill group")
 
-                Dim skill = Open(Of CCAdministrationSnapin.SkillForm)(window, serverNode, "Skills", "PRIVATE", "ADD")
+                Dim skill = Open(Of CCAdministrationSnapin.SkillForm)(window, serverNode, "Skills", Nothing, "Add")
                 Type(skill, "NameValue", "T29 Skill")
                 ClickButton(skill.Controls.Find("BTNSave", True).Single())
                 Dim acd = Open(Of CCAdministrationSnapin.ACDConfigurationForm)(window, serverNode, "ACDs", "T29 Skill", "PROPERTY")

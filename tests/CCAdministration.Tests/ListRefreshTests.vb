@@ -115,4 +115,48 @@ Public Class ListRefreshTests
             IO.Directory.Delete(folder, True)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Of two boilerplates listed, the second deleted from its row menu (answered OK) leaves the list; the first stays
+    ''' listed through the list's refreshes (every second).
+    ''' </summary>
+    <Fact>
+    Public Sub AListKeepsItsOtherRowAfterADelete()
+        Dim api = NodeJobTests.LoggedIn()
+        For Each name In {"T58 Greeting", "T58 Shipping"}
+            api.Request_Set_BoilerPlate(New VellaTo.GeneralDefinitions.Struct_BoilerPlate With {.ID = -1, .Name = name})
+            NodeJobTests.WaitFor(Function() api.BoilerPlates.Any(Function(b) b.Name = name))
+        Next
+        api.Request_Admin_Unregister()
+        api.Stop()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                ClickMenu(window, Node(serverNode, "GlobalElements", "BoilerPlates"), "T58 Shipping", "DELETE")
+                Assert.True(ConsoleHostTests.Pump(Function() RowOf(window, "T58 Shipping") < 0), "the deleted boilerplate is still listed")
+                ConsoleHostTests.Pump(Function() False, 3)
+                Assert.True(RowOf(window, "T58 Greeting") >= 0, "the other boilerplate is no longer listed")
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The Skills list shows no private dummy skill (PRIVATE); a skill deleted from its row menu (answered OK), which
+    ''' the server keeps flagged deleted in the list it sends, leaves it.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSkillsListHidesThePrivateDummyAndADeletedSkill()
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Admin_Save_Skill(New VellaTo.GeneralDefinitions.Struct_Skill With {.ID = -1, .Name = "T58 Skill"})
+        NodeJobTests.WaitFor(Function() api.Skills.Any(Function(k) k.Name = "T58 Skill"))
+        api.Request_Admin_Unregister()
+        api.Stop()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim skills = Node(serverNode, "GlobalElements", "Skills")
+                window.ScopeTree.SelectedNode = skills
+                Assert.True(ConsoleHostTests.Pump(Function() RowOf(window, "T58 Skill") >= 0), "the skill is not listed")
+                Assert.True(RowOf(window, "PRIVATE") < 0, "the private dummy skill is listed")
+                ClickMenu(window, skills, "T58 Skill", "DELETE")
+                Assert.True(ConsoleHostTests.Pump(Function() RowOf(window, "T58 Skill") < 0), "the deleted skill is still listed")
+            End Sub)
+    End Sub
 End Class

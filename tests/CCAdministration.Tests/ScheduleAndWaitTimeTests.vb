@@ -19,7 +19,7 @@ Public Class ScheduleAndWaitTimeTests
 
     ''' <summary>A skill saved in the Skills list's form.</summary>
     Private Sub AddSkill(window As ConsoleWindow, serverNode As TreeNode, name As String)
-        Dim skill = ConsoleFormTests.Open(Of CCAdministrationSnapin.SkillForm)(window, serverNode, "Skills", "PRIVATE", "ADD")
+        Dim skill = ConsoleFormTests.Open(Of CCAdministrationSnapin.SkillForm)(window, serverNode, "Skills", Nothing, "Add")
         ConsoleFormTests.Type(skill, "NameValue", name)
         ConsoleFormTests.ClickButton(skill.Controls.Find("BTNSave", True).Single())
         Assert.True(ConsoleHostTests.Pump(Function() Server.Rows($"SELECT COUNT(*) FROM Skills WHERE Name = '{name}'").SequenceEqual({"1"}), 120), "no skill")
