@@ -248,6 +248,15 @@ Partial Public Class AgentAPI
     SpellCheckerDictionaries.Replace(Message.SpellCheckerDictionaries)
   End Sub
 
+  ''' <summary>
+  ''' Sent to all agents after a console deleted a dictionary, named by its original name.
+  ''' </summary>
+  Public Overloads Sub HandleMessage(Message As SpellCheckerDictionaryMessages.MSG_Delete_SpellCheckerDictionary_By_Culture)
+    For Each Dictionary In SpellCheckerDictionaries.Where(Function(d) d.DictionaryOriginalName = Message.OriginalDictionaryName).ToList()
+      SpellCheckerDictionaries.Remove(Dictionary)
+    Next
+  End Sub
+
   Public Sub Request_ReportDesigns()
     Dim Request_ReportDesigns_Message As New ReportMessaging.MSG_ReportDesigns
     SendMessage(Request_ReportDesigns_Message)

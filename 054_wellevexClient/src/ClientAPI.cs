@@ -542,6 +542,22 @@ namespace wellevex.Client
         {
             ServerTime.TimeDiff = DateTime.Now.ToUniversalTime() - message.Time;
         }
+
+        /// <summary>
+        /// Sent to all after a console saved the server's configuration.
+        /// </summary>
+        public void HandleMessage(MSG_ServerConfiguration message)
+        {
+            ServerSettings = message.ServerData;
+        }
+
+        /// <summary>
+        /// Sent to all at each statistics slot's end: the statistics' time stamps are filled till then, as the server fills its own.
+        /// </summary>
+        public void HandleMessage(MSG_RealtimeStatistics_Fill message)
+        {
+            TimeStamps?.Fill(message.Time);
+        }
         #endregion
 
         #region administrators
@@ -578,6 +594,14 @@ namespace wellevex.Client
         public void HandleMessage(MSG_Agent_Activities message)
         {
             if (!(message.Activities is null)) Activities.Replace(message.Activities.Values);
+        }
+
+        /// <summary>
+        /// All activities, sent to all after a console saved or deleted one.
+        /// </summary>
+        public void HandleMessage(VellaTo.ActivityMessaging.MSG_All_Activities message)
+        {
+            Activities.Replace(message.Activities?.Values);
         }
 
         public void HandleMessage(MSG_LoggedinAgents message)
@@ -1054,6 +1078,21 @@ namespace wellevex.Client
         }
         #endregion
 
+        #region skills and languages
+        /// <summary>
+        /// All skills (deleted ones flagged), sent to all after a console saved or deleted one.
+        /// </summary>
+        public void HandleMessage(VellaTo.SkillMessaging.MSG_Skills message)
+        {
+            Skills.Replace(message.Skills?.Values);
+        }
+
+        public void HandleMessage(VellaTo.LanguageMessaging.MSG_Languages message)
+        {
+            Languages.Replace(message.Languages?.Values);
+        }
+        #endregion
+
         #region qualifications
         /// <summary>
         /// The whole list, sent to all clients after a qualification level is saved or deleted; an empty list arrives as none.
@@ -1121,6 +1160,16 @@ namespace wellevex.Client
             if (alarm is null) return;
             Alarms.Remove(message.ID);
             Raise(AlarmResolved, new AlarmResolvedEvent { Alarm = alarm });
+        }
+        #endregion
+
+        #region boilerplates
+        /// <summary>
+        /// Sent to all after a console deleted a boilerplate.
+        /// </summary>
+        public void HandleMessage(VellaTo.BoilerPlateMessages.MSG_Delete_BoilerPlate message)
+        {
+            BoilerPlates.Remove(message.ID.ToString());
         }
         #endregion
 
