@@ -508,11 +508,13 @@ namespace DevExpress.XtraBars.Navigation
     /// <summary>An accordion navigation pane: its elements as nodes of a TreeView.</summary>
     public partial class AccordionControl : TreeView
     {
-        public AccordionControl() { Elements = new AccordionControlElementCollection { Accordion = this }; AfterExpand += (s, e) => Sync(e.Node, true); AfterCollapse += (s, e) => Sync(e.Node, false); NodeMouseClick += (s, e) => (e.Node.Tag as AccordionControlElement)?.PerformClick(); }
+        /// <summary>A click on an element raises its Click; a group's then toggles its expansion (the tree's own box expands nothing by itself).</summary>
+        public AccordionControl() { Elements = new AccordionControlElementCollection { Accordion = this }; BeforeExpand += (s, e) => e.Cancel = !Follows(e.Node, true); BeforeCollapse += (s, e) => e.Cancel = !Follows(e.Node, false); NodeMouseClick += (s, e) => { if (e.Node.Tag is AccordionControlElement el) { el.PerformClick(); if (el.Style == ElementStyle.Group) el.Expanded = !el.Expanded; } }; }
         public AccordionControlElementCollection Elements { get; }
         public event ExpandStateChangedEventHandler ExpandStateChanged;
         internal void RaiseExpandStateChanged(AccordionControlElement element) => ExpandStateChanged?.Invoke(this, new ExpandStateChangedEventArgs(element));
-        void Sync(TreeNode node, bool expanded) { if (node.Tag is AccordionControlElement el) el.Expanded = expanded; }
+        /// <summary>Whether the node, expanded or collapsed so, follows its element's state.</summary>
+        static bool Follows(TreeNode node, bool expanded) => ((node.Tag as AccordionControlElement)?.Expanded ?? expanded) == expanded;
         public void BeginInit() { }
         public void EndInit() { Nodes.Clear(); foreach (var el in Elements) Nodes.Add(ToNode(el)); foreach (var el in Elements) el.ShowExpanded(); }
         TreeNode ToNode(AccordionControlElement element)

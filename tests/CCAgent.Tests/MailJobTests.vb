@@ -104,4 +104,57 @@ Public Class MailJobTests
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
     End Sub
 
+    <Fact>
+    Public Sub AliceOpensAMailsAttachments()
+        Dim api = Session.API
+        AgentSession.Until(Function() api.Agent.Wrapup, 5)
+        api.Request_Wrapup(False)
+        Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
+        ' The customer's mail brings an invoice along.
+        Dim body As New BodyBuilder With {.TextBody = "Is my invoice right?"}
+        body.Attachments.Add("invoice-1.txt", System.Text.Encoding.UTF8.GetBytes("Invoice 1: 10 EUR"))
+        Dim mail As New MimeMessage With {.Subject = "Invoice 1", .Body = body.ToMessageBody()}
+        mail.From.Add(MailboxAddress.Parse("customer@localhost"))
+        mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
+        Using smtp As New MailKit.Net.Smtp.SmtpClient()
+            smtp.Connect("127.0.0.1", 25, MailKit.Security.SecureSocketOptions.None)
+            smtp.Send(mail)
+            smtp.Disconnect(True)
+        End Using
+        Assert.True(AgentSession.Until(Function() Mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing), 120), "the mail did not reach Alice")
+        Session.Click("BTN_AcceptTextbasedContact")
+        Dim window = Session.Opens(Of myCCControls.EMailEditForm)()
+        Dim accordion = window.Controls.Find("AccordionControl", True).OfType(Of TreeView)().Single()
+        Dim grid = window.Controls.Find("AttachmentsGridControl", True).Single()
+        Dim rows = grid.Controls.OfType(Of DataGridView)().Single()
+        ' Clicks an element's node (once shown) through the X server.
+        Dim clickNode = Sub(element As String)
+                            Dim node As TreeNode = Nothing, bounds As Drawing.Rectangle
+                            Assert.True(AgentSession.Until(Function()
+                                                               Session.OnForm(Sub()
+                                                                                  node = accordion.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)().Prepend(n)).FirstOrDefault(Function(n) n.Tag.Name = element AndAlso n.IsVisible)
+                                                                                  If node IsNot Nothing Then bounds = node.Bounds
+                                                                              End Sub)
+                                                               Return node IsNot Nothing
+                                                           End Function), element & " is not shown")
+                            Session.ClickAt(accordion, bounds)
+                        End Sub
+        ' A click on the Attachments group opens it, one on its received attachments shows them: the invoice.
+        clickNode("Attachments_Accordion")
+        clickNode("BTN_AddedAttachements")
+        Dim shown = False, files As String() = {}
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub()
+                                                              shown = grid.Visible
+                                                              files = rows.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(CType(r.DataBoundItem, Data.DataRowView)("FileName"))).ToArray()
+                                                          End Sub)
+                                           Return shown AndAlso files.Contains("invoice-1.txt")
+                                       End Function), $"grid shown {shown}, files {String.Join(",", files)}")
+        ' Back in the mail, Alice answers: the window closes.
+        clickNode("EMail_Accordion")
+        Session.OnForm(Sub() window.Controls.Find("ReplyRichEdit", True).Single().Text = "Your invoice is right.")
+        clickNode("BTN_SendOrReview")
+        Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
+    End Sub
+
 End Class
