@@ -22,7 +22,7 @@ Public Class WebChatJobTests
     End Function
 
     ''' <summary>Closes the chat window as the agent does and answers its question whether to end the chat.</summary>
-    Private Sub Close(chat As Form, answer As String)
+    Friend Sub Close(chat As Form, answer As String)
         Session.Form.BeginInvoke(New Action(Sub() chat.Close()))
         Dim question As Form = Nothing
         Assert.True(AgentSession.Until(Function()
@@ -40,7 +40,7 @@ Public Class WebChatJobTests
     ''' The visitor asks for a chat (and writes the first line, if given); it is offered on a channel of Alice's, she
     ''' accepts it and the chat window opens. What the visitor is sent is kept in answers.
     ''' </summary>
-    Private Function Accept(visitor As HubConnection, name As String, answers As Concurrent.ConcurrentQueue(Of String), Optional firstLine As String = Nothing) As IHubProxy
+    Friend Function Accept(visitor As HubConnection, name As String, answers As Concurrent.ConcurrentQueue(Of String), Optional firstLine As String = Nothing) As IHubProxy
         Dim api = Session.API
         ' After a logon the server may hold her in wrap-up: she ends it, so the chat may reach her.
         If AgentSession.Until(Function() api.Agent.Wrapup, 5) Then api.Request_Wrapup(False)
