@@ -17,7 +17,7 @@ Public Class ConsoleChangeTests
     End Sub
 
     ''' <summary>The console's API logged in as the wizard's administrator, once its lists have come.</summary>
-    Private Shared Function Console() As wellevex.AdminAPI
+    Private Shared Function LoggedInConsole() As wellevex.AdminAPI
         Dim api As New wellevex.AdminAPI
         AddHandler api.Connected, Sub(s, e)
                                       api.AdminName = ServerHost.ServerDatabase.AdministratorName
@@ -38,7 +38,7 @@ Public Class ConsoleChangeTests
     Public Sub TheAgentsWindowsFollowTheConsolesDeletesAndAdds()
         Dim sales As New Struct_Skill With {.ID = 1, .Name = "Sales", .Description = "Sales"}
         Dim english As New Struct_Language With {.ID = 1, .Name = "English", .Description = "English"}
-        Dim admin = Console()
+        Dim admin = LoggedInConsole()
         Try
             admin.Request_Set_BoilerPlate(New Struct_BoilerPlate With {.ID = -1, .Name = "Shipping", .Description = "",
                 .Content = New Dictionary(Of Struct_Language, String) From {{english, "<html><body>Shipped today.</body></html>"}},
