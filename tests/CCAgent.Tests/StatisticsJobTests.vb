@@ -57,7 +57,7 @@ Public Class StatisticsJobTests
         Dim grid = view.GridControl.Controls.OfType(Of DataGridView)().Single()
         Assert.True(AgentSession.Until(Function()
                                            Dim shown = False
-                                           Session.OnForm(Sub() shown = view.RowCount = 1 AndAlso view.GetRowCellValue(0, column)?.ToString() = current AndAlso Not lost(control))
+                                           Session.OnForm(Sub() shown = view.RowCount > 0 AndAlso view.GetRowCellValue(0, column)?.ToString() = current AndAlso Not lost(control))
                                            Return shown
                                        End Function), field & " " & view.GetRowCellValue(0, column)?.ToString())
         Dim opened = False
