@@ -253,15 +253,25 @@ Partial Public Class Agent
 
     ''' <summary>
     ''' The agent rejected a conversation offered to it: the conversation records the rejection
-    ''' and the agent's rejection count (with its no-pick pause/logout threshold) rises.
+    ''' and the agent's rejection count (with its no-pick pause/logout threshold) rises. It leaves
+    ''' the agent and its channel (the distribution leaves it alone meanwhile, as in Park); closed
+    ''' unanswered, it ends.
     ''' </summary>
     Public Sub HandleMessage(ByVal Message As MSG_Agent_RejectConversation)
         Try
             Dim conversation As Conversation = Nothing
             If Message.GUID IsNot Nothing AndAlso ConversationAdminTasks.Conversations.TryGetValue(Message.GUID, conversation) Then
                 Trace.Info("Conversation ", conversation, " rejected: ", Message.RejectReason)
+                Dim inbound = TryCast(conversation, InboundConversation)
+                If inbound IsNot Nothing Then inbound.DistributionSuspended = True
+                Dim channel As Channel = GetChannelWithInboundConversation(inbound)
+                If channel IsNot Nothing Then channel.SetState(VellaTo.SwyxWareRelated.ChannelState.Inactive, Message.RejectTime)
                 conversation.SetState(ConversationState.Rejected, Message.RejectTime)
                 RejectedConversations += 1
+                conversation.Agent = Nothing
+                If inbound IsNot Nothing Then inbound.DistributionSuspended = False
+                If Message.RejectReason = RejectReason.CloseUnanswered Then conversation.Unregister(wellevex.UnregisterReason.CloseAsAnsweredByAgent)
+                InboundConversationDistribution.DistributeConversations()
             End If
         Catch ex As Exception
             Trace.Error(ex)

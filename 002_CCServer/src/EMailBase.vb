@@ -1139,13 +1139,17 @@ Public MustInherit Class EMailBase
             ' The ticket is updated first. If that throws, no agent or state change happens.
             TicketAdminTasks.MailFaxTicketService.Update(Me, ParkingMimeMessage, comments, WorkingState.Parked)
 
-            ' Distribution stays suspended until the current agent is the only responsible agent
-            ' and the state is Paused. It is then run once.
+            ' Distribution stays suspended until the current agent is the only responsible agent,
+            ' its channel is freed, the state is Park and the conversation has left the agent. It
+            ' is then run once.
             Me.DistributionSuspended = True
             Me.ParkingAgent = Me.Agent
             Me.ResponsibleAgents.Clear()
             Me.ResponsibleAgents.Add(Me.Agent)
-            Me.SetState(ConversationState.Paused, ServerTime.Now)
+            Dim Channel As Channel = Me.Agent.GetChannelWithInboundConversation(Me)
+            If Channel IsNot Nothing Then Channel.SetState(ChannelState.Inactive, ServerTime.Now)
+            Me.SetState(ConversationState.Park, ServerTime.Now)
+            Me.Agent = Nothing
             Me.DistributionSuspended = False
             InboundConversationDistribution.DistributeConversations()
 

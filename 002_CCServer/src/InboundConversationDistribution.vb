@@ -538,6 +538,7 @@ Friend Module InboundConversationDistribution
                 InboundConversation.State <> ConversationState.Unknown And
                 InboundConversation.State <> ConversationState.WaitingPAR And
                 InboundConversation.State <> ConversationState.WaitingSuperwised And
+                InboundConversation.State <> ConversationState.Park And
                 InboundConversation.State <> ConversationState.OnHold
     End Function
 

@@ -22,6 +22,26 @@ Public Class MailJobTests
         Session.OnForm(Sub() target.GetType().GetMethod("PerformClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, Nothing))
     End Sub
 
+    ''' <summary>Clicks an element of the mail window's accordion through the X server, as the agent's mouse does.</summary>
+    Private Sub ClickElement(form As myCCControls.EMailEditForm, element As String)
+        Dim accordion = form.Controls.Find("AccordionControl", True).OfType(Of TreeView)().Single()
+        Dim target = GetType(myCCControls.EMailEditForm).GetField("_" & element, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form)
+        Dim bounds As Drawing.Rectangle
+        Session.OnForm(Sub() bounds = accordion.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).Single(Function(n) n.Text = target.Text).Bounds)
+        Session.ClickAt(accordion, bounds)
+    End Sub
+
+    ''' <summary>Answers the window's question Yes with a click on its button.</summary>
+    Private Sub AnswerYes()
+        Dim question As Form = Nothing
+        Assert.True(AgentSession.Until(Function()
+                                           question = Session.Open(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                                           Return question IsNot Nothing
+                                       End Function), "no question asked")
+        Dim yes = question.Controls.OfType(Of Button)().Single(Function(b) b.Text.Replace("&", "") = "Yes")
+        Session.ClickAt(yes, yes.ClientRectangle)
+    End Sub
+
     ''' <summary>Alice's mail channels.</summary>
     Private Function Mails() As IEnumerable(Of wellevex.Agent.ClientChannel)
         Return Session.Channels().Where(Function(c) c.ChannelType = VellaTo.GeneralEnums.ChannelType.EMail)
@@ -101,6 +121,50 @@ Public Class MailJobTests
         Dim bounds As Drawing.Rectangle
         Session.OnForm(Sub() bounds = send.Bounds)
         Session.ClickAt(accordion, bounds)
+        Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
+    End Sub
+
+    <Fact>
+    Public Sub AParkedMailsWindowClosesAndAliceTakesItUpAgain()
+        Dim window = Accept("Order 4713")
+        Session.OnForm(Sub() window.Controls.Find("ReplyRichEdit", True).Single().Text = "Draft for order 4713")
+        ' Parked, the mail leaves Alice: its window closes, and her list shows it.
+        ClickElement(window, "BTN_ParkOrCorrect")
+        Assert.True(AgentSession.Until(Function() window.IsDisposed), "the window stayed open")
+        Dim grid = Session.Field(Of Control)("_ConversationsControl").Controls.Find("ListViewGrid", True).Single().Controls.OfType(Of DataGridView)().Single()
+        Dim row = -1, parked = $"|{CInt(VellaTo.GeneralEnums.ConversationState.Park)}|customer@localhost|"
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub() row = grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.Value)).Contains(parked)).Select(Function(r) r.Index).DefaultIfEmpty(-1).First())
+                                           Return row >= 0
+                                       End Function), "the parked mail is not listed")
+        ' She scrolls her window's panels to the list; a double click on its row takes it up again: its window opens
+        ' again, and she sends her answer.
+        Session.OnForm(Sub() Session.Field(Of ScrollableControl)("_ControlsArea").ScrollControlIntoView(Session.Field(Of Control)("_ConversationsControl")))
+        Session.DoubleClick(grid, row)
+        Dim again As myCCControls.EMailEditForm = Nothing
+        Assert.True(AgentSession.Until(Function()
+                                           If Mails().Any(Function(c) c.State = ChannelState.Alerting) Then Session.Click("BTN_AcceptTextbasedContact")
+                                           again = Session.Open(Of myCCControls.EMailEditForm)().FirstOrDefault()
+                                           Return again IsNot Nothing AndAlso again.Text.Contains("[Order 4713")
+                                       End Function, 60), "the parked mail did not open again")
+        Session.OnForm(Sub() again.Controls.Find("ReplyRichEdit", True).Single().Text = "Your order is on its way.")
+        Click(again, "BTN_SendOrReview")
+        Assert.True(AgentSession.Until(Function() again.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
+    End Sub
+
+    <Fact>
+    Public Sub ARejectedMailsWindowCloses()
+        Dim window = Accept("Order 4714")
+        ClickElement(window, "BTN_Reject")
+        AnswerYes()
+        Assert.True(AgentSession.Until(Function() window.IsDisposed), "the window stayed open")
+        ' Rejected, it is offered again to Sales's free agent, Alice; accepted, she closes it as answered: it ends, its window closes.
+        Assert.True(AgentSession.Until(Function() Mails().Any(Function(c) c.State = ChannelState.Alerting), 60), "the rejected mail was not offered again")
+        Session.Click("BTN_AcceptTextbasedContact")
+        window = Session.Opens(Of myCCControls.EMailEditForm)()
+        Assert.True(AgentSession.Until(Function() window.Text.Contains("[Order 4714")), window.Text)
+        ClickElement(window, "BTN_CloseAsAnswered")
+        AnswerYes()
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
     End Sub
 
