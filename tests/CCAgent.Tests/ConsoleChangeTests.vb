@@ -89,11 +89,6 @@ Public Class ConsoleChangeTests
             Assert.Contains("Support", skillsOffered)
             Assert.Contains("Sales", skillsOffered)
         Finally
-            ' Support goes again: the other tests' skill set lists Sales alone.
-            AgentSession.Until(Function() admin.Skills.Any(Function(s) s.Name = "Support" AndAlso Not s.Deleted), 30)
-            Dim support = admin.Skills.FirstOrDefault(Function(s) s.Name = "Support" AndAlso Not s.Deleted)
-            If support IsNot Nothing Then admin.Request_Admin_Delete_Skill(support)
-            AgentSession.Until(Function() Not Session.API.Skills.Any(Function(s) s.Name = "Support" AndAlso Not s.Deleted), 30)
             admin.Request_Admin_Unregister()
             admin.Stop()
         End Try
