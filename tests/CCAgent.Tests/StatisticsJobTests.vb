@@ -34,7 +34,7 @@ Public Class StatisticsJobTests
         ' The server's statistics, with her wrap-up, come with the next logon.
         Session.Restart()
         api = Session.API
-        Assert.True(AgentSession.Until(Function() api.RealtimeAgentStatistics IsNot Nothing AndAlso api.RealtimeAgentStatistics.WrapupDuration(api.Agent) >= before + TimeSpan.FromSeconds(2)))
+        Assert.True(AgentSession.Until(Function() api.RealtimeAgentStatistics IsNot Nothing AndAlso api.RealtimeAgentStatistics.WrapupDuration(api.Agent) >= before + TimeSpan.FromSeconds(2), 120))
         ' The panel's wrap-up bar: her wrap-up time of all her time.
         Dim panel = Session.Field(Of myCCControls.ShortStatisticsControl)("_StatisticsShortControl")
         Dim bar = Member(Of myCCControls.InformationProgressElementControl)(panel, GetType(myCCControls.ShortStatisticsControl), "Bar_WrapupTime")
