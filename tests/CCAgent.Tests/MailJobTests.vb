@@ -48,13 +48,13 @@ Public Class MailJobTests
     End Function
 
     ''' <summary>A customer's mail to Sales's mailbox, accepted by Alice: its window, once it shows the mail.</summary>
-    Private Function Accept(subject As String) As myCCControls.EMailEditForm
+    Private Function Accept(subject As String, Optional body As MimeEntity = Nothing) As myCCControls.EMailEditForm
         Dim api = Session.API
         ' Out of the wrap-up she logs on to, Alice is free for the ACD's mails.
         AgentSession.Until(Function() api.Agent.Wrapup, 5)
         api.Request_Wrapup(False)
         Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
-        Dim mail As New MimeMessage With {.Subject = subject, .Body = New TextPart("plain") With {.Text = "Where is my order?"}}
+        Dim mail As New MimeMessage With {.Subject = subject, .Body = If(body, New TextPart("plain") With {.Text = "Where is my order?"})}
         mail.From.Add(MailboxAddress.Parse("customer@localhost"))
         mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
         Using smtp As New MailKit.Net.Smtp.SmtpClient()
@@ -170,24 +170,10 @@ Public Class MailJobTests
 
     <Fact>
     Public Sub AliceOpensAMailsAttachments()
-        Dim api = Session.API
-        AgentSession.Until(Function() api.Agent.Wrapup, 5)
-        api.Request_Wrapup(False)
-        Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
         ' The customer's mail brings an invoice along.
         Dim body As New BodyBuilder With {.TextBody = "Is my invoice right?"}
         body.Attachments.Add("invoice-1.txt", System.Text.Encoding.UTF8.GetBytes("Invoice 1: 10 EUR"))
-        Dim mail As New MimeMessage With {.Subject = "Invoice 1", .Body = body.ToMessageBody()}
-        mail.From.Add(MailboxAddress.Parse("customer@localhost"))
-        mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
-        Using smtp As New MailKit.Net.Smtp.SmtpClient()
-            smtp.Connect("127.0.0.1", 25, MailKit.Security.SecureSocketOptions.None)
-            smtp.Send(mail)
-            smtp.Disconnect(True)
-        End Using
-        Assert.True(AgentSession.Until(Function() Mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing), 120), "the mail did not reach Alice")
-        Session.Click("BTN_AcceptTextbasedContact")
-        Dim window = Session.Opens(Of myCCControls.EMailEditForm)()
+        Dim window = Accept("Invoice 1", body.ToMessageBody())
         Dim accordion = window.Controls.Find("AccordionControl", True).OfType(Of TreeView)().Single()
         Dim grid = window.Controls.Find("AttachmentsGridControl", True).Single()
         Dim rows = grid.Controls.OfType(Of DataGridView)().Single()
