@@ -22,12 +22,17 @@ Public Class MailJobTests
         Session.OnForm(Sub() target.GetType().GetMethod("PerformClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, Nothing))
     End Sub
 
-    ''' <summary>Clicks an element of the mail window's accordion through the X server, as the agent's mouse does.</summary>
+    ''' <summary>Clicks an element (a group or one of its items) of the mail window's accordion, once shown, through the X server.</summary>
     Private Sub ClickElement(form As myCCControls.EMailEditForm, element As String)
         Dim accordion = form.Controls.Find("AccordionControl", True).OfType(Of TreeView)().Single()
-        Dim target = GetType(myCCControls.EMailEditForm).GetField("_" & element, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form)
-        Dim bounds As Drawing.Rectangle
-        Session.OnForm(Sub() bounds = accordion.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).Single(Function(n) n.Text = target.Text).Bounds)
+        Dim node As TreeNode = Nothing, bounds As Drawing.Rectangle
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub()
+                                                              node = accordion.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)().Prepend(n)).FirstOrDefault(Function(n) n.Tag.Name = element AndAlso n.IsVisible)
+                                                              If node IsNot Nothing Then bounds = node.Bounds
+                                                          End Sub)
+                                           Return node IsNot Nothing
+                                       End Function), element & " is not shown")
         Session.ClickAt(accordion, bounds)
     End Sub
 
@@ -174,24 +179,11 @@ Public Class MailJobTests
         Dim body As New BodyBuilder With {.TextBody = "Is my invoice right?"}
         body.Attachments.Add("invoice-1.txt", System.Text.Encoding.UTF8.GetBytes("Invoice 1: 10 EUR"))
         Dim window = Accept("Invoice 1", body.ToMessageBody())
-        Dim accordion = window.Controls.Find("AccordionControl", True).OfType(Of TreeView)().Single()
         Dim grid = window.Controls.Find("AttachmentsGridControl", True).Single()
         Dim rows = grid.Controls.OfType(Of DataGridView)().Single()
-        ' Clicks an element's node (once shown) through the X server.
-        Dim clickNode = Sub(element As String)
-                            Dim node As TreeNode = Nothing, bounds As Drawing.Rectangle
-                            Assert.True(AgentSession.Until(Function()
-                                                               Session.OnForm(Sub()
-                                                                                  node = accordion.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)().Prepend(n)).FirstOrDefault(Function(n) n.Tag.Name = element AndAlso n.IsVisible)
-                                                                                  If node IsNot Nothing Then bounds = node.Bounds
-                                                                              End Sub)
-                                                               Return node IsNot Nothing
-                                                           End Function), element & " is not shown")
-                            Session.ClickAt(accordion, bounds)
-                        End Sub
         ' A click on the Attachments group opens it, one on its received attachments shows them: the invoice.
-        clickNode("Attachments_Accordion")
-        clickNode("BTN_AddedAttachements")
+        ClickElement(window, "Attachments_Accordion")
+        ClickElement(window, "BTN_AddedAttachements")
         Dim shown = False, files As String() = {}
         Assert.True(AgentSession.Until(Function()
                                            Session.OnForm(Sub()
@@ -201,9 +193,9 @@ Public Class MailJobTests
                                            Return shown AndAlso files.Contains("invoice-1.txt")
                                        End Function), $"grid shown {shown}, files {String.Join(",", files)}")
         ' Back in the mail, Alice answers: the window closes.
-        clickNode("EMail_Accordion")
+        ClickElement(window, "EMail_Accordion")
         Session.OnForm(Sub() window.Controls.Find("ReplyRichEdit", True).Single().Text = "Your invoice is right.")
-        clickNode("BTN_SendOrReview")
+        ClickElement(window, "BTN_SendOrReview")
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
     End Sub
 

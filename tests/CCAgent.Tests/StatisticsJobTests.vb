@@ -47,7 +47,7 @@ Public Class StatisticsJobTests
     End Sub
 
     ''' <summary>
-    ''' The agent types a level into the column of a set's only row, presses Enter and leaves the grid (for the window's
+    ''' The agent types a level into the column of a set's first row, presses Enter and leaves the grid (for the window's
     ''' wrap-up button), once the set shows her current level and would lose none of her qualifications. False: the
     ''' cell's editor did not open.
     ''' </summary>
