@@ -270,7 +270,11 @@ Partial Public Class Agent
                 RejectedConversations += 1
                 conversation.Agent = Nothing
                 If inbound IsNot Nothing Then inbound.DistributionSuspended = False
-                If Message.RejectReason = RejectReason.CloseUnanswered Then conversation.Unregister(wellevex.UnregisterReason.CloseAsAnsweredByAgent)
+                If Message.RejectReason = RejectReason.CloseUnanswered Then
+                    ' A mail or fax closed as answered is marked answered in its ticket, so it is not picked up again.
+                    If conversation.IsEmail Or conversation.IsFax Then CType(conversation, EMailBase).setMessageAsAnswered()
+                    conversation.Unregister(wellevex.UnregisterReason.CloseAsAnsweredByAgent)
+                End If
                 InboundConversationDistribution.DistributeConversations()
             End If
         Catch ex As Exception

@@ -663,7 +663,7 @@ Public MustInherit Class InboundConversation
             Trace.Info("Transfer from ", From, " to ", Target, ", skill ", ToSkill, ", language ", ToLanguage)
             Dim transferTime As DateTime = ServerTime.Now
             If Agent IsNot Nothing Then
-                Dim agentChannel As Channel = Agent.GetChannelWithConversation(Me)
+                Dim agentChannel As Channel = Agent.GetChannelWithInboundConversation(Me)
                 If agentChannel IsNot Nothing Then agentChannel.SetState(SwyxWareRelated.ChannelState.Inactive, transferTime)
             End If
             IsTransferred = True

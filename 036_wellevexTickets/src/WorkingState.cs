@@ -27,7 +27,7 @@ namespace wellevex.Tickets
     Drafted = Draft,
     Parked = Park,
     Reviewed = Review,
-    ReadyToSend = WaitForAnswere,
+    ReadyToSend = Processed,
     Closed = Processed
   }
 }

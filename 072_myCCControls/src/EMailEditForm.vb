@@ -808,6 +808,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
             If Not receivedCommentedMimeMessage Is Nothing Then
                 createdMimeMessage.From.AddRange(receivedCommentedMimeMessage.From)
                 createdMimeMessage.To.AddRange(receivedCommentedMimeMessage.To)
+                createdMimeMessage.Cc.AddRange(receivedCommentedMimeMessage.Cc)
                 createdMimeMessage.Subject = receivedCommentedMimeMessage.Subject
             End If
 

@@ -199,4 +199,133 @@ Public Class MailJobTests
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
     End Sub
 
+    ''' <summary>A customer's mail (customer@localhost) to Sales's mailbox alone, accepted by Alice: its window, once it shows the mail.</summary>
+    Private Function AcceptMail(subject As String, text As String, Optional prepare As Action(Of MimeMessage) = Nothing) As myCCControls.EMailEditForm
+        Dim api = Session.API
+        AgentSession.Until(Function() api.Agent.Wrapup, 5)
+        api.Request_Wrapup(False)
+        Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
+        Dim mail As New MimeMessage With {.Subject = subject, .Body = New TextPart("plain") With {.Text = text}}
+        mail.From.Add(MailboxAddress.Parse("customer@localhost"))
+        mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
+        prepare?.Invoke(mail)
+        Using smtp As New MailKit.Net.Smtp.SmtpClient()
+            smtp.Connect("127.0.0.1", 25, MailKit.Security.SecureSocketOptions.None)
+            smtp.Send(mail, mail.From.Mailboxes.Single(), mail.To.Mailboxes)
+            smtp.Disconnect(True)
+        End Using
+        ' The server polls the mailbox every 30 s; Alice accepts the mail as soon as it alerts on her mail channel.
+        Dim window As myCCControls.EMailEditForm = Nothing
+        Assert.True(AgentSession.Until(Function()
+                                           If Mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing) Then Session.Click("BTN_AcceptTextbasedContact")
+                                           window = Session.Open(Of myCCControls.EMailEditForm)().FirstOrDefault()
+                                           Return window IsNot Nothing
+                                       End Function, 120), "the mail did not reach Alice")
+        Assert.True(AgentSession.Until(Function() window.Text.Contains("customer@localhost [" & subject)), window.Text)
+        Return window
+    End Function
+
+    <Fact>
+    Public Sub ReplyToAllReachesTheCc()
+        ' The customer's mail names a second local account as Cc (the customer's own copy is not sent there).
+        Dim mailbox = "/var/mail/postgres"
+        Dim before = If(System.IO.File.Exists(mailbox), New System.IO.FileInfo(mailbox).Length, 0)
+        Dim window = AcceptMail("Order 4715", "Where is my order?", Sub(m) m.Cc.Add(MailboxAddress.Parse("postgres@localhost")))
+        Session.OnForm(Sub() window.Controls.Find("ReplyRichEdit", True).Single().Text = "Your order is on its way.")
+        ClickElement(window, "BTN_SendAllOrReview")
+        Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
+        ' The answer reaches the Cc's mailbox.
+        Dim received = ""
+        Assert.True(AgentSession.Until(Function()
+                                           If Not System.IO.File.Exists(mailbox) Then Return False
+                                           Using file As New System.IO.FileStream(mailbox, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite), reader As New System.IO.StreamReader(file)
+                                               file.Seek(before, System.IO.SeekOrigin.Begin)
+                                               received = reader.ReadToEnd()
+                                           End Using
+                                           Return received.Contains("Order 4715")
+                                       End Function, 60), received)
+    End Sub
+
+    ''' <summary>Bob's mail channels as they are now.</summary>
+    Private Function BobsMails() As List(Of wellevex.Agent.ClientChannel)
+        Do
+            Try
+                Return Session.Bob.Agent.Channels.Values.OfType(Of wellevex.Agent.ClientChannel)().Where(Function(c) c.ChannelType = VellaTo.GeneralEnums.ChannelType.EMail).ToList()
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
+    End Function
+
+    <Fact>
+    Public Sub AMailTransferredToSalesLeavesAliceForBob()
+        Dim api = Session.API
+        Dim window = AcceptMail("Order 4716", "Where is my order?")
+        ' Alice takes a wrap-up, Bob is free: Sales's free agent is Bob.
+        Dim bob = Session.Bob
+        api.Request_Wrapup(True)
+        bob.Request_Wrapup(False)
+        Try
+            Assert.True(AgentSession.Until(Function() api.Agent.Wrapup AndAlso Not bob.Agent.Wrapup))
+            ' In the Transfer pane, a click on the tile Sales.
+            ClickElement(window, "Transfer_Accordion")
+            Dim tile As Control = Nothing
+            Assert.True(AgentSession.Until(Function()
+                                               Session.OnForm(Sub() tile = window.Controls.Find("Sales", True).Where(Function(c) c.Visible).SelectMany(Function(c) c.Controls.Find("Target", True)).FirstOrDefault(Function(c) c.Visible))
+                                               Return tile IsNot Nothing
+                                           End Function), "no tile Sales")
+            Session.ClickAt(tile, tile.ClientRectangle)
+            ' The mail leaves Alice: its window closes, her mail channel is free; it is offered to Bob, who closes it.
+            Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
+            Dim offered As wellevex.Agent.ClientChannel = Nothing
+            Assert.True(AgentSession.Until(Function()
+                                               offered = BobsMails().FirstOrDefault(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing)
+                                               Return offered IsNot Nothing
+                                           End Function, 60), "the mail was not offered to Bob")
+            bob.MSG_RejectConversation(offered.Conversation, VellaTo.GeneralEnums.RejectReason.CloseUnanswered)
+            Assert.True(AgentSession.Until(Function() Not BobsMails().Any()))
+        Finally
+            bob.Request_Wrapup(True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AMailClosedAsAnsweredIsClosedInItsTicketAndListedInItsHistory()
+        Dim api = Session.API
+        Dim first As MimeMessage = Nothing
+        Dim window = AcceptMail("Order 4717", "Is order 4717 paid?", Sub(m) first = m)
+        ClickElement(window, "BTN_CloseAsAnswered")
+        AnswerYes()
+        Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
+        ' Its ticket row is closed (the server finds the tickets of closed mails).
+        Dim found As wellevex.Tickets.Ticket() = Nothing
+        AddHandler api.TicketsReceived, Sub(sender, e) If e.RequestID = "closed as answered" Then found = e.Tickets.ToArray()
+        api.FindTickets(0, "closed as answered")
+        Assert.True(AgentSession.Until(Function() found IsNot Nothing))
+        Assert.Contains(found.Where(Function(t) t.EMails IsNot Nothing).SelectMany(Function(t) t.EMails), Function(m) m.State = wellevex.Tickets.WorkingState.Closed AndAlso m.PlainText.Contains("order 4717 paid"))
+        ' The customer writes again, in reply to his mail (so in its ticket): the window's History lists his first
+        ' mail; a double click opens it read-only.
+        window = AcceptMail("Re: Order 4717", "When does it come?", Sub(m) m.InReplyTo = first.MessageId)
+        ClickElement(window, "History_Accordion")
+        Dim grid = window.Controls.Find("TicketGrid", True).Single().Controls.OfType(Of DataGridView)().Single()
+        Dim rows As String() = {}, shown = False
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub()
+                                                              shown = grid.Visible
+                                                              rows = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.Value))).ToArray()
+                                                          End Sub)
+                                           Return shown AndAlso rows.Any(Function(r) r.Contains("order 4717 paid"))
+                                       End Function), $"grid shown {shown}, rows {String.Join(" / ", rows)}")
+        Session.DoubleClick(grid, Array.FindIndex(rows, Function(r) r.Contains("order 4717 paid")))
+        Dim earlier As myCCControls.EMailEditForm = Nothing
+        Assert.True(AgentSession.Until(Function()
+                                           earlier = Session.Open(Of myCCControls.EMailEditForm)().FirstOrDefault(Function(f) f IsNot window)
+                                           Return earlier IsNot Nothing
+                                       End Function), "the earlier mail did not open")
+        Session.OnForm(Sub() earlier.Close())
+        ClickElement(window, "EMail_Accordion")
+        ClickElement(window, "BTN_CloseAsAnswered")
+        AnswerYes()
+        Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
+    End Sub
+
 End Class
