@@ -214,13 +214,17 @@ Public Class MailJobTests
             smtp.Send(mail, mail.From.Mailboxes.Single(), mail.To.Mailboxes)
             smtp.Disconnect(True)
         End Using
-        ' The server polls the mailbox every 30 s; Alice accepts the mail as soon as it alerts on her mail channel.
+        ' The server polls the mailbox every 30 s; the mail alerts on a mail channel of Alice's, which she accepts (again
+        ' while it alerts and no window opened).
+        Assert.True(AgentSession.Until(Function() Mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing), 120), "the mail did not reach Alice")
         Dim window As myCCControls.EMailEditForm = Nothing
         Assert.True(AgentSession.Until(Function()
-                                           If Mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing) Then Session.Click("BTN_AcceptTextbasedContact")
-                                           window = Session.Open(Of myCCControls.EMailEditForm)().FirstOrDefault()
-                                           Return window IsNot Nothing
-                                       End Function, 120), "the mail did not reach Alice")
+                                           Session.Click("BTN_AcceptTextbasedContact")
+                                           Return AgentSession.Until(Function()
+                                                                         window = Session.Open(Of myCCControls.EMailEditForm)().FirstOrDefault()
+                                                                         Return window IsNot Nothing
+                                                                     End Function, 10)
+                                       End Function, 60), "the mail's window did not open")
         Assert.True(AgentSession.Until(Function() window.Text.Contains("customer@localhost [" & subject)), window.Text)
         Return window
     End Function
@@ -298,7 +302,7 @@ Public Class MailJobTests
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
         ' Its ticket row is closed (the server finds the tickets of closed mails).
         Dim found As wellevex.Tickets.Ticket() = Nothing
-        AddHandler api.TicketsReceived, Sub(sender, e) If e.RequestID = "closed as answered" Then found = e.Tickets.ToArray()
+        AddHandler api.TicketsReceived, Sub(sender, e) If e.RequestID = "closed as answered" Then found = If(e.Tickets?.ToArray(), {})
         api.FindTickets(0, "closed as answered")
         Assert.True(AgentSession.Until(Function() found IsNot Nothing))
         Assert.Contains(found.Where(Function(t) t.EMails IsNot Nothing).SelectMany(Function(t) t.EMails), Function(m) m.State = wellevex.Tickets.WorkingState.Closed AndAlso m.PlainText.Contains("order 4717 paid"))
@@ -306,7 +310,8 @@ Public Class MailJobTests
         ' mail; a double click opens it read-only.
         window = AcceptMail("Re: Order 4717", "When does it come?", Sub(m) m.InReplyTo = first.MessageId)
         ClickElement(window, "History_Accordion")
-        Dim grid = window.Controls.Find("TicketGrid", True).Single().Controls.OfType(Of DataGridView)().Single()
+        Dim history = window.Controls.Find("TicketView", True).Except(window.Controls.Find("FindControl", True).Single().Controls.Find("TicketView", True)).Single()
+        Dim grid = history.Controls.Find("TicketGrid", True).Single().Controls.OfType(Of DataGridView)().Single()
         Dim rows As String() = {}, shown = False
         Assert.True(AgentSession.Until(Function()
                                            Session.OnForm(Sub()
