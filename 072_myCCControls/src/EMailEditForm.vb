@@ -808,9 +808,11 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
             If Not receivedCommentedMimeMessage Is Nothing Then
                 createdMimeMessage.From.AddRange(receivedCommentedMimeMessage.From)
                 createdMimeMessage.To.AddRange(receivedCommentedMimeMessage.To)
-                createdMimeMessage.Cc.AddRange(receivedCommentedMimeMessage.Cc)
                 createdMimeMessage.Subject = receivedCommentedMimeMessage.Subject
             End If
+            ' The received mail's Cc (its original, as the window shows it), which the server keeps for a reply to all.
+            Dim received = If(receivedCommentedOriginalMimeMessage, receivedCommentedMimeMessage)
+            If received IsNot Nothing Then createdMimeMessage.Cc.AddRange(received.Cc)
 
             Return createdMimeMessage
         Catch ex As Exception
