@@ -124,6 +124,17 @@ Public Class Channel
                                 Conversation.SetState(ConversationState.Connected, changeTime)
                                 If WasConnected = False Then WasConnected = True
 
+                            Case ChannelState.PendingSupervisionReady
+                                ' A supervisor takes up a mail in review (the client's accept): he
+                                ' corrects the answer in the review view.
+                                Conversation.SetState(ConversationState.Correcting, changeTime)
+                                newState = ChannelState.ActiveCorrecting
+
+                            Case ChannelState.SupervisionReadyBusy
+                                ' The answering agent takes up a mail sent back for corrections.
+                                Conversation.SetState(ConversationState.Reviewing, changeTime)
+                                newState = ChannelState.ActiveReviewing
+
                             Case ChannelState.OnHold
                                 Conversation.SetState(ConversationState.OnHold, changeTime)
 

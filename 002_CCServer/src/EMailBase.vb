@@ -1171,8 +1171,9 @@ Public MustInherit Class EMailBase
             TicketAdminTasks.MailFaxTicketService.Update(Me, DraftedMimeMessage, comments, WorkingState.Drafted)
 
             ' This uses the same suspend pattern as Park. Responsible agents are cleared and
-            ' rebuilt by UpdateAgentList after the Drafted state is set. InSupervisorReview False
-            ' marks a draft rather than a review.
+            ' rebuilt by UpdateAgentList once the conversation waits for the answering agent's
+            ' corrections and has left the supervisor. InSupervisorReview False marks a draft
+            ' rather than a review.
             Me.DistributionSuspended = True
             Me.IsSupervised = True
             Me.InSupervisorReview = False
@@ -1182,13 +1183,14 @@ Public MustInherit Class EMailBase
             End If
 
             If Me.Agent IsNot Nothing Then
-                Dim Channel As Channel = Me.Agent.GetChannelWithConversation(Me)
+                Dim Channel As Channel = Me.Agent.GetChannelWithInboundConversation(Me)
                 ' The agent's channel is freed before the state change.
                 If Channel IsNot Nothing Then
                     Channel.SetState(ChannelState.Inactive, DraftTime)
                 End If
             End If
-            Me.SetState(ConversationState.Drafted, DraftTime)
+            Me.SetState(ConversationState.WaitingForCorrections, DraftTime)
+            Me.Agent = Nothing
             Me.UpdateAgentList()
             Me.DistributionSuspended = False
             InboundConversationDistribution.DistributeConversations()
@@ -1228,14 +1230,15 @@ Public MustInherit Class EMailBase
             Me.AnsweringAgent = Me.Agent
             Me.ResponsibleAgents.Clear()
             If Me.Agent IsNot Nothing Then
-                Dim Channel As Channel = Me.Agent.GetChannelWithConversation(Me)
+                Dim Channel As Channel = Me.Agent.GetChannelWithInboundConversation(Me)
                 If Channel IsNot Nothing Then
                     Channel.SetState(ChannelState.Inactive, ReviewTime)
                 End If
             End If
-            ' Review uses the Drafted state too. InSupervisorReview True is what sets it apart
-            ' from Draft.
+            ' Review uses the Drafted state. InSupervisorReview True is what sets it apart
+            ' from Draft. The conversation leaves the agent for the supervisors.
             Me.SetState(ConversationState.Drafted, ReviewTime)
+            Me.Agent = Nothing
             Me.UpdateAgentList()
             Me.DistributionSuspended = False
             InboundConversationDistribution.DistributeConversations()

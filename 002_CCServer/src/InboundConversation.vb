@@ -482,8 +482,9 @@ Public MustInherit Class InboundConversation
 #Region "Agent list and dispatching"
 
     ''' <summary>
-    ''' Every logged-in agent the conversation may go to and who is qualified for its skill and
-    ''' language at the escalation minimum becomes responsible.
+    ''' Every logged-in agent the conversation may go to (under supervision: see
+    ''' IsForAgentUnderSupervision) and who is qualified for its skill and language at the
+    ''' escalation minimum becomes responsible.
     ''' </summary>
     Public Sub UpdateAgentList()
         Try
@@ -493,7 +494,7 @@ Public MustInherit Class InboundConversation
             ClearResponsibleAgents()
             If ACD IsNot Nothing Then
                 For Each candidate As Agent In AgentAdminTasks.GetLoggedInAgents()
-                    If candidate.ConversationCanBeDispatchedToAgent(Me) AndAlso
+                    If candidate.ConversationCanBeDispatchedToAgent(Me) AndAlso IsForAgentUnderSupervision(candidate) AndAlso
                        candidate.HasSkillQualification(Me, minSkill) AndAlso
                        (Language Is Nothing OrElse candidate.HasLanguageQualification(Me, minLanguage)) Then
                         AddResponsibleAgent(candidate)
@@ -507,6 +508,16 @@ Public MustInherit Class InboundConversation
             Trace.Error(ex)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A mail in supervisor review is for the supervisors, one sent back for corrections for the
+    ''' agent who answered it; any other conversation is for every agent.
+    ''' </summary>
+    Private Function IsForAgentUnderSupervision(ByVal candidate As Agent) As Boolean
+        If Not IsSupervised Then Return True
+        If InSupervisorReview Then Return candidate.EffectiveAgentProfile.IsSupervisor
+        Return AnsweringAgent Is Nothing OrElse AnsweringAgent.ID = candidate.ID
+    End Function
 
     Protected Overrides Sub AddAgentLoad(ByVal AgentToAdd As Agent)
         Try
@@ -569,13 +580,14 @@ Public MustInherit Class InboundConversation
 
     ''' <summary>
     ''' Called with TargetAgent.SelectLock held: the conversation must still be dispatchable, the
-    ''' agent must take it and nobody else may hold it. The agent is then marked as selected.
+    ''' agent must take it (under supervision too) and nobody else may hold it. The agent is then
+    ''' marked as selected.
     ''' </summary>
     Protected Function TryPrepareDispatchToAgent(ByVal TargetAgent As Agent) As Boolean
         Try
             If Not DispatchToAgentAllowed() Then Return False
             If Agent IsNot Nothing AndAlso Agent IsNot TargetAgent Then Return False
-            If TargetAgent.Marked OrElse Not TargetAgent.ConversationCanBeDispatchedToAgent(Me) Then Return False
+            If TargetAgent.Marked OrElse Not TargetAgent.ConversationCanBeDispatchedToAgent(Me) OrElse Not IsForAgentUnderSupervision(TargetAgent) Then Return False
             TargetAgent.Marked = True
             Return True
         Catch ex As Exception

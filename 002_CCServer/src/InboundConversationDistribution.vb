@@ -514,7 +514,8 @@ Friend Module InboundConversationDistribution
     End Sub
     ''' <summary>
     ''' Every state listed here counts as not waiting and gets no queue position. Any state not
-    ''' listed, including a newly added one, counts as waiting.
+    ''' listed, including a newly added one, counts as waiting: so does a supervised mail waiting
+    ''' for a supervisor (WaitingSuperwised), offered to one who logs on.
     ''' </summary>
     Public Function ConversationInWaiting(InboundConversation As InboundConversation) As Boolean
         Return InboundConversation.State <> ConversationState.Connected And
@@ -537,7 +538,8 @@ Friend Module InboundConversationDistribution
                 InboundConversation.State <> ConversationState.Completed And
                 InboundConversation.State <> ConversationState.Unknown And
                 InboundConversation.State <> ConversationState.WaitingPAR And
-                InboundConversation.State <> ConversationState.WaitingSuperwised And
+                InboundConversation.State <> ConversationState.Reviewing And
+                InboundConversation.State <> ConversationState.Correcting And
                 InboundConversation.State <> ConversationState.Park And
                 InboundConversation.State <> ConversationState.OnHold
     End Function

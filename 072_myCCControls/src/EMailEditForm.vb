@@ -659,6 +659,8 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
                 End If
 
                 api.Request_Conversation_Original_MimeMessage([conversation].ID)
+                ' The review and corrections views show the answer under review in the editor.
+                If currentViewMode = ViewMode.Review OrElse currentViewMode = ViewMode.Parked Then api.Request_Conversation_MimeMessage([conversation].ID)
             End If
 
             FindControl.API = api

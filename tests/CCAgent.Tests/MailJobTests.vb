@@ -199,4 +199,75 @@ Public Class MailJobTests
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
     End Sub
 
+    ''' <summary>Bob's mail channels.</summary>
+    Private Function BobsMails() As IEnumerable(Of wellevex.Agent.ClientChannel)
+        Do
+            Try
+                Return Session.Bob.Agent.Channels.Values.OfType(Of wellevex.Agent.ClientChannel)().Where(Function(c) c.ChannelType = VellaTo.GeneralEnums.ChannelType.EMail).ToList()
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
+    End Function
+
+    <Fact>
+    Public Sub ASupervisedAgentsAnswerReachesASupervisorWhoSendsIt()
+        Dim api = Session.API
+        Dim bob = Session.Bob
+        ' Alice, a supervisor, has Bob's e-mail answers reviewed (her agents list's SuperviseOn sends this).
+        api.SendMessage(New VellaTo.AgentMessaging.MSG_Agent_Set_IsEMailSupervised With {.AgentID = 2, .IsEMailSupervised = True})
+        Try
+            Assert.True(AgentSession.Until(Function() bob.Agent.EffectiveAgentProfile.IsEMailSupervised), "Bob is not supervised")
+            ' Alice in wrap-up, Bob ready: the customer's mail reaches Bob, who accepts it.
+            api.Request_Wrapup(True)
+            bob.Request_Wrapup(False)
+            Assert.True(AgentSession.Until(Function() api.Agent.Wrapup AndAlso Not bob.Agent.Wrapup))
+            Dim mail As New MimeMessage With {.Subject = "Order 4715", .Body = New TextPart("plain") With {.Text = "When does it ship?"}}
+            mail.From.Add(MailboxAddress.Parse("customer@localhost"))
+            mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
+            Using smtp As New MailKit.Net.Smtp.SmtpClient()
+                smtp.Connect("127.0.0.1", 25, MailKit.Security.SecureSocketOptions.None)
+                smtp.Send(mail)
+                smtp.Disconnect(True)
+            End Using
+            Assert.True(AgentSession.Until(Function() BobsMails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing), 120), "the mail did not reach Bob")
+            Dim guid = BobsMails().First().Conversation.ID
+            bob.AcceptSignalledTextBasedConversation()
+            Assert.True(AgentSession.Until(Function() BobsMails().Any(Function(c) c.State = ChannelState.Active)), "Bob did not accept the mail")
+            ' Bob sends his answer for review: it leaves him, his mail channel is free.
+            Dim answer As New MimeMessage With {.Subject = "Order 4715", .Body = New TextPart("html") With {.Text = "<html><body>Bob answers order 4715: it ships Monday</body></html>"}}
+            bob.Request_Review_EMail(answer, guid, Nothing)
+            Assert.True(AgentSession.Until(Function() Not BobsMails().Any()), String.Join(",", BobsMails().Select(Function(c) c.State)))
+            ' Out of her wrap-up the supervisor is offered it; accepted, her window opens in the review view: Bob's answer
+            ' in its editor, its elements Send and Correct.
+            api.Request_Wrapup(False)
+            Assert.True(AgentSession.Until(Function() Mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation?.ID = guid), 60), "the answer did not reach the supervisor")
+            Session.Click("BTN_AcceptTextbasedContact")
+            Dim window = Session.Opens(Of myCCControls.EMailEditForm)()
+            Dim reply = window.Controls.Find("ReplyRichEdit", True).Single()
+            Dim accordion = window.Controls.Find("AccordionControl", True).OfType(Of TreeView)().Single()
+            Dim text As String = Nothing, elements As String() = {}
+            Assert.True(AgentSession.Until(Function()
+                                               Session.OnForm(Sub()
+                                                                  text = reply.Text
+                                                                  elements = accordion.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).Where(Function(n) n.IsVisible).Select(Function(n) n.Text).ToArray()
+                                                              End Sub)
+                                               Return text.Contains("Bob answers order 4715") AndAlso elements.Contains("Send") AndAlso elements.Contains("Correct")
+                                           End Function), $"editor {text}, elements {String.Join(",", elements)}")
+            ' She sends it: the window closes, and the ticket holds the answer as sent to the customer.
+            ClickElement(window, "BTN_SendOrReview")
+            Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
+            Dim found As wellevex.Tickets.Ticket() = Nothing
+            AddHandler api.TicketsReceived, Sub(sender, e) If e.RequestID = "reviewed" Then found = e.Tickets.ToArray()
+            Assert.True(AgentSession.Until(Function()
+                                               found = Nothing
+                                               api.FindTickets(0, "reviewed")
+                                               AgentSession.Until(Function() found IsNot Nothing, 10)
+                                               Return found IsNot Nothing AndAlso found.Where(Function(t) t.EMails IsNot Nothing).SelectMany(Function(t) t.EMails).Any(Function(m) m.SenderType = VellaTo.SenderType.Agent AndAlso m.State = wellevex.Tickets.WorkingState.Closed AndAlso m.PlainText.Contains("order 4715: it ships Monday"))
+                                           End Function, 60), "the answer was not sent")
+        Finally
+            bob.Request_Wrapup(True)
+            api.SendMessage(New VellaTo.AgentMessaging.MSG_Agent_Set_IsEMailSupervised With {.AgentID = 2, .IsEMailSupervised = False})
+        End Try
+    End Sub
+
 End Class
