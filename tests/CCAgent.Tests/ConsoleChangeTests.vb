@@ -44,10 +44,11 @@ Public Class ConsoleChangeTests
                 .Content = New Dictionary(Of Struct_Language, String) From {{english, "<html><body>Shipped today.</body></html>"}},
                 .SkillChannelMap = New Dictionary(Of VellaTo.GeneralEnums.ChannelType, List(Of Struct_Skill)) From {{VellaTo.GeneralEnums.ChannelType.WebChat, New List(Of Struct_Skill) From {sales}}}})
             admin.Request_Admin_Save_Activity(New Struct_Activity With {.Name = "Meeting", .Description = ""})
-            Assert.True(AgentSession.Until(Function() Session.API.BoilerPlates.Any(Function(b) b.Name = "Shipping") AndAlso Session.API.Activities.Any(Function(a) a.Name = "Meeting") AndAlso
-                                               admin.BoilerPlates.Any(Function(b) b.Name = "Shipping") AndAlso admin.Activities.Any(Function(a) a.Name = "Meeting")), "the saved boilerplate and activity did not reach Alice")
-            admin.Request_Delete_BoilerPlate(admin.BoilerPlates.Single(Function(b) b.Name = "Shipping"))
-            admin.Request_Admin_Delete_Activity(admin.Activities.Single(Function(a) a.Name = "Meeting"))
+            ' The lists are read from their Values, a copy each takes safely while the clients' message threads change them.
+            Assert.True(AgentSession.Until(Function() Session.API.BoilerPlates.Values.Any(Function(b) b.Name = "Shipping") AndAlso Session.API.Activities.Values.Any(Function(a) a.Name = "Meeting") AndAlso
+                                               admin.BoilerPlates.Values.Any(Function(b) b.Name = "Shipping") AndAlso admin.Activities.Values.Any(Function(a) a.Name = "Meeting")), "the saved boilerplate and activity did not reach Alice")
+            admin.Request_Delete_BoilerPlate(admin.BoilerPlates.Values.Single(Function(b) b.Name = "Shipping"))
+            admin.Request_Admin_Delete_Activity(admin.Activities.Values.Single(Function(a) a.Name = "Meeting"))
             admin.Request_Admin_Save_Skill(New Struct_Skill With {.ID = -1, .Name = "Support", .Description = "Support"})
 
             ' A web chat Alice accepts lists the boilerplates of Sales's web chats: Shipping is gone.
@@ -89,6 +90,14 @@ Public Class ConsoleChangeTests
             Assert.Contains("Support", skillsOffered)
             Assert.Contains("Sales", skillsOffered)
         Finally
+            ' A failure before the deletes leaves none of the test's saves behind: what the console still lists goes.
+            For Each plate In admin.BoilerPlates.Values.Where(Function(b) b.Name = "Shipping")
+                admin.Request_Delete_BoilerPlate(plate)
+            Next
+            For Each saved In admin.Activities.Values.Where(Function(a) a.Name = "Meeting")
+                admin.Request_Admin_Delete_Activity(saved)
+            Next
+            AgentSession.Until(Function() Not Session.API.BoilerPlates.Values.Any(Function(b) b.Name = "Shipping") AndAlso Not Session.API.Activities.Values.Any(Function(a) a.Name = "Meeting"))
             admin.Request_Admin_Unregister()
             admin.Stop()
         End Try
