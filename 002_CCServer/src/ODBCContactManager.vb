@@ -1825,6 +1825,8 @@ Public Class ODBCContactManager
                     DriverType = DataDriver.SQLServer
                 ElseIf OdbcCon.Driver.ToUpper.Contains("SQLNCLI") Then
                     DriverType = DataDriver.SQLServer
+                ElseIf OdbcCon.Driver.ToUpper.Contains("TDSODBC") Then
+                    DriverType = DataDriver.SQLServer
                 End If
                 UpdateTraceHead()
 

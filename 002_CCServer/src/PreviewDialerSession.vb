@@ -138,7 +138,7 @@ Public Class PreviewDialerSession
 
 
                         SendMessagesToAll.SendAll(New CallMessaging.MSG_Conversation_PBX() With {.PBXClusterMember = PhoneCall.PBXClusterMember, .GUID = PhoneCall.ID})
-                        PhoneCall.SetState(GeneralEnums.ConversationState.Connected, wellevex.ServerTime.Now)
+                        PhoneCall.SetState(GeneralEnums.ConversationState.Presenting, wellevex.ServerTime.Now)
                     End If
                 End SyncLock
             End If
@@ -293,7 +293,7 @@ Public Class PreviewDialerSession
                             ' These states mean no conversation took place, so the attempt is not
                             ' counted and the contact is freed for a redial.
                             Case GeneralEnums.ConversationState.CustomerDidNotAnswer, GeneralEnums.ConversationState.CustomerInvalidNumber,
-                            GeneralEnums.ConversationState.AgentSearching, GeneralEnums.ConversationState.Connected
+                            GeneralEnums.ConversationState.AgentSearching, GeneralEnums.ConversationState.Presenting
                                 CustomerData.NumberOfContacts -= 1
                                 CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.NoSuccess
                                 CustomerData.LastState = GeneralEnums.OutboundContactState.Free

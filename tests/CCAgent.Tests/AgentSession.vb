@@ -119,6 +119,8 @@ Public Class AgentSession
             ' She may customise her window's layout (the Layout button).
             Call New SqlClient.SqlCommand("UPDATE Agents SET PermitLayoutModule = 1 WHERE ID = 1", connection).ExecuteNonQuery()
         End Using
+        ' Sales's preview dialer campaign, closed (PreviewDialerTests).
+        PreviewDialerTests.Prepare(Me)
         ' The server's database takes any login: the agent's reports log in as myContactCenterReport.
         _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)
         _anyLogin.Start()
