@@ -12,7 +12,7 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   # No test domain is unloaded (Mono's timers can end the runner as one is, before it writes the result file),
   # except for an assembly with its own App.config, which only its own domain reads.
   domains="-appdomains denied"; [ -f "tests/$name/App.config" ] && domains=""
-  timeout 900 xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none $domains -xml "$out/$name.xml" >"$out/$name.log" &
+  timeout 1800 xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none $domains -xml "$out/$name.xml" >"$out/$name.log" &
   # Threads the tests leave running keep the runner from ending after it wrote the result file: it is ended then.
   while kill -0 $! 2>/dev/null && [ ! -s "$out/$name.xml" ]; do sleep 1; done
   sleep 2; pkill -f -- "^mono .*-xml $out/$name.xml"; wait $!

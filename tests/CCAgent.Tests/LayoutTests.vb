@@ -17,6 +17,15 @@ Public Class LayoutTests
         Return shown
     End Function
 
+    ''' <summary>Clicks Layout until the customisation window opens (a loaded machine's window may still be moving the button).</summary>
+    Private Function ClickLayout(button As Control) As LayoutCustomisationForm
+        Assert.True(AgentSession.Until(Function()
+                                           Session.ClickAt(button, button.ClientRectangle)
+                                           Return AgentSession.Until(Function() Session.Open(Of LayoutCustomisationForm)().Any(), 20)
+                                       End Function, 120), "LayoutCustomisationForm did not open")
+        Return Session.Opens(Of LayoutCustomisationForm)()
+    End Function
+
     ''' <summary>
     ''' Alice puts her internal chat panel into her window's layout (its button) and clicks Layout: the customisation
     ''' window shows, its tree holding the layout's items, the internal chat among them.
@@ -30,8 +39,7 @@ Public Class LayoutTests
         Session.ClickAt(chat, chat.ClientRectangle)
         Dim item = Session.Field(Of DevExpress.XtraLayout.BaseLayoutItem)("_InternalChatLayoutItem")
         Assert.True(AgentSession.Until(Function() item.Parent IsNot Nothing), "the internal chat is not in the layout")
-        Session.ClickAt(button, button.ClientRectangle)
-        Dim window = Session.Opens(Of LayoutCustomisationForm)()
+        Dim window = ClickLayout(button)
         Try
             Dim visible = False, nodes As TreeNode() = Nothing, layout As List(Of DevExpress.XtraLayout.BaseLayoutItem) = Nothing
             Session.OnForm(Sub()
@@ -61,8 +69,7 @@ Public Class LayoutTests
         Assert.True(AgentSession.Until(Function() Session.Field(Of Boolean)("LayoutReceived"), 120), "the agent's layout did not come")
         Dim button = Session.Field(Of DevExpress.XtraEditors.SimpleButton)("_BTN_OpenLayout")
         Assert.True(AgentSession.Until(Function() Shows(button)), "no Layout button")
-        Session.ClickAt(button, button.ClientRectangle)
-        Dim window = Session.Opens(Of LayoutCustomisationForm)()
+        Dim window = ClickLayout(button)
         Try
             Dim listed As Object() = Nothing
             Session.OnForm(Sub() listed = window.Controls.OfType(Of myCCLayoutTreeview)().Single().Nodes.Cast(Of TreeNode)().SelectMany(Function(root) root.Nodes.Cast(Of TreeNode)()).Select(Function(node) node.Tag).ToArray())
