@@ -269,12 +269,12 @@ Partial Public Class Agent
                 conversation.SetState(ConversationState.Rejected, Message.RejectTime)
                 RejectedConversations += 1
                 conversation.Agent = Nothing
-                If inbound IsNot Nothing Then inbound.DistributionSuspended = False
                 If Message.RejectReason = RejectReason.CloseUnanswered Then
                     ' A mail or fax closed as answered is marked answered in its ticket, so it is not picked up again.
                     If conversation.IsEmail Or conversation.IsFax Then CType(conversation, EMailBase).setMessageAsAnswered()
                     conversation.Unregister(wellevex.UnregisterReason.CloseAsAnsweredByAgent)
                 End If
+                If inbound IsNot Nothing Then inbound.DistributionSuspended = False
                 InboundConversationDistribution.DistributeConversations()
             End If
         Catch ex As Exception

@@ -52,25 +52,37 @@ Public Class MailJobTests
         Return Session.Channels().Where(Function(c) c.ChannelType = VellaTo.GeneralEnums.ChannelType.EMail)
     End Function
 
-    ''' <summary>A customer's mail to Sales's mailbox, accepted by Alice: its window, once it shows the mail.</summary>
-    Private Function Accept(subject As String, Optional body As MimeEntity = Nothing) As myCCControls.EMailEditForm
-        Dim api = Session.API
-        ' Out of the wrap-up she logs on to, Alice is free for the ACD's mails.
-        AgentSession.Until(Function() api.Agent.Wrapup, 5)
-        api.Request_Wrapup(False)
-        Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
+    ''' <summary>A customer's mail (customer@localhost) to Sales's mailbox alone (not to its Cc).</summary>
+    Private Shared Sub Send(subject As String, Optional body As MimeEntity = Nothing, Optional prepare As Action(Of MimeMessage) = Nothing)
         Dim mail As New MimeMessage With {.Subject = subject, .Body = If(body, New TextPart("plain") With {.Text = "Where is my order?"})}
         mail.From.Add(MailboxAddress.Parse("customer@localhost"))
         mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
+        prepare?.Invoke(mail)
         Using smtp As New MailKit.Net.Smtp.SmtpClient()
             smtp.Connect("127.0.0.1", 25, MailKit.Security.SecureSocketOptions.None)
-            smtp.Send(mail)
+            smtp.Send(mail, mail.From.Mailboxes.Single(), mail.To.Mailboxes)
             smtp.Disconnect(True)
         End Using
-        ' The server polls the mailbox every 30 s; the mail alerts on a mail channel of Alice's, which she accepts.
+    End Sub
+
+    ''' <summary>The customer's mail (Send), accepted by Alice: its window, once it shows the mail.</summary>
+    Private Function Accept(subject As String, Optional body As MimeEntity = Nothing, Optional prepare As Action(Of MimeMessage) = Nothing) As myCCControls.EMailEditForm
+        Dim api = Session.API
+        AgentSession.Until(Function() api.Agent.Wrapup, 5)
+        api.Request_Wrapup(False)
+        Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
+        Send(subject, body, prepare)
+        ' The server polls the mailbox every 30 s; the mail alerts on a mail channel of Alice's, which she accepts (again
+        ' while it alerts and no window opened).
         Assert.True(AgentSession.Until(Function() Mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing), 120), "the mail did not reach Alice")
-        Session.Click("BTN_AcceptTextbasedContact")
-        Dim window = Session.Opens(Of myCCControls.EMailEditForm)()
+        Dim window As myCCControls.EMailEditForm = Nothing
+        Assert.True(AgentSession.Until(Function()
+                                           Session.Click("BTN_AcceptTextbasedContact")
+                                           Return AgentSession.Until(Function()
+                                                                         window = Session.Open(Of myCCControls.EMailEditForm)().FirstOrDefault()
+                                                                         Return window IsNot Nothing
+                                                                     End Function, 10)
+                                       End Function, 60), "the mail's window did not open")
         Assert.True(AgentSession.Until(Function() window.Text.Contains("customer@localhost [" & subject)), window.Text)
         Return window
     End Function
@@ -221,14 +233,7 @@ Public Class MailJobTests
             api.Request_Wrapup(True)
             bob.Request_Wrapup(False)
             Assert.True(AgentSession.Until(Function() api.Agent.Wrapup AndAlso Not bob.Agent.Wrapup))
-            Dim mail As New MimeMessage With {.Subject = "Order 4715", .Body = New TextPart("plain") With {.Text = "When does it ship?"}}
-            mail.From.Add(MailboxAddress.Parse("customer@localhost"))
-            mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
-            Using smtp As New MailKit.Net.Smtp.SmtpClient()
-                smtp.Connect("127.0.0.1", 25, MailKit.Security.SecureSocketOptions.None)
-                smtp.Send(mail)
-                smtp.Disconnect(True)
-            End Using
+            Send("Order 4715", New TextPart("plain") With {.Text = "When does it ship?"})
             Assert.True(AgentSession.Until(Function() BobsMails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing), 120), "the mail did not reach Bob")
             Dim guid = BobsMails().First().Conversation.ID
             bob.AcceptSignalledTextBasedConversation()
@@ -270,42 +275,12 @@ Public Class MailJobTests
         End Try
     End Sub
 
-    ''' <summary>A customer's mail (customer@localhost) to Sales's mailbox alone, accepted by Alice: its window, once it shows the mail.</summary>
-    Private Function AcceptMail(subject As String, text As String, Optional prepare As Action(Of MimeMessage) = Nothing) As myCCControls.EMailEditForm
-        Dim api = Session.API
-        AgentSession.Until(Function() api.Agent.Wrapup, 5)
-        api.Request_Wrapup(False)
-        Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
-        Dim mail As New MimeMessage With {.Subject = subject, .Body = New TextPart("plain") With {.Text = text}}
-        mail.From.Add(MailboxAddress.Parse("customer@localhost"))
-        mail.To.Add(MailboxAddress.Parse("mccmail@localhost"))
-        prepare?.Invoke(mail)
-        Using smtp As New MailKit.Net.Smtp.SmtpClient()
-            smtp.Connect("127.0.0.1", 25, MailKit.Security.SecureSocketOptions.None)
-            smtp.Send(mail, mail.From.Mailboxes.Single(), mail.To.Mailboxes)
-            smtp.Disconnect(True)
-        End Using
-        ' The server polls the mailbox every 30 s; the mail alerts on a mail channel of Alice's, which she accepts (again
-        ' while it alerts and no window opened).
-        Assert.True(AgentSession.Until(Function() Mails().Any(Function(c) c.State = ChannelState.Alerting AndAlso c.Conversation IsNot Nothing), 120), "the mail did not reach Alice")
-        Dim window As myCCControls.EMailEditForm = Nothing
-        Assert.True(AgentSession.Until(Function()
-                                           Session.Click("BTN_AcceptTextbasedContact")
-                                           Return AgentSession.Until(Function()
-                                                                         window = Session.Open(Of myCCControls.EMailEditForm)().FirstOrDefault()
-                                                                         Return window IsNot Nothing
-                                                                     End Function, 10)
-                                       End Function, 60), "the mail's window did not open")
-        Assert.True(AgentSession.Until(Function() window.Text.Contains("customer@localhost [" & subject)), window.Text)
-        Return window
-    End Function
-
     <Fact>
     Public Sub ReplyToAllReachesTheCc()
         ' The customer's mail names a second local account as Cc (the customer's own copy is not sent there).
         Dim mailbox = "/var/mail/postgres"
         Dim before = If(System.IO.File.Exists(mailbox), New System.IO.FileInfo(mailbox).Length, 0)
-        Dim window = AcceptMail("Order 4715", "Where is my order?", Sub(m) m.Cc.Add(MailboxAddress.Parse("postgres@localhost")))
+        Dim window = Accept("Order 4715", prepare:=Sub(m) m.Cc.Add(MailboxAddress.Parse("postgres@localhost")))
         Session.OnForm(Sub() window.Controls.Find("ReplyRichEdit", True).Single().Text = "Your order is on its way.")
         ClickElement(window, "BTN_SendAllOrReview")
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
@@ -324,7 +299,7 @@ Public Class MailJobTests
     <Fact>
     Public Sub AMailTransferredToSalesLeavesAliceForBob()
         Dim api = Session.API
-        Dim window = AcceptMail("Order 4716", "Where is my order?")
+        Dim window = Accept("Order 4716")
         ' Alice takes a wrap-up, Bob is free: Sales's free agent is Bob.
         Dim bob = Session.Bob
         api.Request_Wrapup(True)
@@ -357,7 +332,7 @@ Public Class MailJobTests
     Public Sub AMailClosedAsAnsweredIsClosedInItsTicketAndListedInItsHistory()
         Dim api = Session.API
         Dim first As MimeMessage = Nothing
-        Dim window = AcceptMail("Order 4717", "Is order 4717 paid?", Sub(m) first = m)
+        Dim window = Accept("Order 4717", New TextPart("plain") With {.Text = "Is order 4717 paid?"}, Sub(m) first = m)
         ClickElement(window, "BTN_CloseAsAnswered")
         AnswerYes()
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
@@ -369,7 +344,7 @@ Public Class MailJobTests
         Assert.Contains(found.Where(Function(t) t.EMails IsNot Nothing).SelectMany(Function(t) t.EMails), Function(m) m.State = wellevex.Tickets.WorkingState.Closed AndAlso m.PlainText.Contains("order 4717 paid"))
         ' The customer writes again, in reply to his mail (so in its ticket): the window's History lists his first
         ' mail; a double click opens it read-only.
-        window = AcceptMail("Re: Order 4717", "When does it come?", Sub(m) m.InReplyTo = first.MessageId)
+        window = Accept("Re: Order 4717", New TextPart("plain") With {.Text = "When does it come?"}, Sub(m) m.InReplyTo = first.MessageId)
         ClickElement(window, "History_Accordion")
         Dim history = window.Controls.Find("TicketView", True).Except(window.Controls.Find("FindControl", True).Single().Controls.Find("TicketView", True)).Single()
         Dim grid = history.Controls.Find("TicketGrid", True).Single().Controls.OfType(Of DataGridView)().Single()

@@ -68,7 +68,7 @@ Public Class ServerDatabase
             connection.Open()
             Using reader = New SqlCommand(sql, connection).ExecuteReader()
                 While reader.Read()
-                    result.Add(String.Join("|", Enumerable.Range(0, reader.FieldCount).Select(Function(i) CStr(reader(i)))))
+                    result.Add(String.Join("|", Enumerable.Range(0, reader.FieldCount).Select(Function(i) Convert.ToString(reader(i)))))
                 End While
             End Using
         End Using
