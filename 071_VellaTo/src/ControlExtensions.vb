@@ -12,7 +12,7 @@ Public Module ControlExtensions
 
     <Extension()>
     Public Sub InvokeIfRequired(control As Control, action As Action)
-        If control IsNot Nothing AndAlso control.InvokeRequired Then
+        If control IsNot Nothing AndAlso control.InvokeRequired AndAlso control.IsHandleCreated Then
             control.Invoke(action)
         Else
             action()
@@ -21,7 +21,7 @@ Public Module ControlExtensions
 
     <Extension()>
     Public Sub BeginInvokeIfRequired(control As Control, action As Action)
-        If control IsNot Nothing AndAlso control.InvokeRequired Then
+        If control IsNot Nothing AndAlso control.InvokeRequired AndAlso control.IsHandleCreated Then
             control.BeginInvoke(action)
         Else
             action()
