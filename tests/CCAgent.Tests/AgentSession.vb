@@ -83,6 +83,8 @@ Public Class AgentSession
         StandIn.Execute(Database, "INSERT INTO ServerConfiguration (ID, MasterServer, StandbyServer) VALUES (1, '127.0.0.1', '127.0.0.1')")
         ' Sales, open by hand and by its business hours these days, offers a chat to an agent for a minute and fetches its
         ' mails (English by default) from the machine's mailbox (.ci/mail-setup.sh); answers go out by its SMTP server.
+        ' The mailbox starts empty: a mail that an interrupted earlier run left there would be offered to Alice first.
+        If IO.File.Exists("/var/mail/mccmail") Then IO.File.WriteAllText("/var/mail/mccmail", "")
         StandIn.Execute(Database, "UPDATE ServerConfiguration SET MAILSMTPServer = '127.0.0.1', MAILSMTPPort = 25, MAILSenderEmail = 'mcc@localhost', DefaultLanguageEMail = 1 WHERE ID = 1")
         Using hours As New RentaRen.RentaRen(Of String), connection As New SqlClient.SqlConnection(ConnectionString)
             Dim open = hours.CreateAppointment(DevExpress.XtraScheduler.AppointmentType.Normal)
