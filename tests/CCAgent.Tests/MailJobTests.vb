@@ -68,6 +68,7 @@ Public Class MailJobTests
     ''' <summary>The customer's mail (Send), accepted by Alice: its window, once it shows the mail.</summary>
     Private Function Accept(subject As String, Optional body As MimeEntity = Nothing, Optional prepare As Action(Of MimeMessage) = Nothing) As myCCControls.EMailEditForm
         Dim api = Session.API
+        ' Out of the wrap-up she logs on to, Alice is free for the ACD's mails.
         AgentSession.Until(Function() api.Agent.Wrapup, 5)
         api.Request_Wrapup(False)
         Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
