@@ -312,10 +312,10 @@ Public MustInherit Class OutboundCall
       Trace.Info("Check Phonecall state timeout for ", ConversationType, ", ", State)
 
       Select Case State
-        Case GeneralEnums.ConversationState.Connected
-          Trace.Info("Phonecall in Busy(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Connected)).TotalSeconds, ",", Campaign.MaxAlertingTime, ")")
-          If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Connected)).TotalSeconds > Campaign.MaxAlertingTime Then
-            Trace.Info("Phonecall too long in Busy(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Connected)).TotalSeconds, ",", Campaign.MaxAlertingTime, "), Unregister Servertime.Now")
+        Case GeneralEnums.ConversationState.Busy
+          Trace.Info("Phonecall in Busy(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Busy)).TotalSeconds, ",", Campaign.MaxAlertingTime, ")")
+          If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Busy)).TotalSeconds > Campaign.MaxAlertingTime Then
+            Trace.Info("Phonecall too long in Busy(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.Busy)).TotalSeconds, ",", Campaign.MaxAlertingTime, "), Unregister Servertime.Now")
             Unregister(UnregisterReason.TooLongBusy)
             Exit Sub
           End If
@@ -405,10 +405,11 @@ Public MustInherit Class OutboundCall
 
       If Agent IsNot Nothing Then
         If State = GeneralEnums.ConversationState.Connected Then
-          ' A non-dummy agent on an answered call whose line is in none of Busy, Ringing, Calling
-          ' or Idle counts as having dropped it. Dummy agents are never checked here.
+          ' A non-dummy agent on an answered call whose line is in none of Busy, Active, Ringing,
+          ' Calling or Inactive counts as having dropped it. Dummy agents are never checked here.
           If Not Agent.IsDummy AndAlso
              Agent.EffectiveLineState <> SwyxWareRelated.ChannelState.Busy AndAlso
+             Agent.EffectiveLineState <> SwyxWareRelated.ChannelState.Active AndAlso
              Agent.EffectiveLineState <> SwyxWareRelated.ChannelState.Ringing AndAlso
              Agent.EffectiveLineState <> SwyxWareRelated.ChannelState.Calling AndAlso
              Not Agent.EffectiveLineState = SwyxWareRelated.ChannelState.Inactive Then

@@ -240,9 +240,11 @@ Public Class AgentSession
         XFlush(X)
     End Sub
 
-    ''' <summary>The state line of a button's tip, its last.</summary>
+    ''' <summary>The state line of a button's tip, its last, read on the window's thread (which rebuilds the tip).</summary>
     Public Function Tip(button As String) As String
-        Return Field(Of DevExpress.XtraEditors.SimpleButton)("_" & button).SuperTip?.Items.LastOrDefault()
+        Dim line As String = Nothing
+        OnForm(Sub() line = Field(Of DevExpress.XtraEditors.SimpleButton)("_" & button).SuperTip?.Items.LastOrDefault())
+        Return line
     End Function
 
     ''' <summary>Waits up to the given seconds for the condition.</summary>

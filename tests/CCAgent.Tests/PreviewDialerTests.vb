@@ -41,8 +41,8 @@ Public Class PreviewDialerTests
 
     ''' <summary>
     ''' Bob (at the number of a PBX user, the customer's phone) is in the table; the console opens the campaign. Alice's
-    ''' client signals his preview; her accept button dials him from her line, the customer answers and hangs up, and
-    ''' his row is written as reached.
+    ''' client signals his preview; her accept button dials him from her line, the customer answers, the call stays connected
+    ''' past the server's check (longer than MaxAlertingTime) and ends when he hangs up, and his row is written as reached.
     ''' </summary>
     <Fact>
     Public Sub APresentedContactIsDialledOnTheAgentsAccept()
@@ -85,6 +85,8 @@ Public Class PreviewDialerTests
             Assert.True(AgentSession.Until(Function() phone.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 20), "the customer's phone does not ring")
             phone.DispHookOff()
             Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID AndAlso c.Connected)), "the call did not connect")
+            ' They talk past the server's check: longer than the campaign's MaxAlertingTime (30 s) and its first check after it (every 10 s).
+            Assert.False(AgentSession.Until(Function() Not api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID AndAlso c.Connected), 50), "the server ended the call while they talked")
             phone.DispHookOn()
             Assert.True(AgentSession.Until(Function() Not api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID), 60), "the call did not end")
             ' Written as the session writes a reached contact: successful, finished, one contact.
