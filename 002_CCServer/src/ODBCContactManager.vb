@@ -1899,9 +1899,9 @@ Public Class ODBCContactManager
                 ' AutoResetEvent folds several Set calls into one wake-up. Each wake therefore
                 ' drains the queue until it is empty instead of handling one command per signal.
                 Do
-                    ' The connection is created closed, so the first pass through this loop only
-                    ' opens it in the Else branch and leaves the Do. Commands already queued run
-                    ' on the next wake-up. The same happens after the connection has dropped.
+                    ' The connection is created closed, so the first pass through this loop opens
+                    ' it in the Else branch and the queued commands run on the next passes. The
+                    ' same happens after the connection has dropped.
                     If OdbcCon.State = ConnectionState.Open Then
                         Dim DCMD As New OdbcCommand
                         DCMD.Connection = OdbcCon
@@ -1933,7 +1933,6 @@ Public Class ODBCContactManager
                         ' If Open throws, the outer Catch reports it to the campaign. The next
                         ' wake-up tries again, because the state is still not Open.
                         OdbcCon.Open()
-                        Exit Do
                     End If
                 Loop While ContactUpdates.Count <> 0
                 Trace.Info("contact updating for ", cc, " takes ", (wellevex.ServerTime.Now - getDataTime).TotalMilliseconds, " ms")

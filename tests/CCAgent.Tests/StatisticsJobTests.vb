@@ -23,6 +23,9 @@ Public Class StatisticsJobTests
 
     <Fact>
     Public Sub AWrapupIsInTheStatisticsOfTheNextLogon()
+        ' Compared: the statistics the server sends with two logons. Between logons each client in this process (Bob's
+        ' too) counts her wrap-ups into the statistics received, from its own copy of her wrap-up start.
+        Session.Restart()
         Dim api = Session.API
         Assert.True(AgentSession.Until(Function() api.RealtimeAgentStatistics IsNot Nothing))
         Dim before = api.RealtimeAgentStatistics.WrapupDuration(api.Agent)
@@ -34,7 +37,7 @@ Public Class StatisticsJobTests
         ' The server's statistics, with her wrap-up, come with the next logon.
         Session.Restart()
         api = Session.API
-        Assert.True(AgentSession.Until(Function() api.RealtimeAgentStatistics IsNot Nothing AndAlso api.RealtimeAgentStatistics.WrapupDuration(api.Agent) >= before + TimeSpan.FromSeconds(2), 120))
+        Assert.True(AgentSession.Until(Function() api.RealtimeAgentStatistics IsNot Nothing AndAlso api.RealtimeAgentStatistics.WrapupDuration(api.Agent) >= before + TimeSpan.FromSeconds(2), 120), before.ToString() & " " & api.RealtimeAgentStatistics?.WrapupDuration(api.Agent).ToString())
         ' The panel's wrap-up bar: her wrap-up time of all her time.
         Dim panel = Session.Field(Of myCCControls.ShortStatisticsControl)("_StatisticsShortControl")
         Dim bar = Member(Of myCCControls.InformationProgressElementControl)(panel, GetType(myCCControls.ShortStatisticsControl), "Bar_WrapupTime")
