@@ -274,7 +274,7 @@ Public Class AgentSession
     ''' <summary>Closes the agent's window and starts the client again, until it is logged on.</summary>
     Public Sub Restart()
         Dim closed = Form
-        If Not CloseForm() Then Assert.True(False, "the agent's window did not close; open: " & String.Join(" | ", Open(Of Form)().Select(Function(f) f.GetType().Name & " " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))))
+        If Not CloseForm() Then Assert.Fail("the agent's window did not close; open: " & String.Join(" | ", Open(Of Form)().Select(Function(f) f.GetType().Name & " " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))))
         Assert.True(Until(Function() Form IsNot closed AndAlso LoggedOn, 120), "the agent did not log on again")
     End Sub
 
