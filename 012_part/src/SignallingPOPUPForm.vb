@@ -97,7 +97,7 @@ Public Class SignallingPOPUPForm
                 Case GeneralEnums.ChannelType.EMail
                     RemainingSignallingTime = _Conversation.ACD.EMail_SignalingTime
                 Case GeneralEnums.ChannelType.PhoneCall
-                    If _Conversation.ConversationType = ConversationType.CallBack Then
+                    If _Conversation.ConversationType = ConversationType.PreviewDialer Then
                         ' MaxTransferTimeToAgent and Call_SignalingTime are whole seconds, while
                         ' the other settings are already TimeSpans.
                         RemainingSignallingTime = New TimeSpan(0, 0, _Conversation.Campaign.MaxTransferTimeToAgent)

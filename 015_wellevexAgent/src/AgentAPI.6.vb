@@ -274,6 +274,7 @@ Partial Public Class AgentAPI
         Me.Reg = New VellaTo.RegistryManager(Microsoft.Win32.Registry.CurrentUser, VellaTo.RegistryPath.Agent)
         Me.MaxWrapupTimeTimer = New System.Timers.Timer
         Me.UnavailableForPhoneCallTimer = New System.Timers.Timer
+        Me.PreviewTimer = New System.Timers.Timer
         Me.LogWriter = LogWriter.GetLogWriter(AgentTracingRegKey)
         Me.SingleMessageSenders = New List(Of SingleMessageSender)
         Me._fileSystemWriter = New FileSystemWriter()

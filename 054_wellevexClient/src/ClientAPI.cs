@@ -883,7 +883,7 @@ namespace wellevex.Client
             Struct_Conversation conversation = GetConversation(message.GUID);
             if (conversation is null) return;
             Struct_Skill previous = conversation.Skill;
-            DisplayACD acd = ACDs.TryGetValue(message.SkillID.ToString());
+            DisplayACD acd = conversation.IsCampaignConversation ? null : ACDs.TryGetValue(message.SkillID.ToString());
             if (!(acd is null))
             {
                 conversation.ACD = acd;

@@ -41,6 +41,8 @@ Public Class AgentSession
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         Until(Function() Form IsNot Nothing)
+        Until(Function() LoggedOn, 120)
+        AnswerVersionNotice()
     End Sub
 
     ''' <summary>
@@ -276,6 +278,24 @@ Public Class AgentSession
         Dim closed = Form
         If Not CloseForm() Then Assert.Fail("the agent's window did not close; open: " & String.Join(" | ", Open(Of Form)().Select(Function(f) f.GetType().Name & " " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))))
         Assert.True(Until(Function() Form IsNot closed AndAlso LoggedOn, 120), "the agent did not log on again")
+        AnswerVersionNotice()
+    End Sub
+
+    ''' <summary>
+    ''' While the version check is due (a new machine's user settings hold no NextVersionCheck), the logon shows
+    ''' Alice, a supervisor, the version notice: she answers it with its Close button (the next check a month ahead).
+    ''' </summary>
+    Private Sub AnswerVersionNotice()
+        Dim settings = CType(GetType(Agent).Assembly.GetType("My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        If CDate(settings("NextVersionCheck")) > Today Then Return
+        Dim notice = Opens(Of myCCControls.VersionInfo)()
+        Dim close = notice.Controls.Find("CloseBTN", True).Single()
+        Until(Function() close.Visible, 10)
+        For attempt = 1 To 5
+            If Open(Of myCCControls.VersionInfo)().Any() Then ClickAt(close, close.ClientRectangle)
+            If Until(Function() Not Open(Of myCCControls.VersionInfo)().Any(), 5) Then Return
+        Next
+        Assert.Fail("the version notice did not close")
     End Sub
 
     Public Overrides Sub Dispose()

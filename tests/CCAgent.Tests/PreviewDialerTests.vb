@@ -29,7 +29,7 @@ Public Class PreviewDialerTests
             connection.Open()
             Dim campaign As New SqlClient.SqlCommand("INSERT INTO CampaignConfiguration (ID, CampaignName, Description, Language, Mode, ManualOpen, Business_Hours, MaxAlertingTime, MaxTransferTimeToAgent, " &
                 "ContactDatasourceType, DataSource, TableName, CampaignNameField, PrimaryKeyField, FirstNameField, PhoneField, LastAgentField, LastDialTimeField, RedialTimeField, " &
-                "LastStateField, NumberOfContactsField, ContactSuccessfullField) VALUES (1, 'Sales', 'Sales', 'English', @Mode, 0, @Hours, 30, 60, @Odbc, @DataSource, 'CampaignContacts', " &
+                "LastStateField, NumberOfContactsField, ContactSuccessfullField) VALUES (1, 'Sales', 'Sales', 'English', @Mode, 0, @Hours, 30, 20, @Odbc, @DataSource, 'CampaignContacts', " &
                 "'Campaign', 'ID', 'FirstName', 'Phone', 'LastAgent', 'LastDialTime', 'RedialTime', 'LastState', 'NumberOfContacts', 'ContactSuccessful')", connection)
             campaign.Parameters.AddWithValue("@Mode", CInt(VellaTo.ConversationType.PreviewDialer))
             campaign.Parameters.AddWithValue("@Hours", wellevex.Serializer.ProtoBufSerializer.Serialize(hours))
@@ -40,12 +40,11 @@ Public Class PreviewDialerTests
     End Sub
 
     ''' <summary>
-    ''' Bob (at the number of a PBX user, the customer's phone) is in the table; the console opens the campaign. Alice's
-    ''' client signals his preview; her accept button dials him from her line, the customer answers, the call stays connected
-    ''' past the server's check (longer than MaxAlertingTime) and ends when he hangs up, and his row is written as reached.
+    ''' Rows in the table (ID, first name; all at the number of a PBX user, the customer's phone); the console opens the
+    ''' campaign and Alice's client signals the first one's preview; the test goes on with the customer's phone, the
+    ''' preview and the console; then the console closes the campaign and terminates the contacts still there.
     ''' </summary>
-    <Fact>
-    Public Sub APresentedContactIsDialledOnTheAgentsAccept()
+    Private Sub Presented(contacts As String, test As Action(Of Object, VellaTo.GeneralDefinitions.Struct_Conversation, wellevex.AdminAPI))
         Dim api = Session.API
         AgentSession.Until(Function() api.Agent.Wrapup, 5)
         api.Request_Wrapup(False)
@@ -53,8 +52,7 @@ Public Class PreviewDialerTests
         Dim customer As New IpPbx.CLMgrLib.ClientLineMgrClass()
         Dim names As String = Nothing
         customer.RegisterUserEx("127.0.0.1", "127.0.0.1", "231", "", 0, 0, names)
-        Dim phone = customer.DispGetLine(0)
-        Session.StandIn.Execute(Session.Database, "INSERT INTO CampaignContacts (ID, Campaign, FirstName, Phone, NumberOfContacts, ContactSuccessful) VALUES (1, 'Sales', 'Bob', '231', 0, 0)")
+        Session.StandIn.Execute(Session.Database, "INSERT INTO CampaignContacts (ID, Campaign, FirstName, Phone, NumberOfContacts, ContactSuccessful) VALUES " & contacts)
         Dim admin As New wellevex.AdminAPI
         AddHandler admin.Connected, Sub(s, e)
                                         admin.AdminName = ServerHost.ServerDatabase.AdministratorName
@@ -74,32 +72,104 @@ Public Class PreviewDialerTests
         Try
             sales.ManualOpen = True
             admin.Request_Admin_Save_Campaign(sales)
-            ' Presented: the signalling window shows Bob's preview.
+            ' Presented: the signalling window shows the preview.
             Dim preview As VellaTo.GeneralDefinitions.Struct_Conversation = Nothing
             Assert.True(AgentSession.Until(Function()
                                                preview = api.PreviewConversation
                                                Return preview IsNot Nothing AndAlso preview.State = VellaTo.GeneralEnums.ConversationState.Presenting
                                            End Function, 120), "no contact is presented")
             Session.Opens(Of SignallingPOPUPForm)()
-            Session.Click("BTN_AcceptPhoneCall")
-            Assert.True(AgentSession.Until(Function() phone.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 20), "the customer's phone does not ring")
-            phone.DispHookOff()
-            Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID AndAlso c.Connected)), "the call did not connect")
-            ' They talk past the server's check: longer than the campaign's MaxAlertingTime (30 s) and its first check after it (every 10 s).
-            Assert.False(AgentSession.Until(Function() Not api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID AndAlso c.Connected), 50), "the server ended the call while they talked")
-            phone.DispHookOn()
-            Assert.True(AgentSession.Until(Function() Not api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID), 60), "the call did not end")
-            ' Written as the session writes a reached contact: successful, finished, one contact.
-            Assert.True(AgentSession.Until(Function() Session.Rows("SELECT ContactSuccessful, LastState, NumberOfContacts FROM CampaignContacts WHERE ID = 1").SequenceEqual(
-                {CInt(VellaTo.GeneralEnums.OutboundConversationSuccessState.Successful) & "|" & CInt(VellaTo.GeneralEnums.OutboundContactState.FinishedByStandardProcess) & "|1"})),
-                String.Join(",", Session.Rows("SELECT ContactSuccessful, LastState, NumberOfContacts FROM CampaignContacts WHERE ID = 1")))
+            test(customer.DispGetLine(0), preview, admin)
         Finally
             sales.ManualOpen = False
             admin.Request_Admin_Save_Campaign(sales)
             AgentSession.Until(Function() admin.Campaigns.Any(Function(c) c.ID = 1 AndAlso Not c.ManualOpen), 10)
+            ' A rejected preview stays with the server until the console terminates it.
+            For Each stayed In api.Conversations.Values.Where(Function(c) c.Campaign IsNot Nothing).ToList()
+                admin.SendMessage(New VellaTo.ConversationMessaging.MSG_Conversation_Terminate With {.GUID = stayed.GUID})
+            Next
+            AgentSession.Until(Function() Not api.Conversations.Values.Any(Function(c) c.Campaign IsNot Nothing), 30)
             admin.Stop()
             customer.ReleaseUserEx()
         End Try
+    End Sub
+
+    ''' <summary>The customer's phone rings, he answers, they talk and he hangs up: his row is written as reached.</summary>
+    Private Sub Reached(phone As Object, preview As VellaTo.GeneralDefinitions.Struct_Conversation, id As Integer, talk As Integer)
+        Dim api = Session.API
+        Assert.True(AgentSession.Until(Function() phone.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 20), "the customer's phone does not ring")
+        phone.DispHookOff()
+        Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID AndAlso c.Connected)), "the call did not connect")
+        Assert.False(AgentSession.Until(Function() Not api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID AndAlso c.Connected) OrElse
+                                            api.Conversations.Values.Any(Function(c) c.Campaign IsNot Nothing AndAlso c.GUID <> preview.GUID), talk), "the server ended the call or presented the next contact while they talked")
+        phone.DispHookOn()
+        Assert.True(AgentSession.Until(Function() Not api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID), 60), "the call did not end")
+        ' Written as the session writes a reached contact: successful, finished, one contact.
+        Dim row = "SELECT ContactSuccessful, LastState, NumberOfContacts FROM CampaignContacts WHERE ID = " & id
+        Assert.True(AgentSession.Until(Function() Session.Rows(row).SequenceEqual(
+            {CInt(VellaTo.GeneralEnums.OutboundConversationSuccessState.Successful) & "|" & CInt(VellaTo.GeneralEnums.OutboundContactState.FinishedByStandardProcess) & "|1"})),
+            String.Join(",", Session.Rows(row)))
+    End Sub
+
+    ''' <summary>
+    ''' Bob is presented; Alice's accept button dials him from her line; they talk past the server's check (longer than
+    ''' the campaign's MaxAlertingTime, 30 s, and its first check after it, every 10 s), and the preview time, run out
+    ''' meanwhile, dials no second time.
+    ''' </summary>
+    <Fact>
+    Public Sub APresentedContactIsDialledOnTheAgentsAccept()
+        Presented("(1, 'Sales', 'Bob', '231', 0, 0)",
+                  Sub(phone, preview, admin)
+                      Session.Click("BTN_AcceptPhoneCall")
+                      Reached(phone, preview, 1, 50)
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Alice leaves Bob presented: the signalling window counts down the campaign's preview time (20 s, longer than
+    ''' Sales's signalling time of 15 s), and when it runs out her client dials him from her line; Carol, next in the
+    ''' table, is presented only after his call.
+    ''' </summary>
+    <Fact>
+    Public Sub APresentedContactIsDialledWhenThePreviewTimeRunsOut()
+        Presented("(2, 'Sales', 'Bob', '231', 0, 0), (3, 'Sales', 'Carol', '231', 0, 0)",
+                  Sub(phone, preview, admin)
+                      Dim countdown = CType(Session.Opens(Of SignallingPOPUPForm)().Controls.Find("SignallingTimeProgressBarControl", True).Single(), DevExpress.XtraEditors.ProgressBarControl)
+                      Assert.True(AgentSession.Until(Function() countdown.Position > 15, 5), "the preview is not counted down from the campaign's preview time")
+                      Assert.False(AgentSession.Until(Function() phone.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 12), "dialled before the preview time ran out")
+                      Reached(phone, preview, 2, 5)
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' With the server's setting RejectOutboundCallOnPreviewTimeout (the console's server settings), the preview time
+    ''' that runs out rejects Bob's preview (PreviewTimeout) instead: his phone never rings and his row stays as the
+    ''' campaign took it (marked for dialing, no contact counted); Carol is presented after it, never beside it.
+    ''' </summary>
+    <Fact>
+    Public Sub APresentedContactIsRejectedWhenThePreviewTimeRunsOut()
+        Presented("(4, 'Sales', 'Bob', '231', 0, 0), (5, 'Sales', 'Carol', '231', 0, 0)",
+                  Sub(phone, preview, admin)
+                      Dim api = Session.API
+                      admin.ServerConfiguration.RejectOutboundCallOnPreviewTimeout = True
+                      admin.Request_Admin_Set_ServerData(admin.ServerConfiguration)
+                      Try
+                          Assert.True(AgentSession.Until(Function() api.RejectOutboundCallOnPreviewTimeout), "the setting did not reach the agent")
+                          Dim presented = Function() api.Conversations.Values.Where(Function(c) c.Campaign IsNot Nothing AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Presenting).ToList()
+                          Assert.True(AgentSession.Until(Function()
+                                                             Dim now = presented()
+                                                             Assert.True(now.Count <= 1, "two contacts are presented")
+                                                             Assert.NotEqual(VellaTo.SwyxWareRelated.ChannelState.Ringing, CType(phone.DispState, VellaTo.SwyxWareRelated.ChannelState))
+                                                             Return now.Any(Function(c) c.GUID <> preview.GUID)
+                                                         End Function, 60), "no next contact is presented")
+                          Assert.Equal(VellaTo.GeneralEnums.ConversationState.Rejected, api.Conversations.Values.First(Function(c) c.GUID = preview.GUID).State)
+                          Assert.Equal({CInt(VellaTo.GeneralEnums.OutboundConversationSuccessState.MarkedForDialing) & "|0"}, Session.Rows("SELECT ContactSuccessful, NumberOfContacts FROM CampaignContacts WHERE ID = 4"))
+                      Finally
+                          admin.ServerConfiguration.RejectOutboundCallOnPreviewTimeout = False
+                          admin.Request_Admin_Set_ServerData(admin.ServerConfiguration)
+                          Assert.True(AgentSession.Until(Function() Not api.RejectOutboundCallOnPreviewTimeout), "the setting was not taken back")
+                      End Try
+                  End Sub)
     End Sub
 
 End Class
