@@ -299,12 +299,12 @@ Public Class AgentSession
     End Sub
 
     Public Overrides Sub Dispose()
-        ' The server ends first: without its connection the window closes without asking for a logoff permission.
+        ' The window closes first, as Restart closes it, with the logoff permission: a window whose server ended first
+        ' keeps trying to log on again, and would log on to a next session's server before that session's window.
         _ending = True
         _bob?.Stop()
-        MyBase.Dispose()
-        Until(Function() API.IsMCCConnected <> TriState.True)
         CloseForm()
+        MyBase.Dispose()
         Dispatcher.StopListening(wellevex.UnregisterReason.ServerStopped)
         _anyLogin.Stop()
     End Sub

@@ -142,34 +142,56 @@ Public Class PreviewDialerTests
     End Sub
 
     ''' <summary>
-    ''' With the server's setting RejectOutboundCallOnPreviewTimeout (the console's server settings), the preview time
-    ''' that runs out rejects Bob's preview (PreviewTimeout) instead: his phone never rings and his row stays as the
-    ''' campaign took it (marked for dialing, no contact counted); Carol is presented after it, never beside it.
+    ''' A server whose settings reject a preview when its time runs out: RejectOutboundCallOnPreviewTimeout, in the row that
+    ''' the console's server settings write, before the server starts (the console's save on this session's server, whose
+    ''' master and standby are 127.0.0.1 and not this machine's name, is taken for a dissolved pair: the server empties its
+    ''' database).
     ''' </summary>
-    <Fact>
-    Public Sub APresentedContactIsRejectedWhenThePreviewTimeRunsOut()
-        Presented("(4, 'Sales', 'Bob', '231', 0, 0), (5, 'Sales', 'Carol', '231', 0, 0)",
-                  Sub(phone, preview, admin)
-                      Dim api = Session.API
-                      admin.ServerConfiguration.RejectOutboundCallOnPreviewTimeout = True
-                      admin.Request_Admin_Set_ServerData(admin.ServerConfiguration)
-                      Try
-                          Assert.True(AgentSession.Until(Function() api.RejectOutboundCallOnPreviewTimeout), "the setting did not reach the agent")
-                          Dim presented = Function() api.Conversations.Values.Where(Function(c) c.Campaign IsNot Nothing AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Presenting).ToList()
-                          Assert.True(AgentSession.Until(Function()
-                                                             Dim now = presented()
-                                                             Assert.True(now.Count <= 1, "two contacts are presented")
-                                                             Assert.NotEqual(VellaTo.SwyxWareRelated.ChannelState.Ringing, CType(phone.DispState, VellaTo.SwyxWareRelated.ChannelState))
-                                                             Return now.Any(Function(c) c.GUID <> preview.GUID)
-                                                         End Function, 60), "no next contact is presented")
-                          Assert.Equal(VellaTo.GeneralEnums.ConversationState.Rejected, api.Conversations.Values.First(Function(c) c.GUID = preview.GUID).State)
-                          Assert.Equal({CInt(VellaTo.GeneralEnums.OutboundConversationSuccessState.MarkedForDialing) & "|0"}, Session.Rows("SELECT ContactSuccessful, NumberOfContacts FROM CampaignContacts WHERE ID = 4"))
-                      Finally
-                          admin.ServerConfiguration.RejectOutboundCallOnPreviewTimeout = False
-                          admin.Request_Admin_Set_ServerData(admin.ServerConfiguration)
-                          Assert.True(AgentSession.Until(Function() Not api.RejectOutboundCallOnPreviewTimeout), "the setting was not taken back")
-                      End Try
-                  End Sub)
-    End Sub
+    Public Class RejectingSession
+        Inherits AgentSession
+
+        Protected Overrides Sub Prepare()
+            MyBase.Prepare()
+            StandIn.Execute(Database, "UPDATE ServerConfiguration SET RejectOutboundCallOnPreviewTimeout = 1 WHERE ID = 1")
+        End Sub
+    End Class
+
+    <CollectionDefinition("Rejecting")>
+    Public Class RejectingCollection
+        Implements ICollectionFixture(Of RejectingSession)
+    End Class
+
+    <Collection("Rejecting")>
+    Public Class Rejecting
+
+        Private ReadOnly Dialer As PreviewDialerTests
+
+        Public Sub New(session As RejectingSession)
+            Dialer = New PreviewDialerTests(session)
+        End Sub
+
+        ''' <summary>
+        ''' The preview time that runs out rejects Bob's preview (PreviewTimeout): his phone never rings and his row stays as
+        ''' the campaign took it (marked for dialing, no contact counted); Carol is presented after it, never beside it.
+        ''' </summary>
+        <Fact>
+        Public Sub APresentedContactIsRejectedWhenThePreviewTimeRunsOut()
+            Dim api = Dialer.Session.API
+            Assert.True(api.RejectOutboundCallOnPreviewTimeout, "the setting did not reach the agent")
+            Dialer.Presented("(1, 'Sales', 'Bob', '231', 0, 0), (2, 'Sales', 'Carol', '231', 0, 0)",
+                             Sub(phone, preview, admin)
+                                 Dim presented = Function() api.Conversations.Values.Where(Function(c) c.Campaign IsNot Nothing AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Presenting).ToList()
+                                 Assert.True(AgentSession.Until(Function()
+                                                                    Dim now = presented()
+                                                                    Assert.True(now.Count <= 1, "two contacts are presented")
+                                                                    Assert.NotEqual(VellaTo.SwyxWareRelated.ChannelState.Ringing, CType(phone.DispState, VellaTo.SwyxWareRelated.ChannelState))
+                                                                    Return now.Any(Function(c) c.GUID <> preview.GUID)
+                                                                End Function, 60), "no next contact is presented")
+                                 Assert.Equal(VellaTo.GeneralEnums.ConversationState.Rejected, api.Conversations.Values.First(Function(c) c.GUID = preview.GUID).State)
+                                 Assert.Equal({CInt(VellaTo.GeneralEnums.OutboundConversationSuccessState.MarkedForDialing) & "|0"}, Dialer.Session.Rows("SELECT ContactSuccessful, NumberOfContacts FROM CampaignContacts WHERE ID = 1"))
+                             End Sub)
+        End Sub
+
+    End Class
 
 End Class
