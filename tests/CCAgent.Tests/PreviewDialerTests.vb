@@ -41,10 +41,10 @@ Public Class PreviewDialerTests
 
     ''' <summary>
     ''' Rows in the table (ID, first name; all at the number of a PBX user, the customer's phone); the console opens the
-    ''' campaign and Alice's client signals the first one's preview; the test goes on with the customer's phone, the
-    ''' preview and the console; then the console closes the campaign and terminates the contacts still there.
+    ''' campaign and Alice's client signals the first one's preview; the test goes on with the customer's phone and the
+    ''' preview; then the console closes the campaign and terminates the contacts still there.
     ''' </summary>
-    Private Sub Presented(contacts As String, test As Action(Of Object, VellaTo.GeneralDefinitions.Struct_Conversation, wellevex.AdminAPI))
+    Private Sub Presented(contacts As String, test As Action(Of Object, VellaTo.GeneralDefinitions.Struct_Conversation))
         Dim api = Session.API
         AgentSession.Until(Function() api.Agent.Wrapup, 5)
         api.Request_Wrapup(False)
@@ -79,12 +79,12 @@ Public Class PreviewDialerTests
                                                Return preview IsNot Nothing AndAlso preview.State = VellaTo.GeneralEnums.ConversationState.Presenting
                                            End Function, 120), "no contact is presented")
             Session.Opens(Of SignallingPOPUPForm)()
-            test(customer.DispGetLine(0), preview, admin)
+            test(customer.DispGetLine(0), preview)
         Finally
             sales.ManualOpen = False
             admin.Request_Admin_Save_Campaign(sales)
             AgentSession.Until(Function() admin.Campaigns.Any(Function(c) c.ID = 1 AndAlso Not c.ManualOpen), 10)
-            ' A rejected preview stays with the server until the console terminates it.
+            ' A contact still presented, or a rejected preview, stays with the server until the console terminates it.
             For Each stayed In api.Conversations.Values.Where(Function(c) c.Campaign IsNot Nothing).ToList()
                 admin.SendMessage(New VellaTo.ConversationMessaging.MSG_Conversation_Terminate With {.GUID = stayed.GUID})
             Next
@@ -119,7 +119,7 @@ Public Class PreviewDialerTests
     <Fact>
     Public Sub APresentedContactIsDialledOnTheAgentsAccept()
         Presented("(1, 'Sales', 'Bob', '231', 0, 0)",
-                  Sub(phone, preview, admin)
+                  Sub(phone, preview)
                       Session.Click("BTN_AcceptPhoneCall")
                       Reached(phone, preview, 1, 50)
                   End Sub)
@@ -133,7 +133,7 @@ Public Class PreviewDialerTests
     <Fact>
     Public Sub APresentedContactIsDialledWhenThePreviewTimeRunsOut()
         Presented("(2, 'Sales', 'Bob', '231', 0, 0), (3, 'Sales', 'Carol', '231', 0, 0)",
-                  Sub(phone, preview, admin)
+                  Sub(phone, preview)
                       Dim countdown = CType(Session.Opens(Of SignallingPOPUPForm)().Controls.Find("SignallingTimeProgressBarControl", True).Single(), DevExpress.XtraEditors.ProgressBarControl)
                       Assert.True(AgentSession.Until(Function() countdown.Position > 15, 5), "the preview is not counted down from the campaign's preview time")
                       Assert.False(AgentSession.Until(Function() phone.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 12), "dialled before the preview time ran out")
@@ -179,7 +179,7 @@ Public Class PreviewDialerTests
             Dim api = Dialer.Session.API
             Assert.True(api.RejectOutboundCallOnPreviewTimeout, "the setting did not reach the agent")
             Dialer.Presented("(1, 'Sales', 'Bob', '231', 0, 0), (2, 'Sales', 'Carol', '231', 0, 0)",
-                             Sub(phone, preview, admin)
+                             Sub(phone, preview)
                                  Dim presented = Function() api.Conversations.Values.Where(Function(c) c.Campaign IsNot Nothing AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Presenting).ToList()
                                  Assert.True(AgentSession.Until(Function()
                                                                     Dim now = presented()
