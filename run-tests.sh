@@ -29,5 +29,7 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
     echo "$name: no result"; failed=$((failed + 1))
   fi
 done
+# The failed tests by name, before the summary.
+grep -ho '<test name="[^"]*"[^>]*result="Fail"' "$out"/*.xml 2>/dev/null | sed 's/<test name="\([^"]*\)".*/failed: \1/'
 echo "$passed passed, $failed failed"
 [ "$failed" -eq 0 ] && [ "$passed" -gt 0 ]

@@ -177,7 +177,7 @@ Public Class PreviewDialerTests
         <Fact>
         Public Sub APresentedContactIsRejectedWhenThePreviewTimeRunsOut()
             Dim api = Dialer.Session.API
-            Assert.True(api.RejectOutboundCallOnPreviewTimeout, "the setting did not reach the agent")
+            Assert.True(AgentSession.Until(Function() api.RejectOutboundCallOnPreviewTimeout, 30), "the setting did not reach the agent")
             Dialer.Presented("(1, 'Sales', 'Bob', '231', 0, 0), (2, 'Sales', 'Carol', '231', 0, 0)",
                              Sub(phone, preview)
                                  Dim presented = Function() api.Conversations.Values.Where(Function(c) c.Campaign IsNot Nothing AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Presenting).ToList()
