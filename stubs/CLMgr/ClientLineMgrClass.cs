@@ -60,10 +60,10 @@ namespace IpPbx.CLMgrLib
             userNames = user;
         }
 
-        /// <summary>Signs off: calls on the lines end, the lines stay.</summary>
+        /// <summary>Signs off: calls on the lines end, the lines stay; the registration is reported gone (SIP state unregistered).</summary>
         public void ReleaseUserEx()
         {
-            Pbx.Run(ReleaseLocked);
+            Pbx.Run(() => { if (Server == null) return; ReleaseLocked(); Notify(Msg.SIPRegistrationStateChanged, 0x100); });
         }
 
         private void ReleaseLocked()

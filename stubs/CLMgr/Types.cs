@@ -25,7 +25,7 @@ namespace IpPbx.CLMgrLib
         public const int NumberOfLinesChanged = 10;
         public const int ClientShutDownRequest = 11;
         public const int CtiPairingStateChanged = 20; // param: pairing state
-        public const int SIPRegistrationStateChanged = 30; // param: 0 registered
+        public const int SIPRegistrationStateChanged = 30; // param: 0 registered, 0x100 unregistered
         public const int WaveFilePlayed = 31;       // param: line number, -1 for the manager's own playback
         public const int LineStateChangedEx2 = 35;  // param: line in bits 0..9, state in bits 10..15 (version 7 and later)
     }

@@ -96,8 +96,21 @@ namespace DevExpress.XtraEditors
 
     public enum SplitFixedPanel { None, Panel1, Panel2 }
 
-    public partial class SplitContainerControl : SplitContainer
+    public partial class SplitContainerControl : SplitContainer, ISupportInitialize
     {
+        /// <summary>
+        /// The bounds the designer gives the panels' controls: they are added before the container's size is set, so their anchors
+        /// are taken again from these once the designer's size and splitter position stand, as the designer laid them out.
+        /// </summary>
+        Dictionary<Control, Rectangle> placed;
+        public new void BeginInit() { base.BeginInit(); placed = new Dictionary<Control, Rectangle>(); Panel1.ControlAdded += Place; Panel2.ControlAdded += Place; }
+        void Place(object sender, ControlEventArgs e) => placed[e.Control] = e.Control.Bounds;
+        public new void EndInit()
+        {
+            base.EndInit();
+            Panel1.ControlAdded -= Place; Panel2.ControlAdded -= Place;
+            foreach (var control in placed) if (control.Key.Dock == DockStyle.None) control.Key.Bounds = control.Value;
+        }
         /// <summary>
         /// The control focused in a panel is its form's active control, so the form keeps the focus there when it selects
         /// its active control again (as Mono's form does when another window closes); Mono's container gave it to itself.
@@ -1858,7 +1871,9 @@ namespace DevExpress.XtraGrid.Views.Grid
             grid.CellFormatting += (s, e) =>
             {
                 if (e.RowIndex < 0 || RowStyle == null) return;
+                // The handler gets the row's appearance as it is, from the grid's font on, as DevExpress gives it.
                 var args = new RowStyleEventArgs(e.RowIndex);
+                args.Appearance.Font = e.CellStyle.Font ?? grid.Font; args.Appearance.ForeColor = e.CellStyle.ForeColor; args.Appearance.BackColor = e.CellStyle.BackColor;
                 RowStyle(this, args);
                 if (!args.Appearance.BackColor.IsEmpty) e.CellStyle.BackColor = args.Appearance.BackColor;
                 if (!args.Appearance.ForeColor.IsEmpty) e.CellStyle.ForeColor = args.Appearance.ForeColor;

@@ -13,24 +13,30 @@ Public Class ManualCallTests
     End Sub
 
     ''' <summary>
-    ''' Alice dials her own extension (100 in the dial box, Return): the PBX rings her second line, the accept button
-    ''' answers it, and the line button's hang-up ends the call.
+    ''' Alice ends her wrap-up and dials her own extension (100 in the dial box, Return): the PBX rings her second line,
+    ''' and the accept button answers it.
     ''' </summary>
-    <Fact>
-    Public Sub AManualCallDialledAndHungUpLeavesNoConversation()
-        Dim api = Session.API
+    Friend Shared Sub DialOwnExtension(session As AgentSession)
+        Dim api = session.API
         AgentSession.Until(Function() api.Agent.Wrapup, 5)
         api.Request_Wrapup(False)
         Assert.True(AgentSession.Until(Function() Not api.Agent.Wrapup))
-        Dim before = api.Conversations.Values.Select(Function(c) c.GUID).ToList()
-        Dim phone As Object = Session.Field(Of Object)("_SoftPhoneControl")
-        Dim box As Control = GetType(myCCControls.SoftPhoneControl).GetField("_DialStringEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(phone)
-        Session.OnForm(Sub()
+        Dim box As Control = GetType(myCCControls.SoftPhoneControl).GetField("_DialStringEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(session.Field(Of Object)("_SoftPhoneControl"))
+        session.OnForm(Sub()
                            box.Text = "100"
                            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Enter)})
                        End Sub)
         Assert.True(AgentSession.Until(Function() api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Ringing)))
-        Session.Click("BTN_AcceptPhoneCall")
+        session.Click("BTN_AcceptPhoneCall")
+    End Sub
+
+    ''' <summary>Her own extension dialled and answered is a manual conversation; the line button's hang-up ends the call.</summary>
+    <Fact>
+    Public Sub AManualCallDialledAndHungUpLeavesNoConversation()
+        Dim api = Session.API
+        Dim before = api.Conversations.Values.Select(Function(c) c.GUID).ToList()
+        Dim phone As Object = Session.Field(Of Object)("_SoftPhoneControl")
+        DialOwnExtension(Session)
         Dim manual As VellaTo.GeneralDefinitions.Struct_Conversation = Nothing
         Assert.True(AgentSession.Until(Function()
                                            manual = api.Conversations.Values.FirstOrDefault(Function(c) c.IsManuallyCreated AndAlso Not before.Contains(c.GUID))

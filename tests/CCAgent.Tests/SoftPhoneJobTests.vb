@@ -41,6 +41,66 @@ Public Class SoftPhoneJobTests
         Session.OnForm(Sub() item.PerformClick())
     End Sub
 
+    ''' <summary>The part of the control's screen rectangle that its ancestors' client areas show.</summary>
+    Private Shared Function Shown(control As Control) As Drawing.Rectangle
+        Dim area = control.Parent.RectangleToScreen(control.Bounds)
+        Dim parent = control.Parent
+        Do While parent IsNot Nothing
+            area.Intersect(parent.RectangleToScreen(parent.ClientRectangle))
+            parent = parent.Parent
+        Loop
+        Return area
+    End Function
+
+    <Fact>
+    Public Sub TheLineButtonsShowAndTheAttachedDataOpensDuringACall()
+        ' Alice dials her own extension; her second line rings and she answers it.
+        Dim api = Session.API
+        ManualCallTests.DialOwnExtension(Session)
+        Dim phone As Control = Session.Field(Of Object)("_SoftPhoneControl")
+        Dim field = Function(name As String) CType(GetType(myCCControls.SoftPhoneControl).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(phone), Control)
+        Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) c.IsManuallyCreated AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Connected AndAlso c.Agent = api.Agent)), "no connected call")
+        ' Scrolled to as she scrolls, the second line's button and the attached-data button: where they are and what of them shows.
+        Dim panel = CType(field("_PhoneLinesPanelControl"), ScrollableControl)
+        Dim attached = field("_BTN_AttachedData")
+        Dim second As Control = Nothing
+        Session.OnForm(Sub() second = panel.Controls.OfType(Of myCCControls.SoftPhoneLineControl)().ElementAt(1))
+        Dim placed As New List(Of Drawing.Rectangle())
+        For Each button In {second, attached}
+            Session.OnForm(Sub()
+                               Session.Field(Of ScrollableControl)("_ControlsArea").ScrollControlIntoView(phone)
+                               panel.ScrollControlIntoView(button)
+                               placed.Add({button.Parent.RectangleToScreen(button.Bounds), Shown(button)})
+                           End Sub)
+        Next
+        ' Her click on the attached-data button opens the call's attached data; she closes it and hangs up.
+        Assert.True(AgentSession.Until(Function() attached.Enabled), "the attached-data button is disabled")
+        Session.ClickAt(attached, attached.ClientRectangle)
+        Dim form = Session.Opens(Of myCCControls.AttachedDataEditForm)()
+        Session.OnForm(Sub() form.Close())
+        Choose("HOOKON")
+        Assert.True(AgentSession.Until(Function() Not api.Conversations.Values.Any(Function(c) c.IsManuallyCreated) AndAlso Not api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Active), 60), "the call did not end")
+        ' Each showed its whole width and its middle, where her click lands.
+        Assert.All(placed, Sub(p) Assert.True(p(1).Width = p(0).Width AndAlso p(1).Contains(p(0).X + p(0).Width \ 2, p(0).Y + p(0).Height \ 2), p(0).ToString() & " shows as " & p(1).ToString()))
+    End Sub
+
+    ''' <summary>
+    ''' The CTI button asks for CTI mode: the phone manager releases its user, who signs on again asking for a pairing
+    ''' that waits (the PBX has no peer phone); a second click cancels it.
+    ''' </summary>
+    <Fact>
+    Public Sub TheCtiButtonTogglesTheCtiMode()
+        Dim manager = Session.API.PhoneManager
+        Dim cti As Object = GetType(myCCControls.SoftPhoneControl).GetField("_BTN_CTI", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Session.Field(Of Object)("_SoftPhoneControl"))
+        Session.OnForm(Sub() cti.PerformClick())
+        Assert.True(AgentSession.Until(Function() manager.UseInCTIMode), "no CTI mode")
+        ' The mode stays while the phone signs on again (the agent API connects it anew too); her second click comes later.
+        Threading.Thread.Sleep(5000)
+        Assert.True(manager.UseInCTIMode, "the CTI mode did not stay")
+        Session.OnForm(Sub() cti.PerformClick())
+        Assert.True(AgentSession.Until(Function() Not manager.UseInCTIMode AndAlso manager.CTIState = VellaTo.GeneralEnums.CTIState.NotUsed), "still in CTI mode: " & manager.CTIState.ToString())
+    End Sub
+
     <Fact>
     Public Sub TheCallIsHeldAndTakenBackFromItsLineButton()
         Dim carol = AnsweredCall("211")

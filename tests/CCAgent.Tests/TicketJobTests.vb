@@ -87,6 +87,19 @@ Public Class TicketJobTests
         ' Bob logs on: he is in Alice's list of agents.
         Dim bob = Session.Bob
         Assert.True(AgentSession.Until(Function() Rows(list("_AgentsControl")).Any(Function(r) r.StartsWith("Bob|"))), String.Join(Environment.NewLine, Rows(list("_AgentsControl"))))
+        ' As painted, her own row is bold; Bob's is not (plain or italic, as the responsibility filter has it).
+        Dim grid = list("_AgentsControl").Controls.OfType(Of DataGridView)().Single()
+        Dim bold As New Concurrent.ConcurrentDictionary(Of String, Boolean)
+        Dim painted As DataGridViewCellFormattingEventHandler = Sub(sender, e) If e.RowIndex >= 0 Then bold(CStr(grid.Rows(e.RowIndex).Cells(0).Value)) = e.CellStyle.Font.Bold
+        Session.OnForm(Sub()
+                           Session.Field(Of ScrollableControl)("_ControlsArea").ScrollControlIntoView(Session.Field(Of Control)("_AgentsControl"))
+                           AddHandler grid.CellFormatting, painted
+                           grid.Invalidate()
+                       End Sub)
+        Dim seen = AgentSession.Until(Function() bold.ContainsKey("Bob") AndAlso bold.Any(Function(r) r.Key = "Alice" AndAlso r.Value))
+        Session.OnForm(Sub() RemoveHandler grid.CellFormatting, painted)
+        Assert.True(seen, String.Join(", ", bold))
+        Assert.False(bold("Bob"))
         ' A call the routing script keeps in the closed ACD is in the list while the server holds it.
         Dim acd As New Global.ACD.ACD("127.0.0.1")
         acd.RegisterEx3("4712", "203", "300", "Sales", "English")
