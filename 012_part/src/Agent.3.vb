@@ -253,9 +253,9 @@ Partial Public Class Agent
         Dim Rights As VellaTo.RecordingState = _API.GetRecordingPermission()
 
         Select Case Rights
-            ' Only a permission of Active allows a click to toggle recording. Every other value is
+            ' Only a permission of Available allows a click to toggle recording. Every other value is
             ' just traced.
-            Case VellaTo.RecordingState.isRecording
+            Case VellaTo.RecordingState.RecordingPossible
                 trace.Verbose("Recording clicked and permitted")
                 ' The phone manager's current recording flag decides whether this click stops or
                 ' starts recording.

@@ -29,8 +29,8 @@ Public Class PreviewDialerTests
             connection.Open()
             Dim campaign As New SqlClient.SqlCommand("INSERT INTO CampaignConfiguration (ID, CampaignName, Description, Language, Mode, ManualOpen, Business_Hours, MaxAlertingTime, MaxTransferTimeToAgent, " &
                 "ContactDatasourceType, DataSource, TableName, CampaignNameField, PrimaryKeyField, FirstNameField, PhoneField, LastAgentField, LastDialTimeField, RedialTimeField, " &
-                "LastStateField, NumberOfContactsField, ContactSuccessfullField) VALUES (1, 'Sales', 'Sales', 'English', @Mode, 0, @Hours, 30, 20, @Odbc, @DataSource, 'CampaignContacts', " &
-                "'Campaign', 'ID', 'FirstName', 'Phone', 'LastAgent', 'LastDialTime', 'RedialTime', 'LastState', 'NumberOfContacts', 'ContactSuccessful')", connection)
+                "LastStateField, NumberOfContactsField, ContactSuccessfullField, AllowManualRecordings) VALUES (1, 'Sales', 'Sales', 'English', @Mode, 0, @Hours, 30, 20, @Odbc, @DataSource, 'CampaignContacts', " &
+                "'Campaign', 'ID', 'FirstName', 'Phone', 'LastAgent', 'LastDialTime', 'RedialTime', 'LastState', 'NumberOfContacts', 'ContactSuccessful', 1)", connection)
             campaign.Parameters.AddWithValue("@Mode", CInt(VellaTo.ConversationType.PreviewDialer))
             campaign.Parameters.AddWithValue("@Hours", wellevex.Serializer.ProtoBufSerializer.Serialize(hours))
             campaign.Parameters.AddWithValue("@Odbc", CInt(VellaTo.GeneralEnums.ContactDatasourceType.ODBC))
@@ -94,12 +94,13 @@ Public Class PreviewDialerTests
         End Try
     End Sub
 
-    ''' <summary>The customer's phone rings, he answers, they talk and he hangs up: his row is written as reached.</summary>
-    Private Sub Reached(phone As Object, preview As VellaTo.GeneralDefinitions.Struct_Conversation, id As Integer, talk As Integer)
+    ''' <summary>The customer's phone rings, he answers, they talk (Alice does what talking gives) and he hangs up: his row is written as reached.</summary>
+    Private Sub Reached(phone As Object, preview As VellaTo.GeneralDefinitions.Struct_Conversation, id As Integer, talk As Integer, Optional talking As Action = Nothing)
         Dim api = Session.API
         Assert.True(AgentSession.Until(Function() phone.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 20), "the customer's phone does not ring")
         phone.DispHookOff()
         Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID AndAlso c.Connected)), "the call did not connect")
+        talking?.Invoke()
         Assert.False(AgentSession.Until(Function() Not api.Conversations.Values.Any(Function(c) c.GUID = preview.GUID AndAlso c.Connected) OrElse
                                             api.Conversations.Values.Any(Function(c) c.Campaign IsNot Nothing AndAlso c.GUID <> preview.GUID), talk), "the server ended the call or presented the next contact while they talked")
         phone.DispHookOn()
@@ -121,7 +122,12 @@ Public Class PreviewDialerTests
         Presented("(1, 'Sales', 'Bob', '231', 0, 0)",
                   Sub(phone, preview)
                       Session.Click("BTN_AcceptPhoneCall")
-                      Reached(phone, preview, 1, 50)
+                      ' Her toolbar's Record button records the call: the campaign allows manual recordings.
+                      Reached(phone, preview, 1, 50, Sub()
+                                                          Assert.True(AgentSession.Until(Function() Session.Field(Of Control)("_BTN_Record").Enabled), "the record button is disabled")
+                                                          Session.Click("BTN_Record")
+                                                          Assert.True(AgentSession.Until(Function() Session.API.PhoneManagerIsRecording), "the call is not recorded")
+                                                      End Sub)
                   End Sub)
     End Sub
 
