@@ -1871,9 +1871,9 @@ namespace DevExpress.XtraGrid.Views.Grid
             grid.CellFormatting += (s, e) =>
             {
                 if (e.RowIndex < 0 || RowStyle == null) return;
-                // The handler gets the row's appearance as it is, from the grid's font on, as DevExpress gives it.
+                // The handler gets the row's appearance starting from the cell's font (the grid's), as DevExpress gives it.
                 var args = new RowStyleEventArgs(e.RowIndex);
-                args.Appearance.Font = e.CellStyle.Font ?? grid.Font; args.Appearance.ForeColor = e.CellStyle.ForeColor; args.Appearance.BackColor = e.CellStyle.BackColor;
+                args.Appearance.Font = e.CellStyle.Font ?? grid.Font;
                 RowStyle(this, args);
                 if (!args.Appearance.BackColor.IsEmpty) e.CellStyle.BackColor = args.Appearance.BackColor;
                 if (!args.Appearance.ForeColor.IsEmpty) e.CellStyle.ForeColor = args.Appearance.ForeColor;
