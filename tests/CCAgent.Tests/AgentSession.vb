@@ -258,10 +258,13 @@ Public Class AgentSession
     ''' Closes the agent's window as the agent does: the other windows first, then the window, once; while it is
     ''' logged on, the window asks the server for the logoff permission and closes with it. Nothing more is sent to
     ''' the window while it closes: a call queued then would run on the form's thread in the next window's start.
+    ''' She closes once her last conversation's channel and call have ended: before then the window refuses with a
+    ''' message box, which would keep the close waiting.
     ''' </summary>
     Public Function CloseForm() As Boolean
         Dim closing = Form
         Dim asked = False
+        Until(Function() Not LoggedOn OrElse API.Agent.Channels.Count = 0 AndAlso Not (API.PhoneManager.IsActive AndAlso Not API.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Ringing)), 60)
         Return Until(Function()
                          If Not asked Then OnForm(Sub()
                                                       Dim others = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot closing).ToList()
