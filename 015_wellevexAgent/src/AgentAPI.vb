@@ -208,7 +208,7 @@ Private logoffRequested As Boolean
     ''' </summary>
     Public Event OnBrowseTo As EventHandler(Of String)
 
-    Private TraceSettingsHandler As VellaTo.TraceSettingsStore(Of VellaTo.AgentMessaging.MSG_Agent_TraceSettings)
+    Private TraceSettingsHandler As New VellaTo.TraceSettingsStore(Of VellaTo.AgentMessaging.MSG_Agent_TraceSettings)
     Private CurrentSettings As VellaTo.AgentMessaging.MSG_Agent_TraceSettings
 
     ''' <summary>

@@ -1,3 +1,5 @@
+Imports wellevex.Tracing
+
 ''' <summary>
 ''' The agent client's start against the server behind its licence check: PBX sign-on, the dispatcher's answer,
 ''' the logon on the server's agent port.
@@ -20,6 +22,31 @@ Public Class ConnectTests
         ' The status bar counts the conversations, the buttons tell their module's state.
         Assert.StartsWith(wellevex.Localization.Localizer.Localize("Connected"), Session.Field(Of DevExpress.XtraBars.BarStaticItem)("_ConnectedContacts_BarText").Caption)
         Assert.True(AgentSession.Until(Function() Session.Field(Of DevExpress.XtraEditors.SimpleButton)("_BTN_Reporting").SuperTip?.Items.Count > 0))
+    End Sub
+
+    ''' <summary>
+    ''' Her client keeps the trace levels the server sent it (at her logon: Off for every key, as for an agent its trace
+    ''' settings do not list): her next start takes them from the client's store before it has a server connection,
+    ''' where a new process's switches stand at Error.
+    ''' </summary>
+    <Fact>
+    Public Sub TheNextStartTakesTheTraceLevelsTheLastStartWasSent()
+        Dim switches = {TraceSwitches.AgentTraceSwitch, TraceSwitches.DataTraceSwitch, TraceSwitches.LineTraceSwitch, TraceSwitches.ScriptTraceSwitch, TraceSwitches.AgentMessagingTraceSwitch, TraceSwitches.SoftPhoneTraceSwitch, TraceSwitches.ReportingTraceSwitch}
+        Assert.True(AgentSession.Until(Function() Session.LoggedOn AndAlso switches.All(Function(s) s.Level = TraceLevel.Off)), "the logon's trace levels are not in force")
+        Dim closing = Session.Form
+        For Each switch In switches
+            switch.Level = TraceLevel.Error
+        Next
+        Assert.True(Session.CloseForm(), "the agent's window did not close")
+        Dim connection = TriState.True
+        Assert.True(AgentSession.Until(Function()
+                                           Dim started = Session.Form
+                                           If started Is closing OrElse Not switches.All(Function(s) s.Level = TraceLevel.Off) Then Return False
+                                           connection = Session.API.IsMCCConnected
+                                           Return True
+                                       End Function, 120), "the next start did not take the stored trace levels")
+        Assert.NotEqual(TriState.True, connection)
+        Assert.True(AgentSession.Until(Function() Session.LoggedOn, 120), "the next start did not log on")
     End Sub
 
 End Class
