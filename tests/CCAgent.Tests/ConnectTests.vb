@@ -39,14 +39,15 @@ Public Class ConnectTests
         Next
         Assert.True(Session.CloseForm(), "the agent's window did not close")
         Dim connection = TriState.True
-        Assert.True(AgentSession.Until(Function()
+        Dim taken = AgentSession.Until(Function()
                                            Dim started = Session.Form
                                            If started Is closing OrElse Not switches.All(Function(s) s.Level = TraceLevel.Off) Then Return False
                                            connection = Session.API.IsMCCConnected
                                            Return True
-                                       End Function, 120), "the next start did not take the stored trace levels")
+                                       End Function, 120)
+        Assert.True(AgentSession.Until(Function() Session.Form IsNot closing AndAlso Session.LoggedOn, 120), "the next start did not log on")
+        Assert.True(taken, "the next start did not take the stored trace levels")
         Assert.NotEqual(TriState.True, connection)
-        Assert.True(AgentSession.Until(Function() Session.LoggedOn, 120), "the next start did not log on")
     End Sub
 
 End Class
