@@ -36,7 +36,7 @@ namespace IpPbx.CLMgrLib
         internal bool Recording { get; private set; }
         internal bool IsFree { get { return DispState == (int)LS.LSInactive; } }
 
-        /// <summary>Off hook: a free line gets the dial tone, a ringing one is answered, a held one taken back.</summary>
+        /// <summary>Off hook: a free line gets the dial tone and is ready to dial, a ringing one is answered, a held one taken back.</summary>
         public void DispHookOff()
         {
             Pbx.Run(() => HookOff(null, null));
@@ -59,7 +59,7 @@ namespace IpPbx.CLMgrLib
             Pbx.Run(() =>
             {
                 if (DispState == (int)LS.LSInactive) HookOff(null, null);
-                if (DispState != (int)LS.LSHookOffInternal) throw new System.InvalidOperationException("Line " + index + " cannot dial in state " + (LS)DispState);
+                if (DispState != (int)LS.LSHookOffInternal && DispState != (int)LS.LSDialing) throw new System.InvalidOperationException("Line " + index + " cannot dial in state " + (LS)DispState);
                 manager.Server.Call(this, number);
             });
         }
@@ -156,7 +156,7 @@ namespace IpPbx.CLMgrLib
             Pbx.Run(() =>
             {
                 link?.Lines.Remove(this);
-                link = mediastreamingLink as MediastreamingLink;
+                link = manager.Link(mediastreamingLink as string);
                 link?.Lines.Add(this);
             });
         }
@@ -175,8 +175,9 @@ namespace IpPbx.CLMgrLib
                 presentNumber = number;
                 presentName = name;
                 DispReceivedDtmfDigits = string.Empty;
-                DispDiscReason = -1;
+                DispDiscReason = Disc.Normal;
                 SetState(LS.LSHookOffInternal);
+                SetState(LS.LSDialing);
             }
             else if (DispState == (int)LS.LSRinging && peer != null)
             {
@@ -230,7 +231,7 @@ namespace IpPbx.CLMgrLib
             DispCallId = callId;
             DispPeerNumber = target;
             DispPeerName = string.Empty;
-            SetState(LS.LSDialing);
+            if (DispState != (int)LS.LSDialing) SetState(LS.LSDialing);
         }
 
         /// <summary>The call could not be set up or was refused: the line shows the given state until hooked on.</summary>

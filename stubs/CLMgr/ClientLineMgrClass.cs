@@ -16,7 +16,8 @@ namespace IpPbx.CLMgrLib
         private const int MajorVersion = 7, MinorVersion = 0;
 
         private readonly List<ClientLine> lines = new List<ClientLine>();
-        private readonly List<MediastreamingLink> links = new List<MediastreamingLink>();
+        private readonly Dictionary<string, MediastreamingLink> links = new Dictionary<string, MediastreamingLink>();
+        private int lastLink;
         private Playback playback;
         private ClientConfig lastUser;
         private int ctiPairing;
@@ -187,23 +188,34 @@ namespace IpPbx.CLMgrLib
             foreach (var l in all) l.DispStopPlaySoundFile();
         }
 
-        public object DispCreateMediastreamingLink()
+        /// <summary>A new media streaming link, handed over by its name (a string, as the callers keep it).</summary>
+        public string DispCreateMediastreamingLink()
         {
-            var link = new MediastreamingLink();
-            lock (links) links.Add(link);
-            return link;
+            lock (links)
+            {
+                string name = (++lastLink).ToString();
+                links.Add(name, new MediastreamingLink());
+                return name;
+            }
         }
 
         public void DispDeleteMediastreamingLink(object mediastreamingLink)
         {
-            var link = mediastreamingLink as MediastreamingLink;
+            var link = Link(mediastreamingLink as string);
             if (link == null) return;
             Pbx.Run(() =>
             {
                 foreach (var l in link.Lines) l.Unlink(link);
                 link.Lines.Clear();
             });
-            lock (links) links.Remove(link);
+            lock (links) links.Remove((string)mediastreamingLink);
+        }
+
+        /// <summary>The link of that name, or null (an empty name: none).</summary>
+        internal MediastreamingLink Link(string name)
+        {
+            MediastreamingLink link;
+            lock (links) return name != null && links.TryGetValue(name, out link) ? link : null;
         }
 
         /// <summary>
