@@ -10,15 +10,18 @@ namespace IpPbx.CLMgrLib
     /// until the ACD names the agent whose line takes the call; else (not registered, a closing state, or the
     /// script's maximum wait over) the call goes to the script's fallback.
     /// Usage: CLMgr.exe &lt;caller&gt; &lt;called number&gt; &lt;skill&gt; &lt;language&gt; [&lt;fallback&gt; [&lt;maximum wait s&gt;]]
+    /// (CLMgr.exe pbx and CLMgr.exe phone: PbxProcess.cs, Phone.cs; CLMgr.exe tel:...: TelUrl.cs)
     /// </summary>
     internal static class CallRouting
     {
         private static int Main(string[] args)
         {
             if (TelUrl.Handles(args)) return TelUrl.Dial(args[0]);
+            if (args.Length > 0 && args[0] == "pbx") return PbxProcess.Serve(args);
+            if (args.Length > 0 && args[0] == "phone") return Phone.Run(args);
             if (args.Length < 4)
             {
-                Console.Error.WriteLine("usage: CLMgr.exe <caller> <called number> <skill> <language> [<fallback> [<maximum wait s>]]");
+                Console.Error.WriteLine("usage: CLMgr.exe <caller> <called number> <skill> <language> [<fallback> [<maximum wait s>]] | pbx [<user> ...] | phone <user> [<answer after s> [<hang up after s>]]");
                 return 2;
             }
             string fallback = args.Length > 4 ? args[4] : "voicemail";

@@ -10,9 +10,9 @@ namespace IpPbx.CLMgrLib
 
     /// <summary>
     /// The PBX's record of a user, shared by all line managers signed on as that user. Presence changes are posted
-    /// to each of them as user-data-changed.
+    /// to each of them as user-data-changed. It lives where the PBX runs.
     /// </summary>
-    public class ClientConfig : IClientConfig
+    public class ClientConfig : MarshalByRefObject, IClientConfig
     {
         private readonly Pbx pbx;
 
@@ -22,6 +22,11 @@ namespace IpPbx.CLMgrLib
             this.userId = userId;
             Name = name;
             Number = number;
+        }
+
+        public override object InitializeLifetimeService()
+        {
+            return null;
         }
 
         public int userId { get; private set; }
@@ -46,7 +51,7 @@ namespace IpPbx.CLMgrLib
             get { return System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Recordings"); }
         }
 
-        internal System.Collections.Generic.IEnumerable<ClientLineMgrClass> Managers()
+        internal System.Collections.Generic.IEnumerable<LineManager> Managers()
         {
             return pbx.ManagersOf(this);
         }

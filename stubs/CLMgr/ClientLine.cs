@@ -5,24 +5,30 @@ namespace IpPbx.CLMgrLib
 
     /// <summary>
     /// A line of a line manager. Its state numbers are the line states of the interop type library (LSInactive,
-    /// LSRinging, ...); every change is posted to its manager as a line-state notification.
+    /// LSRinging, ...); every change is posted to its manager as a line-state notification. It lives where the PBX
+    /// runs: a client of a PBX process holds it there.
     /// </summary>
-    public class ClientLine
+    public class ClientLine : System.MarshalByRefObject
     {
         internal const int Busy = (int)LS.LSBusy;
 
-        private readonly ClientLineMgrClass manager;
+        private readonly LineManager manager;
         private readonly int index;
         private ClientLine peer;
         private string presentNumber, presentName;
         private Playback playback;
         private MediastreamingLink link;
 
-        internal ClientLine(ClientLineMgrClass manager, int index)
+        internal ClientLine(LineManager manager, int index)
         {
             this.manager = manager;
             this.index = index;
             DispDiscReason = -1;
+        }
+
+        public override object InitializeLifetimeService()
+        {
+            return null;
         }
 
         public int DispState { get; private set; }

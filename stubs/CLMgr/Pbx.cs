@@ -16,7 +16,7 @@ namespace IpPbx.CLMgrLib
         private static readonly List<Action> Pending = new List<Action>();
         private static int lastCallId, depth;
 
-        private readonly List<ClientLineMgrClass> registered = new List<ClientLineMgrClass>();
+        private readonly List<LineManager> registered = new List<LineManager>();
         private readonly Dictionary<string, ClientConfig> users = new Dictionary<string, ClientConfig>(StringComparer.OrdinalIgnoreCase);
         private int nextNumber = 100;
 
@@ -78,8 +78,16 @@ namespace IpPbx.CLMgrLib
             return ++lastCallId;
         }
 
-        /// <summary>Signs a line manager on as a user; a user seen first gets a PBX user id and an extension number.</summary>
-        public ClientConfig Register(ClientLineMgrClass manager, string user)
+        /// <summary>Signs a line manager on as a user.</summary>
+        public ClientConfig Register(LineManager manager, string user)
+        {
+            var config = User(user);
+            if (!registered.Contains(manager)) registered.Add(manager);
+            return config;
+        }
+
+        /// <summary>The user of that name; a user seen first gets a PBX user id and an extension number (its name, if all digits).</summary>
+        public ClientConfig User(string user)
         {
             ClientConfig config;
             if (!users.TryGetValue(user, out config))
@@ -88,16 +96,15 @@ namespace IpPbx.CLMgrLib
                 config = new ClientConfig(this, users.Count + 1, user, number);
                 users.Add(user, config);
             }
-            if (!registered.Contains(manager)) registered.Add(manager);
             return config;
         }
 
-        public void Release(ClientLineMgrClass manager)
+        public void Release(LineManager manager)
         {
             registered.Remove(manager);
         }
 
-        public IEnumerable<ClientLineMgrClass> ManagersOf(ClientConfig user)
+        public IEnumerable<LineManager> ManagersOf(ClientConfig user)
         {
             return registered.Where(m => m.Config == user).ToList();
         }

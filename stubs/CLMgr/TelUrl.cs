@@ -11,7 +11,7 @@ namespace IpPbx.CLMgrLib
     /// </summary>
     internal static class TelUrl
     {
-        private static readonly string[] States =
+        internal static readonly string[] States =
         {
             "Inactive", "HookOff", "DialTone", "Ringing", "Dialing", "Alerting", "Knocking", "Busy", "Active", "OnHold",
             "ConferenceActive", "ConferenceOnHold", "Terminated", "Transferring", "Disabled", "DirectCall"
