@@ -27,7 +27,7 @@ Public Class Channel
                 InitChannel(agent, GeneralEnums.ChannelType.PhoneCall)
             Case ConversationType.OutboundEMail, ConversationType.InboundEMail
                 InitChannel(agent, GeneralEnums.ChannelType.EMail)
-            Case ConversationType.InboundFax
+            Case ConversationType.InboundFax, ConversationType.OutboundFax
                 InitChannel(agent, GeneralEnums.ChannelType.Fax)
             Case ConversationType.WebChat
                 InitChannel(agent, GeneralEnums.ChannelType.WebChat)

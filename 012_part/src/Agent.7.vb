@@ -350,7 +350,7 @@ Partial Public Class Agent
             Sub()
               ShowWebChatTextForm(sender, NC)
             End Sub)
-          Case ChannelType.EMail
+          Case ChannelType.EMail, ChannelType.Fax
             Me.InvokeIfRequired(
             Sub()
               ShowEmailForm(sender, NC)
