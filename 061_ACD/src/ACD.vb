@@ -637,7 +637,7 @@ Public Class ACD
     Private m_HasError As String = String.Empty
     Property ErrorState() As String
         Get
-            Return Me.m_HasError.Trim
+            Return Trim(Me.m_HasError)
         End Get
         Set(ByVal Value As String)
             Try
