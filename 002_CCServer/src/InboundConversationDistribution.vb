@@ -519,6 +519,7 @@ Friend Module InboundConversationDistribution
     ''' </summary>
     Public Function ConversationInWaiting(InboundConversation As InboundConversation) As Boolean
         Return InboundConversation.State <> ConversationState.Connected And
+                InboundConversation.State <> ConversationState.Presenting And
                 InboundConversation.State <> ConversationState.Transfered_to_Mailbox And
                 InboundConversation.State <> ConversationState.IVR_Connection_Terminated_by_IVR And
                 InboundConversation.State <> ConversationState.IVR_Complete And

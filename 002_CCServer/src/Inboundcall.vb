@@ -575,7 +575,7 @@ Public Class Inboundcall
 						CallTransferStateChangedEvent = New ManualResetEvent(False)
 
 						SendMessage(New MSG_InboundCall_Agent() With {.AgentExtension = TargetAgent.Extension})
-						SetState(ConversationState.Alerting, ServerTime.Now)
+						SetState(If(ConversationType = ConversationType.CallBack OrElse ConversationType = ConversationType.WebCallBack, ConversationState.Presenting, ConversationState.Alerting), ServerTime.Now)
 
 						TargetAgent.SendAgentConversationMessage(Me)
 						Return True
