@@ -1582,7 +1582,7 @@ Public Class Inboundcall
 				' Order matters here. The new conversation is positioned, added to Conversations
 				' and given its agent list before this call announces itself as made virtual and
 				' unregisters. Only after that is the new conversation marked registered and added
-				' to its ACD queue.
+				' to its ACD queue, and distributed (the unregister's distribution may run before it is registered).
 				isMadeVirtualCall = True
 				SendAll(New MSG_Conversation_IsMadeVirtual() With {.GUID = GUID,
 							.IsMadeVirtual = isMadeVirtualCall})
@@ -1590,6 +1590,7 @@ Public Class Inboundcall
 				If co IsNot Nothing Then
 					co.IsRegistered = True
 					co.ACD.AddQueuedContact(co)
+					DistributeConversations()
 				End If
 			Else
 				Trace.Info(TraceHead, "Virtual Queued Conversation not created")
