@@ -123,8 +123,9 @@ Public Class AgentSession
             ' She may customise her window's layout (the Layout button).
             Call New SqlClient.SqlCommand("UPDATE Agents SET PermitLayoutModule = 1 WHERE ID = 1", connection).ExecuteNonQuery()
         End Using
-        ' Sales's preview dialer campaign, closed (PreviewDialerTests).
+        ' Sales's preview dialer campaign, closed (PreviewDialerTests), and its callbacks (CallbackJobTests).
         PreviewDialerTests.Prepare(Me)
+        CallbackJobTests.Prepare(Me)
         ' The server's database takes any login: the agent's reports log in as myContactCenterReport.
         _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)
         _anyLogin.Start()
