@@ -543,6 +543,7 @@ Public Class Inboundcall
 	Public Overrides Function DispatchToAgentAllowed() As Boolean
 		Try
 			Return MyBase.DispatchToAgentAllowed AndAlso
+				   Not CallBackStartTime > ServerTime.Now AndAlso
 				   Not State = ConversationState.ConsultFailed AndAlso
 				   Not State = ConversationState.ConsultRejected AndAlso
 				   Not State = ConversationState.Disconnecting AndAlso
