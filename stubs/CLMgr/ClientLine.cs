@@ -159,6 +159,9 @@ namespace IpPbx.CLMgrLib
 
         public void DispSetMediastreamingLink(object mediastreamingLink)
         {
+            // Called on the PBX process's line without remoting (VB's ?. calls it directly): handed on through remoting.
+            ClientLine line = this;
+            if (System.Runtime.Remoting.RemotingServices.IsTransparentProxy(line)) { line.DispSetMediastreamingLink(mediastreamingLink); return; }
             Pbx.Run(() =>
             {
                 link?.Lines.Remove(this);
