@@ -678,7 +678,7 @@ Public Class PowerDialerSession
                                 Select Case DiscReason
                                     Case DisconnectReason.Busy
                                         Me.PhoneCall.SetState(ConversationState.Busy, timeNow)
-                                    Case DisconnectReason.Normal
+                                    Case DisconnectReason.Normal, DisconnectReason.Transferred
                                         'nop
                                     Case DisconnectReason.NoAnswer
                                         If ((Not String.IsNullOrEmpty(Me.DTMFTarget)) Or (Not String.IsNullOrEmpty(Me.Campaign.FixedActionTarget))) Then
@@ -943,13 +943,14 @@ Public Class PowerDialerSession
                                 Me.AgentLine_SearchTime = System.DateTime.MinValue
                             End If
                         End If
-                        ' NotDisconnected, RingingTimeoutNoanswer and -1 count as a normal end.
+                        ' NotDisconnected, RingingTimeoutNoanswer, -1 and Transferred (the customer line handed to
+                        ' the agent) count as a normal end.
                         ' Without mediastreaming, the call is unregistered unless there is a
                         ' PostCallTransfer target or the call runs on a NIPO line. In that case
                         ' the helper line goes off-hook and HelperLineStateChanged dials
                         ' PostCallTransfer.
                         Select Case DiscReason
-                            Case DisconnectReason.Normal, DisconnectReason.NoAnswer, CType(-1, DisconnectReason)
+                            Case DisconnectReason.Normal, DisconnectReason.NoAnswer, CType(-1, DisconnectReason), DisconnectReason.Transferred
                                 If (Me.Campaign.ConversationType = ConversationType.PredictiveDialer OrElse Me.Campaign.ConversationType = ConversationType.PredictiveBroadcast) AndAlso Me.MediastreamMode = MediastreamMode.Transfer Then
                                     If String.IsNullOrEmpty(Me.Campaign.PostCallTransfer) AndAlso (Me.PhoneCall Is Nothing OrElse Not Me.PhoneCall.Line.IsNipoLine) Then
                                         Me.UnregisterPhonecall()
