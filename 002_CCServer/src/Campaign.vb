@@ -311,7 +311,7 @@ Public Class Campaign
                     ' Line setup for agent extension mode, one step per tick: log the dialer on,
                     ' create the line pool, then book lines. Sessions are created only once lines
                     ' exist.
-                    If ConversationType = VellaTo.ConversationType.PredictiveDialer Then
+                    If ConversationType = VellaTo.ConversationType.PredictiveDialer OrElse ConversationType = VellaTo.ConversationType.PredictiveBroadcast Then
 
                         If Not PowerDialerGeneral.PowerDialerPhoneLoggedOn Then
                             Trace.Info("Dialer not logged on")

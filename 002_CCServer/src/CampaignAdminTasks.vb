@@ -1577,7 +1577,7 @@ Public Module CampaignAdminTasks
     Public Function HasActivePredictiveCampaign() As Boolean
         Try
             For Each campaign As Campaign In AllCampaigns.Values
-                If (campaign.ConversationType = VellaTo.ConversationType.PredictiveDialer Or campaign.ConversationType = VellaTo.ConversationType.PredictiveDialer) And campaign.ManualOpen And campaign.CalendarOpen Then Return True
+                If (campaign.ConversationType = VellaTo.ConversationType.PredictiveDialer Or campaign.ConversationType = VellaTo.ConversationType.PredictiveBroadcast) And campaign.ManualOpen And campaign.CalendarOpen Then Return True
             Next
         Catch ex As Exception
             ACDTrace.Error(ex)
