@@ -56,7 +56,7 @@ Public MustInherit Class ContactManagerBase
   Public MustOverride Sub ForceCacheFill()
 
   ''' <summary>
-  ''' Checks in order: campaign open, agents present (WebCallback exempt), dialer ready, forced
+  ''' Checks in order: campaign open, agents present (PredictiveBroadcast exempt), dialer ready, forced
   ''' refresh, then fill level. The result is negative when the cache holds more than CacheSize.
   ''' This method never updates _lastCacheRefillTime.
   ''' </summary>
@@ -68,15 +68,15 @@ Public MustInherit Class ContactManagerBase
       Return 0
     End If
 
-    If Campaign.AgentCount <= 0 AndAlso Not Campaign.ConversationType = ConversationType.WebCallback Then
+    If Campaign.AgentCount <= 0 AndAlso Not Campaign.ConversationType = ConversationType.PredictiveBroadcast Then
       Trace.Verbose("Not enough agents available. Will refill 0 contacts.")
       Return 0
     End If
 
-    Dim isDialerConversation As Boolean = Campaign.ConversationType = ConversationType.PredictiveDialer OrElse Campaign.ConversationType = ConversationType.WebCallback
+    Dim isDialerConversation As Boolean = Campaign.ConversationType = ConversationType.PredictiveDialer OrElse Campaign.ConversationType = ConversationType.PredictiveBroadcast
     Dim dialerLinesAvailable As Boolean = PowerDialerGeneral.DialerLines IsNot Nothing AndAlso PowerDialerGeneral.DialerLines.Count() > 0
 
-    ' Incoming passes without dialer lines, Outgoing and WebCallback need at least one line, and
+    ' PreviewDialer passes without dialer lines, PredictiveDialer and PredictiveBroadcast need at least one line, and
     ' every other type gets 0.
     If (Not isDialerConversation OrElse Not dialerLinesAvailable) AndAlso Not Campaign.ConversationType = ConversationType.PreviewDialer Then
       Trace.Verbose("Dialer is not ready. Will refill 0 contacts.")
@@ -97,7 +97,7 @@ Public MustInherit Class ContactManagerBase
         Trace.Verbose("Ratio of contacts in cache to available agents is too low. Will refill ", cacheCapacity, " contacts")
         Return cacheCapacity
       End If
-    ElseIf Campaign.ConversationType = ConversationType.WebCallback Then
+    ElseIf Campaign.ConversationType = ConversationType.PredictiveBroadcast Then
       ' For example, with CacheSize 200 the cache refills while it holds 50 or fewer contacts.
       If CachedContacts.Count <= Campaign.CacheSize() * 0.25 Then
         Trace.Verbose("Ratio of contacts in cache to campaign cache size is too low. Will refill ", cacheCapacity, " contacts")
