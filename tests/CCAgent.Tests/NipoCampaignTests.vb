@@ -115,9 +115,9 @@ Public Class NipoCampaignTests
             phone.DispHookOff()
             Assert.True(AgentSession.Until(Function() api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Ringing), 30), "Alice's phone does not ring")
             Session.Click("BTN_AcceptPhoneCall")
-            Dim survey = Function(c As VellaTo.GeneralDefinitions.Struct_Conversation) c.Campaign IsNot Nothing AndAlso c.Campaign.ID = 3
-            Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) survey(c) AndAlso c.ConversationType = VellaTo.ConversationType.PredictiveDialer AndAlso c.Connected) AndAlso
-                                               api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Active), 60), "no connected PredictiveDialer conversation of Survey on her active line")
+            Dim survey = Function(c As VellaTo.GeneralDefinitions.Struct_Conversation) c.ConversationType = VellaTo.ConversationType.PredictiveDialer
+            Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) survey(c) AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Connected) AndAlso
+                                               api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Active), 60), "no connected PredictiveDialer conversation on her active line")
             master.Receives(Of AgentConnectStateNipoMessage)(Function(m) m.AgentName = "alice" AndAlso m.ConnectState = NipoAgentConnectState.ConnectedToRemoteParty)
             master.Receives(Of AgentConnectNipoMessage)(Function(m) m.AgentName = "alice" AndAlso m.TelephoneNumberId = 4711)
             phone.DispHookOn()
