@@ -1015,7 +1015,7 @@ Public Class AgentLine
 
   ''' <summary>
   ''' Branch order matters. The end of ringing is checked first, then unconnected callbacks, then
-  ''' ACD or listen-in transfers, then dialer calls without a campaign, then other consult
+  ''' ACD or listen-in transfers, then dialer calls of a campaign, then other consult
   ''' transfers. Reset in Finally runs on every path.
   ''' </summary>
   Public Sub StateToInactive(newLineData As GeneralDefinitions.Line)
@@ -1065,7 +1065,7 @@ Public Class AgentLine
 
         CreateStatistics(newLineData)
 
-      ElseIf (Conversation IsNot Nothing AndAlso Conversation.Campaign Is Nothing) AndAlso (Conversation.ConversationType = ConversationType.PredictiveDialer Or Conversation.ConversationType = ConversationType.PredictiveBroadcast) Then
+      ElseIf (Conversation IsNot Nothing AndAlso Conversation.Campaign IsNot Nothing) AndAlso (Conversation.ConversationType = ConversationType.PredictiveDialer Or Conversation.ConversationType = ConversationType.PredictiveBroadcast) Then
         Conversation.Unregister(wellevex.UnregisterReason.Normal)
       ElseIf HasConversation AndAlso (newLineData.DisconnectReason = DisconnectReason.Transferred OrElse newLineData.DisconnectReason = 1000) Then
 
