@@ -125,7 +125,7 @@ Public Class AgentSession
         End Using
         ' Sales's preview dialer campaign, closed (PreviewDialerTests).
         PreviewDialerTests.Prepare(Me)
-        ' Survey's NIPO campaign, closed, and the dialer (NipoCampaignTests).
+        ' Survey's NIPO campaign, closed (NipoCampaignTests).
         NipoCampaignTests.Prepare(Me)
         ' The server's database takes any login: the agent's reports log in as myContactCenterReport.
         _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)

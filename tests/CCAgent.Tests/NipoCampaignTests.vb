@@ -4,27 +4,25 @@ Imports wellevex.Netty.Nipo
 ''' <summary>
 ''' A NIPO campaign (issue 86): the NIPO master, played here with part 069's messages and codec on the server's NIPO port
 ''' 8007, opens Survey's campaign, logs Alice on and hands it numbers when the server asks for them; the server's dialer
-''' dials them and reports back.
+''' (the predictive dialer's server, with the PBX in a process of its own) dials them and reports back.
 ''' </summary>
-<Collection("Agent")>
+<Collection("Predictive")>
 Public Class NipoCampaignTests
 
     Private ReadOnly Session As AgentSession
 
-    Public Sub New(session As AgentSession)
+    Public Sub New(session As PredictiveDialerTests.PredictiveSession)
         Me.Session = session
         Assert.True(AgentSession.Until(Function() session.LoggedOn, 120), "the agent is not logged on")
     End Sub
 
     ''' <summary>
     ''' Rows before the server starts: the skill Survey (3) and its campaign, closed, whose numbers come from the NIPO
-    ''' master under the name "survey"; Alice takes its predictive calls; the PBX is the dialer's, which signs on as 299.
+    ''' master under the name "survey"; Alice takes its predictive calls.
     ''' </summary>
     Public Shared Sub Prepare(server As ServerHost.ServerDatabase)
         server.StandIn.Execute(server.Database, "INSERT INTO Skills (ID, Name, Description, Deleted, IsDummy) VALUES (3, 'Survey', 'Survey', 0, 0)")
         server.StandIn.Execute(server.Database, "INSERT INTO AgentSkills (ID, AgentID, SkillID, SkillLevel, SkillLevelOutbound) VALUES (3, 1, 3, 1, 1)")
-        server.StandIn.Execute(server.Database, "UPDATE PBXClusterMembers SET UseForDialer = 1")
-        server.StandIn.Execute(server.Database, "UPDATE ServerConfiguration SET PowerDialerUser = '299', PowerDialerPassword = '', PowerDialerConnectAsWindowsUser = 0 WHERE ID = 1")
         Using hours As New RentaRen.RentaRen(Of String), connection As New SqlClient.SqlConnection(server.ConnectionString)
             Dim open = hours.CreateAppointment(DevExpress.XtraScheduler.AppointmentType.Normal)
             open.Start = Today.AddDays(-1)
@@ -116,10 +114,12 @@ Public Class NipoCampaignTests
             Assert.True(AgentSession.Until(Function() api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Ringing), 30), "Alice's phone does not ring")
             Session.Click("BTN_AcceptPhoneCall")
             Dim survey = Function(c As VellaTo.GeneralDefinitions.Struct_Conversation) c.ConversationType = VellaTo.ConversationType.PredictiveDialer
-            Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) survey(c) AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Connected) AndAlso
-                                               api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Active), 60), "no connected PredictiveDialer conversation on her active line")
+            Dim talking = Function() api.Conversations.Values.Any(Function(c) survey(c) AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Connected) AndAlso
+                                     api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Active)
+            Assert.True(AgentSession.Until(talking, 60), "no connected PredictiveDialer conversation on her active line")
             master.Receives(Of AgentConnectStateNipoMessage)(Function(m) m.AgentName = "alice" AndAlso m.ConnectState = NipoAgentConnectState.ConnectedToRemoteParty)
             master.Receives(Of AgentConnectNipoMessage)(Function(m) m.AgentName = "alice" AndAlso m.TelephoneNumberId = 4711)
+            Assert.False(AgentSession.Until(Function() Not talking(), 5), "the call ended when it was handed to her line")
             phone.DispHookOn()
             Assert.True(AgentSession.Until(Function() Not api.Conversations.Values.Any(survey), 60), "the call did not end")
             master.Send(New AgentCallFinishedNipoMessage("alice", False, 1, 5))
