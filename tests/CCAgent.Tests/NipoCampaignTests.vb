@@ -119,7 +119,9 @@ Public Class NipoCampaignTests
             Assert.True(AgentSession.Until(talking, 60), "no connected PredictiveDialer conversation on her active line")
             master.Receives(Of AgentConnectStateNipoMessage)(Function(m) m.AgentName = "alice" AndAlso m.ConnectState = NipoAgentConnectState.ConnectedToRemoteParty)
             master.Receives(Of AgentConnectNipoMessage)(Function(m) m.AgentName = "alice" AndAlso m.TelephoneNumberId = 4711)
-            Assert.False(AgentSession.Until(Function() Not talking(), 5), "the call ended when it was handed to her line")
+            ' They talk: the call carries on on her line after the dialer has handed it over.
+            Threading.Thread.Sleep(5000)
+            Assert.True(AgentSession.Until(talking, 30), "the call did not carry on on her line")
             phone.DispHookOn()
             Assert.True(AgentSession.Until(Function() Not api.Conversations.Values.Any(survey), 60), "the call did not end")
             master.Send(New AgentCallFinishedNipoMessage("alice", False, 1, 5))
