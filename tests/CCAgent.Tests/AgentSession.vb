@@ -128,6 +128,8 @@ Public Class AgentSession
         CallbackJobTests.Prepare(Me)
         ' Sales's fax mailbox, Alice's faxes (FaxJobTests).
         FaxJobTests.Prepare(Me)
+        ' Survey's NIPO campaign, closed (NipoCampaignTests).
+        NipoCampaignTests.Prepare(Me)
         ' The server's database takes any login: the agent's reports log in as myContactCenterReport.
         _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)
         _anyLogin.Start()
