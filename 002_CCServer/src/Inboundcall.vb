@@ -1583,7 +1583,7 @@ Public Class Inboundcall
 				' Order matters here. The new conversation is positioned, added to Conversations
 				' and given its agent list before this call announces itself as made virtual and
 				' unregisters. Only after that is the new conversation marked registered and added
-				' to its ACD queue, and distributed (the unregister's distribution may run before it is registered).
+				' to its ACD queue.
 				isMadeVirtualCall = True
 				SendAll(New MSG_Conversation_IsMadeVirtual() With {.GUID = GUID,
 							.IsMadeVirtual = isMadeVirtualCall})
@@ -1591,7 +1591,6 @@ Public Class Inboundcall
 				If co IsNot Nothing Then
 					co.IsRegistered = True
 					co.ACD.AddQueuedContact(co)
-					DistributeConversations()
 				End If
 			Else
 				Trace.Info(TraceHead, "Virtual Queued Conversation not created")
