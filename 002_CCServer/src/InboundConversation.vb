@@ -761,7 +761,7 @@ Public MustInherit Class InboundConversation
             End If
             UpdateAgentSelectionMinQualification(now)
             ' A callback's start time (the next dispatch attempt) has come: the distribution offers it.
-            If CallBackStartTime <= now AndAlso CallBackStartTime > now.AddSeconds(-2) Then InboundConversationDistribution.DistributeConversations()
+            If CallBackStartTime <= now AndAlso CallBackStartTime > now.AddSeconds(-5) Then InboundConversationDistribution.DistributeConversations()
         Catch ex As Exception
             Trace.Error(ex)
         End Try
