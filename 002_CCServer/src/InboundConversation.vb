@@ -760,8 +760,8 @@ Public MustInherit Class InboundConversation
                 End If
             End If
             UpdateAgentSelectionMinQualification(now)
-            ' A callback's start time (the next dispatch attempt) has come: the distribution offers it.
-            If CallBackStartTime <= now AndAlso CallBackStartTime > now.AddSeconds(-5) Then InboundConversationDistribution.DistributeConversations()
+            ' A callback's start time (the next dispatch attempt) has come and no agent has it: the distribution offers it.
+            If Agent Is Nothing AndAlso CallBackStartTime <= now AndAlso CallBackStartTime > now.AddSeconds(-5) Then InboundConversationDistribution.DistributeConversations()
         Catch ex As Exception
             Trace.Error(ex)
         End Try
