@@ -23,10 +23,6 @@ Public Class AgentSession
             If Not WaitForPort(6004, 0) Then Exit For
             Thread.Sleep(1000)
         Next
-        ' A last session's closed windows are finalized before this one's window draws: libgdiplus frees a finalized font on
-        ' the finalizer thread, which once crashed the process (double free in fontconfig) while the next window drew.
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
         wellevex.Messaging.Serializer.MessageSerializer.Initalize(wellevex.Messaging.Mappings.CombinedMessages.CombinedMessageMapping)
         Dispatcher = New Global.Dispatcher.DispatcherMessaging(6004)
         Dispatcher.StartListening()
