@@ -29,7 +29,8 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
     echo "$name: no result"; failed=$((failed + 1))
   fi
 done
-# The failed tests by name, before the summary.
+# The failed tests by name, with the start of their messages, before the summary.
+grep -h -A3 '\[FAIL\]' "$out"/*.log 2>/dev/null | cut -c1-300
 grep -ho '<test name="[^"]*"[^>]*result="Fail"' "$out"/*.xml 2>/dev/null | sed 's/<test name="\([^"]*\)".*/failed: \1/'
 echo "$passed passed, $failed failed"
 [ "$failed" -eq 0 ] && [ "$passed" -gt 0 ]
