@@ -120,6 +120,13 @@ Public Class AgentReportTests
     <Fact>
     Public Sub TheReportListShowsAnOpenedDesignsPreviewInItsRoom()
         Dim button = ReportsButton()
+        ' The logon's configurations come in a burst after it, each one a new profile: hers is changed once they have
+        ' settled (on a slow machine, the click was taken while one had replaced it and not yet been changed).
+        Dim last = Session.API.Agent, since = Now
+        AgentSession.Until(Function()
+                               If Session.API.Agent IsNot last Then last = Session.API.Agent : since = Now
+                               Return Now - since > TimeSpan.FromSeconds(3)
+                           End Function, 60)
         ' Her profile without the designer right, also in the configurations the server sends meanwhile.
         Dim withoutDesigner As EventHandler(Of wellevex.Client.AgentEventArgs) = Sub(sender, e) e.Agent.EffectiveAgentProfile.PermitReportDesigner = False
         AddHandler Session.API.my_AgentConfigChanged, withoutDesigner
