@@ -28,7 +28,12 @@ Public Class ConsoleFormTests
     ''' X server instead. Returns the form that opens (not one open before).
     ''' </summary>
     Friend Shared Function Open(Of TForm As Form)(window As ConsoleWindow, serverNode As TreeNode, node As String, row As String, entry As String) As TForm
-        window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).First(Function(n) n.Text = Localizer.Localize(node))
+        Dim target As TreeNode = Nothing
+        Assert.True(ConsoleHostTests.Pump(Function()
+                                              target = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).FirstOrDefault(Function(n) n.Text = Localizer.Localize(node))
+                                              Return target IsNot Nothing
+                                          End Function), $"no node {node}")
+        window.ScopeTree.SelectedNode = target
         Dim list As DevExpress.XtraGrid.GridControl = Nothing, grid As DataGridView = Nothing, index = -1
         Assert.True(ConsoleHostTests.Pump(Function()
                                               list = Find(Of DevExpress.XtraGrid.GridControl)(window).FirstOrDefault()

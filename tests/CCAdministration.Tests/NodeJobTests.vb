@@ -19,22 +19,34 @@ Public Class NodeJobTests
         API = LoggedIn()
     End Sub
 
-    ''' <summary>An AdminAPI logged in as the wizard's administrator, once its lists have come.</summary>
+    ''' <summary>
+    ''' An AdminAPI logged in as the wizard's administrator, once its lists have come. While a last connection's logoff
+    ''' is still under way (a slow machine), the server answers SecondaryLogin: the login is tried again then.
+    ''' </summary>
     Friend Shared Function LoggedIn() As wellevex.AdminAPI
-        Dim api As New wellevex.AdminAPI
-        Dim registered As New ManualResetEventSlim
+        Dim api As wellevex.AdminAPI = Nothing
         Dim result As LoginResult
-        AddHandler api.Registered, Sub(s, e)
-                                       result = e.LoginResult
-                                       registered.Set()
-                                   End Sub
-        AddHandler api.Connected, Sub(s, e)
-                                      api.AdminName = ServerDatabase.AdministratorName
-                                      api.Password = ServerDatabase.AdministratorPassword
-                                      api.Request_Admin_Register()
-                                  End Sub
-        api.ServerName = "127.0.0.1"
-        Assert.True(registered.Wait(120000), "no answer to the login")
+        For attempt = 1 To 30
+            If api IsNot Nothing Then
+                api.Stop()
+                Thread.Sleep(1000)
+            End If
+            api = New wellevex.AdminAPI
+            Dim registered As New ManualResetEventSlim
+            Dim login = api
+            AddHandler api.Registered, Sub(s, e)
+                                           result = e.LoginResult
+                                           registered.Set()
+                                       End Sub
+            AddHandler api.Connected, Sub(s, e)
+                                          login.AdminName = ServerDatabase.AdministratorName
+                                          login.Password = ServerDatabase.AdministratorPassword
+                                          login.Request_Admin_Register()
+                                      End Sub
+            api.ServerName = "127.0.0.1"
+            Assert.True(registered.Wait(120000), "no answer to the login")
+            If result <> LoginResult.SecondaryLogin Then Exit For
+        Next
         Assert.Equal(LoginResult.LoginOK, result)
         WaitFor(Function() api.Administrators.Count > 0 AndAlso api.ACDs.Count > 0)
         Return api
