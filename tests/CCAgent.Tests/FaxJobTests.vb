@@ -18,7 +18,7 @@ Public Class FaxJobTests
 
     ''' <summary>
     ''' Rows before the server starts: Alice takes Sales's faxes, and her contact matrix lets her create them; Sales
-    ''' fetches its faxes (English by default) from the fax mailbox, which starts empty; faxes go out from fax@localhost.
+    ''' fetches its faxes (English by default) from the fax mailbox, which starts empty; the server's fax sender (FAXSenderEmail) is fax@localhost.
     ''' </summary>
     Public Shared Sub Prepare(server As ServerHost.ServerDatabase)
         If System.IO.File.Exists("/var/mail/mccfax") Then System.IO.File.WriteAllText("/var/mail/mccfax", "")
