@@ -103,7 +103,11 @@ Public Class FaxJobTests
     Public Sub AFaxAliceCreatesIsSent()
         ' Her text button's menu: a fax for a qualified skill opens the create form, whose OK waits for a recipient.
         Dim item As MenuItem = Nothing
-        Session.OnForm(Sub() item = Session.Field(Of Control)("_BTN_AcceptTextbasedContact").ContextMenu.MenuItems.Cast(Of MenuItem)().Single(Function(i) i.Tag.ToString() = "QualifiedFax"))
+        ' The menu is built once her configuration has come after the logon.
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub() item = Session.Field(Of Control)("_BTN_AcceptTextbasedContact").ContextMenu?.MenuItems.Cast(Of MenuItem)().SingleOrDefault(Function(i) i.Tag.ToString() = "QualifiedFax"))
+                                           Return item IsNot Nothing
+                                       End Function), "no fax in her text button's menu")
         Session.OnForm(Sub() item.PerformClick())
         Dim create = Session.Opens(Of myCCControls.CreateTextBasedContactForm)()
         Dim ok = create.Controls.Find("OK_Button", True).Single()
