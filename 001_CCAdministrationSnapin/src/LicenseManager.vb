@@ -82,9 +82,9 @@ Public Class LicenseManager
             Sub()
                 ' AlreadyActivated counts as success, the same as Added. Any result not listed
                 ' below shows no message.
-                If e.Result = AddLicenseCodeResult.AddedSuccessfully OrElse e.Result = AddLicenseCodeResult.KeyAlreadyAdded Then
+                If e.Result = AddLicenseCodeResult.AddedSuccessfully OrElse e.Result = AddLicenseCodeResult.ReAddedSuccessfully Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyOK"), Localizer.Localize("KeyOK"), MessageBoxButtons.OK, MessageBoxIcon.Information)
-                ElseIf e.Result = AddLicenseCodeResult.KeyAlreadyAdded Then
+                ElseIf e.Result = AddLicenseCodeResult.DatabaseAccessFailed Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyDBAccFailed"), Localizer.Localize("KeyDBAccFailed"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ElseIf e.Result = AddLicenseCodeResult.KeyAlreadyAdded Then
                     XtraMessageBox.Show(Me.LookAndFeel, Localizer.Localize("KeyInList"), Localizer.Localize("KeyInList"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
