@@ -124,7 +124,7 @@ Public Class ConversationListViewControl
                                 If TransferTargetMenu IsNot Nothing Then e.Menu.Items.Add(TransferTargetMenu)
                             End If
                             CreateTerminateMenu(Conversation, e.Menu)
-                        Case ConversationState.IdleConnected, ConversationState.PostCallHandling
+                        Case ConversationState.Connected, ConversationState.PostCallHandling
                             Dim MonitoringMenu = CreateConversationMonitorMenu(View, Conversation.ID)
                             If MonitoringMenu IsNot Nothing Then e.Menu.Items.Add(MonitoringMenu)
                             CreateTerminateMenu(Conversation, e.Menu)

@@ -140,7 +140,7 @@ Partial Public Class WebChatClientForm
                         API.SendMessage(New ConversationMessaging.MSG_WebChat_Message With {.GUID = Me.GUID, .ChatMessage = New ChatMessage(API.Agent.Name, ParticipantType.Agent, MessageText)})
                     Else
                         'This is an IM and we are an intruding agent
-                        API.SendMessage(New ConversationMessaging.MSG_WebChat_Message With {.GUID = Me.GUID, .ChatMessage = New ChatMessage(API.Agent.Name, ParticipantType.Agent, MessageText)})
+                        API.SendMessage(New ConversationMessaging.MSG_WebChat_Message With {.GUID = Me.GUID, .ChatMessage = New ChatMessage(API.Agent.Name, ParticipantType.Agent, MessageText) With {.IntrusionMode = WebChat.IntrusionMode}})
                     End If
                 End If
             End If

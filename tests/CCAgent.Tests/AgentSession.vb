@@ -218,14 +218,14 @@ Public Class AgentSession
     Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (display As IntPtr, keycode As UInteger, press As Boolean, delay As UIntPtr) As Integer
     Private Shared ReadOnly X As IntPtr = XOpenDisplay(IntPtr.Zero)
 
-    ''' <summary>Moves the pointer onto the middle of the control's area and clicks there the given times with the left button, through the X server, as the agent's mouse does.</summary>
-    Public Sub ClickAt(control As Control, area As Drawing.Rectangle, Optional times As Integer = 1)
+    ''' <summary>Moves the pointer onto the middle of the control's area and clicks there the given times with the button (the left one if not given), through the X server, as the agent's mouse does.</summary>
+    Public Sub ClickAt(control As Control, area As Drawing.Rectangle, Optional times As Integer = 1, Optional button As UInteger = 1)
         Dim at As Drawing.Point
         OnForm(Sub() at = control.PointToScreen(New Drawing.Point(area.X + area.Width \ 2, area.Y + area.Height \ 2)))
         XTestFakeMotionEvent(X, -1, at.X, at.Y, UIntPtr.Zero)
         For pressed = 1 To times
-            XTestFakeButtonEvent(X, 1, True, UIntPtr.Zero)
-            XTestFakeButtonEvent(X, 1, False, UIntPtr.Zero)
+            XTestFakeButtonEvent(X, button, True, UIntPtr.Zero)
+            XTestFakeButtonEvent(X, button, False, UIntPtr.Zero)
         Next
         XFlush(X)
     End Sub

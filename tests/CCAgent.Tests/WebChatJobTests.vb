@@ -203,4 +203,62 @@ Public Class WebChatJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Bob takes Oscar's chat; Alice, a supervisor, opens it from her conversations list's Monitoring menu (a right click
+    ''' on its row), steps her window's intrusion mode to Whisper and types a line there: it reaches Bob, not Oscar.
+    ''' </summary>
+    <Fact>
+    Public Sub ASupervisorsWhisperDoesNotReachTheVisitor()
+        Dim api = Session.API, bob = Session.Bob
+        Dim answers As New Concurrent.ConcurrentQueue(Of String), told As New Concurrent.ConcurrentQueue(Of String)
+        AddHandler bob.my_AgentChatMessageReceived, Sub(sender, e) told.Enqueue(e.Message.HtmlMessage)
+        api.Request_Wrapup(True)
+        bob.Request_Wrapup(False)
+        Try
+            Assert.True(AgentSession.Until(Function() api.Agent.Wrapup AndAlso Not bob.Agent.Wrapup))
+            Using visitor As New HubConnection("http://127.0.0.1:6010/")
+                Dim hub = visitor.CreateHubProxy("chatHub")
+                hub.On(Of String, String)("AddMessage", Sub(participant, html) answers.Enqueue(participant & ": " & html))
+                visitor.Start().Wait()
+                Assert.True(hub.Invoke(Of Boolean)("Register", "Oscar", "Sales", "English").Result)
+                Dim bobs = Function(state As VellaTo.SwyxWareRelated.ChannelState) bob.Agent.Channels.Values.OfType(Of wellevex.Agent.ClientChannel)().FirstOrDefault(Function(c) c.Conversation?.Sender = "Oscar" AndAlso c.State = state)
+                Assert.True(AgentSession.Until(Function() bobs(VellaTo.SwyxWareRelated.ChannelState.Alerting) IsNot Nothing, 60), "the chat was not offered to Bob")
+                bob.AcceptSignalledTextBasedConversation()
+                ' He asks for its lines, as his chat window does: new lines reach him from then on.
+                Assert.True(AgentSession.Until(Function() bobs(VellaTo.SwyxWareRelated.ChannelState.Active) IsNot Nothing), "Bob did not accept the chat")
+                bob.Request_WebChatFeed(bobs(VellaTo.SwyxWareRelated.ChannelState.Active).Conversation.GUID)
+                ' Alice right-clicks the chat's row in her conversations list and chooses the Monitoring menu's first mode.
+                Dim list = Session.Field(Of Control)("_ConversationsControl").Controls.Find("ListViewGrid", True).Single()
+                Dim grid = list.Controls.OfType(Of DataGridView)().Single(), menu As DevExpress.Utils.Menu.DXPopupMenu = Nothing, row = -1
+                AddHandler CType(CType(list, DevExpress.XtraGrid.GridControl).MainView, DevExpress.XtraGrid.Views.Grid.GridView).PopupMenuShowing, Sub(sender, e) menu = e.Menu
+                Assert.True(AgentSession.Until(Function()
+                                                   Session.OnForm(Sub() row = grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) "Oscar".Equals(c.Value))).Select(Function(r) r.Index).DefaultIfEmpty(-1).First())
+                                                   Return row >= 0
+                                               End Function), "the chat is not listed")
+                Session.OnForm(Sub() Session.Field(Of ScrollableControl)("_ControlsArea").ScrollControlIntoView(Session.Field(Of Control)("_ConversationsControl")))
+                Dim cells As Drawing.Rectangle
+                Session.OnForm(Sub() cells = grid.GetRowDisplayRectangle(row, True))
+                Session.ClickAt(grid, cells, button:=3)
+                Assert.True(AgentSession.Until(Function() menu IsNot Nothing AndAlso menu.Items.OfType(Of DevExpress.Utils.Menu.DXSubMenuItem)().Any()), "no Monitoring menu")
+                Session.OnForm(Sub()
+                                   menu.HidePopup()
+                                   menu.Items.OfType(Of DevExpress.Utils.Menu.DXSubMenuItem)().First().Items(0).PerformClick()
+                               End Sub)
+                Dim chat = Session.Opens(Of myCCControls.WebChatClientForm)()
+                For Each mode In {VellaTo.GeneralEnums.IntrusionMode.Listen, VellaTo.GeneralEnums.IntrusionMode.Whisper}
+                    Session.Click("BTN_IncreaseIntrusionMode", chat)
+                    Assert.True(AgentSession.Until(Function() chat.WebChat.IntrusionMode = mode), chat.WebChat.IntrusionMode.ToString())
+                Next
+                Answer(chat, "Offer him the discount")
+                Assert.True(AgentSession.Until(Function() told.Any(Function(t) t.Contains("Offer him the discount"))), String.Join(" | ", told))
+                Assert.False(AgentSession.Until(Function() answers.Any(Function(a) a.Contains("Offer him the discount")), 3), String.Join(" | ", answers))
+                Session.OnForm(Sub() chat.Close())
+                bobs(VellaTo.SwyxWareRelated.ChannelState.Active).RequestChannelStateChange(VellaTo.SwyxWareRelated.ChannelState.Inactive)
+                Assert.True(AgentSession.Until(Function() chat.IsDisposed AndAlso bobs(VellaTo.SwyxWareRelated.ChannelState.Active) Is Nothing), "the chat did not end")
+            End Using
+        Finally
+            bob.Request_Wrapup(True)
+        End Try
+    End Sub
+
 End Class
