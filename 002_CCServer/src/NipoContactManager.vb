@@ -63,8 +63,8 @@ Public Class NipoContactManager
             End If
 
             ' While numbers are pending, a refill waits until 20 seconds pass with no number
-            ' arriving. After that the master is treated as timed out and the pending count is
-            ' cleared, so a new request can go out.
+            ' arriving. After that the master is treated as timed out, the pending count is
+            ' cleared and the clock restarts, so a new request can go out.
             Dim timeSinceLastTimeANumberWasReceivedOrNoNumbersWerePending As TimeSpan = ServerTime.Now - _lastTimeANumberWasReceivedOrNoNumbersWerePending
 
             If _currentCountOfPendingNumbers > 0 Then
@@ -74,6 +74,7 @@ Public Class NipoContactManager
                 Else
                     Trace.Verbose("Nipo master timed out while sending numbers.")
                     _currentCountOfPendingNumbers = 0
+                    _lastTimeANumberWasReceivedOrNoNumbersWerePending = ServerTime.Now
                 End If
             Else
                 ' With nothing pending, the clock restarts here. The timeout then counts from this

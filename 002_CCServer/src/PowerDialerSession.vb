@@ -1218,7 +1218,7 @@ Public Class PowerDialerSession
                     Else
                         Trace.Info("Audio file to Customer not present")
                         Trace.Info("Use beep.wav")
-                        Me.CustomerLine.DispPlaySoundFile(System.Windows.Forms.Application.StartupPath & "\Audio\ToCustomer\beep.wav", 1, 1)
+                        Me.CustomerLine.DispPlaySoundFile(AppDomain.CurrentDomain.BaseDirectory & "\Audio\ToCustomer\beep.wav", 1, 1)
                     End If
 
                 End If
@@ -1228,7 +1228,7 @@ Public Class PowerDialerSession
                     ' most once per session.
                     If Me.AgentLineState = ChannelState.Active And Not Me.CustomerLineLastState = ChannelState.Active And Not Me.CustomerLineLastState = ChannelState.OnHold And Not Me.AgentAudioPlaying Then
                         Me.AgentAudioPlaying = True
-                        Dim strFileName As String = System.Windows.Forms.Application.StartupPath & "\Audio\ToAgent\beep.wav"
+                        Dim strFileName As String = AppDomain.CurrentDomain.BaseDirectory & "\Audio\ToAgent\beep.wav"
                         Trace.Info("Use file: ", strFileName)
                         If File.Exists(strFileName) Then
                             Trace.Info("Play audio to Agent")
@@ -1236,7 +1236,7 @@ Public Class PowerDialerSession
                         Else
                             Trace.Info("Audio file to Agent not present")
                             Trace.Info("Use beep.wav")
-                            Me.AgentLine.DispPlaySoundFile(System.Windows.Forms.Application.StartupPath & "\Audio\ToAgent\beep.wav", 1, 1)
+                            Me.AgentLine.DispPlaySoundFile(AppDomain.CurrentDomain.BaseDirectory & "\Audio\ToAgent\beep.wav", 1, 1)
                         End If
                     End If
                     ' Once the agent or the helper line is Active and the customer line is Active,

@@ -63,6 +63,21 @@ Public Class PredictiveDialerTests
         End Property
     End Class
 
+    ''' <summary>Bob (agent 2) takes Sales's predictive calls too.</summary>
+    Public Class TwoAgentsSession
+        Inherits PredictiveSession
+
+        Protected Overrides Sub Prepare()
+            MyBase.Prepare()
+            StandIn.Execute(Database, "UPDATE AgentSkills SET SkillLevelOutbound = 1 WHERE AgentID = 2")
+        End Sub
+    End Class
+
+    <CollectionDefinition("TwoAgents")>
+    Public Class TwoAgentsCollection
+        Implements ICollectionFixture(Of TwoAgentsSession)
+    End Class
+
     <CollectionDefinition("Predictive")>
     Public Class PredictiveCollection
         Implements ICollectionFixture(Of PredictiveSession)
@@ -172,6 +187,38 @@ Public Class PredictiveDialerTests
                                             String.Join(",", Session.Rows("SELECT ContactSuccessful, LastState, NumberOfContacts, LastAgent FROM CampaignContacts WHERE ID = 1")))
                                 api.Request_Wrapup(False)
                                 Assert.True(AgentSession.Until(Function() carol.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 60), "Carol is not dialled")
+                                carol.DispHookOn()
+                            End Sub)
+        End Sub
+
+    End Class
+
+    <Collection("TwoAgents")>
+    Public Class TwoAgents
+
+        Private ReadOnly Session As AgentSession
+
+        Public Sub New(session As TwoAgentsSession)
+            Me.Session = session
+        End Sub
+
+        ''' <summary>
+        ''' Bob (agent 2) ends his wrap-up while Alice talks with the contact Bob: Carol is dialled for him.
+        ''' </summary>
+        <Fact>
+        Public Sub ASecondFreeAgentGetsACallWhileTheFirstIsConnected()
+            Dim api = Session.API
+            Dim agent = Session.Bob
+            AgentSession.Until(Function() agent.Agent.Wrapup, 5)
+            Opened(Session, Sub(bob, carol)
+                                Assert.True(AgentSession.Until(Function() bob.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 90), "Bob's phone does not ring")
+                                bob.DispHookOff()
+                                Assert.True(AgentSession.Until(Function() api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Ringing)), "Alice's phone does not ring")
+                                Session.Click("BTN_AcceptPhoneCall")
+                                Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) c.State = VellaTo.GeneralEnums.ConversationState.Connected AndAlso c.Agent IsNot Nothing AndAlso c.Agent.ID = 1)), "Alice is not connected")
+                                agent.Request_Wrapup(False)
+                                Assert.True(AgentSession.Until(Function() carol.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 60), "Carol is not dialled")
+                                bob.DispHookOn()
                                 carol.DispHookOn()
                             End Sub)
         End Sub
