@@ -43,6 +43,29 @@ Public Class AgentSession
         Until(Function() Form IsNot Nothing)
         Until(Function() LoggedOn, 120)
         AnswerVersionNotice()
+        Current = Me
+    End Sub
+
+    ''' <summary>The session of the tests (Tidy clears it before each).</summary>
+    Public Shared Current As AgentSession
+
+    ''' <summary>
+    ''' Clears what the tests before left behind (a failed one's conversation and windows): Alice's conversations close
+    ''' unanswered and her lines hang up, until her channels are free (her mail window closes itself then); then the
+    ''' other windows and dialogs close (queued: a closing window may ask first, and its question closes next).
+    ''' </summary>
+    Public Sub Tidy()
+        If LoggedOn AndAlso API.Agent.Channels.Count > 0 Then
+            Channels().Where(Function(c) c.Conversation IsNot Nothing).ToList().ForEach(Sub(c) API.MSG_RejectConversation(c.Conversation, VellaTo.GeneralEnums.RejectReason.CloseUnanswered))
+            API.PhoneManager.PhoneLines.Values.Where(Function(l) l.ChannelState <> VellaTo.SwyxWareRelated.ChannelState.Inactive).ToList().ForEach(Sub(l) l.HookOnLine())
+            Until(Function() API.Agent.Channels.Count = 0, 60)
+        End If
+        For attempt = 1 To 30
+            Dim others = Open(Of Form)().Where(Function(f) f IsNot Form).ToList()
+            If others.Count = 0 Then Exit For
+            others.ForEach(Sub(f) f.BeginInvoke(New Action(AddressOf f.Close)))
+            Thread.Sleep(1000)
+        Next
     End Sub
 
     ''' <summary>
@@ -322,7 +345,16 @@ End Class
 ''' Every test class is in this collection: the server's private registry is in place before anything in this
 ''' process reads the registry, and one agent session serves all tests.
 ''' </summary>
-<CollectionDefinition("Agent")>
+<CollectionDefinition("Agent"), Tidy>
 Public Class AgentCollection
     Implements ICollectionFixture(Of AgentSession)
+End Class
+
+''' <summary>Before each test of the collection, what the tests before it left behind is cleared (AgentSession.Tidy).</summary>
+Public Class TidyAttribute
+    Inherits Xunit.Sdk.BeforeAfterTestAttribute
+
+    Public Overrides Sub Before(test As MethodInfo)
+        AgentSession.Current?.Tidy()
+    End Sub
 End Class
