@@ -73,17 +73,17 @@ Public Class PredictiveDialerTests
         End Sub
     End Class
 
-    <CollectionDefinition("TwoAgents")>
+    <CollectionDefinition("TwoAgents"), Tidy>
     Public Class TwoAgentsCollection
         Implements ICollectionFixture(Of TwoAgentsSession)
     End Class
 
-    <CollectionDefinition("Predictive")>
+    <CollectionDefinition("Predictive"), Tidy>
     Public Class PredictiveCollection
         Implements ICollectionFixture(Of PredictiveSession)
     End Class
 
-    <CollectionDefinition("Broadcast")>
+    <CollectionDefinition("Broadcast"), Tidy>
     Public Class BroadcastCollection
         Implements ICollectionFixture(Of BroadcastSession)
     End Class

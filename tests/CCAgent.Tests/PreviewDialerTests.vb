@@ -162,7 +162,7 @@ Public Class PreviewDialerTests
         End Sub
     End Class
 
-    <CollectionDefinition("Rejecting")>
+    <CollectionDefinition("Rejecting"), Tidy>
     Public Class RejectingCollection
         Implements ICollectionFixture(Of RejectingSession)
     End Class
