@@ -368,7 +368,8 @@ Friend Module InboundConversationDistribution
                                     IC.UpdateAgentList()
                                 End If
                             End If
-                            If IC.IsForDistribution = True Then
+                            ' A callback not yet due, or one an agent already has, is left alone, as its start-time tick leaves it.
+                            If IC.IsForDistribution = True AndAlso Not ((IC.ConversationType = ConversationType.CallBack OrElse IC.ConversationType = ConversationType.WebCallBack) AndAlso (IC.Agent IsNot Nothing OrElse IC.CallBackStartTime > conversationDistributionStartTime)) Then
                                 ' An agent counts if it has no activity, or if its activity type
                                 ' is not skipped in escalation.
                                 If IC.ResponsibleAgents.Where(Function(AG) AG.Activity = False OrElse (AG.ActivityType IsNot Nothing AndAlso AG.ActivityType.SkipInEscalation = False)).Count > 0 Then

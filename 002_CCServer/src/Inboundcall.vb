@@ -1498,10 +1498,7 @@ Public Class Inboundcall
 					End If
 
 					SendAll_ConversationRegisterMessage(co)
-					' This line is unqualified inside the With block, so it clears this call's own
-					' ConversationID, not the new conversation's. TransferID1 further down
-					' therefore receives an empty string.
-					ConversationID = String.Empty
+					.ConversationID = String.Empty
 
 					If mode = VirtualQueueMode.CallBack Then
 						.SetState(ConversationState.VirtualCallBack, curTime)

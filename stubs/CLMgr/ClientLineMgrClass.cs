@@ -8,13 +8,15 @@ namespace IpPbx.CLMgrLib
     /// A line manager: signs a user on at the PBX, holds the user's lines and posts what happens on them through
     /// DispOnLineMgrNotification. It reports version 7 (the version-7 line messages). The PBX is the one of this
     /// process, or, where CLMGR_PBX names one (host:port), the PBX process there (CLMgr.exe pbx): then its part of the
-    /// line manager lives there, and a thread of this one takes the notifications from there and posts them here.
+    /// line manager lives there, and a thread of this one takes the notifications from there and posts them here, once a
+    /// dial of this one under way has returned (as the dialled line's notifications reach a client after its dial).
     /// </summary>
     public class ClientLineMgrClass
     {
         private const int MajorVersion = 7, MinorVersion = 0;
 
         private readonly LineManager pbx;
+        private readonly object dialing = new object();
 
         public ClientLineMgrClass()
         {
@@ -26,6 +28,7 @@ namespace IpPbx.CLMgrLib
             }
             var self = new WeakReference(this);
             var remote = pbx;
+            var gate = dialing;
             new Thread(() =>
             {
                 // Ends with this line manager: nobody can listen to it any more.
@@ -34,7 +37,7 @@ namespace IpPbx.CLMgrLib
                     int[] taken;
                     try { taken = remote.Take(2000); }
                     catch (Exception) { Thread.Sleep(1000); continue; }
-                    for (int i = 0; i + 1 < taken.Length; i += 2) (self.Target as ClientLineMgrClass)?.Deliver(taken[i], taken[i + 1]);
+                    lock (gate) for (int i = 0; i + 1 < taken.Length; i += 2) (self.Target as ClientLineMgrClass)?.Deliver(taken[i], taken[i + 1]);
                 }
             }) { IsBackground = true, Name = "CLMgr notifications" }.Start();
         }
@@ -83,10 +86,10 @@ namespace IpPbx.CLMgrLib
         public ClientLine DispGetLine(int lineNumber) { return pbx.DispGetLine(lineNumber); }
 
         /// <summary>Dials on the first free line.</summary>
-        public void DispSimpleDial(string number) { pbx.DispSimpleDial(number); }
+        public void DispSimpleDial(string number) { lock (dialing) pbx.DispSimpleDial(number); }
 
         /// <summary>Dials on the given line (a negative number: the first free one) and returns the line's number.</summary>
-        public int DispSimpleDialEx2(string number, int lineNumber) { return pbx.DispSimpleDialEx2(number, lineNumber); }
+        public int DispSimpleDialEx2(string number, int lineNumber) { lock (dialing) return pbx.DispSimpleDialEx2(number, lineNumber); }
 
         public short DispMicroEnabled
         {

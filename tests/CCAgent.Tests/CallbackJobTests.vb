@@ -56,7 +56,8 @@ Public Class CallbackJobTests
     ''' <summary>
     ''' The routing script's call asks for a callback to 300; the call goes, and its ACD's error state reads empty. Alice
     ''' leaves the callback alone, while Bob ends his wrap-up and takes one again (Sales's distribution runs meanwhile):
-    ''' her client dials it when Sales's callback preview time (20 s) ends.
+    ''' her client dials it when Sales's callback preview time (20 s) ends. Each of the callback's tracking rows names
+    ''' the routing call (4712) as its first transfer, its Connected row among them.
     ''' </summary>
     <Fact>
     Public Sub TheAcdsCallbackIsDialledWhenItsPreviewTimeEnds()
@@ -77,9 +78,13 @@ Public Class CallbackJobTests
                        Assert.True(AgentSession.Until(Function() Not bob.Agent.Wrapup))
                        bob.Request_Wrapup(True)
                    End Sub)
+        Assert.True(AgentSession.Until(Function() Session.Rows("SELECT Action FROM ConversationTrackingDetails WHERE TransferID1 = 4712").Contains("Connected"), 30), "the callback's tracking rows are missing")
     End Sub
 
-    ''' <summary>A web visitor asks for a callback to 300; she is told the callback's states, Connected among them.</summary>
+    ''' <summary>
+    ''' A web visitor asks for a callback to 300; she is told the callback's states, Connected among them. While her
+    ''' phone rings, Bob's wrap-up changes (Sales's distribution runs): she is not told NoAgentAvailable.
+    ''' </summary>
     <Fact>
     Public Sub AVisitorsWebCallbackIsDialledOnTheAgentsAccept()
         Dim told As New Concurrent.ConcurrentQueue(Of VellaTo.GeneralEnums.ConversationState)
@@ -87,8 +92,18 @@ Public Class CallbackJobTests
             Dim hub = visitor.CreateHubProxy("callBackCallHub")
             hub.On(Of VellaTo.GeneralEnums.ConversationState, VellaTo.GeneralEnums.ConversationState)("OnStateChanged", Sub(was, now) told.Enqueue(now))
             visitor.Start().Wait()
-            CalledBack(Sub() Assert.True(hub.Invoke(Of Boolean)("Register", "300", "Eve", "Sales", "English", False).Result), VellaTo.ConversationType.WebCallBack, Sub() Session.Click("BTN_AcceptPhoneCall"))
+            CalledBack(Sub() Assert.True(hub.Invoke(Of Boolean)("Register", "300", "Eve", "Sales", "English", False).Result), VellaTo.ConversationType.WebCallBack,
+                       Sub()
+                           Session.Click("BTN_AcceptPhoneCall")
+                           Assert.True(AgentSession.Until(Function() told.SkipWhile(Function(s) s <> VellaTo.GeneralEnums.ConversationState.Dialing).Contains(VellaTo.GeneralEnums.ConversationState.Alerting)), String.Join(",", told))
+                           Session.Bob.Request_Wrapup(True)
+                           Assert.True(AgentSession.Until(Function() Session.Bob.Agent.Wrapup))
+                           Session.Bob.Request_Wrapup(False)
+                           Assert.True(AgentSession.Until(Function() Not Session.Bob.Agent.Wrapup))
+                           Session.Bob.Request_Wrapup(True)
+                       End Sub)
             Assert.True(AgentSession.Until(Function() told.Contains(VellaTo.GeneralEnums.ConversationState.Connected)), String.Join(",", told))
+            Assert.DoesNotContain(VellaTo.GeneralEnums.ConversationState.NoAgentAvailable, told)
         End Using
     End Sub
 
