@@ -395,7 +395,7 @@ Public Class ClientLine
                         End If
                     End If
                 End If
-            ElseIf ChangedLine.Linestate = ChannelState.Terminated Then
+            ElseIf ChangedLine.Linestate = ChannelState.Inactive Then
                 ' A missing softphone line counts as no recording.
                 If SoftPhoneLine?.AgentStartedRecording Then Api.SaveRecording(Conversation, SoftPhoneLine.RecordingFileName, SoftPhoneLine.StoreInFile)
                 ' Clearing the WithEvents field unhooks this handler, so no further changes are

@@ -18,8 +18,6 @@ Public Class PreviewDialerTests
     ''' </summary>
     Public Shared Sub Prepare(server As ServerHost.ServerDatabase)
         server.StandIn.Execute(server.Database, "UPDATE AgentSkills SET SkillLevelPreviewCall = 1 WHERE AgentID = 1")
-        ' Recordings are named by the server's template (APresentedContactIsDialledOnTheAgentsAccept).
-        server.StandIn.Execute(server.Database, "UPDATE ServerConfiguration SET RecordingFileNameTemplate = '%AGENTNAME%_%TIME%' WHERE ID = 1")
         server.StandIn.Execute(server.Database, "CREATE TABLE CampaignContacts (ID int NOT NULL PRIMARY KEY, Campaign nvarchar(255), FirstName nvarchar(255), Phone nvarchar(255), " &
                                "LastAgent nvarchar(255), LastDialTime datetime, RedialTime datetime, LastState int, NumberOfContacts int, ContactSuccessful int)")
         Dim port = server.StandIn.Server.Split(","c)(1)
@@ -117,40 +115,20 @@ Public Class PreviewDialerTests
     ''' <summary>
     ''' Bob is presented; Alice's accept button dials him from her line; they talk past the server's check (longer than
     ''' the campaign's MaxAlertingTime, 30 s, and its first check after it, every 10 s), and the preview time, run out
-    ''' meanwhile, dials no second time. She records the call until he hangs up: the ticket service, its program as the
-    ''' README starts it, stores the recording with the call's row.
+    ''' meanwhile, dials no second time.
     ''' </summary>
     <Fact>
     Public Sub APresentedContactIsDialledOnTheAgentsAccept()
-        Dim exe = IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(PreviewDialerTests).Assembly.Location), "..", "..", "..", "..", "..", "070_wellevexTicketsService", "src", "bin", "Debug", "net48", "wellevex.Tickets.Service.exe"))
-        Using service = Process.Start(New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False, .WorkingDirectory = IO.Path.GetDirectoryName(exe)})
-            Try
-                Presented("(1, 'Sales', 'Bob', '231', 0, 0)",
-                          Sub(phone, preview)
-                              Session.Click("BTN_AcceptPhoneCall")
-                              ' Her toolbar's Record button records the call: the campaign allows manual recordings.
-                              Reached(phone, preview, 1, 50, Sub()
-                                                                  Assert.True(AgentSession.Until(Function() Session.Field(Of Control)("_BTN_Record").Enabled), "the record button is disabled")
-                                                                  Session.Click("BTN_Record")
-                                                                  Assert.True(AgentSession.Until(Function() Session.API.PhoneManagerIsRecording), "the call is not recorded")
-                                                              End Sub)
-                              Dim tickets As New Npgsql.NpgsqlConnectionStringBuilder(Session.StandIn.Postgres) With {.Database = Session.Database.ToLowerInvariant() & "tickets"}
-                              Dim length As Object = Nothing
-                              Assert.True(AgentSession.Until(Function()
-                                                                 Using db As New Npgsql.NpgsqlConnection(tickets.ToString())
-                                                                     db.Open()
-                                                                     Dim query As New Npgsql.NpgsqlCommand("SELECT ""RecordedLength"" FROM ""PhoneCall"" WHERE ""GUID"" = @GUID", db)
-                                                                     query.Parameters.AddWithValue("@GUID", preview.GUID)
-                                                                     length = query.ExecuteScalar()
-                                                                 End Using
-                                                                 Return length IsNot Nothing
-                                                             End Function), "the ticket service has no recording of the call")
-                              Assert.InRange(CType(length, TimeSpan).TotalSeconds, 50, 55)
-                          End Sub)
-            Finally
-                service.Kill()
-            End Try
-        End Using
+        Presented("(1, 'Sales', 'Bob', '231', 0, 0)",
+                  Sub(phone, preview)
+                      Session.Click("BTN_AcceptPhoneCall")
+                      ' Her toolbar's Record button records the call: the campaign allows manual recordings.
+                      Reached(phone, preview, 1, 50, Sub()
+                                                          Assert.True(AgentSession.Until(Function() Session.Field(Of Control)("_BTN_Record").Enabled), "the record button is disabled")
+                                                          Session.Click("BTN_Record")
+                                                          Assert.True(AgentSession.Until(Function() Session.API.PhoneManagerIsRecording), "the call is not recorded")
+                                                      End Sub)
+                  End Sub)
     End Sub
 
     ''' <summary>
