@@ -13,10 +13,15 @@ namespace CCLogger
     {
         public static ConcurrentDictionary<wellevex.ServerType, string> FileHead = new ConcurrentDictionary<wellevex.ServerType, string>();
 
+        // Mono's registry is not safe for keys opened and closed on several threads at once (a value then reads as
+        // null), and each Logger's writer thread and its archive task read these values.
+        private static readonly object RegistryLock = new object();
+
         public static int LogFileMemoryUsage()
         {
             int result = 2000;
 
+            lock (RegistryLock)
             try
             {
                 RegistryKey registryKey = Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Logger").OpenSubKey("Current")
@@ -38,6 +43,7 @@ namespace CCLogger
 
         public static void SetPath(string Path)
         {
+            lock (RegistryLock)
             try
             {
                 RegistryKey registryKey = Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Logger").OpenSubKey("Current")
@@ -59,6 +65,7 @@ namespace CCLogger
         {
             string result = System.Windows.Forms.Application.StartupPath;
 
+            lock (RegistryLock)
             try
             {
                 RegistryKey registryKey = Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Logger").OpenSubKey("Current")

@@ -33,6 +33,9 @@ namespace CCLogger.Tests
                 Thread.Sleep(200);
             }
             Assert.True(Writer.IsConnected, "LogWriter did not connect to the logger on TCP 514");
+            // The socket shows connected before the LogWriter's connect handler has run, which starts a new queue (lines
+            // queued before it are dropped) and then sends its notice: the tests queue lines once the notice has landed.
+            WaitFor(() => Read(LogFile).Contains("logwriter connected"));
         }
 
         public string LogFile => Path.Combine(Folder, "myContactCenter.log");
