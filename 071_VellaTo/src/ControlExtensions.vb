@@ -4,6 +4,8 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' Runs an action on the thread that owns a control: directly when the caller is on it (or the
 ''' control has no handle yet), else through Invoke (waiting) or BeginInvoke (queued).
+''' InvokeIfRequired asks the control's window (TopLevelControl) instead: Mono raises HandleCreated
+''' before a control records its thread, so a grid's updater started there found no Invoke required.
 ''' Called as control.InvokeIfRequired(action), ControlExtensions.InvokeIfRequired(control, action)
 ''' or, inside a control, InvokeIfRequired(control, action): there VB passes Me as the extension's
 ''' first argument, which the three-argument forms take and pass by.
@@ -12,8 +14,9 @@ Public Module ControlExtensions
 
     <Extension()>
     Public Sub InvokeIfRequired(control As Control, action As Action)
-        If control IsNot Nothing AndAlso control.InvokeRequired AndAlso control.IsHandleCreated Then
-            control.Invoke(action)
+        Dim owner = If(control?.TopLevelControl, control)
+        If owner IsNot Nothing AndAlso owner.InvokeRequired AndAlso owner.IsHandleCreated Then
+            owner.Invoke(action)
         Else
             action()
         End If
