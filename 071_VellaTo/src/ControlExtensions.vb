@@ -4,8 +4,8 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' Runs an action on the thread that owns a control: directly when the caller is on it (or the
 ''' control has no handle yet), else through Invoke (waiting) or BeginInvoke (queued).
-''' InvokeIfRequired asks the control's window (TopLevelControl) instead: Mono raises HandleCreated
-''' before a control records its thread, so a grid's updater started there found no Invoke required.
+''' InvokeIfRequired asks the control's window (TopLevelControl) instead: Mono raises a control's
+''' HandleCreated before the control records its thread (till then InvokeRequired is False anywhere).
 ''' Called as control.InvokeIfRequired(action), ControlExtensions.InvokeIfRequired(control, action)
 ''' or, inside a control, InvokeIfRequired(control, action): there VB passes Me as the extension's
 ''' first argument, which the three-argument forms take and pass by.

@@ -370,4 +370,34 @@ Public Class MailJobTests
         Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()), String.Join(",", Mails().Select(Function(c) c.State)))
     End Sub
 
+    <Fact>
+    Public Sub TheTransferPaneListsTheAgentsThatChangedWhileItWasHidden()
+        Dim window = Accept("Order 4718")
+        ' While the Transfer pane is hidden, Bob logs on and his state changes (so do the rows of its agent list).
+        Dim bob = Session.Bob
+        For Each wrapup In {False, True, False, True}
+            bob.Request_Wrapup(wrapup)
+            Assert.True(AgentSession.Until(Function() bob.Agent.Wrapup = wrapup))
+        Next
+        ' The list's table is changed on the window's thread alone (its paint reads it there), from the first pass on.
+        Dim list = CType(window.Controls.Find("AgentSwitchBoard", True).Single().Controls.Find("ListViewGrid", True).Single(), DevExpress.XtraGrid.GridControl)
+        Dim ui As Threading.Thread = Nothing, elsewhere = 0
+        Session.OnForm(Sub() ui = Threading.Thread.CurrentThread)
+        AddHandler CType(list.DataSource, DataTable).RowChanged, Sub(sender, e) If Threading.Thread.CurrentThread IsNot ui Then Threading.Interlocked.Increment(elsewhere)
+        ClickElement(window, "Transfer_Accordion")
+        ' Its agent list, as drawn (each row read through the grid's binding, as its paint reads it), lists Bob.
+        Dim grid = list.Controls.OfType(Of DataGridView)().Single()
+        Dim rows As String() = {}
+        Assert.True(AgentSession.Until(Function()
+                                           Session.OnForm(Sub()
+                                                              grid.Refresh()
+                                                              rows = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.FormattedValue))).ToArray()
+                                                          End Sub)
+                                           Return grid.Visible AndAlso rows.Any(Function(r) r.Contains("Bob"))
+                                       End Function), "rows " & String.Join(" / ", rows))
+        Assert.Equal(0, elsewhere)
+        Mails().ToList().ForEach(Sub(c) Session.API.MSG_RejectConversation(c.Conversation, VellaTo.GeneralEnums.RejectReason.CloseUnanswered))
+        Assert.True(AgentSession.Until(Function() window.IsDisposed AndAlso Not Mails().Any()))
+    End Sub
+
 End Class
