@@ -118,12 +118,12 @@ namespace IpPbx.CLMgrLib
         }
 
         /// <summary>
-        /// Places a call from a line: the first registered line manager of the called user with a free line rings.
+        /// Places a call from a line (under the call id it was given first, if any): the first registered line manager of the called user with a free line rings.
         /// An unknown number, a user not signed on or without a free line, or one in do-not-disturb, gives busy.
         /// </summary>
         public void Call(ClientLine from, string target)
         {
-            from.BeginCall(Pbx.NewCallId(), target);
+            from.BeginCall(from.DispCallId != 0 ? from.DispCallId : Pbx.NewCallId(), target);
             var user = Find(target);
             ClientLine to = null;
             if (user != null && user.DoNotDisturb == 0)

@@ -33,6 +33,22 @@ namespace IpPbx.CLMgrLib
             return null;
         }
 
+        public int NewCallId()
+        {
+            return Pbx.Run(() => Pbx.NewCallId());
+        }
+
+        /// <summary>The call-routing script's connect: the caller's line goes off hook and calls the number with the call id given.</summary>
+        public void Dial(ClientLine caller, int callId, string number)
+        {
+            Pbx.Run(() =>
+            {
+                caller.DispHookOff();
+                caller.BeginCall(callId, number);
+                caller.DispDial(number);
+            });
+        }
+
         internal void DropGone()
         {
             LineManager[] gone;
@@ -64,6 +80,14 @@ namespace IpPbx.CLMgrLib
         /// <summary>The PBX process's part of a new line manager, or null where the PBX is this process's.</summary>
         internal static LineManager Connect()
         {
+            // No ?. here: it calls the proxy's member without remoting.
+            var door = Service();
+            return door != null ? door.Connect() : null;
+        }
+
+        /// <summary>The PBX process's door, or null where the PBX is this process's.</summary>
+        internal static PbxService Service()
+        {
             string address = Environment.GetEnvironmentVariable(Setting);
             if (string.IsNullOrEmpty(address)) return null;
             lock (Sync)
@@ -74,7 +98,7 @@ namespace IpPbx.CLMgrLib
                     service = (PbxService)Activator.GetObject(typeof(PbxService), "tcp://" + address + "/" + Name);
                 }
             }
-            return service.Connect();
+            return service;
         }
 
         /// <summary>
