@@ -36,7 +36,7 @@ namespace IpPbx.CLMgrLib
             {
                 string agentLine = Route(acd, callId, args[0], args[1], args[2], args[3], maximumWait);
                 Console.WriteLine(agentLine != null ? "call " + callId + " connected to the agent line " + agentLine : "call " + callId + " to the fallback " + fallback);
-                // A static call: bound at run time, the PBX process's proxy passes for any interface.
+                // (object): a static call; bound at run time it would take the PBX process's proxy for a dynamic object.
                 if (agentLine != null && pbx != null) Talk((object)acd, pbx, args[0], int.Parse(callId), agentLine);
             }
             finally
