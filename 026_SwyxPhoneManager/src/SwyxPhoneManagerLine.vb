@@ -73,7 +73,7 @@ Public Class SwyxPhoneManagerLine
         Trace.Info("Start recording")
 
         If Not SwyxLine Is Nothing Then
-            SwyxLine.DispStartRecording()
+            SwyxLine.DispStartRecording(RecordingFileName)
 
         End If
         ' IsRecording is set before the event is raised so handlers already see the new state,

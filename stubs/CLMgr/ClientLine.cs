@@ -1,4 +1,4 @@
-// Stands in for the PBX client line manager (COM) and the PBX: one line of a line manager, with its call, states and DTMF.
+// Stands in for the PBX client line manager (COM) and the PBX: one line of a line manager, with its call, states, DTMF and recording.
 namespace IpPbx.CLMgrLib
 {
     using LS = __MIDL___MIDL_itf_CLMgr_0000_0054_0003;
@@ -18,6 +18,8 @@ namespace IpPbx.CLMgrLib
         private string presentNumber, presentName;
         private Playback playback;
         private MediastreamingLink link;
+        private string recordingFile;
+        private System.DateTime recordingStart;
 
         internal ClientLine(LineManager manager, int index)
         {
@@ -130,14 +132,25 @@ namespace IpPbx.CLMgrLib
             DtmfDetectionMode = mode;
         }
 
-        public void DispStartRecording()
+        /// <summary>
+        /// Records the call into the user's recording folder under the given file name; the file is written when the
+        /// recording ends. Without a name (the server has no recording file name template) no file is written.
+        /// </summary>
+        public void DispStartRecording(string fileName)
         {
-            Pbx.Run(() => { if (peer != null) Recording = true; });
+            string file = string.IsNullOrEmpty(fileName) ? null : System.IO.Path.Combine(manager.Config.DefaultConversationRecordingPath, fileName);
+            Pbx.Run(() =>
+            {
+                if (peer == null) return;
+                Recording = true;
+                recordingFile = file;
+                recordingStart = System.DateTime.Now;
+            });
         }
 
         public void DispStopRecording()
         {
-            Recording = false;
+            Pbx.Run(EndRecording);
         }
 
         /// <summary>Plays a wave file into the call; its end is posted as wave-file-played with this line's number.</summary>
@@ -213,12 +226,41 @@ namespace IpPbx.CLMgrLib
             }
         }
 
+        /// <summary>
+        /// Ends a recording: its wave file, 8 kHz 16-bit mono PCM, holds silence as long as the recording ran (the
+        /// simulated calls carry no audio).
+        /// </summary>
+        private void EndRecording()
+        {
+            if (!Recording) return;
+            Recording = false;
+            if (recordingFile == null) return;
+            int bytes = 2 * (int)((System.DateTime.Now - recordingStart).TotalSeconds * 8000);
+            System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(recordingFile));
+            using (var w = new System.IO.BinaryWriter(System.IO.File.Create(recordingFile)))
+            {
+                w.Write(System.Text.Encoding.ASCII.GetBytes("RIFF"));
+                w.Write(36 + bytes);
+                w.Write(System.Text.Encoding.ASCII.GetBytes("WAVEfmt "));
+                w.Write(16);
+                w.Write((short)1);      // PCM
+                w.Write((short)1);      // mono
+                w.Write(8000);          // samples a second
+                w.Write(16000);         // bytes a second
+                w.Write((short)2);      // bytes a sample
+                w.Write((short)16);     // bits a sample
+                w.Write(System.Text.Encoding.ASCII.GetBytes("data"));
+                w.Write(bytes);
+                w.Write(new byte[bytes]);
+            }
+        }
+
         /// <summary>Ends this line's part of a call without touching the other party.</summary>
         private void Detach(int reason)
         {
             playback?.Stop();
             playback = null;
-            Recording = false;
+            EndRecording();
             peer = null;
             DispDiscReason = reason;
             if (DispCallId != 0) DispLastCallId = DispCallId;
@@ -229,6 +271,7 @@ namespace IpPbx.CLMgrLib
         /// <summary>The other party hung up: the line shows the call terminated, then goes back on hook.</summary>
         private void Release(int reason)
         {
+            EndRecording();
             peer = null;
             DispDiscReason = reason;
             SetState(LS.LSTerminated);
