@@ -126,7 +126,7 @@ Partial Public Class AgentAPI
         Try
             ' Returns Nothing when no conversation has this call ID. If several match, the
             ' first one enumerated wins.
-            Return (From Conversation In Conversations.Values Where Conversation.CallIDAgentLine = CallID).FirstOrDefault
+            Return (From Conversation In Conversations.Values Where Conversation.ConversationID = CallID).FirstOrDefault
         Catch ex As Exception
             Trace.Error(ex)
         End Try

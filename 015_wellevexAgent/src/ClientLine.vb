@@ -336,6 +336,7 @@ Public Class ClientLine
                                                            Where C.ConversationID = SoftPhoneLine.ConversationID).FirstOrDefault
             If LineConversation IsNot Nothing Then
                 NewLineState.ConversationType = LineConversation.ConversationType
+                If _Conversation Is Nothing Then _Conversation = LineConversation
             End If
         Catch ex As Exception
             Trace.Error(ex)
@@ -376,8 +377,8 @@ Public Class ClientLine
                 If ChangedLine.PastChannelStates.Any(Function(Entry) Entry.State = ChannelState.Ringing) Then Exit Sub
                 ' Uses the dialed target when the PBX supplies no peer number.
                 TryCreateManualOutboundCall(ChangedLine, If(String.IsNullOrEmpty(ChangedLine.PeerNumber), Target, ChangedLine.PeerNumber))
-            ElseIf ChangedLine.Linestate = ChannelState.Inactive Then
-                ' Rules for answering a free line automatically. Without a conversation, the agent
+            ElseIf ChangedLine.Linestate = ChannelState.Ringing Then
+                ' Rules for answering a ringing line automatically. Without a conversation, the agent
                 ' profile's ForceFeed decides. Only callback conversations are answered. Campaign
                 ' callbacks are always answered. ACD callbacks are answered when the
                 ' conversation's ForceFeed is set, and otherwise fall back to the profile's
