@@ -153,6 +153,8 @@ Public Class AgentSession
         FaxJobTests.Prepare(Me)
         ' Survey's NIPO campaign, closed (NipoCampaignTests).
         NipoCampaignTests.Prepare(Me)
+        ' Recordings named by the server's template, Sales's manual recordings (RecordingJobTests).
+        RecordingJobTests.Prepare(Me)
         ' The server's database takes any login: the agent's reports log in as myContactCenterReport.
         _anyLogin = New SqlServerStandIn.TdsServer(0, StandIn.Postgres)
         _anyLogin.Start()
