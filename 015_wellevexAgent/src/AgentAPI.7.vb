@@ -460,7 +460,7 @@ Partial Public Class AgentAPI
 
                 If Not myLine.PreviousLinestate = myLine.Linestate Then     'Haben wir im Base LineState schon gesetzt
                     Select Case myLine.Linestate
-                        Case ChannelState.Alerting
+                        Case ChannelState.Ringing
                             ' An incoming call is not accepted automatically while another line is
                             ' active or muted.
                             If Agent.Lines.Any(Function(f As VellaTo.GeneralDefinitions.Line) f.Linestate = ChannelState.Active OrElse
