@@ -17,7 +17,8 @@ Public Class FaxJobTests
     End Sub
 
     ''' <summary>
-    ''' Rows before the server starts: Alice takes Sales's faxes, and her contact matrix lets her create them; Sales
+    ''' Rows before the server starts: Alice takes Sales's faxes, and her contact matrix lets her create them (and
+    ''' dial Sales's calls: her dial box's skill, RecordingJobTests); Sales
     ''' fetches its faxes (English by default) from the fax mailbox, which starts empty; the server's fax sender (FAXSenderEmail) is fax@localhost.
     ''' </summary>
     Public Shared Sub Prepare(server As ServerHost.ServerDatabase)
@@ -28,7 +29,7 @@ Public Class FaxJobTests
         Using connection As New SqlClient.SqlConnection(server.ConnectionString)
             connection.Open()
             Dim matrix As New SqlClient.SqlCommand("UPDATE Agents SET QualifiedContactMatrix = @Matrix WHERE ID = 1", connection)
-            matrix.Parameters.AddWithValue("@Matrix", wellevex.Serializer.ProtoBufSerializer.Serialize(New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_QualifiedContactMatrixEntry) From {{1, New VellaTo.GeneralDefinitions.Struct_QualifiedContactMatrixEntry With {.Fax = True}}}))
+            matrix.Parameters.AddWithValue("@Matrix", wellevex.Serializer.ProtoBufSerializer.Serialize(New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_QualifiedContactMatrixEntry) From {{1, New VellaTo.GeneralDefinitions.Struct_QualifiedContactMatrixEntry With {.Fax = True, .Phonecall = True}}}))
             matrix.ExecuteNonQuery()
         End Using
     End Sub

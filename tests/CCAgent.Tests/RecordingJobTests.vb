@@ -14,18 +14,12 @@ Public Class RecordingJobTests
     End Sub
 
     ''' <summary>
-    ''' Rows before the server starts: recordings are named by the server's template; Sales allows manual recordings and
-    ''' Alice's contact matrix qualifies her for its calls (her dial box's skill).
+    ''' Rows before the server starts: recordings are named by the server's template; Sales allows manual recordings
+    ''' (Alice's contact matrix, FaxJobTests.Prepare, makes Sales her dial box's skill).
     ''' </summary>
     Public Shared Sub Prepare(server As ServerHost.ServerDatabase)
         server.StandIn.Execute(server.Database, "UPDATE ServerConfiguration SET RecordingFileNameTemplate = '%AGENTNAME%_%TIME%' WHERE ID = 1")
         server.StandIn.Execute(server.Database, "UPDATE SkillConfigurations SET AllowManualRecordings = 1 WHERE ID = 1")
-        Using connection As New SqlClient.SqlConnection(server.ConnectionString)
-            connection.Open()
-            Dim matrix As New SqlClient.SqlCommand("UPDATE Agents SET QualifiedContactMatrix = @Matrix WHERE ID = 1", connection)
-            matrix.Parameters.AddWithValue("@Matrix", wellevex.Serializer.ProtoBufSerializer.Serialize(New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_QualifiedContactMatrixEntry) From {{1, New VellaTo.GeneralDefinitions.Struct_QualifiedContactMatrixEntry With {.Phonecall = True}}}))
-            matrix.ExecuteNonQuery()
-        End Using
     End Sub
 
     ''' <summary>A new phone of PBX user 211, once Alice's wrap-up is over.</summary>
@@ -68,6 +62,8 @@ Public Class RecordingJobTests
                 AgentSession.Press("Return")
                 Dim line = manager.DispGetLine(0)
                 Assert.True(AgentSession.Until(Function() line.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing), "211 does not ring")
+                ' 211 answers after a ring or two (her line's states before it reach the server first).
+                Threading.Thread.Sleep(2000)
                 line.DispHookOff()
                 Dim manual As VellaTo.GeneralDefinitions.Struct_Conversation = Nothing
                 Assert.True(AgentSession.Until(Function()
