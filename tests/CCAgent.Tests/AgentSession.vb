@@ -52,7 +52,8 @@ Public Class AgentSession
     ''' <summary>
     ''' Clears what the tests before left behind (a failed one's conversation and windows): Alice's conversations close
     ''' unanswered and her lines hang up, until her channels are free (her mail window closes itself then); then the
-    ''' other windows and dialogs close (queued: a closing window may ask first, and its question closes next).
+    ''' other windows and dialogs close (queued: a closing window may ask first, and its question closes next; a window
+    ''' already gone, its handle destroyed but still listed, is passed by).
     ''' </summary>
     Public Sub Tidy()
         If LoggedOn AndAlso API.Agent.Channels.Count > 0 Then
@@ -63,7 +64,7 @@ Public Class AgentSession
         For attempt = 1 To 30
             Dim others = Open(Of Form)().Where(Function(f) f IsNot Form).ToList()
             If others.Count = 0 Then Exit For
-            others.ForEach(Sub(f) f.BeginInvoke(New Action(AddressOf f.Close)))
+            OnForm(Sub() others.Where(Function(f) f.IsHandleCreated).ToList().ForEach(Sub(f) f.BeginInvoke(New Action(AddressOf f.Close))))
             Thread.Sleep(1000)
         Next
     End Sub
