@@ -1,39 +1,10 @@
-''' <summary>An incoming call for Sales that the PBX's call routing (CLMgr.exe) places on the PBX process Alice's window shares.</summary>
-<Collection("Routed")>
+''' <summary>An incoming call for Sales that the PBX's call routing (CLMgr.exe) places on the PBX process Alice's window shares (PredictiveDialerTests.PredictiveSession).</summary>
+<Collection("Predictive")>
 Public Class RoutedCallTests
-
-    ''' <summary>Alice's window signed on at the PBX in a process of its own (CLMgr.exe pbx), where the routing signs the caller on.</summary>
-    Public Class RoutedSession
-        Inherits AgentSession
-
-        Private _pbx As Process
-
-        Protected Overrides Sub Prepare()
-            Dim start As New ProcessStartInfo("mono", """" & GetType(IpPbx.CLMgrLib.ClientLineMgrClass).Assembly.Location & """ pbx " & Environment.UserName) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-            start.EnvironmentVariables("CLMGR_PBX") = "127.0.0.1:6020"
-            start.EnvironmentVariables("IPPBX_SERVER") = "127.0.0.1"
-            _pbx = Process.Start(start)
-            Do
-            Loop Until _pbx.StandardOutput.ReadLine().StartsWith("PBX ")
-            Environment.SetEnvironmentVariable("CLMGR_PBX", "127.0.0.1:6020")
-            MyBase.Prepare()
-        End Sub
-
-        Public Overrides Sub Dispose()
-            MyBase.Dispose()
-            Environment.SetEnvironmentVariable("CLMGR_PBX", Nothing)
-            _pbx.Kill()
-        End Sub
-    End Class
-
-    <CollectionDefinition("Routed"), Tidy>
-    Public Class RoutedCollection
-        Implements ICollectionFixture(Of RoutedSession)
-    End Class
 
     Private ReadOnly Session As AgentSession
 
-    Public Sub New(session As RoutedSession)
+    Public Sub New(session As PredictiveDialerTests.PredictiveSession)
         Me.Session = session
         Assert.True(AgentSession.Until(Function() session.LoggedOn, 120), "the agent is not logged on")
     End Sub
