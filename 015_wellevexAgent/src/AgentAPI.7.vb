@@ -468,13 +468,13 @@ Partial Public Class AgentAPI
                                 'Die anderen Kanäle handeln
                             Else
                                 ' Takes the first phone conversation with no callback due time
-                                ' whose phone channel is either missing or on another line and
-                                ' held or alerting.
+                                ' whose phone channel is either missing, this ringing line, or on
+                                ' another line and held or alerting.
                                 Dim RelevantConversation As Struct_Conversation = (From C As Struct_Conversation In Conversations.Values
                                      Where (C.ChannelType = ChannelType.PhoneCall AndAlso C.CallBackStartTime = Date.MinValue AndAlso
                                      (Not Agent.Lines.Any(Function(L As VellaTo.GeneralDefinitions.Line) L.ConversationID = C.ConversationID) OrElse
-                                      Agent.Lines.Any(Function(L As VellaTo.GeneralDefinitions.Line) L.ConversationID = C.ConversationID AndAlso L IsNot myLine AndAlso
-                                                                           (L.Linestate = ChannelState.OnHold OrElse
+                                      Agent.Lines.Any(Function(L As VellaTo.GeneralDefinitions.Line) L.ConversationID = C.ConversationID AndAlso
+                                                                           (L Is myLine OrElse L.Linestate = ChannelState.OnHold OrElse
                                                                            L.Linestate = ChannelState.Alerting))))).FirstOrDefault
                                 If RelevantConversation IsNot Nothing Then
                                     ' The call is accepted if the conversation, its ACD or the

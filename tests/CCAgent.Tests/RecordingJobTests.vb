@@ -108,6 +108,22 @@ Public Class RecordingJobTests
     Public Sub AForceFeedAgentsLinesStayOnHookAfterACall()
         Dim api = Session.API
         Dim manager = Phone()
+        Try
+            Assert.True(SetForceFeed(api, True), "no ForceFeed")
+            Dim line = manager.DispGetLine(0)
+            line.DispDial("100")
+            Assert.True(AgentSession.Until(Function() line.DispState = VellaTo.SwyxWareRelated.ChannelState.Active), "the call was not answered")
+            line.DispHookOn()
+            Assert.True(AgentSession.Until(Function() api.PhoneManager.PhoneLines.Values.All(Function(l) l.ChannelState = VellaTo.SwyxWareRelated.ChannelState.Inactive)), "a line is off hook")
+            Assert.False(AgentSession.Until(Function() api.PhoneManager.PhoneLines.Values.Any(Function(l) l.ChannelState <> VellaTo.SwyxWareRelated.ChannelState.Inactive), 10), "a line went off hook again")
+        Finally
+            SetForceFeed(api, False)
+            manager.ReleaseUserEx()
+        End Try
+    End Sub
+
+    ''' <summary>The console logs in and saves Alice's profile's ForceFeed (AutoCallPick); True once her window has it.</summary>
+    Friend Shared Function SetForceFeed(api As wellevex.Agent.AgentAPI, forceFeed As Boolean) As Boolean
         Dim admin As New wellevex.AdminAPI
         AddHandler admin.Connected, Sub(s, e)
                                         admin.AdminName = ServerHost.ServerDatabase.AdministratorName
@@ -116,30 +132,20 @@ Public Class RecordingJobTests
                                     End Sub
         admin.ServerName = "127.0.0.1"
         Dim alice As VellaTo.GeneralDefinitions.Struct_Agent = Nothing
-        Assert.True(AgentSession.Until(Function()
-                                           Try
-                                               alice = admin.Agents.FirstOrDefault(Function(a) a.ID = 1)
-                                           Catch ex As InvalidOperationException
-                                           End Try
-                                           Return alice IsNot Nothing
-                                       End Function, 120), "the console did not log in")
         Try
-            alice.Profile.ForceFeed = True
+            Assert.True(AgentSession.Until(Function()
+                                               Try
+                                                   alice = admin.Agents.FirstOrDefault(Function(a) a.ID = 1)
+                                               Catch ex As InvalidOperationException
+                                               End Try
+                                               Return alice IsNot Nothing
+                                           End Function, 120), "the console did not log in")
+            alice.Profile.ForceFeed = forceFeed
             admin.Request_Admin_Save_Agent(alice)
-            Assert.True(AgentSession.Until(Function() api.Agent.EffectiveAgentProfile.ForceFeed), "no ForceFeed")
-            Dim line = manager.DispGetLine(0)
-            line.DispDial("100")
-            Assert.True(AgentSession.Until(Function() line.DispState = VellaTo.SwyxWareRelated.ChannelState.Active), "the call was not answered")
-            line.DispHookOn()
-            Assert.True(AgentSession.Until(Function() api.PhoneManager.PhoneLines.Values.All(Function(l) l.ChannelState = VellaTo.SwyxWareRelated.ChannelState.Inactive)), "a line is off hook")
-            Assert.False(AgentSession.Until(Function() api.PhoneManager.PhoneLines.Values.Any(Function(l) l.ChannelState <> VellaTo.SwyxWareRelated.ChannelState.Inactive), 10), "a line went off hook again")
+            Return AgentSession.Until(Function() api.Agent.EffectiveAgentProfile.ForceFeed = forceFeed, 30)
         Finally
-            alice.Profile.ForceFeed = False
-            admin.Request_Admin_Save_Agent(alice)
-            AgentSession.Until(Function() Not api.Agent.EffectiveAgentProfile.ForceFeed, 30)
             admin.Stop()
-            manager.ReleaseUserEx()
         End Try
-    End Sub
+    End Function
 
 End Class
