@@ -49,6 +49,7 @@ Public Class RoutedCallTests
         Try
             Assert.True(RecordingJobTests.SetForceFeed(api, True), "no ForceFeed")
             Using routing = Route()
+                Assert.True(AgentSession.Until(Function() api.PhoneManager.PhoneLines.Values.Any(Function(l) l.ChannelState = VellaTo.SwyxWareRelated.ChannelState.Active), 60), "the call was not answered")
                 ConnectedUntilTheCallerHangsUp(routing)
             End Using
             Assert.True(AgentSession.Until(Function() api.PhoneManager.PhoneLines.Values.All(Function(l) l.ChannelState = VellaTo.SwyxWareRelated.ChannelState.Inactive)), "a line is off hook")
