@@ -111,8 +111,6 @@ Public Class NipoCampaignTests
 
             Assert.True(AgentSession.Until(Function() phone.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 120), "the customer's phone does not ring")
             phone.DispHookOff()
-            Assert.True(AgentSession.Until(Function() api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Ringing), 30), "Alice's phone does not ring")
-            Session.Click("BTN_AcceptPhoneCall")
             Dim survey = Function(c As VellaTo.GeneralDefinitions.Struct_Conversation) c.ConversationType = VellaTo.ConversationType.PredictiveDialer
             Dim talking = Function() api.Conversations.Values.Any(Function(c) survey(c) AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Connected) AndAlso
                                      api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Active)

@@ -157,8 +157,8 @@ Public Class PredictiveDialerTests
         End Function
 
         ''' <summary>
-        ''' Bob's phone rings and he answers; the dialer rings Alice's soft phone and she answers with the accept button:
-        ''' her client shows a connected PredictiveDialer conversation on her active line, which carries on after the
+        ''' Bob's phone rings and he answers; the dialer rings Alice's soft phone and her client answers it without a click
+        ''' (the conversation is ForceFeed): it shows a connected PredictiveDialer conversation on her active line, which carries on after the
         ''' server hands Bob's call to her line; he hangs up, the conversation ends and his row is written as reached
         ''' with Alice as last agent; Carol is dialled once Alice has ended her wrap-up.
         ''' </summary>
@@ -168,10 +168,6 @@ Public Class PredictiveDialerTests
             Opened(Session, Sub(bob, carol)
                                 Assert.True(AgentSession.Until(Function() bob.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 90), "Bob's phone does not ring")
                                 bob.DispHookOff()
-                                ' Her phone rings and her client shows the call presented (Alerting) before she answers.
-                                Assert.True(AgentSession.Until(Function() api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Ringing) AndAlso
-                                                                   api.Conversations.Values.Any(Function(c) Hers(c) AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Alerting), 30), "Alice's phone does not ring")
-                                Session.Click("BTN_AcceptPhoneCall")
                                 Dim handed As VellaTo.GeneralDefinitions.Struct_Conversation = Nothing
                                 Dim talking = Function()
                                                   handed = api.Conversations.Values.FirstOrDefault(Function(c) Hers(c) AndAlso c.State = VellaTo.GeneralEnums.ConversationState.Connected)
@@ -213,8 +209,6 @@ Public Class PredictiveDialerTests
             Opened(Session, Sub(bob, carol)
                                 Assert.True(AgentSession.Until(Function() bob.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 90), "Bob's phone does not ring")
                                 bob.DispHookOff()
-                                Assert.True(AgentSession.Until(Function() api.PhoneManager.HasLineInState(VellaTo.SwyxWareRelated.ChannelState.Ringing)), "Alice's phone does not ring")
-                                Session.Click("BTN_AcceptPhoneCall")
                                 Assert.True(AgentSession.Until(Function() api.Conversations.Values.Any(Function(c) c.State = VellaTo.GeneralEnums.ConversationState.Connected AndAlso c.Agent IsNot Nothing AndAlso c.Agent.ID = 1)), "Alice is not connected")
                                 agent.Request_Wrapup(False)
                                 Assert.True(AgentSession.Until(Function() carol.DispState = VellaTo.SwyxWareRelated.ChannelState.Ringing, 60), "Carol is not dialled")
