@@ -68,11 +68,22 @@ namespace NorvoLor
 
         private static void Load()
         {
-            var content = File.ReadAllText(CONFIG_FILE_PATH);
-            Trace.TraceInformation("Read config file: " + content);
-            // Newtonsoft builds the object with its constructor first, so fields missing from the
-            // file keep their defaults.
-            Configuration = JsonConvert.DeserializeObject<Configuration>(content);
+            try
+            {
+                var content = File.ReadAllText(CONFIG_FILE_PATH);
+                Trace.TraceInformation("Read config file: " + content);
+                // Newtonsoft builds the object with its constructor first, so fields missing from the
+                // file keep their defaults.
+                var loaded = JsonConvert.DeserializeObject<Configuration>(content);
+                if (loaded != null)
+                    Configuration = loaded;
+                else
+                    Trace.TraceError("Config file is empty, keeping current configuration.");
+            }
+            catch (Exception e)
+            {
+                Trace.TraceError("Could not read config file: " + e.Message);
+            }
         }
 
         /// <summary>
