@@ -112,9 +112,9 @@ namespace NorvoLor
 
         public void Close()
         {
-            // Only states ordered after Closing in the library's enum trigger a disconnect, so a
+            // Any state other than Closing or Closed triggers a disconnect, so a
             // socket already closing or closed is left alone.
-            if (socket != null && socket.state > Socket.State.Closing)
+            if (socket != null && socket.state != Socket.State.Closing && socket.state != Socket.State.Closed)
             {
                 Debug.WriteLine("Shut down socket");
                 socket.Disconnect();
