@@ -4,7 +4,7 @@ using Microsoft.Win32.SafeHandles;
 /// <summary>
 /// Busylight session that probes whether the device answers light-state queries.
 /// </summary>
-internal sealed class BusylightDevice : DeviceSession
+internal sealed partial class BusylightDevice : DeviceSession
 {
     private const GN_USB_RetCode FeatureUnsupportedCode = (GN_USB_RetCode)15;
     private const GN_USB_RetCode FeatureAvailableCode = (GN_USB_RetCode)11;
