@@ -17,6 +17,7 @@ internal sealed partial class DeviceChangeNotifier : IDisposable
     private EventHandler arrivedHandlers;
     private EventHandler removedHandlers;
     private static Action<Task> faultLogger;
+    private WindowsFormsSynchronizationContext loopContext;
 
     public DeviceChangeNotifier()
     {
@@ -85,6 +86,7 @@ internal sealed partial class DeviceChangeNotifier : IDisposable
     {
         NativeMethods.UnregisterDeviceNotification(notificationHandle);
         messageWindow.DestroyHandle();
+        loopContext.Post(_ => Application.ExitThread(), null);
     }
     public void OnDeviceArrived(object sender, EventArgs e)
     {
@@ -110,6 +112,7 @@ internal sealed partial class DeviceChangeNotifier : IDisposable
         // Registration must follow handle creation; the window receives the notifications on this
         // thread's loop.
         notificationHandle = NativeMethods.RegisterHandleNotification(windowHandle);
+        loopContext = new WindowsFormsSynchronizationContext();
         Application.Run();
     }
     private sealed partial class DeviceChangeWindow : NativeWindow
