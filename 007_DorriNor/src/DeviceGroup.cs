@@ -219,6 +219,7 @@ internal sealed partial class DeviceGroup : IEquatable<DeviceGroup>, IDisposable
         catch (Exception ex)
         {
             // probably unrecoverable error
+            bool wasOpen = stream != null;
             if (stream != null)
             {
                 stream.Close();
@@ -234,7 +235,7 @@ internal sealed partial class DeviceGroup : IEquatable<DeviceGroup>, IDisposable
             }
 
             // Other exceptions release the stream and handle without calling the closed handler.
-            if (ex is IOException || ex is OperationCanceledException)
+            if (wasOpen && (ex is IOException || ex is OperationCanceledException))
             {
                 // HID removed?
                 if (closedHandler != null)
@@ -251,11 +252,12 @@ internal sealed partial class DeviceGroup : IEquatable<DeviceGroup>, IDisposable
     /// </summary>
     public void Dispose()
     {
-        if (stream != null)
+        FileStream s = stream;
+        if (s != null)
         {
-            stream.Close();
-            stream.Dispose();
             stream = null;
+            s.Close();
+            s.Dispose();
         }
 
         if (handle != null && !handle.IsInvalid)
