@@ -156,6 +156,7 @@ internal sealed partial class DeviceMonitor : IDeviceObserver, IDisposable
             {
                 if (Marshal.GetLastWin32Error() == ERROR_NO_MORE_ITEMS)
                     break;
+                NativeMethods.SetupDiDestroyDeviceInfoList(deviceSet);
                 return null;
             }
 
