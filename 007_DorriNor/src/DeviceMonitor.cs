@@ -478,12 +478,15 @@ internal sealed partial class DeviceMonitor : IDeviceObserver, IDisposable
             refreshTimer.Dispose();
         }
 
-        foreach (DeviceGroup device in knownGroups)
+        if (knownGroups != null)
         {
-            device.Dispose();
-        }
+            foreach (DeviceGroup device in knownGroups)
+            {
+                device.Dispose();
+            }
 
-        knownGroups.Clear();
+            knownGroups.Clear();
+        }
     }
     #endregion Dispose constructs
 
@@ -497,26 +500,30 @@ internal sealed partial class DeviceMonitor : IDeviceObserver, IDisposable
         {
             QueuedChange eventData = eventQueue.Take();
 
-            if (eventData.GetAddedGroup() != null && groupRemoved != null)
+            StateNotification groupRemovedHandler = groupRemoved;
+            if (eventData.GetAddedGroup() != null && groupRemovedHandler != null)
             {
-                groupRemoved(eventData.GetAddedGroup());
+                groupRemovedHandler(eventData.GetAddedGroup());
             }
 
-            if (eventData.GetRemovedGroup() != null && groupAdded != null)
+            StateNotification groupAddedHandler = groupAdded;
+            if (eventData.GetRemovedGroup() != null && groupAddedHandler != null)
             {
-                groupAdded(eventData.GetRemovedGroup());
+                groupAddedHandler(eventData.GetRemovedGroup());
             }
 
-            if (eventData.GetAddedDevice() != null && deviceRemoved != null)
+            DeviceNotification deviceRemovedHandler = deviceRemoved;
+            if (eventData.GetAddedDevice() != null && deviceRemovedHandler != null)
             {
-                deviceRemoved(eventData.GetAddedDevice());
+                deviceRemovedHandler(eventData.GetAddedDevice());
             }
 
             if (eventData.GetRemovedDevice() != null)
             {
-                if (deviceAdded != null)
+                DeviceNotification deviceAddedHandler = deviceAdded;
+                if (deviceAddedHandler != null)
                 {
-                    deviceAdded(eventData.GetRemovedDevice());
+                    deviceAddedHandler(eventData.GetRemovedDevice());
                 }
             }
         }
