@@ -306,6 +306,7 @@ internal partial class DeviceSession : IHidTelephonyHost, IDisposable
 				accessSemaphore = new Semaphore(1, 1, portName, out createdNew);
 				if (!createdNew)
 				{
+					accessSemaphore.Close();
 					accessSemaphore = Semaphore.OpenExisting(portName);
 				}
 			}
