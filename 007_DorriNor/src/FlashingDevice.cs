@@ -37,6 +37,7 @@ internal sealed class FlashingDevice : DeviceSession
         {
             // Blinking is driven by the timer; this method only arms or disarms it.
             flashRinger = on;
+            flashLed = on;
             if (!on)
             {
                 // On stop, restore steady ringer and LED states from the session instead of
