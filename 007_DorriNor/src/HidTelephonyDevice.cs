@@ -895,12 +895,12 @@ internal sealed partial class HidTelephonyDevice : IDisposable, IHidTelephonyDev
     }
 
     /// <summary>
-    /// Hashes the host object, not the path, so two equal wrappers over different host objects can
-    /// hash differently. Be careful using these as dictionary keys.
+    /// Hashes the USB path, so two equal wrappers over different host objects hash alike.
     /// </summary>
     public override Int32 GetHashCode()
     {
-        return device.GetHashCode();
+        String path = device.UsbDevicePath;
+        return path == null ? 0 : path.GetHashCode();
     }
 
     /// <summary>
