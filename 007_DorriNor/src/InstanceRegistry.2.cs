@@ -233,7 +233,7 @@ partial class InstanceRegistry : IDisposable
                 ///and let teams think it was its own events signaled as well. Currently accepted issue that we spam more than needed.
                 try
                 {
-                    var signalHandle = EventWaitHandle.OpenExisting (processID);
+                    using (var signalHandle = EventWaitHandle.OpenExisting (processID))
 
                     //signal all active registered process ids that some process ID is gone so we can check again
                     if (!processID.Equals (channelName))
