@@ -65,7 +65,7 @@ internal partial class InstanceRegistry : IDisposable
             ownlock = false;
         }
 
-        if (!ownlock)
+        if (!ownlock && this.sharedMutex == null)
         {
             this.sharedMutex = System.Threading.Mutex.OpenExisting(lockname);
         }
