@@ -195,7 +195,9 @@ internal sealed partial class IntegrationClient : IIntegrationService
             this.isInFocus = this.integrationService.GetShowIcon();
             // Creates a per-user marker key from the client ID; DisconnectClient deletes it using
             // the same format.
-            Registry.CurrentUser.CreateSubKey(String.Format(ResourceStrings.GetString(-1914572736), clientId.ToString(ResourceStrings.GetString(-1914572793))));
+            using (Registry.CurrentUser.CreateSubKey(String.Format(ResourceStrings.GetString(-1914572736), clientId.ToString(ResourceStrings.GetString(-1914572793)))))
+            {
+            }
         }
 
         return this.isClientConnected;
@@ -222,6 +224,9 @@ internal sealed partial class IntegrationClient : IIntegrationService
         // if the teardown throws.
         this.isClientConnected = false;
         this.clientId = Guid.Empty;
+        this.wasAudioInputDeviceNameSet = false;
+        this.wasAudioOutputDeviceNameSet = false;
+        this.wasCallControlDeviceNameSet = false;
 
         if (this.integrationService != null)
         {
