@@ -5,6 +5,7 @@ internal sealed class KeepAliveDevice : DeviceSession
     private bool blinkState;
     private bool isBlinking;
     private System.Threading.Timer blinkTimer;
+    private readonly object blinkLock = new object();
 
     /// <summary>
     /// Instantiates a new instance of the KeepAliveDevice class.
@@ -23,7 +24,10 @@ internal sealed class KeepAliveDevice : DeviceSession
         // not overwrite the new state.
         if (this.IsDialing())
         {
-            this.isBlinking = false;
+            lock (this.blinkLock)
+            {
+                this.isBlinking = false;
+            }
         }
 
         base.UpdateLight(busylighton);
@@ -33,12 +37,15 @@ internal sealed class KeepAliveDevice : DeviceSession
     {
         if (this.IsDialing())
         {
-            this.isBlinking = busylighton;
-            // Turning blinking off also forces the light off, since the last tick may have left it
-            // on.
-            if (!busylighton)
+            lock (this.blinkLock)
             {
-                base.UpdateLight(false);
+                this.isBlinking = busylighton;
+                // Turning blinking off also forces the light off, since the last tick may have left it
+                // on.
+                if (!busylighton)
+                {
+                    base.UpdateLight(false);
+                }
             }
         }
 
@@ -59,14 +66,17 @@ internal sealed class KeepAliveDevice : DeviceSession
     private void OnBlinkTimer(object state)
     {
         this.blinkState = !this.blinkState;
-        if (this.isBlinking)
+        lock (this.blinkLock)
         {
-            try
+            if (this.isBlinking)
             {
-                base.UpdateLight(this.blinkState);
-            }
-            catch
-            {
+                try
+                {
+                    base.UpdateLight(this.blinkState);
+                }
+                catch
+                {
+                }
             }
         }
     }
