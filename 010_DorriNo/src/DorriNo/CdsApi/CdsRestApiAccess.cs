@@ -496,11 +496,10 @@ namespace DorriNo.CdsApi
 
 			if (certificate.Subject.Equals($"CN={PbxServer}", StringComparison.InvariantCultureIgnoreCase))
 			{
-				Trace.TraceWarning("The CDS REST API certificate is NOT TRUSTED. But the subject matches, so we assume it's a development installation with a self-signed certificate.");
+				Trace.TraceWarning($"The CDS REST API certificate is NOT TRUSTED, although the subject matches: {error}");
 
-				// The certificate is untrusted. But we have a special case for installations with self-sigend
-				// certtificates which are used for development.
-				return true;
+				// The certificate is untrusted. A matching subject alone does not establish trust.
+				return false;
 			}
 
 			Trace.TraceWarning($"The CDS REST API certificate is NOT TRUSTED: {error}");
