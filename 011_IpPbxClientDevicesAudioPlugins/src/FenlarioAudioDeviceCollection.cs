@@ -373,8 +373,9 @@ namespace IpPbx.Client.Devices.Audio.Plugins
                         // everything inside it.
                         using (FileStream fs = File.OpenRead(path))
                         {
-                            defaultSettingsStore = new DefaultSettingsXMLStore(fs);
-                            defaultSettingsStore.ReadDefaultSettings();
+                            DefaultSettingsStore store = new DefaultSettingsXMLStore(fs);
+                            store.ReadDefaultSettings();
+                            defaultSettingsStore = store;
                         }
                     }
                 }
