@@ -79,8 +79,8 @@ namespace IpPbx.CPE.ConfigurationPlanner.Shared.Models
             RemoteConnecterMasterServerPort = 16203;
             RemoteConnecterStandbyServerPort = 16203;
 
-            // The default SMTP port is 21.
-            SmtpServerPort = 21;
+            // The default SMTP port is 25.
+            SmtpServerPort = 25;
         }
 
         /// <summary>
