@@ -799,7 +799,7 @@ namespace IpPbxOutlookAddin
             adxRibbonButtonInitiateCallOnTabTask.ImageTransparentColor = System.Drawing.Color.Transparent;
             adxRibbonButtonInitiateCallOnTabTask.Ribbons = ADXRibbons.msrOutlookTask;
             adxRibbonButtonInitiateCallOnTabTask.Size = ADXRibbonXControlSize.Large;
-            adxRibbonButtonInitiateCallOnTabTask.OnClick += new ADXRibbonOnAction_EventHandler(adxRibbonExplorerButtonInitiateCall_OnClick);
+            adxRibbonButtonInitiateCallOnTabTask.OnClick += new ADXRibbonOnAction_EventHandler(adxRibbonInspectorButtonInitiateCall_OnClick);
             adxRibbonButtonInitiateCallOnTabTask.Caption = Properties.Resources.ResourceManager.GetString("adxRibbonButtonInitiateCallOnTabTask.Caption");
             adxRibbonButtonInitiateCallOnTabTask.ScreenTip = Properties.Resources.ResourceManager.GetString("adxRibbonButtonInitiateCallOnTabTask.ScreenTip");
             adxRibbonButtonInitiateCallOnTabTask.SuperTip = Properties.Resources.ResourceManager.GetString("adxRibbonButtonInitiateCallOnTabTask.SuperTip");
@@ -1242,16 +1242,15 @@ namespace IpPbxOutlookAddin
             try
             {
                 explorer = OutlookApp.ActiveExplorer();
-                // The selection is fetched twice here and once more below. Only the copy stored in
-                // selection is released afterwards.
-                if (explorer?.Selection == null || explorer.Selection.Count == 0)
+                // The selection is fetched once and released afterwards.
+                selection = explorer?.Selection;
+                if (selection == null || selection.Count == 0)
                 {
                     Log.TraceInfo("PhoneDialerRibbonExplorerButtonInitiateCall_OnClick: No Selection");
                     OpenDialer();
                 }
                 else
                 {
-                    selection = explorer.Selection;
                     // Outlook collections are 1-based. Only the first selected item is dialled
                     // from.
                     item = selection[1];
@@ -1304,9 +1303,10 @@ namespace IpPbxOutlookAddin
             try
             {
                 inspector = OutlookApp.ActiveInspector();
-                // CurrentItem is read here and again below. Only the inspector is released in the
+                // CurrentItem is read once. The inspector and the item are released in the
                 // finally block.
-                if (inspector == null || inspector.CurrentItem == null)
+                item = inspector?.CurrentItem;
+                if (item == null)
                 {
                     Log.TraceInfo("No Item Found");
                     OpenDialer();
@@ -1314,7 +1314,6 @@ namespace IpPbxOutlookAddin
                 else
                 {
                     Log.TraceInfo("PhoneDialerRibbonInspectorButtonInitiateCall_OnClick", "Inspector Caption = {0}", inspector.Caption);
-                    item = inspector.CurrentItem;
                     OpenDialer(item);
                 }
             }
@@ -1323,6 +1322,10 @@ namespace IpPbxOutlookAddin
                 if (inspector != null)
                 {
                     System.Runtime.InteropServices.Marshal.ReleaseComObject(inspector);
+                }
+                if (item != null)
+                {
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(item);
                 }
             }
 
@@ -1518,9 +1521,9 @@ namespace IpPbxOutlookAddin
 
             try
             {
-                // FormInstances is iterated from index 1 while the index is below
+                // FormInstances is iterated from index 0 while the index is below
                 // FormInstanceCount.
-                for (int i = 1; i < adxOlFormsCollectionItem.FormInstanceCount; i++)
+                for (int i = 0; i < adxOlFormsCollectionItem.FormInstanceCount; i++)
                 {
                     if (adxOlFormsCollectionItem.FormInstances(i) is VoicemailPlayerForm form && fullFileName.Equals(form.VoicemailFileName))
                     {
