@@ -172,7 +172,7 @@ namespace IpPbxOutlookAddin
       this.frontSliderRect.Y = backSliderRect.Y;
       // Multiplying before dividing keeps integer precision: track 500, value 30, maximum 100 give
       // 150.
-      this.frontSliderRect.Width = (this.backSliderRect.Width * trackBarValue / maximum);
+      this.frontSliderRect.Width = (this.backSliderRect.Width * (trackBarValue - minimum) / (maximum - minimum));
 
       // The thumb is centred on the end of the filled part and clamped to 0..track width minus
       // half a thumb. Example: 150 - 7 = 143.
@@ -217,9 +217,9 @@ namespace IpPbxOutlookAddin
     {
       if (IsClickInTrackRegion(e.Location))
       {
-        // x is scaled to 0..100 of the track width: x 250 on a 500 track gives 50. The Value
-        // setter drops results outside Minimum..Maximum.
-        Value = (e.Location.X * 100) / (backSliderRect.Width);
+        // x is scaled to Minimum..Maximum over the track width: x 250 on a 500 track with 0..100
+        // gives 50. The Value setter drops results outside Minimum..Maximum.
+        Value = minimum + (e.Location.X * (maximum - minimum)) / (backSliderRect.Width);
         // The base handler, and so MouseClick subscribers, run only for hits in the band.
         base.OnMouseClick(e);
       }
@@ -231,7 +231,7 @@ namespace IpPbxOutlookAddin
       {
         // While the button is held, dragging keeps updating the value even when the pointer leaves
         // the band.
-        Value = (e.Location.X * 100) / (backSliderRect.Width);
+        Value = minimum + (e.Location.X * (maximum - minimum)) / (backSliderRect.Width);
       }
       base.OnMouseMove(e);
     }
@@ -240,7 +240,7 @@ namespace IpPbxOutlookAddin
     {
       if (IsClickInTrackRegion(e.Location))
       {
-        Value = (e.Location.X * 100) / (backSliderRect.Width);
+        Value = minimum + (e.Location.X * (maximum - minimum)) / (backSliderRect.Width);
         mouseIsDown = true;
         base.OnMouseDown(e);
       }
