@@ -1445,6 +1445,7 @@ namespace IpPbxOutlookAddin
 			// in the combo text. The list is never empty here because a code was just inserted or
 			// moved.
 			comboBoxPrefix.SelectedIndex = 0;
+			settings.SaveToRegistry(PhoneDialerSettingsSave.ProjectCodes);
 		}
 
 		/// <summary>
