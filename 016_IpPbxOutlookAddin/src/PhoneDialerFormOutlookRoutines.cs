@@ -251,8 +251,8 @@ namespace IpPbxOutlookAddin
           {
             try
             {
-              // snd leaves this method unreleased; only the folder and the store are released on
-              // the way out.
+              // snd leaves this method unreleased only when it is returned; the folder and the
+              // store are released on the way out.
               var snd = addIn.OutlookApp.Session.GetSelectNamesDialog();
               snd.AllowMultipleSelection = false;
               snd.SetDefaultDisplayMode(OlDefaultSelectNamesDisplayMode.olDefaultSingleName);
@@ -267,6 +267,7 @@ namespace IpPbxOutlookAddin
                 // I had to tell MSVS to NOT release (dispose) it!
                 return snd;
               }
+              Marshal.ReleaseComObject(snd);
             }
             finally
             {
@@ -301,9 +302,10 @@ namespace IpPbxOutlookAddin
         ClassTrace.TraceInfo("GetAddressList done; returning PhoneDialerForm.GetExchangeOrOutlookAddressList(this.addIn.OutlookApp.Session.AddressLists)");
         return GetExchangeOrOutlookAddressList(addIn.OutlookApp.Session.AddressLists);
       }
+      PropertyAccessor pa = null;
       try
       {
-        PropertyAccessor pa = store.PropertyAccessor;
+        pa = store.PropertyAccessor;
         // The store's PR_STORE_REMOTE_UID, turned into a string, is compared with the same
         // property on each global address list. This picks the list that belongs to this store's
         // account when several exist.
@@ -318,6 +320,13 @@ namespace IpPbxOutlookAddin
         ClassTrace.TraceException(excGrabPropertiesBecauseOfIMAP, true);
         ClassTrace.TraceInfo("GetAddressList: done; returning PhoneDialerForm.GetExchangeOrOutlookAddressList(this.addIn.OutlookApp.Session.AddressLists)");
         return GetExchangeOrOutlookAddressList(addIn.OutlookApp.Session.AddressLists); // IMAP poses no problem anyway
+      }
+      finally
+      {
+        if (pa != null)
+        {
+          Marshal.ReleaseComObject(pa);
+        }
       }
     }
 
