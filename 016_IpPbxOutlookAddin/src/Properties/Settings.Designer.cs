@@ -5,12 +5,12 @@ namespace IpPbxOutlookAddin.Properties {
     [global::System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.VisualStudio.Editors.SettingsDesigner.SettingsSingleFileGenerator", "15.9.0.0")]
     internal sealed class Settings : global::System.Configuration.ApplicationSettingsBase {
         
+        private static global::SWConfigDataSharedLib.Tracing.STraceInfo trace =
+            new global::SWConfigDataSharedLib.Tracing.STraceInfo(new System.Diagnostics.TraceSwitch("TraceLevel", "TraceLevel", "2"), typeof(Settings), false);
+
         private static Settings defaultInstance = ((Settings)(global::System.Configuration.ApplicationSettingsBase.Synchronized(new Settings())));
 
         private System.Configuration.SettingElementCollection settings;
-
-        private static global::SWConfigDataSharedLib.Tracing.STraceInfo trace =
-            new global::SWConfigDataSharedLib.Tracing.STraceInfo(new System.Diagnostics.TraceSwitch("TraceLevel", "TraceLevel", "2"), typeof(Settings), false);
 
         public static Settings Default {
             get {
@@ -31,7 +31,7 @@ namespace IpPbxOutlookAddin.Properties {
                 var assemblyConfig = System.Configuration.ConfigurationManager.OpenExeConfiguration(assemblyName);
                 if (assemblyConfig.HasFile) {
                     var applicationSettingsGroup = assemblyConfig.GetSectionGroup("applicationSettings");
-                    var sectionOfProject = applicationSettingsGroup.Sections[projectName];
+                    var sectionOfProject = applicationSettingsGroup?.Sections[projectName];
                     if (sectionOfProject is System.Configuration.ClientSettingsSection clientSettingsSection) {
                         settings = clientSettingsSection.Settings;
                     }
