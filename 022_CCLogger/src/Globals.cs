@@ -24,11 +24,10 @@ namespace CCLogger
             lock (RegistryLock)
             try
             {
-                RegistryKey registryKey = Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Logger").OpenSubKey("Current")
-                    .OpenSubKey("Options");
-                result = Conversions.ToInteger(registryKey.GetValue("LogFileMemoryUsage"));
-                registryKey.Close();
-                registryKey = null;
+                using (RegistryKey registryKey = Registry.LocalMachine.OpenSubKey("Software\\wellevex Limited\\myContactCenter\\Logger\\Current\\Options"))
+                {
+                    result = Conversions.ToInteger(registryKey.GetValue("LogFileMemoryUsage", result));
+                }
             }
             catch (Exception ex)
             {
@@ -46,11 +45,10 @@ namespace CCLogger
             lock (RegistryLock)
             try
             {
-                RegistryKey registryKey = Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Logger").OpenSubKey("Current")
-                    .OpenSubKey("Options", writable: true);
-                registryKey.SetValue("Path", Path);
-                registryKey.Close();
-                registryKey = null;
+                using (RegistryKey registryKey = Registry.LocalMachine.OpenSubKey("Software\\wellevex Limited\\myContactCenter\\Logger\\Current\\Options", writable: true))
+                {
+                    registryKey.SetValue("Path", Path);
+                }
             }
             catch (Exception ex)
             {
@@ -68,11 +66,10 @@ namespace CCLogger
             lock (RegistryLock)
             try
             {
-                RegistryKey registryKey = Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Logger").OpenSubKey("Current")
-                    .OpenSubKey("Options");
-                result = Conversions.ToString(registryKey.GetValue("Path"));
-                registryKey.Close();
-                registryKey = null;
+                using (RegistryKey registryKey = Registry.LocalMachine.OpenSubKey("Software\\wellevex Limited\\myContactCenter\\Logger\\Current\\Options"))
+                {
+                    result = Conversions.ToString(registryKey.GetValue("Path", result));
+                }
             }
             catch (Exception ex)
             {
