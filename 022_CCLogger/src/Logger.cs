@@ -264,7 +264,8 @@ namespace CCLogger
         
         private string LogTime()
         {
-            return string.Format("{0}.{1} ", DateTime.UtcNow, DateTime.UtcNow.Millisecond.ToString().PadLeft(3));
+            var Now = DateTime.UtcNow;
+            return string.Format("{0}.{1} ", Now, Now.Millisecond.ToString().PadLeft(3, '0'));
         }
 
         public Logger(Socket Socket)
@@ -300,11 +301,11 @@ namespace CCLogger
 
         private void WriteQueue()
         {
-            try
-            {
-                string MessageToProcess = string.Empty;
+            string MessageToProcess = string.Empty;
 
-                while (true)
+            while (MySocket is object || !MessageQueue.IsEmpty)
+            {
+                try
                 {
                     WriterWait.WaitOne(250);
 
@@ -328,10 +329,10 @@ namespace CCLogger
                     // now I have written everything to file, now check the files don't excess memory consumption
                     TrimFolder();
                 }
-            }
-            catch (Exception ex)
-            {
+                catch (Exception ex)
+                {
 
+                }
             }
         }
 
@@ -397,6 +398,7 @@ namespace CCLogger
                         {
                             Compress(file);
                             Microsoft.VisualBasic.FileSystem.Kill(file.FullName);
+                            continue;
                         }
 
                         if (DateTime.Compare(file.LastWriteTime, OldestTime) < 0)
