@@ -547,7 +547,7 @@ namespace wellevex.Tickets
                                 }
                                 else
                                 {
-                                    PreviewText += Text.Substring(0, Settings.PreviewSize - PreviewText.Length) + "\r\n";
+                                    PreviewText += Text.Substring(0, Math.Max(0, Settings.PreviewSize - PreviewText.Length)) + "\r\n";
                                     break;
                                 }
                             }
