@@ -103,20 +103,19 @@ namespace wellevex.Tickets
                                 );
         }
         /// <summary>
-        /// Orders by Start; equal starts return -1 and a null on either side returns 1, so the
-        /// order is not symmetric for equal or null entries.
+        /// Orders by Start; equal starts return 0 and null entries sort before non-null ones.
         /// </summary>
         public int Compare(object x, object y)
         {
             if (x == null || y == null)
             {
-                return 1;
+                return (x == null ? 0 : 1) - (y == null ? 0 : 1);
             } else if (((Entry)x).Start > ((Entry)y).Start)
             {
                 return 1;
             } else
             {
-                return -1;
+                return ((Entry)x).Start == ((Entry)y).Start ? 0 : -1;
             }
         }
 
