@@ -108,6 +108,12 @@ namespace wellevex.Tickets
                         String Sender = String.Empty;
                         String SenderName = String.Empty;
 
+                        if (Conversation.Agent != null)
+                        {
+                            AgentID = Conversation.Agent.ID.ToString();
+                            AgentName = Conversation.Agent.Name;
+                        }
+
                         //sender is the Recipient
                         if (String.IsNullOrEmpty(AgentID))
                         {
@@ -133,12 +139,6 @@ namespace wellevex.Tickets
                             //Agent is the Recipient in Case of Draft mails
                             Sender = AgentID;
                             SenderName = AgentName;
-                        }
-
-                        if (Conversation.Agent != null)
-                        {
-                            AgentID = Conversation.Agent.ID.ToString();
-                            AgentName = Conversation.Agent.Name;
                         }
 
                         // An ACD skill takes precedence over a campaign. With neither, SkillID
@@ -498,10 +498,12 @@ namespace wellevex.Tickets
      
                                 var bodyBuilder = new BodyBuilder();
                                 bodyBuilder.HtmlBody = hmtl;
-                                // The body is rebuilt from the HTML part alone, so the text and
+                                bodyBuilder.TextBody = message.TextBody?.Replace(sender, sender.AnonymizeRight(numberOfCharsToHide));
+                                // The body is rebuilt from the HTML and text parts, so the
                                 // attachment parts of the parsed message are not carried into the
                                 // new body.
                                 message.Body = bodyBuilder.ToMessageBody();
+                                eMail.EMailData.Data = message.ToByteArray();
                             }
                         }
                         // Only tracked entity changes are written.
@@ -553,7 +555,9 @@ namespace wellevex.Tickets
                                 string html = message.HtmlBody?.Replace(sender, string.Empty);
                                 var bodyBuilder = new BodyBuilder();
                                 bodyBuilder.HtmlBody = html;
+                                bodyBuilder.TextBody = message.TextBody?.Replace(sender, string.Empty);
                                 message.Body = bodyBuilder.ToMessageBody();
+                                eMail.EMailData.Data = message.ToByteArray();
 
                                 AffectedConversations++;
 
@@ -859,7 +863,7 @@ namespace wellevex.Tickets
         }
 
         /// <summary>
-        /// Orders by Start ascending, so this returns the message with the earliest Start for the
+        /// Orders by Start descending, so this returns the message with the latest Start for the
         /// ticket, or null.
         /// </summary>
         public EMail GetLastTicketMessageByTicketID(Int32 TicketID, ChannelType ChannelType)
@@ -869,7 +873,7 @@ namespace wellevex.Tickets
                 trace.Verbose("Get latest TicketMessage by TicketID ", TicketID);
                 using (TicketContext Context = _ticketContextFactory())
                 {
-                    IOrderedQueryable<EMail> Query = Context.EMail.Where(EMail => EMail.TicketID == TicketID).Where(EMail => EMail.ChannelType == ChannelType).OrderBy(EMail => EMail.Start);
+                    IOrderedQueryable<EMail> Query = Context.EMail.Where(EMail => EMail.TicketID == TicketID).Where(EMail => EMail.ChannelType == ChannelType).OrderByDescending(EMail => EMail.Start);
                     List<EMail> result = Query.Include(T => T.Ticket).ToList();
 
                     return result.FirstOrDefault();
