@@ -156,8 +156,8 @@ namespace wellevex.Tickets
 
         /// <summary>
         /// Unlike the byte[] overload, a missing TicketID first looks for a ticket ID in the
-        /// attached data and creates one only when none is found. Agent.ID is read without a null
-        /// check. Errors are traced and swallowed.
+        /// attached data and creates one only when none is found. When Agent is null, the agent ID
+        /// comes from PreviousAgent. Errors are traced and swallowed.
         /// </summary>
         internal void Add(Struct_Conversation Conversation, DateTime UpperTimeBound, PhoneCallData audioVideoData, TimeSpan RecordedLength)
         {
@@ -195,7 +195,7 @@ namespace wellevex.Tickets
                                 GUID = Conversation.GUID,
                                 PhoneCallData = audioVideoData,
                                 ConversationID = Conversation.ConversationID,
-                                AgentID = Conversation.Agent.ID.ToString(),
+                                AgentID = Conversation.Agent != null ? Conversation.Agent.ID.ToString() : Conversation.PreviousAgent.ID.ToString(),
                                 Sender = string.IsNullOrEmpty(Conversation.Sender) ? string.Empty : Conversation.Sender,
                                 SenderName = CallerName,
                                 TicketID = ticket.ID,
@@ -232,11 +232,15 @@ namespace wellevex.Tickets
                 if (attachedData != null && attachedData.Data != null && attachedData.Data.Count > 0)
                 {
                     TicketHelperService TicketHelper = _ticketHelperServiceFactory.GetInstance();
-                    // Each pass overwrites the result, so only the last value in the attached data
-                    // decides the ticket, even when an earlier value matched.
+                    // The first value in the attached data that references a ticket decides the
+                    // ticket, and later values are not searched.
                     foreach (ContactDataElement data in attachedData.Data.Values)
                     {
                         ticket = TicketHelper.GetTicketFromText(data.Value);
+                        if (ticket != null)
+                        {
+                            break;
+                        }
                     }
                 }
 
