@@ -9,13 +9,13 @@ namespace wellevex.Tickets
         private IServiceProvider _serviceProvider;
 
         /// <summary>
-        /// Builds the context for design-time tooling with a fixed SQL Server connection string,
+        /// Builds the context for design-time tooling with a SQL Server connection string taken from the environment,
         /// ignoring the arguments.
         /// </summary>
         public TicketContext CreateDbContext(string[] args)
         {
             var builder = new DbContextOptionsBuilder<TicketContext>();
-            builder.UseSqlServer("Server=db-host.example\\SQLEXPRESS;Initial Catalog=Ticket1;uid=sa;pwd=<password>");
+            builder.UseSqlServer(Environment.GetEnvironmentVariable("TICKETS_CONNECTION_STRING"));
 
             return new TicketContext(builder.Options);
         }
