@@ -16,15 +16,14 @@ namespace wellevex.Tickets
                 Regex Regex = new Regex(Settings.TicketTAG, RegexOptions.IgnoreCase);
                 var Match = Regex.Match(Text);
 
-                // Digits are read only after the first tag match; without a match, every digit in
-                // the whole text is used.
+                // Digits are read only after the first tag match; without a match, -1 is returned.
                 if(Match.Length > 0)
                 {
                     string ToConvert = Text.Substring(Match.Index + Match.Length);
                     return GetIdFromString(ToConvert);
                 } else
                 {
-                    return GetIdFromString(Text);
+                    return -1;
                 }
             }
             else
