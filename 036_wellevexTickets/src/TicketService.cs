@@ -71,12 +71,14 @@ namespace wellevex.Tickets
         /// </summary>
         public void Migrate()
         {
+            lock (this.MigrationLock)
+            {
             try
             {
                 this._State = DatabaseState.Connecting;
                 // The lock keeps two callers from running a migration on the same service at the
-                // same time, but State is set outside it, so concurrent callers can overwrite each
-                // other's state.
+                // same time, and State is set inside it, so concurrent callers cannot overwrite
+                // each other's state.
                 lock (this.MigrationLock)
                 {
                     using (TicketContext TicketContext = _ticketContextFactory())
@@ -90,6 +92,7 @@ namespace wellevex.Tickets
             {
                 this._State = DatabaseState.Offline;
                 trace.Error(ex);
+            }
             }
         }
         /// <summary>
