@@ -59,7 +59,7 @@ namespace wellevex.Tickets.Messages
 
         /// <summary>
         /// Runs before serialization and copies Chat's data and comments into members 2 and 3.
-        /// Comments are appended to the existing list rather than replacing it.
+        /// The comment list is rebuilt from Chat's comments on each call.
         /// </summary>
         [ProtoBeforeSerialization]
         private void setDataAndComments()
@@ -68,6 +68,7 @@ namespace wellevex.Tickets.Messages
             {
                 this.ChatData = this.Chat.ChatData;
 
+                ChatComments.Clear();
                 if (this.Chat.ChatComments != null)
                 {
                     foreach (var c in this.Chat.ChatComments)
