@@ -38,23 +38,24 @@ namespace Jalbelix.Auth0.App.Domain
 		{
 			try
 			{
-				var process = System.Diagnostics.Process.GetProcessById( ProcessId );
-
-				// Process ids get reused, so only a child whose name and start time still match is
-				// stopped.
-				if( !ProcessName.Equals( process.ProcessName ) )
+				using( var process = System.Diagnostics.Process.GetProcessById( ProcessId ) )
 				{
-					return false;
-				}
+					// Process ids get reused, so only a child whose name and start time still match is
+					// stopped.
+					if( !ProcessName.Equals( process.ProcessName ) )
+					{
+						return false;
+					}
 
-				if( !StartTime.Equals( process.StartTime ) )
-				{
-					return false;
-				}
+					if( !StartTime.Equals( process.StartTime ) )
+					{
+						return false;
+					}
 
-				process.Kill();
-				logger.Information( $"Stopped Process: {process.ProcessName} ({process.Id})" );
-				return true;
+					process.Kill();
+					logger.Information( $"Stopped Process: {process.ProcessName} ({process.Id})" );
+					return true;
+				}
 			}
 			catch( ArgumentException )
 			{
