@@ -987,7 +987,8 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
 
             var existingUsers = new List<string>();
             var globalConfigItems = this.libManager.GetGlobalConfigItems();
-            var generalServerProperties = this.libManager.GetGlobalConfigEnum().GetGeneralServerProperties();
+            var globalConfigEnum = this.libManager.GetGlobalConfigEnum();
+            var generalServerProperties = globalConfigEnum.GetGeneralServerProperties();
 
             try
             {
@@ -1106,6 +1107,11 @@ namespace IpPbx.CPE.ConfigurationPlanner.Engine
             {
                 log.Error("Process failed", ex);
                 throw ex;
+            }
+            finally
+            {
+                globalConfigEnum.FreeForReuse();
+                globalConfigEnum = null;
             }
         }
 
