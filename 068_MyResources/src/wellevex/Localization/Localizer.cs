@@ -194,7 +194,7 @@ namespace wellevex.Localization
                 }
                 // Only a found text is cached. Caching the fallback would hide a resource added
                 // later for the same key.
-                if (!string.IsNullOrEmpty(cacheValue)) AddOrUpdateTranslation(value, cacheValue); else cacheValue = value;
+                if (!string.IsNullOrEmpty(cacheValue)) AddOrUpdateTranslation(value, cacheValue, currentCulture); else cacheValue = value;
             }
             return cacheValue;
         }
@@ -264,7 +264,7 @@ namespace wellevex.Localization
             cacheValue = LookupTranslation(value, GeneralFunctions.CurrentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = controlResource.GetString(value.Name, GeneralFunctions.CurrentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = value.ToString();
-            AddOrUpdateTranslation(value, cacheValue);
+            AddOrUpdateTranslation("CTRL" + value.Name, cacheValue);
             return cacheValue;
         }
 
@@ -276,10 +276,10 @@ namespace wellevex.Localization
         public static string Localize(this Exception value)
         {
             string cacheValue;
-            cacheValue = LookupTranslation(value, GeneralFunctions.CurrentCulture);
+            cacheValue = LookupTranslation(string.Format("EXCEPT_{0}", value.GetType().Name), GeneralFunctions.CurrentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = elementResource.GetString(string.Format("EXCEPT_{0}", value.GetType().Name), GeneralFunctions.CurrentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = value.ToString();
-            AddOrUpdateTranslation(value, cacheValue);
+            else AddOrUpdateTranslation(string.Format("EXCEPT_{0}", value.GetType().Name), cacheValue);
             return cacheValue;
         }
 
@@ -460,7 +460,7 @@ namespace wellevex.Localization
             cacheValue = LookupTranslation(value, currentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = elementResource.GetString(string.Format("DisconnectReason_{0}", value.ToString()), currentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = value.ToString();
-            AddOrUpdateTranslation(value, cacheValue);
+            AddOrUpdateTranslation(value, cacheValue, currentCulture);
             return cacheValue;
         }
 
@@ -475,7 +475,7 @@ namespace wellevex.Localization
             cacheValue = LookupTranslation(value, currentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = elementResource.GetString(string.Format("PickMode_{0}", value.ToString()), currentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = value.ToString();
-            AddOrUpdateTranslation(value, cacheValue);
+            AddOrUpdateTranslation(value, cacheValue, currentCulture);
             return cacheValue;
         }
 
@@ -564,7 +564,7 @@ namespace wellevex.Localization
             // CallStateRinging.
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = elementResource.GetString(string.Format("CallState{0}", value.ToString()), currentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = value.ToString();
-            AddOrUpdateTranslation(value, cacheValue);
+            AddOrUpdateTranslation(value, cacheValue, currentCulture);
             return cacheValue;
         }
 
@@ -578,7 +578,7 @@ namespace wellevex.Localization
             string cacheValue;
             cacheValue = LookupTranslation(value, currentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = elementResource.GetString(string.Format("RichPresence_{0}", value.ToString()), currentCulture);
-            AddOrUpdateTranslation(value, cacheValue);
+            AddOrUpdateTranslation(value, cacheValue, currentCulture);
             return cacheValue;
         }
 
@@ -605,7 +605,7 @@ namespace wellevex.Localization
             cacheValue = LookupTranslation(value, currentCulture);
             // This key is "LS" followed directly by the member name, with no separator.
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = elementResource.GetString(string.Format("LS{0}", value.ToString()), currentCulture);
-            AddOrUpdateTranslation(value, cacheValue);
+            AddOrUpdateTranslation(value, cacheValue, currentCulture);
             return cacheValue;
         }
 
@@ -619,7 +619,7 @@ namespace wellevex.Localization
             string cacheValue;
             cacheValue = LookupTranslation(value, currentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = elementResource.GetString(string.Format("ContactType_{0}", value.ToString()), currentCulture);
-            AddOrUpdateTranslation(value, cacheValue);
+            AddOrUpdateTranslation(value, cacheValue, currentCulture);
             return cacheValue;
         }
 
@@ -634,7 +634,7 @@ namespace wellevex.Localization
             cacheValue = LookupTranslation(value, currentCulture);
             // The member name is the whole key, with no prefix.
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = elementResource.GetString(string.Format("{0}", value.ToString()), currentCulture);
-            AddOrUpdateTranslation(value, cacheValue);
+            AddOrUpdateTranslation(value, cacheValue, currentCulture);
             return cacheValue;
         }
 
@@ -682,8 +682,8 @@ namespace wellevex.Localization
 
         /// <summary>
         /// Joins the ACD names with commas and no spaces, for example "A,B,C", and removes the
-        /// trailing comma. An empty dictionary gives an empty string. The text is cached but never
-        /// read back here, so it is built again on every call.
+        /// trailing comma. An empty dictionary gives an empty string. The text is not cached, so it is
+        /// built again on every call.
         /// </summary>
         public static string Localize(this Dictionary<int, Struct_ACD> value)
         {
@@ -693,7 +693,6 @@ namespace wellevex.Localization
                 cacheValue += acd.Name + ",";
             }
             if (cacheValue.Length > 0) cacheValue = cacheValue.Substring(0, cacheValue.Length - 1);
-            AddOrUpdateTranslation(value, cacheValue);
             return cacheValue;
         }
 
@@ -726,14 +725,13 @@ namespace wellevex.Localization
         }
 
         /// <summary>
-        /// Formats a duration. Up to and including exactly one day it is shown as hh:mm:ss, and one
-        /// day shows as 00:00:00 because the day part is dropped. Beyond one day it is shown as
+        /// Formats a duration. Below one day it is shown as hh:mm:ss. From one day on it is shown as
         /// d:hh:mm:ss, for example 1.5 days gives 1:12:00:00. Durations are not cached.
         /// </summary>
         public static string Localize(this TimeSpan value, CultureInfo currentCulture)
         {
             string cacheValue = string.Empty;
-            if (string.IsNullOrEmpty(cacheValue)) if (value.TotalDays <= 1) cacheValue = value.ToString("hh\\:mm\\:ss", currentCulture.DateTimeFormat); else cacheValue = value.ToString("d\\:hh\\:mm\\:ss", currentCulture.DateTimeFormat);
+            if (string.IsNullOrEmpty(cacheValue)) if (value.TotalDays < 1) cacheValue = value.ToString("hh\\:mm\\:ss", currentCulture.DateTimeFormat); else cacheValue = value.ToString("d\\:hh\\:mm\\:ss", currentCulture.DateTimeFormat);
             return cacheValue;
         }
 
@@ -751,13 +749,13 @@ namespace wellevex.Localization
         }
 
         /// <summary>
-        /// Reads a tooltip text from the tip table. It checks the same shared cache as Localize but
-        /// never stores into it. A missing tip returns null.
+        /// Reads a tooltip text from the tip table. It checks the shared cache under "TIP" plus the
+        /// key, apart from Localize's texts, but never stores into it. A missing tip returns null.
         /// </summary>
         public static string Tip(this string value)
         {
             string cacheValue;
-            cacheValue = LookupTranslation(value, GeneralFunctions.CurrentCulture);
+            cacheValue = LookupTranslation("TIP" + value, GeneralFunctions.CurrentCulture);
             if (string.IsNullOrEmpty(cacheValue))
             {
                 cacheValue = tipResource.GetString(value, GeneralFunctions.CurrentCulture);
@@ -834,7 +832,7 @@ namespace wellevex.Localization
             string cacheValue;
             cacheValue = LookupTranslation(value, currentCulture);
             if (string.IsNullOrEmpty(cacheValue)) cacheValue = elementResource.GetString(value.ToString(), currentCulture);
-            AddOrUpdateTranslation(value, cacheValue);
+            AddOrUpdateTranslation(value, cacheValue, currentCulture);
             return cacheValue;
         }
 
@@ -1095,6 +1093,13 @@ namespace wellevex.Localization
                 localizationStore.Add(GeneralFunctions.CurrentCulture, d);
                 return true;
             }
+        }
+
+        private static bool AddOrUpdateTranslation(object value, string translation, CultureInfo culture)
+        {
+            if (!localizationStore.ContainsKey(culture)) localizationStore.Add(culture, new Dictionary<object, string>());
+            localizationStore[culture][value] = translation;
+            return true;
         }
 
         /// <summary>
