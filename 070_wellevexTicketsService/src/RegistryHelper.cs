@@ -21,7 +21,7 @@ public class RegistryHelper
             Trace.Verbose("Get Integer value for ",valueName);
             var IntegerValue = defaultValue;
 
-            using (var key = Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Server").OpenSubKey("Current").OpenSubKey("Options"))
+            using (var key = Registry.LocalMachine.OpenSubKey(@"Software\wellevex Limited\myContactCenter\Server\Current\Options"))
             {
                 IntegerValue = Convert.ToInt32(key.GetValue(valueName, defaultValue));
             }
@@ -42,7 +42,7 @@ public class RegistryHelper
             Trace.Verbose("Get String value for ",valueName);
             var StringValue = string.Empty;
 
-            using (var key = Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Server").OpenSubKey("Current").OpenSubKey("Options"))
+            using (var key = Registry.LocalMachine.OpenSubKey(@"Software\wellevex Limited\myContactCenter\Server\Current\Options"))
             {
                 StringValue = Convert.ToString(key.GetValue(valueName, defaultValue));
             }
