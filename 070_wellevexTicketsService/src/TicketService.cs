@@ -52,6 +52,7 @@ public class TicketService : IDisposable
         catch (Exception e)
         {
             Trace.Error(e);
+            _ticketServiceListener = null;
         }
     }
 
@@ -169,6 +170,10 @@ public class TicketService : IDisposable
         InitiateLogging();
         ConfigureServices();
         StartListening();
+        if (_ticketServiceListener == null)
+        {
+            return false;
+        }
         Trace.Always("Started.");
 
         return true;
@@ -184,7 +189,8 @@ public class TicketService : IDisposable
     {
         Trace.Info("Stopping service..");
 
-        _ticketServiceListener.StopListening(UnregisterReason.QuitProcess);
+        _ticketServiceListener?.StopListening(UnregisterReason.QuitProcess);
+        _ticketServiceListener = null;
 
         Trace.Always("Stopped.");
 
@@ -202,7 +208,7 @@ public class TicketService : IDisposable
         {
             if (disposing)
             {
-                _ticketServiceListener.StopListening(UnregisterReason.QuitProcess);
+                _ticketServiceListener?.StopListening(UnregisterReason.QuitProcess);
             }
 
             disposed = true;
