@@ -90,7 +90,7 @@ namespace IpPbx.CallRoutingAdmin.Forms
 
         private void SelectionForm_Load(object sender, EventArgs e)
         {
-            buttonFontDefault = toolStripButton1.Font;
+            buttonFontDefault = new Font(toolStripButton1.Font, toolStripButton1.Font.Style);
             buttonFontBold = new Font(buttonFontDefault, FontStyle.Bold);
 
             toolTipMoreData.SetToolTip(pictureBoxInfo, Resources.ToolTipMoreData);
@@ -177,8 +177,8 @@ namespace IpPbx.CallRoutingAdmin.Forms
         private void buttonStartCRM_Click(object sender, EventArgs e)
         {
             // Keyboard navigation can select a row without raising CellClick, so the selected row
-            // is read here when no user has been stored yet.
-            if ((!SelectedUserId.HasValue || String.IsNullOrEmpty(SelectedUpn)) && dataGridView.SelectedRows.Count == 1)
+            // is read here.
+            if (activeDataGrid == ActiveDataGrid.User && dataGridView.SelectedRows.Count == 1)
             { 
                 DataGridViewRow dataGridRow = dataGridView.SelectedRows[0];
 
