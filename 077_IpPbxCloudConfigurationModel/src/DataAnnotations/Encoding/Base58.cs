@@ -16,8 +16,8 @@ namespace IpPbx.Cloud.Configuration.Model.DataAnnotations.Encoding
         private const string Alphabet = "123456789ABCDEFGHJKLMNPQRSTUVWXYZabcdefghijkmnopqrstuvwxyz";
 
         /// <summary>
-        /// Reads the string as a big-endian base-58 number. A character outside the alphabet gives
-        /// IndexOf -1 and adds a negative digit instead of throwing.
+        /// Reads the string as a big-endian base-58 number. A character outside the alphabet throws
+        /// a FormatException.
         /// </summary>
         private static BigInteger _DecodeBase58(string base58)
         {
@@ -25,7 +25,12 @@ namespace IpPbx.Cloud.Configuration.Model.DataAnnotations.Encoding
             var mul = (BigInteger) 1;
             for (int i=base58.Length - 1; i >= 0; i--)
             {
-                bi += mul * Alphabet.IndexOf(base58[i]);
+                int digit = Alphabet.IndexOf(base58[i]);
+                if (digit < 0)
+                {
+                    throw new FormatException("Invalid Base58 character.");
+                }
+                bi += mul * digit;
                 mul *= Alphabet.Length;
             }
             return bi;
