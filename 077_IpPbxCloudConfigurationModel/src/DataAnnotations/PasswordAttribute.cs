@@ -6,9 +6,9 @@ namespace IpPbx.Cloud.Configuration.Model.DataAnnotations
 {
     /// <summary>
     /// Needs at least 8 characters and at least three of the four classes: upper case, lower case,
-    /// digit and other. The failure reason is stored in an instance field and added by
-    /// FormatErrorMessage, so one shared attribute instance can report the reason from another
-    /// call.
+    /// digit and other. When validating with a ValidationContext the failure reason is added to
+    /// the result of that call; IsValid(object) also stores it in an instance field that
+    /// FormatErrorMessage adds.
     /// </summary>
     public class PasswordAttribute : ValidationAttribute
     {
@@ -32,6 +32,27 @@ namespace IpPbx.Cloud.Configuration.Model.DataAnnotations
 
         public override bool IsValid(object value)
         {
+            string message;
+            bool valid = IsValid(value, out message);
+            _message = message;
+            return valid;
+        }
+
+        protected override ValidationResult IsValid(object value, ValidationContext validationContext)
+        {
+            string message;
+            if (IsValid(value, out message))
+            {
+                return ValidationResult.Success;
+            }
+
+            string[] memberNames = validationContext.MemberName != null ? new[] { validationContext.MemberName } : null;
+            return new ValidationResult(base.FormatErrorMessage(validationContext.DisplayName) + message, memberNames);
+        }
+
+        private bool IsValid(object value, out string message)
+        {
+            message = string.Empty;
             string password = value as string;
             if (password == null)
             {
@@ -41,7 +62,7 @@ namespace IpPbx.Cloud.Configuration.Model.DataAnnotations
             // Must be >= minimum length
             if (password.Length < 8)
             {
-                _message = " (Not enough chars.)";
+                message = " (Not enough chars.)";
                 return false;
             }
 
@@ -63,7 +84,7 @@ namespace IpPbx.Cloud.Configuration.Model.DataAnnotations
             // it fails. "abcdefG1" has 3 classes and passes.
             if (count < 3)
             {
-                _message = " (Not enough different chars. The password must contain characters from at least 3 from the following character types: An upper case letter, a lower letter, digit or special characters)";
+                message = " (Not enough different chars. The password must contain characters from at least 3 from the following character types: An upper case letter, a lower letter, digit or special characters)";
                 return false;
             }
 
