@@ -22,7 +22,7 @@ namespace IpPbx.Cloud.Configuration.Model.DataAnnotations
             var allTimeZones = TimeZoneInfo.GetSystemTimeZones().Select(tz => tz.Id);
             if (!allTimeZones.Any(tz => 0 == string.Compare(tz, timezone, System.StringComparison.InvariantCulture)))
             {
-                this.ErrorMessage = string.Format("{0} is not a valid timezone", timezone);
+                this.ErrorMessage = string.Format("{0} is not a valid timezone", timezone.Replace("{", "{{").Replace("}", "}}"));
                 return false;
             }
             return true;
