@@ -42,8 +42,8 @@ namespace IpPbx.Cloud.Configuration.Model
         public string GetFilenameUrlEncoded()
         {
             if (string.IsNullOrEmpty(this.Filename)){ return string.Empty; }
-            // EscapeUriString leaves reserved characters such as '#', '?' and '&' unescaped.
-            return Uri.EscapeUriString(this.Filename);
+            // EscapeDataString also escapes reserved characters such as '#', '?' and '&'.
+            return Uri.EscapeDataString(this.Filename);
         }
     }
 }
