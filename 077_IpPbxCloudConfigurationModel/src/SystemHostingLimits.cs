@@ -34,7 +34,7 @@ namespace IpPbx.Cloud.Configuration.Model
         ///     MM 00-59.
         ///     Default 2245 
         /// </summary>
-        [Range(0, 1560, ErrorMessage = "Enter a value between 0 and 1560")]
+        [Range(0, 2359, ErrorMessage = "Enter a value between 0 and 2359")]
         public int TenantMaintenanceStart { get; set; }
 
         /// <summary>
@@ -45,7 +45,7 @@ namespace IpPbx.Cloud.Configuration.Model
         ///     MM 00-59.
         ///     Default 2315  
         /// </summary>
-        [Range(0, 1560, ErrorMessage = "Enter a value between 0 and 1560")]
+        [Range(0, 2359, ErrorMessage = "Enter a value between 0 and 2359")]
         public int TenantMaintenanceStop { get; set; }
 
 
