@@ -73,8 +73,8 @@ namespace IpPbxScriptHandling
         }
 
         /// <summary>
-        /// Frees the lib manager and resets all per-user state. Sound files, own numbers and the
-        /// action list are not cleared, so they keep the values of the previous user.
+        /// Frees the lib manager and resets all per-user state, including sound files, own numbers
+        /// and the action list.
         /// </summary>
         public void Clear()
         {
@@ -90,6 +90,9 @@ namespace IpPbxScriptHandling
             this._userId = 0;
             this._tenantId = 0;
             this._isGseAllowed = null;
+            this._soundFiles.Clear();
+            this._ownNumbers.Clear();
+            this.ActionList = Defaults.ActionTypeDefaults.CreateDefaults();
         }
 
         public LibManager LibManager
@@ -682,7 +685,7 @@ namespace IpPbxScriptHandling
             if (!this.LoadGseScripts(this._currentScriptName, false))
             {
                 this._userBook.UpdateGseRules(this.GseRuleDeclarations.Values);
-                return this.RemoveScript(this._currentScriptName, ref scriptReplaced, true);
+                return this.RemoveScript(this._currentScriptName, ref scriptReplaced, false);
             }
             this._userBook.UpdateGseRules(this.GseRuleDeclarations.Values);
             return true;
@@ -767,9 +770,8 @@ namespace IpPbxScriptHandling
                 _gseTrace.Trace("RenameCurrentScript", "New name '{0} 'is already in use.", nameArgs);
                 return false;
             }
-            // The lookup is made with the internal name, not the display name that the trace
-            // message reports.
-            if (this.GetGseScriptByDisplayName(internalName) != null)
+            // The lookup is made with the display name that the trace message reports.
+            if (this.GetGseScriptByDisplayName(newDisplayName) != null)
             {
                 object[] displayNameArgs = new object[] { newDisplayName };
                 _gseTrace.Trace("RenameCurrentScript", "New display name '{0} 'is already in use.", displayNameArgs);
@@ -925,10 +927,9 @@ namespace IpPbxScriptHandling
                 {
                     this._userBook.UpdateGseRules(this.GseRuleDeclarations.Values);
                 }
-                // The current name is cleared when it differs from the removed script and kept
-                // when it matches, so the removed script can still be current if the reload finds
-                // it again.
-                if (string.Compare(this._currentScriptName, script.Name) != 0)
+                // The current name is cleared when it matches the removed script and kept when it
+                // differs, so another script being edited stays current.
+                if (string.Compare(this._currentScriptName, script.Name) == 0)
                 {
                     this._currentScriptName = string.Empty;
                 }
