@@ -259,12 +259,11 @@ namespace IpPbx.Script.Model
 			userBook.RuleContents.Clear();
 			while ((currentline = strReader.ReadLineWithTrim()) != KEndActive)
 			{
-				internalName = GetInternalName(currentline);
+				internalName = GetInternalName(currentline.Split('=')[0].Trim());
 				if (!userBook.RuleContents.Exists(x => x.Name == internalName))
 				{
-					// The value is taken from inside parentheses, not after "=", so a line like
-					// "x=false" yields an empty string and is skipped by TryParse.
-					paramvalue = GetParameterAsString(currentline, false);
+					// The value is taken after "=" when present, otherwise from inside parentheses.
+					paramvalue = currentline.Contains("=") ? currentline.Split('=')[1].Trim() : GetParameterAsString(currentline, false);
 					if (bool.TryParse(paramvalue, out bVariableValue))
 					{
 						var tmpRule = new RuleContent(internalName, bVariableValue);
@@ -308,12 +307,12 @@ namespace IpPbx.Script.Model
 			{
 				if (currentline.Contains(KWizardAction))
 				{
-					bRes = HandleWizardAction(currentline);
+					bRes = HandleWizardAction(currentline) && bRes;
 				}
 				else
 				if (currentline.Contains(KWizardRule))
 				{
-					bRes = HandleWizardRules(currentline);
+					bRes = HandleWizardRules(currentline) && bRes;
 				}
 			}
             traceInfo.Trace("HandleAvailable", "Finished");
@@ -349,6 +348,7 @@ namespace IpPbx.Script.Model
 		{
             traceInfo.Trace("HandleWizardRules", "HandleWizardRules()");
 			bool bRet = false;
+			bool bFailed = false;
 			var RuleDecl = new WizardRuleDeclaration();
 			RuleDecl.InternalName = GetInternalName(line);
 			RuleDecl.DisplayName = GetDisplayName(line);
@@ -363,16 +363,18 @@ namespace IpPbx.Script.Model
 				if (line == KProperties)
 				{
 					bRet = HandleProperties(RuleDecl);
+					bFailed |= !bRet;
 				}
 				else
 				if (line == KIf)
 				{
 					bRet = HandleConditions(RuleDecl);
+					bFailed |= !bRet;
 				}
 			}
 			userBook.RuleDeclarations.Add(RuleDecl);
             traceInfo.Trace("HandleWizardRules", "Finished");
-			return bRet;
+			return bRet && !bFailed;
 		}
 
 		/// <summary>
@@ -410,11 +412,10 @@ namespace IpPbx.Script.Model
 					}
 				}
 				currentRule.WizardConditions.Add(wizardcondition);
+				currentline = strReader.ReadLineWithTrim();
 			}
 
-			// This read happens whether or not Situations was present; when it was absent the line
-			// just compared to Situations is lost.
-			currentline = strReader.ReadLineWithTrim();
+			// Each section that is present reads the line that follows it.
 			if (currentline == KCalls)
 			{
 				traceInfo.Trace("KCalls");
@@ -448,9 +449,9 @@ namespace IpPbx.Script.Model
 				}
 
 				currentRule.WizardConditions.Add(wizardcondition);
+				currentline = strReader.ReadLineWithTrim();
 			}
 
-			currentline = strReader.ReadLineWithTrim();
 			if (currentline == KTimes)
 			{
 				traceInfo.Trace("KTimes");
@@ -534,9 +535,9 @@ namespace IpPbx.Script.Model
 				}
 
 				currentRule.WizardConditions.Add(wizardcondition);
+				currentline = strReader.ReadLineWithTrim();
 			}
 
-			currentline = strReader.ReadLineWithTrim();
 			if (currentline == KExceptions)
 			{
 				traceInfo.Trace("KExceptions");
@@ -580,18 +581,24 @@ namespace IpPbx.Script.Model
 				}
 
 				currentRule.WizardConditions.Add(wizardcondition);
+				currentline = strReader.ReadLineWithTrim();
 			}
 			else
 			{
 				traceInfo.Trace("No Exceptions are available --> so continue with the Then instruction");
-				currentRule.WizardActionSequence = GetInternalName(strReader.ReadLineWithTrim());
+				currentRule.WizardActionSequence = GetInternalName(currentline);
 				traceInfo.Trace("WizardActionSequence to be executed: " + currentRule.WizardActionSequence);
 			}
 
-			// When present, the line after Then overrides any sequence set in the else branch.
-			if (strReader.ReadLineWithTrim() == KThen)
+			// When present, the Then line (or the line after a bare Then) overrides any sequence
+			// set in the else branch.
+			if (currentline == KThen)
 			{
 				currentRule.WizardActionSequence = GetInternalName(strReader.ReadLineWithTrim());
+			}
+			else if (currentline.StartsWith(KThen + " "))
+			{
+				currentRule.WizardActionSequence = GetInternalName(currentline);
 			}
             traceInfo.Trace("HandleConditions", "Finished");
 			return true;
