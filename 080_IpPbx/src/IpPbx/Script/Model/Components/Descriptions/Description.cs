@@ -78,13 +78,13 @@ namespace IpPbx.Script.Model.Components.Descriptions
                 int pos = -1;
                 do
                 {
-                    pos = descriptionForFilledParameterList.IndexOf(paramToken, lastPos, StringComparison.OrdinalIgnoreCase);
+                    pos = descriptionForFilledParameterList == null ? -1 : descriptionForFilledParameterList.IndexOf(paramToken, lastPos, StringComparison.OrdinalIgnoreCase);
                     if (pos >= 0)
                     {
                         positions.Add(pos, param);
                         lastPos = pos + paramToken.Length;
                     }
-                } while (pos > 0);
+                } while (pos >= 0);
             }
 
             // All() is true for an empty set, so a template with no matching tokens also counts as
@@ -122,11 +122,16 @@ namespace IpPbx.Script.Model.Components.Descriptions
                     descriptionLine.Links.Add(new Link()
                         {
                             StartPos = startPos,
-                            Length = toText.Length+2,
+                            Length = toText.Length,
                             Param = position.Value
                         });
                 }
-                // Any leftover '%' characters are dropped from the displayed text.
+                // Any leftover '%' characters are dropped from the displayed text, and each link
+                // start moves back by the ones removed before it.
+                foreach (Link link in descriptionLine.Links)
+                {
+                    link.StartPos -= descriptionText.Substring(0, link.StartPos).Count(c => c == '%');
+                }
                 descriptionLine.Text = descriptionText.Replace("%", "");
                 return descriptionLine;
             }
@@ -215,7 +220,7 @@ namespace IpPbx.Script.Model.Components.Descriptions
                         positions.Add(pos, param);
                         lastPos = pos + toCheck.Length;
                     }
-                }while(pos>0);
+                }while(pos>=0);
             }
             
             int iFrom = 0;
@@ -397,7 +402,7 @@ namespace IpPbx.Script.Model.Components.Descriptions
                             positions.Add(pos, scriptparam);
                             lastPos = pos + toCheck.Length;
                         }
-                    } while (pos > 0);
+                    } while (pos >= 0);
                 }
             
                 int iFrom = 0;
@@ -802,7 +807,7 @@ namespace IpPbx.Script.Model.Components.Descriptions
                         positions.Add(pos, param);
                         lastPos = pos + toCheck.Length;
                     }
-                } while (pos > 0);
+                } while (pos >= 0);
             }
 
             int iFrom = 0;
