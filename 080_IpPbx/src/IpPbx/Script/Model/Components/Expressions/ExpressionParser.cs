@@ -234,9 +234,9 @@ namespace IpPbx.Script.Model.Components.Expressions
                     if (parameterString.StartsWith("(") && parameterString.EndsWith(")"))
                     {
                         parameterString = parameterString.Substring(1, parameterString.Length - 2);
-                        // Arguments are split on commas and trimmed. Empty pieces are dropped, so
-                        // "()" and "( )" both give zero arguments.
-                        var parameterStrings = parameterString.Split(new char[] { ',' });
+                        // Arguments are split on commas outside parentheses and quotes, and trimmed.
+                        // Empty pieces are dropped, so "()" and "( )" both give zero arguments.
+                        var parameterStrings = SplitParameters(parameterString);
                         var parameterStringList = parameterStrings.Select(x => x.Trim(' ')).Where(x => !String.IsNullOrEmpty(x)).ToList();
                         // The declared list is cloned, so nothing done during checking touches the
                         // declaration.
@@ -289,10 +289,10 @@ namespace IpPbx.Script.Model.Components.Expressions
                                 var varExp = param as VariableReferenceExpression;
                                 if (varExp != null)
                                 {                                   
-                                    // This lookup matches by Name only. A variable accepted above
-                                    // through its ParameterName is not found here, so for a
-                                    // non-eObject parameter it gets the value-mismatch message.
-                                    var var = context.Variables.FirstOrDefault(x => x.Name == varExp.VariableName);
+                                    // This lookup matches by Name first, then by ParameterName,
+                                    // as the variable was accepted above.
+                                    var var = context.Variables.FirstOrDefault(x => x.Name == varExp.VariableName)
+                                        ?? context.Variables.FirstOrDefault(x => x.ParameterName == varExp.VariableName);
                                     // Binary-expression arguments fall through all three checks
                                     // and are not type-checked against the parameter.
                                     if (paramList[i].Type != EParamType.eObject)
@@ -443,6 +443,37 @@ namespace IpPbx.Script.Model.Components.Expressions
                 parser._trace.TraceException(e, true);
                 throw;
             }
+        }
+
+        private static string[] SplitParameters(string source)
+        {
+            var parts = new List<string>();
+            int depth = 0;
+            bool inQuote = false;
+            int start = 0;
+            for (int idx = 0; idx < source.Length; idx++)
+            {
+                char c = source[idx];
+                if (c == '"')
+                {
+                    inQuote = !inQuote;
+                }
+                else if (!inQuote && c == '(')
+                {
+                    depth++;
+                }
+                else if (!inQuote && c == ')')
+                {
+                    depth--;
+                }
+                else if (!inQuote && depth == 0 && c == ',')
+                {
+                    parts.Add(source.Substring(start, idx - start));
+                    start = idx + 1;
+                }
+            }
+            parts.Add(source.Substring(start));
+            return parts.ToArray();
         }
 
         /// <summary>
