@@ -66,7 +66,7 @@ namespace IpPbx.Script.Model.Components.Parameters
                 var values = System.Enum.GetValues(stype);
                 for (int i = 0; i < values.Length; i++)
                 {
-                    if (((int)values.GetValue(i)) == int.Parse(Value))
+                    if (((int)values.GetValue(i)) == int.Parse(Value ?? DefaultValue))
                     {
                         return values.GetValue(i).ToString();
                     }
