@@ -132,6 +132,7 @@ namespace IpPbx.Script.Model.Components.Parameters
             if (null != clone)
             {
                 clone.Params = Params.Clone();
+                clone.DlgItemId = null;
             }
 
             clone.CreateParentContextRelations(null);

@@ -60,7 +60,9 @@ namespace IpPbx.Script.Model.Components.Parameters
 
         public override Param Clone()
         {
-            return this.MemberwiseClone() as ParamVariableReference;
+            var clone = this.MemberwiseClone() as ParamVariableReference;
+            clone.DlgItemId = null;
+            return clone;
         }
 
         /// <summary>

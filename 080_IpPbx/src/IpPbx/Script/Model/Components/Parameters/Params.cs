@@ -499,6 +499,17 @@ namespace IpPbx.Script.Model.Components.Parameters
             _enabled = null;
         }
 
+        public override void ApplyDefaultValueIfNull(IValidationContext context)
+        {
+            if (_enabled == null)
+                _enabled = DefaultEnabled;
+        }
+
+        public override void ResetToDefaultValue(IValidationContext context)
+        {
+            _enabled = null;
+        }
+
         /// <summary>
         /// Parameter value of the node. This is null for category params
         /// </summary>
@@ -553,6 +564,7 @@ namespace IpPbx.Script.Model.Components.Parameters
                 // source. Passing a null parent leaves the clone detached from the source's
                 // parent.
                 retVal.Params = Params.Clone();
+                retVal.DlgItemId = null;
                 retVal.CreateParentContextRelations(null);
             }
             return retVal;
@@ -624,6 +636,7 @@ namespace IpPbx.Script.Model.Components.Parameters
                 // list with the source.
                 retVal.ConditionParamList = ConditionParamList.Select(x => x.Clone()).ToList();
                 retVal.DefaultParamList = DefaultParamList.Clone();
+                retVal.DlgItemId = null;
                 retVal.CreateParentContextRelations(null);
             }
             return retVal;
@@ -735,13 +748,15 @@ namespace IpPbx.Script.Model.Components.Parameters
                 if (IsExpressionValue)
                     return false;
 
-                // bool.Parse and int.Parse throw when a bool or integer param holds an empty or
-                // malformed value.
+                // An empty or malformed value of a bool or integer param does not lock the
+                // output.
+                bool boolValue;
                 if (Type == EParamType.eBool)
-                    return bool.Parse(Value);
+                    return bool.TryParse(Value, out boolValue) && boolValue;
 
+                int intValue;
                 if (Type == EParamType.eInteger)
-                    return int.Parse(Value) > 0;
+                    return int.TryParse(Value, out intValue) && intValue > 0;
 
                 // Any type that matches eString locks the output as soon as it is non-empty.
                 if (EParamTypeExt.EquivalentMatch(Type, EParamType.eString))
@@ -832,6 +847,7 @@ namespace IpPbx.Script.Model.Components.Parameters
         {
             ParamType retVal = MemberwiseClone() as ParamType;
             retVal.ParamValue = ParamValue.Clone();
+            retVal.DlgItemId = null;
             retVal.CreateParentContextRelations(null);
             return retVal;
         }
@@ -923,7 +939,8 @@ namespace IpPbx.Script.Model.Components.Parameters
             {
                 // The old value is kept because base.ValidateAndSetValue stores the value before
                 // the range check runs.
-                var backUp = Value;
+                var backUpExpression = ParamValue.Expression;
+                var backUp = (backUpExpression != null) ? string.Empty : Value;
                 var ret = (applyValue) ? base.ValidateAndSetValue(context, value) : base.Validate(context);
                 
                 if (!ret.Succeeded) return ret;
@@ -933,7 +950,10 @@ namespace IpPbx.Script.Model.Components.Parameters
                 if (!EParamTypeExt.ValidateRange(Type, context, false, value, ValueMin, ValueMax))
                 {
                     if(applyValue)
+                    {
                         Value = backUp;//Restore value
+                        ParamValue.Expression = backUpExpression;
+                    }
                     return ValidationResult.CreateFailed(
                         this, 
                         string.Format(Resources.ERR_ValueOutOfRange, ValueMin, ValueMax));
@@ -973,7 +993,10 @@ namespace IpPbx.Script.Model.Components.Parameters
             // A param whose value was never set is left alone. Like the base version, this
             // bypasses validation and the Value setter's side effects.
             if (ParamValue.Value != null)
+            {
                 ParamValue.Value = ParamValue.DefaultValue;
+                ParamValue.Expression = null;
+            }
         }
     }
 
