@@ -167,9 +167,8 @@ namespace IpPbx.Script.Model.Components
             }
             catch (ValidationException e)
             {
-                // ValidationException carries no property name, so Source is reported in its
-                // place.
-                propertyName = e.Source;
+                // The failing member name is taken from the data annotation validation result.
+                propertyName = (e.ValidationResult != null ? e.ValidationResult.MemberNames.FirstOrDefault() : null) ?? string.Empty;
                 message = e.Message;
                 return false;
             }
