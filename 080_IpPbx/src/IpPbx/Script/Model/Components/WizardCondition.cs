@@ -84,12 +84,13 @@ namespace IpPbx.Script.Model.Components
         }
 
         /// <summary>
-        /// Shallow copy: ConditionParams is shared with the original, so changes to the params show
-        /// in both.
+        /// Copy with its own clone of ConditionParams, so changes to the params stay in the copy.
         /// </summary>
         public WizardCondition Clone()
         {
-            return this.MemberwiseClone() as WizardCondition;
+            var clone = this.MemberwiseClone() as WizardCondition;
+            clone.ConditionParams = ConditionParams.Clone();
+            return clone;
         }
     }
 }
