@@ -1799,6 +1799,7 @@ namespace IpPbx.Script.Model.Defaults
                                                         new Output
                                                         {
                                                             Caption = Resources.IDS_OUTPUT_CAPTION_Disconnected,
+                                                            Disconnect = true,
                                                             Image = 3,
                                                             OutMapping = "gseStateDisconnected"
                                                         })
@@ -2283,6 +2284,7 @@ namespace IpPbx.Script.Model.Defaults
                                                         new Output
                                                         {
                                                             Caption = Resources.IDS_OUTPUT_CAPTION_Disconnected,
+                                                            Disconnect = true,
                                                             Image = 3,
                                                             OutMapping = "gseStateDisconnected"
                                                         })
