@@ -658,7 +658,7 @@ namespace IpPbx.Script.Model.Defaults
 				Desc = Resources.IDS_SYSFUNC_PBXUser_DelayedRedirectTimeout_DESC,
 				RetType = EParamType.eInteger,
 				SetGet = "BOTH",
-				ParamList = new Params(new[] { new ParamType { Name = "DelayedRedirectTimeout", DefaultValue = "0", Type = EParamType.ePhoneNumber } })
+				ParamList = new Params(new[] { new ParamType { Name = "DelayedRedirectTimeout", DefaultValue = "0", Type = EParamType.eInteger } })
 			};
 			fnDcls.Add(pbxUserDelayedRedirectTimeout);
 
