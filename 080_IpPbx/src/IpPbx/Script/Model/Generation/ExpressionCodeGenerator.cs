@@ -34,10 +34,11 @@ namespace IpPbx.Script.Model.Generation
                 BinaryOperatorExpression biEx = expression as BinaryOperatorExpression;
                 StringBuilder left = new StringBuilder();
                 StringBuilder right = new StringBuilder();
-                // Child results are ignored, so an unsupported operand becomes empty text and the
-                // parent still reports success.
-                this.GenerateLuaExpression(biEx.Left, left);
-                this.GenerateLuaExpression(biEx.Right, right);
+                // An operand that cannot be generated makes the whole expression fail.
+                if (!this.GenerateLuaExpression(biEx.Left, left) || !this.GenerateLuaExpression(biEx.Right, right))
+                {
+                    return false;
+                }
 
                 luaCode.Append(string.Format("({0} {1} {2})", left, GetBinaryOperator(biEx.Operator), right));
             }
@@ -50,7 +51,10 @@ namespace IpPbx.Script.Model.Generation
                 foreach(Expression ex in funcInv.Parameters)
                 {
                     StringBuilder bw = new StringBuilder();
-                    this.GenerateLuaExpression(ex, bw);
+                    if (!this.GenerateLuaExpression(ex, bw))
+                    {
+                        return false;
+                    }
                     par.Add(bw.ToString());
                 }
                 // Every "()" is removed from the name, e.g. "GetTime()" with arguments x and y
