@@ -435,9 +435,17 @@ namespace IpPbx.Script.Model.Generation
                   expressionCodeGenerator = new ExpressionCodeGenerator();
                   paramType = parameter as ParamType;
                   // If an expression cannot be generated, the parameter is skipped. The ", "
-                  // separator has already been appended before this point.
+                  // separator that was already appended before this point is removed again.
                   if (expressionCodeGenerator.GenerateLuaExpression(paramType.Expression, szLuaStatement) == false)
                   {
+                    if (szBuffer.EndsWith(", "))
+                    {
+                      szBuffer = szBuffer.Remove(szBuffer.Length - 2);
+                    }
+                    else
+                    {
+                      bFirstParam = true;
+                    }
                     continue;
                   }
                   szText = szLuaStatement.ToString().Trim();
@@ -1393,6 +1401,14 @@ namespace IpPbx.Script.Model.Generation
                 paramType = parameter as ParamType;
                 if (expressionCodeGenerator.GenerateLuaExpression(paramType.Expression, szLuaStatement) == false)
                 {
+                  if (szParams.EndsWith(", "))
+                  {
+                    szParams = szParams.Remove(szParams.Length - 2);
+                  }
+                  else
+                  {
+                    bFirstParam = true;
+                  }
                   continue;
                 }
                 szText = szLuaStatement.ToString().Trim();
@@ -1719,10 +1735,14 @@ namespace IpPbx.Script.Model.Generation
             }
             else if (parameterVariableAssignment.Type.CompareBaseType() == EParamType.eString)
             {
-              szBuffer = string.Format("{0} = \"{1}\"", szVarName, szVarValue);
+              if (parameterVariableAssignment.IsExpressionValue == false)
+              {
+                szVarValue = "\"" + EscapeLuaString(szVarValue) + "\"";
+              }
+              szBuffer = string.Format("{0} = {1}", szVarName, szVarValue);
               AddString(szBuffer);
 
-              szBuffer = string.Format("    exp: {0} = \"{1}\"", szVarName, szVarValue);
+              szBuffer = string.Format("    exp: {0} = {1}", szVarName, szVarValue);
             }
             else
             {
@@ -1842,7 +1862,7 @@ namespace IpPbx.Script.Model.Generation
           }
 
           szParamName = actionParameter.Name;
-          szParamValue = ConvertStringToLuaStyle(actionParameter.Value);
+          szParamValue = actionParameter.Value ?? string.Empty;
 
           if (szParamValue.Length > 0)
           {
@@ -1851,7 +1871,7 @@ namespace IpPbx.Script.Model.Generation
               continue;
             }
 
-            szParamValue.Remove(0, 1);
+            szParamValue = szParamValue.Remove(0, 1);
 
             Boolean bLocalParam = false;
 
@@ -2044,9 +2064,9 @@ namespace IpPbx.Script.Model.Generation
                 }
                 else
                 {
-                  // Values are quoted here without escaping.
+                  // Values are quoted and escaped here.
                   szBuffer += "\"";
-                  szParameterValueList = parameterValue.Value;
+                  szParameterValueList = EscapeLuaString(parameterValue.Value);
                   szBuffer += szParameterValueList;
                   szBuffer += "\"";
                 }
@@ -2290,7 +2310,7 @@ namespace IpPbx.Script.Model.Generation
         sz = sz.Remove(0, 1);
         if (sz.Length == 0)
         {
-          sz = "\\\"\\\"";
+          sz = "\"\"";
         }
       }
       else
@@ -2331,6 +2351,11 @@ namespace IpPbx.Script.Model.Generation
       }
 
       return (sz);
+    }
+
+    private string EscapeLuaString(string szSrc)
+    {
+      return (szSrc ?? string.Empty).Replace("\\", "\\\\").Replace("\"", "\\\"").Replace("'", "\\'").Replace("\n", "\\n");
     }
   }
 }
