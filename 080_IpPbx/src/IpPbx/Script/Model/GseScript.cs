@@ -169,7 +169,10 @@ namespace IpPbx.Script.Model
 				Blocks[index] = block;
 				// The params of the replaced instance are cleared after the swap, so callers must
 				// not keep using that old instance.
-				otherBlock.Params.Clear();
+				if (!ReferenceEquals(otherBlock, block))
+				{
+					otherBlock.Params.Clear();
+				}
 			}
 		}
 
