@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
+using System.Text;
 using System.Xml;
 using System.Xml.Serialization;
 using IpPbx.Script.Model.Components;
@@ -355,15 +356,33 @@ namespace IpPbx.Script.Model
             XmlSerializer(typeof(UserBook));
 
         /// <summary>
+        /// StringWriter that reports a given encoding for the XML declaration.
+        /// </summary>
+        internal sealed class EncodingStringWriter : StringWriter
+        {
+            private readonly Encoding encoding;
+
+            public EncodingStringWriter(Encoding encoding)
+            {
+                this.encoding = encoding;
+            }
+
+            public override Encoding Encoding
+            {
+                get { return encoding; }
+            }
+        }
+
+        /// <summary>
         /// Serializes the specified encoding.
         /// </summary>
         /// <param name="encoding">The encoding.</param>
         /// <returns></returns>
         public string Serialize(EEncoding encoding)
         {
-            // A StringWriter is always UTF-16, so the XML declaration may name an encoding other
-            // than the chosen one while the text is a .NET string.
-            using (var stringwriter = new System.IO.StringWriter())
+            // The writer reports the chosen encoding, so the XML declaration names it while the
+            // text is a .NET string.
+            using (var stringwriter = new EncodingStringWriter(encoding.ToEncoding()))
             {
                 var settings = new XmlWriterSettings()
                 {
