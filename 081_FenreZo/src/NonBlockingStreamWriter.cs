@@ -32,6 +32,7 @@ namespace FenreZo
         private int _skippedActionCount;
         private bool _flushEnqueued;
         private bool _traceThreadEnabled;
+        private Thread _thread;
         public event OnIoError OnIoError;
 
         public NonBlockingStreamWriter(string path, bool append, Encoding encoding, bool traceThreadEnabled,
@@ -77,16 +78,21 @@ namespace FenreZo
                             _queue = new ConcurrentQueue<FileIoAction>();
                         }
                         var thread = new Thread(worker) { Name = "Trace." + _id };
+                        _thread = thread;
                         thread.Start();
                         // Runs after the flag is set, so this banner goes through the queue.
                         WriteLine("################## Trace Thread Started #######################");
                     }
                     else
                     {
-                        // The worker sees _stop and leaves its loop. Actions still queued are not
-                        // run by it.
+                        // The worker sees _stop, runs the actions still queued and ends; it is
+                        // awaited before writes go straight to the base writer.
                         _stop = true;
                         _waitEvent.Set();
+                        if (_thread != Thread.CurrentThread)
+                        {
+                            _thread.Join();
+                        }
                         WriteLine("################## Trace Thread Stopped #######################");
                     }
                 }
@@ -133,10 +139,13 @@ namespace FenreZo
             {
                 try
                 {
+                    // Cleared before draining, so a signal arriving after the drain still wakes
+                    // the wait below.
+                    _waitEvent.Reset();
                     FileIoAction ioAction;
-                    // _stop is checked after the dequeue, so an action taken out just as stopping
-                    // begins is discarded.
-                    while (_queue.TryDequeue(out ioAction) && !_stop)
+                    // _stop is checked before the dequeue, so no action is taken out and then
+                    // dropped.
+                    while (!_stop && _queue.TryDequeue(out ioAction))
                     {
                         try
                         {
@@ -163,7 +172,6 @@ namespace FenreZo
                     }
                     if (!_stop)
                     {
-                        _waitEvent.Reset();
                         // Waits at most 100 seconds, which also gives a periodic flush when
                         // nothing wakes the thread.
                         _waitEvent.WaitOne(100000, false);
@@ -173,10 +181,31 @@ namespace FenreZo
                 {
                 }
             } while (!_stop);
-            // The queue is dropped only if the thread is still disabled. If it was turned on again
-            // in the meantime, the queue stays for the new worker.
+            // Actions still queued are run and the queue is dropped only if the thread is still
+            // disabled. If it was turned on again in the meantime, the queue stays for the new worker.
             if (!_traceThreadEnabled)
             {
+                FileIoAction pending;
+                while (_queue.TryDequeue(out pending))
+                {
+                    try
+                    {
+                        pending.ProcessAction();
+                    }
+                    catch (Exception ex)
+                    {
+                        try
+                        {
+                            if (OnIoError != null)
+                            {
+                                OnIoError(this, new IoErrorEventArgs(Id, ex));
+                            }
+                        }
+                        catch (Exception)
+                        {
+                        }
+                    }
+                }
                 _queue = null;
             }
 
@@ -224,18 +253,18 @@ namespace FenreZo
             if (!_traceThreadEnabled)
             {
                 base.Write(value);
+                Interlocked.Add(ref _size, value == null ? 0 : value.Length);
                 return;
             }
             // The check and the enqueue are separate steps, so concurrent callers can push the
             // count slightly past the limit.
             if (_queue.Count > MaxActionCount)
             {
-                _skippedActionCount++;
+                Interlocked.Increment(ref _skippedActionCount);
                 return;
             }
             _queue.Enqueue(new FileIoAction(this, IoActionType.Write, value));
-            // Unlike WriteLine, a null value throws here, because of value.Length.
-            Interlocked.Add(ref _size, value.Length);
+            Interlocked.Add(ref _size, value == null ? 0 : value.Length);
             _waitEvent.Set();
         }
 
@@ -249,16 +278,17 @@ namespace FenreZo
             if (!_traceThreadEnabled)
             {
                 base.WriteLine(value);
+                Interlocked.Add(ref _size, (value == null ? 0 : value.Length) + 2);
                 return;
             }
             if (_queue.Count > MaxActionCount)
             {
-                _skippedActionCount++;
+                Interlocked.Increment(ref _skippedActionCount);
                 return;
             }
             _queue.Enqueue(new FileIoAction(this, IoActionType.WriteLine, value));
             _waitEvent.Set();
-            Interlocked.Add(ref _size, value.Length + 2);
+            Interlocked.Add(ref _size, (value == null ? 0 : value.Length) + 2);
         }
 
         internal void BaseClose()
