@@ -32,8 +32,8 @@ namespace FenreZo
                 {
                     EventLogHelper.WriteToEventLog("SyslogTraceListener - no syslog configuration found");
                 }
-                // Set only here, so the second constructor leaves processName null, and messages
-                // built from plain strings carry no process id.
+                // Set in both constructors, so messages built from plain strings carry the
+                // process id.
                 this.processName = Process.GetCurrentProcess().ProcessName;
             }
             catch ( Exception ex )
@@ -47,6 +47,7 @@ namespace FenreZo
         {
             try
             {
+                this.processName = Process.GetCurrentProcess().ProcessName;
                 if (logConfiguration != null)
                 {
                     this.messageDispatcher = new SysLogMessageDispatcher(
