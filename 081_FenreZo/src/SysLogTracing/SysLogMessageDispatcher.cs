@@ -78,18 +78,27 @@ namespace FenreZo.SysLogTracing
                 // our normal flow of events. These exceptions are logged as warnings as we could not deliver this message...
             catch ( Exception ex )
             {
-                if ( this.sender != null )
+                // While the worker thread runs it owns the sender, so the sender is only replaced here
+                // when no worker thread exists.
+                bool ownsSender = !TraceThreadEnabled;
+                if ( ownsSender && this.sender != null )
                 {
                     this.sender.Dispose();
                 }
             
-                this.sender = null;
+                if ( ownsSender )
+                {
+                    this.sender = null;
+                }
                 string exceptionMessage = string.Format("SyslogMessageDispacther.Write failed: {0}", (ex.Message + "\n" + ex.StackTrace));
                 EventLogHelper.WriteToEventLog(exceptionMessage, EventLogEntryType.Warning);
                 // Resets the lost count to 1, counting only this message, rather than adding to
                 // earlier losses.
                 Interlocked.Exchange(ref this.failedMessagesCount, 1);
-                InitSysLogServerSender(null);
+                if ( ownsSender )
+                {
+                    InitSysLogServerSender(null);
+                }
             }
         }
 
@@ -132,7 +141,10 @@ namespace FenreZo.SysLogTracing
                     if (!stop)
                     {
                         waitEvent.Reset();
-                        waitEvent.WaitOne(100000, false);
+                        if (messageQueue.IsEmpty)
+                        {
+                            waitEvent.WaitOne(100000, false);
+                        }
                     }
                 }
                 catch (Exception)
@@ -161,8 +173,8 @@ namespace FenreZo.SysLogTracing
             queuedMessagesCount = 0;
             waitEvent = new AutoResetEvent(false);
             workerThread = new Thread(DispatchViaTcp);
-            // Needs a non-null sender: when the factory returned null, this throws and the retry
-            // timer starts.
+            // Needs a non-null sender: when the factory returns null, InitSysLogServerSender starts
+            // the retry timer instead of calling this.
             workerThread.Name = "SyslogTraceThread." + sender.ToString();
             workerThread.Start();
         }
@@ -181,6 +193,10 @@ namespace FenreZo.SysLogTracing
             try
             {
                 sender = this.senderFactory.GetSender();
+                if (sender == null)
+                {
+                    throw new InvalidOperationException("The sender factory returned no sender.");
+                }
                 // The thread starts once, on the first successful GetSender, and is not restarted
                 // after it stops.
                 if (workerThread == null)
@@ -189,9 +205,9 @@ namespace FenreZo.SysLogTracing
                 }
                 if( this.connectRetryTimer != null )
                 {
-                    // The count is reported but not reset, so later reports include earlier losses
-                    // unless a send failure has reset it.
-                    EventLogHelper.WriteToEventLog(string.Format("Lost {0} trace messages",failedMessagesCount));
+                    // The count is reported and reset, so each report covers only the losses since
+                    // the previous one.
+                    EventLogHelper.WriteToEventLog(string.Format("Lost {0} trace messages",Interlocked.Exchange(ref failedMessagesCount, 0)));
                     // if we had previously entered a "cycle of connection tries", we are now in a position to state
                     // how many messages we lost in this previous session of trying to connect. We log it to the 
                     // event log
@@ -211,8 +227,12 @@ namespace FenreZo.SysLogTracing
                     EventLogHelper.WriteToEventLog(string.Format("SyslogMessageDispacther.InitSysLogServerSender failed: {0}", ex.Message + "\n" + ex.StackTrace),
                                                    EventLogEntryType.Warning);
                     // we initiate a new attempt for a connection retry
-                    this.connectRetryTimer = new Timer(InitSysLogServerSender, null, this.connectRetryInterval,
-                                                       this.connectRetryInterval);
+                    Timer retryTimer = new Timer(InitSysLogServerSender, null, this.connectRetryInterval,
+                                                 this.connectRetryInterval);
+                    if (Interlocked.CompareExchange(ref this.connectRetryTimer, retryTimer, null) != null)
+                    {
+                        retryTimer.Dispose();
+                    }
                 }
             }
         }
