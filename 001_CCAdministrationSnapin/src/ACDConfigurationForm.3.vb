@@ -8,7 +8,7 @@ Partial Public Class ACDConfigurationForm
 
     ''' <summary>
     ''' Copies every control into SkillConfiguration and then sends it with Request_Admin_Save_ACD.
-    ''' Any exception not caught locally is only logged. In that case nothing is sent, but the
+    ''' Any exception not caught locally is logged and rethrown. In that case nothing is sent, but the
     ''' fields already assigned stay changed in SkillConfiguration.
     ''' </summary>
     Private Sub SaveConfig()
@@ -338,6 +338,7 @@ Partial Public Class ACDConfigurationForm
             API.Request_Admin_Save_ACD(SkillConfiguration)
         Catch ex As Exception
             AdminTrace.[Error](ex)
+            Throw
         End Try
 
     End Sub
