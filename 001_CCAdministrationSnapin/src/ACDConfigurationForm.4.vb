@@ -125,8 +125,8 @@ Partial Public Class ACDConfigurationForm
                 Fax_LanguageFilter.Filters = .Fax_Configuration.LanguageFilter.Data
                 Fax_MailServerSettings.SMTPSettings = .Fax_Configuration.SMTPServer
                 Fax_MailServerSettings.POPSettings = .Fax_Configuration.POPServer
-                Dim mailbox_2 As MailboxAddress = .EMail_Configuration.SMTPServer.GetSMTPSenderMailAddress
-                If mailbox_2 IsNot Nothing Then EMail_MailServerSettings.SmtpSenderMailboxAddress = mailbox_2
+                Dim mailbox_2 As MailboxAddress = .Fax_Configuration.SMTPServer.GetSMTPSenderMailAddress
+                If mailbox_2 IsNot Nothing Then Fax_MailServerSettings.SmtpSenderMailboxAddress = mailbox_2
 
                 NumberToPresentEB.EditValue = .NumberToPresent
 
