@@ -446,9 +446,9 @@ Partial Public Class ACDConfigurationForm
         Try
             Dim number As Integer
             If Integer.TryParse(MaxWaitTimeValue.Text, number) Then
-                ' HasChanges follows this field's comparison alone. For example, typing 45 while
-                ' 45 is stored sets it to False.
-                HasChanges = Not (number = SkillConfiguration.MaxWaitTime)
+                ' HasChanges is set when this field differs from the stored value. A matching
+                ' value leaves the flag as it is, so other unsaved edits stay flagged.
+                If Not (number = SkillConfiguration.MaxWaitTime) Then HasChanges = True
             Else
                 ' Assigning Text raises this handler again. That pass parses 60 and compares it
                 ' with the stored MaxWaitTime, so a blank or non-numeric entry becomes 60.
@@ -463,7 +463,7 @@ Partial Public Class ACDConfigurationForm
         Try
             Dim number As Integer
             If Integer.TryParse(WaitTimeThresholdValue.Text, number) Then
-                HasChanges = Not (number = SkillConfiguration.WaitTimeThreshold)
+                If Not (number = SkillConfiguration.WaitTimeThreshold) Then HasChanges = True
             Else
                 ' Non-numeric text becomes 90, and the re-raised event then compares 90 with the
                 ' stored WaitTimeThreshold.
@@ -479,7 +479,7 @@ Partial Public Class ACDConfigurationForm
         Try
             Dim number As Integer
             If Integer.TryParse(MaxCallsWaitingValue.Text, number) Then
-                HasChanges = Not (number = SkillConfiguration.MaxConversationsWaiting)
+                If Not (number = SkillConfiguration.MaxConversationsWaiting) Then HasChanges = True
             Else
                 ' Non-numeric text becomes 0, and the re-raised event then compares 0 with the
                 ' stored MaxConversationsWaiting.
@@ -495,7 +495,7 @@ Partial Public Class ACDConfigurationForm
         Try
             Dim number As Integer
             If Integer.TryParse(Call_WrapupTimeValue.Text, number) Then
-                HasChanges = Not (number = SkillConfiguration.Call_WrapupTime)
+                If Not (number = SkillConfiguration.Call_WrapupTime) Then HasChanges = True
             Else
                 ' Non-numeric text becomes 0, and the re-raised event then compares 0 with the
                 ' stored Call_WrapupTime.
