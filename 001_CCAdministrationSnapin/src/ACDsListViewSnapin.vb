@@ -52,8 +52,8 @@ Public Class ACDsListViewSnapin
             AddHandler AdminAPI.ACDs.Reset, AddressOf countChanged
             AddHandler AdminAPI.ACDs.ValueAdded, AddressOf countChanged
             ' ValueChanged passes ValueEventArgs(Of DisplayACD), so it needs the Refresh
-            ' signature. All other sources go to handlers taking EventArgs. Every handler only
-            ' wakes the updater.
+            ' signature. All other sources go to handlers taking EventArgs. Refresh also asks
+            ' for a full pass; the other handlers only wake the updater.
             AddHandler AdminAPI.ACDs.ValueChanged, AddressOf Me.Refresh
             AddHandler AdminAPI.ACDs.ValueRemoved, AddressOf countChanged
             AddHandler AdminAPI.AgentConfigChanged, AddressOf countChanged
@@ -133,7 +133,7 @@ Public Class ACDsListViewSnapin
                                     ' A full pass recomputes every supported field. Other
                                     ' passes recompute only the live counters in
                                     ' ShortColumnList, so names, open flags and routing group
-                                    ' change on screen only after On_Show.
+                                    ' change on screen only after On_Show or a queue change.
                                     ExpressionTable.ParallelUpdateDataByColumn(LongColumnList)
                                 Else
                                     ExpressionTable.ParallelUpdateDataByColumn(ShortColumnList)
@@ -170,6 +170,7 @@ Public Class ACDsListViewSnapin
     End Sub
 
     Private Sub Refresh(ByVal sender As Object, ByVal e As ValueEventArgs(Of DisplayACD))
+        needFullUpdate = True
         UpdateEvent.Set()
     End Sub
 
@@ -201,7 +202,7 @@ Public Class ACDsListViewSnapin
                     ' Routing group values of zero or below mean no group and show as blank.
                     ' Positive values are looked up by their string form.
                     If CInt(e.CellValue) > 0 Then
-                        e.DisplayText = AdminAPI.RoutingGroups.TryGetValue(CStr(e.CellValue)).Name
+                        e.DisplayText = If(AdminAPI.RoutingGroups.TryGetValue(CStr(e.CellValue))?.Name, "")
                     Else
                         e.DisplayText = ""
                     End If
@@ -399,6 +400,7 @@ Public Class ACDsListViewSnapin
                                               End Sub)
         ' The updater starts before any data source exists. It does nothing for the table
         ' until CreateExpressionTable has set ExpressionTable and the view is visible.
+        t1.IsBackground = True
         t1.Start()
     End Sub
 
