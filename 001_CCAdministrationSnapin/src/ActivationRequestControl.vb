@@ -244,7 +244,6 @@ Public Class ActivationRequestControl
             Me.ResellerTB.Text = c.Reseller
             Me.StreetTB.Text = c.Street
             Me.NumberTB.Text = c.StreetNumber
-            Me.TitleCB.SelectedText = c.Title
             Me.WWWTB.Text = c.Website
             Me.ZIPTB.Text = c.ZIPCode
         Catch ex As Exception
@@ -303,19 +302,19 @@ Public Class ActivationRequestControl
             Case GetActivationRequestResult.Successfully
                 ' The customer is rebuilt from the boxes here only to name the file. It reflects
                 ' the texts at the time of the reply.
-                Dim c = CreateCustomer()
-                Dim d As New SaveFileDialog With {
-                    .Filter = "Activation Request (*.slf)|*.slf",
-                    .FileName = $"{GetActivationRequestFileName(c)}.slf",
-                    .FilterIndex = 1,
-                    .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.Desktop,
-                    .Title = Localizer.Localize("Save"),
-                    .CheckFileExists = False,
-                    .CheckPathExists = True
-                }
                 ' The dialog must be shown on the UI thread. False overwrites an existing file
                 ' instead of appending.
                 Me.InvokeIfRequired(Sub()
+                                        Dim c = CreateCustomer()
+                                        Dim d As New SaveFileDialog With {
+                                            .Filter = "Activation Request (*.slf)|*.slf",
+                                            .FileName = $"{GetActivationRequestFileName(c)}.slf",
+                                            .FilterIndex = 1,
+                                            .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.Desktop,
+                                            .Title = Localizer.Localize("Save"),
+                                            .CheckFileExists = False,
+                                            .CheckPathExists = True
+                                        }
                                         If d.ShowDialog = Windows.Forms.DialogResult.OK Then
                                             Using s As New StreamWriter(d.FileName, False)
                                                 s.WriteLine(e.Data)
@@ -516,14 +515,14 @@ Public Class ActivationRequestControl
 #Region "Click and Validating events "
 
     Private Sub CompanyNameTB_Click(sender As Object, e As EventArgs) Handles CompanyNameTB.GotFocus
-        If CompanyNameTB.Text = Localizer.Localize("Company") Then
+        If CompanyNameTB.Text = Localizer.Localize("CompanyName") Then
             CompanyNameTB.Text = String.Empty
         End If
         checkSaveBTNState()
     End Sub
     Private Sub CompanyNameTB_Validating(sender As Object, e As CancelEventArgs) Handles CompanyNameTB.Validating
         If CompanyNameTB.Text = String.Empty Then
-            CompanyNameTB.Text = Localizer.Localize("Company")
+            CompanyNameTB.Text = Localizer.Localize("CompanyName")
         End If
         checkSaveBTNState()
     End Sub
@@ -655,14 +654,14 @@ Public Class ActivationRequestControl
     End Sub
 
     Private Sub PhoneTB_Click(sender As Object, e As EventArgs) Handles PhoneTB.GotFocus
-        If PhoneTB.Text = Localizer.Localize("Phone") Then
+        If PhoneTB.Text = Localizer.Localize("PhoneNumber") Then
             PhoneTB.Text = String.Empty
         End If
         checkSaveBTNState()
     End Sub
     Private Sub PhoneTB_Validating(sender As Object, e As EventArgs) Handles PhoneTB.LostFocus
         If PhoneTB.Text = String.Empty Then
-            PhoneTB.Text = Localizer.Localize("Phone")
+            PhoneTB.Text = Localizer.Localize("PhoneNumber")
         End If
         checkSaveBTNState()
     End Sub
