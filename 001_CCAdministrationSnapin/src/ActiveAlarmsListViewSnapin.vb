@@ -89,6 +89,7 @@ Public Class ActiveAlarmsListViewSnapin
             ' Cleared before the hit test, so a click outside any row leaves nothing for a
             ' later menu action.
             ContextMenu_SelectedAlarms.Clear()
+            AlarmFiredContext = Nothing
 
             ContextMenu = e.Menu
             ' Selecting the clicked row first puts it into GetSelectedRows below.
@@ -102,6 +103,7 @@ Public Class ActiveAlarmsListViewSnapin
                     ContextMenu_SelectedAlarms.Add(AlarmFiredContext)
 
                     For Each ri As Integer In ListViewControl.GetSelectedRows
+                        If ri < 0 Then Continue For
                         Dim newalarm As Struct_Alarm = AdminAPI.Alarms(ListViewControl.GetDataSourceRowIndex(ri))
                         ' The clicked row is also selected, so without this check its alarm
                         ' would appear twice and be closed twice.
