@@ -239,6 +239,20 @@ Public Class ActivitiesListViewSnapin
 
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Activities.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.Activities.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Activities.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Activities.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(ByVal sender As Object, ByVal e As VellaTo.ValueEventArgs(Of GeneralDefinitions.Struct_Activity))
 
         ' The activity may already be gone from the collection; without this check IndexOf returns
