@@ -163,7 +163,7 @@ Public Class ActivityForm
             ' check, if the form data has changed and 
             ' if an activitytype is assigned..
 
-            If CancelClicked = False AndAlso Me.NameValue.Text <> "" Then
+            If CancelClicked = False AndAlso HasChanges AndAlso Me.NameValue.Text <> "" Then
                 Try
                     Me.BeginInvokeIfRequired(Sub()
                                                  Try
@@ -195,8 +195,10 @@ Public Class ActivityForm
                 Catch ex As Exception
                     AdminTrace.Error(ex)
                 Finally
-                    ' The form is disposed whether or not the prompt ran or failed.
-                    Me.Dispose()
+                    ' The form is disposed unless the prompt kept it open.
+                    If Not e.Cancel Then
+                        Me.Dispose()
+                    End If
                 End Try
 
             Else
@@ -234,6 +236,7 @@ Public Class ActivityForm
 
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
 	End Sub
 
