@@ -28,8 +28,10 @@ Public Class AdministratorProfileForm
 
                 ' Only name and description are compared here, and HasChanges is combined with Or
                 ' so an earlier True stays True.
-                HasChanges = HasChanges Or NameValue.Text <> AdministratorProfile.Name
-                HasChanges = HasChanges Or DescriptionValue.Text <> AdministratorProfile.Description
+                If AdministratorProfile IsNot Nothing Then
+                    HasChanges = HasChanges Or NameValue.Text <> AdministratorProfile.Name
+                    HasChanges = HasChanges Or DescriptionValue.Text <> AdministratorProfile.Description
+                End If
 
                 ' A new profile always prompts, even if nothing was edited, because it has never
                 ' been stored.
@@ -60,6 +62,7 @@ Public Class AdministratorProfileForm
                             e.Cancel = False
 
                     End Select
+                    saveform.Dispose()
 
 
                 Else
