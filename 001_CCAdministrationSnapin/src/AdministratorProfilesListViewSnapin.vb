@@ -303,7 +303,9 @@ Public Class AdministratorProfilesListViewSnapin
                 ContextMenu_SelectedAdministratorProfiles.Add(AssignedPermissionProfile)
             Next
 
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Admin_ProfileConfiguration) = Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
 
         Catch ex As Exception
             Trace.Error(ex)
