@@ -66,6 +66,9 @@ Public Class Backup
 
     Private Sub BTNDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Delete.Click
         Dim MSG As VellaTo.AdministratorMessaging.MSG_Admin_Delete_Backup
+        If BackupFiles.SelectedItem Is Nothing Then
+            Return
+        End If
         ' Each click replaces Info, so only the latest InfoForm is closed when this form closes.
         Info = New InfoForm(Server, 300)
         Info.Text = Localizer.Localize("Delete")
@@ -96,19 +99,23 @@ Public Class Backup
     ''' FormClosed.
     ''' </summary>
     Private Sub server_OnBackupDeleted(ByVal sender As Object, ByVal e As DatabaseBackupEventArgs) Handles Server.DatabaseBackupDeleted
-        Try
-            Me.Close()
-        Catch ex As Exception
-            VellaTo.GeneralTrace.Trace.Error(ex)
-        End Try
+        Me.BeginInvokeIfRequired(Sub()
+                                     Try
+                                         Me.Close()
+                                     Catch ex As Exception
+                                         VellaTo.GeneralTrace.Trace.Error(ex)
+                                     End Try
+                                 End Sub)
     End Sub
 
     Private Sub server_OnBackupRestored(ByVal sender As Object, ByVal e As DatabaseBackupEventArgs) Handles Server.DatabaseBackupRestored
-        Try
-            Me.Close()
-        Catch ex As Exception
-            VellaTo.GeneralTrace.Trace.Error(ex)
-        End Try
+        Me.BeginInvokeIfRequired(Sub()
+                                     Try
+                                         Me.Close()
+                                     Catch ex As Exception
+                                         VellaTo.GeneralTrace.Trace.Error(ex)
+                                     End Try
+                                 End Sub)
     End Sub
 
     Private Sub BTNClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Close.Click
