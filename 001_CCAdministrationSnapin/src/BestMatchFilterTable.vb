@@ -53,7 +53,7 @@ Public Class BestMatchFilterTable
                         End If
                         ' A row missing its filter or its relevance is left out and does not stop
                         ' the read.
-                        If Not IsDBNull(row("BestMatchFilter")) AndAlso Not IsDBNull(row("FilterRelevance")) Then
+                        If Not IsDBNull(row("Language")) AndAlso Not IsDBNull(row("BestMatchFilter")) AndAlso Not IsDBNull(row("FilterRelevance")) Then
                             Dim dpl As New struct_BoilerPlateFilterEntry
                             dpl.Filter = CType(row("BestMatchFilter"), String)
                             dpl.Relevance = CType(row("FilterRelevance"), Integer)
