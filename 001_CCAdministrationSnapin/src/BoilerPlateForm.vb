@@ -188,6 +188,7 @@ Public Class BoilerPlateForm
                     Me.SkillSelectTable.ActivatedSkills = .SkillChannelMap
                     BestMatchFilterTable.BestMatchFilters = .BestMatchFilterList
                 End With
+                LanguageComboBox_SelectedIndexChanged(Nothing, Nothing)
             Else
                 SkillSelectTable.ActivatedSkills = Nothing
                 BestMatchFilterTable.BestMatchFilters = Nothing
@@ -205,7 +206,7 @@ Public Class BoilerPlateForm
         End Try
     End Sub
 
-    Private Sub LanguageComboBox_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LanguageComboBox.Click
+    Private Sub LanguageComboBox_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LanguageComboBox.Click, LanguageComboBox.Enter
         Try
             If LanguageComboBox.SelectedItem IsNot Nothing Then
                 Dim Lang As VellaTo.GeneralDefinitions.Struct_Language = CType(LanguageComboBox.SelectedItem, VellaTo.GeneralDefinitions.Struct_Language)
