@@ -307,7 +307,9 @@ Public Class BoilerPlatesListViewSnapin
                 ContextMenu_SelectedBoilerPlates.Add(bp)
             Next
 
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.BoilerPlate_Configuration) = Permissions.Base.Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             Trace.Error(ex)
         End Try
