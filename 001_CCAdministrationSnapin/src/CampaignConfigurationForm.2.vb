@@ -33,7 +33,7 @@ Partial Public Class CampaignConfigurationForm
 
             ' The branch below keys on the source type the campaign arrived with, not on what the
             ' combo box currently shows.
-            lastDataSourceType = m_CampaignConfiguration.ContactDatasourceType
+            If m_CampaignConfiguration IsNot Nothing Then lastDataSourceType = m_CampaignConfiguration.ContactDatasourceType
 
             Try
 
