@@ -12,8 +12,8 @@ Partial Public Class CampaignConfigurationForm
             CreateDSNString(False)
             SaveContactData()
 
-            ' Every setting from here on is written into _Campaign, but the save call at the end
-            ' passes CampaignConfiguration.
+            ' Every setting from here on is written into _Campaign, and the save call at the end
+            ' passes _Campaign.
             Dim _Campaign As GeneralDefinitions.Struct_Campaign = CampaignConfiguration
 
             _Campaign.ContactDatasourceType = lastDataSourceType
@@ -190,9 +190,8 @@ Partial Public Class CampaignConfigurationForm
             Else
                 _Campaign.WarnConversationTime = 0
             End If
-            ' CInt throws on empty or non-numeric text. That ends the save here: no later setting
-            ' is applied and nothing is sent.
-            _Campaign.AbandonThresholdPercent = CInt(AbandonThresholdPercentValue.Text)
+            ' Empty or non-numeric text is saved as 0.
+            Int32.TryParse(AbandonThresholdPercentValue.Text, _Campaign.AbandonThresholdPercent)
 
             ' The redial timings fall back to 600 seconds (10 minutes) on a negative span, not to
             ' 0 like the timings above.
@@ -255,7 +254,7 @@ Partial Public Class CampaignConfigurationForm
             Next
 
             ' This is reached only if every step above succeeded.
-            AdminAPI.Request_Admin_Save_Campaign(CampaignConfiguration)
+            AdminAPI.Request_Admin_Save_Campaign(_Campaign)
 
             '- free resources
             _Campaign = Nothing
