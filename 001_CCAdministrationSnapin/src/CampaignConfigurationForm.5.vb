@@ -157,6 +157,7 @@ Partial Public Class CampaignConfigurationForm
 
                         NumberToPresentValue.Text = .NumberToPresent
 
+                        If .RedialTimeAtNoAgent = 0 Then .RedialTimeAtNoAgent = 600
                         If .RedialTimeAtNoAgent >= 0 Then
                             RedialTimeAtNoAgentValue.EditTimeSpan = New TimeSpan(0, 0, .RedialTimeAtNoAgent)
                         Else
@@ -228,7 +229,6 @@ Partial Public Class CampaignConfigurationForm
                         DistributionStrategy.AgentActivity = .TotalActivityTimeWeight
                         DistributionStrategy.AgentWrapup = .TotalWrapupTimeWeight
                         DistributionStrategy.AgentActiviyComposition = .AgentActivityStrategyComposition
-                        If .RedialTimeAtNoAgent = 0 Then .RedialTimeAtNoAgent = 600
                         ' Index 1 means dialing on holidays and index 0 means no dialing. The
                         ' order of the radio items must match.
                         If .DialOnHoliday Then
