@@ -76,10 +76,9 @@ Partial Public Class CampaignConfigurationForm
                         Else
                             SetControlState(DTMFGrid, LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.PowerDialerPerformanceSettings, CampaignConfiguration.ID).Permission)
                         End If
-                        ' Broadcast campaigns reset the media stream mode to its first entry on
-                        ' every pass through this method, overwriting whatever was selected
-                        ' before, and then always enable it.
-                        MediastreamModeCB.SelectedIndex = 0
+                        ' Broadcast campaigns default the media stream mode to its first entry
+                        ' only when nothing is selected yet, and then always enable it.
+                        If MediastreamModeCB.SelectedIndex < 0 Then MediastreamModeCB.SelectedIndex = 0
                         SetControlState(MediastreamModeCB, Permission.Full)
                         SetControlState(MediastreamModeLBL, Permission.Full)
                     Else
