@@ -250,7 +250,11 @@ Partial Public Class CampaignConfigurationForm
                 Next
                 ' Changing the selection raises TablesCB_SelectedIndexChanged, which requests the
                 ' fields of that table.
-                TablesCB.SelectedItem = CampaignConfiguration.TableName
+                If TablesCB.Properties.Items.Contains(CampaignConfiguration.TableName) Then
+                    TablesCB.SelectedItem = CampaignConfiguration.TableName
+                ElseIf Not String.IsNullOrEmpty(FirstTable) Then
+                    TablesCB.SelectedItem = FirstTable
+                End If
             Catch ex As Exception
                 ErrorOcured = True
             End Try
@@ -433,7 +437,10 @@ Partial Public Class CampaignConfigurationForm
     Private Sub CampaignFields_CellMouseDoubleClick(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowCellClickEventArgs) Handles CampaignFieldsGridView.RowCellClick
         Try
 
-            ' A single click on any cell clears that row's source field.
+            ' A double click on any cell clears that row's source field.
+            If e.Clicks < 2 Then
+                Exit Sub
+            End If
             CurrentRow = e.RowHandle
             Dim thisCampaignFieldGridRow As DataRowView = CampaignFieldsGridView.GetRow(CurrentRow)
             thisCampaignFieldGridRow.Row("SourceField") = Nothing
