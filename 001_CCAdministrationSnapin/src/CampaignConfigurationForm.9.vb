@@ -62,7 +62,7 @@ Partial Public Class CampaignConfigurationForm
                                      ' takes the second branch. That branch reloads contact data
                                      ' before the profile is applied.
                                      If Success = TriState.False Then
-                                         MsgBox(Localizer.Localize("DatabaseCheckSuccess") & vbCrLf & Localizer.Localize("ErrorMessage:"))
+                                         MsgBox(Localizer.Localize("ErrorMessage:") & " " & ErrorMessage)
                                      Else
                                          MsgBox(Localizer.Localize("DatabaseCheckSuccess"))
                                          ReadDataToForm()
@@ -213,7 +213,7 @@ Partial Public Class CampaignConfigurationForm
             ' Non-numeric text leaves HasChanges as it was. A number flags a change only when it
             ' differs from the stored wrap-up time.
             If Integer.TryParse(WrapupTimeValue.Text, I) Then
-                HasChanges = I <> CampaignConfiguration.WrapupTime
+                If I <> CampaignConfiguration.WrapupTime Then HasChanges = True
             End If
         Catch
             ' Setting Text raises this handler again; "0" parses, so it does not loop.
@@ -280,7 +280,9 @@ Partial Public Class CampaignConfigurationForm
 
     Private Sub BroadcastAudioSELECT_Click(sender As Object, e As EventArgs) Handles BroadcastAudioSELECT.Click
         Try
-            CampaignConfiguration.BroadcastAudio = LoadAudioFile()
+            Dim NewAudio As AudioFile = LoadAudioFile()
+            If NewAudio Is Nothing Then Return
+            CampaignConfiguration.BroadcastAudio = NewAudio
             BroadcastAudioEB.EditValue = CampaignConfiguration.BroadcastAudio.Name
         Catch ex As Exception
             AdminTrace.Error(ex)
@@ -289,7 +291,9 @@ Partial Public Class CampaignConfigurationForm
 
     Private Sub ConnectWaitAudioSELECT_Click(sender As Object, e As EventArgs) Handles ConnectWaitAudioSELECT.Click
         Try
-            CampaignConfiguration.ConnectWaitAudio = LoadAudioFile()
+            Dim NewAudio As AudioFile = LoadAudioFile()
+            If NewAudio Is Nothing Then Return
+            CampaignConfiguration.ConnectWaitAudio = NewAudio
             ConnectWaitAudioEB.EditValue = CampaignConfiguration.ConnectWaitAudio.Name
         Catch ex As Exception
             AdminTrace.Error(ex)
