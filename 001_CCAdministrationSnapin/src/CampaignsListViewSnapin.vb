@@ -56,6 +56,7 @@ Public Class CampaignsListViewSnapin
                                                       AdminTrace.Error(ex)
                                                   End Try
                                               End Sub)
+        objThread.IsBackground = True
         objThread.Start()
 
     End Sub
@@ -179,7 +180,7 @@ Public Class CampaignsListViewSnapin
                             For Each Camp In AdminAPI.Campaigns.ToList
                                 If Camp IsNot Nothing Then
                                     Camp.Holiday = CampaignonHoliday(Camp)
-                                    ExpressionTable.ParallelUpdateData()
+                                    If ExpressionTable IsNot Nothing Then ExpressionTable.ParallelUpdateData()
                                 End If
                             Next
 
@@ -344,8 +345,10 @@ Public Class CampaignsListViewSnapin
 
                             ' The settings are sent to every selected campaign ID in one request,
                             ' and then the copy source is cleared.
-                            AdminAPI.Request_Admin_Copy_CampaignSettings(CopyFromCampaign.ID, ToIDs(ContextMenu_SelectedCampaigns))
-                            CopyFromCampaign = Nothing
+                            If CopyFromCampaign IsNot Nothing Then
+                                AdminAPI.Request_Admin_Copy_CampaignSettings(CopyFromCampaign.ID, ToIDs(ContextMenu_SelectedCampaigns))
+                                CopyFromCampaign = Nothing
+                            End If
 
                         Case "OPEN".ToUpper
                             ManualOpen(Campaign)
