@@ -125,7 +125,9 @@ Public Class CleanDatabaseForm
             Me.LanguagesListBox.ResumeLayout()
 
         Catch ex As Exception
-            'Ignore but continue
+            'Report the error and block the cleanup, since the lists may be incomplete
+            Me.BTN_OK.Enabled = False
+            MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Me.Cursor = Cursors.Default
         End Try
