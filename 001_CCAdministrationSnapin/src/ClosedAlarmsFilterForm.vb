@@ -43,6 +43,9 @@ Public Class ClosedAlarmsFilterForm
     End Property
 
     Private Sub BTNOK_Click(sender As Object, e As EventArgs) Handles BTNOK.Click
+        If Severity Is Nothing Then
+            Return
+        End If
         AdminAPI.Request_Closed_Alarms(Number, Severity.Severity)
         Close()
     End Sub
