@@ -287,6 +287,7 @@ Public Class ContactClassesListViewSnapin
     ''' </summary>
     Private Sub ListViewSnapin_DelPressed(sender As Object, e As EventArgs) Handles Me.DelPressed
         Try
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.ContactClass_Configuration) <> Permission.Full Then Exit Sub
             ContextMenu_SelectedConversationClasses.Clear()
 
             For Each rowHandle In GetSelectedRowHandles()
