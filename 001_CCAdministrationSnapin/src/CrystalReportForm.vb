@@ -163,8 +163,8 @@ Public Class CrystalReportForm
                 ' The rendered file's bytes are read into the report before the file is deleted,
                 ' so the content is held in memory before the file is removed.
                 Dim filename As String = Reporting.GetFileName
-                .SerializedReportFile = My.Computer.FileSystem.ReadAllBytes(filename)
                 If My.Computer.FileSystem.FileExists(filename) Then
+                    .SerializedReportFile = My.Computer.FileSystem.ReadAllBytes(filename)
                     My.Computer.FileSystem.DeleteFile(filename)
                 End If
             End With
@@ -172,6 +172,7 @@ Public Class CrystalReportForm
 
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
