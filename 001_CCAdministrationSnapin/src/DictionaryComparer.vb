@@ -26,7 +26,7 @@ Public Class DictionaryComparer(Of T)
                 End If
             End If
         Catch ex As Exception
-
+            Return False
         End Try
         Return True
     End Function
@@ -53,7 +53,7 @@ Public Class DictionaryComparer(Of T)
                 End If
             End If
         Catch ex As Exception
-
+            Return False
         End Try
         Return True
     End Function
@@ -79,7 +79,7 @@ Public Class DictionaryComparer(Of T)
                 End If
             End If
         Catch ex As Exception
-
+            Return False
         End Try
         Return True
     End Function
@@ -106,7 +106,7 @@ Public Class DictionaryComparer(Of T)
                 End If
             End If
         Catch ex As Exception
-
+            Return False
         End Try
         Return True
     End Function
