@@ -33,11 +33,11 @@ Public Module Helpers
 
                 AdminTrace.Info("Load PBX Link from: ", Path, "\PBXLinks\", pbx, "\PBXLink_", pbx, ".dll")
 
-                Dim ass As Assembly = Assembly.LoadFile(assFile)
+                Dim ass As Assembly = Assembly.LoadFrom(assFile)
                 System.AppDomain.CurrentDomain.ClearPrivatePath()
                 ' The private path is cleared first, so only the chosen plug-in folder is
                 ' searched.
-                System.AppDomain.CurrentDomain.AppendPrivatePath(String.Format("{0}\PBXLinks\{1}", System.AppDomain.CurrentDomain.BaseDirectory, pbx))
+                System.AppDomain.CurrentDomain.AppendPrivatePath(String.Format("{0}\PBXLinks\{1}", Path, pbx))
 
                 For Each t As Type In ass.GetTypes
                     If t.IsClass Then
