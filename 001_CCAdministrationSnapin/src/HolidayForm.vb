@@ -65,6 +65,7 @@ Public Class HolidayForm
         Try
             ' Clearing the WithEvents field also detaches any handlers bound to it.
             AdminAPI = Nothing
+            Dispose()
         Catch ex As Exception
             CCAdministrationShared.SharedFunctions.AdminTrace.Error(ex)
         End Try
@@ -91,7 +92,11 @@ Public Class HolidayForm
                                                      Case DialogResult.No
                                                          e.Cancel = False
                                                      Case DialogResult.OK
-                                                         SaveHoliday()
+                                                         Try
+                                                             SaveHoliday()
+                                                         Catch
+                                                             e.Cancel = True
+                                                         End Try
                                                      Case DialogResult.Abort
                                                          e.Cancel = True
                                                  End Select
@@ -103,8 +108,6 @@ Public Class HolidayForm
             End If
         Catch ex As Exception
             CCAdministrationShared.SharedFunctions.AdminTrace.Error(ex)
-        Finally
-            Dispose()
         End Try
 
     End Sub
@@ -118,6 +121,7 @@ Public Class HolidayForm
             AdminAPI.Request_Admin_Save_Holiday(HolidayCalendar)
         Catch ex As Exception
             CCAdministrationShared.SharedFunctions.AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
@@ -278,10 +282,10 @@ Public Class HolidayForm
             Next
 
             For Each Holiday As Holiday In holidays
-                ' The window runs from one second before the holiday's date to one second before
+                ' The window runs from the start of the holiday's date to one second before
                 ' the next day, so any appointment already touching that day makes the import skip
                 ' the holiday; HCount counts only the ones actually added.
-                Dim AP As DevExpress.XtraScheduler.Appointment = TempSchedule.Appointments.GetAppointmentsExpandingPatterns(New TimeInterval(Holiday.Date.AddSeconds(-1), Holiday.Date.AddDays(1).AddSeconds(-1))).FirstOrDefault
+                Dim AP As DevExpress.XtraScheduler.Appointment = TempSchedule.Appointments.GetAppointmentsExpandingPatterns(New TimeInterval(Holiday.Date, Holiday.Date.AddDays(1).AddSeconds(-1))).FirstOrDefault
                 If AP Is Nothing Then
                     Dim AP2 As DevExpress.XtraScheduler.Appointment = TempSchedule.CreateAppointment(AppointmentType.Normal)
                     With AP2
@@ -299,12 +303,12 @@ Public Class HolidayForm
             ' The finished schedule replaces the calendar's schedule on the UI thread.
             Me.InvokeIfRequired(Sub()
                                     Try
-                                        OpenHoursCalendar.Schedule.BeginUpdate()
+                                        TempSchedule.BeginUpdate()
                                         OpenHoursCalendar.Schedule = TempSchedule
                                     Catch ex As Exception
                                         GeneralTrace.Trace.Error(ex)
                                     Finally
-                                        OpenHoursCalendar.Schedule.EndUpdate()
+                                        TempSchedule.EndUpdate()
                                     End Try
                                 End Sub)
 
