@@ -63,7 +63,11 @@ Public Class LanguageForm
                                         e.Cancel = False
                                         Exit Select
                                     Case DialogResult.OK
-                                        Me.SaveLanguage()
+                                        Try
+                                            Me.SaveLanguage()
+                                        Catch
+                                            e.Cancel = True
+                                        End Try
                                         Exit Select
                                     Case DialogResult.Abort
                                         e.Cancel = True
@@ -79,7 +83,7 @@ Public Class LanguageForm
         Catch ex As Exception
             AdminTrace.Error(ex)
         Finally
-            Me.Dispose()
+            If Not e.Cancel Then Me.Dispose()
         End Try
     End Sub
 
@@ -134,8 +138,8 @@ Public Class LanguageForm
         Try
             SaveLanguage()
             HasChanges = False
-            ' This stops FormClosing from asking to save again. SaveLanguage catches its own
-            ' errors, so the form closes even when saving throws.
+            ' This stops FormClosing from asking to save again. SaveLanguage passes its errors
+            ' on, so the form stays open when saving throws.
             CancelClicked = True
             Me.Close()
         Catch ex As Exception
@@ -224,6 +228,8 @@ Public Class LanguageForm
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
+            XtraMessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         End Try
     End Sub
 
@@ -237,6 +243,7 @@ Public Class LanguageForm
 
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
@@ -249,6 +256,7 @@ Public Class LanguageForm
 
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
