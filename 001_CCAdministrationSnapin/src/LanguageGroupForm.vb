@@ -38,6 +38,8 @@ Public Class LanguageGroupForm
     ''' </summary>
     Private CancelClicked As Boolean = False
 
+    Private SaveFailed As Boolean = False
+
     Private Info As InfoForm = New InfoForm(AdminAPI, 300)
 
 #End Region
@@ -135,6 +137,7 @@ Public Class LanguageGroupForm
     ''' </summary>
     Private Sub SaveConfig()
         Try
+            Me.SaveFailed = False
             If Me.IsNew Then
                 Me.LanguageGroup = New Struct_LanguageGroup
             End If
@@ -188,6 +191,7 @@ Public Class LanguageGroupForm
             Me.AdminAPI.Request_Admin_Save_LanguageGroup(Me.LanguageGroup, AllAgents)
 
         Catch ex As Exception
+            Me.SaveFailed = True
             SharedFunctions.AdminTrace.Error(ex)
         End Try
     End Sub
@@ -223,6 +227,7 @@ Public Class LanguageGroupForm
                                 e.Cancel = True
                             Case DialogResult.OK
                                 Me.SaveConfig()
+                                If Me.SaveFailed Then e.Cancel = True
 
                         End Select
                     End Sub)
@@ -272,6 +277,7 @@ Public Class LanguageGroupForm
         Try
 
             Me.SaveConfig()
+            If Me.SaveFailed Then Return
 
             Me.HasChanges = False
             ' Prevents the FormClosing handler from asking to save a second time.
@@ -315,16 +321,15 @@ Public Class LanguageGroupForm
                     If Agent.LanguageGroups.Length > 0 And Me.LanguageGroup Is Nothing = False Then
                         Try
                             For Each strGroupID As String In Agent.LanguageGroups.Split(CChar(","))
-                                ' A non-numeric entry makes CInt throw. The inner catch logs it,
-                                ' and the agent is then left out of the available list.
-                                Dim ID As Int32 = CInt(strGroupID)
+                                ' Entries that are not numeric are skipped here rather than throwing.
+                                Dim ID As Int32
 
-                                ' There is no Exit For, so a repeated ID such as "5,5" adds the
-                                ' agent to the selected list twice.
-                                If ID = LanguageGroup.ID Then
+                                ' The loop stops at the first match, so a repeated ID such as "5,5"
+                                ' adds the agent to the selected list once.
+                                If Int32.TryParse(strGroupID, ID) AndAlso ID = LanguageGroup.ID Then
                                     AgentsA.Add(Agent)
                                     IsIn = True
-
+                                    Exit For
                                 End If
 
                             Next
