@@ -81,8 +81,10 @@ Public Class LanguageGroupsListViewSnapin
                     ' A single request pastes onto every selected group's ID. Clearing the source
                     ' afterwards makes the menu offer Copy again instead of Paste.
                     Case "PASTEPROPERTIES"
-                        AdminAPI.Request_Admin_Copy_LanguageGroupSettings(CopyFromLanguageGroup.ID, VellaTo.GeneralFunctions.ToIDs(ContextMenu_SelectedLanguageGroups))
-                        CopyFromLanguageGroup = Nothing
+                        If CopyFromLanguageGroup IsNot Nothing Then
+                            AdminAPI.Request_Admin_Copy_LanguageGroupSettings(CopyFromLanguageGroup.ID, VellaTo.GeneralFunctions.ToIDs(ContextMenu_SelectedLanguageGroups))
+                            CopyFromLanguageGroup = Nothing
+                        End If
                 End Select
             Next
 
