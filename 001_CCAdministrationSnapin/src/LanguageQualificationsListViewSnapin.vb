@@ -315,6 +315,20 @@ Public Class LanguageQualificationsListViewSnapin
         End If
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler Me.AdminAPI.LanguageQualifications.Reset, AddressOf CountChanged
+            RemoveHandler Me.AdminAPI.LanguageQualifications.ValueAdded, AddressOf CountChanged
+            RemoveHandler Me.AdminAPI.LanguageQualifications.ValueChanged, AddressOf Refresh
+            RemoveHandler Me.AdminAPI.LanguageQualifications.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Repaintet auf Datenbankänderung
     ''' </summary>
