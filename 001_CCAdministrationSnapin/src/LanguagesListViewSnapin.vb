@@ -286,7 +286,9 @@ Public Class LanguagesListViewSnapin
                 Dim l As VellaTo.GeneralDefinitions.Struct_Language = AdminAPI.Languages(ListViewControl.GetDataSourceRowIndex(Sel))
                 _contextMenu_SelectedLanguages.Add(l)
             Next
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Configuration) = Permissions.Base.Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             Trace.Error(ex)
         End Try
