@@ -13,7 +13,7 @@ Public Class ListHolidayCountries
             Me.CountryLBL.Text = wellevex.Localization.Localizer.Localize("SelectCountries")
             Me.BtnOK.Text = wellevex.Localization.Localizer.Localize("OK")
             Me.BtnCancel.Text = wellevex.Localization.Localizer.Localize("Cancel")
-            Dim sr As StreamReader = System.IO.File.OpenText(File)
+            Using sr As StreamReader = System.IO.File.OpenText(File)
             ' The body runs once before EndOfStream is tested. On an empty file ReadLine returns
             ' Nothing, which equals String.Empty here, so no entry is added.
             Do
@@ -33,6 +33,7 @@ Public Class ListHolidayCountries
                 End If
 
             Loop Until sr.EndOfStream
+            End Using
         Catch ex As Exception
             SharedFunctions.AdminTrace.Error(ex)
         End Try
