@@ -74,6 +74,7 @@ Public Class ListViewControl
             ' Adds an unbound picture column at position 0, 20 wide and fixed. The host supplies
             ' its values through CustomUnboundColumnData, and its text is blanked in
             ' CustomDrawCell.
+            If Me.ListView.Columns.ColumnByFieldName("Image") Is Nothing Then
             With Me.ListView.Columns.AddField("Image")
                 .VisibleIndex = 0
                 .UnboundType = DevExpress.Data.UnboundColumnType.[Object]
@@ -99,6 +100,7 @@ Public Class ListViewControl
                 .ShowButtonMode = DevExpress.XtraGrid.Views.Base.ShowButtonModeEnum.ShowOnlyInEditor
 
             End With
+            End If
         End Set
     End Property
 
@@ -198,14 +200,14 @@ Public Class ListViewControl
     End Sub
 
     ''' <summary>
-    ''' Runs on its own thread and never leaves the loop. Each pass waits for UpdateEvent or for
+    ''' Runs on its own background thread and leaves the loop once the control is disposed. Each pass waits for UpdateEvent or for
     ''' 1000 ms, whichever comes first, so the view refreshes at least once a second while
     ''' UpdatingEnabled is True. The inner Try stops one failed pass from ending the loop.
     ''' </summary>
     Private Sub Updater()
         Try
 
-            Do While True
+            Do While Not Me.IsDisposed
 
                 Try
                     UpdateEvent.WaitOne(1000)
@@ -558,6 +560,7 @@ Public Class ListViewControl
                                                       End Try
                                                   End Sub)
 
+        updaterThread.IsBackground = True
         updaterThread.Start()
     End Sub
 
