@@ -470,6 +470,7 @@ Public Class PerformanceIndicatorsListViewSnapin
             Else
                 m.CreateMIBFile(f.FileName, False)
                 WriteObjectsToMIB(m)
+                m.CloseMIBFile(False)
             End If
         End If
     End Sub

@@ -30,10 +30,11 @@ Namespace SNMP
         End Sub
 
         ''' <summary>
-        ''' Call once, after the last object, because it writes END and then closes the writer.
+        ''' Call once, after the last object, because it writes END (unless CreateTail is False) and then
+        ''' closes the writer.
         ''' </summary>
-        Public Sub CloseMIBFile()
-            CreateMIBFileTail()
+        Public Sub CloseMIBFile(Optional ByVal CreateTail As Boolean = True)
+            If CreateTail Then CreateMIBFileTail()
             MIBFile.Close()
         End Sub
 
