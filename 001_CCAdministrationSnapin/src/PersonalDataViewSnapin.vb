@@ -24,6 +24,16 @@ Public Class PersonalDataViewSnapin
         End Try
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        Try
+            If TypeOf Api Is wellevex.AdminAPI Then RemoveHandler CType(Api, wellevex.AdminAPI).AdministratorCultureChanged, AddressOf AdministratorCultureChanged_Handler
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub AdministratorCultureChanged_Handler(sender As Object, e As EventArgs)
 
         Try
