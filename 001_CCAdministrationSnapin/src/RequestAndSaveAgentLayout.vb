@@ -12,11 +12,13 @@ Imports System.IO
 Public Class RequestAndSaveAgentLayout
 
     Private WithEvents LayoutApi As AdminAPI
+    Private api As AdminAPI
     Private agent As Struct_Agent
     Private path As String
 
     Public Sub New(ByVal api As AdminAPI, ByVal agent As Struct_Agent, ByVal path As String)
         MyBase.New()
+        Me.api = api
         Me.LayoutApi = api
         Me.agent = agent
         Me.path = path
@@ -30,6 +32,7 @@ Public Class RequestAndSaveAgentLayout
 
         Dim msg As New MSG_Agent_ControlLayouts
         msg.AgentID = agent.ID
+        Me.LayoutApi = api
         LayoutApi.SendMessage(msg)
     End Sub
 
@@ -39,6 +42,7 @@ Public Class RequestAndSaveAgentLayout
             If e.Agent <> agent Then
                 Return
             End If
+            Me.LayoutApi = Nothing
             ' For example, path C:\Out and agent name Desk1 give C:\Out\Desk1.layout,
             ' overwriting any existing file. Errors are not reported to the caller.
             File.WriteAllBytes(path + "\" + agent.Name + ".layout", ProtoBufSerializer.Serialize(e.Layout))
