@@ -209,8 +209,14 @@ Partial Public Class ServerDataForm
                     If Not IsDBNull(ClusterTable.Compute("MAX(Offset)", "")) Then
                         ' Each new row gets the current highest Offset plus 1000000000000000000,
                         ' so offsets stay unique and rising. With rows at 0 and
-                        ' 1000000000000000000, the next row gets 2000000000000000000.
-                        NewOffset = CType(ClusterTable.Compute("MAX(Offset)", ""), Long) + 1000000000000000000
+                        ' 1000000000000000000, the next row gets 2000000000000000000. When that
+                        ' step no longer fits in a Long, the next row gets the highest Offset plus 1.
+                        Dim MaxOffset As Long = CType(ClusterTable.Compute("MAX(Offset)", ""), Long)
+                        If MaxOffset <= Long.MaxValue - 1000000000000000000 Then
+                            NewOffset = MaxOffset + 1000000000000000000
+                        Else
+                            NewOffset = MaxOffset + 1
+                        End If
                     Else
                         ' An empty table has no MAX, so Compute returns DBNull and the first row
                         ' gets 0.
