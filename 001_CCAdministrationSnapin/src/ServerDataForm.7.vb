@@ -270,6 +270,8 @@ Partial Public Class ServerDataForm
             StandbyEB.Text = MasterEB.Text
         End If
 
+        Dim masterHost As Object = MasterEB.EditValue
+        Dim standbyHost As Object = StandbyEB.EditValue
         Task.Factory.StartNew(Sub()
                                   Try
                                       Try
@@ -285,7 +287,7 @@ Partial Public Class ServerDataForm
                                       ' group. True or an undecided result disables it. Both
                                       ' branches hide BTN_Sync and uncheck both sync options, so
                                       ' nothing stays selected from an earlier state.
-                                      If GeneralFunctions.HostsEqual(MasterEB.EditValue, StandbyEB.EditValue) = TriState.False Then
+                                      If GeneralFunctions.HostsEqual(masterHost, standbyHost) = TriState.False Then
                                           Me.BeginInvokeIfRequired(Sub()
                                                                        BTN_Sync.Visible = False
                                                                        SyncConfigCB.Checked = False
@@ -335,7 +337,7 @@ Partial Public Class ServerDataForm
     Private Sub ContactCacheSizeValue_Validated(sender As Object, e As PaintEventArgs)
     End Sub
 
-    Private Sub MaxManulaWrapupTimeEB_Validated(sender As Object, e As PaintEventArgs) Handles MaxManulaWrapupTimeEB.Paint
+    Private Sub MaxManulaWrapupTimeEB_Validated(sender As Object, e As EventArgs) Handles MaxManulaWrapupTimeEB.Validated
         Try
 
         Catch ex As Exception
@@ -366,7 +368,7 @@ Partial Public Class ServerDataForm
 
     Private Sub HistogramCumulationPointsValue_EditValueChanged(sender As Object, e As EventArgs) Handles HistogramCumulationPointsValue.EditValueChanged
         Try
-            If HistogramCumulationPointsValue.Text.Length < 0 Then
+            If HistogramCumulationPointsValue.Text.Length = 0 Then
                 HistogramCumulationPointsValue.Text = "5,10,15,30,60,90,120"
 
             End If
