@@ -353,7 +353,9 @@ Public Class SeveritiesListViewSnapin
 				Dim newEntry = AdminAPI.Severities(ListViewControl.GetDataSourceRowIndex(RowHandle))
 				ContextMenu_SelectedSeverities.Add(newEntry)
 			Next
-			executeMenuClick("DELETE")
+			If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Severities) = VellaTo.Permissions.Base.Permission.Full Then
+				executeMenuClick("DELETE")
+			End If
 
 		Catch ex As Exception
 			Trace.Error(ex)
