@@ -34,8 +34,8 @@ Public Class SeverityMappingView
     Private CanUpdateTable As Boolean = False
 
     ''' <summary>
-    ''' While False, row changes are not confirmed with the user. The rebuild sets it back to True
-    ''' when done.
+    ''' While False, row changes are neither confirmed with the user nor saved. The rebuild sets
+    ''' it back to True when done.
     ''' </summary>
     Private AllowChangeEvent As Boolean = False
 
@@ -412,16 +412,21 @@ Public Class SeverityMappingView
     Private Sub MappingTable_RowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs) Handles MappingTable.RowChanged
         Try
             Dim Save As Boolean = True
+            ' Rows written by the rebuild are neither confirmed nor saved.
+            If AllowChangeEvent = False Then Exit Sub
             ' The prompt appears only for edits made after loading, and only while the row has
             ' pending changes.
             If AllowChangeEvent And e.Row.RowState <> DataRowState.Unchanged Then
-                SnapIn.BeginInvokeIfRequired(Sub()
-                                                 Try
-                                                     Save = XtraMessageBox.Show($"{Localizer.Localize("Save")} [{e.Row.Item("Indicator")}]", Localizer.Localize("Save"), MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.OK
-                                                 Catch ex As Exception
-                                                     GeneralTrace.Trace.Error(ex)
-                                                 End Try
-                                             End Sub)
+                ' The answer is awaited, so Save is known before it is read below. Until this row is
+                ' saved, the changes it raises (the grid committing its cell again) are not asked for.
+                AllowChangeEvent = False
+                SnapIn.InvokeIfRequired(Sub()
+                                            Try
+                                                Save = XtraMessageBox.Show($"{Localizer.Localize("Save")} [{e.Row.Item("Indicator")}]", Localizer.Localize("Save"), MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.OK
+                                            Catch ex As Exception
+                                                GeneralTrace.Trace.Error(ex)
+                                            End Try
+                                        End Sub)
             End If
             ' With no severities defined, nothing is built or saved.
             If AdminAPI.Severities IsNot Nothing AndAlso AdminAPI.Severities.Count > 0 Then
@@ -660,6 +665,7 @@ Public Class SeverityMappingView
         Catch ex As Exception
             AdminTrace.Error(ex)
         End Try
+        AllowChangeEvent = True
     End Sub
 
     ''' <summary>
