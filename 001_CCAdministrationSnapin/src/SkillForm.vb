@@ -64,8 +64,6 @@ Public Class SkillForm
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
-        Finally
-            Me.Dispose()
         End Try
     End Sub
 
