@@ -13,7 +13,7 @@ Public Class SkillGroupForm
     Public SkillGroup As Struct_SkillGroup
     Private HasChanges As Boolean = False
     Private CancelClicked As Boolean = False
-    Private Info As New InfoForm(AdminAPI, 300)
+    Private Info As InfoForm
     Private WithEvents AdminAPI As wellevex.AdminAPI
 
 #Region "Form"
@@ -92,14 +92,15 @@ Public Class SkillGroupForm
                     End If
                 End If
 
-                ' A repeated agent ID throws here. The Catch below then traces it and no save
-                ' request is sent.
+                ' A repeated agent ID throws here. The Catch below then traces and rethrows it,
+                ' so no save request is sent and the form stays open.
                 agents.Add(Agent.ID, Agent)
             Next
 
             AdminAPI.Request_Admin_Save_SkillGroup(SkillGroup, agents)
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
@@ -136,6 +137,8 @@ Public Class SkillGroupForm
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
+            ' A failed save keeps the form open, so the edits are not lost.
+            e.Cancel = True
         End Try
     End Sub
 
@@ -260,6 +263,7 @@ Public Class SkillGroupForm
 
             ' Add any initialization after the InitializeComponent() call.
             Me.AdminAPI = server
+            Me.Info = New InfoForm(Me.AdminAPI, 300)
 
             ' The calendar exists only after InitializeComponent, so culture and API are set here.
             Me.OpenHourCalendar.Culture = CurrentCulture
@@ -380,11 +384,12 @@ Public Class SkillGroupForm
                     If Agent.SkillGroups.Length > 0 And Not SkillGroup Is Nothing Then
                         Try
 
-                            ' Each entry is converted to Integer. A non-numeric entry throws, and
-                            ' the inner Catch then leaves that agent out of Available. A repeated
-                            ' matching ID adds the agent to Selected more than once.
-                            For Each SkillgroupID As Integer In Agent.SkillGroups.Split(Convert.ToChar(","))
-                                If SkillgroupID = SkillGroup.ID Then
+                            ' Each entry is converted to Integer. Entries that are not numbers are
+                            ' skipped. A repeated matching ID adds the agent to Selected more than
+                            ' once.
+                            For Each entry As String In Agent.SkillGroups.Split(Convert.ToChar(","))
+                                Dim SkillgroupID As Integer
+                                If Integer.TryParse(entry, SkillgroupID) AndAlso SkillgroupID = SkillGroup.ID Then
                                     Selected.Add(Agent)
                                     added = True
                                 End If
