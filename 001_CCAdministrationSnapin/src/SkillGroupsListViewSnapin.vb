@@ -83,6 +83,7 @@ Public Class SkillGroupsListViewSnapin
                         ' once; clearing the source afterwards brings back the Copy entry.
                         AdminAPI.Request_Admin_Copy_SkillGroupSettings(CopyFromSkillGroup.ID, ToIDs(ContextMenu_SelectedSkillGroups))
                         CopyFromSkillGroup = Nothing
+                        Exit For
                 End Select
             Next
 
@@ -321,6 +322,7 @@ Public Class SkillGroupsListViewSnapin
     ''' </summary>
     Private Sub ListViewSnapin_DelPressed(sender As Object, e As EventArgs) Handles Me.DelPressed
         Try
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_GroupConfiguration) <> Permission.Full Then Exit Sub
             ContextMenu_SelectedSkillGroups.Clear()
             For Each SelectedHandle In GetSelectedRowHandles()
                 Dim S As Struct_SkillGroup = AdminAPI.SkillGroups(ListViewControl.GetDataSourceRowIndex(SelectedHandle))
