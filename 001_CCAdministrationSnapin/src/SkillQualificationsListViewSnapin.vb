@@ -290,6 +290,20 @@ Public Class SkillQualificationsListViewSnapin
         End If
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.SkillQualifications.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.SkillQualifications.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.SkillQualifications.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.SkillQualifications.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(sender As Object, e As ValueEventArgs(Of Struct_SkillQualification))
         ' If the item is no longer in the collection, there is no row to repaint and the waiter is
         ' not set.
@@ -451,6 +465,10 @@ Public Class SkillQualificationsListViewSnapin
     Private Sub ListViewSnapin_DelPressed(sender As Object, e As EventArgs) Handles MyBase.DelPressed
         Try
 
+
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Qualification) <> Permission.Full Then
+                Return
+            End If
 
             ' The Del key uses the selected rows only, with no clicked row. It then goes through
             ' the same confirmed delete path as the menu.
