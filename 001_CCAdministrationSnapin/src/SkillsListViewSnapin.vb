@@ -286,7 +286,9 @@ Public Class SkillsListViewSnapin
                 selectedSkill = AdminAPI.Skills(ListViewControl.GetDataSourceRowIndex(rowHandle))
                 _contextMenu_SelectedSkills.Add(selectedSkill)
             Next
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Skill_Configuration) = Permissions.Base.Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try
