@@ -343,7 +343,9 @@ Public Class SpellCheckerDictionariesListViewSnapin : Inherits ListViewSnapin
                 Dim SpellCheckerDictionary As Struct_SpellCheckerDictionary = AdminAPI.SpellCheckerDictionaries(ListViewControl.GetDataSourceRowIndex(RowHandle))
                 ContextMenu_SelectedSpellCheckerDictionaries.Add(SpellCheckerDictionary)
             Next
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.SpellCheckerDictionary_Configuration) = Permissions.Base.Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try
