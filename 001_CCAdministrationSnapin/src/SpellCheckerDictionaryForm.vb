@@ -14,6 +14,7 @@ Public Class SpellCheckerDictionaryForm
     Private _spellCheckerDictionary As GeneralDefinitions.Struct_SpellCheckerDictionary = Nothing
 
     Private WithEvents AdminAPI As wellevex.AdminAPI
+    Private _server As wellevex.AdminAPI
 
     Public Sub New(server As wellevex.AdminAPI)
 
@@ -22,8 +23,9 @@ Public Class SpellCheckerDictionaryForm
             InitializeComponent()
             ' Add any initialization after the InitializeComponent() call.
             Me.AdminAPI = server
+            _server = server
             ' Add, change and remove events all go to one handler, which takes the event's value
-            ' as the dialog's dictionary.
+            ' as the dialog's dictionary when its ID matches.
             AddHandler server.SpellCheckerDictionaries.ValueAdded, AddressOf server_OnSpellCheckerDictionaryLoaded
             AddHandler server.SpellCheckerDictionaries.ValueChanged, AddressOf server_OnSpellCheckerDictionaryLoaded
             AddHandler server.SpellCheckerDictionaries.ValueRemoved, AddressOf server_OnSpellCheckerDictionaryLoaded
@@ -166,6 +168,7 @@ Public Class SpellCheckerDictionaryForm
 
         ' The cast sits outside the Try and requires ValueEventArgs of the dictionary type.
         spellCheckerDictionary = CType(e, ValueEventArgs(Of GeneralDefinitions.Struct_SpellCheckerDictionary)).Value
+        If spellCheckerDictionary Is Nothing OrElse _spellCheckerDictionary Is Nothing OrElse spellCheckerDictionary.ID <> _spellCheckerDictionary.ID Then Exit Sub
         Try
             _spellCheckerDictionary = spellCheckerDictionary
             ' Server events can arrive off the UI thread, so the form is only updated through the
@@ -244,7 +247,7 @@ Public Class SpellCheckerDictionaryForm
                 ' it selects the archive branch.
                 If fileOpenDialog.FileName.ToUpper.Contains(".zip".ToUpper) Then
                     Try
-                        Dim zip As ZipArchive = ZipFile.OpenRead(fileOpenDialog.FileName)
+                        Using zip As ZipArchive = ZipFile.OpenRead(fileOpenDialog.FileName)
                         Dim dictionaryData As MemoryStream = New MemoryStream()
                         Dim affixData As MemoryStream = New MemoryStream()
                         For Each entry As ZipArchiveEntry In zip.Entries
@@ -252,7 +255,9 @@ Public Class SpellCheckerDictionaryForm
                                 ' The buffer is sized from the uncompressed entry length. A
                                 ' zero-length entry gives a bound of -1 and so an empty array.
                                 Dim content() As Byte = New Byte(CInt(entry.Length - 1)) {}
-                                entry.Open().Read(content, 0, CInt(entry.Length))
+                                Using entryStream As Stream = entry.Open()
+                                    entryStream.Read(content, 0, CInt(entry.Length))
+                                End Using
                                 Me.SpellCheckerDictionary.Dictionary = content
                                 Me.SpellCheckerDictionary.WordCount = GetWordCount(content)
                                 dictionaryData.Write(content, 0, content.Length)
@@ -260,7 +265,9 @@ Public Class SpellCheckerDictionaryForm
                             End If
                             If entry.FullName.ToUpper.Contains(".aff".ToUpper) Then
                                 Dim content() As Byte = New Byte(CInt(entry.Length - 1)) {}
-                                entry.Open().Read(content, 0, CInt(entry.Length))
+                                Using entryStream As Stream = entry.Open()
+                                    entryStream.Read(content, 0, CInt(entry.Length))
+                                End Using
                                 Me.SpellCheckerDictionary.Affix = content
                                 affixData.Write(content, 0, content.Length)
                                 affixData.Flush()
@@ -272,6 +279,8 @@ Public Class SpellCheckerDictionaryForm
                             If dictionaryData.Length > 0 AndAlso affixData.Length > 0 Then
                                 Dim realHsDictionary As New HunspellDictionary()
                                 Try
+                                    dictionaryData.Position = 0
+                                    affixData.Position = 0
                                     realHsDictionary.LoadFromStream(dictionaryData, affixData) ' Try out the Dic and the Aff file.
                                 Catch ex As Exception
                                     exceptionInDic = ex
@@ -285,11 +294,21 @@ Public Class SpellCheckerDictionaryForm
                                 End If
                             End If
                         Next
+                        If dictionaryData.Length = 0 OrElse affixData.Length = 0 Then
+                            XtraMessageBox.Show(Localizer.Localize("NoDictionaryFound"))
+                            Me.BTNSave.Enabled = False
+                            Return
+                        End If
+                        End Using
                     Catch ex As InvalidDataException
                         Trace.Error(ex)
                         XtraMessageBox.Show(ex.Message, Localizer.Localize("Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Me.BTNSave.Enabled = False
+                        Return
                     Catch ex As Exception
                         Trace.Error(ex)
+                        Me.BTNSave.Enabled = False
+                        Return
                     End Try
                 Else
                     Dim dicFileName As String = String.Empty
@@ -297,8 +316,8 @@ Public Class SpellCheckerDictionaryForm
                     If fileOpenDialog.FileName.ToUpper.Contains(".dic".ToUpper) Then
                         dicFileName = fileOpenDialog.FileName
                         ' The .aff file is expected beside the .dic with the same base name.
-                        ' Replace is case-sensitive, so only a lowercase ".dic" is swapped.
-                        affFileName = fileOpenDialog.FileName.Replace(".dic", ".aff")
+                        ' The extension is swapped whatever its case.
+                        affFileName = IO.Path.ChangeExtension(fileOpenDialog.FileName, ".aff")
                         Me.SpellCheckerDictionary.WordCount = GetWordCount(fileOpenDialog.FileName)
                     Else
                         XtraMessageBox.Show(Localizer.Localize("NoDictionaryFound"))
@@ -360,6 +379,7 @@ Public Class SpellCheckerDictionaryForm
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Me.BTNSave.Enabled = False
         End Try
     End Sub
 
@@ -394,11 +414,13 @@ Public Class SpellCheckerDictionaryForm
     Private Function GetWordCount(fileName As String) As Integer
         If IO.File.Exists(fileName) Then
             Dim count As Integer = 0
-            If Integer.TryParse(IO.File.OpenText(fileName).ReadLine, count) Then
-                Return count
-            Else
-                Return 0
-            End If
+            Using reader As IO.StreamReader = IO.File.OpenText(fileName)
+                If Integer.TryParse(reader.ReadLine, count) Then
+                    Return count
+                Else
+                    Return 0
+                End If
+            End Using
         Else
             Return 0
         End If
@@ -412,6 +434,19 @@ Public Class SpellCheckerDictionaryForm
                 Me.NameEdit.Text = CType(Me.CultureComboBox.SelectedItem, CultureInfoItem).ToString
             Else
                 Me.NameEdit.Text = String.Empty
+            End If
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Sub
+
+    Private Sub SpellCheckerDictionaryForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Try
+            If _server IsNot Nothing Then
+                RemoveHandler _server.SpellCheckerDictionaries.ValueAdded, AddressOf server_OnSpellCheckerDictionaryLoaded
+                RemoveHandler _server.SpellCheckerDictionaries.ValueChanged, AddressOf server_OnSpellCheckerDictionaryLoaded
+                RemoveHandler _server.SpellCheckerDictionaries.ValueRemoved, AddressOf server_OnSpellCheckerDictionaryLoaded
+                _server = Nothing
             End If
         Catch ex As Exception
             Trace.Error(ex)
