@@ -27,6 +27,7 @@ Public Class TargetForm
         InitializeComponent()
         Me.TargetLBL.Text = Localizer.Localize("Destination")
         Me.mIsEmailFormat = IsEMailFormat
+        TargetEB_EditValueChanged(TargetEB, EventArgs.Empty)
         Me.BTNOK.Text = Localizer.Localize("OK")
         Me.BTNCancel.Text = Localizer.Localize("Cancel")
     End Sub
