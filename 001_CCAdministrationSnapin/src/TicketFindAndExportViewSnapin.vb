@@ -38,6 +38,19 @@ Public Class TicketFindAndExportViewSnapin
     End Sub
 
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        Try
+            If TypeOf Api Is AdminAPI Then
+                RemoveHandler DirectCast(Api, AdminAPI).AdministratorCultureChanged, AddressOf AdministratorCultureChanged_Handler
+            End If
+        Catch ex As Exception
+            GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
+
     Private Sub AdministratorCultureChanged_Handler(sender As Object, e As EventArgs)
         Try
             DirectCast(Me.Control, TicketFindAndExportToolset).TranslateUI()
