@@ -131,7 +131,7 @@ Public Class UserProfileGroupForm
         Catch ex As Exception
             AdminTrace.Error(ex)
         Finally
-            Me.Dispose()
+            If Not e.Cancel Then Me.Dispose()
         End Try
     End Sub
 
@@ -153,9 +153,9 @@ Public Class UserProfileGroupForm
             _struct.Description = DescriptionValue.Text
             _struct.Calendar = Calendar.Schedule
             _struct.Active = ActiveCB.Checked
-            ' Builds a comma-separated list of agent IDs from the right-hand list and appends it
-            ' to any value Agents already holds. For example, agents 3 and 7 added to an empty
-            ' value give "3,7,".
+            ' Builds a comma-separated list of agent IDs from the right-hand list and replaces
+            ' any value Agents already holds. For example, agents 3 and 7 give "3,7,".
+            _struct.Agents = String.Empty
             For Each agent As Struct_Agent In DragDrop_AgentList.SelectedElements.Items
                 _struct.Agents = _struct.Agents & agent.ID & ","
             Next
@@ -173,6 +173,7 @@ Public Class UserProfileGroupForm
 
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
 
     End Sub
