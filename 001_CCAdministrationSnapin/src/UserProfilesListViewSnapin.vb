@@ -259,6 +259,7 @@ Public Class UserProfilesListViewSnapin
 
 	Private Sub ListViewSnapin_DelPressed(sender As Object, e As EventArgs) Handles Me.DelPressed
 		Try
+			If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Agent_ProfileConfiguration) <> Permissions.Base.Permission.Full Then Exit Sub
 			' This reuses the context-menu selection list, so the DELETE path confirms each
 			' selected group separately.
 			ContextMenu_SelectedProfileGroups.Clear()
