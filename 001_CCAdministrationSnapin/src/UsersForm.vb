@@ -504,29 +504,30 @@ Public Class UsersForm
                         ' The whole file is read into memory before the format check. CInt limits
                         ' the length to the Int32 range, so a file of 2 GB or more throws
                         ' OverflowException, which is shown to the user by the Catch below.
-                        Dim FS As New IO.FileStream(.Name, IO.FileMode.Open, IO.FileAccess.Read)
-                        AF.AudioData = New Byte(CInt(FS.Length) - 1) {}
-                        FS.Read(AF.AudioData, 0, CInt(FS.Length))
-                        FS.Close()
+                        Using FS As New IO.FileStream(.Name, IO.FileMode.Open, IO.FileAccess.Read)
+                            AF.AudioData = New Byte(CInt(FS.Length) - 1) {}
+                            FS.Read(AF.AudioData, 0, CInt(FS.Length))
+                            FS.Close()
+                        End Using
                     End With
                     ' Only a WAV file that NAudio can open and that has exactly one channel is
                     ' accepted. A stereo file is read and then discarded.
                     If CheckSoundFile(Dialog.FileName) Then
-                        ' Uses the grid row handle as an index into _greetingsTable.Rows. The two
-                        ' match only while the view is neither sorted nor filtered.
-                        _greetingsTable.Rows(e.RowHandle)(e.Column.AbsoluteIndex) = AF
+                        ' The grid row handle is mapped to its data row, so sorting or filtering
+                        ' the view does not change which row is written.
+                        GreetingsView.GetDataRow(e.RowHandle)(e.Column.AbsoluteIndex) = AF
                     Else
                         XtraMessageBox.Show(Localize("UnsupportedSoundFile"), Localize("EVT_Warning"), MessageBoxButtons.OK)
                     End If
                 End If
             Else
                 Dim AF As AudioFile = Nothing
-                If _greetingsTable.Rows(e.RowHandle)(e.Column.AbsoluteIndex) IsNot Nothing AndAlso IsDBNull(_greetingsTable.Rows(e.RowHandle)(e.Column.AbsoluteIndex)) = False Then
-                    AF = CType(_greetingsTable.Rows(e.RowHandle)(e.Column.AbsoluteIndex), AudioFile)
+                If GreetingsView.GetDataRow(e.RowHandle)(e.Column.AbsoluteIndex) IsNot Nothing AndAlso IsDBNull(GreetingsView.GetDataRow(e.RowHandle)(e.Column.AbsoluteIndex)) = False Then
+                    AF = CType(GreetingsView.GetDataRow(e.RowHandle)(e.Column.AbsoluteIndex), AudioFile)
                 End If
                 If AF IsNot Nothing Then
                     If XtraMessageBox.Show($"{Localize("Delete")}: {AF.Name}", Localize("Delete"), MessageBoxButtons.OKCancel, MessageBoxIcon.Hand) = DialogResult.OK Then
-                        _greetingsTable.Rows(e.RowHandle)(e.Column.AbsoluteIndex) = Nothing
+                        GreetingsView.GetDataRow(e.RowHandle)(e.Column.AbsoluteIndex) = Nothing
                     End If
                 End If
             End If
@@ -541,11 +542,12 @@ Public Class UsersForm
     ''' </summary>
     Private Function CheckSoundFile(Filename As String) As Boolean
         Try
-            Dim reader As New NAudio.Wave.WaveFileReader(Filename)
-            If reader.WaveFormat.Channels = 1 Then
-                Return True
-            End If
-            Return False
+            Using reader As New NAudio.Wave.WaveFileReader(Filename)
+                If reader.WaveFormat.Channels = 1 Then
+                    Return True
+                End If
+                Return False
+            End Using
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try
@@ -658,7 +660,7 @@ Public Class UsersForm
                                                                       End Try
                                                                       Return False
                                                                   End Function).Count > 0 Then
-                                    row(lang.Name) = (Agent.GreetingAudioFiles.Where(Function(A) A.Language = lang AndAlso A.Skill = skill).FirstOrDefault)
+                                    row(lang.Name) = (Agent.GreetingAudioFiles.Where(Function(A) A IsNot Nothing AndAlso A.Language IsNot Nothing AndAlso A.Skill IsNot Nothing AndAlso A.Language = lang AndAlso A.Skill = skill).FirstOrDefault)
                                 End If
                             End If
                         Next
