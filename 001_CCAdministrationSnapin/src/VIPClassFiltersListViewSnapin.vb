@@ -281,7 +281,9 @@ Public Class VIPClassFiltersListViewSnapin
                 Dim VIPClassFilter As GeneralDefinitions.Struct_VIPClassFilter = AdminAPI.VIPClassFilters(Me.ListViewControl.GetDataSourceRowIndex(rowhndl))
                 ContextMenu_SelectedVIPClassFilters.Add(VIPClassFilter)
             Next
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.VIPClass_Filters) = Permissions.Base.Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try
