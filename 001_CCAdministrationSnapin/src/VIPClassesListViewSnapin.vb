@@ -278,6 +278,7 @@ Public Class VIPClassesListViewSnapin
 
     Private Sub ListViewSnapin_DelPressed(sender As Object, e As EventArgs) Handles MyBase.DelPressed
         Try
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.VIPClass_Configuration) <> Permission.Full Then Exit Sub
             ContextMenu_SelectedVIPClasses.Clear()
             ' The Del key collects the current selection and goes through the same DELETE path,
             ' with one confirmation per class.
