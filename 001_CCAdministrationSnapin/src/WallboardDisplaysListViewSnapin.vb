@@ -325,12 +325,12 @@ Public Class WallboardDisplaysListViewSnapin
                                                       Dim tmpLayoutControl As New WallboardDefinitions.LayoutDesigner
                                                       Dim myStream As New FileStream(FileDlg.FileName, IO.FileMode.Open)
                                                       Try
-                                                          ' A VB array is declared by its upper bound, so this
-                                                          ' buffer holds Length + 1 bytes. A 100-byte file
-                                                          ' gives 101 bytes, and the last one stays zero. The
-                                                          ' whole buffer, trailing byte included, becomes
+                                                          ' A VB array is declared by its upper bound, so the
+                                                          ' bound is Length - 1 and the buffer holds exactly
+                                                          ' Length bytes. A 100-byte file gives 100 bytes. The
+                                                          ' whole buffer becomes
                                                           ' SerializedDisplay.
-                                                          Dim TmpStream(myStream.Length) As Byte
+                                                          Dim TmpStream(myStream.Length - 1) As Byte
                                                           myStream.Position = 0
                                                           ' Reading starts at offset zero into a buffer sized
                                                           ' from the file length, so the whole file fits.
