@@ -167,15 +167,15 @@ Public Class WarrantyControl
 
     Private Function GetMonthsDifference(dateA As DateTime, dateB As DateTime) As Integer
         Dim monthsDifference As Integer = 0
-        ' The day span is laid onto today and calendar months are counted. Example: a 59-day span
-        ' from 1 Jan ends on 1 Mar, giving 2. Month lengths near today can make this differ from
-        ' the month count around the test date.
+        ' The day span is laid onto the start date and calendar months are counted. Example: a 59-day span
+        ' from 1 Jan ends on 1 Mar, giving 2. Counting from the start date matches the month count
+        ' used around the test date.
         Dim timeDifference As TimeSpan = dateB - dateA
-        Dim finalDate As DateTime = Today() + timeDifference
+        Dim finalDate As DateTime = dateA + timeDifference
         ' Calculate the year difference
-        Dim yearDifference As Integer = finalDate.Year - Today().Year
+        Dim yearDifference As Integer = finalDate.Year - dateA.Year
         ' Calculate the month difference
-        Dim monthDifference As Integer = finalDate.Month - Today().Month
+        Dim monthDifference As Integer = finalDate.Month - dateA.Month
         ' Result is yearDifference * 12 + monthDifference
         monthsDifference = (yearDifference * 12) + monthDifference
         Return monthsDifference
