@@ -277,6 +277,7 @@ Public Class ACD
     Public ReadOnly Property HolidayClosed As Boolean
         Get
             Try
+                SyncLock ActiveHolidays
                 If ActiveHolidays IsNot Nothing Then
                     For Each HV As HolidayCalendar In ActiveHolidays.Values
                         If HV.IsNowHoliday Then
@@ -291,6 +292,7 @@ Public Class ACD
                         End If
                     Next
                 End If
+                End SyncLock
                 Return False
             Catch ex As Exception
                 ACDTrace.Error(TraceHead, ex)
@@ -308,6 +310,7 @@ Public Class ACD
         Dim rEndTime As DateTime = Nothing
         Try
             Dim EndTime As DateTime = Nothing
+            SyncLock ActiveHolidays
             If ActiveHolidays IsNot Nothing Then
                 For Each HV As HolidayCalendar In ActiveHolidays.Values
                     If (HV IsNot Nothing) Then
@@ -328,6 +331,7 @@ Public Class ACD
                     End If
                 Next
             End If
+            End SyncLock
             rEndTime = EndTime
         Catch ex As Exception
             ACDTrace.Error(TraceHead, ex)
@@ -337,6 +341,7 @@ Public Class ACD
 
     Private Function IsHoliday(ByVal BaseTime As DateTime) As Boolean
         Try
+            SyncLock ActiveHolidays
             If ActiveHolidays IsNot Nothing Then
                 For Each HV As HolidayCalendar In ActiveHolidays.Values
                     If (HV IsNot Nothing) Then
@@ -346,6 +351,7 @@ Public Class ACD
                     End If
                 Next
             End If
+            End SyncLock
             Return False
         Catch ex As Exception
             ACDTrace.Error(TraceHead, ex)
@@ -360,6 +366,7 @@ Public Class ACD
     ''' linked twice is added once.
     ''' </summary>
     Public Sub ReloadHolidays()
+        SyncLock ActiveHolidays
         ActiveHolidays.Clear()
         If ManualOpen Then
             For Each HSD As GeneralDefinitions.Struct_SkillHoliday In ACDHolidayAdminTasks.Get_ACDHolidays(ID).Values
@@ -369,6 +376,7 @@ Public Class ACD
                 End If
             Next
         End If
+        End SyncLock
         ACDTrace.Info("Re-Loaded ", ActiveHolidays.Count, " active holidays")
     End Sub
 
@@ -490,7 +498,7 @@ Public Class ACD
             Next
             ' Entries are collected first and removed by sender key afterwards.
             For Each element As GeneralDefinitions.Struct_Conversation In removelist
-                If LastConversations.TryRemove(element.Sender, element) Then
+                If DirectCast(LastConversations, ICollection(Of KeyValuePair(Of String, GeneralDefinitions.Struct_Conversation))).Remove(New KeyValuePair(Of String, GeneralDefinitions.Struct_Conversation)(element.Sender, element)) Then
                     ACDTrace.Info(TraceHead, " Removed Conversation ", element.Sender, " from list of KnownAgentCalls")
                 End If
             Next
