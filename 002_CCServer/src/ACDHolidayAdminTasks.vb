@@ -35,6 +35,7 @@ Friend Module ACDHolidayAdminTasks
 
         Get_ACDHolidays = New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_SkillHoliday)
         Try
+            SyncLock ACDHolidays_Table
             For Each CritRow As DataRow In ACDHolidays_Table.Select("ACDID = " & ACDID)
                 Dim AppHoliday As New VellaTo.GeneralDefinitions.Struct_SkillHoliday
                 With AppHoliday
@@ -45,6 +46,7 @@ Friend Module ACDHolidayAdminTasks
                 ' A HolidayID listed twice for the queue is kept once, and the first row wins.
                 If Get_ACDHolidays.ContainsKey(AppHoliday.HolidayID) = False Then Get_ACDHolidays.Add(AppHoliday.HolidayID, AppHoliday)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
 
