@@ -53,6 +53,7 @@ Friend Module ActivityAdminTasks
 
         Get_All_Activities = New Dictionary(Of Integer, GeneralDefinitions.Struct_Activity)
         Try
+            SyncLock Activity_Table
             For Each dr As DataRow In Activity_Table.Rows
 
                 Dim AppActivity As New GeneralDefinitions.Struct_Activity
@@ -69,6 +70,7 @@ Friend Module ActivityAdminTasks
                 End With
                 Get_All_Activities.Add(AppActivity.ID, AppActivity)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
