@@ -41,7 +41,7 @@ Module AdminACDAdminTasks
                     ' far.
                     Result.Add(SingleACD.ID, SingleACD)
                 Next
-                ServerTrace.Info(CCServer.ACDAdminTasks.AllACDs.Count, " ACDs loaded")
+                ServerTrace.Info(Result.Count, " ACDs loaded")
                 Return Result
             End SyncLock
         Catch ex As Exception
@@ -142,8 +142,8 @@ Module AdminACDAdminTasks
                 AdminACD_Table.AcceptChanges()
             End SyncLock
         Catch ex As Exception
-            SendAdminSQLFailure(ex)
-            ServerTrace.[Error](ex)
+            ' The caller reports and logs the error and skips replication.
+            Throw
         End Try
     End Sub
 
