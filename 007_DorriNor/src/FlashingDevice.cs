@@ -13,6 +13,7 @@ internal sealed class FlashingDevice : DeviceSession
     private bool flashRinger;
     private bool flashMute;
     private bool flashLed;
+    private readonly object flashLock = new object();
     internal FlashingDevice(string devicePath, string name)
         : base(devicePath, name)
     {
@@ -27,7 +28,10 @@ internal sealed class FlashingDevice : DeviceSession
         // value.
         if (IsDialing())
         {
-            flashRinger = false;
+            lock (flashLock)
+            {
+                flashRinger = false;
+            }
         }
         base.SetRinger(value);
     }
@@ -35,15 +39,18 @@ internal sealed class FlashingDevice : DeviceSession
     {
         if (IsDialing())
         {
-            // Blinking is driven by the timer; this method only arms or disarms it.
-            flashRinger = on;
-            flashLed = on;
-            if (!on)
+            lock (flashLock)
             {
-                // On stop, restore steady ringer and LED states from the session instead of
-                // leaving them at the last blink phase.
-                base.SetRinger(CanTransfer());
-                base.SetLedEnabled(IsStarted());
+                // Blinking is driven by the timer; this method only arms or disarms it.
+                flashRinger = on;
+                flashLed = on;
+                if (!on)
+                {
+                    // On stop, restore steady ringer and LED states from the session instead of
+                    // leaving them at the last blink phase.
+                    base.SetRinger(CanTransfer());
+                    base.SetLedEnabled(IsStarted());
+                }
             }
         }
     }
@@ -69,22 +76,25 @@ internal sealed class FlashingDevice : DeviceSession
     private void OnFlashTick(object state)
     {
         flashPhase = !flashPhase;
-        try
+        lock (flashLock)
         {
-            if (flashRinger)
+            try
             {
-                base.SetRinger(flashPhase);
+                if (flashRinger)
+                {
+                    base.SetRinger(flashPhase);
+                }
+                if (flashLed)
+                {
+                    base.SetLedEnabled(flashPhase);
+                }
             }
-            if (flashLed)
+            catch
             {
-                base.SetLedEnabled(flashPhase);
+                flashRinger = false;
+                flashMute = false;
+                flashLed = false;
             }
-        }
-        catch
-        {
-            flashRinger = false;
-            flashMute = false;
-            flashLed = false;
         }
     }
 }
