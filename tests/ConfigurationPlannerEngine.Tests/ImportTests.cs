@@ -61,6 +61,16 @@ namespace ConfigurationPlannerEngine.Tests
         }
 
         [Fact]
+        public void ImportConfig_MailServerWithDefaultPort_StoresTheSmtpPort()
+        {
+            var plan = Plan();
+            plan.ServerProperties.SmtpServerAddress = "127.0.0.1";
+            new ConfigEngine().ImportConfig(plan, Pbx("admin"));
+
+            Assert.Equal("25", (string)XDocument.Load(file).Root.Element("GlobalConfig").Attribute("SmtpPort"));
+        }
+
+        [Fact]
         public void ImportConfig_SecondRun_IsRefusedAsConfiguredBefore()
         {
             new ConfigEngine().ImportConfig(Plan(), Pbx("admin"));
