@@ -348,7 +348,7 @@ namespace IpPbx.Script.Model
 
 		public string Serialize(EEncoding encoding)
 		{
-			using (var writer = new StringWriter())
+			using (var writer = new UserBook.EncodingStringWriter(encoding.ToEncoding()))
 			{
 				// Entitize writes newlines as character references, so line breaks inside
 				// attribute values such as Name survive a round trip.
@@ -360,9 +360,8 @@ namespace IpPbx.Script.Model
                     Encoding = encoding.ToEncoding()
 				};
 
-				// The writer is closed before reading the text so buffered output is flushed. A
-				// StringWriter always reports UTF-16, so the declared encoding may differ from the
-				// one requested.
+				// The writer is closed before reading the text so buffered output is flushed. The
+				// writer reports the requested encoding, so the declaration names it.
 				var xmlWriter = XmlWriter.Create(writer, settings);
 				Serializer.Serialize(xmlWriter, this);
 				xmlWriter.Close();

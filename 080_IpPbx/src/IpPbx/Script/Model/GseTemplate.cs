@@ -60,11 +60,10 @@ namespace IpPbx.Script.Model
         public string Serialize(EEncoding encoding)
         {
             //Serialize the object to the XmlWriter.
-            using (var stringStream = new StringWriter())
+            using (var stringStream = new UserBook.EncodingStringWriter(encoding.ToEncoding()))
             {
-                // Entitize keeps line breaks inside attribute values intact on reload. A
-                // StringWriter reports UTF-16 regardless of the requested encoding, so the
-                // declaration in the returned string need not match it.
+                // Entitize keeps line breaks inside attribute values intact on reload. The writer
+                // reports the requested encoding, so the declaration names it.
                 XmlWriterSettings settings = new XmlWriterSettings { NewLineHandling = NewLineHandling.Entitize, NewLineOnAttributes = false, Indent = true, Encoding = encoding.ToEncoding() };
                 var xmlText = XmlWriter.Create(stringStream, settings);
                 _serializer.Serialize(xmlText, this);
