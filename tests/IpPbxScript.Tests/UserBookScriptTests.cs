@@ -36,6 +36,40 @@ namespace IpPbxScript.Tests
         }
 
         [Fact]
+        public void RuleWithThenOnOneLineAndActiveAsNameValueIsParsed()
+        {
+            // The layout the parser documents: no Situations or Exceptions, "Then" and the action on
+            // one line, and the active flags as name=value lines.
+            var text = Book.Replace("\r\n", "\n").Replace("Situations\nAllSituations\nEnd Situations\n", "")
+                .Replace("Then\nForward", "Then Forward").Replace("FromBoss(true)", "FromBoss=true");
+            var book = new UserBook(1);
+            var parser = new UserBookParser();
+            parser.Init(text, ref book, ValidationContext.StaticDefaultValidationContext);
+
+            Assert.True(parser.ParseFile());
+            var rule = (WizardRuleDeclaration)book.GetRuleByName("FromBoss");
+            Assert.Equal("Forward", rule.WizardActionSequence);
+            Assert.Equal(2, rule.WizardConditions.Count);
+            Assert.True(book.GetRuleContentByName("FromBoss").IsEnabled);
+        }
+
+        [Fact]
+        public void BlockPutBackAfterEditingKeepsItsParameters()
+        {
+            var script = new GseScript("actionTest", ESchemeType.Action);
+            var id = script.AddBlock(0, EBlockType.eBlockIdDtmfString);
+            var block = script.GetBlock(id);
+            var count = block.Params.Count;
+
+            block.Comment = "edited";
+            script.PutBlock(block);
+
+            Assert.Equal("edited", script.GetBlock(id).Comment);
+            Assert.Equal(count, script.GetBlock(id).Params.Count);
+            Assert.NotEqual(0, count);
+        }
+
+        [Fact]
         public void UndeclaredVariableIsRefused()
         {
             var block = new Block(2, EBlockType.eBlockIdDtmfString);
