@@ -386,7 +386,9 @@ Public Class WallboardDisplaysListViewSnapin
                 tmpItem = AdminAPI.WallboardDisplayConfigurations(ListViewControl.GetDataSourceRowIndex(tmpRowHandle))
                 ContextMenu_SelectedWallboardDisplayConfigurations.Add(tmpItem)
             Next
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_DisplayConfiguration) = Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
 
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
