@@ -472,7 +472,9 @@ Public Class WallboardsListViewSnapin
                 ContextMenu_SelectedWallboards.Add(rec)
             Next
 
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Wallboard_WallboardConfiguration) = Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
 
 
         Catch ex As Exception
