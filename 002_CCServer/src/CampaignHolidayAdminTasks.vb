@@ -30,6 +30,7 @@ Module CampaignHolidayAdminTasks
 
         Dim List As New Dictionary(Of Integer, Struct_SkillHoliday)
         Try
+            SyncLock CampaignHolidays_Table
             For Each CRow As DataRow In CampaignHolidays_Table.Select("CampaignID = " & CampaignID.ToString)
                 Dim Holiday As New Struct_SkillHoliday
                 Holiday.ID = CInt(CRow("ID"))
@@ -38,6 +39,7 @@ Module CampaignHolidayAdminTasks
                 ' If HolidayID repeats for a campaign, the first row read is kept.
                 If Not List.ContainsKey(Holiday.HolidayID) Then List.Add(Holiday.HolidayID, Holiday)
             Next
+            End SyncLock
         Catch ex As Exception
             GlobalElements.ServerTrace.Error(ex)
         End Try
