@@ -147,6 +147,7 @@ Module CrystalReportAdminTasks
     Public Function Get_CrystalReports() As Dictionary(Of Integer, Struct_CrystalReport)
         Dim res = New Dictionary(Of Integer, Struct_CrystalReport)
         Try
+            SyncLock Report_Table
             For Each row As DataRow In Report_Table.Rows
                 Dim Report As New Struct_CrystalReport
                 With Report
@@ -162,6 +163,7 @@ Module CrystalReportAdminTasks
                 End With
                 If Not res.ContainsKey(Report.ID) Then res.Add(Report.ID, Report)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
