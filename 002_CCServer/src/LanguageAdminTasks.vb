@@ -280,10 +280,12 @@ Public Module LanguageAdminTasks
     Public Function Get_Language_IDs() As List(Of Integer)
         Get_Language_IDs = New List(Of Integer)
         Try
+            SyncLock Language_Table
             ' This reads the table, so deleted languages are included.
             For Each row As DataRow In Language_Table.Rows
                 Get_Language_IDs.Add(row("ID"))
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -372,6 +374,7 @@ Public Module LanguageAdminTasks
     Public Function getLanguages(AgentID As Int64) As Dictionary(Of Integer, Struct_LanguageQualificationEntry)
         getLanguages = New Dictionary(Of Integer, Struct_LanguageQualificationEntry)
         Try
+            SyncLock AgentLanguage_Table
             Dim rows() = AgentLanguage_Table.Select("AgentID = " & AgentID)
             For i = 0 To rows.Length - 1
                 Dim row = rows(i)
@@ -393,6 +396,7 @@ Public Module LanguageAdminTasks
                     ServerTrace.Error(ex)
                 End Try
             Next i
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
