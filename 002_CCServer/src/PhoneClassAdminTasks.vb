@@ -57,6 +57,7 @@ Module PhoneClassAdminTasks
 
         Dim _PhoneClasses As New Dictionary(Of Integer, Struct_ConversationClass)
         Try
+            SyncLock PhoneClass_Table
             For Each dtRow As DataRow In PhoneClass_Table.Select("")
                 Dim NewPhoneClass As New Struct_ConversationClass
                 With NewPhoneClass
@@ -71,6 +72,7 @@ Module PhoneClassAdminTasks
                 ' same effect.
                 _PhoneClasses.Add(NewPhoneClass.ID, NewPhoneClass)
             Next
+            End SyncLock
         Catch ex As Exception
             GlobalElements.ServerTrace.Error(ex)
         End Try
