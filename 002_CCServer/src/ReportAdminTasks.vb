@@ -173,6 +173,7 @@ Module ReportAdminTasks
         Dim li As New List(Of GeneralDefinitions.Struct_Report)
 
         Try
+            SyncLock Report_Table
             For Each row As DataRow In Report_Table.Rows
                 Dim n As New GeneralDefinitions.Struct_Report
                 With n
@@ -190,6 +191,7 @@ Module ReportAdminTasks
                 ' Duplicates are dropped according to the equality of Struct_Report.
                 If Not li.Contains(n) Then li.Add(n)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
