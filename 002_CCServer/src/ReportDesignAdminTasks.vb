@@ -127,6 +127,7 @@ Module ReportDesignAdminTasks
         Dim Results As New List(Of GeneralDefinitions.Struct_ReportDesign)
         ' Any exception ends the loop, and the designs collected so far are returned.
         Try
+            SyncLock ReportDesign_Table
             For Each row As DataRow In ReportDesign_Table.Rows
                 Dim ReportDesign As New GeneralDefinitions.Struct_ReportDesign
                 With ReportDesign
@@ -139,6 +140,7 @@ Module ReportDesignAdminTasks
                 ' Identical entries are added only once.
                 If Not Results.Contains(ReportDesign) Then Results.Add(ReportDesign)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -148,6 +150,7 @@ Module ReportDesignAdminTasks
     Public Function Get_ReportDesigns(AgentID As Long) As List(Of GeneralDefinitions.Struct_ReportDesign)
         Dim Results As New List(Of GeneralDefinitions.Struct_ReportDesign)
         Try
+            SyncLock ReportDesign_Table
             For Each row As DataRow In ReportDesign_Table.Rows
                 Dim ReportDesign As New GeneralDefinitions.Struct_ReportDesign
                 With ReportDesign
@@ -163,6 +166,7 @@ Module ReportDesignAdminTasks
                     End If
                 End With
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -171,6 +175,7 @@ Module ReportDesignAdminTasks
 
     Public Function Get_ReportDesign(DesignID As Integer) As GeneralDefinitions.Struct_ReportDesign
         Try
+            SyncLock ReportDesign_Table
             For Each row As DataRow In ReportDesign_Table.Rows
                 Dim ReportDesign As New GeneralDefinitions.Struct_ReportDesign
                 With ReportDesign
@@ -184,6 +189,7 @@ Module ReportDesignAdminTasks
                     End If
                 End With
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
