@@ -32,6 +32,7 @@ Module SkillPhonesAdminTasks
     Public Function Get_SkillPhones(ByVal Phone As Struct_ConversationClassFilter) As Dictionary(Of Integer, Struct_SkillConversationClassFilter)
         Dim SkillPhones_Return_Dictionary As New Dictionary(Of Integer, Struct_SkillConversationClassFilter)
         Try
+            SyncLock (SkillPhones_Table)
             For Each row As DataRow In SkillPhones_Table.Rows
                 If Phone IsNot Nothing Then
                     If Not IsDBNull(row) Then
@@ -58,6 +59,7 @@ Module SkillPhonesAdminTasks
                     End If
                 End If
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -68,6 +70,7 @@ Module SkillPhonesAdminTasks
     Public Function Get_SkillPhones() As Dictionary(Of Integer, Struct_SkillConversationClassFilter)
         Dim SkillPhones_Return_Dictionary As New Dictionary(Of Integer, Struct_SkillConversationClassFilter)
         Try
+            SyncLock (SkillPhones_Table)
             For Each row As DataRow In SkillPhones_Table.Rows
                 Dim element As New Struct_SkillConversationClassFilter
                 With element
@@ -82,6 +85,7 @@ Module SkillPhonesAdminTasks
                 ' before it.
                 SkillPhones_Return_Dictionary.Add(element.ID, element)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
