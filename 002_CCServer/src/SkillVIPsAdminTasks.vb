@@ -30,6 +30,7 @@ Module SkillVIPsAdminTasks
     Public Function Get_SkillVIPs(ByVal VIP As VellaTo.GeneralDefinitions.Struct_VIPClassFilter) As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_SkillVIPClassFilter)
         Dim dic_SkillVIPs As New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_SkillVIPClassFilter)
         Try
+            SyncLock (SkillVIPs_Table)
             For Each row As System.Data.DataRow In SkillVIPs_Table.Rows
                 If VIP IsNot Nothing AndAlso Not IsDBNull(row) AndAlso VIP.RegExpression = CStr(row("VIPNumber")) Then
                     Dim struct_SkillVIP As New VellaTo.GeneralDefinitions.Struct_SkillVIPClassFilter
@@ -45,6 +46,7 @@ Module SkillVIPsAdminTasks
                     dic_SkillVIPs.Add(struct_SkillVIP.ID, struct_SkillVIP)
                 End If
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -54,6 +56,7 @@ Module SkillVIPsAdminTasks
     Public Function Get_SkillVIPs() As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_SkillVIPClassFilter)
         Dim dic_SkillVIPs As New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_SkillVIPClassFilter)
         Try
+            SyncLock (SkillVIPs_Table)
             For Each row As System.Data.DataRow In SkillVIPs_Table.Rows
                 Dim struct_SkillVIP As New VellaTo.GeneralDefinitions.Struct_SkillVIPClassFilter
                 With struct_SkillVIP
@@ -64,6 +67,7 @@ Module SkillVIPsAdminTasks
                 End With
                 dic_SkillVIPs.Add(struct_SkillVIP.ID, struct_SkillVIP)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
