@@ -49,6 +49,7 @@ Module VIPClassAdminTasks
     Public Function Get_VIPClassesData() As Dictionary(Of Integer, GeneralDefinitions.Struct_VIPClass)
         Dim Datas As New Dictionary(Of Integer, GeneralDefinitions.Struct_VIPClass)
         Try
+            SyncLock VIPClass_Table
             Dim SQLResults As DataRow()
             SQLResults = VIPClass_Table.Select
             For Each Result In SQLResults
@@ -63,6 +64,7 @@ Module VIPClassAdminTasks
                 ' so far are returned.
                 Datas.Add(VIPClass.ID, VIPClass)
             Next Result
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
