@@ -44,6 +44,7 @@ Module VIPClassFilterAdminTasks
     Public Function Get_VIPClassFilters() As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_VIPClassFilter)
         Dim dic_VIPClassFilters As New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_VIPClassFilter)
         Try
+            SyncLock (VIPClassFilter_Table)
             For Each row As System.Data.DataRow In VIPClassFilter_Table.Rows
                 Dim struct_VIPClassFilter As New VellaTo.GeneralDefinitions.Struct_VIPClassFilter
                 With struct_VIPClassFilter
@@ -57,6 +58,7 @@ Module VIPClassFilterAdminTasks
 
                 dic_VIPClassFilters.Add(struct_VIPClassFilter.ID, struct_VIPClassFilter)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -66,6 +68,7 @@ Module VIPClassFilterAdminTasks
     Public Function Get_VIPClassFilter(ByVal VIPClass As VellaTo.GeneralDefinitions.Struct_VIPClass) As Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_VIPClassFilter)
         Dim dic_VIPClassFilters As New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_VIPClassFilter)
         Try
+            SyncLock (VIPClassFilter_Table)
             For Each row As System.Data.DataRow In VIPClassFilter_Table.Rows
                 ' Keeps only the filters whose class column equals the given class ID.
                 If VIPClass.ID = CInt(row("VIPClass")) Then
@@ -82,6 +85,7 @@ Module VIPClassFilterAdminTasks
                     dic_VIPClassFilters.Add(struct_VIPClassFilter.ID, struct_VIPClassFilter)
                 End If
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
