@@ -34,6 +34,7 @@ Module WallboardConfigurationsAdminTasks
     Public Function Get_WallboardConfigurationsList() As List(Of Struct_WallboardConfiguration)
         Dim Configurations As New List(Of Struct_WallboardConfiguration)()
         Try
+            SyncLock WallboardConfiguration_Table
             For Each Result As DataRow In WallboardConfiguration_Table.Rows
                 Dim configuration As New Struct_WallboardConfiguration
                 configuration = Get_WallboardConfiguration(CInt(Result.Item("ID")))
@@ -53,6 +54,7 @@ Module WallboardConfigurationsAdminTasks
                 If configuration.LoginDeviceIPAddress <> String.Empty Then configuration.LoginDeviceIPAddress = Mid(configuration.LoginDeviceIPAddress, 1, configuration.LoginDeviceIPAddress.Length - 1)
                 Configurations.Add(configuration)
             Next Result
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -105,6 +107,7 @@ Module WallboardConfigurationsAdminTasks
     Public Function Get_WallboardConfiguration(ByVal Name As String) As List(Of Struct_WallboardConfiguration)
         Dim itemFound As New List(Of Struct_WallboardConfiguration)
         Try
+            SyncLock WallboardConfiguration_Table
             Dim TargetConfiguration As String = String.Empty
             If Name = String.Empty Then Exit Try
             If Name.Contains("#") Then TargetConfiguration = Name.Split("#"c)(0) Else TargetConfiguration = Name
@@ -120,6 +123,7 @@ Module WallboardConfigurationsAdminTasks
                 Next
             Next
 
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
