@@ -112,6 +112,7 @@ Public Class VIPClassForm
             AdminAPI.Request_Admin_Save_VIPClass(VIPClass)
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
