@@ -86,6 +86,7 @@ Public Class Campaign
             ' The first active holiday decides: closed unless DialOnHoliday. With no active
             ' holiday, the result is True only when DialOnHoliday is set. So with DialOnHoliday
             ' set, Open requires an active holiday.
+            SyncLock ActiveHolidays
             For Each Holiday As HolidayCalendar In ActiveHolidays.Values
                 If Holiday.Calendar.HasActiveAppointment Then
                     If DialOnHoliday Then
@@ -95,6 +96,7 @@ Public Class Campaign
                     End If
                 End If
             Next
+            End SyncLock
             ' true means closed
             If DialOnHoliday Then
                 Return True
@@ -187,6 +189,7 @@ Public Class Campaign
     End Function
 
     Public Sub ReloadHolidays()
+        SyncLock ActiveHolidays
         ActiveHolidays.Clear()
         ' Holidays are only loaded while ManualOpen is True.
         If ManualOpen Then
@@ -198,6 +201,7 @@ Public Class Campaign
                 End If
             Next
         End If
+        End SyncLock
         Trace.Info("Re-Loaded ", ActiveHolidays.Count, " active holidays")
     End Sub
 
