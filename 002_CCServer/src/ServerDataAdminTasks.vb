@@ -333,7 +333,7 @@ Public Module ServerDataAdminTasks
                             .Host = If(IsDBNull(MCCServerData_Row.Item("MAILPOPServer")), "", CStr(MCCServerData_Row.Item("MAILPOPServer")))
                             .User = If(IsDBNull(MCCServerData_Row.Item("MAILPOPUser")), "", CStr(MCCServerData_Row.Item("MAILPOPUser")))
                             .Password = If(IsDBNull(MCCServerData_Row.Item("MAILPOPPassword")), "", CStr(MCCServerData_Row.Item("MAILPOPPassword")))
-                            .Port = If(IsDBNull(MCCServerData_Row.Item("MAILPOPPort")), 25, CInt(MCCServerData_Row.Item("MAILPOPPort")))
+                            .Port = If(IsDBNull(MCCServerData_Row.Item("MAILPOPPort")), 110, CInt(MCCServerData_Row.Item("MAILPOPPort")))
                             .EnableSSL = If(IsDBNull(MCCServerData_Row.Item("MAILPOPSSL")), False, CBool(MCCServerData_Row.Item("MAILPOPSSL")))
                             .TrustAllCertificates = If(IsDBNull(MCCServerData_Row.Item("POPEMAILTrustAllCertificates")), True, CBool(MCCServerData_Row.Item("POPEMAILTrustAllCertificates")))
                             .UseSpecificSettings = True
@@ -380,7 +380,7 @@ Public Module ServerDataAdminTasks
                             .Host = If(IsDBNull(MCCServerData_Row.Item("FAXPOPServer")), "", CStr(MCCServerData_Row.Item("FAXPOPServer")))
                             .User = If(IsDBNull(MCCServerData_Row.Item("FAXPOPUser")), "", CStr(MCCServerData_Row.Item("FAXPOPUser")))
                             .Password = If(IsDBNull(MCCServerData_Row.Item("FAXPOPPassword")), "", CStr(MCCServerData_Row.Item("FAXPOPPassword")))
-                            .Port = If(IsDBNull(MCCServerData_Row.Item("FAXPOPPort")), 25, CInt(MCCServerData_Row.Item("FAXPOPPort")))
+                            .Port = If(IsDBNull(MCCServerData_Row.Item("FAXPOPPort")), 110, CInt(MCCServerData_Row.Item("FAXPOPPort")))
                             .EnableSSL = If(IsDBNull(MCCServerData_Row.Item("FAXPOPSSL")), False, CBool(MCCServerData_Row.Item("FAXPOPSSL")))
                             .TrustAllCertificates = If(IsDBNull(MCCServerData_Row.Item("POPFAXTrustAllCertificates")), True, CBool(MCCServerData_Row.Item("POPFAXTrustAllCertificates")))
                             .UseSpecificSettings = True
