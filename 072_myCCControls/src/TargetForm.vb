@@ -32,6 +32,7 @@ Public Class TargetForm : Inherits DevExpress.XtraEditors.XtraForm
         TargetLBL.Text = Localizer.Localize("Destination")
 
         _isEmailFormat = IsEMailFormat
+        TargetEB_EditValueChanged(TargetEB, EventArgs.Empty)
 
         If IsEMailFormat Then
             Text = Localizer.Localize("EMail")
@@ -68,9 +69,6 @@ Public Class TargetForm : Inherits DevExpress.XtraEditors.XtraForm
             BTNOK.Enabled = False
         End Try
     End Sub
-    ''' <summary>
-    ''' OK starts enabled before any edit, so an untouched box closes with OK and an empty Target.
-    ''' </summary>
     Private Sub BTNOK_Click(sender As Object, e As EventArgs) Handles BTNOK.Click
         DialogResult = DialogResult.OK
         Close()
