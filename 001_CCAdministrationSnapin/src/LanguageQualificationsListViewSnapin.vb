@@ -543,7 +543,9 @@ Public Class LanguageQualificationsListViewSnapin
                 Me.ContextMenu_SelectedLanguageQualifications.Add(Qualification)
             Next
 
-            Me.executeMenuClick("DELETE")
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Language_Qualification) = Permissions.Base.Permission.Full Then
+                Me.executeMenuClick("DELETE")
+            End If
 
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
