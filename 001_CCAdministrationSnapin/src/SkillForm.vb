@@ -64,6 +64,8 @@ Public Class SkillForm
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
+            ' A failed save keeps the form open, so the edits are not lost.
+            e.Cancel = True
         End Try
     End Sub
 
@@ -79,6 +81,7 @@ Public Class SkillForm
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
@@ -91,6 +94,7 @@ Public Class SkillForm
             AdminAPI.Request_Admin_Save_Skill(Skill)
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
 
     End Sub
@@ -100,6 +104,7 @@ Public Class SkillForm
             AdminAPI.Request_Admin_Save_Skill(Skill)
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
