@@ -197,6 +197,20 @@ Public Class LanguageGroupsListViewSnapin
             AddHandler AdminAPI.LanguageGroups.ValueRemoved, AddressOf CountChanged
         End If
     End Sub
+
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.LanguageGroups.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.LanguageGroups.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.LanguageGroups.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.LanguageGroups.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
     ''' <summary>
     ''' A changed group only repaints its own row, and only while it is still in the collection.
     ''' </summary>
@@ -298,7 +312,9 @@ Public Class LanguageGroupsListViewSnapin
                 Dim LanguageGroup As Struct_LanguageGroup = AdminAPI.LanguageGroups(ListViewControl.GetDataSourceRowIndex(rowHandle))
                 ContextMenu_SelectedLanguageGroups.Add(LanguageGroup)
             Next
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Language_GroupConfiguration) = Permissions.Base.Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try
