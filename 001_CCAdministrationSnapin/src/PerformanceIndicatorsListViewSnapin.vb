@@ -229,6 +229,20 @@ Public Class PerformanceIndicatorsListViewSnapin
 
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.PerformanceIndicators.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.PerformanceIndicators.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.PerformanceIndicators.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.PerformanceIndicators.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(sender As Object, e As ValueEventArgs(Of PerformanceIndicator))
         ' Events for indicators no longer in the collection are ignored. The collection index is
         ' mapped to a grid row handle before repainting.
@@ -542,7 +556,9 @@ Public Class PerformanceIndicatorsListViewSnapin
                 Dim PerformanceIndicator = AdminAPI.PerformanceIndicators(Me.ListViewControl.GetDataSourceRowIndex(handle))
                 ContextMenu_SelectedPerformanceIndicators.Add(PerformanceIndicator)
             Next
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.PerformanceCounters) = VellaTo.Permissions.Base.Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             Trace.Error(ex)
         End Try
