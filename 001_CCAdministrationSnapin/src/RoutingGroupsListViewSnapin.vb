@@ -218,6 +218,20 @@ Public Class RoutingGroupsListViewSnapin
         End If
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.RoutingGroups.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.RoutingGroups.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.RoutingGroups.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.RoutingGroups.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(sender As Object, e As ValueEventArgs(Of struct_RoutingGroup))
         ' A group no longer in the collection has no row to repaint.
         If AdminAPI.RoutingGroups.Contains(e.Value) = True Then
@@ -328,7 +342,9 @@ Public Class RoutingGroupsListViewSnapin
                 Dim R As struct_RoutingGroup = Me.AdminAPI.RoutingGroups(Me.ListViewControl.GetDataSourceRowIndex(item))
                 Me.ContextMenu_SelectedRoutingGroups.Add(R)
             Next
-            Me.executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.RoutingGroups) = Permission.Full Then
+                Me.executeMenuClick("DELETE")
+            End If
 
         Catch ex As Exception
             Trace.Error(ex)
