@@ -329,6 +329,20 @@ Public Class ReportDesignListViewSnapin
             AddHandler AdminAPI.ReportDesigns.ValueRemoved, AddressOf CountChanged
         End If
     End Sub
+
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.ReportDesigns.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.ReportDesigns.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.ReportDesigns.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.ReportDesigns.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
     ''' <summary>
     ''' A changed design repaints only its own row. Changes to designs no longer in the
     ''' collection are ignored.
@@ -432,7 +446,9 @@ Public Class ReportDesignListViewSnapin
                 Dim struct_ReportDesign = AdminAPI.ReportDesigns.Item(ListViewControl.GetDataSourceRowIndex(rowHandle))
                 Me.ContextMenu_SelectedReportDesigns.Add(struct_ReportDesign)
             Next
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.IsRootAdmin Then
+                executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try
