@@ -247,6 +247,20 @@ Public Class ReportListViewSnapin
             AddHandler AdminAPI.Reports.ValueRemoved, AddressOf CountChanged
         End If
     End Sub
+
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Reports.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.Reports.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Reports.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Reports.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
     Private Sub Refresh(ByVal sender As Object, ByVal e As ValueEventArgs(Of Struct_Report))
         ' The report may have been removed before this event runs. Without this check, IndexOf
         ' would not find it.
@@ -325,7 +339,10 @@ Public Class ReportListViewSnapin
                 Me.ContextMenu_SelectedReports.Add(report)
             Next
 
-            Me.executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Full Or
+                AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Full Then
+                Me.executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             VellaTo.GeneralTrace.Trace.Error(ex)
         End Try
