@@ -195,6 +195,20 @@ Public Class LanguagesListViewSnapin
         End Try
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Languages.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.Languages.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Languages.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Languages.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(ByVal sender As Object, ByVal e As ValueEventArgs(Of Struct_Language))
         Try
             ' Change events for a language that is no longer in the list are ignored.
