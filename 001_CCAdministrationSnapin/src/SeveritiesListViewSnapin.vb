@@ -182,6 +182,20 @@ Public Class SeveritiesListViewSnapin
 		End If
 	End Sub
 
+	Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+		' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+		Try
+			RemoveHandler AdminAPI.Severities.Reset, AddressOf Me.CountChanged
+			RemoveHandler AdminAPI.Severities.ValueAdded, AddressOf Me.CountChanged
+			RemoveHandler AdminAPI.Severities.ValueChanged, AddressOf Me.Refresh
+			RemoveHandler AdminAPI.Severities.ValueRemoved, AddressOf Me.CountChanged
+		Catch ex As Exception
+			VellaTo.GeneralTrace.Trace.Error(ex)
+		Finally
+			MyBase.OnShutdown(status)
+		End Try
+	End Sub
+
 	Private Sub Refresh(ByVal sender As Object, ByVal e As ValueEventArgs(Of Severity))
 		' The changed severity may no longer be in the list. Its list index is mapped to a grid
 		' row handle before repainting.
