@@ -219,6 +219,20 @@ Public Class SkillGroupsListViewSnapin
         End If
 
     End Sub
+
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.SkillGroups.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.SkillGroups.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.SkillGroups.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.SkillGroups.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
     Private Sub Refresh(ByVal sender As Object, ByVal e As ValueEventArgs(Of Struct_SkillGroup))
         ' Ignores changes for groups no longer in the collection, whose index would not map to a
         ' row.
