@@ -406,4 +406,28 @@ Public Class ConsoleFormTests
                 Assert.True(ConsoleHostTests.Pump(Function() CStr(shown(window, serverNode).FormattedValue) = "5"), "after a new login the cell shows no 5")
             End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Showing the alarm configuration (an indicator without a mapping listed) stores no mapping: only a
+    ''' row the user edits and confirms is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowingTheAlarmConfigurationStoresNoMapping()
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Save_Severity(New VellaTo.AlarmSystem.Severity With {.Severity = 55, .Name = "H3 Minor", .Description = ""})
+        api.Request_Save_PerformanceIndicator(New wellevex.PerformanceIndicators.GeneralPerformanceIndicator With {.Name = "H3 Indicator", .Description = "", .Formula = "1"})
+        api.Request_PerformanceIndicators()
+        NodeJobTests.WaitFor(Function() api.Severities.Any(Function(s) s.Name = "H3 Minor") AndAlso api.PerformanceIndicators.Any(Function(i) i.Name = "H3 Indicator"))
+        api.Request_Admin_Unregister()
+        api.Stop()
+        Dim before = Server.Rows("SELECT COUNT(*) FROM SeverityMapping")
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                window.ScopeTree.SelectedNode = serverNode.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) n.Text = Localizer.Localize("AlarmConfiguration"))
+                Assert.True(ConsoleHostTests.Pump(Function() Find(Of CCAdministrationSnapin.SeverityMappingViewControl)(window).SelectMany(AddressOf Find(Of DataGridView)).Any(Function(g) g.Rows.Cast(Of DataGridViewRow)().Any(Function(r) r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) CStr(c.FormattedValue) = "H3 Indicator")))), "the alarm configuration lists no indicator")
+                ' A user's look at the list.
+                ConsoleHostTests.Pump(Function() False, 3)
+            End Sub)
+        Assert.Equal(before, Server.Rows("SELECT COUNT(*) FROM SeverityMapping"))
+    End Sub
 End Class
