@@ -204,6 +204,19 @@ Public Class ContactClassesListViewSnapin
         AddHandler AdminAPI.ConversationClasses.ValueChanged, AddressOf Refresh
         AddHandler AdminAPI.ConversationClasses.ValueRemoved, AddressOf CountChanged
     End Sub
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.ConversationClasses.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.ConversationClasses.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.ConversationClasses.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.ConversationClasses.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
     Private Sub Refresh(ByVal sender As Object, e As VellaTo.ValueEventArgs(Of Struct_ConversationClass))
         ' Values already removed from the collection are ignored, and UIRefreshWaiter is signalled
         ' only after a repaint.
