@@ -215,8 +215,8 @@ Partial Public Class CampaignConfigurationForm
 	Private CampaignMustBeReset As Boolean
 
 	''' <summary>
-	''' Unless Cancel was clicked, closing saves the configuration. Exceptions are only logged
-	''' and e.Cancel is never set to True, so the form closes even when saving fails.
+	''' Unless Cancel was clicked, closing saves the configuration. Exceptions are logged and
+	''' keep the form open, so edits are not lost when saving fails.
 	''' </summary>
 	Private Sub CampaignConfigurationForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 		Try
@@ -242,6 +242,7 @@ Partial Public Class CampaignConfigurationForm
 
 		Catch ex As Exception
 			AdminTrace.Error(ex)
+			e.Cancel = True
 		End Try
 	End Sub
 

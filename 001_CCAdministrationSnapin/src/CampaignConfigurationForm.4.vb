@@ -259,8 +259,9 @@ Partial Public Class CampaignConfigurationForm
             '- free resources
             _Campaign = Nothing
         Catch ex As Exception
-            ' Failures are only traced. The user gets no message and the campaign is not sent.
+            ' Failures are traced and passed on, so the campaign is not sent and the form stays open.
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
