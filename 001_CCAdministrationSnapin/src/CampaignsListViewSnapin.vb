@@ -113,6 +113,23 @@ Public Class CampaignsListViewSnapin
 
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Campaigns.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.Campaigns.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Campaigns.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Campaigns.ValueRemoved, AddressOf CountChanged
+            RemoveHandler AdminAPI.AgentConfigChanged, AddressOf CountChanged
+            RemoveHandler AdminAPI.AgentLoggedOff, AddressOf CountChanged
+            RemoveHandler AdminAPI.CampaignCacheUpdateReceived, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub CreateExpressionTable()
 
         Try
