@@ -70,7 +70,11 @@ Public Class ContactClassForm
                 Result = CCAdministrationShared.SharedFunctions.ShowDialog(tmpForm)
                 Select Case Result
                     Case DialogResult.OK
-                        Call SavePhones()
+                        Try
+                            Call SavePhones()
+                        Catch
+                            e.Cancel = True
+                        End Try
                     ' Abort keeps the form open. Any other result closes it without saving.
                     Case DialogResult.Abort
                         e.Cancel = True
@@ -90,12 +94,13 @@ Public Class ContactClassForm
         Try
             PhoneClass.Description = Me.DescriptionValue.Text
             PhoneClass.Name = Me.NameValue.Text
-            ' An empty level makes CInt throw. The error is logged, and the save request is not
-            ' sent.
+            ' An empty level makes CInt throw. The error is logged and passed on, and the save
+            ' request is not sent.
             PhoneClass.Priority = CInt(Me.LevelValue.Text)
             Call AdminAPI.Request_Admin_Save_PhoneClass(PhoneClass)
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
