@@ -74,7 +74,11 @@ Public Class ContactClassFilterForm
 
                     Select Case SharedFunctions.ShowDialog(SaveForm)
                         Case DialogResult.OK
-                            SaveContactS()
+                            Try
+                                SaveContactS()
+                            Catch
+                                e.Cancel = True
+                            End Try
                         Case DialogResult.Abort
                             e.Cancel = True
                         Case DialogResult.No
@@ -100,7 +104,7 @@ Public Class ContactClassFilterForm
             ContactClassFilter.Description = DescriptionValue.Text
             ContactClassFilter.Name = NameValue.Text
             ' If no contact class is selected, this line throws before any save request goes out,
-            ' so nothing is saved and the error is only traced.
+            ' so nothing is saved and the form stays open.
             ContactClassFilter.ConversationClass = DirectCast(ContactClassComboBox.SelectedItem, VellaTo.GeneralDefinitions.Struct_ConversationClass).ID
             ' The filter itself is saved before the per-skill records. An exception inside the
             ' loop leaves the filter saved and only the skills before it written.
@@ -131,6 +135,7 @@ Public Class ContactClassFilterForm
             Next
         Catch ex As Exception
             SharedFunctions.AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
