@@ -163,6 +163,27 @@ Public Class ConsoleFormTests
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A campaign saved in its form with the abandon threshold field left empty (Properties on its
+    ''' row, a box ticked) is stored with the ticked box.
+    ''' </summary>
+    <Fact>
+    Public Sub ACampaignWithAnEmptyAbandonThresholdIsSaved()
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Admin_Save_Skill(New VellaTo.GeneralDefinitions.Struct_Skill With {.ID = -1, .Name = "T105 Skill"})
+        NodeJobTests.WaitFor(Function() api.Campaigns.Any(Function(c) c.Name = "T105 Skill"))
+        api.Request_Admin_Unregister()
+        api.Stop()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim campaign = Open(Of CCAdministrationSnapin.CampaignConfigurationForm)(window, serverNode, "Campaigns", "T105 Skill", "PROPERTY")
+                Type(campaign, "AbandonThresholdPercentValue", "")
+                CType(campaign.Controls.Find("DropCallOnNoAgentCB", True).Single(), CheckBox).Checked = True
+                ClickButton(campaign.Controls.Find("BTNSave", True).Single())
+                Assert.True(Stored("SELECT COUNT(*) FROM CampaignConfiguration WHERE CampaignName = 'T105 Skill' AND DropCallOnNoAgent = 1"), "the campaign's configuration is not stored")
+            End Sub)
+    End Sub
+
     ''' <summary>A double click on an ACD's row in the ACDs list (through the X server) opens the ACD's form.</summary>
     <Fact>
     Public Sub ADoubleClickOnAnACDsRowOpensItsForm()
