@@ -340,7 +340,9 @@ Public Class ActivitiesListViewSnapin
                 Dim Activity As GeneralDefinitions.Struct_Activity = AdminAPI.Activities(ListViewControl.GetDataSourceRowIndex(Row))
                 ContextMenu_SelectedActivitys.Add(Activity)
             Next
-            executeMenuClick("DELETE")
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile(Permissions.Base.General_PermissionElement.Activity_Configuration) = Permissions.Base.Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
 
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
