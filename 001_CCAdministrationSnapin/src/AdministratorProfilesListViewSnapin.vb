@@ -227,6 +227,21 @@ Public Class AdministratorProfilesListViewSnapin
             AddHandler AdminAPI.AdministratorProfiles.ValueRemoved, AddressOf CountChanged
         End If
     End Sub
+
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.AdministratorProfiles.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.AdministratorProfiles.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.AdministratorProfiles.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.AdministratorProfiles.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(sender As Object, e As ValueEventArgs(Of Struct_AdministratorProfile))
         ' The profile may already be gone from the list. IndexOf gives the list index, and
         ' GetRowHandle converts it back to a grid row handle.
