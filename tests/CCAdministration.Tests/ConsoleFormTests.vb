@@ -222,6 +222,45 @@ Public Class ConsoleFormTests
     End Sub
 
     ''' <summary>
+    ''' A boilerplate's text typed for its first language, the language box then entered and changed
+    ''' by the keyboard (Down through the X server), a text typed for that language: back on the first
+    ''' language (Up) the editor shows the first text, which the form has kept.
+    ''' </summary>
+    <Fact>
+    Public Sub ABoilerplatesTextIsKeptWhenItsLanguageIsChangedByTheKeyboard()
+        Dim api = NodeJobTests.LoggedIn()
+        For Each name In {"T60 English", "T60 German"}
+            api.Request_Admin_Save_Language(New VellaTo.GeneralDefinitions.Struct_Language With {.ID = -1, .Name = name})
+        Next
+        NodeJobTests.WaitFor(Function() api.Languages.Where(Function(l) l.Name.StartsWith("T60")).Count() = 2)
+        api.Request_Admin_Unregister()
+        api.Stop()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim form = Open(Of CCAdministrationSnapin.BoilerPlateForm)(window, serverNode, "BoilerPlates", Nothing, "Add")
+                Dim tabs = Find(Of DevExpress.XtraTab.XtraTabControl)(form).Single()
+                Dim editor = Find(Of DevExpress.XtraRichEdit.RichEditControl)(form).Single()
+                Dim languages = CType(form.Controls.Find("LanguageComboBox", True).Single(), ComboBox)
+                Click(tabs.PointToScreen(tabs.GetTabRect(1).Location + New Drawing.Size(5, 5)), 1)
+                Assert.True(ConsoleHostTests.Pump(Function() languages.Visible AndAlso languages.SelectedIndex = 0), "the text page shows no language")
+                ' Xvfb has no window manager to give the form the keyboard, nor a Tab key's way from the
+                ' editor to the box: the test does.
+                form.Activate()
+                editor.Text = "T60 first"
+                languages.Focus()
+                PressKeys("Down")
+                Assert.True(ConsoleHostTests.Pump(Function() languages.SelectedIndex = 1), "Down chose no other language")
+                editor.Focus()
+                editor.Text = "T60 second"
+                languages.Focus()
+                PressKeys("Up")
+                Assert.True(ConsoleHostTests.Pump(Function() languages.SelectedIndex = 0), "Up chose no other language")
+                Assert.Equal("T60 first", editor.Text.Trim())
+                ClickButton(form.Controls.Find("BTNCancel", True).Single())
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Passive, then Active, as the server node's actions send them: the server (its PBX cluster member
     ''' 127.0.0.1 saved as Config → PBX cluster does) reports each to the dispatcher there, which sends it
     ''' back; the server takes it as its own state and tells the console.
