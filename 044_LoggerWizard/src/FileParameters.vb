@@ -44,13 +44,12 @@ Public Class FileParameters
         End Try
     End Sub
     Public Function LogFileMemoryUsage() As Integer
-        ' Returned only if the key cannot be opened; an existing key without the value gives
-        ' CInt(Nothing), which is 0.
+        ' Returned if the key cannot be opened or holds no value.
         Dim Output As Integer = 2000
         Dim regKey As Microsoft.Win32.RegistryKey
         Try
             regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Logger\Current\Options")
-            Output = CInt(regKey.GetValue("LogFileMemoryUsage"))
+            Output = CInt(regKey.GetValue("LogFileMemoryUsage", Output))
             regKey.Close()
             regKey = Nothing
         Catch ex As Exception
