@@ -231,9 +231,10 @@ Namespace Tracing
         End Sub
 
         Private Shared Function LogTime() As String
-            ' PadLeft pads with spaces, so 7 ms gives "  7". The date part uses the current
-            ' culture.
-            Return Now.ToString() & "." & Now.Millisecond.ToString.PadLeft(3) & " "
+            ' The milliseconds are padded with zeros, so 7 ms gives "007". The date part uses the
+            ' current culture.
+            Dim Time As Date = Now
+            Return Time.ToString() & "." & Time.Millisecond.ToString.PadLeft(3, "0"c) & " "
         End Function
 
         ''' <summary>
