@@ -78,9 +78,10 @@ Public Module Minidump
     End Sub
 
     Private Function LogTime() As String
-        ' The milliseconds are padded with spaces, e.g. 7 becomes "  7", and the trailing space
+        ' The milliseconds are padded with zeros, e.g. 7 becomes "007", and the trailing space
         ' separates the time from the message.
-        Return ServerTime.Now.ToString & "." & ServerTime.Now.Millisecond.ToString.PadLeft(3) + " " 'Leerzeichen um ein Prefix zu haben
+        Dim Time As Date = ServerTime.Now
+        Return Time.ToString & "." & Time.Millisecond.ToString.PadLeft(3, "0"c) + " " 'Leerzeichen um ein Prefix zu haben
     End Function
 
 
