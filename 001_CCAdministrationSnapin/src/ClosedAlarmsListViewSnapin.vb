@@ -117,6 +117,20 @@ Public Class ClosedAlarmsListViewSnapin
         AdminAPI.Request_Closed_Alarms(0, Integer.MinValue)
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.ClosedAlarms.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.ClosedAlarms.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.ClosedAlarms.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.ClosedAlarms.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(sender As Object, e As VellaTo.ValueEventArgs(Of VellaTo.AlarmSystem.Struct_Alarm))
 
         ' Only an alarm still in ClosedAlarms is repainted.
