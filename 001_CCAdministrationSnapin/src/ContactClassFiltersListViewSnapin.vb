@@ -33,11 +33,29 @@ Public Class ContactClassFiltersListViewSnapin
     Protected Friend Overrides Sub On_Show()
         If ListViewControl.DataSource Is Nothing Then
             ListViewControl.DataSource = AdminAPI.ConversationClassFilters
-            AddHandler AdminAPI.ConversationClassFilters.Reset, Sub(s, e) ListViewControl.RepaintAll()
-            AddHandler AdminAPI.ConversationClassFilters.ValueAdded, Sub(s, e) ListViewControl.RepaintAll()
-            AddHandler AdminAPI.ConversationClassFilters.ValueChanged, Sub(s, e) ListViewControl.RepaintAll()
-            AddHandler AdminAPI.ConversationClassFilters.ValueRemoved, Sub(s, e) ListViewControl.RepaintAll()
+            AddHandler AdminAPI.ConversationClassFilters.Reset, AddressOf Repaint
+            AddHandler AdminAPI.ConversationClassFilters.ValueAdded, AddressOf Repaint
+            AddHandler AdminAPI.ConversationClassFilters.ValueChanged, AddressOf Repaint
+            AddHandler AdminAPI.ConversationClassFilters.ValueRemoved, AddressOf Repaint
         End If
+    End Sub
+
+    Private Sub Repaint(sender As Object, e As EventArgs)
+        ListViewControl.RepaintAll()
+    End Sub
+
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.ConversationClassFilters.Reset, AddressOf Repaint
+            RemoveHandler AdminAPI.ConversationClassFilters.ValueAdded, AddressOf Repaint
+            RemoveHandler AdminAPI.ConversationClassFilters.ValueChanged, AddressOf Repaint
+            RemoveHandler AdminAPI.ConversationClassFilters.ValueRemoved, AddressOf Repaint
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
     End Sub
 
     Private Sub OpenForm(Filter As Struct_ConversationClassFilter)
