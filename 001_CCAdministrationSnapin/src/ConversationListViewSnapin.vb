@@ -107,6 +107,21 @@ Public Class ConversationListViewSnapin
 
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Conversations.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.Conversations.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Conversations.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Conversations.ValueRemoved, AddressOf CountChanged
+            RemoveHandler AdminAPI.ConversationPositionChanged, AddressOf positionChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' SupportedFields must already be set when this runs. The table is compiled before it
     ''' becomes the grid's data source.
