@@ -194,6 +194,20 @@ Public Class SkillsListViewSnapin
         End Try
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Skills.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.Skills.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Skills.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Skills.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(ByVal sender As Object, ByVal e As ValueEventArgs(Of Struct_Skill))
         Try
             ' The changed skill may already be gone. Without this check IndexOf would give -1.
