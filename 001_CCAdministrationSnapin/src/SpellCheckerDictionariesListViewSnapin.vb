@@ -236,6 +236,20 @@ Public Class SpellCheckerDictionariesListViewSnapin : Inherits ListViewSnapin
 
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.SpellCheckerDictionaries.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.SpellCheckerDictionaries.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.SpellCheckerDictionaries.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.SpellCheckerDictionaries.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(ByVal sender As Object, ByVal e As ValueEventArgs(Of Struct_SpellCheckerDictionary))
         ' The Contains check skips items that are no longer in the collection, for which
         ' IndexOf would return -1. The waiter is signalled only after a row was repainted.
