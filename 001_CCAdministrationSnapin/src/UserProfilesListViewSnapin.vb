@@ -176,6 +176,20 @@ Public Class UserProfilesListViewSnapin
 		End If
 	End Sub
 
+	Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+		' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+		Try
+			RemoveHandler AdminAPI.UserProfileGroups.Reset, AddressOf CountChanged
+			RemoveHandler AdminAPI.UserProfileGroups.ValueAdded, AddressOf CountChanged
+			RemoveHandler AdminAPI.UserProfileGroups.ValueChanged, AddressOf Refresh
+			RemoveHandler AdminAPI.UserProfileGroups.ValueRemoved, AddressOf CountChanged
+		Catch ex As Exception
+			VellaTo.GeneralTrace.Trace.Error(ex)
+		Finally
+			MyBase.OnShutdown(status)
+		End Try
+	End Sub
+
 	Private Sub Refresh(ByVal sender As Object, ByVal e As Global.VellaTo.ValueEventArgs(Of Struct_UserProfileGroup))
 		' The value may already be gone from the collection when the event arrives. In that case
 		' nothing is repainted or signalled.
