@@ -193,6 +193,20 @@ Public Class VIPClassFiltersListViewSnapin
         End If
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.VIPClassFilters.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.VIPClassFilters.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.VIPClassFilters.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.VIPClassFilters.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(sender As Object, e As ValueEventArgs(Of GeneralDefinitions.Struct_VIPClassFilter))
         ' Ignores changes to filters no longer in the collection. IndexOf gives the data source
         ' index, and GetRowHandle maps it to the row handle to repaint.
