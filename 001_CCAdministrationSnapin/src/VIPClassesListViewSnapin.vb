@@ -194,6 +194,20 @@ Public Class VIPClassesListViewSnapin
         End If
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.VIPClasses.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.VIPClasses.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.VIPClasses.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.VIPClasses.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(ByVal sender As Object, ByVal e As VellaTo.ValueEventArgs(Of Struct_VIPClass))
 
         ' The value may already be gone when the event is handled. IndexOf yields the source
