@@ -534,6 +534,20 @@ Public Class WallboardDisplaysListViewSnapin
         End If
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.WallboardDisplayConfigurations.Reset, AddressOf Reseted
+            RemoveHandler AdminAPI.WallboardDisplayConfigurations.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.WallboardDisplayConfigurations.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.WallboardDisplayConfigurations.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(sender As Object, e As ValueEventArgs(Of Struct_WallboardDisplayConfiguration))
         ' A change for an item no longer in the collection is ignored. The waiter is signalled
         ' only after the matching row has been repainted.
