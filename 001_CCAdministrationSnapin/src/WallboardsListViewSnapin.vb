@@ -334,6 +334,20 @@ Public Class WallboardsListViewSnapin
 
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.WallboardConfigurations.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.WallboardConfigurations.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.WallboardConfigurations.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.WallboardConfigurations.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Repaints only the changed configuration's row. A value no longer in the collection is
     ''' ignored and UIRefreshWaiter is not set.
