@@ -126,6 +126,27 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
             AdminTrace.Error(ex)
         End Try
     End Sub
+
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Agents.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Agents.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Agents.ValueRemoved, AddressOf CountChanged
+            RemoveHandler AdminAPI.Agents.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.AgentLoggedOn, AddressOf AgentLoggedOn
+            RemoveHandler AdminAPI.AgentLoggedOff, AddressOf AgentLoggedOff
+            RemoveHandler AdminAPI.AgentUnavailableForPhoneCallUntilChanged, AddressOf AgentUnavailableForPhoneCallUntilChanged
+            RemoveHandler AdminAPI.RealtimeAgentStatistics.RealtimeAgentActivityStatisticsDataAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.RealtimeAgentStatistics.RealtimeAgentIdleStatisticsDataAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.RealtimeAgentStatistics.RealtimeAgentConversationStatisticsDataAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.RealtimeAgentStatistics.RealtimeAgentWrapupStatisticsDataAdded, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
 #End Region
 
 #Region "Expressiontable"
