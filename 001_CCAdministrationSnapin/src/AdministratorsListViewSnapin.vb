@@ -257,6 +257,20 @@ Public Class AdministratorsListViewSnapin
         End If
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Administrators.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.Administrators.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Administrators.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Administrators.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(ByVal sender As Object, ByVal e As ValueEventArgs(Of GeneralDefinitions.Struct_Administrator))
         If AdminAPI.Administrators.Contains(e.Value) Then
 
@@ -364,7 +378,9 @@ Public Class AdministratorsListViewSnapin
                 Dim Admin = AdminAPI.Administrators(ListViewControl.GetDataSourceRowIndex(RowHandle))
                 ContextMenu_SelectedAdministrators.Add(Admin)
             Next
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Permissions.Base.General_PermissionElement.Admin_Configuration) = Permissions.Base.Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try
