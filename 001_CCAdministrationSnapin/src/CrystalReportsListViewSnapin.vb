@@ -202,6 +202,20 @@ Public Class CrystalReportsListViewSnapin
         End If
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.CrystalReports.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.CrystalReports.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.CrystalReports.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.CrystalReports.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(sender As Object, e As ValueEventArgs(Of Struct_CrystalReport))
         ' Changes for reports that are no longer in the list are ignored.
         If AdminAPI.CrystalReports.Contains(e.Value) Then
@@ -293,7 +307,9 @@ Public Class CrystalReportsListViewSnapin
                 ContextMenu_SelectedReports.Add(R)
             Next
             '::::: CALL CONTEXTMENU PROCEDURE :::::
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Full Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
 
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
