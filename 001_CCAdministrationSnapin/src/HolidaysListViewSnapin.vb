@@ -261,6 +261,20 @@ Public Class HolidaysListViewSnapin
         End If
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Holidays.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.Holidays.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Holidays.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Holidays.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(ByVal sender As Object, _
                         ByVal e As VellaTo.ValueEventArgs(Of VellaTo.GeneralDefinitions.Struct_HolidayCalendar))
         ' Guards against an item no longer in the collection, where IndexOf would give -1.
@@ -415,7 +429,9 @@ Public Class HolidaysListViewSnapin
             Next
 
             ' Passed already upper-cased to match the DELETE case.
-            executeMenuClick("DELETE")
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(General_PermissionElement.Holiday_Configuration) = Permission.Full Then
+                executeMenuClick("DELETE")
+            End If
 
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
