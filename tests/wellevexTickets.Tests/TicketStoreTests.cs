@@ -1,8 +1,10 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using Microsoft.EntityFrameworkCore;
 using Microsoft.Extensions.DependencyInjection;
+using MimeKit;
 using VellaTo;
 using VellaTo.GeneralDefinitions;
 using wellevex.DependencyInjection;
@@ -67,6 +69,52 @@ namespace wellevexTickets.Tests
 
             var found = phoneCalls.GetPhonecalls(null, null, DateTime.MinValue, DateTime.MinValue, new[] { "+494022%" }, (IEnumerable<string>)null, null, null);
             Assert.Equal(conversation.TicketID, found.Single().TicketID);
+        }
+
+        private static Struct_Conversation Mail() => new Struct_Conversation
+        {
+            ConversationType = ConversationType.InboundEMail,
+            GUID = Guid.NewGuid().ToString(),
+            StartTime = DateTime.Now,
+            ACD = new Struct_ACD { ID = 7, Name = "Support" }
+        };
+
+        private static MimeMessage Message(string from, string subject, string text)
+        {
+            var message = new MimeMessage { Subject = subject, Body = new TextPart("plain") { Text = text } };
+            message.From.Add(MailboxAddress.Parse(from));
+            return message;
+        }
+
+        [Fact]
+        public void Mail_with_a_number_but_no_ticket_tag_in_its_subject_gets_its_own_ticket()
+        {
+            Settings.TicketTAG = "MYCC";
+            try
+            {
+                var mails = provider.GetService<MailFaxService>();
+                int first = mails.Add(Mail(), Message("anna@example.com", "Question", "Hello"), null);
+                int second = mails.Add(Mail(), Message("bob@example.com", "Invoice " + first, "Please find it attached."), null);
+                Assert.True(second > 0);
+                Assert.NotEqual(first, second);
+            }
+            finally
+            {
+                Settings.TicketTAG = null;
+            }
+        }
+
+        [Fact]
+        public void Deleting_a_senders_personal_data_removes_it_from_the_stored_mail_text()
+        {
+            var conversation = Mail();
+            var mails = provider.GetService<MailFaxService>();
+            mails.Add(conversation, Message("carla@example.com", "Order", "Please answer to carla@example.com"), null);
+            provider.GetService<TicketService>().DeletePersonalDataFromTickets("carla@example.com");
+
+            var stored = MimeMessage.Load(new MemoryStream(mails.GetTicketMessageData(conversation.GUID).Single().Data));
+            Assert.StartsWith("Please answer to", stored.TextBody);
+            Assert.DoesNotContain("carla@example.com", stored.TextBody);
         }
     }
 }
