@@ -78,6 +78,26 @@ Public Class ACDsListViewSnapin
         UpdateEvent.Set()
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.ACDs.Reset, AddressOf countChanged
+            RemoveHandler AdminAPI.ACDs.ValueAdded, AddressOf countChanged
+            RemoveHandler AdminAPI.ACDs.ValueChanged, AddressOf Me.Refresh
+            RemoveHandler AdminAPI.ACDs.ValueRemoved, AddressOf countChanged
+            RemoveHandler AdminAPI.AgentConfigChanged, AddressOf countChanged
+            RemoveHandler AdminAPI.AgentLoggedOff, AddressOf countChanged
+            RemoveHandler AdminAPI.ConversationStateChanged, AddressOf countChanged
+            RemoveHandler AdminAPI.ConversationUnregistered, AddressOf countChanged
+            RemoveHandler AdminAPI.RealtimeConversationStatistics.RealtimeConversationStatisticsDataAdded, AddressOf statisticsChanged
+            RemoveHandler AdminAPI.RealtimeConversationStatistics.RealtimeConversationStateStatisticsDataAdded, AddressOf statisticsChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' This Sub creates the Expression-Table containing all supported fields
     ''' </summary>
