@@ -150,6 +150,20 @@ Public Class ActiveAlarmsListViewSnapin
         AdminAPI.Request_All_ActiveAlarms()
     End Sub
 
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.Alarms.Reset, AddressOf CountChanged
+            RemoveHandler AdminAPI.Alarms.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.Alarms.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.Alarms.ValueRemoved, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
+
     Private Sub Refresh(sender As Object, e As VellaTo.ValueEventArgs(Of VellaTo.AlarmSystem.Struct_Alarm))
 
         ' Only an alarm still in the collection is repainted.
