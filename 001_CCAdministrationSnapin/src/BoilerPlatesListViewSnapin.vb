@@ -214,6 +214,19 @@ Public Class BoilerPlatesListViewSnapin
             AdminTrace.Error(ex)
         End Try
     End Sub
+    Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        Try
+            RemoveHandler AdminAPI.BoilerPlates.ValueAdded, AddressOf CountChanged
+            RemoveHandler AdminAPI.BoilerPlates.ValueChanged, AddressOf Refresh
+            RemoveHandler AdminAPI.BoilerPlates.ValueRemoved, AddressOf CountChanged
+            RemoveHandler AdminAPI.BoilerPlates.Reset, AddressOf CountChanged
+        Catch ex As Exception
+            VellaTo.GeneralTrace.Trace.Error(ex)
+        Finally
+            MyBase.OnShutdown(status)
+        End Try
+    End Sub
     Private Sub Refresh(sender As Object, e As VellaTo.ValueEventArgs(Of Struct_BoilerPlate))
         ' A change event for a template that is no longer in the list is ignored, so IndexOf is
         ' never asked for a missing item.
