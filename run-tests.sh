@@ -12,12 +12,13 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   # No test domain is unloaded (Mono's timers can end the runner as one is, before it writes the result file),
   # except for an assembly with its own App.config, which only its own domain reads.
   domains="-appdomains denied"; [ -f "tests/$name/App.config" ] && domains=""
-  # A runner that ends without a result before its time is up (Mono's Windows Forms can crash it) runs once more.
-  for attempt in 1 2; do
+  # A runner that ends without a result before its time is up (Mono's Windows Forms can crash it) runs up to twice more.
+  for attempt in 1 2 3; do
     timeout 1800 xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none $domains -xml "$out/$name.xml" >"$out/$name.log" 2>&1 &
     # Threads the tests leave running keep the runner from ending after it wrote the result file: it is ended then.
-    while kill -0 $! 2>/dev/null && [ ! -s "$out/$name.xml" ]; do sleep 1; done
-    sleep 2; pkill -f -- "^mono .*-xml $out/$name.xml"; wait $!; rc=$?
+    # A runner that crashed in native code (libgdiplus) hangs in Mono's crash report: it is killed then.
+    while kill -0 $! 2>/dev/null && [ ! -s "$out/$name.xml" ] && ! grep -q "Native Crash Reporting" "$out/$name.log"; do sleep 1; done
+    sleep 2; pkill -f -- "^mono .*-xml $out/$name.xml"; sleep 1; pkill -9 -f -- "^mono .*-xml $out/$name.xml"; wait $!; rc=$?
     tail -n 30 "$out/$name.log"
     [ -s "$out/$name.xml" ] || [ "$rc" -eq 124 ] && break
   done
