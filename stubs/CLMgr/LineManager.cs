@@ -16,6 +16,8 @@ namespace IpPbx.CLMgrLib
     {
         private readonly ClientLineMgrClass local;
         private readonly List<int> queued = new List<int>();
+        private readonly Queue<int> outbox = new Queue<int>();
+        private bool delivering;
         private readonly List<ClientLine> lines = new List<ClientLine>();
         private readonly Dictionary<string, MediastreamingLink> links = new Dictionary<string, MediastreamingLink>();
         private int lastLink;
@@ -255,23 +257,62 @@ namespace IpPbx.CLMgrLib
             Notify(Msg.LineStateChangedEx2, (line & 0x3FF) | ((state & 0x3F) << 10));
         }
 
-        /// <summary>Queues a notification for delivery once the change that caused it is done.</summary>
+        /// <summary>
+        /// Queues a notification for delivery once the change that caused it is done. It is queued under the PBX lock, so
+        /// in the order they arose, and delivered in that order: another thread's change to this line manager, done
+        /// meanwhile, is not reported before it.
+        /// </summary>
         internal void Notify(int msg, int param)
         {
-            if (local != null)
+            lock (outbox)
             {
-                Pbx.Post(() => local.Deliver(msg, param));
-                return;
+                outbox.Enqueue(msg);
+                outbox.Enqueue(param);
             }
-            Pbx.Post(() =>
+            Pbx.Post(Deliver);
+        }
+
+        /// <summary>Delivers the queued notifications, one thread at a time (a change made during a delivery comes after it).</summary>
+        private void Deliver()
+        {
+            lock (outbox)
             {
-                lock (queued)
+                if (delivering) return;
+                delivering = true;
+            }
+            try
+            {
+                while (true)
                 {
-                    queued.Add(msg);
-                    queued.Add(param);
-                    System.Threading.Monitor.PulseAll(queued);
+                    int msg, param;
+                    lock (outbox)
+                    {
+                        if (outbox.Count == 0)
+                        {
+                            delivering = false;
+                            return;
+                        }
+                        msg = outbox.Dequeue();
+                        param = outbox.Dequeue();
+                    }
+                    if (local != null)
+                    {
+                        local.Deliver(msg, param);
+                        continue;
+                    }
+                    lock (queued)
+                    {
+                        queued.Add(msg);
+                        queued.Add(param);
+                        System.Threading.Monitor.PulseAll(queued);
+                    }
                 }
-            });
+            }
+            catch
+            {
+                lock (outbox) delivering = false;
+                throw;
+            }
         }
 
         /// <summary>The queued notifications (message, parameter, ...) in the order they arose; waits for one at most the given time.</summary>
