@@ -68,23 +68,26 @@ Partial Class Administration
                     ' the statement fail. The error is traced and the count stays unchanged.
                     objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                    objSQLConnection.Open()
+                    Try
+                        objSQLConnection.Open()
 
-                    If objSQLConnection.State = ConnectionState.Open Then
-                        objSQLCommand.Connection = objSQLConnection
+                        If objSQLConnection.State = ConnectionState.Open Then
+                            objSQLCommand.Connection = objSQLConnection
 
-                        'log cleanup operation
-                        WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                            'log cleanup operation
+                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                        ' The audit row is written before the delete runs. It stays even when the
-                        ' delete then fails or removes nothing.
-                        ResponseMsg.Total += objSQLCommand.ExecuteNonQuery()
+                            ' The audit row is written before the delete runs. It stays even when the
+                            ' delete then fails or removes nothing.
+                            ResponseMsg.Total += objSQLCommand.ExecuteNonQuery()
 
-                    End If
+                        End If
 
-                    objSQLCommand.Dispose()
-                    objSQLConnection.Close()
-                    objSQLConnection.Dispose()
+                    Finally
+                        objSQLCommand.Dispose()
+                        objSQLConnection.Close()
+                        objSQLConnection.Dispose()
+                    End Try
 
                 Catch ex As Exception
                     GlobalElements.AdminTrace.Error(TraceHead, ex)
@@ -100,21 +103,24 @@ Partial Class Administration
                     objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                     objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                    objSQLConnection.Open()
+                    Try
+                        objSQLConnection.Open()
 
-                    If objSQLConnection.State = ConnectionState.Open Then
-                        objSQLCommand.Connection = objSQLConnection
+                        If objSQLConnection.State = ConnectionState.Open Then
+                            objSQLCommand.Connection = objSQLConnection
 
-                        'log cleanup operation
-                        WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                            'log cleanup operation
+                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                        ResponseMsg.Total += objSQLCommand.ExecuteNonQuery()
+                            ResponseMsg.Total += objSQLCommand.ExecuteNonQuery()
 
-                    End If
+                        End If
 
-                    objSQLCommand.Dispose()
-                    objSQLConnection.Close()
-                    objSQLConnection.Dispose()
+                    Finally
+                        objSQLCommand.Dispose()
+                        objSQLConnection.Close()
+                        objSQLConnection.Dispose()
+                    End Try
 
                 Catch ex As Exception
                     GlobalElements.AdminTrace.Error(TraceHead, ex)
@@ -130,22 +136,25 @@ Partial Class Administration
                     objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                     objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                    objSQLConnection.Open()
+                    Try
+                        objSQLConnection.Open()
 
-                    If objSQLConnection.State = ConnectionState.Open Then
+                        If objSQLConnection.State = ConnectionState.Open Then
 
-                        objSQLCommand.Connection = objSQLConnection
+                            objSQLCommand.Connection = objSQLConnection
 
-                        'log cleanup operation
-                        WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                            'log cleanup operation
+                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                        ResponseMsg.Total += objSQLCommand.ExecuteNonQuery()
+                            ResponseMsg.Total += objSQLCommand.ExecuteNonQuery()
 
-                    End If
+                        End If
 
-                    objSQLCommand.Dispose()
-                    objSQLConnection.Close()
-                    objSQLConnection.Dispose()
+                    Finally
+                        objSQLCommand.Dispose()
+                        objSQLConnection.Close()
+                        objSQLConnection.Dispose()
+                    End Try
 
                 Catch ex As Exception
                     GlobalElements.AdminTrace.Error(TraceHead, ex)
@@ -169,23 +178,27 @@ Partial Class Administration
                         objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                         objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                        objSQLConnection.Open()
+                        Try
+                            objSQLConnection.Open()
 
-                        If objSQLConnection.State = ConnectionState.Open Then
-                            objSQLCommand.Connection = objSQLConnection
+                            If objSQLConnection.State = ConnectionState.Open Then
+                                objSQLCommand.Connection = objSQLConnection
 
-                            'log cleanup operation
-                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                                'log cleanup operation
+                                WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                            ' Skills sums the rows deleted by all skill-filtered statements in
-                            ' this request.
-                            ResponseMsg.Skills += objSQLCommand.ExecuteNonQuery()
-                            ResponseMsg.Total += ResponseMsg.Skills
-                        End If
+                                ' Skills sums the rows deleted by all skill-filtered statements in
+                                ' this request.
+                                Dim Deleted As Integer = objSQLCommand.ExecuteNonQuery()
+                                ResponseMsg.Skills += Deleted
+                                ResponseMsg.Total += Deleted
+                            End If
 
-                        objSQLCommand.Dispose()
-                        objSQLConnection.Close()
-                        objSQLConnection.Dispose()
+                        Finally
+                            objSQLCommand.Dispose()
+                            objSQLConnection.Close()
+                            objSQLConnection.Dispose()
+                        End Try
 
 
                     Catch ex As Exception
@@ -202,21 +215,25 @@ Partial Class Administration
                         objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                         objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                        objSQLConnection.Open()
+                        Try
+                            objSQLConnection.Open()
 
-                        If objSQLConnection.State = ConnectionState.Open Then
-                            objSQLCommand.Connection = objSQLConnection
+                            If objSQLConnection.State = ConnectionState.Open Then
+                                objSQLCommand.Connection = objSQLConnection
 
-                            'log cleanup operation
-                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                                'log cleanup operation
+                                WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                            ResponseMsg.Skills += objSQLCommand.ExecuteNonQuery()
-                            ResponseMsg.Total += ResponseMsg.Skills
-                        End If
+                                Dim Deleted As Integer = objSQLCommand.ExecuteNonQuery()
+                                ResponseMsg.Skills += Deleted
+                                ResponseMsg.Total += Deleted
+                            End If
 
-                        objSQLCommand.Dispose()
-                        objSQLConnection.Close()
-                        objSQLConnection.Dispose()
+                        Finally
+                            objSQLCommand.Dispose()
+                            objSQLConnection.Close()
+                            objSQLConnection.Dispose()
+                        End Try
 
 
                     Catch ex As Exception
@@ -233,21 +250,25 @@ Partial Class Administration
                         objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                         objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                        objSQLConnection.Open()
+                        Try
+                            objSQLConnection.Open()
 
-                        If objSQLConnection.State = ConnectionState.Open Then
-                            objSQLCommand.Connection = objSQLConnection
+                            If objSQLConnection.State = ConnectionState.Open Then
+                                objSQLCommand.Connection = objSQLConnection
 
-                            'log cleanup operation
-                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                                'log cleanup operation
+                                WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                            ResponseMsg.Skills += objSQLCommand.ExecuteNonQuery()
-                            ResponseMsg.Total += ResponseMsg.Skills
-                        End If
+                                Dim Deleted As Integer = objSQLCommand.ExecuteNonQuery()
+                                ResponseMsg.Skills += Deleted
+                                ResponseMsg.Total += Deleted
+                            End If
 
-                        objSQLCommand.Dispose()
-                        objSQLConnection.Close()
-                        objSQLConnection.Dispose()
+                        Finally
+                            objSQLCommand.Dispose()
+                            objSQLConnection.Close()
+                            objSQLConnection.Dispose()
+                        End Try
 
 
                     Catch ex As Exception
@@ -271,23 +292,27 @@ Partial Class Administration
                         objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                         objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                        objSQLConnection.Open()
+                        Try
+                            objSQLConnection.Open()
 
-                        If objSQLConnection.State = ConnectionState.Open Then
-                            objSQLCommand.Connection = objSQLConnection
+                            If objSQLConnection.State = ConnectionState.Open Then
+                                objSQLCommand.Connection = objSQLConnection
 
-                            'log cleanup operation
-                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                                'log cleanup operation
+                                WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                            ' Languages sums the rows deleted by all language-filtered statements
-                            ' in this request.
-                            ResponseMsg.Languages += objSQLCommand.ExecuteNonQuery()
-                            ResponseMsg.Total += ResponseMsg.Languages
-                        End If
+                                ' Languages sums the rows deleted by all language-filtered statements
+                                ' in this request.
+                                Dim Deleted As Integer = objSQLCommand.ExecuteNonQuery()
+                                ResponseMsg.Languages += Deleted
+                                ResponseMsg.Total += Deleted
+                            End If
 
-                        objSQLCommand.Dispose()
-                        objSQLConnection.Close()
-                        objSQLConnection.Dispose()
+                        Finally
+                            objSQLCommand.Dispose()
+                            objSQLConnection.Close()
+                            objSQLConnection.Dispose()
+                        End Try
 
 
                     Catch ex As Exception
@@ -304,21 +329,25 @@ Partial Class Administration
                         objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                         objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                        objSQLConnection.Open()
+                        Try
+                            objSQLConnection.Open()
 
-                        If objSQLConnection.State = ConnectionState.Open Then
-                            objSQLCommand.Connection = objSQLConnection
+                            If objSQLConnection.State = ConnectionState.Open Then
+                                objSQLCommand.Connection = objSQLConnection
 
-                            'log cleanup operation
-                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                                'log cleanup operation
+                                WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                            ResponseMsg.Languages += objSQLCommand.ExecuteNonQuery()
-                            ResponseMsg.Total += ResponseMsg.Languages
-                        End If
+                                Dim Deleted As Integer = objSQLCommand.ExecuteNonQuery()
+                                ResponseMsg.Languages += Deleted
+                                ResponseMsg.Total += Deleted
+                            End If
 
-                        objSQLCommand.Dispose()
-                        objSQLConnection.Close()
-                        objSQLConnection.Dispose()
+                        Finally
+                            objSQLCommand.Dispose()
+                            objSQLConnection.Close()
+                            objSQLConnection.Dispose()
+                        End Try
 
 
                     Catch ex As Exception
@@ -335,21 +364,25 @@ Partial Class Administration
                         objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                         objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                        objSQLConnection.Open()
+                        Try
+                            objSQLConnection.Open()
 
-                        If objSQLConnection.State = ConnectionState.Open Then
-                            objSQLCommand.Connection = objSQLConnection
+                            If objSQLConnection.State = ConnectionState.Open Then
+                                objSQLCommand.Connection = objSQLConnection
 
-                            'log cleanup operation
-                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                                'log cleanup operation
+                                WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                            ResponseMsg.Languages += objSQLCommand.ExecuteNonQuery()
-                            ResponseMsg.Total += ResponseMsg.Languages
-                        End If
+                                Dim Deleted As Integer = objSQLCommand.ExecuteNonQuery()
+                                ResponseMsg.Languages += Deleted
+                                ResponseMsg.Total += Deleted
+                            End If
 
-                        objSQLCommand.Dispose()
-                        objSQLConnection.Close()
-                        objSQLConnection.Dispose()
+                        Finally
+                            objSQLCommand.Dispose()
+                            objSQLConnection.Close()
+                            objSQLConnection.Dispose()
+                        End Try
 
 
                     Catch ex As Exception
@@ -372,23 +405,27 @@ Partial Class Administration
                         objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                         objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                        objSQLConnection.Open()
+                        Try
+                            objSQLConnection.Open()
 
-                        If objSQLConnection.State = ConnectionState.Open Then
-                            objSQLCommand.Connection = objSQLConnection
+                            If objSQLConnection.State = ConnectionState.Open Then
+                                objSQLCommand.Connection = objSQLConnection
 
-                            'log cleanup operation
-                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                                'log cleanup operation
+                                WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                            ' Agents sums the rows deleted by both agent-filtered statements in
-                            ' this request.
-                            ResponseMsg.Agents += objSQLCommand.ExecuteNonQuery()
-                            ResponseMsg.Total += ResponseMsg.Agents
-                        End If
+                                ' Agents sums the rows deleted by both agent-filtered statements in
+                                ' this request.
+                                Dim Deleted As Integer = objSQLCommand.ExecuteNonQuery()
+                                ResponseMsg.Agents += Deleted
+                                ResponseMsg.Total += Deleted
+                            End If
 
-                        objSQLCommand.Dispose()
-                        objSQLConnection.Close()
-                        objSQLConnection.Dispose()
+                        Finally
+                            objSQLCommand.Dispose()
+                            objSQLConnection.Close()
+                            objSQLConnection.Dispose()
+                        End Try
 
 
                     Catch ex As Exception
@@ -408,21 +445,25 @@ Partial Class Administration
                         objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
                         objSQLCommand.Parameters("@TIME").Value = Message.DeleteStartTime
 
-                        objSQLConnection.Open()
+                        Try
+                            objSQLConnection.Open()
 
-                        If objSQLConnection.State = ConnectionState.Open Then
-                            objSQLCommand.Connection = objSQLConnection
+                            If objSQLConnection.State = ConnectionState.Open Then
+                                objSQLCommand.Connection = objSQLConnection
 
-                            'log cleanup operation
-                            WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
+                                'log cleanup operation
+                                WriteCleanUPStatementToDB(objSQLCommand.CommandText, Message.DeleteStartTime, StartTime)
 
-                            ResponseMsg.Agents += objSQLCommand.ExecuteNonQuery()
-                            ResponseMsg.Total += ResponseMsg.Agents
-                        End If
+                                Dim Deleted As Integer = objSQLCommand.ExecuteNonQuery()
+                                ResponseMsg.Agents += Deleted
+                                ResponseMsg.Total += Deleted
+                            End If
 
-                        objSQLCommand.Dispose()
-                        objSQLConnection.Close()
-                        objSQLConnection.Dispose()
+                        Finally
+                            objSQLCommand.Dispose()
+                            objSQLConnection.Close()
+                            objSQLConnection.Dispose()
+                        End Try
 
 
                     Catch ex As Exception
@@ -454,35 +495,38 @@ Partial Class Administration
             ' This uses a connection separate from the delete, so the audit insert does not depend
             ' on the delete's outcome.
             Dim objSQLConnection As New SqlClient.SqlConnection(GlobalElements.SQLConnectionString)
-            objSQLConnection.Open()
+            Try
+                objSQLConnection.Open()
 
-            If objSQLConnection.State = ConnectionState.Open Then
-                objSQLCommand.Connection = objSQLConnection
+                If objSQLConnection.State = ConnectionState.Open Then
+                    objSQLCommand.Connection = objSQLConnection
 
 
-                ' The stored SQL text still contains the @TIME placeholder rather than its value.
-                ' CleanUPDate holds the value that was bound to it.
-                objSQLCommand.CommandText = "INSERT INTO DBCleanupTracking (SQLStatement,CleanUPDate,Administrator,IssueTime) VALUES (@SQL,@TIME,@ADMIN,@ISSUETIME)"
-                objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
-                objSQLCommand.Parameters("@TIME").Value = CleanUpDate
-                objSQLCommand.Parameters.Add("@SQL", SqlDbType.Text)
-                objSQLCommand.Parameters("@SQL").Value = SQL
-                objSQLCommand.Parameters.Add("@ADMIN", SqlDbType.NVarChar)
-                ' When the administrator name is Nothing, an empty string is stored instead of
-                ' NULL.
-                objSQLCommand.Parameters("@ADMIN").Value = If(MyBase.Name, String.Empty)
-                objSQLCommand.Parameters.Add("@ISSUETIME", SqlDbType.DateTime)
-                objSQLCommand.Parameters("@ISSUETIME").Value = CommandIssueTime
-                ' Unlike the purge statements, the audit insert uses the configured command
-                ' timeout, so a blocked insert gives up instead of waiting indefinitely.
-                objSQLCommand.CommandTimeout = GlobalElements.SQLCommandTimeout
-                objSQLCommand.ExecuteNonQuery()
+                    ' The stored SQL text still contains the @TIME placeholder rather than its value.
+                    ' CleanUPDate holds the value that was bound to it.
+                    objSQLCommand.CommandText = "INSERT INTO DBCleanupTracking (SQLStatement,CleanUPDate,Administrator,IssueTime) VALUES (@SQL,@TIME,@ADMIN,@ISSUETIME)"
+                    objSQLCommand.Parameters.Add("@TIME", SqlDbType.DateTime)
+                    objSQLCommand.Parameters("@TIME").Value = CleanUpDate
+                    objSQLCommand.Parameters.Add("@SQL", SqlDbType.Text)
+                    objSQLCommand.Parameters("@SQL").Value = SQL
+                    objSQLCommand.Parameters.Add("@ADMIN", SqlDbType.NVarChar)
+                    ' When the administrator name is Nothing, an empty string is stored instead of
+                    ' NULL.
+                    objSQLCommand.Parameters("@ADMIN").Value = If(MyBase.Name, String.Empty)
+                    objSQLCommand.Parameters.Add("@ISSUETIME", SqlDbType.DateTime)
+                    objSQLCommand.Parameters("@ISSUETIME").Value = CommandIssueTime
+                    ' Unlike the purge statements, the audit insert uses the configured command
+                    ' timeout, so a blocked insert gives up instead of waiting indefinitely.
+                    objSQLCommand.CommandTimeout = GlobalElements.SQLCommandTimeout
+                    objSQLCommand.ExecuteNonQuery()
 
-            End If
+                End If
 
-            objSQLCommand.Dispose()
-            objSQLConnection.Close()
-            objSQLConnection.Dispose()
+            Finally
+                objSQLCommand.Dispose()
+                objSQLConnection.Close()
+                objSQLConnection.Dispose()
+            End Try
 
         Catch ex As Exception
             ' Failures are only traced and never rethrown. The caller goes on to run the delete
