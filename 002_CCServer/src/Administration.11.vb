@@ -57,6 +57,7 @@ Module AdministrationAdminTasks
         Dim ReturnLis As New Dictionary(Of Integer, VellaTo.GeneralDefinitions.Struct_Administrator)
 
         Try
+            SyncLock Admin_Table
             For Each dr As DataRow In Admin_Table.Rows
 
                 Dim A As New VellaTo.GeneralDefinitions.Struct_Administrator
@@ -102,6 +103,7 @@ Module AdministrationAdminTasks
                 If Not ReturnLis.ContainsKey(A.ID) Then ReturnLis.Add(A.ID, A)
 
             Next
+            End SyncLock
 
         Catch ex As Exception
 
