@@ -72,15 +72,15 @@ Partial Public Class Administration
 			' needed for the agent message and cannot be looked up once the row is gone. An
 			' unknown ID skips the agent notice.
 			Dim Dictionary = Get_SpellCheckerDictionary(Message.ID)
-			If Dictionary IsNot Nothing Then
-				Dim CulterMessage = New MSG_Delete_SpellCheckerDictionary_By_Culture
-				CulterMessage.OriginalDictionaryName = Dictionary.DictionaryOriginalName
-				SendMessagesToAll.Agent_SendAll(CulterMessage)
-			End If
 			' Admins get the delete message only when Delete_SpellCheckerDictionary returns True.
 			' On False, only a trace entry is written.
 			If Delete_SpellCheckerDictionary(Message.ID, localOnly) Then
 				SendMessagesToAll.Admin_SendAll(Message)
+				If Dictionary IsNot Nothing Then
+					Dim CulterMessage = New MSG_Delete_SpellCheckerDictionary_By_Culture
+					CulterMessage.OriginalDictionaryName = Dictionary.DictionaryOriginalName
+					SendMessagesToAll.Agent_SendAll(CulterMessage)
+				End If
 			Else
 				AdminTrace.[Error]("Deleting Template ", Message.ID, " failed")
 			End If
