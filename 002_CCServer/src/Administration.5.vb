@@ -176,13 +176,12 @@ Partial Public Class Administration
     End Sub
 
     ''' <summary>
-    ''' After a delete only the requester gets the refreshed list, while a save broadcasts it to all
-    ''' admins.
+    ''' After a delete the refreshed list is broadcast to all admins, as after a save.
     ''' </summary>
     Public Sub HandleMessage(ByVal Message As MSG_Delete_Report, ByVal localOnly As Boolean)
         Try
             ReportAdminTasks.Delete_Report(Message.ReportID, localOnly)
-            Response_Reports()
+            Response_Reports_ALL()
         Catch ex As Exception
             AdminTrace.Error(TraceHead, ex)
         End Try
