@@ -54,8 +54,6 @@ Partial Public Class Administration : Inherits Struct_Administrator
                 Count += GetNumberOfEntries("Managers")
                 Count += GetNumberOfEntries("ManagerSkills")
                 Count += GetNumberOfEntries("PauseTypes")
-                Count += GetNumberOfEntries("PhoneClasses")
-                Count += GetNumberOfEntries("PhoneNumbers")
                 Count += GetNumberOfEntries("PerformanceIndicators")
                 Count += GetNumberOfEntries("PhoneClasses")
                 Count += GetNumberOfEntries("PhoneNumbers")
