@@ -249,10 +249,14 @@ Partial Public Class Administration
     ''' test.
     ''' </summary>
     Public Sub CheckDBConnect(Campaign As Struct_Campaign)
-        Dim campObj As Campaign
+        Dim campObj As Campaign = Nothing
+        Dim campV2 As Struct_Campaign = Nothing
         Try
             campObj = AllCampaigns(Campaign.ID)
-            Dim campV2 As Struct_Campaign = campObj
+            ' A copy, as campObj.Update below writes into campObj itself.
+            campV2 = New Struct_Campaign
+            campV2.Update(campObj)
+            campV2.ManualOpen = campObj.ManualOpen
             campObj.Update(Campaign)
             Using cm = New ODBCContactManager(campObj)
                 If cm.ConnectionIsOpen Then
@@ -275,11 +279,13 @@ Partial Public Class Administration
                     SendMessage(Response)
                 End If
             End Using
-            ' The test settings must not stay on the campaign once the check is done, so the
-            ' settings held before the test are put back here.
-            campObj.Update(campV2)
         Catch ex As Exception
             AdminTrace.Error(TraceHead, ex)
+            SendMessage(New MSG_ODBCSourceCheckConnect With {.Success = TriState.False, .ErrorMessage = ex.Message, .Campaign = Campaign})
+        Finally
+            ' The test settings must not stay on the campaign once the check is done, so the
+            ' settings held before the test are put back here.
+            If campV2 IsNot Nothing Then campObj.Update(campV2)
         End Try
 
 
