@@ -337,7 +337,7 @@ Partial Public Class Agent
                 Dim CF As InboundConversation = Nothing
                 InboundConversationAdminTasks.InboundConversations.TryGetValue(Message.ConversationGUID, CF)
 
-                If CF.ChannelType = ChannelType.WebChat Then
+                If CF IsNot Nothing AndAlso CF.ChannelType = ChannelType.WebChat Then
                     CF.IsSupervised = True
                     DirectCast(CF, WebChat).Supervisor = AgentAdminTasks.GetLoggedinAgent(Message.SupervisorAgentID)
                     CF.IntrusionMode = Message.IntrusionMode
@@ -352,7 +352,7 @@ Partial Public Class Agent
         Try
             Dim CF As InboundConversation = Nothing
             InboundConversationAdminTasks.InboundConversations.TryGetValue(Message.ConversationGUID, CF)
-            If CF.ChannelType = ChannelType.WebChat Then
+            If CF IsNot Nothing AndAlso CF.ChannelType = ChannelType.WebChat Then
                 CF.IsSupervised = False
                 DirectCast(CF, WebChat).Supervisor = Nothing
                 CF.IntrusionMode = IntrusionMode.None
@@ -366,7 +366,7 @@ Partial Public Class Agent
         Try
             Dim CF As InboundConversation = Nothing
             InboundConversationAdminTasks.InboundConversations.TryGetValue(Message.GUID, CF)
-            If CF.ChannelType = ChannelType.EMail Or CF.ChannelType = ChannelType.Fax Then
+            If CF IsNot Nothing AndAlso (CF.ChannelType = ChannelType.EMail Or CF.ChannelType = ChannelType.Fax) Then
                 CF.IsSupervised = Message.State
                 If Message.State = True Then
                     CF.AnsweringAgent = CF.Agent
