@@ -398,7 +398,9 @@ Partial Public Class Agent : Inherits Struct_Agent : Implements wellevex.Messagi
         Try
 
             Dim tmd = TicketAdminTasks.MailFaxTicketService.GetTicketMessageData(message.MessageID).FirstOrDefault()
-            message.SerializedMimeMessage = tmd.Data
+            If tmd IsNot Nothing Then
+                message.SerializedMimeMessage = tmd.Data
+            End If
             SendMessage(message)
 
         Catch ex As Exception
