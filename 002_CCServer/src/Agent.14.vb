@@ -331,8 +331,8 @@ Partial Public Class Agent
             If ProfileGroups.Contains(",") Then
                 Dim IDs As String() = ProfileGroups.Split(",")
                 For Each UserProfileGroup In IDs
-                    Dim UGID As Integer = UserProfileGroup
-                    If Profiles.ContainsKey(UGID) = False Then
+                    Dim UGID As Integer = 0
+                    If Integer.TryParse(UserProfileGroup, UGID) AndAlso Profiles.ContainsKey(UGID) = False Then
                         If UserProfileGroupAdminTasks.UserProfileGroups.ContainsKey(UGID) = True Then
                             Dim Profile = UserProfileGroupAdminTasks.UserProfileGroups(UGID)
                             Profiles.Add(Profile.ID, Profile)
@@ -432,7 +432,7 @@ Partial Public Class Agent
                     {Agent_TraceKeys.Script, TraceLevel.Off},
                     {Agent_TraceKeys.Reporting, TraceLevel.Off}
                 }
-                SendMessage(New MSG_Agent_TraceSettings With {.Sysloghost = ServerDataAdminTasks.MccServerData.TraceSettings.SyslogHost, .TraceSettings = AgentTraceSwitchCache})
+                SendMessage(New MSG_Agent_TraceSettings With {.Sysloghost = ServerDataAdminTasks.MccServerData.TraceSettings?.SyslogHost, .TraceSettings = AgentTraceSwitchCache})
             End If
         Catch ex As Exception
             Trace.Error(ex)
