@@ -233,6 +233,7 @@ Partial Public Class Agent
                 message.To.Clear()
                 message.To.AddRange(message.From)
                 message.From.Clear()
+                message.MessageId = MimeKit.Utils.MimeUtils.GenerateMessageId()
                 ' From here on, recipient is the first reply address and the parameter value
                 ' is ignored.
                 recipient = message.[To].First.ToString
