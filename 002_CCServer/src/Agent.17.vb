@@ -120,7 +120,9 @@ Partial Public Class Agent
     Public Sub StopRecording(guid As String)
         Try
             Trace.Info("Stop recording for conversation ", guid)
-            SendMessage(New MSG_Agent_StopCallRecording())
+            SendMessage(New MSG_Agent_StopCallRecording() With {
+                .GUID = guid
+            })
         Catch ex As Exception
             Trace.[Error](ex)
         End Try
