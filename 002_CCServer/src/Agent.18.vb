@@ -78,7 +78,7 @@ Partial Public Class Agent
                         init.Contact = newMessage.ContactID
                         Dim label = "MSG_Agent_StartPreviewDialerCall_Agent_task"
                         Dim agent = Me
-                        Dim handleMessage_St = message
+                        Dim handleMessage_St = init
                         Dim handleMessage = Sub() agent.HandleMessage(handleMessage_St)
                         wellevex.AsyncTasksProvider.EnqueueAsync(init, label, handleMessage, Nothing, wellevex.AsyncTasksProvider.AddMode.Always)
                     End If
@@ -138,7 +138,6 @@ Partial Public Class Agent
                                         Select Case conversation.ConversationType
                                             Case VellaTo.ConversationType.Task, VellaTo.ConversationType.OutOfSession
                                                 conversation.DispatchToAgentCount -= 1 ' We just rejected that thing from us
-                                                RejectedConversations += 1
                                                 Marked = False ' we might be marked for reservation and tasks should not be reserved....
                                                 conversation.SetState(CType(ConversationState.Waiting, ConversationState), newMessage.RejectTime)
                                                 Trace.Info("LastStateChangeDuration: ", LastStateChangeTimeSpan)
@@ -228,7 +227,9 @@ Partial Public Class Agent
                     End If
                 Else
                     Dim chatManager As Administration = ManagedByAdmins.Where(Function(MGR) MGR.ID = newMessage.Manager).FirstOrDefault
-                    chatManager.RemoveChatAgent(Me)
+                    If Not chatManager Is Nothing Then
+                        chatManager.RemoveChatAgent(Me)
+                    End If
                 End If
 
             Case GetType(MSG_CloseSupervisorChat)
