@@ -321,9 +321,9 @@ Partial Public Class Agent
 
                StopDynamicWrapupTimer()
 
-               MyBase.SetDynamicWrapupUntil(wrapupStopTime, wrapupStopTime)
-
                WriteDynamicWrapupStatistics(wrapupStopTime)
+
+               MyBase.SetDynamicWrapupUntil(wrapupStopTime, wrapupStopTime)
 
                SendMessagesToAll.SendToAll_TerminateDynamicWrapupMessage(Me.ID, wrapupStopTime)
 
