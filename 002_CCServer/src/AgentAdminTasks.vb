@@ -699,10 +699,8 @@ Public Module AgentAdminTasks
                                         Dim Visibility As Boolean
                                         If Not Result.SkillVisibility.ContainsKey(skill.ID) Then
                                             Result.SkillVisibility.Add(skill.ID, False)
-                                            Visibility = False
-                                        Else
-                                            Visibility = Result.SkillVisibility(skill.ID)
                                         End If
+                                        Visibility = ProfileGroupProfile.SkillVisibility.ContainsKey(skill.ID) AndAlso ProfileGroupProfile.SkillVisibility(skill.ID)
                                         Result.SkillVisibility(skill.ID) = Result.SkillVisibility(skill.ID) Or Visibility
                                     Next
                                     Result.PermitUnqualifiedTransferToAgent = Result.PermitUnqualifiedTransferToAgent Or ProfileGroupProfile.PermitUnqualifiedTransferToAgent
@@ -866,7 +864,7 @@ Public Module AgentAdminTasks
                                     Result.UseForwardOnNoAnswer = Result.UseForwardOnNoAnswer Or ProfileGroupProfile.UseForwardOnNoAnswer
 
                                     'QualifiedMatrix
-                                    Dim newQualifiedMatrix = New Dictionary(Of Integer, Struct_QualifiedContactMatrixEntry)
+                                    Dim newQualifiedMatrix = New Dictionary(Of Integer, Struct_QualifiedContactMatrixEntry)(If(Result.QualifiedContactMatrix, New Dictionary(Of Integer, Struct_QualifiedContactMatrixEntry)))
                                     For Each newQualifiedContactMatrixEntry As KeyValuePair(Of Integer, Struct_QualifiedContactMatrixEntry) In ProfileGroupProfile.QualifiedContactMatrix
                                         If newQualifiedMatrix.ContainsKey(newQualifiedContactMatrixEntry.Key) Then
                                             newQualifiedMatrix(newQualifiedContactMatrixEntry.Key) = Result.QualifiedContactMatrix(newQualifiedContactMatrixEntry.Key) Or newQualifiedContactMatrixEntry.Value
@@ -886,10 +884,8 @@ Public Module AgentAdminTasks
                                         Dim Visibility As Boolean
                                         If Not Result.SkillVisibility.ContainsKey(skill.ID) Then
                                             Result.SkillVisibility.Add(skill.ID, False)
-                                            Visibility = False
-                                        Else
-                                            Visibility = Result.SkillVisibility(skill.ID)
                                         End If
+                                        Visibility = ProfileGroupProfile.SkillVisibility.ContainsKey(skill.ID) AndAlso ProfileGroupProfile.SkillVisibility(skill.ID)
                                         Result.SkillVisibility(skill.ID) = Result.SkillVisibility(skill.ID) And Visibility
                                     Next
                                     Result.PermitUnqualifiedTransferToAgent = Result.PermitUnqualifiedTransferToAgent And ProfileGroupProfile.PermitUnqualifiedTransferToAgent
@@ -1044,7 +1040,7 @@ Public Module AgentAdminTasks
                                     Result.UseForwardOnNoAnswer = Result.UseForwardOnNoAnswer And ProfileGroupProfile.UseForwardOnNoAnswer
 
                                     'QualifiedMatrix
-                                    Dim newQualifiedMatrix = New Dictionary(Of Integer, Struct_QualifiedContactMatrixEntry)
+                                    Dim newQualifiedMatrix = New Dictionary(Of Integer, Struct_QualifiedContactMatrixEntry)(If(Result.QualifiedContactMatrix, New Dictionary(Of Integer, Struct_QualifiedContactMatrixEntry)))
                                     For Each newQualifiedContactMatrixEntry As KeyValuePair(Of Integer, Struct_QualifiedContactMatrixEntry) In ProfileGroupProfile.QualifiedContactMatrix
                                         If newQualifiedMatrix.ContainsKey(newQualifiedContactMatrixEntry.Key) Then
                                             newQualifiedMatrix(newQualifiedContactMatrixEntry.Key) = Result.QualifiedContactMatrix(newQualifiedContactMatrixEntry.Key) And newQualifiedContactMatrixEntry.Value
@@ -1253,11 +1249,11 @@ Public Module AgentAdminTasks
     End Sub
 
     Private Function CreateURLFilter(ByVal Filters As List(Of String), ByVal FiltersToAdd As List(Of String)) As List(Of String)
-        Dim Result = Filters
+        Dim Result = If(Filters Is Nothing, Nothing, New List(Of String)(Filters))
         Try
             If Result IsNot Nothing AndAlso FiltersToAdd IsNot Nothing Then
                 For Each Filter As String In FiltersToAdd
-                    Result = CreateURLFilter(Filters, Filter)
+                    Result.AddRange(CreateURLFilter(Result, Filter))
                 Next
             End If
         Catch ex As Exception
@@ -1286,6 +1282,7 @@ Public Module AgentAdminTasks
     ''' </summary>
     Public Sub Load_Agents()
         Try
+            SyncLock AgentsLock
             Agent_Table.Clear()
             Agent_DataAdapter.Fill(Agent_Table)
             For Each objAssignment As DataRow In Agent_Table.Rows
@@ -1313,6 +1310,7 @@ Public Module AgentAdminTasks
             ' the refilled _agents, so these three steps must stay in this order.
             Agent_DataAdapter.Update(Agent_Table)
             Agent_Table.AcceptChanges()
+            End SyncLock
             LoadAgentsToDict()
             GlobalElements.RealtimeAgentStatistics.Init(_agents.Values, SkillAdminTasks.Skills.Values, LanguageAdminTasks.Languages.Values, GlobalElements.StatisticsConfiguration)
             GlobalElements.ServerTrace.Info(_agents.Count, " / ", Agent_Table.Rows.Count, " agent table elements read")
@@ -1932,6 +1930,7 @@ Public Module AgentAdminTasks
             row("PublicNumbers") = AgentAdminTasks.GetCommaSeperatedString(.PublicNumbers)
         End With
         If RowExists Then Agent_Table.Rows.Add(row)
+        If RowExists Then SaveAgentProfile(agent.ID, agent.Profile)
         ' Update sends every pending change in Agent_Table, not just this agent's row.
         Agent_DataAdapter.Update(Agent_Table)
         Agent_Table.AcceptChanges()
@@ -2009,7 +2008,7 @@ Public Module AgentAdminTasks
                         row("Culture") = .Culture
                         row("HotKeysOn") = .HotKeys.HotkeysActive
                         row("HotKeysModifierKey") = .HotKeys.ModifierKey
-                        row("Hotkeys") = ProtoBufSerializer.Serialize(Of HotKeyConfiguration)(.HotKeys)
+                        row("Hotkeys") = ProtoBufSerializer.Serialize(Of Dictionary(Of AvailableHotKeys, Integer))(.HotKeys.ConfiguredHotKeys)
                         row("OverruleAfterwork") = .IgnoreWrapupConstraints
                         row("OverrulePause") = .IgnoreActivityConstraints
                         row("ShowCallerData") = .ShowConversationAttachedData
@@ -2060,7 +2059,7 @@ Public Module AgentAdminTasks
                             row("Culture") = .Culture
                             row("HotKeysOn") = .HotKeys.HotkeysActive
                             row("HotKeysModifierKey") = .HotKeys.ModifierKey
-                            row("Hotkeys") = ProtoBufSerializer.Serialize(Of HotKeyConfiguration)(.HotKeys)
+                            row("Hotkeys") = ProtoBufSerializer.Serialize(Of Dictionary(Of AvailableHotKeys, Integer))(.HotKeys.ConfiguredHotKeys)
                             row("TrayNotifyOn") = .TrayNotifyOn
                             row("AudioSignalingConversations") = .AudioSignalingConversations
                             row("AutoCallPick") = .ForceFeed
