@@ -60,6 +60,7 @@ Public Class AgentLoad
                        count += 1
                    End If
                Next
+               If count = 0 Then Return load
                If AllWeights > 0 Then Return load / count / AllWeights
                Return load / count
            End If
