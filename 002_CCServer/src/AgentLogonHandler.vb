@@ -131,7 +131,7 @@ Public Class AgentLogonHandler
         Try
             Dim wrongVersionMessage As New MSG_PopupMessage With {
                     .PopupHead = wellevex.Localization.Localizer.Localize("WrongVersion"),
-                    .PopupBody = wellevex.Localization.Localizer.Localize("NeedVersion") & Environment.NewLine & New VersionNumber(8, 0, 0, 0).ToString}
+                    .PopupBody = wellevex.Localization.Localizer.Localize("NeedVersion") & Environment.NewLine & New VersionNumber(9, 0, 0, 0).ToString}
             _connection.SendMessage(wrongVersionMessage)
         Catch ex As Exception
             Me.Trace.Error(ex)
