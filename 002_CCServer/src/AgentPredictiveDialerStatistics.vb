@@ -13,14 +13,12 @@ Public Class AgentPredictiveDialerStatistics
     ''' </summary>
     Default Public ReadOnly Property ConversationTime(AgentID As Long) As FrequencyDistributions
         Get
-            If Not PredictiveDialerDistributions.ContainsKey(AgentID) Then
-                SyncLock AddElementToDictionaryLock
-                    If Not PredictiveDialerDistributions.ContainsKey(AgentID) Then
-                        PredictiveDialerDistributions.Add(AgentID, New AgentPredictiveDialerDistributions)
-                    End If
-                End SyncLock
-            End If
-            Return PredictiveDialerDistributions(AgentID).OutConversationTime
+            SyncLock AddElementToDictionaryLock
+                If Not PredictiveDialerDistributions.ContainsKey(AgentID) Then
+                    PredictiveDialerDistributions.Add(AgentID, New AgentPredictiveDialerDistributions)
+                End If
+                Return PredictiveDialerDistributions(AgentID).OutConversationTime
+            End SyncLock
         End Get
     End Property
 
@@ -43,9 +41,11 @@ Public Class AgentPredictiveDialerStatistics
     Public Sub TraceEventCount(CampaignID As Integer)
         Const signature = "Agent talktime histogramm eventcount for campaign with id "
         Dim message As String = signature + CampaignID.ToString + " : "
-        For Each KeyValuePair In PredictiveDialerDistributions
-            message = message & "(" & KeyValuePair.Key & "," & KeyValuePair.Value.OutConversationTime.NumberOfEvents(CampaignID).ToString & "), "
-        Next
+        SyncLock AddElementToDictionaryLock
+            For Each KeyValuePair In PredictiveDialerDistributions
+                message = message & "(" & KeyValuePair.Key & "," & KeyValuePair.Value.OutConversationTime.NumberOfEvents(CampaignID).ToString & "), "
+            Next
+        End SyncLock
         GlobalElements.PowerDialerTrace.Info(message)
     End Sub
 
