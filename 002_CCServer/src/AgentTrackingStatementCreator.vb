@@ -56,6 +56,7 @@ Public Class AgentTrackingStatementCreator
                 ' of this agent still left in OLDReportAgentTracking after it.
                 Try
                     AgentTrackingEntriedIds.Clear()
+                    actualConversation = Nothing
                     Using con As New SqlConnection(GlobalElements.SQLConnectionString)
                         con.Open()
                         ' Start order matters, because a later EventStarted row is what closes the
