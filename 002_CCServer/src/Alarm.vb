@@ -15,9 +15,9 @@ Public Class Alarm
 
     Private ReadOnly Trace As New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.AlarmTraceFacility, wellevex.Tracing.TraceSwitches.AlarmTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion)
     ''' <summary>
-    ''' Per-instance lock that serializes Update, CloseManually and Close on this alarm. Raise does
-    ''' not take it, and Raise puts the alarm into ActiveAlarms before it sends messages, traps and
-    ''' mail. Another thread can therefore update the alarm while Raise is still working.
+    ''' Per-instance lock that serializes Raise, Update, CloseManually and Close on this alarm. Raise
+    ''' holds it while it puts the alarm into ActiveAlarms and sends messages, traps and mail, so
+    ''' another thread cannot change the alarm until Raise is done.
     ''' </summary>
     Private ReadOnly ChangeStateLock As Object = New Object
 
@@ -61,6 +61,7 @@ Public Class Alarm
     ''' </summary>
     Private Sub Raise(ByVal Severity As AlarmSystem.Severity)
         Try
+            SyncLock ChangeStateLock
             Me.Severity = Severity
             Me.RaiseTime = wellevex.ServerTime.Now
             Me.State = AlarmState.Raised
@@ -75,6 +76,7 @@ Public Class Alarm
             SendEMail(Severity)
             WriteToDatabase()
             WriteToEventLog(Severity)
+            End SyncLock
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -435,7 +437,7 @@ Public Class Alarm
                         End If
 
                         tmpBodyBuilder.HtmlBody = "Alarm    : " & vbTab & tmpPerformanceIndicator.Name & Environment.NewLine & _
-                                        "Raised at: " & vbTab & wellevex.Localization.Localizer.Localize(wellevex.ServerTime.Now) & Environment.NewLine & _
+                                        "Raised at: " & vbTab & wellevex.Localization.Localizer.Localize(Me.RaiseTime) & Environment.NewLine & _
                                         "Name     : " & vbTab & tmpPerformanceIndicator.Name & Environment.NewLine & _
                                         "Severity : " & vbTab & Severity.Name & Environment.NewLine & _
                                         "Threshold: " & vbTab & strThreshold & Environment.NewLine & _
