@@ -115,8 +115,7 @@ Module BlendingSchemeAdminTasks
 
 
     ''' <summary>
-    ''' Inserts or updates one scheme; only Description, ForceInboundFirst, Name and
-    ''' CampaignSwitchTime are written to the row, and the other fields live only in Blendings.
+    ''' Inserts or updates one scheme; every field of the scheme is written to the row.
     ''' </summary>
     Public Sub Save_BlendingScheme(ByVal BlendingScheme As Struct_BlendingScheme, ByVal localOnly As Boolean)
         Try
@@ -138,6 +137,21 @@ Module BlendingSchemeAdminTasks
                     BlendingSchemeRow!ForceInboundFirst = .ForceInboundFirst
                     BlendingSchemeRow!Name = .Name
                     BlendingSchemeRow!CampaignSwitchTime = .CampaignSwitchTime
+                    BlendingSchemeRow!ActivationOrder = .ActivationOrder
+                    BlendingSchemeRow!ActivationOrderVariation = .ActivationOrderVariation
+                    BlendingSchemeRow!ActiveTimes = .ActiveTimes
+                    BlendingSchemeRow!CheckBlendingIntervall = .CheckBlendingIntervall
+                    BlendingSchemeRow!SwitchToInboundQualification = .SwitchToInboundQualification
+                    BlendingSchemeRow!SwitchToInboundQueueLength = .SwitchToInboundQueueLength
+                    BlendingSchemeRow!SwitchToInboundQueueLenghtAsPercentage = .SwitchToInboundQueueLenghtAsPercentage
+                    BlendingSchemeRow!SwitchToOutbound = .SwitchToOutbound
+                    BlendingSchemeRow!SwitchToOutboundLineCount = .SwitchToOutboundLineCount
+                    BlendingSchemeRow!SwitchToFax = .SwitchToFax
+                    BlendingSchemeRow!SwitchToFaxQueueLength = .SwitchToFaxQueueLength
+                    BlendingSchemeRow!SwitchToFaxQueueLenghtAsPercentage = .SwitchToFaxQueueLenghtAsPercentage
+                    BlendingSchemeRow!SwitchToEMail = .SwitchToEMail
+                    BlendingSchemeRow!SwitchToEMailLength = .SwitchToEMailLength
+                    BlendingSchemeRow!SwitchToEMailQueueLenghtAsPercentage = .SwitchToEMailQueueLenghtAsPercentage
                     ' With localOnly the caller's ID is stored as given; otherwise a new row gets
                     ' its ID from GetID.
                     If localOnly Then
@@ -164,6 +178,7 @@ Module BlendingSchemeAdminTasks
                     ' Add throws if the ID is already in Blendings; that exception is passed to
                     ' SendAdminSQLFailure.
                     Blendings.Add(NewBlendingSchemeElement.MyBlendingScheme.ID, NewBlendingSchemeElement)
+                    NewBlendingSchemeElement.Activate()
                 Else
                     ' An existing row must have an entry in Blendings, otherwise this lookup
                     ' throws.
@@ -203,9 +218,11 @@ Module BlendingSchemeAdminTasks
     Public Function Get_BlendingSchemes() As Dictionary(Of Integer, Struct_BlendingScheme)
         Try
             Dim List As Dictionary(Of Integer, Struct_BlendingScheme) = New Dictionary(Of Integer, Struct_BlendingScheme)
-            For Each Element As BlendingScheme In Blendings.Values
-                List.Add(Element.MyBlendingScheme.ID, Element.MyBlendingScheme)
-            Next
+            SyncLock BlendingScheme_Table
+                For Each Element As BlendingScheme In Blendings.Values
+                    List.Add(Element.MyBlendingScheme.ID, Element.MyBlendingScheme)
+                Next
+            End SyncLock
             Get_BlendingSchemes = List
         Catch ex As Exception
             ServerTrace.[Error](ex)
