@@ -76,9 +76,10 @@ Module BoilerPlateAdminTasks
     End Sub
 
     Private Function convertHTMLToPlainText(html As String) As String
-        Dim rtfDocument = New DevExpress.XtraRichEdit.RichEditDocumentServer()
-        rtfDocument.HtmlText = html
-        Return rtfDocument.Text
+        Using rtfDocument = New DevExpress.XtraRichEdit.RichEditDocumentServer()
+            rtfDocument.HtmlText = html
+            Return rtfDocument.Text
+        End Using
     End Function
 
     Public Function SaveBoilerPlate(BoilerPlate As Struct_BoilerPlate, localOnly As Boolean) As Struct_BoilerPlate
@@ -130,6 +131,7 @@ Module BoilerPlateAdminTasks
                 'create previewContent
                 With BoilerPlate
                     If .PreviewContent is Nothing Then .PreviewContent = New Dictionary(Of Struct_Language, String)
+                    If .Content IsNot Nothing Then
                     For Each kvp As KeyValuePair(Of Struct_Language, String) In .Content
                         If not .PreviewContent.ContainsKey(kvp.Key) Then
                             .PreviewContent.Add(kvp.Key, convertHTMLToPlainText(kvp.Value))
@@ -137,6 +139,7 @@ Module BoilerPlateAdminTasks
                             .PreviewContent(kvp.Key) = convertHTMLToPlainText(kvp.Value)
                         End If
                     Next
+                    End If
                 End With
                 'update coredatacontainer
                 If BoilerPlates.ContainsKey(BoilerPlate.ID) = True Then
