@@ -29,6 +29,7 @@ Friend Module WallboardDisplaysAdminTasks
         Dim _WallboardDisplay As Struct_WallboardDisplayConfiguration
 
         Try
+            SyncLock WallboardDisplay_Table
             For Each _Row As DataRow In WallboardDisplay_Table.Rows
                 _WallboardDisplay = New Struct_WallboardDisplayConfiguration
                 ' Each row goes through GetWallboardDisplay, so the list gets the same NULL
@@ -37,6 +38,7 @@ Friend Module WallboardDisplaysAdminTasks
                 _WallboardDisplay = GetWallboardDisplay(_Row.Item("ID"))
                 ListbyWallboardDisplay.Add(_WallboardDisplay)
             Next
+            End SyncLock
 
         Catch ex As Exception
             GlobalElements.ServerTrace.Error(ex)
@@ -52,6 +54,7 @@ Friend Module WallboardDisplaysAdminTasks
     Public Function GetWallboardDisplay(ByVal displayID As Integer) As Struct_WallboardDisplayConfiguration
         Dim _WallboardDisplay As New Struct_WallboardDisplayConfiguration
         Try
+            SyncLock WallboardDisplay_Table
             Dim _Row As System.Data.DataRow
 
             If WallboardDisplay_Table.Select("ID = " & displayID).Length > 0 Then
@@ -135,6 +138,7 @@ Friend Module WallboardDisplaysAdminTasks
                     End With
                 End If
             End If
+            End SyncLock
 
         Catch ex As Exception
             GlobalElements.ServerTrace.Error(ex)
