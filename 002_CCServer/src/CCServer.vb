@@ -31,21 +31,21 @@ End Class
 Public Module DispatcherConfiguration
 
     ''' <summary>
-    ''' Sends one message to every known dispatcher, primary and standby alike. The Try wraps
-    ''' the whole loop, so an exception from one dispatcher stops delivery to those after it.
+    ''' Sends one message to every known dispatcher, primary and standby alike. Each send has
+    ''' its own Try, so an exception from one dispatcher does not stop delivery to the others.
     ''' </summary>
     Public Sub SendDispatcherMessage_ALL(ByVal Message As MessageBase)
-        Try
-            For Each item In StandbyDispatcherClient.Dispatchers.Values
+        For Each item In StandbyDispatcherClient.Dispatchers.Values
+            Try
                 item.SendMessage(Message)
-            Next
-        Catch ex As Exception
-            AdminTrace.Error(ex)
-        End Try
+            Catch ex As Exception
+                AdminTrace.Error(ex)
+            End Try
+        Next
     End Sub
     ''' <summary>
     ''' Asks every dispatcher to send its configuration, tagged with the source of the change.
-    ''' One Try covers the loop, as above.
+    ''' One Try covers the whole loop.
     ''' </summary>
     Public Sub SendDispatcherConfigMessage_ALL(ByVal ChangeSource As ServerStateChangeSource)
         Try
@@ -69,10 +69,9 @@ Public Module DispatcherConfiguration
             If MCCServerData.PBXClusterMembers IsNot Nothing Then
 
                 For Each pbxServer In MCCServerData.PBXClusterMembers
-                    ' Contains relies on the member type's own equality. Only when it succeeds
-                    ' is the old entry looked up by Offset and passed as the previous state;
-                    ' otherwise the member is handled as newly added.
-                    If (oldServerConfiguration.PBXClusterMembers IsNot Nothing) AndAlso oldServerConfiguration.PBXClusterMembers.Contains(pbxServer) Then
+                    ' The old entry is looked up by Offset and, when found, passed as the
+                    ' previous state; otherwise the member is handled as newly added.
+                    If (oldServerConfiguration.PBXClusterMembers IsNot Nothing) AndAlso GetPBXClusterMemberByOffset(oldServerConfiguration.PBXClusterMembers, pbxServer.Offset) IsNot Nothing Then
                         Dim oldPbxServer = GetPBXClusterMemberByOffset(oldServerConfiguration.PBXClusterMembers, pbxServer.Offset)
                         If oldPbxServer IsNot Nothing Then
                             UpdateDispatcher(oldPbxServer, pbxServer)
