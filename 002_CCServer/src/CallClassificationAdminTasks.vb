@@ -149,7 +149,12 @@ Module CallClassificationAdminTasks
                 End If
                 ' Update sends the inserts, updates and deletes through the command builder.
                 ' AcceptChanges then marks the rows unchanged so they are not sent again.
-                Classifier_DataAdapter.Update(Classifier_Table)
+                Try
+                    Classifier_DataAdapter.Update(Classifier_Table)
+                Catch
+                    Classifier_Table.RejectChanges()
+                    Throw
+                End Try
                 Classifier_Table.AcceptChanges()
                 If IsNew Then
                     Dim NewClassifier As New ContactClassifier
@@ -248,7 +253,8 @@ Module CallClassificationAdminTasks
                 If Classifier_Table.Rows.Count > 0 Then
                     ' The next ID is the highest ID in the table plus one. For example, IDs 3 and
                     ' 7 give 8.
-                    GetID = CType(Classifier_Table.Compute("MAX(ID)", ""), Integer) + 1
+                    Dim MaxID As Object = Classifier_Table.Compute("MAX(ID)", "")
+                    GetID = If(IsDBNull(MaxID), 0, CType(MaxID, Integer)) + 1
                 Else
                     GetID = 1
                 End If
