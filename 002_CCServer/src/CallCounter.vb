@@ -62,10 +62,12 @@ Public Class CallCounter
 
 
     Public Function AbandonRate() As Double
-        If AllCalls > 0 Then
-            ' A fraction from 0 to 1; VB's / divides as Double.
-            Return Abandoned / AllCalls
-        End If
+        SyncLock Lock
+            If AllCalls > 0 Then
+                ' A fraction from 0 to 1; VB's / divides as Double.
+                Return Abandoned / AllCalls
+            End If
+        End SyncLock
         Return 0
     End Function
 
