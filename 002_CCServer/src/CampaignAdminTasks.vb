@@ -87,6 +87,7 @@ Public Module CampaignAdminTasks
                         newCampaign.LoadCallClassifications()
 
                         If AllCampaigns.ContainsKey(newCampaign.ID) Then
+                            AllCampaigns(newCampaign.ID).Halt()
                             AllCampaigns(newCampaign.ID) = newCampaign
                         Else
                             AllCampaigns.TryAdd(newCampaign.ID, newCampaign)
@@ -119,6 +120,7 @@ Public Module CampaignAdminTasks
                             Dim newCampaign As Campaign = New Campaign(campaignstruct)
                             newCampaign.IsDummy = skillstruct.IsPrivate
                             If AllCampaigns.ContainsKey(newCampaign.ID) Then
+                                AllCampaigns(newCampaign.ID).Halt()
                                 AllCampaigns(newCampaign.ID) = newCampaign
                             Else
                                 AllCampaigns.TryAdd(newCampaign.ID, newCampaign)
@@ -570,6 +572,7 @@ Public Module CampaignAdminTasks
                 Dim newCampaign As New Campaign(campaign)
                 newCampaign.Start()
                 If AllCampaigns.ContainsKey(campaign.ID) Then
+                    AllCampaigns(campaign.ID).Halt()
                     AllCampaigns(campaign.ID) = newCampaign
                 Else
                     AllCampaigns.TryAdd(campaign.ID, newCampaign)
@@ -589,6 +592,7 @@ Public Module CampaignAdminTasks
                     Campaign_DataAdapter.Update(Campaign_Table)
                     Dim newCampaign As New Campaign(campaign)
                     newCampaign.Start()
+                    AllCampaigns.TryAdd(campaign.ID, newCampaign)
                 End If
             End If
             Campaign_Table.AcceptChanges()
