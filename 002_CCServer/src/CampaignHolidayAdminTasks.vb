@@ -16,10 +16,12 @@ Module CampaignHolidayAdminTasks
     Private CampaignHolidays_CommandBuilder As New SqlCommandBuilder(CampaignHolidays_DataAdapter)
     Public Sub Load_CampaignHolidays()
         Try
-            ' Clearing first keeps a reload from adding to rows of an earlier load.
-            CampaignHolidays_Table.Clear()
-            CampaignHolidays_DataAdapter.Fill(CampaignHolidays_Table)
-            GlobalElements.ServerTrace.Info(CampaignHolidays_Table.Rows.Count, " CampaignHolidays Table elements read")
+            SyncLock CampaignHolidays_Table
+                ' Clearing first keeps a reload from adding to rows of an earlier load.
+                CampaignHolidays_Table.Clear()
+                CampaignHolidays_DataAdapter.Fill(CampaignHolidays_Table)
+                GlobalElements.ServerTrace.Info(CampaignHolidays_Table.Rows.Count, " CampaignHolidays Table elements read")
+            End SyncLock
         Catch ex As Exception
             GlobalElements.ServerTrace.Error(ex)
         End Try
