@@ -50,7 +50,7 @@ Module CampaignODBCHandling
         Try
             ServerTrace.Info("Get all ODBC Source Tables for ODBC Source ", Source)
 
-            Dim oConnection As New OdbcConnection(Campaign.DataSource)
+            Using oConnection As New OdbcConnection(Campaign.DataSource)
             oConnection.Open()
 
             Dim oTableSchema As DataTable = oConnection.GetSchema("Tables")
@@ -88,6 +88,7 @@ Module CampaignODBCHandling
             Next
 
             Return tmpListOfTables
+            End Using
         Catch ex As OdbcException
             Dim tmpDictionary As New Dictionary(Of String, String)
             tmpDictionary.Add("ERROR", ex.ToString())
@@ -106,7 +107,7 @@ Module CampaignODBCHandling
         Try
             ServerTrace.Info("Get all ODBC Source Tables for ODBC Source ", Source)
 
-            Dim oConnection As New OdbcConnection(Campaign.DataSource)
+            Using oConnection As New OdbcConnection(Campaign.DataSource)
             oConnection.Open()
 
             Dim oTableSchema As DataTable = oConnection.GetSchema("Views")
@@ -139,6 +140,7 @@ Module CampaignODBCHandling
             Next
 
             Return tmpListOfTables
+            End Using
         Catch ex As OdbcException
             Dim tmpDictionary As New Dictionary(Of String, String)
             tmpDictionary.Add("ERROR", ex.ToString())
@@ -160,7 +162,7 @@ Module CampaignODBCHandling
         Try
             ServerTrace.Info("Get all ODBC Source Table Fields for ODBC Source ", Source, " and Table ", Table)
 
-            Dim oConnection As New OdbcConnection(Campaign.DataSource)
+            Using oConnection As New OdbcConnection(Campaign.DataSource)
             oConnection.Open()
 
             Dim oTableFieldsSchema As DataTable = oConnection.GetSchema("Columns")
@@ -201,6 +203,7 @@ Module CampaignODBCHandling
             Next
 
             Return tmpListOfTables
+            End Using
         Catch ex As OdbcException
             Dim tmpDictionary As New Dictionary(Of String, VellaTo.GeneralStructures.ODBCField)
             tmpDictionary.Add("ERROR", New ODBCField() With {.Name = ex.ToString()})
