@@ -95,7 +95,7 @@ Public Class Channel
 
                 Trace.Info("ChannelState changed: ", MyBase.State, " -> ", newState)
                 ' Cleared again in the Finally block, whatever happens in between.
-                Agent.StateChanging = True
+                If Agent IsNot Nothing Then Agent.StateChanging = True
 
                 Try
 
@@ -165,7 +165,7 @@ Public Class Channel
                 ' statistics, which read State and PreviousState.
                 MyBase.SetState(newState, changeTime)
 
-                SendMessagesToAll.SendAll(New VellaTo.AgentMessaging.MSG_Agent_Channelstate With {.AgentID = Agent.ID, .ChannelID = ID, .ChannelType = ChannelType, .ChannelState = State, .ConversationID = Conversation.ID, .ChangeTime = changeTime})
+                SendMessagesToAll.SendAll(New VellaTo.AgentMessaging.MSG_Agent_Channelstate With {.AgentID = If(Agent IsNot Nothing, Agent.ID, Nothing), .ChannelID = ID, .ChannelType = ChannelType, .ChannelState = State, .ConversationID = If(Conversation IsNot Nothing, Conversation.ID, Nothing), .ChangeTime = changeTime})
 
                 ' The flag is true only when exactly one entry in PastChannelStates has the
                 ' state just left.
@@ -337,10 +337,14 @@ Public Class Channel
         Try
             ' Fires on a timer thread. An offer already answered or released is left alone;
             ' only a channel still offering is made inactive.
-            If State = ChannelState.Alerting OrElse State = ChannelState.Ringing Then
-                SetState(ChannelState.Inactive, wellevex.ServerTime.Now)
-                InboundConversationDistribution.DistributeConversations()
-            End If
+            Dim timedOut As Boolean = False
+            SyncLock StateChangeLock
+                If State = ChannelState.Alerting OrElse State = ChannelState.Ringing Then
+                    SetState(ChannelState.Inactive, wellevex.ServerTime.Now)
+                    timedOut = True
+                End If
+            End SyncLock
+            If timedOut Then InboundConversationDistribution.DistributeConversations()
         Catch ex As Exception
             Trace.Error(ex)
         End Try
