@@ -42,7 +42,7 @@ Public MustInherit Class ContactManagerBase
   End Sub
 
   Public Sub New(ByVal campaign As Campaign)
-    Trace = New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.CampaignTraceFacility, wellevex.Tracing.TraceSwitches.CampaignTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion(System.Reflection.Assembly.GetExecutingAssembly()))
+    Trace = New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.CampaignTraceFacility, wellevex.Tracing.TraceSwitches.CampaignTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion(System.Reflection.Assembly.GetExecutingAssembly())) With {.Head = "Cache - "}
     Me._Campaign = campaign
     Me._cachedContacts = New KeyedList(Of Struct_Contact)()
   End Sub
