@@ -680,7 +680,12 @@ Public MustInherit Class Conversation
                 EscalationConfiguration = Campaign.EscalationConfiguration
             End If
             If EscalationConfiguration IsNot Nothing Then
-                For Each entry As Agent In ResponsibleAgents.Values.Where(Function(candidate) candidate.IsRegistered AndAlso candidate.Login)
+                For Each entry As Agent In ResponsibleAgents.Values
+                    If entry Is agentToAdd Then Continue For
+                    If Not (entry.IsRegistered AndAlso entry.Login) Then
+                        index += 1
+                        Continue For
+                    End If
                     ' With both escalations, a lower skill level or a lower language level puts
                     ' the new agent ahead. On an equal skill level the skill load decides;
                     ' otherwise, on an equal language level, the language load decides.
@@ -1212,13 +1217,14 @@ Public MustInherit Class Conversation
                     .LanguageQualification = agent.GetLanguageQualification(Me)
                     .SkillQualification = agent.GetSkillQualification(Me)
                 End If
-                ' Pick data is taken from the agent only for Alerting. .PickMode is captured
-                ' before ApplyMCCPick, which fills .TargetName only when the agent has no pick
-                ' mode and MCCPickTargetName is set.
+                ' Pick data is taken from the agent only for Alerting. .PickMode is taken
+                ' after ApplyMCCPick, which fills the pick mode and .TargetName only when the
+                ' agent has no pick mode and MCCPickTargetName is set.
                 If trackingState = ConversationState.Alerting Then
-                    .PickMode = agent.PickMode.ToString()
+                    Dim agentPickMode As PickMode? = agent.PickMode
                     .TargetName = agent.TargetName
-                    ApplyMCCPick(agent.PickMode, .TargetName)
+                    ApplyMCCPick(agentPickMode, .TargetName)
+                    .PickMode = agentPickMode.ToString()
                 End If
             End If
             ' In Visual Basic, a Nothing string compares equal to String.Empty, so a missing
