@@ -97,8 +97,10 @@ Public Class ConversationTrackingStatementCreator
                 Dim stopper As Stopwatch = New Stopwatch
                 Dim ContentFound As Boolean = False
                 Dim UniqueGUIDs As List(Of String) = GetUniqueGUIDs()
+                Dim HandledGUIDs As New List(Of String)
 
                 For Each GUID As String In UniqueGUIDs
+                    HandledGUIDs.Add(GUID)
                     Try
                         ContentFound = False
                         Using ObjConnec As New SqlClient.SqlConnection(SQLConnectionString)
@@ -246,29 +248,31 @@ Public Class ConversationTrackingStatementCreator
 
                 Next
 
-                ' The rows of the whole batch are deleted with one statement after all its
-                ' GUIDs were handled. A failed delete is logged and the loop continues.
+                ' The rows of the GUIDs handled in this batch are deleted with one statement
+                ' after the GUID loop. A failed delete is logged and ends the conversion.
                 Try
-                    If UniqueGUIDs.Count > 0 Then
+                    If HandledGUIDs.Count > 0 Then
                         Dim str As String = String.Empty
 
                         ' Builds a quoted list with single quotes doubled. For example, a and
                         ' b'c give 'a','b''c', and the trailing comma is cut before the
                         ' delete.
-                        For Each GUID As String In UniqueGUIDs
+                        For Each GUID As String In HandledGUIDs
                             str &= String.Format("'{0}',", GUID.Replace("'", "''"))
                         Next
 
                         Using objConne As New SqlClient.SqlConnection(SQLConnectionString)
                             objConne.Open()
                             str = Mid(str, 1, str.Length - 1)
-                            Dim objCmd As New SQLCommand(String.Format("delete from Oldcontacttracking where guid in ({0})", str), objConne) With {.CommandTimeOut = 0}
-                            StatisticsTrace.Info(objCmd.CommandText)
-                            objCmd.ExecuteNonQuery()
+                            Using objCmd As New SQLCommand(String.Format("delete from Oldcontacttracking where guid in ({0})", str), objConne) With {.CommandTimeOut = 0}
+                                StatisticsTrace.Info(objCmd.CommandText)
+                                objCmd.ExecuteNonQuery()
+                            End Using
                         End Using
                     End If
                 Catch ex As Exception
                     StatisticsTrace.Error(ex)
+                    Exit Do
                 End Try
 
                 ' ContentFound reflects only the last GUID processed. It stays False for an
@@ -687,7 +691,6 @@ Public Class ConversationTrackingStatementCreator
                 sb.Add("PresentingCount", ConversationStatisticsDatabaseEntry.PresentingCount)
                 sb.Add("TotalPresentingDuration", ConversationStatisticsDatabaseEntry.TotalPresentingDuration)
                 sb.Add("TotalInitDuration", ConversationStatisticsDatabaseEntry.TotalInitDuration)
-                sb.Add("TransferType", ConversationStatisticsDatabaseEntry.TransferType)
 
                 sb.Add("isReviewed", If(ConversationStatisticsDatabaseEntry.isReviewed, 1, 0))
                 sb.Add("isCorrected", If(ConversationStatisticsDatabaseEntry.isCorrected, 1, 0))
