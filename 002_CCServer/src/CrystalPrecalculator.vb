@@ -55,7 +55,7 @@ Public Class CrystalPrecalculator
     ''' Copies AgentTracking rows into ReportAgentTracking in batches of MaxSelectSize. Closed rows
     ''' (Stop set) are reported once and deleted. Open rows are reported up to the current
     ''' five-minute boundary and kept, with Start moved to that boundary. It repeats while a batch
-    ''' returned rows and the server keeps running.
+    ''' held closed rows to delete and the server keeps running.
     ''' </summary>
     Private Sub AgentReportPrecalculate()
         Try
@@ -124,7 +124,7 @@ Public Class CrystalPrecalculator
                             End Try
 
                         Loop
-                        moreData = True
+                        moreData = AgentTrackingRowsDeleteList.Length > 0
                     Else
                         moreData = False
                     End If
@@ -193,7 +193,7 @@ Public Class CrystalPrecalculator
                     End If
 
                     .Parameters("@Action").Value = ReportData("Action")
-                    .Parameters("@ConversationID").Value = ReportData("CallID")
+                    .Parameters("@CallID").Value = ReportData("CallID")
 
                     .Parameters("@CalledExtension").Value = ReportData("CalledExtension")
                     .Parameters("@CalledName").Value = ReportData("CalledName")
@@ -201,6 +201,8 @@ Public Class CrystalPrecalculator
                     ' BasePBX is set once in the constructor and stays empty when no cluster
                     ' member has Offset 0.
                     .Parameters("@PBX").Value = BasePBX
+                    .Parameters("@Start").Value = Start
+                    .Parameters("@Stop").Value = [Stop]
                     .Parameters("@Duration").Value = (CDate(.Parameters("@Stop").Value) - CDate(.Parameters("@Start").Value)).TotalSeconds
 
                     .Parameters("@RequestedDuration").Value = ReportData("RequestedDuration")
@@ -573,7 +575,7 @@ Public Class CrystalPrecalculator
                                 InsertCMD.Parameters("@EndTime").Value = CleanEnd
                             End If
 
-                            If ReportEnd < NewItemStart And ReportEnd <= CleanEnd Then
+                            If ReportEnd <= NewItemStart And ReportEnd <= CleanEnd Then
                                 'You wont get this data!
                                 Exit Try
                             End If
