@@ -105,7 +105,7 @@ Public Class CrystalReport
                 Try
                     Dim mailMessage As CommentedMimeMessage
                     If RenderCalendar.CurrentAppointmentData.Render_Receivers_SMTPServer_EneableSSL Then
-                        smtpClient.Connect(RenderCalendar.CurrentAppointmentData.Render_Receivers_SMTPServer, RenderCalendar.CurrentAppointmentData.Render_Receivers_SMTPServer_Port, SecureSocketOptions.StartTlsWhenAvailable)
+                        smtpClient.Connect(RenderCalendar.CurrentAppointmentData.Render_Receivers_SMTPServer, RenderCalendar.CurrentAppointmentData.Render_Receivers_SMTPServer_Port, SecureSocketOptions.StartTls)
                     Else
                         smtpClient.Connect(RenderCalendar.CurrentAppointmentData.Render_Receivers_SMTPServer, RenderCalendar.CurrentAppointmentData.Render_Receivers_SMTPServer_Port, False)
                     End If
@@ -158,18 +158,23 @@ Public Class CrystalReport
 
                                               Catch ex As Exception
                                                   ServerTrace.[Error](ex)
+                                              Finally
+                                                  smtpClient.Dispose()
                                               End Try
                                           End Sub
 )
                     ServerTrace.Info("Render Report ", Name, "(", ID, ") send async")
                 Catch ex As Exception
+                    smtpClient.Dispose()
                     wellevex.Reporting.ReportGeneral.Trace.[Error](ex)
                 End Try
             End SyncLock
         Catch ex As Exception
             ServerTrace.[Error](ex)
         Finally
-            If CurrentRenderTime IsNot Nothing Then CurrentRenderTime.Reset()
+            SyncLock RenderLock
+                If CurrentRenderTime IsNot Nothing Then CurrentRenderTime.Reset()
+            End SyncLock
         End Try
     End Sub
 
