@@ -22,7 +22,7 @@ Public Module DataConversationHelper
     Public Function getConversationClass(value As Object) As VellaTo.GeneralDefinitions.Struct_ConversationClass
         getConversationClass = Nothing
         If Not value Is Nothing AndAlso Not IsDBNull(value) Then
-            If ConversationClassAdminTasks.Get_ConversationClasses.ContainsKey(CInt(value)) Then
+            If PhoneClassAdminTasks.Get_PhoneClasses.ContainsKey(CInt(value)) Then
                 getConversationClass = PhoneClassAdminTasks.Get_PhoneClasses(CInt(value))
             Else
                 getConversationClass = New VellaTo.GeneralDefinitions.Struct_ConversationClass With {.ID = CInt(value)}
