@@ -260,9 +260,7 @@ Public Class SkillLanguageChannelStateElement
     End Function
 
     Public Overloads Function Equals(other As SkillLanguageChannelStateElement) As Boolean Implements IEquatable(Of SkillLanguageChannelStateElement).Equals
-        Dim h1 = GetHashCode2(Me)
-        Dim h2 = GetHashCode2(other)
-        Return h1 = h2
+        Return SkillID = other.SkillID AndAlso LanguageID = other.LanguageID AndAlso State = other.State
     End Function
 End Class
 
