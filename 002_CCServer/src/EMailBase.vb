@@ -1179,7 +1179,7 @@ Public MustInherit Class EMailBase
             Me.InSupervisorReview = False
             Me.ResponsibleAgents.Clear()
             If AgentAdminTasks.GetLoggedInAgentIDs.Contains(PreferredSuperVisor.ID) Then
-                PreferredSuperVisor = AgentAdminTasks.GetLoggedinAgent(PreferredSuperVisor.ID)
+                Me.PreferredSupervisor = AgentAdminTasks.GetLoggedinAgent(PreferredSuperVisor.ID)
             End If
 
             If Me.Agent IsNot Nothing Then
