@@ -72,6 +72,7 @@ Public Class FrequencyDistribution
             SumOfValues -= EventToRemove
             If Frequencies.ContainsKey(EventToRemove) Then
                 Frequencies(EventToRemove) -= 1
+                If Frequencies(EventToRemove) = 0 Then Frequencies.Remove(EventToRemove)
             End If
 
             For c As Integer = EventToRemove To CumulatedFrequencies.Count - 1
@@ -83,32 +84,34 @@ Public Class FrequencyDistribution
 
     Public ReadOnly Property Min() As Integer
         Get
-            If Frequencies.Count > 0 Then
-                SyncLock FrequencyDistributionLock
+            SyncLock FrequencyDistributionLock
+                If Frequencies.Count > 0 Then
                     Return Frequencies.First.Key
-                End SyncLock
-            Else
-                Return 0
-            End If
+                Else
+                    Return 0
+                End If
+            End SyncLock
         End Get
     End Property
 
     Public ReadOnly Property Max() As Integer
         Get
-            If Frequencies.Count > 0 Then
-                SyncLock FrequencyDistributionLock
+            SyncLock FrequencyDistributionLock
+                If Frequencies.Count > 0 Then
                     Return Frequencies.Last.Key
-                End SyncLock
-            Else
-                Return 0
-            End If
+                Else
+                    Return 0
+                End If
+            End SyncLock
         End Get
     End Property
 
     Public Function Frequency(ByVal Point As Integer) As Integer
-        If Frequencies.ContainsKey(Point) Then
-            Return Frequencies.Item(Point)
-        End If
+        SyncLock FrequencyDistributionLock
+            If Frequencies.ContainsKey(Point) Then
+                Return Frequencies.Item(Point)
+            End If
+        End SyncLock
         Return 0
     End Function
 
@@ -124,14 +127,18 @@ Public Class FrequencyDistribution
         Dim Result As Integer = 0
         Dim nOfSamples As Integer = LowerBoundOfSampleSpace + (Width - 1)
 
-        ' Lower bound 0 looks up key -1, which never exists, so it counts from 0.
-        Dim LowerBoundCondition As Integer = If(CumulatedFrequencies.ContainsKey(LowerBoundOfSampleSpace - 1), CumulatedFrequencies.Item(LowerBoundOfSampleSpace - 1), 0)
+        SyncLock FrequencyDistributionLock
+            If LowerBoundOfSampleSpace > CumulatedFrequencies.Count - 1 Then Return 0
 
-        If nOfSamples > CumulatedFrequencies.Count - 1 Then
-            Result = CumulatedFrequencies.Item(CumulatedFrequencies.Count - 1) - LowerBoundCondition
-        ElseIf CumulatedFrequencies.ContainsKey(nOfSamples) Then
-            Result = CumulatedFrequencies.Item(nOfSamples) - LowerBoundCondition
-        End If
+            ' Lower bound 0 looks up key -1, which never exists, so it counts from 0.
+            Dim LowerBoundCondition As Integer = If(CumulatedFrequencies.ContainsKey(LowerBoundOfSampleSpace - 1), CumulatedFrequencies.Item(LowerBoundOfSampleSpace - 1), 0)
+
+            If nOfSamples > CumulatedFrequencies.Count - 1 Then
+                Result = CumulatedFrequencies.Item(CumulatedFrequencies.Count - 1) - LowerBoundCondition
+            ElseIf CumulatedFrequencies.ContainsKey(nOfSamples) Then
+                Result = CumulatedFrequencies.Item(nOfSamples) - LowerBoundCondition
+            End If
+        End SyncLock
         Return Result
     End Function
 
@@ -140,12 +147,14 @@ Public Class FrequencyDistribution
     ''' </summary>
     Public Function SumOfFrequencies(ByVal LowerBoundOfSampleSpace As Integer) As Integer
         If NumberOfEvents < 1 Then Return 0
-        If LowerBoundOfSampleSpace > CumulatedFrequencies.Count - 1 Then Return 0
-        ' At the highest key, the count is just that key's own frequency.
-        If LowerBoundOfSampleSpace = CumulatedFrequencies.Count - 1 Then Return Frequency(LowerBoundOfSampleSpace)
+        SyncLock FrequencyDistributionLock
+            If LowerBoundOfSampleSpace > CumulatedFrequencies.Count - 1 Then Return 0
+            ' At the highest key, the count is just that key's own frequency.
+            If LowerBoundOfSampleSpace = CumulatedFrequencies.Count - 1 Then Return Frequency(LowerBoundOfSampleSpace)
 
-        Dim LowerBoundCondition As Integer = If(CumulatedFrequencies.ContainsKey(LowerBoundOfSampleSpace - 1), CumulatedFrequencies.Item(LowerBoundOfSampleSpace - 1), 0)
-        Return CumulatedFrequencies.Item(CumulatedFrequencies.Count - 1) - LowerBoundCondition
+            Dim LowerBoundCondition As Integer = If(CumulatedFrequencies.ContainsKey(LowerBoundOfSampleSpace - 1), CumulatedFrequencies.Item(LowerBoundOfSampleSpace - 1), 0)
+            Return CumulatedFrequencies.Item(CumulatedFrequencies.Count - 1) - LowerBoundCondition
+        End SyncLock
     End Function
 
     ''' <summary>
@@ -176,16 +185,18 @@ Public Class FrequencyDistribution
     ''' </summary>
     Public Function ProbabilityAtPoint(ByVal LowerBoundOfSampleSpace As Integer, ByVal Point As Integer) As Double
         If LowerBoundOfSampleSpace > Point Then Return 0
-        If Frequencies.ContainsKey(Point) Then
-            Dim SumToEqualOrHigherThanLowerBound As Integer = SumOfFrequencies(LowerBoundOfSampleSpace)
-            If SumToEqualOrHigherThanLowerBound > 0 Then
-                Return Frequencies.Item(Point) / SumToEqualOrHigherThanLowerBound
+        SyncLock FrequencyDistributionLock
+            If Frequencies.ContainsKey(Point) Then
+                Dim SumToEqualOrHigherThanLowerBound As Integer = SumOfFrequencies(LowerBoundOfSampleSpace)
+                If SumToEqualOrHigherThanLowerBound > 0 Then
+                    Return Frequencies.Item(Point) / SumToEqualOrHigherThanLowerBound
+                Else
+                    Return 0
+                End If
             Else
                 Return 0
             End If
-        Else
-            Return 0
-        End If
+        End SyncLock
     End Function
 
 
