@@ -6,7 +6,7 @@ Imports VellaTo
 ''' events.
 ''' </summary>
 Public Class FrequencyDistributions
-	Public _FrequencyDistributions As New Dictionary(Of Integer, FrequencyDistribution)
+	Public _FrequencyDistributions As New Concurrent.ConcurrentDictionary(Of Integer, FrequencyDistribution)
 	Public MaxNumberOfEventsPerSkill As Integer = 30000
 	''' <summary>
 	''' Shared and keyed only by id. All instances, such as the five global distributions, therefore
@@ -49,36 +49,34 @@ Public Class FrequencyDistributions
 
 			' old version using a Queue
 			Dim IntegerValue As Integer = CInt(Fix(value))
-			' The check is repeated inside the lock so that two threads seeing a missing id add
+			' The lookup and the add share one lock so that two threads seeing a missing id add
 			' only one distribution for it.
-			If Not _FrequencyDistributions.ContainsKey(id) Then
-				SyncLock NewFrequencyDistributionLock
-					If Not _FrequencyDistributions.ContainsKey(id) Then
-						' Add new Frequency Distribution
-						Dim NewFrequencyDistribution As New FrequencyDistribution
-						_FrequencyDistributions.Add(id, NewFrequencyDistribution)
-					End If
-				End SyncLock
-			End If
+			Dim Distribution As FrequencyDistribution = Nothing
+			SyncLock NewFrequencyDistributionLock
+				If Not _FrequencyDistributions.TryGetValue(id, Distribution) Then
+					' Add new Frequency Distribution
+					Distribution = New FrequencyDistribution
+					_FrequencyDistributions.TryAdd(id, Distribution)
+				End If
+			End SyncLock
 			' The event is added to the distribution before it is queued. The queue therefore
 			' never holds an event that its distribution lacks.
-			_FrequencyDistributions(id).AddEvent(IntegerValue)
+			Distribution.AddEvent(IntegerValue)
 			' DeQueue Events
-			If Not _OldEvents.ContainsKey(id) Then
-				SyncLock NewEventQueueLock
-					If Not _OldEvents.ContainsKey(id) Then
-						Dim NewEventQueue As New Concurrent.ConcurrentQueue(Of EventTupel)
-						_OldEvents.Add(id, NewEventQueue)
-					End If
-				End SyncLock
-			End If
-			_OldEvents(id).Enqueue(New EventTupel With {.FrequencyDistribution = _FrequencyDistributions(id), .Value = IntegerValue})
+			Dim EventQueue As Concurrent.ConcurrentQueue(Of EventTupel) = Nothing
+			SyncLock NewEventQueueLock
+				If Not _OldEvents.TryGetValue(id, EventQueue) Then
+					EventQueue = New Concurrent.ConcurrentQueue(Of EventTupel)
+					_OldEvents.Add(id, EventQueue)
+				End If
+			End SyncLock
+			EventQueue.Enqueue(New EventTupel With {.FrequencyDistribution = Distribution, .Value = IntegerValue})
 			' Only one event is dequeued per add. With the limit at 30000, the 30001st event in
 			' the queue removes the oldest, so the queue stays near the limit instead of shrinking
 			' below it.
-			If _OldEvents(id).Count > MaxNumberOfEventsPerSkill Then ' Dequeue Old Events
+			If EventQueue.Count > MaxNumberOfEventsPerSkill Then ' Dequeue Old Events
 				Dim OldEvent As EventTupel = Nothing
-				If _OldEvents(id).TryDequeue(OldEvent) Then
+				If EventQueue.TryDequeue(OldEvent) Then
 					With OldEvent
 						.FrequencyDistribution.RemoveEvent(.Value)
 					End With
