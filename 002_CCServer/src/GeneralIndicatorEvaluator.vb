@@ -27,6 +27,7 @@ Public MustInherit Class GeneralIndicatorEvaluator
                 Return Instance
             End If
         Catch ex As Exception
+            Call New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.AlarmTraceFacility, wellevex.Tracing.TraceSwitches.AlarmTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion).Error(ex)
         End Try
         ' Every failure, including a throwing constructor, ends up here as Nothing.
         Return Nothing
@@ -116,15 +117,15 @@ Public Class GeneralIndicatorEvaluator(Of ResultType As IComparable) : Inherits 
 
     Private Function EvaluateExpression() As ResultType
         Try
-            ' An inactive indicator or a failing lambda gives the type's default value, and that
-            ' default is still mapped to a severity.
+            ' An inactive indicator gives the type's default value, and that default is still
+            ' mapped to a severity. A failing lambda is passed on to Evaluate, which keeps the last value.
             If CurrentIndicator.State = VellaTo.PerformanceIndicatorState.Active Then
                 Return Me.LambdaExpression.Invoke
             Else
                 Return VellaTo.ExpressionEvaluationHelper.GetDefaultValue(Of ResultType)()
             End If
         Catch ex As Exception
-            Return VellaTo.ExpressionEvaluationHelper.GetDefaultValue(Of ResultType)()
+            Throw
         End Try
     End Function
 
