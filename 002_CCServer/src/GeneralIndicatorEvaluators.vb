@@ -55,6 +55,9 @@ Public Class GeneralIndicatorEvaluators : Implements SNMPAgent.IPerformanceIndic
     Public Sub Init(Indicators As IEnumerable(Of GeneralPerformanceIndicator))
         Try
             Trace.Info("Init")
+            For Each ExistingID In Data.Keys
+                RemoveIndicator(ExistingID)
+            Next
             Data.Clear()
             For Each Indicator In Indicators
                 Me.AddOrUpdate(Indicator)
