@@ -74,8 +74,8 @@ Public Module GlobalDistributions
 			Return 0
 		Else
 			' Example: LowerBound 0, Width 10 and wrapup 4 ask for talk times in the window
-			' starting at second 6 with width 10.
-			ActualLowerBound = LowerBound + Width - WrapupTime
+			' starting at second -4 with width 10.
+			ActualLowerBound = LowerBound - WrapupTime
 			' A campaign with no recorded agent talk times yields 0 through DefaultValue.
 			Return GlobalDistributions.OutAgentTalkTime.ProbabilityOfEventWithinInterval(Campaign, LowerBoundOfInterval:=CInt(ActualLowerBound), Width:=CInt(Width), DefaultValue:=0)
 		End If
