@@ -422,7 +422,9 @@ Public Module GlobalElements
                 SendMessagesToAll.Admin_SendAll(message)
                 Return True
             Else
-                AdminLogonMessages.Add(message)
+                SyncLock AdminLogonMessages
+                    AdminLogonMessages.Add(message)
+                End SyncLock
                 Return False
             End If
         Catch ex As Exception
@@ -532,8 +534,9 @@ Public Module GlobalElements
                 End If
             End If
         Catch ex As Exception
+            ServerTrace.Error(ex)
         End Try
-        ' The result is always False, and exceptions are swallowed without tracing. Callers cannot
+        ' The result is always False, and exceptions are only traced. Callers cannot
         ' tell whether the requeue happened.
         Return False
     End Function
