@@ -41,11 +41,13 @@ Public Module GlobalMessageHandlers
 
     Public Sub HandleMessage(message As wellevex.Tickets.Messages.MSG_GetMimeMessage, tcpConnection As wellevex.Messaging.TCPConnection)
         Try
-            ' If the ticket has no data, FirstOrDefault returns Nothing and the next line throws.
-            ' The catch logs it and no reply is sent.
+            ' If the ticket has no data, FirstOrDefault returns Nothing and the fields stay unset.
+            ' The reply is still sent.
             Dim eMailData As wellevex.Tickets.EMailData = TicketAdminTasks.MailFaxTicketService.GetTicketMessageData(message.MessageID).FirstOrDefault()
-            message.SerializedMimeMessage = eMailData.Data
-            message.Comments = eMailData.EMail.Comments
+            If eMailData IsNot Nothing Then
+                message.SerializedMimeMessage = eMailData.Data
+                message.Comments = eMailData.EMail.Comments
+            End If
             ' The request message itself, now filled in, goes back as the reply.
             tcpConnection.SendMessage(message)
         Catch ex As Exception
