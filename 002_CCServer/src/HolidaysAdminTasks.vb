@@ -15,6 +15,7 @@ Module HolidaysAdminTasks
         Try
             ' Clearing first means a reload does not leave old rows in the table.
             Holiday_Table.Clear()
+            Holidays.Clear()
             Holiday_DataAdapter.Fill(Holiday_Table)
             ServerTrace.Info(Holiday_Table.Rows.Count, " Holiday Table elements read")
 
@@ -52,9 +53,11 @@ Module HolidaysAdminTasks
         ' The calendar objects in it are still the live ones.
         Dim l As New Dictionary(Of Integer, Struct_HolidayCalendar)
         Try
-            For Each Holiday In Holidays.Values
-                l.Add(Holiday.ID, Holiday)
-            Next
+            SyncLock Holiday_Table
+                For Each Holiday In Holidays.Values
+                    l.Add(Holiday.ID, Holiday)
+                Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
