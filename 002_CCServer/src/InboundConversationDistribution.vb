@@ -134,7 +134,7 @@ Friend Module InboundConversationDistribution
                     If ContactOnPosition.Position <> 0 Then
                         If ContactOnPosition.Position = position Then
                             repositioned = True
-                            InboundConversationAdminTasks.InboundConversations.Insert(index, vConv)
+                            InboundConversationAdminTasks.InboundConversations.Insert(InboundConversationAdminTasks.InboundConversations.Values.ToList().IndexOf(ContactOnPosition), vConv)
                             Exit For
                         End If
                     End If
@@ -203,6 +203,7 @@ Friend Module InboundConversationDistribution
             Do
                 Try
                     GoAhead = True
+                    TotalWaitTime = New TimeSpan(0, 0, 0)
                     For Each C As InboundConversation In InboundConversationAdminTasks.InboundConversations.Values
                         If C IsNot Nothing _
                             AndAlso C.IsRegistered() _
@@ -247,6 +248,8 @@ Friend Module InboundConversationDistribution
             Do
                 Try
                     GoAhead = True
+                    NumberOfWaitingConversations = 0
+                    TotalWaitTime = New TimeSpan(0, 0, 0)
                     For Each C As InboundConversation In InboundConversationAdminTasks.InboundConversations.Values
                         If C IsNot Nothing _
                             AndAlso C.IsRegistered() _
@@ -309,6 +312,7 @@ Friend Module InboundConversationDistribution
                     prefPriority = sysPriority
                 End If
             Next
+            Return prefPriority
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
