@@ -186,6 +186,7 @@ Public Module LanguageAdminTasks
                 RealtimeConversationStatistics.Init(Skills.Values, Languages.Values, StatisticsConfiguration)
                 RealtimeAgentStatistics.Init(GetAgents(), Skills.Values, Languages.Values, StatisticsConfiguration)
             Catch ex As Exception
+                ServerTrace.Error(ex)
             End Try
         End Try
 
