@@ -9,10 +9,10 @@ Public Class LanguageGroup
 
     Private Property TraceHead As String
         Get
-            Return _TraceHead
+            Return If(_TraceHead, "LanguageGroup " & MyBase.Name & ": ")
         End Get
         Set(value As String)
-            _TraceHead = "LanguageGroup " & MyBase.Name & ": "
+            _TraceHead = value
         End Set
     End Property
 
