@@ -72,6 +72,7 @@ Public Module LanguageGroupAdminTasks
     Public Function getLanguageGroupDictionary() As Dictionary(Of Integer, Struct_LanguageGroup)
         Dim myLanguageGroups As New Dictionary(Of Integer, Struct_LanguageGroup)
         Try
+            SyncLock LanguageGroup_Table
             For Each MyLanguageGroup In LanguageGroups.Values
                 Dim toAdd As New Struct_LanguageGroup
                 With toAdd
@@ -83,6 +84,7 @@ Public Module LanguageGroupAdminTasks
                 End With
                 myLanguageGroups.Add(toAdd.ID, toAdd)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -94,7 +96,7 @@ Public Module LanguageGroupAdminTasks
         For Each Agent As Struct_Agent In GetAgentDict.Values
             ' The agent's LanguageGroups value is a comma-separated list of group IDs; entries
             ' that are not numbers are skipped.
-            Dim qualificationArray As String() = Agent.LanguageGroups.Split(","c)
+            Dim qualificationArray As String() = If(Agent.LanguageGroups, String.Empty).Split(","c)
             For Each QualificationItem As String In qualificationArray
                 ' convert the qualification item to a qualification id
                 Dim qualificationItemID As Integer
@@ -291,16 +293,15 @@ Public Module LanguageGroupAdminTasks
                         ServerTrace.Error(ex)
                     End Try
                 End Sub)
-            ' Table rows are deleted under the lock, and the dictionary entry is removed
-            ' afterwards, outside it.
+            ' Table rows are deleted and the dictionary entry is removed, both under the lock.
             SyncLock LanguageGroup_Table
                 For Each MyRow As DataRow In LanguageGroup_Table.Select("ID = " & CStr(LanguageGroup.ID))
                     MyRow.Delete()
                 Next
                 LanguageGroup_DataAdapter.Update(LanguageGroup_Table)
                 LanguageGroup_Table.AcceptChanges()
+                If LanguageGroups.ContainsKey(LanguageGroup.ID) Then LanguageGroups.Remove(LanguageGroup.ID)
             End SyncLock
-            If LanguageGroups.ContainsKey(LanguageGroup.ID) Then LanguageGroups.Remove(LanguageGroup.ID)
 
             If MasterStandby_PeerServer IsNot Nothing AndAlso Not localOnly Then
                 Dim DeleteMessage = New MSG_Delete_LanguageGroup()
@@ -370,7 +371,7 @@ Public Module LanguageGroupAdminTasks
                 Dim ModuleCalendar As RentaRen(Of Dictionary(Of Integer, Struct_LanguageQualificationEntry)) = IModule.Calendar
                 Dim toupdateResourceIDs As New List(Of Integer)
                 For Each appointment As Appointment In IModule.Calendar.AllAppointments
-                    CType(appointment.CustomFields("DataTag"), Dictionary(Of Integer, Struct_LanguageQualificationEntry)).Remove(Language.ID)
+                    If appointment.CustomFields("DataTag") IsNot Nothing Then CType(appointment.CustomFields("DataTag"), Dictionary(Of Integer, Struct_LanguageQualificationEntry)).Remove(Language.ID)
                 Next
             Next
             Return True
@@ -392,9 +393,11 @@ Public Module LanguageGroupAdminTasks
                     ' Dictionary.Add throws when the language ID is already in an appointment's
                     ' entries; the Catch below then stops the loop, leaving the remaining
                     ' appointments unchanged.
+                    If appointment.CustomFields("DataTag") IsNot Nothing Then
                     CType(appointment.CustomFields("DataTag"), Dictionary(Of Integer, Struct_LanguageQualificationEntry)).Add(Language.ID, New Struct_LanguageQualificationEntry() With {
                                                                                                                                                                          .LanguageID = Language.ID
                                                                                                                                                                          })
+                    End If
                 Next
             Next
         Catch ex As Exception
