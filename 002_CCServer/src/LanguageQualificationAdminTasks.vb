@@ -50,6 +50,8 @@ Public Module LanguageQualificationAdminTasks
             End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
+            DataTable.RejectChanges()
+            Throw
         End Try
     End Sub
     Private Function GetID() As Integer
@@ -89,6 +91,8 @@ Public Module LanguageQualificationAdminTasks
             End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
+            DataTable.RejectChanges()
+            Throw
         End Try
     End Sub
     Private Sub FillDictionary()
@@ -138,9 +142,9 @@ Public Module LanguageQualificationAdminTasks
                 ' row.
                 If DataTable.Select("ID = " & QualificationToSave.ID.ToString).Length = 0 Then
                     AddToDataTable(QualificationToSave, localOnly)
-                    ' The assigned ID is read back by name and level; quotes are doubled so the
-                    ' filter stays valid.
-                    If Not localOnly Then QualificationToSave.ID = CInt(DataTable.Select("Description = '" & Replace(QualificationToSave.Name, "'", "''") & "' and Level = " & QualificationToSave.Qualification)(0)("ID"))
+                    ' The assigned ID is the highest ID in the table, since the new row was given
+                    ' MAX(ID) + 1.
+                    If Not localOnly Then QualificationToSave.ID = CInt(DataTable.Compute("MAX(ID)", ""))
                     LanguageQualifications.TryAdd(QualificationToSave.ID, QualificationToSave)
                     ServerTrace.Info(TraceHead, "New level ", QualificationToSave.Qualification, " with description " & QualificationToSave.Name & ", Set ID to " & QualificationToSave.ID)
                 Else
