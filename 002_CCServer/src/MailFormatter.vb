@@ -34,6 +34,7 @@ Public Class MailFormatter
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
             If disposing AndAlso (components IsNot Nothing) Then components.Dispose()
+            If disposing AndAlso (RichEditDocument IsNot Nothing) Then RichEditDocument.Dispose()
         Finally
             ' Finally makes the base disposal run even when disposing the child components throws.
             MyBase.Dispose(disposing)
@@ -123,11 +124,11 @@ Public Class MailFormatter
             ' Anhänge löschen
             If EMail IsNot Nothing Then
                 If EMail.Attachments IsNot Nothing Then
-                    For Each Attachment As MimePart In EMail.Attachments
-                        If Attachment IsNot Nothing Then
+                    For Each Attachment As MimeEntity In EMail.Attachments
+                        If TypeOf Attachment Is MimePart Then
 
                             Dim DocumentsPath As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-                            Dim FilePath As String = String.Format("{0}\{1}", DocumentsPath, Attachment.FileName)
+                            Dim FilePath As String = String.Format("{0}\{1}", DocumentsPath, DirectCast(Attachment, MimePart).FileName)
                             ' Only files that resolve inside the Documents folder are deleted; an
                             ' attachment without a file name resolves to the folder itself and is
                             ' skipped.
