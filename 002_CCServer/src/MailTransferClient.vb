@@ -378,6 +378,20 @@ Public Class MailTransferClient
             End If
         Catch ex As Exception
             ServerTrace.Error(ex)
+        Finally
+            Me.ReleaseSmtpClient()
+        End Try
+    End Sub
+
+    Private Sub ReleaseSmtpClient()
+        If SMTPClient Is Nothing Then Return
+        Try
+            If SMTPClient.IsConnected Then SMTPClient.Disconnect(True)
+        Catch ex As Exception
+            ServerTrace.Error(ex)
+        Finally
+            SMTPClient.Dispose()
+            SMTPClient = Nothing
         End Try
     End Sub
 
