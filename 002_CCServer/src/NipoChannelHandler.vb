@@ -48,6 +48,11 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
     ''' </summary>
     Private _id As String = System.Guid.NewGuid().ToString()
 
+    ''' <summary>
+    ''' The last queued dispatch. Each message is chained after it, so messages run in order.
+    ''' </summary>
+    Private _dispatchQueue As Task = Task.CompletedTask
+
     Public Sub New()
         Me.Trace = New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.CampaignTraceFacility, wellevex.Tracing.TraceSwitches.CampaignTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion())
         Trace.Head = String.Format("NipoChannelHandler {0}: ", _id)
@@ -72,12 +77,12 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
         Try
             Trace.Info("Received ", message)
 
-            Dim dispatchTask = DispatchMessageAsync(message)
-            ' This blocks the read until the handler finishes, so messages from this channel are
-            ' processed one after another in arrival order. Work started with Task.Run inside a
-            ' handler is not covered by this ordering. Dispatch exceptions arrive wrapped in an
-            ' AggregateException and are only traced.
-            Task.WaitAll(dispatchTask)
+            Dim dispatchTask = _dispatchQueue.ContinueWith(Function(previous) DispatchMessageAsync(message), TaskScheduler.Default).Unwrap()
+            ' The read does not wait for the handler. Each dispatch is chained after the previous
+            ' one, so messages from this channel are processed one after another in arrival order.
+            ' Work started with Task.Run inside a handler is not covered by this ordering. Dispatch
+            ' exceptions arrive wrapped in an AggregateException and are only traced.
+            _dispatchQueue = dispatchTask.ContinueWith(Sub(t) If t.IsFaulted Then Trace.Error(t.Exception), TaskScheduler.Default)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -241,9 +246,9 @@ Public Class NipoChannelHandler : Inherits SimpleChannelInboundHandler(Of NipoMe
             ' All three values are required. Otherwise nothing is recorded and the agent stays
             ' unregistered.
             If Not String.IsNullOrEmpty(agentName) AndAlso agent IsNot Nothing AndAlso campaign IsNot Nothing Then
-                _loggedOnAgents.TryAdd(agentName, agent)
-                _agentNames.TryAdd(agent.ID, agentName)
-                _agentCampaigns.TryAdd(agent.ID, campaign)
+                _loggedOnAgents.AddOrUpdate(agentName, agent, Function(k, v) agent)
+                _agentNames.AddOrUpdate(agent.ID, agentName, Function(k, v) agentName)
+                _agentCampaigns.AddOrUpdate(agent.ID, campaign, Function(k, v) campaign)
 
                 ' This lets agent-side code reach this handler. SetAgentToUnavailable clears it
                 ' again.
