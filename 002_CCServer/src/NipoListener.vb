@@ -70,7 +70,7 @@ Public Class NipoListener
                                                                                                                                                                                                                                                pipeline.AddLast(channelHandler)
                                                                                                                                                                                                                                            End Sub))
 
-            bootstrap.BindAsync(_port)
+            bootstrap.BindAsync(_port).ContinueWith(Sub(t) Trace.Error(t.Exception.GetBaseException()), System.Threading.Tasks.TaskContinuationOptions.OnlyOnFaulted)
 
         Catch ex As Exception
             Trace.Error(ex)
