@@ -353,16 +353,16 @@ Public MustInherit Class OutboundCall
             Exit Sub
           End If
         Case GeneralEnums.ConversationState.DataAccepted
-          Trace.Info("Phonecall in DataAccepted(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
+          Trace.Info("Phonecall in DataAccepted(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DataAccepted)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DataAccepted)).TotalSeconds > Campaign.MaxTransferTimeToAgent + 5 Then
-            Trace.Info("Phonecall too long in DataAccepted(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent + 5, "), Unregister Servertime.Now")
+            Trace.Info("Phonecall too long in DataAccepted(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DataAccepted)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent + 5, "), Unregister Servertime.Now")
             Unregister(UnregisterReason.TooLongDataAccepted)
             Exit Sub
           End If
         Case GeneralEnums.ConversationState.DataSent
-          Trace.Info("Phonecall in DataSent(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
+          Trace.Info("Phonecall in DataSent(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DataSent)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent, ")")
           If (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DataSent)).TotalSeconds > Campaign.MaxTransferTimeToAgent + 5 Then
-            Trace.Info("Phonecall too long in DataSent(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.AgentSearching)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent + 5, "), Unregister Servertime.Now")
+            Trace.Info("Phonecall too long in DataSent(", (ServerTime.Now - StateStartTime(GeneralEnums.ConversationState.DataSent)).TotalSeconds, ",", Campaign.MaxTransferTimeToAgent + 5, "), Unregister Servertime.Now")
             Unregister(UnregisterReason.TooLongDataSent)
             Exit Sub
           End If
