@@ -153,6 +153,7 @@ Friend Module ConversationClassAdminTasks
     Public Function Get_ConversationClasses() As Dictionary(Of Integer, Struct_ConversationClassFilter)
         Dim Result As New Dictionary(Of Integer, Struct_ConversationClassFilter)
         Try
+            SyncLock Phone_Table
             For Each Row As DataRow In Phone_Table.Rows
                 Dim PhoneFilter As New Struct_ConversationClassFilter
                 With PhoneFilter
@@ -166,6 +167,7 @@ Friend Module ConversationClassAdminTasks
                 ' gathered so far.
                 Result.Add(PhoneFilter.ID, PhoneFilter)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -175,6 +177,7 @@ Friend Module ConversationClassAdminTasks
     Public Function Get_ConversationClassFilter(ByVal PhoneClass As Struct_ConversationClass) As Dictionary(Of Integer, Struct_ConversationClassFilter)
         Dim Result As New Dictionary(Of Integer, Struct_ConversationClassFilter)
         Try
+            SyncLock Phone_Table
             For Each Row As DataRow In Phone_Table.Rows
                 If PhoneClass.ID = CInt(Row("PhoneClass")) Then
                     Dim PhoneFilter As New Struct_ConversationClassFilter
@@ -188,6 +191,7 @@ Friend Module ConversationClassAdminTasks
                     Result.Add(PhoneFilter.ID, PhoneFilter)
                 End If
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
