@@ -31,6 +31,7 @@ Public MustInherit Class ParameterIndicatorEvaluator(Of TParameter)
                 Return Instance
             End If
         Catch ex As Exception
+            Call New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.AlarmTraceFacility, wellevex.Tracing.TraceSwitches.AlarmTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion).Error(ex)
         End Try
         Return Nothing
     End Function
