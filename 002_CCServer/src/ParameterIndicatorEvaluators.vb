@@ -47,6 +47,7 @@ Public Class ParameterIndicatorEvaluators(Of TParameter)
             ' this sequence.
             Me.Enumerable = Enumerable
 
+            Me.Close()
             Me.Data.Clear()
 
             For Each PerformanceIndicator As PerformanceIndicator In Indicators
