@@ -140,8 +140,8 @@ Public Module PerformanceIndicatorAdminTasks
                 End With
                 If isNew Then
                     PerformanceIndicator_Table.Rows.Add(aRow)
-                    ' The handler is attached only for new indicators. An update keeps whatever
-                    ' subscription the incoming object already has.
+                    ' New indicators get the handler here. On an update the replacing object gets
+                    ' it after the save, once the object it replaces is stopped and unsubscribed.
                     AddHandler PerformanceIndicator.OnStateChanged, AddressOf OnPerformanceIndicatorStateChanged
                     If Not localOnly Then
                         ' GetID runs after the row has been added. Example: existing IDs 3, 7 and
@@ -154,6 +154,16 @@ Public Module PerformanceIndicatorAdminTasks
                 ' AcceptChanges after Update marks the rows unchanged, so the next Update does not
                 ' resend them.
                 PerformanceIndicator_Table.AcceptChanges()
+                If Not isNew Then
+                    Dim replacedIndicator As PerformanceIndicator = GetPerformanceIndicators().Find(Function(p) p.ID = PerformanceIndicator.ID)
+                    If replacedIndicator IsNot PerformanceIndicator Then
+                        If replacedIndicator IsNot Nothing Then
+                            replacedIndicator.Stop()
+                            RemoveHandler replacedIndicator.OnStateChanged, AddressOf OnPerformanceIndicatorStateChanged
+                        End If
+                        AddHandler PerformanceIndicator.OnStateChanged, AddressOf OnPerformanceIndicatorStateChanged
+                    End If
+                End If
                 Select Case PerformanceIndicator.PerformanceIndicatorType
                     Case Global.VellaTo.AlarmSystem.PerformanceIndicatorType.ACD
                         ' AddOrUpdate stores the passed object whether the ID is new or existing,
