@@ -61,15 +61,14 @@ Module PhoneClassAdminTasks
             For Each dtRow As DataRow In PhoneClass_Table.Select("")
                 Dim NewPhoneClass As New Struct_ConversationClass
                 With NewPhoneClass
-                    ' Unlike Load_PhoneClasses, there is no null check here; a null ends the loop
-                    ' and returns only the rows read so far.
-                    .Description = CType(dtRow("Description"), String)
-                    .Priority = CType(dtRow("PhoneClassLevel"), Integer)
-                    .Name = CType(dtRow("PhoneClass"), String)
+                    ' Nulls are handled as in Load_PhoneClasses.
+                    .Description = If(IsDBNull(dtRow("Description")), String.Empty, CType(dtRow("Description"), String))
+                    If Not IsDBNull(dtRow("PhoneClassLevel")) Then .Priority = CType(dtRow("PhoneClassLevel"), Integer)
+                    If Not IsDBNull(dtRow("PhoneClass")) Then .Name = CType(dtRow("PhoneClass"), String)
                     .ID = If(IsDBNull(dtRow("ID")), -1, CType(dtRow("ID"), Integer))
                 End With
-                ' A duplicate ID, such as two null IDs both mapped to -1, throws here with the
-                ' same effect.
+                ' A duplicate ID, such as two null IDs both mapped to -1, throws here, ends the
+                ' loop and returns only the rows read so far.
                 _PhoneClasses.Add(NewPhoneClass.ID, NewPhoneClass)
             Next
             End SyncLock
@@ -167,8 +166,8 @@ Module PhoneClassAdminTasks
 
                 PhoneClass_DataAdapter.Update(PhoneClass_Table)
                 PhoneClass_Table.AcceptChanges()
+                PhoneClasses.Remove(PhoneClass.ID)
             End SyncLock
-            PhoneClasses.Remove(PhoneClass.ID)
 
             ' The removal is also passed on to the conversation class tasks, outside the table
             ' lock.
@@ -210,9 +209,11 @@ Module PhoneClassAdminTasks
     End Function
 
     Sub TraceEventCount(ByVal CampaignID As Integer)
-        For Each phoneclass As ContactClass In PhoneClasses.Values
-            phoneclass.TraceEventCount(CampaignID)
-        Next
+        SyncLock PhoneClass_Table
+            For Each phoneclass As ContactClass In PhoneClasses.Values
+                phoneclass.TraceEventCount(CampaignID)
+            Next
+        End SyncLock
     End Sub
 
 End Module
@@ -281,9 +282,9 @@ Public Class ContactClass
                             OutOnlyCustomerConnectedOfAgentConnected.Add(.CampaignID, 0.0R)
                         End If
                     Else
-                        ' Here the agent conversation time is zero or less, and that value is
-                        ' recorded.
-                        OutOnlyCustomerConnectedOfAgentUnreached.Add(.CampaignID, .AgentLine_ConversationTime.TotalSeconds)
+                        ' Here the agent conversation time is zero or less, so the customer
+                        ' conversation time is recorded.
+                        OutOnlyCustomerConnectedOfAgentUnreached.Add(.CampaignID, .CustomerLine_ConversationTime.TotalSeconds)
                     End If
                 End If
                 If .CustomerLine_ConversationTime > TimeSpan.Zero Then
