@@ -312,13 +312,13 @@ Module PowerDialerGeneral
                                                                 EventLogWriter.WriteEventLog(EventLogWriter.LogSources.Client, EventLogID.PowerDialerLoggedInFailure, "Used PBX logon failed for " + LogonData.UserName + " to connect to Master " + PBXClusterMember.PBXServer + " and Standby " + PbxStandby)
                                                             End If
                                                         End If
+                                                        Exit For
                                                     End If
-                                                    If Not PowerDialerWarningSend Then
-                                                        PowerDialerWarningSend = True
-                                                        SendMessagesToAll.Admin_SendAll(New MSG_Admin_PowerDialerState With {.State = False})
-                                                    End If
-                                                    Exit For
                                                 Next
+                                                If Not PowerDialerWarningSend Then
+                                                    PowerDialerWarningSend = True
+                                                    SendMessagesToAll.Admin_SendAll(New MSG_Admin_PowerDialerState With {.State = False})
+                                                End If
                                             Else
                                                 PowerDialerTrace.Warning("No PBX cluster member configured.")
                                             End If
