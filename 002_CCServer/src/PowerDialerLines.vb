@@ -61,14 +61,17 @@ Public Class PowerDialerLines
             Dim Line As DialerLine = Nothing
 
             ' Lines whose DispState is not 0 go back to the tail so the other lines get tried, and
-            ' the loop ends only once a line with DispState 0 is dequeued.
-            Do
+            ' the loop ends once a line with DispState 0 is dequeued or every queued line was tried once.
+            Dim Tries As Integer = PowerDialerLinesPool.Count
+            Do While Tries > 0
+                Tries -= 1
                 If PowerDialerLinesPool.TryDequeue(Line) = True Then
                     If Line.Line.DispState = 0 Then
                         Exit Do
                     End If
                     PowerDialerLinesPool.Enqueue(Line)
                 End If
+                Line = Nothing
             Loop
             If Line IsNot Nothing Then
                 ' UseRFC2833 maps to 1 and every other mode, Undefined included, to 0. This is set
@@ -94,9 +97,9 @@ Public Class PowerDialerLines
                 ' Clearing the streaming link keeps the next user of this line from inheriting the
                 ' previous one.
                 dialerLine.Line?.DispSetMediastreamingLink(String.Empty)
+                PowerDialerLinesPool.Enqueue(dialerLine)
 
             End If
-            PowerDialerLinesPool.Enqueue(dialerLine)
 
         Catch ex As Exception
             If TraceSwitches.PowerDialerTraceSwitch.TraceError Then

@@ -302,14 +302,14 @@ Public Class PowerDialerSession
             StopWatchGetLines.Start()
             Trace.Info("Lines in Pool [get], pre: ", PowerDialerGeneral.DialerLines.Count())
             CUL = PowerDialerGeneral.DialerLines.GetLine()
-            Me.CustomerLine = Me.CUL.Line
-            Me.CustomerLineNumber = Me.CUL.LineNumber
+            Me.CustomerLine = Me.CUL?.Line
+            Me.CustomerLineNumber = If(Me.CUL?.LineNumber, -1)
             AGL = PowerDialerGeneral.DialerLines.GetLine()
-            Me.AgentLine = Me.AGL.Line
-            Me.AgentLineNumber = Me.AGL.LineNumber
+            Me.AgentLine = Me.AGL?.Line
+            Me.AgentLineNumber = If(Me.AGL?.LineNumber, -1)
             ANL = PowerDialerGeneral.DialerLines.GetLine()
-            Me.HelperLine = Me.ANL.Line
-            Me.HelperLineNumber = Me.ANL.LineNumber
+            Me.HelperLine = Me.ANL?.Line
+            Me.HelperLineNumber = If(Me.ANL?.LineNumber, -1)
             Trace.Info("Lines in Pool [get], post: ", PowerDialerGeneral.DialerLines.Count(), " get all took: ", StopWatchGetLines.Elapsed)
             StopWatchGetLines.Stop()
 
@@ -368,15 +368,15 @@ Public Class PowerDialerSession
             Trace.Info("Start PredictiveBroadcast session ")
 
             CUL = PowerDialerGeneral.DialerLines.GetLine()
-            Me.CustomerLine = Me.CUL.Line
-            Me.CustomerLineNumber = Me.CUL.LineNumber
+            Me.CustomerLine = Me.CUL?.Line
+            Me.CustomerLineNumber = If(Me.CUL?.LineNumber, -1)
             AGL = PowerDialerGeneral.DialerLines.GetLine()
-            Me.AgentLine = Me.AGL.Line
-            Me.AgentLineNumber = Me.AGL.LineNumber
+            Me.AgentLine = Me.AGL?.Line
+            Me.AgentLineNumber = If(Me.AGL?.LineNumber, -1)
 
             ANL = PowerDialerGeneral.DialerLines.GetLine()
-            Me.HelperLine = Me.ANL.Line
-            Me.HelperLineNumber = Me.ANL.LineNumber
+            Me.HelperLine = Me.ANL?.Line
+            Me.HelperLineNumber = If(Me.ANL?.LineNumber, -1)
 
             Me.CreateMediaStreamLink()
 
