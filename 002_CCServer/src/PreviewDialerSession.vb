@@ -275,7 +275,7 @@ Public Class PreviewDialerSession
 
                             Case GeneralEnums.ConversationState.AgentDisconnected
                                 CustomerData.ConversationSuccessful = GeneralEnums.OutboundConversationSuccessState.NoSuccess
-                                If PhoneCall.Line.CallerDisconnected Then
+                                If PhoneCall.Line IsNot Nothing AndAlso PhoneCall.Line.CallerDisconnected Then
                                     CustomerData.LastState = GeneralEnums.OutboundContactState.NotInterrested
                                 Else
                                     CustomerData.NumberOfContacts -= 1
