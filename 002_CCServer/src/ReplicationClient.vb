@@ -28,7 +28,7 @@ Public Class ReplicationClient
     ''' HandleMessage sets this when the partner acknowledges an admin message, releasing the wait
     ''' in Send_Admin_ReplicationMessage.
     ''' </summary>
-    Dim AdminSyncAutoResetEvent As New AutoResetEvent(True)
+    Dim AdminSyncAutoResetEvent As New AutoResetEvent(False)
 
 
     Public ReadOnly Property IsConnected As Boolean
@@ -95,9 +95,10 @@ Public Class ReplicationClient
     Public Function Send_Message(ByVal BaseMessage As MessageBase, Optional StoreSync As Boolean = True) As Boolean
         ' Returns True only when the message was handed to the connection, and False when it was
         ' stored or dropped.
-        If Not TCPConnection Is Nothing AndAlso TCPConnection.Connected Then
+        Dim Connection As TCPConnection = TCPConnection
+        If Not Connection Is Nothing AndAlso Connection.Connected Then
             StandbyTrace.Info("Send Sync Message ", BaseMessage)
-            TCPConnection.SendMessage(BaseMessage)
+            Connection.SendMessage(BaseMessage)
             Return True
         Else
             ' With StoreSync False, a message sent while the link is down is dropped.
@@ -117,9 +118,11 @@ Public Class ReplicationClient
 
         Dim AdminReplicationMessage As New MSG_Sync_Admin_Message
         AdminReplicationMessage.Message = Serializing.Serializer.Serialize(BaseMessage)
-        If Not TCPConnection Is Nothing AndAlso TCPConnection.Connected Then
+        Dim Connection As TCPConnection = TCPConnection
+        If Not Connection Is Nothing AndAlso Connection.Connected Then
             StandbyTrace.Info("Send Admin Sync Message ", BaseMessage)
-            TCPConnection.SendMessage(AdminReplicationMessage)
+            AdminSyncAutoResetEvent.Reset()
+            Connection.SendMessage(AdminReplicationMessage)
             ' Waits up to 10000 ms for MSG_Sync_Admin_MessageACK from the partner. On timeout it
             ' carries on without an error.
             AdminSyncAutoResetEvent.WaitOne(10000)
@@ -140,9 +143,10 @@ Public Class ReplicationClient
         Dim AgentReplicationMessage As New MSG_Sync_Agent_Message
         AgentReplicationMessage.Agent = Agent
         AgentReplicationMessage.Message = Serializing.Serializer.Serialize(BaseMessage)
-        If Not TCPConnection Is Nothing AndAlso TCPConnection.Connected Then
+        Dim Connection As TCPConnection = TCPConnection
+        If Not Connection Is Nothing AndAlso Connection.Connected Then
             StandbyTrace.Info("Send Agent Sync Message ", BaseMessage)
-            TCPConnection.SendMessage(AgentReplicationMessage)
+            Connection.SendMessage(AgentReplicationMessage)
         Else
             StandbyTrace.Info("Store Agent Sync Message for later replication ", BaseMessage)
             Dim ReplicationCmd As New SQLBuilder
@@ -189,12 +193,14 @@ Public Class ReplicationClient
         Dim DATA As SqlDataReader
         Dim MoreData As Boolean
         Dim SyncMessage As Byte()
+        Dim Sent As Boolean
 
         Try
             StandbyTrace.Info("Start syncing via replication messages")
-            ' The loop repeats as long as a pass found rows. Sent rows are deleted, so messages
-            ' stored during the replay are picked up on the next pass.
+            ' The loop repeats as long as a pass found rows and sent at least one. Sent rows are
+            ' deleted, so messages stored during the replay are picked up on the next pass.
             Do
+                Sent = False
                 Using ReplicationCon As New SqlConnection(SQLConnectionString)
                     ReplicationCon.Open()
                     Dim ReplicationCMD As New SqlClient.SqlCommand("Select * from ReplicationMessages", ReplicationCon)
@@ -225,6 +231,7 @@ Public Class ReplicationClient
                                         DeleteCMD.CommandText = "Delete from ReplicationMessages where ID = @ID"
                                         DeleteCMD.Parameters.AddWithValue("@ID", DATA("ID"))
                                         DeleteCMD.ExecuteNonQuery()
+                                        Sent = True
                                     End Using
                                 End Using
 
@@ -236,7 +243,7 @@ Public Class ReplicationClient
                         Connect()
                     End If
                 End Using
-            Loop While MoreData
+            Loop While MoreData AndAlso Sent
 
             ' Within the first 30 seconds after server start, no realtime statistics are sent.
             If (ServerTime.Now - MCCServerData.StartTime).TotalSeconds > 30 Then
