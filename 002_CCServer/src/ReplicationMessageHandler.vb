@@ -75,8 +75,7 @@ Public Class ReplicationMessageHandler
         Try
             Licensing.SetPayPerUseLicenseLimits(message.Limits)
             For Each AdminSession In AdministrationAdminTasks.LoggedinAdmins.Values
-                Admin = AdminSession
-                Admin.Send_Limits_ALL()
+                AdminSession.Send_Limits_ALL()
             Next
         Catch ex As Exception
             StandbyTrace.Error(ex)
@@ -365,14 +364,16 @@ Public Class ReplicationMessageHandler
     Private Function GetSQLTypeFromString(TypeString As String) As SqlDbType
         Dim SQLType As SqlDbType = SqlDbType.BigInt
         Try
-            Dim Count As Integer = 0
-            Do
-                SQLType = CType(Count, SqlDbType)
-                If TypeString.Contains(SQLType.ToString) Then
-                    Return SQLType
+            Dim Found As Boolean = False
+            For Each Candidate As SqlDbType In [Enum].GetValues(GetType(SqlDbType))
+                If TypeString.Contains(Candidate.ToString) AndAlso (Not Found OrElse Candidate.ToString.Length > SQLType.ToString.Length) Then
+                    SQLType = Candidate
+                    Found = True
                 End If
-                Count = Count + 1
-            Loop While SQLType.ToString <> ""
+            Next
+            If Found Then
+                Return SQLType
+            End If
         Catch ex As Exception
             StandbyTrace.Error(ex)
         End Try
