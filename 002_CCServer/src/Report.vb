@@ -295,8 +295,8 @@ Public Class Report
 									' formats, with "/", "." and ":" turned into "_".
 									targetFileName = targetFileName.Replace("%TIME%", String.Concat(currentFileTime.ToShortDateString.Replace("/", ".").Replace(".", "_"), "_",
 													  currentFileTime.ToLongTimeString.Replace(":", "_").Replace(".", "_"))).Replace("%REPORTNAME%",
-									Me.Name).Replace("%REPORTID%", Me.ID.ToString).Replace("%REPORTSTARTTIME%", startTime.ToString).Replace("%REPORTENDTIME%",
-									endTime.ToString).Replace("%REPORTRENDERTIME%", CurrentRenderTime.Elapsed.ToString).Replace("%SERVERNAME%", Environment.MachineName)
+									Me.Name).Replace("%REPORTID%", Me.ID.ToString).Replace("%REPORTSTARTTIME%", ToFileNamePart(startTime.ToString)).Replace("%REPORTENDTIME%",
+									ToFileNamePart(endTime.ToString)).Replace("%REPORTRENDERTIME%", ToFileNamePart(CurrentRenderTime.Elapsed.ToString)).Replace("%SERVERNAME%", Environment.MachineName)
 
 									' Checked again after substitution, because the report
 									' name and other token values can change the path.
@@ -308,11 +308,10 @@ Public Class Report
 									' An existing file is never overwritten, and the copy is
 									' silently skipped.
 									If Not My.Computer.FileSystem.FileExists(targetFileName) Then
-										' A "." anywhere in the full path, including folder
-										' names, counts as the template supplying its own
-										' extension. Otherwise the export extension is
-										' appended.
-										If targetFileName.Contains(".") Then
+										' An extension in the file name template counts as
+										' the template supplying its own extension.
+										' Otherwise the export extension is appended.
+										If Path.HasExtension(ServerDataAdminTasks.MCCServerData.ReportFileNameTemplate) Then
 											My.Computer.FileSystem.CopyFile(String.Concat(FileName, fileExtency), targetFileName)
 										Else
 											My.Computer.FileSystem.CopyFile(String.Concat(FileName, fileExtency), String.Concat(targetFileName, fileExtency))
@@ -335,6 +334,7 @@ Public Class Report
 
 							If Not SMTPServerConfiguration Is Nothing Then
 								Dim MailClient As MailKit.Net.Smtp.SmtpClient = SMTPServerConfiguration.TryCreateSmtpClient
+								Dim MailQueued As Boolean = False
 								Try
 									ReportGeneral.Trace.Info("Render Report ", Me.Name, "(", Me.ID, ") start sending as email")
 
@@ -398,9 +398,11 @@ Public Class Report
 																  MailClient.Dispose()
 															  End Try
 														  End Sub)
+									MailQueued = True
 									ReportGeneral.Trace.Info("Render Report ", Me.Name, "(", Me.ID, ") send async")
 								Catch ex As Exception
 									ReportGeneral.Trace.Error(ex)
+									If Not MailQueued AndAlso Not MailClient Is Nothing Then MailClient.Dispose()
 								End Try
 							Else
 								ReportGeneral.Trace.Info("Render Report ", Me.Name, "(", Me.ID, ") no SMTP server configuration found, e-mail not sendt")
@@ -416,9 +418,15 @@ Public Class Report
 			ReportGeneral.Trace.Error(ex)
 		Finally
 			' Runs on every exit path, including early returns when the report is not Active.
-			If Not CurrentRenderTime Is Nothing Then CurrentRenderTime.Reset()
+			SyncLock RenderLock
+				If Not CurrentRenderTime Is Nothing Then CurrentRenderTime.Reset()
+			End SyncLock
 		End Try
 	End Sub
+
+	Private Shared Function ToFileNamePart(value As String) As String
+		Return String.Join("_", value.Split(Path.GetInvalidFileNameChars()))
+	End Function
 
 	''' <summary>
 	''' The requester is keyed by report ID. Update then books or releases AutoRun to match the
