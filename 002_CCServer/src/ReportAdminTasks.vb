@@ -18,6 +18,7 @@ Module ReportAdminTasks
         Try
             ' Known IDs are updated in place with their handlers kept. Reports no longer in the
             ' table stay in AllReports.
+            SyncLock Report_Table
             Report_Table.Clear()
             Report_DataAdapter.Fill(Report_Table)
             ServerTrace.Info(Report_Table.Rows.Count, " Report Table elements read")
@@ -33,6 +34,7 @@ Module ReportAdminTasks
                     AllReports(rep.ID).Update(rep)
                 End If
             Next
+            End SyncLock
 
         Catch ex As Exception
             ServerTrace.Error(ex)
@@ -148,15 +150,15 @@ Module ReportAdminTasks
 
                 Report_DataAdapter.Update(Report_Table)
                 Report_Table.AcceptChanges()
-            End SyncLock
 
-            ' Terminate runs before the handler is removed, and the entry is removed last. An
-            ' unknown ID deletes nothing but is still sent to the peer.
-            If AllReports.ContainsKey(ReportID) Then
-                AllReports(ReportID).Terminate()
-                RemoveHandler AllReports(ReportID).OnAutoRunStateChanged, AddressOf OnAutoRunStateChanged
-                AllReports.Remove(ReportID)
-            End If
+                ' Terminate runs before the handler is removed, and the entry is removed last. An
+                ' unknown ID deletes nothing but is still sent to the peer.
+                If AllReports.ContainsKey(ReportID) Then
+                    AllReports(ReportID).Terminate()
+                    RemoveHandler AllReports(ReportID).OnAutoRunStateChanged, AddressOf OnAutoRunStateChanged
+                    AllReports.Remove(ReportID)
+                End If
+            End SyncLock
 
             If Not MasterStandby_PeerServer Is Nothing AndAlso localOnly = False Then
                 Dim Replication_Msg As New MSG_Delete_Report
