@@ -41,11 +41,23 @@ Module ReportCorrections
                 Task.Factory.StartNew(Sub()
                                           'Check if Tracking correct is Required
                                           If getTrackingCorrection() = 1 Then
-                                              correctAgentTrackingIsFirstOccurance()
+                                              Try
+                                                  correctAgentTrackingIsFirstOccurance()
+                                              Catch ex As Exception
+                                                  ' The value stays at 1, so the agent correction
+                                                  ' runs again at the next start.
+                                                  Return
+                                              End Try
                                               setTrackingCorrection(2)
                                           End If
                                           If getTrackingCorrection() = 2 Then
-                                              correctConversationTrackingDetails()
+                                              Try
+                                                  correctConversationTrackingDetails()
+                                              Catch ex As Exception
+                                                  ' The value stays at 2, so the conversation
+                                                  ' correction runs again at the next start.
+                                                  Return
+                                              End Try
                                           End If
                                           finishTrackingCorrection()
                                       End Sub)
@@ -59,12 +71,18 @@ Module ReportCorrections
                 Task.Factory.StartNew(Sub()
                                           Dim sqlMonitoringDBType As DatabaseType = SQLMonitoringDatabaseType
                                           updateTicketsToUniversalTime(sqlMonitoringDBType)
-                                          ' The step is set to 100 after the ticket pass, whatever
-                                          ' value that pass left, so the statistics pass starts at
-                                          ' its first statement.
-                                          setUTCCorrectionStep(100)
+                                          ' The step is set to 100 only when the ticket pass has
+                                          ' completed or the database type has no ticket pass. A
+                                          ' step of 100 or more is kept, so the statistics pass
+                                          ' resumes at the statement where it stopped.
+                                          Dim ticketStep As Integer = getUTCCorrectionStep()
+                                          If ticketStep < 100 AndAlso (ticketStep > 10 OrElse (sqlMonitoringDBType <> DatabaseType.MsSql AndAlso sqlMonitoringDBType <> DatabaseType.PostgreSql)) Then
+                                              setUTCCorrectionStep(100)
+                                          End If
                                           updateStatisticsToUniversalTime()
-                                          finishUTCCorrectionSteps()
+                                          If getUTCCorrectionStep() > 106 Then
+                                              finishUTCCorrectionSteps()
+                                          End If
                                       End Sub)
             End If
             If doStartupUpdate Then
@@ -104,12 +122,12 @@ Module ReportCorrections
 
     Private Function getTrackingCorrection() As Integer
         Try
-            Dim tmp As RegistryKey = Nothing
             ' OpenSubKey returns Nothing when the key is missing, and the resulting exception is
             ' logged. The same happens when CInt gets a value that is not a number. In both cases
             ' 0 is returned, which means no correction is pending.
-            tmp = My.Computer.Registry.LocalMachine.OpenSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Server\Current\Options\", True)
-            Return CInt(tmp.GetValue("TrackingCorrection", "0"))
+            Using tmp As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Server\Current\Options\", True)
+                Return CInt(tmp.GetValue("TrackingCorrection", "0"))
+            End Using
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -144,9 +162,9 @@ Module ReportCorrections
 
     Private Function getUTCCorrectionStep() As Integer
         Try
-            Dim tmp As RegistryKey = Nothing
-            tmp = My.Computer.Registry.LocalMachine.OpenSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Server\Current\Options\", True)
-            Return CInt(tmp.GetValue("UTCUpdate", "0"))
+            Using tmp As RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\" & OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath & "\Server\Current\Options\", True)
+                Return CInt(tmp.GetValue("UTCUpdate", "0"))
+            End Using
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -488,6 +506,7 @@ Module ReportCorrections
             End Using
         Catch ex As Exception
             ServerTrace.Error("###### ERROR: " & ex.ToString)
+            Throw
         End Try
     End Sub
 
@@ -614,6 +633,7 @@ Module ReportCorrections
             End Using
         Catch ex As Exception
             ServerTrace.Error("###### ERROR: " & ex.ToString)
+            Throw
         End Try
     End Sub
 
