@@ -12,26 +12,28 @@ Module ReportDesignAdminTasks
     Private ReportDesign_CommandBuilder As New SqlClient.SqlCommandBuilder(ReportDesign_DataAdapter)
     Public Sub Load_ReportDesigns()
         Try
-            ' Clearing first makes a reload replace the cached rows instead of adding to them.
-            ReportDesign_Table.Clear()
-            ReportDesign_DataAdapter.Fill(ReportDesign_Table)
-            ServerTrace.Info(ReportDesign_Table.Rows.Count, " ReportDesign Table elements read")
-            For Each row As DataRow In ReportDesign_Table.Rows
-                ' A row that fails to convert is traced and skipped, and the loop goes on with the
-                ' next row.
-                Try
-                    Dim ReportDesign As New GeneralDefinitions.Struct_ReportDesign
-                    With ReportDesign
-                        If Not IsDBNull(row("Name")) Then .Name = CStr(row("Name"))
-                        If Not IsDBNull(row("Description")) Then .Description = CStr(row("Description"))
-                        .ID = CInt(row("ID"))
-                        If Not IsDBNull(row("Design")) Then .Design = CType(row("Design"), Byte())
-                        If Not IsDBNull(row("Owner")) Then .Owner = CLng(row("Owner"))
-                    End With
-                Catch ex As Exception
-                    ServerTrace.Error(ex)
-                End Try
-            Next
+            SyncLock ReportDesign_Table
+                ' Clearing first makes a reload replace the cached rows instead of adding to them.
+                ReportDesign_Table.Clear()
+                ReportDesign_DataAdapter.Fill(ReportDesign_Table)
+                ServerTrace.Info(ReportDesign_Table.Rows.Count, " ReportDesign Table elements read")
+                For Each row As DataRow In ReportDesign_Table.Rows
+                    ' A row that fails to convert is traced and skipped, and the loop goes on with the
+                    ' next row.
+                    Try
+                        Dim ReportDesign As New GeneralDefinitions.Struct_ReportDesign
+                        With ReportDesign
+                            If Not IsDBNull(row("Name")) Then .Name = CStr(row("Name"))
+                            If Not IsDBNull(row("Description")) Then .Description = CStr(row("Description"))
+                            .ID = CInt(row("ID"))
+                            If Not IsDBNull(row("Design")) Then .Design = CType(row("Design"), Byte())
+                            If Not IsDBNull(row("Owner")) Then .Owner = CLng(row("Owner"))
+                        End With
+                    Catch ex As Exception
+                        ServerTrace.Error(ex)
+                    End Try
+                Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -133,7 +135,7 @@ Module ReportDesignAdminTasks
                 With ReportDesign
                     .ID = CInt(row("ID"))
                     .Name = If(IsDBNull(row("Name")), "Unknown", CStr(row("Name")))
-                    .Design = CType(row("Design"), Byte())
+                    .Design = If(IsDBNull(row("Design")), Nothing, CType(row("Design"), Byte()))
                     .Description = If(IsDBNull(row("Description")), "", CStr(row("Description")))
                     .Owner = If(IsDBNull(row("Owner")), New Nullable(Of Long)(), CType(row("Owner"), Nullable(Of Long)))
                 End With
@@ -160,7 +162,7 @@ Module ReportDesignAdminTasks
                     If Not .Owner.HasValue OrElse .Owner = AgentID Then
                         .ID = CInt(row("ID"))
                         .Name = If(IsDBNull(row("Name")), "Unknown", CStr(row("Name")))
-                        .Design = CType(row("Design"), Byte())
+                        .Design = If(IsDBNull(row("Design")), Nothing, CType(row("Design"), Byte()))
                         .Description = If(IsDBNull(row("Description")), "", CStr(row("Description")))
                         If Not Results.Contains(ReportDesign) Then Results.Add(ReportDesign)
                     End If
