@@ -190,15 +190,17 @@ Module RoutingGroupAdminTasks
         Return RoutingGroup
     End Function
     ''' <summary>
-    ''' Reads the table, not the cache, and takes no lock. A null ID stops the loop and returns only
+    ''' Reads the table, not the cache, under the table lock. A null ID stops the loop and returns only
     ''' the IDs read so far.
     ''' </summary>
     Public Function Get_RoutingGroup_IDs() As List(Of Integer)
         Dim RoutingGroups As New List(Of Integer)
         Try
-            For Each dr As DataRow In RoutingGroup_Table.Rows
-                RoutingGroups.Add(CInt(dr.Item("ID")))
-            Next
+            SyncLock RoutingGroup_Table
+                For Each dr As DataRow In RoutingGroup_Table.Rows
+                    RoutingGroups.Add(CInt(dr.Item("ID")))
+                Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
