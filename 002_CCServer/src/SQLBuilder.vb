@@ -72,12 +72,14 @@ Public Class SQLBuilder
     Private Sub StartSQLWriter()
         ' Only the first instance starts the writer thread. The queue and connection are shared,
         ' so every instance feeds that same thread.
-        If Not Running Then
-            Running = True
-            Dim T As New Threading.Thread(AddressOf RunSQLWriterLoop)
-            T.Name = "SQL writer"
-            T.Start()
-        End If
+        SyncLock MessageQueue
+            If Not Running Then
+                Running = True
+                Dim T As New Threading.Thread(AddressOf RunSQLWriterLoop)
+                T.Name = "SQL writer"
+                T.Start()
+            End If
+        End SyncLock
     End Sub
 
     Public Sub AddSQLStatement(ByVal SQL As String) 'Komplettes SQL Statement
@@ -306,6 +308,8 @@ Public Class SQLBuilder
             Case "Int16" : Return Data.DbType.Int16
             Case "Int32" : Return Data.DbType.Int32
             Case "Long" : Return Data.DbType.Int64
+            Case "Int64" : Return Data.DbType.Int64
+            Case "Byte[]" : Return Data.DbType.Binary
             Case "Object" : Return Data.DbType.Binary
             Case "Char" : Return Data.DbType.String
             Case "DateTime" : Return Data.DbType.DateTime
@@ -466,8 +470,9 @@ Public Class SQLBuilder
                         GlobalElements.StatisticsTrace.Verbose("Handling started: ByTimer")
                     End If
                     ' When the connection is not open, the reconnect runs in the background and
-                    ' the loop goes back to waiting. Queued statements stay put until the next
-                    ' enqueue or StopSQLWriter signals the event again.
+                    ' the loop goes back to waiting. A reconnect that opens the connection signals
+                    ' the event; otherwise queued statements stay put until the next enqueue or
+                    ' StopSQLWriter signals the event again.
                     If Connection Is Nothing OrElse Not Connection.State = ConnectionState.Open Then
                         Task.Factory.StartNew(Sub()
                                                   Try
@@ -624,6 +629,7 @@ Public Class SQLBuilder
                 ' connecting is left alone.
                 If Connection.State = ConnectionState.Closed Or Connection.State = ConnectionState.Broken Then
                     Connection.Open() 'Connection aufmachen
+                    WaitMessage.Set()
                 End If
             Catch ex As Exception
                 GlobalElements.StatisticsTrace.Error(ex)
