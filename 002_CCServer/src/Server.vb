@@ -109,6 +109,7 @@ Public Class Server
             _serviceProvider = serviceCollection.BuildServiceProvider()
         Else
             ServerTrace.Warning("Not implemented Database type ", database)
+            _serviceProvider = serviceCollection.BuildServiceProvider()
         End If
 
     End Sub
@@ -852,18 +853,22 @@ Public Class Server
             Dim dbVersion As String
 
             SQLconnection = New SqlClient.SqlConnection(SQLConnectionString)
-            SQLconnection.Open()
-            Command = New SqlClient.SqlCommand("Select * from Version", SQLconnection)
-            Command.CommandTimeout = SQLCommandTimeout
-            Reader = Command.ExecuteReader
-            While Reader.Read
-                ' The first row with a non-null Version wins. No rows, or only null values, give a
-                ' default VersionNumber. Any exception gives VersionNumber("-1").
-                If Not IsDBNull(Reader.Item("Version")) Then
-                    dbVersion = Reader.Item("Version")
-                    Return New VersionNumber(dbVersion)
-                End If
-            End While
+            Using SQLconnection
+                SQLconnection.Open()
+                Command = New SqlClient.SqlCommand("Select * from Version", SQLconnection)
+                Command.CommandTimeout = SQLCommandTimeout
+                Reader = Command.ExecuteReader
+                Using Reader
+                    While Reader.Read
+                        ' The first row with a non-null Version wins. No rows, or only null values, give a
+                        ' default VersionNumber. Any exception gives VersionNumber("-1").
+                        If Not IsDBNull(Reader.Item("Version")) Then
+                            dbVersion = Reader.Item("Version")
+                            Return New VersionNumber(dbVersion)
+                        End If
+                    End While
+                End Using
+            End Using
         Catch ex As Exception
             ServerTrace.Error(ex)
             Return New VersionNumber("-1")
