@@ -63,6 +63,10 @@ Public Module SeverityAdminTasks
             End SyncLock
         Catch ex As Exception
             Trace.Error(ex)
+            SyncLock DataTable
+                DataTable.RejectChanges()
+            End SyncLock
+            Throw
         End Try
     End Sub
 
@@ -109,6 +113,10 @@ Public Module SeverityAdminTasks
             End SyncLock
         Catch ex As Exception
             Trace.Error(ex)
+            SyncLock DataTable
+                DataTable.RejectChanges()
+            End SyncLock
+            Throw
         End Try
     End Sub
 
@@ -180,10 +188,9 @@ Public Module SeverityAdminTasks
                 If SeverityRows.Length = 0 Or SeverityToSave.ID = 0 Then
                     AddToDataTable(SeverityToSave, localOnly)
                     If Not localOnly Then
-                        ' The new ID is read back by name and level, taking the first match;
-                        ' quotes are doubled, so It's becomes 'It''s'. If no row matches, (0)
-                        ' throws and the outer handler reports it.
-                        SeverityToSave.ID = DataTable.Select("Name = '" & If(SeverityToSave.Name, "").Replace("'", "''") & "' and Level = " & SeverityToSave.Severity)(0)("ID")
+                        ' The new row was given MAX(ID)+1 and the lock is still held, so its ID
+                        ' is read back as the current MAX(ID).
+                        SeverityToSave.ID = CInt(DataTable.Compute("MAX(ID)", ""))
                     End If
                     ' A copy is stored, so later changes to the caller's object do not reach the
                     ' dictionary.
