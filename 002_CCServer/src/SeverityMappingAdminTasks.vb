@@ -75,10 +75,18 @@ Public Module SeverityMappingAdminTasks
 
                 If IsNew Then
                     SeverityMapping_Table.Rows.Add(Row)
+                    If localOnly = False Then Row.Item("ID") = SeverityMapping.ID ' Set the ID after adding the row only if the destination is the cross-server update
+                End If
+
+                ' nur wenn es ein neuer Eintrag ist, muss mit Update() der Eintrag auch an das DataTable kommuniziert werden
+                ' alle anderen Update fallen automatisch auf das Dictionary am Server
+                SeverityMapping_DataAdpater.Update(SeverityMapping_Table)
+                SeverityMapping_Table.AcceptChanges()
+
+                If IsNew Then
                     ' TryAdd leaves an existing entry in place. A second new row with the same ID,
                     ' for example ID 0 saved twice, does not replace the mapping in memory.
                     SeverityMappings.TryAdd(SeverityMapping.ID, SeverityMapping)
-                    If localOnly = False Then Row.Item("ID") = SeverityMapping.ID ' Set the ID after adding the row only if the destination is the cross-server update
                 Else
                     'check if it is already in the Dictionary
                     If SeverityMappings.ContainsKey(SeverityMapping.ID) Then
@@ -89,11 +97,6 @@ Public Module SeverityMappingAdminTasks
                         SeverityMappings.TryAdd(SeverityMapping.ID, SeverityMapping)
                     End If
                 End If
-
-                ' nur wenn es ein neuer Eintrag ist, muss mit Update() der Eintrag auch an das DataTable kommuniziert werden
-                ' alle anderen Update fallen automatisch auf das Dictionary am Server
-                SeverityMapping_DataAdpater.Update(SeverityMapping_Table)
-                SeverityMapping_Table.AcceptChanges()
             End SyncLock
 
             ' The change is replicated only after the database write has succeeded, and outside
