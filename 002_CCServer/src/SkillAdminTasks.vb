@@ -450,10 +450,15 @@ Public Module SkillAdminTasks
                     row("SkillLevelVirtualQueuedCalls") = .Qualification.KnowledgeLevel(SkillQualificationType.VirtualCall)
                     row("SkillLevelWebCallback") = .Qualification.KnowledgeLevel(SkillQualificationType.WebCallback)
                     row("SkillLevelChat") = .Qualification.KnowledgeLevel(SkillQualificationType.WebChat)
-                    If (localOnly) Then row("ID") = row("ID")
+                    If (localOnly) Then row("ID") = .ID
                 End With
                 If NewEntry Then
-                    row("ID") = GetID()
+                    ' The new ID is written back, so the agent replicated to the peer carries it.
+                    ' An entry that comes without an ID (0), even with localOnly, gets one too.
+                    If Not localOnly OrElse Skill.ID = 0 Then
+                        Skill.ID = GetID()
+                        row("ID") = Skill.ID
+                    End If
                     AgentSkill_Table.Rows.Add(row)
                 End If
                 AgentSkill_DataAdapter.Update(AgentSkill_Table)
@@ -529,7 +534,7 @@ Public Module SkillAdminTasks
     End Sub
 
     ''' <summary>
-    ''' Each given skill is deleted and inserted again, so its row gets a new ID. Rows for skills
+    ''' Each given skill is deleted and inserted again, so its row gets a new ID (with localOnly, the ID the entry carries). Rows for skills
     ''' missing from the dictionary are then removed. If Skills is Nothing, all of the agent's rows
     ''' go.
     ''' </summary>
