@@ -62,11 +62,13 @@ Public Module SkillGroupAdminTasks
 
                     ' Every reminder in the loaded calendar is dismissed before the group is added
                     ' to the dictionary.
-                    For Each Appointment In _SkillGroup.Calendar.AllAppointments
-                        For Each item In Appointment.Reminders
-                            item.Dismiss()
+                    If Not _SkillGroup.Calendar Is Nothing Then
+                        For Each Appointment In _SkillGroup.Calendar.AllAppointments
+                            For Each item In Appointment.Reminders
+                                item.Dismiss()
+                            Next
                         Next
-                    Next
+                    End If
                     SkillGroups.Add(_SkillGroup.ID, _SkillGroup)
                 End If
             Next
@@ -85,6 +87,7 @@ Public Module SkillGroupAdminTasks
     Public Function getSkillGroupDictionary() As Dictionary(Of Integer, Struct_SkillGroup)
         Dim l_SkillGroups_Temp As New Dictionary(Of Integer, Struct_SkillGroup)
         Try
+            SyncLock SkillGroup_Table
             For Each SkillGroup In SkillGroups.Values
                 Dim NewSkillGroup As New Struct_SkillGroup
                 With NewSkillGroup
@@ -96,6 +99,7 @@ Public Module SkillGroupAdminTasks
                 End With
                 l_SkillGroups_Temp.Add(NewSkillGroup.ID, NewSkillGroup)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
         End Try
@@ -107,6 +111,7 @@ Public Module SkillGroupAdminTasks
         For Each Agent In GetAgentDict.Values
             ' Agent.SkillGroups holds group IDs separated by commas. Entries that are not integers
             ' are ignored.
+            If String.IsNullOrEmpty(Agent.SkillGroups) Then Continue For
             Dim groupList As String() = Agent.SkillGroups.Split(","c)
             For Each group In groupList
                 Dim d As Integer
@@ -320,10 +325,10 @@ Public Module SkillGroupAdminTasks
                 Next
                 SkillGroup_DataAdapter.Update(SkillGroup_Table)
                 SkillGroup_Table.AcceptChanges()
+                ' The dictionary entry is removed only after the database delete succeeds. An
+                ' exception above leaves it in place.
+                If SkillGroups.ContainsKey(SkillGroup.ID) Then SkillGroups.Remove(SkillGroup.ID)
             End SyncLock
-            ' The dictionary entry is removed only after the database delete succeeds. An
-            ' exception above leaves it in place.
-            If SkillGroups.ContainsKey(SkillGroup.ID) Then SkillGroups.Remove(SkillGroup.ID)
             If Not MasterStandby_PeerServer Is Nothing Then
                 If Not localOnly Then
                     Dim ReplicationMessage As New VellaTo.SkillMessaging.MSG_Delete_SkillGroup
@@ -367,6 +372,7 @@ Public Module SkillGroupAdminTasks
         'Update Skillgroup
         Try
             For Each SkillGroup As SkillGroup In SkillGroups.Values
+                If Not SkillGroup.Calendar Is Nothing Then
                 For Each Appointment In SkillGroup.Calendar.AllAppointments
                     For Each item In CType(Appointment.CustomFields("DataTag"), Dictionary(Of Integer, Struct_SkillQualificationEntry)).Values
                         For Each entry As GeneralEnums.SkillQualificationType In System.Enum.GetValues(GetType(GeneralEnums.SkillQualificationType))
@@ -376,6 +382,7 @@ Public Module SkillGroupAdminTasks
                         Next
                     Next
                 Next
+                End If
                 ' The current members are passed to the save, so the group's membership stays as
                 ' it is.
                 Dim Agents As New Dictionary(Of Long, Struct_Agent)
@@ -427,10 +434,9 @@ Public Module SkillGroupAdminTasks
                 If Not SkillGroup.Calendar Is Nothing Then
                     If Not SkillGroup.Calendar.Appointments Is Nothing Then
                         For Each Appointment In SkillGroup.Calendar.AllAppointments
-                            ' Dictionary.Add throws if an entry already holds the skill. That
-                            ' exception ends the whole loop, so the remaining appointments and
-                            ' groups are left without the skill.
-                            CType(Appointment.CustomFields("DataTag"), Dictionary(Of Integer, Struct_SkillQualificationEntry)).Add(Skill.ID, New Struct_SkillQualificationEntry With {.SkillID = Skill.ID})
+                            ' An entry that already holds the skill is left as it is.
+                            Dim Entries = CType(Appointment.CustomFields("DataTag"), Dictionary(Of Integer, Struct_SkillQualificationEntry))
+                            If Not Entries.ContainsKey(Skill.ID) Then Entries.Add(Skill.ID, New Struct_SkillQualificationEntry With {.SkillID = Skill.ID})
                         Next
                     End If
                 End If
