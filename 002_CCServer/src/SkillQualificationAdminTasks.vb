@@ -56,6 +56,10 @@ Public Module SkillQualificationAdminTasks
             End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
+            SyncLock DataTable
+                DataTable.RejectChanges()
+            End SyncLock
+            Throw
         End Try
     End Sub
 
@@ -100,6 +104,10 @@ Public Module SkillQualificationAdminTasks
             End SyncLock
         Catch ex As Exception
             ServerTrace.Error(ex)
+            SyncLock DataTable
+                DataTable.RejectChanges()
+            End SyncLock
+            Throw
         End Try
     End Sub
 
@@ -160,9 +168,9 @@ Public Module SkillQualificationAdminTasks
                     AddToDataTable(LevelToSave, localOnly)
                     If Not localOnly Then
                         ' The generated ID is read back by matching description and level, using
-                        ' the first matching row. Single quotes are doubled for the filter, e.g.
+                        ' the matching row with the highest ID. Single quotes are doubled for the filter, e.g.
                         ' O'Neil becomes 'O''Neil'.
-                        LevelToSave.ID = CInt(DataTable.Select("Description = '" & Replace(LevelToSave.Name, "'", "''") & "' and Level = " & CStr(LevelToSave.Qualification))(0)("ID"))
+                        LevelToSave.ID = CInt(DataTable.Select("Description = '" & Replace(LevelToSave.Name, "'", "''") & "' and Level = " & CStr(LevelToSave.Qualification), "ID DESC")(0)("ID"))
                     End If
                     skillQualifications.TryAdd(LevelToSave.ID, LevelToSave)
                     ServerTrace.Info(TraceHead, "New level ", LevelToSave.Qualification, " with description " + LevelToSave.Name + ", Set ID to " & CStr(LevelToSave.ID))
