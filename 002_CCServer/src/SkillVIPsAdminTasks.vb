@@ -32,7 +32,7 @@ Module SkillVIPsAdminTasks
         Try
             SyncLock (SkillVIPs_Table)
             For Each row As System.Data.DataRow In SkillVIPs_Table.Rows
-                If VIP IsNot Nothing AndAlso Not IsDBNull(row) AndAlso VIP.RegExpression = CStr(row("VIPNumber")) Then
+                If VIP IsNot Nothing AndAlso Not IsDBNull(row("VIPNumber")) AndAlso VIP.RegExpression = CStr(row("VIPNumber")) Then
                     Dim struct_SkillVIP As New VellaTo.GeneralDefinitions.Struct_SkillVIPClassFilter
                     With struct_SkillVIP
                         .SkillID = If(IsDBNull(row("SkillID")) = True, Nothing, CInt(row("SkillID")))
