@@ -213,7 +213,8 @@ Public Class StandbyDispatcherClient
     ''' </summary>
     Sub Disconnect()
         If Dispatchers.ContainsKey(Dispatcher) Then Dispatchers.TryRemove(Dispatcher, Me)
-        Me.TCPConnection.Close(0)
+        Dim _connection As TCPConnection = Me.TCPConnection
+        If _connection IsNot Nothing Then _connection.Close(0)
     End Sub
     ''' <summary>
     ''' Licensing is sent before the server state.
