@@ -6,10 +6,14 @@ Module Synchronizing
 
 #Region "Fields"
     ''' <summary>
-    ''' Blocks a second concurrent start. Synchronize sets it; it is cleared when the configuration
-    ''' pass sends its completion.
+    ''' Blocks a second concurrent start. Synchronize sets it; it is cleared when the sync
+    ''' finishes.
     ''' </summary>
     Public IsSynchronizing As Boolean = False
+    ''' <summary>
+    ''' Set by SendTracking when a table stopped early; reported in the tracking completion.
+    ''' </summary>
+    Private TrackingHasError As Boolean = False
     ''' <summary>
     ''' Auto-reset: each Set releases one WaitOne in SendTracking and then resets. A Set that
     ''' arrives before the wait is kept, but several such Sets count as one.
@@ -80,6 +84,12 @@ Module Synchronizing
                     ' This only fixes the ID bounds and announces the start. The rows are sent
                     ' when the peer raises OnDataReseted.
                     Sync_Statistics()
+                End If
+
+                If Not Request.Configuration AndAlso Not Request.Tracking Then
+                    IsSynchronizing = False
+                    RemoveHandler MasterStandby_PeerServer.OnDataReseted, AddressOf MasterStandby_PeerServer_OnDataReseted
+                    RemoveHandler MasterStandby_PeerServer.OnDataSyncProceed, AddressOf MasterStandby_PeerServer_OnDataSyncProceed
                 End If
 
             Else
@@ -402,6 +412,12 @@ Module Synchronizing
             End If
         Catch ex As Exception
             StandbyTrace.[Error](ex)
+            If WithCompleteMessage Then
+                SendMessagesToAll.Admin_SendAll(New Synchronisation.MSG_Sync_Config_Complete With {.HasError = True})
+                IsSynchronizing = False
+                RemoveHandler MasterStandby_PeerServer.OnDataReseted, AddressOf MasterStandby_PeerServer_OnDataReseted
+                RemoveHandler MasterStandby_PeerServer.OnDataSyncProceed, AddressOf MasterStandby_PeerServer_OnDataSyncProceed
+            End If
         Finally
             ReadMaxMessagesInBufferFromRegistry()
         End Try
@@ -590,6 +606,7 @@ Module Synchronizing
                                 ErrorMessage.InfoText = String.Format("Synchronisation failed ({0})", TrackingType)
                                 SendMessagesToAll.Admin_SendAll(ErrorMessage)
                                 StandbyTrace.[Error]("Synchronisation failed (", TrackingType, ")")
+                                TrackingHasError = True
                                 Exit Sub
                             End If
                         End If
@@ -597,12 +614,11 @@ Module Synchronizing
 
                         ' Every 100 rows the counter grows by Listindex and the peer gets the
                         ' progress. The loop then blocks until OnDataSyncProceed signals or 60000
-                        ' ms pass. Listindex is reset only when the signal arrives in time. After
-                        ' a timeout it keeps growing, so each further row adds the larger count
-                        ' and waits again.
+                        ' ms pass. Listindex is reset in both cases.
                         If Listindex >= 100 Then
                             TotalSynchronizedStatements(True) += Listindex
-                            If WaitProceedMessage.WaitOne(60000) Then Listindex = 0
+                            Listindex = 0
+                            WaitProceedMessage.WaitOne(60000)
                         End If
 
                     End While
@@ -611,6 +627,7 @@ Module Synchronizing
             End Using
         Catch ex As Exception
             StandbyTrace.[Error](ex)
+            TrackingHasError = True
         End Try
     End Sub
 
@@ -651,16 +668,17 @@ Module Synchronizing
             ' timeout.
             Threading.Tasks.Task.Factory.StartNew(Sub()
                                                       Try
+                                                          TrackingHasError = False
                                                           SendTracking(TrackingType.AgentDetails)
                                                           SendTracking(TrackingType.ConversationDetails)
                                                           SendTracking(TrackingType.ConversationStatistics)
                                                           SendTracking(TrackingType.ConversationAttachedData)
 
                                                           ' SendTracking catches its own errors, so this point
-                                                          ' is reached and reports no error even when a table
-                                                          ' stopped early.
+                                                          ' is reached; a table that stopped early is reported
+                                                          ' through TrackingHasError.
                                                           Dim CompleteMessage As New Synchronisation.MSG_Sync_Tracking_Complete
-                                                          CompleteMessage.HasError = False
+                                                          CompleteMessage.HasError = TrackingHasError
 
                                                           MasterStandby_PeerServer.Send_Message(CompleteMessage)
 
