@@ -37,6 +37,7 @@ Public Module UserProfileGroupAdminTasks
                     .Active = If(IsDBNull(UserProfileGroup_Row("Active")), True, UserProfileGroup_Row("Active"))
 
                 End With
+                SyncLock UserProfileGroups
                 If Not UserProfileGroups.ContainsKey(Struct_UserProfileGroup.ID) Then
                     Dim UserProfileGroup = New UserProfileGroup(Struct_UserProfileGroup)
                     UserProfileGroup.Update(Struct_UserProfileGroup)
@@ -52,6 +53,7 @@ Public Module UserProfileGroupAdminTasks
 
                     UserProfileGroups.Add(UserProfileGroup.ID, UserProfileGroup)
                 End If
+                End SyncLock
             Next
             ' Counts every table row, including rows whose group was already in the dictionary.
             ServerTrace.Info(UserProfileGroup_Table.Rows.Count, " AgentProfile Table elements read")
@@ -104,6 +106,7 @@ Public Module UserProfileGroupAdminTasks
             End SyncLock
 
             ' Runs after the database write, so a newly assigned ID is the dictionary key.
+            SyncLock UserProfileGroups
             If UserProfileGroups.ContainsKey(UserProfileGroup.ID) Then
                 Dim UserProfileUserProfileGroup = UserProfileGroups(UserProfileGroup.ID)
                 UserProfileUserProfileGroup.Update(UserProfileGroup)
@@ -112,6 +115,7 @@ Public Module UserProfileGroupAdminTasks
                 newAgentProfile.Update(UserProfileGroup)
                 UserProfileGroups.Add(newAgentProfile.ID, newAgentProfile)
             End If
+            End SyncLock
 
             ' Agent membership and conversation redistribution run in the background; the save
             ' does not wait for them, and their errors are only logged.
@@ -150,6 +154,7 @@ Public Module UserProfileGroupAdminTasks
             End SyncLock
 
 
+            SyncLock UserProfileGroups
             If UserProfileGroups.ContainsKey(ID) Then
                 Dim del As UserProfileGroup = UserProfileGroups(ID)
                 ' An empty Agents string splits into one empty entry that matches no agent ID, so
@@ -167,6 +172,7 @@ Public Module UserProfileGroupAdminTasks
                 ' affect it.
                 UserProfileGroups.Remove(ID)
             End If
+            End SyncLock
 
             If Not MasterStandby_PeerServer Is Nothing Then
                 If Not localOnly Then
@@ -183,6 +189,7 @@ Public Module UserProfileGroupAdminTasks
     Public Function Get_All_UserProfileGroups() As Dictionary(Of Integer, Struct_UserProfileGroup)
         Dim Result As New Dictionary(Of Integer, Struct_UserProfileGroup)
         Try
+            SyncLock UserProfileGroups
             For Each UserProfileGroup In UserProfileGroups.Values
                 Dim Struct_UserProfileGroup As New Struct_UserProfileGroup
                 With Struct_UserProfileGroup
@@ -195,6 +202,7 @@ Public Module UserProfileGroupAdminTasks
                 ' Duplicate IDs keep only the first entry.
                 If Not Result.ContainsKey(Struct_UserProfileGroup.ID) Then Result.Add(Struct_UserProfileGroup.ID, Struct_UserProfileGroup)
             Next
+            End SyncLock
         Catch ex As Exception
             ServerTrace.[Error](ex)
         End Try
