@@ -55,7 +55,7 @@ Module VIPClassAdminTasks
             For Each Result In SQLResults
                 Dim VIPClass As New GeneralDefinitions.Struct_VIPClass
                 With VIPClass
-                    .Description = Result.Item("Description")
+                    If Not IsDBNull(Result.Item("Description")) Then .Description = Result.Item("Description") Else .Description = String.Empty
                     .Priority = Result.Item("VIPLevel")
                     .Name = Result.Item("VIPClass")
                     .ID = If(IsDBNull(Result.Item("ID")), -1, Result.Item("ID"))
@@ -101,7 +101,12 @@ Module VIPClassAdminTasks
                 End If
                 ' The database is written before the cache, so a failed write reaches the catch
                 ' with the cache unchanged and nothing replicated.
-                VIPClass_DataAdapter.Update(VIPClass_Table)
+                Try
+                    VIPClass_DataAdapter.Update(VIPClass_Table)
+                Catch
+                    VIPClass_Table.RejectChanges()
+                    Throw
+                End Try
                 VIPClass_Table.AcceptChanges()
 
                 If NewRecord Then
@@ -136,7 +141,9 @@ Module VIPClassAdminTasks
                 VIPClass_Table.AcceptChanges()
             End SyncLock
             ' Runs only after the database delete succeeded; removing an uncached ID does nothing.
-            VIPClasses.Remove(VIPClass.ID)
+            SyncLock VIPClass_Table
+                VIPClasses.Remove(VIPClass.ID)
+            End SyncLock
             Delete_VIPClassFilter(VIPClass)
             If MasterStandby_PeerServer IsNot Nothing AndAlso Not localOnly Then
                 Dim msg As New VellaTo.VIPMessaging.MSG_Delete_VIPClass
