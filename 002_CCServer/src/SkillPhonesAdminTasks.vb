@@ -8,7 +8,7 @@ Module SkillPhonesAdminTasks
 
     ''' <summary>
     ''' Held for the server's lifetime and changed only under a lock on itself; the read functions
-    ''' below do not take that lock.
+    ''' below take that lock too.
     ''' </summary>
     Dim SkillPhones_Table As New DataTable
     Dim SkillPhones_DataAdapter As New SqlDataAdapter("Select * from SkillPhones", GlobalElements.SQLConnectionString)
@@ -38,7 +38,7 @@ Module SkillPhonesAdminTasks
                     If Not IsDBNull(row) Then
                         ' This is an exact string comparison of the pattern text, not a
                         ' regular-expression match.
-                        If Phone.RegExpression = CStr(row("PhoneNumber")) Then
+                        If Not IsDBNull(row("PhoneNumber")) AndAlso Phone.RegExpression = CStr(row("PhoneNumber")) Then
 
                             Dim element As New Struct_SkillConversationClassFilter
                             With element
