@@ -122,7 +122,12 @@ Module VIPClassFilterAdminTasks
                         VIPClassFilterRow("ID") = VIP.ID
                     End If
                 End If
-                VIPClassFilter_DataAdapter.Update(VIPClassFilter_Table)
+                Try
+                    VIPClassFilter_DataAdapter.Update(VIPClassFilter_Table)
+                Catch
+                    VIPClassFilter_Table.RejectChanges()
+                    Throw
+                End Try
                 VIPClassFilter_Table.AcceptChanges()
             End SyncLock
             ' Only reached after the database write succeeded. Replicated saves are not echoed
