@@ -186,7 +186,12 @@ Module WallboardConfigurationsAdminTasks
                     End If
                 End If
                 ' A failed database write jumps to the catch before any wallboard or peer is told.
-                WallboardConfiguration_DataAdapter.Update(WallboardConfiguration_Table)
+                Try
+                    WallboardConfiguration_DataAdapter.Update(WallboardConfiguration_Table)
+                Catch
+                    WallboardConfiguration_Table.RejectChanges()
+                    Throw
+                End Try
                 WallboardConfiguration_Table.AcceptChanges()
             End SyncLock
 
@@ -232,7 +237,12 @@ Module WallboardConfigurationsAdminTasks
                 Next Result
                 ' The database delete comes first; if it fails, no wallboard is disconnected and
                 ' nothing is replicated.
-                WallboardConfiguration_DataAdapter.Update(WallboardConfiguration_Table)
+                Try
+                    WallboardConfiguration_DataAdapter.Update(WallboardConfiguration_Table)
+                Catch
+                    WallboardConfiguration_Table.RejectChanges()
+                    Throw
+                End Try
                 WallboardConfiguration_Table.AcceptChanges()
             End SyncLock
 
@@ -241,7 +251,7 @@ Module WallboardConfigurationsAdminTasks
             For Each wallboard In LoggedinWallboards.Values
                 If wallboard.Configurations IsNot Nothing AndAlso wallboard.Configurations.Count > 0 Then
                     For Each conf In wallboard.Configurations
-                        If conf.ID = ID Then
+                        If conf IsNot Nothing AndAlso conf.ID = ID Then
                             ' A wallboard using a deleted configuration is disconnected rather
                             ' than left showing it.
                             wallboard.Unregister(wellevex.UnregisterReason.DisconnectWithFarewell)
