@@ -97,6 +97,37 @@ Public Class ServerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ASkillGroupsMembersAreFoundPastAnAgentWithoutGroups()
+        AgentAdminTasks.Load_Agents()
+        For Each agent In {New Struct_Agent With {.ID = 4721, .Name = "Dave", .InternalNumbers = {"221"}},
+                           New Struct_Agent With {.ID = 4722, .Name = "Erin", .InternalNumbers = {"222"}, .SkillGroups = "9"}}
+            agent.Profile = New Struct_AgentProfile
+            agent.Skills = New Dictionary(Of Integer, Struct_SkillQualificationEntry)
+            agent.Languages = New Dictionary(Of Integer, Struct_LanguageQualificationEntry)
+            AgentAdminTasks.AddOrUpdateAgent(agent, False, False)
+        Next
+        Assert.Equal({4722L}, SkillGroupAdminTasks.Get_All_SkillGroup_Agents(9).Keys)
+    End Sub
+
+    <Fact>
+    Public Sub TwoNewSeveritiesOfTheSameNameAndLevelAreBothKept()
+        SeverityAdminTasks.LoadSeverities()
+        For Each copy In {1, 2}
+            SeverityAdminTasks.SaveSeverity(New VellaTo.AlarmSystem.Severity With {.Severity = 7, .Name = "Minor"}, False)
+        Next
+        Assert.Equal({"2"}, _db.Rows("SELECT COUNT(*) FROM Severities WHERE Name = 'Minor'"))
+        Assert.Equal(2, SeverityAdminTasks.GetSeverityList().Where(Function(s) s.Name = "Minor").Select(Function(s) s.ID).Distinct().Count())
+    End Sub
+
+    <Fact>
+    Public Sub AStoredDesignWithoutContentDoesNotHideTheDesignsAfterIt()
+        _db.StandIn.Execute(_db.Database, "INSERT INTO ReportDesigns (ID, Name) VALUES (4731, 'Empty')")
+        ReportDesignAdminTasks.Load_ReportDesigns()
+        ReportDesignAdminTasks.Save_ReportDesign(New Struct_ReportDesign With {.Name = "Sales", .Design = {1, 2}}, False)
+        Assert.Equal({"Empty", "Sales"}, ReportDesignAdminTasks.Get_ReportDesigns().Select(Function(d) d.Name))
+    End Sub
+
     Private Shared Function Connects(port As Integer) As Boolean
         Using client As New TcpClient()
             Try
