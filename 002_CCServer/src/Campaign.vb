@@ -53,7 +53,6 @@ Public Class Campaign
                     })
                     ' ReloadHolidays loads nothing while ManualOpen is False, so switching off
                     ' also empties the holiday list.
-                    ActiveHolidays.Clear()
                     ReloadHolidays()
                     If _contactManager IsNot Nothing Then
                         ' Important, this will make NIPO-Interface  perform a reload of the entrie cache from the NIPO contacts table
@@ -994,9 +993,10 @@ Public Class Campaign
 
                     Dim SumPCustomerConnect As Double
 
-                    ' Both vectors are reused for every session, so they must be cleared first.
-                    ' Otherwise a state that fills only one of them would carry the previous
-                    ' call's values.
+                    ' PAgentsGen1 is created anew for every session because the session keeps it.
+                    ' PAgentsGen2 is reused, so both are cleared first. Otherwise a state that
+                    ' fills only one of them would carry the previous call's values.
+                    PAgentsGen1 = New Vector(PredictionIntervals)
                     PAgentsGen1.Fill(0)
                     PAgentsGen2.Fill(0)
 
@@ -1024,8 +1024,7 @@ Public Class Campaign
                                 PAgentsGen2.Fill(Function(j As Integer) GlobalDistributions.AgentAvailabilityProbability(Me, 0, PredictionBaseWidth * (j + 1)) * CustomerRecordedRatio)
                         End Select
 
-                        ' The session keeps a reference to the shared PAgentsGen1 vector. It is
-                        ' refilled for the next session in this loop.
+                        ' The session keeps a reference to its own PAgentsGen1 vector.
                         .PCustomerConnect = PAgentsGen1
                         Trace.Verbose("dlr- Call with ID ", (CType(.PhoneCall, Conversation)).ConversationID, " is ", SumPCustomerConnect, " in State ", .PhoneCall.State)
                         Trace.Verbose("dlr- P(Call      ): ", PAgentsGen1)
@@ -1166,7 +1165,7 @@ Public Class Campaign
         ' With no customer talk event recorded yet, the indicator is taken as exactly on target.
         ' This keeps an empty history from pushing the controls in either direction.
         If outCustomerTalkTimeNumberOfEvents = 0 Then
-            abandonRateIndicatorValue = targetAbandonRateFactor
+            abandonRateIndicatorValue = abandonRateIndicatorTargetValue
         End If
 
         ' The secondary target moves opposite to the indicator's error, beyond a dead band of
@@ -1615,13 +1614,8 @@ Public Class Campaign
 
     ReadOnly Property Open As Boolean
         Get
-            ' All three conditions must hold. The holiday condition is inverted when DialOnHoliday
-            ' is set.
-            If DialOnHoliday Then
-                Return CalendarOpen And HolidayClosed And ManualOpen
-            Else
-                Return CalendarOpen And Not HolidayClosed And ManualOpen
-            End If
+            ' All three conditions must hold. HolidayClosed already accounts for DialOnHoliday.
+            Return CalendarOpen And Not HolidayClosed And ManualOpen
         End Get
     End Property
 
