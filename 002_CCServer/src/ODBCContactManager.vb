@@ -1785,6 +1785,7 @@ Public Class ODBCContactManager
             ' This reflects only whether this open succeeded. A failure is reported to the
             ' campaign and not rethrown, so the constructors carry on.
             Me._connectionIsOpen = ODBCCon.State = ConnectionState.Open
+            ODBCCon.Dispose()
 
         Catch exp As Exception
             Campaign.SendCampaignException(exp, exp.ToString)
@@ -1833,7 +1834,7 @@ Public Class ODBCContactManager
                 Try
                     GlobalElements.ServerTrace.Info("Get Fields for ODBC Tables ", DataSourceForTrace())
                     ' use 2nd connection and close as fast as possible
-                    Dim ODBCCon2 As New OdbcConnection(Campaign.DataSource)
+                    Using ODBCCon2 As New OdbcConnection(Campaign.DataSource)
 
                     ODBCCon2.Open()
 
@@ -1859,6 +1860,7 @@ Public Class ODBCContactManager
 
                     rd.Dispose()
                     ODBCCon2.Close()
+                    End Using
 
                 Catch ex As Exception
                     Trace.Error(ex)
