@@ -147,4 +147,40 @@ Partial Public Class ServerTests
             Assert.StartsWith("Alarm: " & indicator.Name, subject)
         End Using
     End Sub
+
+    ''' <summary>A dialer line pool with no line free (here: none booked) hands out none instead of waiting for one.</summary>
+    <Fact>
+    Public Sub AnEmptyDialerLinePoolHandsOutNoLine()
+        Dim lines As New PowerDialerLines()
+        Dim line = Threading.Tasks.Task.Run(Function() lines.GetLine())
+        Assert.True(line.Wait(10000), "GetLine does not return")
+        Assert.Null(line.Result)
+    End Sub
+
+    ''' <summary>A campaign set to dial on holidays (DialOnHoliday) is open, in its business hours, on one of its holidays.</summary>
+    <Fact>
+    Public Sub ACampaignThatDialsOnHolidaysIsOpenOnItsHoliday()
+        Dim calendar As New RentaRen.RentaRen(Of Struct_HolidayCalendarSettings), hours As New RentaRen.RentaRen(Of String)
+        For Each storage As DevExpress.XtraScheduler.SchedulerStorage In {calendar, hours}
+            Dim day = storage.CreateAppointment(DevExpress.XtraScheduler.AppointmentType.Normal)
+            day.Start = Today.AddDays(-1)
+            day.End = Today.AddDays(2)
+            storage.Appointments.Add(day)
+        Next
+        HolidaysAdminTasks.Load_Holidays()
+        CampaignHolidayAdminTasks.Load_CampaignHolidays()
+        Dim holiday As New Struct_HolidayCalendar With {.Name = "Christmas", .Calendar = calendar}
+        HolidaysAdminTasks.Save_Holiday(holiday, False)
+        CampaignHolidayAdminTasks.Save_CampaignHolidays(New Struct_Campaign With {.ID = 4713, .Holidays = New Dictionary(Of Integer, Struct_SkillHoliday) From {{holiday.ID, New Struct_SkillHoliday With {.HolidayID = holiday.ID, .SkillID = 4713}}}}, False)
+        Dim campaign As New Campaign(New Struct_Campaign With {.ID = 4713, .Name = "Holiday", .ManualOpen = True, .DialOnHoliday = True, .Business_Hours = hours})
+        Try
+            For attempt = 1 To 50
+                If calendar.HasActiveAppointment Then Exit For
+                Threading.Thread.Sleep(200)
+            Next
+            Assert.True(campaign.Open)
+        Finally
+            campaign.Halt()
+        End Try
+    End Sub
 End Class
