@@ -86,10 +86,12 @@ Public Class AbandonRateIndicator
     ''' <returns></returns>
     Public Function Indicator() As Double
         ' calculates a factor 0% up to 100%
-        If NumberOfCalls > 0 Then
-            ' A fraction from 0 to 1, not a percentage; VB's / divides as Double.
-            Return Abandoned / NumberOfCalls
-        End If
+        SyncLock Lock
+            If NumberOfCalls > 0 Then
+                ' A fraction from 0 to 1, not a percentage; VB's / divides as Double.
+                Return Abandoned / NumberOfCalls
+            End If
+        End SyncLock
         Return 0
     End Function
 
