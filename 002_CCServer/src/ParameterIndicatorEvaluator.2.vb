@@ -106,9 +106,9 @@ Public Class ParameterIndicatorEvaluator(Of TParameter As {wellevex.IHasStringKe
             End If
 
         Catch ex As Exception
-            ' A throwing lambda is handled like an inactive indicator: the default value goes on
-            ' to GetSeverity, and the exception is not traced.
-            Return ExpressionEvaluationHelper.GetDefaultValue(Of TResult)()
+            ' A throwing lambda is passed on to UpdateAlarm, which traces it and leaves this
+            ' parameter's alarm as it is.
+            Throw
         End Try
 
     End Function
