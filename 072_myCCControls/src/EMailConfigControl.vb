@@ -187,11 +187,10 @@ Public Class EMailConfigControl
                                       Try
                                           Using client = New MailKit.Net.Smtp.SmtpClient
                                               With client
-                                                  ' With SSL checked, STARTTLS is used when the server
-                                                  ' offers it. Otherwise the connection stays
-                                                  ' unencrypted.
+                                                  ' With SSL checked, STARTTLS is required. Otherwise
+                                                  ' the connection stays unencrypted.
                                                   If Me.SMTPSSLCB.Checked Then
-                                                      .Connect(SMTPServerTB.EditValue, PortTB.EditValue, MailKit.Security.SecureSocketOptions.StartTlsWhenAvailable)
+                                                      .Connect(SMTPServerTB.EditValue, PortTB.EditValue, MailKit.Security.SecureSocketOptions.StartTls)
                                                   Else
                                                       .Connect(SMTPServerTB.EditValue, PortTB.EditValue, False)
                                                   End If
