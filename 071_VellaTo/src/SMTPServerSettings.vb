@@ -84,9 +84,8 @@ Public Class SMTPServerSettings
                 End Function
 
             If EnableSSL Then
-                ' With Auto, MailKit uses SSL on port 465, and otherwise STARTTLS when the server
-                ' offers it.
-                .Connect(Host, Port, MailKit.Security.SecureSocketOptions.Auto)
+                ' SSL on port 465, and otherwise STARTTLS, which the server must offer.
+                .Connect(Host, Port, If(Port = 465, MailKit.Security.SecureSocketOptions.SslOnConnect, MailKit.Security.SecureSocketOptions.StartTls))
             Else
                 .Connect(Host, Port, False)
             End If
