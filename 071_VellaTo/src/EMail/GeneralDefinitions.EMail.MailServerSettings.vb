@@ -82,7 +82,7 @@ Namespace EMail
                 .ServerCertificateValidationCallback = New RemoteCertificateValidationCallback(
                     Function(sender As Object, certificate As X509Certificate, chain As X509Chain, sslPolicyError As SslPolicyErrors) CertificateCheck.rh(sender, certificate, chain, sslPolicyError, Me))
                 If EnableSSL Then
-                    .Connect(Host, Port, MailKit.Security.SecureSocketOptions.Auto)
+                    .Connect(Host, Port, If(Port = 995, MailKit.Security.SecureSocketOptions.SslOnConnect, MailKit.Security.SecureSocketOptions.StartTls))
                 Else
                     .Connect(Host, Port, False)
                 End If
