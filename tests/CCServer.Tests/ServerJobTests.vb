@@ -183,4 +183,52 @@ Partial Public Class ServerTests
             campaign.Halt()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AClosedAgentStateIsCopiedIntoTheAgentReportWithItsTimes()
+        GlobalElements.RefreshTables()
+        Dim start = #2026-03-02 10:01:00#
+        Using insert As New SqlClient.SqlConnection(_db.ConnectionString)
+            insert.Open()
+            Dim command As New SqlClient.SqlCommand("INSERT INTO AgentTracking (AgentID, AgentName, Action, CallID, Start, Stop, Duration) VALUES (4713, 'Alice', 'Pause', '17', @Start, @Stop, 90)", insert)
+            command.Parameters.AddWithValue("@Start", start)
+            command.Parameters.AddWithValue("@Stop", start.AddSeconds(90))
+            command.ExecuteNonQuery()
+        End Using
+        Dim precalculator As New CrystalPrecalculator
+        ' A closed row is deleted once its batch is reported.
+        For attempt = 1 To 100
+            If _db.Rows("SELECT ID FROM AgentTracking WHERE AgentID = 4713").Length = 0 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.Equal({"17|90|" & Convert.ToString(start.AddSeconds(90))}, _db.Rows("SELECT CallID, Duration, Stop FROM ReportAgentTracking WHERE AgentID = 4713"))
+    End Sub
+
+    <Fact>
+    Public Sub AConversationsPhoneClassIsReadAsTheConfiguredClass()
+        _db.StandIn.Execute(_db.Database, "INSERT INTO PhoneClasses (ID, PhoneClass, Description, PhoneClassLevel) VALUES (31, 'Gold', 'Key accounts', 1)")
+        PhoneClassAdminTasks.Load_PhoneClasses()
+        Assert.Equal("Gold", DataConversationHelper.getConversationClass(31).Name)
+    End Sub
+
+    <Fact>
+    Public Sub AnAgentIsAvailableWithinAWindowWhenTalkAndWrapupEndInIt()
+        Dim campaign As New Struct_Campaign With {.ID = 4714, .UseWrapupTime = True, .WrapupTime = 4}
+        ' Talking 2 s, the agent is free after 6 s, inside 10 s; talking 20 s, not.
+        For Each talk In {2, 20}
+            GlobalDistributions.OutAgentTalkTime._Add(campaign.ID, talk)
+        Next
+        Assert.Equal(0.5, GlobalDistributions.AgentAvailabilityProbability(campaign, 10))
+    End Sub
+
+    <Fact>
+    Public Sub RemovedAndOutOfRangeValuesCountForNothingInADistribution()
+        Dim waits As New FrequencyDistribution
+        For Each value In {3, 8}
+            waits.AddEvent(value)
+        Next
+        waits.RemoveEvent(3)
+        Assert.Equal(8, waits.Min)
+        Assert.Equal(0, waits.SumOfFrequencies(10, 5))
+    End Sub
 End Class
