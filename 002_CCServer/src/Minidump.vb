@@ -27,7 +27,9 @@ Public Module Minidump
             ' If the folder is missing, the stream throws, and the error is only traced.
             Using fstream As New IO.FileStream(DumpFilePath, IO.FileMode.Create, IO.FileAccess.ReadWrite, IO.FileShare.None)
 
-                MiniDumpWriteDump(ThisProcess.Handle, ThisProcess.Id, fstream.SafeFileHandle.DangerousGetHandle, DumpType.Full, IntPtr.Zero, IntPtr.Zero, IntPtr.Zero)
+                If Not MiniDumpWriteDump(ThisProcess.Handle, ThisProcess.Id, fstream.SafeFileHandle.DangerousGetHandle, DumpType.Full, IntPtr.Zero, IntPtr.Zero, IntPtr.Zero) Then
+                    Throw New System.ComponentModel.Win32Exception(Marshal.GetLastWin32Error())
+                End If
 
             End Using
 
@@ -87,7 +89,7 @@ Public Module Minidump
 
     'Dump Types
     Public Enum DumpType As Integer
-        Normal = 1
+        Normal = 0
         ''' <summary>
         ''' The value is passed to dbghelp as the dump type flags, and 2 requests full process
         ''' memory.
