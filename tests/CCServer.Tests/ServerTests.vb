@@ -128,6 +128,16 @@ Public Class ServerTests
         Assert.Equal({"Empty", "Sales"}, ReportDesignAdminTasks.Get_ReportDesigns().Select(Function(d) d.Name))
     End Sub
 
+    ''' <summary>A row the partner server wrote through SQLBuilder arrives with its parameters' SqlDbType names.</summary>
+    <Fact>
+    Public Sub AReplicatedStatementKeepsTheUnicodeTextOfAnNVarCharParameter()
+        Dim statement As New VellaTo.Synchronisation.MSG_Sync_SQLStatement With {.SQLCommand = "INSERT INTO AlarmTracking ([GUID],[Name]) VALUES (@GUID,@Name)"}
+        statement.SQLParameters.Add("@GUID", New Struct_SQLParameter With {.Name = "@GUID", .DataType = "NVarChar", .Value = "4711"})
+        statement.SQLParameters.Add("@Name", New Struct_SQLParameter With {.Name = "@Name", .DataType = "NVarChar", .Value = "Ουρά αναμονής"})
+        Call New ReplicationMessageHandler(Nothing).HandleMessage(statement)
+        Assert.Equal({"Ουρά αναμονής"}, _db.Rows("SELECT Name FROM AlarmTracking WHERE GUID = '4711'"))
+    End Sub
+
     Private Shared Function Connects(port As Integer) As Boolean
         Using client As New TcpClient()
             Try
