@@ -138,6 +138,30 @@ Public Class ServerTests
         Assert.Equal({"Ουρά αναμονής"}, _db.Rows("SELECT Name FROM AlarmTracking WHERE GUID = '4711'"))
     End Sub
 
+    <Fact>
+    Public Sub ASyncRequestWithNeitherPartDoesNotBlockTheNextSync()
+        Dim listener As New TcpListener(Net.IPAddress.Loopback, 6006)
+        listener.Start()
+        Dim peer As ReplicationMessageHandler = Nothing
+        GlobalElements.MasterStandby_PeerServer = New ReplicationClient("127.0.0.1")
+        Try
+            GlobalElements.MasterStandby_PeerServer.Connect()
+            peer = New ReplicationMessageHandler(listener.AcceptSocket())
+            For attempt = 1 To 50
+                If GlobalElements.MasterStandby_PeerServer.IsConnected Then Exit For
+                Threading.Thread.Sleep(200)
+            Next
+            Assert.True(GlobalElements.MasterStandby_PeerServer.IsConnected, "no link to the partner")
+            Synchronizing.Synchronize(New VellaTo.GeneralMessaging.MSG_Synchronize_Servers With {.Configuration = False, .Tracking = False})
+            Assert.False(Synchronizing.IsSynchronizing, "a sync is still running")
+        Finally
+            GlobalElements.MasterStandby_PeerServer.Close()
+            GlobalElements.MasterStandby_PeerServer = Nothing
+            If peer IsNot Nothing Then peer.TCPConnection.Close(0)
+            listener.Stop()
+        End Try
+    End Sub
+
     Private Shared Function Connects(port As Integer) As Boolean
         Using client As New TcpClient()
             Try
