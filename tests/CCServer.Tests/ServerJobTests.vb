@@ -231,4 +231,20 @@ Partial Public Class ServerTests
         Assert.Equal(8, waits.Min)
         Assert.Equal(0, waits.SumOfFrequencies(10, 5))
     End Sub
+
+    <Fact>
+    Public Sub ContactTrackingOfAConversionStoppedMidBatchStaysForTheNextRun()
+        Dim guids = {Guid.NewGuid().ToString(), Guid.NewGuid().ToString()}
+        For Each id In guids
+            _db.StandIn.Execute(_db.Database, "INSERT INTO OLDContactTracking (GUID, Action, StartTime, EndTime, EventStarted, Mode) VALUES ('" & id & "', 'Waiting', '2024-01-01 10:00:00', '2024-01-01 10:01:00', 1, 'InboundCall')")
+        Next
+        GlobalElements.ServerStopped = True
+        Try
+            Call New ConversationTrackingStatementCreator(False).ConvertContactTrackingToConversationTracking()
+        Finally
+            GlobalElements.ServerStopped = False
+        End Try
+        ' The stop ends the batch after its first conversation; the rows not converted are kept.
+        Assert.NotEmpty(_db.Rows("SELECT GUID FROM OLDContactTracking WHERE GUID IN ('" & String.Join("','", guids) & "')"))
+    End Sub
 End Class
