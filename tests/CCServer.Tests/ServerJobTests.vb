@@ -247,4 +247,22 @@ Partial Public Class ServerTests
         ' The stop ends the batch after its first conversation; the rows not converted are kept.
         Assert.NotEmpty(_db.Rows("SELECT GUID FROM OLDContactTracking WHERE GUID IN ('" & String.Join("','", guids) & "')"))
     End Sub
+
+    <Fact>
+    Public Sub ADynamicWrapupEndedEarlyIsRecordedWithItsRealLength()
+        AgentAdminTasks.Load_Agents()
+        AgentAdminTasks.AddOrUpdateAgent(New Struct_Agent With {.ID = 4713, .Name = "Dave", .InternalNumbers = {"203"}, .Profile = New Struct_AgentProfile,
+            .Skills = New Dictionary(Of Integer, Struct_SkillQualificationEntry), .Languages = New Dictionary(Of Integer, Struct_LanguageQualificationEntry)}, False, False)
+        Dim agent = AgentAdminTasks.GetAgent(4713)
+        agent.StartDynamicWrapup(TimeSpan.FromSeconds(60), Nothing)
+        Threading.Thread.Sleep(1500)
+        agent.TerminateDynamicWrapup(wellevex.ServerTime.Now)
+        Dim durations As String() = Nothing
+        For attempt = 1 To 50
+            durations = _db.Rows("SELECT Duration FROM AgentTrackingDetails WHERE AgentID = 4713 AND Action = 'Wrapup'")
+            If durations.Length > 0 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.InRange(Double.Parse(Assert.Single(durations), Globalization.CultureInfo.InvariantCulture), 1, 60)
+    End Sub
 End Class
