@@ -22,4 +22,17 @@ Partial Public Class ServerTests
         AgentAdminTasks.Load_Agents()
         Assert.Equal(Permission.None, AgentAdminTasks.GetAgent(4712).EffectiveAgentProfile.LanguageChangePermission)
     End Sub
+
+    <Fact>
+    Public Sub ANewAgentSavedOnceKeepsItsHotKeysAfterARestart()
+        AgentAdminTasks.Load_Agents()
+        Dim profile As New Struct_AgentProfile
+        profile.Initialize()
+        profile.HotKeys.ConfiguredHotKeys(VellaTo.HotKeys.AvailableHotKeys.Wrapup) = 87
+        Dim agent As New Struct_Agent With {.ID = 4713, .Name = "Dave", .InternalNumbers = {"203"}, .Profile = profile,
+            .Skills = New Dictionary(Of Integer, Struct_SkillQualificationEntry), .Languages = New Dictionary(Of Integer, Struct_LanguageQualificationEntry)}
+        AgentAdminTasks.AddOrUpdateAgent(agent, False, False)
+        AgentAdminTasks.Load_Agents()
+        Assert.Equal(87, AgentAdminTasks.GetAgent(4713).Profile.HotKeys.ConfiguredHotKeys(VellaTo.HotKeys.AvailableHotKeys.Wrapup))
+    End Sub
 End Class

@@ -43,6 +43,16 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub ABlendingSchemeKeepsItsSwitchSettingsAfterARestart()
+        BlendingSchemeAdminTasks.Load_BlendingSchemes()
+        Dim scheme As New Struct_BlendingScheme With {.Name = "Evening", .ActivationOrder = "outbound,inbound,fax,email", .SwitchToInboundQueueLength = 3}
+        BlendingSchemeAdminTasks.Save_BlendingScheme(scheme, False)
+        BlendingSchemeAdminTasks.Load_BlendingSchemes()
+        Dim loaded = BlendingSchemeAdminTasks.Get_BlendingSchemes()(scheme.ID)
+        Assert.Equal(("outbound,inbound,fax,email", 3), (loaded.ActivationOrder, loaded.SwitchToInboundQueueLength))
+    End Sub
+
+    <Fact>
     Public Sub OpenPortsOpensAndClosePortsClosesTheAgentListener()
         TCPListeners.OpenPorts()
         Try
