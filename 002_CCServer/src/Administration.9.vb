@@ -187,13 +187,15 @@ Partial Public Class Administration : Inherits Struct_Administrator
                             GlobalMessageHandlers.SendRealtimeStatistics(TCPConnection)
                             Response_Register(True, LoginResult.LoginOK, TCPConnection.RemoteEndPoint.ToString)
 
-                            For Each mStr As wellevex.Messaging.MessageBase In GlobalElements.AdminLogonMessages
-                                For Each ad As Administration In AdministrationAdminTasks.LoggedinAdmins.Values
-                                    ad.SendMessage(mStr)
+                            SyncLock GlobalElements.AdminLogonMessages
+                                For Each mStr As wellevex.Messaging.MessageBase In GlobalElements.AdminLogonMessages
+                                    For Each ad As Administration In AdministrationAdminTasks.LoggedinAdmins.Values
+                                        ad.SendMessage(mStr)
+                                    Next
                                 Next
-                            Next
 
-                            GlobalElements.AdminLogonMessages.Clear()
+                                GlobalElements.AdminLogonMessages.Clear()
+                            End SyncLock
 
                             If AdministrationAdminTasks.LoggedinAdmins.Count = 1 Then
                                 Try
