@@ -229,7 +229,7 @@ Module Synchronizing
                     TotalSynchronizedStatements(False) += 1
                 Next
 
-                For Each Holiday In HolidaysAdminTasks.Holidays.Values
+                For Each Holiday In HolidaysAdminTasks.GetHolidays.Values
                     Dim tmpMessage As New HolidayMessaging.MSG_Save_Holiday
                     tmpMessage.Holiday = Holiday
                     MasterStandby_PeerServer.Send_Admin_ReplicationMessage(tmpMessage)
