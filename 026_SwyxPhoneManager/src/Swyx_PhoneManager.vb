@@ -178,21 +178,29 @@ Public Class Swyx_PhoneManager
 
     ''' <summary>
     ''' Dials on the first idle line. A line already tracked is returned as is; otherwise a new
-    ''' wrapper starts as idle and ChangeLineState updates it later.
+    ''' wrapper starts as idle and ChangeLineState updates it later. The wrapper is tracked before
+    ''' the dial: the dial's own line messages are handled on the message thread, and finding no
+    ''' wrapper there they would track a second one for the line.
     ''' </summary>
     Public Overrides Function DialTo(ByVal Target As String) As BasePhoneManagerLine
         Try
             Dim lineIdx As Integer = GetAvailableLine_Index()
             Dim Line As ClientLine = LineManager.DispGetLine(lineIdx)
-            LineManager.DispSimpleDialEx2(Target, lineIdx)
 
             If Not Lines.ContainsKey(CStr(lineIdx)) Then
                 Dim l As New SwyxPhoneManagerLine(Line)
                 l.ID = CStr(lineIdx)
                 l.ChannelState = SwyxWareRelated.ChannelState.Inactive
                 Lines.Add(l)
+                Try
+                    LineManager.DispSimpleDialEx2(Target, lineIdx)
+                Catch
+                    Lines.Remove(l.ID)
+                    Throw
+                End Try
                 Return l
             Else
+                LineManager.DispSimpleDialEx2(Target, lineIdx)
                 Return Lines.TryGetValue(CStr(lineIdx))
             End If
         Catch ex As Exception
