@@ -115,21 +115,26 @@ Public MustInherit Class TCPListener
 
     Protected Overrides Sub ListenV4()
         Try
+            ' Under the lock, and only while still listening: a StopListening that came before this
+            ' task ran leaves no socket open, and a socket that fails to bind replaces none that listens.
+            SyncLock ConnectLock
+                If Not IsListening Then Exit Sub
+                Dim listener As New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
 
-            V4Listener = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+                ' This binds every IPv4 interface on the port. The IPv6 listener binds the same
+                ' port number separately.
+                Dim ServerEndPoint As IPEndPoint = New IPEndPoint(IPAddress.Any, PortToListen)
 
-            ' This binds every IPv4 interface on the port. The IPv6 listener binds the same
-            ' port number separately.
-            Dim ServerEndPoint As IPEndPoint = New IPEndPoint(IPAddress.Any, PortToListen)
+                listener.Bind(ServerEndPoint)
+                V4Listener = listener
+                V4Listener.Blocking = False
+                ' Up to BackLog (1000) pending connections can wait in the queue before the OS
+                ' refuses more.
+                V4Listener.Listen(BackLog)
 
-            V4Listener.Bind(ServerEndPoint)
-            V4Listener.Blocking = False
-            ' Up to BackLog (1000) pending connections can wait in the queue before the OS
-            ' refuses more.
-            V4Listener.Listen(BackLog)
-
-            V4Listener.BeginAccept(New AsyncCallback(AddressOf OnConnectionRequest), V4Listener)
-            Trace.Info(Name, " TCP V4 listener started, waiting for new incoming connection on IP ", ServerEndPoint.Address, ":", ServerEndPoint.Port)
+                V4Listener.BeginAccept(New AsyncCallback(AddressOf OnConnectionRequest), V4Listener)
+                Trace.Info(Name, " TCP V4 listener started, waiting for new incoming connection on IP ", ServerEndPoint.Address, ":", ServerEndPoint.Port)
+            End SyncLock
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -137,19 +142,23 @@ Public MustInherit Class TCPListener
 
     Protected Overrides Sub ListenV6()
         Try
+            ' As ListenV4.
+            SyncLock ConnectLock
+                If Not IsListening Then Exit Sub
+                Dim listener As New Socket(AddressFamily.InterNetworkV6, SocketType.Stream, ProtocolType.Tcp)
+                ' IPv6 only, as on Windows: on Linux a wildcard IPv6 socket would also take the V4 listener's port.
+                listener.SetSocketOption(SocketOptionLevel.IPv6, SocketOptionName.IPv6Only, True)
 
-            V6Listener = New Socket(AddressFamily.InterNetworkV6, SocketType.Stream, ProtocolType.Tcp)
-            ' IPv6 only, as on Windows: on Linux a wildcard IPv6 socket would also take the V4 listener's port.
-            V6Listener.SetSocketOption(SocketOptionLevel.IPv6, SocketOptionName.IPv6Only, True)
+                Dim ServerEndPoint As IPEndPoint = New IPEndPoint(IPAddress.IPv6Any, PortToListen)
 
-            Dim ServerEndPoint As IPEndPoint = New IPEndPoint(IPAddress.IPv6Any, PortToListen)
+                listener.Bind(ServerEndPoint)
+                V6Listener = listener
+                V6Listener.Blocking = False
+                V6Listener.Listen(BackLog)
 
-            V6Listener.Bind(ServerEndPoint)
-            V6Listener.Blocking = False
-            V6Listener.Listen(BackLog)
-
-            V6Listener.BeginAccept(New AsyncCallback(AddressOf OnConnectionRequestV6), V6Listener)
-            Trace.Info(Name, " TCP V6 listener started, waiting for new incoming connection on IP ", ServerEndPoint.Address, ":", ServerEndPoint.Port)
+                V6Listener.BeginAccept(New AsyncCallback(AddressOf OnConnectionRequestV6), V6Listener)
+                Trace.Info(Name, " TCP V6 listener started, waiting for new incoming connection on IP ", ServerEndPoint.Address, ":", ServerEndPoint.Port)
+            End SyncLock
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -265,8 +274,12 @@ Public MustInherit Class UDPListener
             Dim ServerEndPoint As IPEndPoint = New IPEndPoint(IPAddress.Any, PortToListen)
             Try
                 Try
-                    V4Listener = New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
-                    V4Listener.Bind(ServerEndPoint)
+                    ' As the TCP listener: no socket is bound after a StopListening that came first.
+                    SyncLock ConnectLock
+                        If Not IsListening Then Exit Sub
+                        V4Listener = New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+                        V4Listener.Bind(ServerEndPoint)
+                    End SyncLock
                     V4Listener.Blocking = True
                     Trace.Info(Name, " Waiting for new UDP V4 connection")
 
@@ -297,9 +310,12 @@ Public MustInherit Class UDPListener
             Dim ServerEndPoint As IPEndPoint = New IPEndPoint(IPAddress.IPv6Any, PortToListen)
             Try
                 Try
-                    V6Listener = New Socket(AddressFamily.InterNetworkV6, SocketType.Dgram, ProtocolType.Udp)
-                    V6Listener.SetSocketOption(SocketOptionLevel.IPv6, SocketOptionName.IPv6Only, True)
-                    V6Listener.Bind(ServerEndPoint)
+                    SyncLock ConnectLock
+                        If Not IsListening Then Exit Sub
+                        V6Listener = New Socket(AddressFamily.InterNetworkV6, SocketType.Dgram, ProtocolType.Udp)
+                        V6Listener.SetSocketOption(SocketOptionLevel.IPv6, SocketOptionName.IPv6Only, True)
+                        V6Listener.Bind(ServerEndPoint)
+                    End SyncLock
                     V6Listener.Blocking = True
                     Trace.Info(Name, " Waiting for new UDP V6 connection")
 

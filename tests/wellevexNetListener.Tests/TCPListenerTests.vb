@@ -17,12 +17,16 @@ Public Class TCPListenerTests
         End Sub
     End Class
 
-    <Fact>
-    Public Sub AcceptsConnectionsOnIPv4AndIPv6LoopbackAndStops()
+    Private Shared Function FreePort() As Integer
         Dim probe As New System.Net.Sockets.TcpListener(IPAddress.Loopback, 0)
         probe.Start()
-        Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port
+        FreePort = CType(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
+    End Function
+
+    <Fact>
+    Public Sub AcceptsConnectionsOnIPv4AndIPv6LoopbackAndStops()
+        Dim port = FreePort()
         Dim listener As New TestListener(port)
         listener.StartListening()
         For Each address In {IPAddress.Loopback, IPAddress.IPv6Loopback}
@@ -43,5 +47,20 @@ Public Class TCPListenerTests
         Assert.True(listener.Accepted.Wait(5000))
         listener.StopListening(wellevex.UnregisterReason.Normal)
         Assert.False(listener.IsListening)
+    End Sub
+
+    ''' <summary>The server closes its ports at once after opening them (a licence booked and taken back): nothing stays bound.</summary>
+    <Fact>
+    Public Sub AListenerStoppedBeforeItsSocketsAreUpLeavesThePortFree()
+        Dim port = FreePort()
+        Dim listener As New TestListener(port)
+        listener.StartListening()
+        listener.StopListening(wellevex.UnregisterReason.Normal)
+        Thread.Sleep(1000)
+        For Each address In {IPAddress.Any, IPAddress.IPv6Any}
+            Dim bound As New System.Net.Sockets.TcpListener(address, port)
+            bound.Start()
+            bound.Stop()
+        Next
     End Sub
 End Class
