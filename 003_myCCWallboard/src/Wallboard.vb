@@ -212,9 +212,16 @@ Public Class Wallboard
                                                 Try
                                                     ' Controls.Clear also removes HintLBL, so it is
                                                     ' added back. Clear does not dispose the removed
-                                                    ' controls.
+                                                    ' controls, so they are disposed here.
+                                                    Dim RemovedControls(Controls.Count - 1) As System.Windows.Forms.Control
+                                                    Controls.CopyTo(RemovedControls, 0)
                                                     Controls.Clear()
                                                     Controls.Add(HintLBL)
+                                                    For Each RemovedControl As System.Windows.Forms.Control In RemovedControls
+                                                        If RemovedControl IsNot HintLBL Then RemovedControl.Dispose()
+                                                    Next
+                                                    ' The disposed display is no longer updated by the timer.
+                                                    CurrentDisplay = Nothing
                                                     Displays.Clear()
                                                 Catch ex As Exception
                                                     trace.Error(ex)
@@ -544,6 +551,7 @@ Public Class Wallboard
                                                         Dim UpdateDelay As TimeSpan
                                                         Do
                                                             System.Threading.Thread.Sleep(100)
+                                                            Application.DoEvents()
                                                             UpdateDelay = ServerTime.Now - StartTime
                                                         Loop Until (UpdateDelay.TotalSeconds > 5) Or Not InfoForm.Visible
 
@@ -662,9 +670,14 @@ Public Class Wallboard
             Dim RegistryKey As Microsoft.Win32.RegistryKey
             ' OpenSubKey returns Nothing for a missing key. The following call then throws, and
             ' the empty Catch turns a missing key into an empty result.
-            RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Wallboard").OpenSubKey("Current").OpenSubKey("Options")
-            Result = CStr(RegistryKey.GetValue("Name"))
-            RegistryKey.Close() : RegistryKey = Nothing
+            Using SoftwareKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software"), CompanyKey As Microsoft.Win32.RegistryKey = SoftwareKey.OpenSubKey("wellevex Limited"), ProductKey As Microsoft.Win32.RegistryKey = CompanyKey.OpenSubKey("myContactCenter"), WallboardKey As Microsoft.Win32.RegistryKey = ProductKey.OpenSubKey("Wallboard"), CurrentKey As Microsoft.Win32.RegistryKey = WallboardKey.OpenSubKey("Current")
+                RegistryKey = CurrentKey.OpenSubKey("Options")
+                Try
+                    Result = CStr(RegistryKey.GetValue("Name"))
+                Finally
+                    RegistryKey.Close() : RegistryKey = Nothing
+                End Try
+            End Using
         Catch ex As Exception
         End Try
 
