@@ -23,16 +23,16 @@ Public Module ReportExtensions
             Return DisplayValue(CType(Parameter.Value, IEnumerable(Of Long)))
         End If
 
-        ' A Nothing value throws here. A single String is not an IEnumerable(Of String), so it
+        ' A Nothing value shows as an empty string. A single String is not an IEnumerable(Of String), so it
         ' shows as itself.
-        Return Parameter.Value.ToString()
+        Return If(Parameter.Value Is Nothing, String.Empty, Parameter.Value.ToString())
     End Function
 
     Private Function DisplayValue(ByVal Values As IEnumerable(Of Long)) As String
-        Dim sList As String = String.Empty, iVal As Integer
+        Dim sList As String = String.Empty, iVal As Long
         If Not Values Is Nothing AndAlso Values.Count > 0 Then
-            ' Each Long is narrowed to Integer, so a value outside the Integer range throws
-            ' OverflowException.
+            ' Each Long is shown at its full value, so values outside the Integer range
+            ' display as they are.
             For Each iVal In Values
                 sList &= iVal.ToString() & ","
             Next
