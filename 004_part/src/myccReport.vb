@@ -379,20 +379,20 @@ Partial Public Class myccReport
                 ' they fall in. This column is named GroupedTime, not GroupTime.
                 result = "concat(
                                 datename(dw, DateAdd(%TIMEGROUPBASE%,
-                                    DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) - (DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMEGROUPCOUNT%) %  %TIMEGROUPCOUNT%),
+                                    DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) - (DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) %  %TIMEGROUPCOUNT%),
                                     SmallDateTimeFromParts(Year(%TIMECOLUMN%), 1, 1, 0, 0))
                                     ),'s ',
                                     TIMEFROMPARTS(
                                     DatePart(hh, DateAdd(%TIMEGROUPBASE%,
-                                    DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) - (DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMEGROUPCOUNT%) %  %TIMEGROUPCOUNT%),
+                                    DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) - (DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) %  %TIMEGROUPCOUNT%),
                                     SmallDateTimeFromParts(Year(%TIMECOLUMN%), 1, 1, 0, 0))
                                     ),
 				                    DatePart(mi, DateAdd(%TIMEGROUPBASE%,
-                                    DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) - (DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMEGROUPCOUNT%) %  %TIMEGROUPCOUNT%),
+                                    DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) - (DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) %  %TIMEGROUPCOUNT%),
                                     SmallDateTimeFromParts(Year(%TIMECOLUMN%), 1, 1, 0, 0))
 				                    ),
 				                    DatePart(ss, DateAdd(%TIMEGROUPBASE%,
-                                    DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) - (DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMEGROUPCOUNT%) %  %TIMEGROUPCOUNT%),
+                                    DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) - (DateDiff(%TIMEGROUPBASE%, DateFromParts(Year(%TIMECOLUMN%), 1, 1), %TIMECOLUMN%) %  %TIMEGROUPCOUNT%),
                                     SmallDateTimeFromParts(Year(%TIMECOLUMN%), 1, 1, 0, 0))
 				                    ),0,0
 				                    )
@@ -900,7 +900,7 @@ Partial Public Class myccReport
                 If System.Enum.TryParse(Of ChannelState)(Text, result) Then
                     returnValue = Localizer.Localize(result, currentCulture)
                 End If
-            ElseIf Member.Contains("Action") Or Member.Contains(GetType(ActionActivator).Name) Then
+            ElseIf Member.Contains("Action") AndAlso Not Member.Contains(GetType(ActionActivator).Name) Then
                 ' The three action keywords are localized as plain strings. Other action texts are
                 ' tried as ChannelState and then as ConversationState.
                 If actionKeywords.Contains(Text) Then
@@ -1560,7 +1560,7 @@ Partial Public Class myccReport
                 Dim date_value As DateTime
                 If [DateTime].TryParse(arg, date_value) Then
                     If e.LabelText.Contains("#A#") Then
-                        e.LabelText = e.LabelText.Replace("#A#", date_value.ToString(argumentLabelPattern(CType(sender, XRChart))))
+                        e.LabelText = e.LabelText.Replace("#A#", If(argumentLabelPattern.ContainsKey(CType(sender, XRChart)), date_value.ToString(argumentLabelPattern(CType(sender, XRChart))), date_value.ToString))
                     End If
                     If e.LegendText.Contains("#A#") Then
                         If argumentLegendPattern.ContainsKey(CType(sender, XRChart)) Then
@@ -1579,7 +1579,7 @@ Partial Public Class myccReport
                     Dim date_value As DateTime
                     If [DateTime].TryParse(arg, date_value) Then
                         If e.LabelText.Contains("#A#") Then
-                            e.LabelText = e.LabelText.Replace("#A#", date_value.ToString(argumentLabelPattern(CType(sender, XRChart))))
+                            e.LabelText = e.LabelText.Replace("#A#", If(argumentLabelPattern.ContainsKey(CType(sender, XRChart)), date_value.ToString(argumentLabelPattern(CType(sender, XRChart))), date_value.ToString))
                         End If
                         If e.LegendText.Contains("#A#") Then
                             If argumentLegendPattern.ContainsKey(CType(sender, XRChart)) Then
