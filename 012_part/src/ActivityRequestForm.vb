@@ -27,7 +27,7 @@ Public Class ActivityRequestForm
 
             If Not Activity Is Nothing Then
                 ActivityNameLBL.Text = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Activity"), Activity.Name)
-                If Activity.Description IsNot String.Empty Then
+                If Not String.IsNullOrEmpty(Activity.Description) Then
                     ActivityDescriptionLBL.Text = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Description"), Activity.Description)
                 Else
                     ActivityDescriptionLBL.Text = ""
