@@ -58,7 +58,7 @@ Public Class ActivitySelect
                                          ActivitiesComboBoxEdit.Properties.Items.Add(ACTIVITY)
                                      Next
                                  Catch ex As Exception
-
+                                     GeneralTrace.Trace.Error(ex)
                                  End Try
                              End Sub)
     End Sub
@@ -71,7 +71,8 @@ Public Class ActivitySelect
             End If
             Me.Close()
         Catch ex As Exception
-
+            GeneralTrace.Trace.Error(ex)
+            XtraMessageBox.Show(ex.Message, Text)
         End Try
     End Sub
 
