@@ -301,6 +301,8 @@ Partial Public Class Agent
 		End Try
 	End Sub
 
+	Private NAudioFileReader As NAudio.Wave.AudioFileReader
+
 	Private Sub AgentAlertByAudioSignal(conversation As Struct_Conversation)
 		Try
 
@@ -335,7 +337,12 @@ Partial Public Class Agent
 							NAudioPlayer.Dispose()
 							NAudioPlayer = Nothing
 						End If
+						If NAudioFileReader IsNot Nothing Then
+							NAudioFileReader.Dispose()
+							NAudioFileReader = Nothing
+						End If
 						Dim FileReader As New NAudio.Wave.AudioFileReader(filepath)
+						NAudioFileReader = FileReader
 						' The reader is wrapped in LoopStream before it is handed to WaveOut.
 						Dim [loop] = New LoopStream(FileReader)
 						NAudioPlayer = New NAudio.Wave.WaveOutEvent()
@@ -348,6 +355,10 @@ Partial Public Class Agent
 					If NAudioPlayer IsNot Nothing Then
 						NAudioPlayer.Stop()
 						NAudioPlayer.Dispose()
+					End If
+					If NAudioFileReader IsNot Nothing Then
+						NAudioFileReader.Dispose()
+						NAudioFileReader = Nothing
 					End If
 
 				End If
