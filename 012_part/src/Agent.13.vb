@@ -87,7 +87,7 @@ Partial Public Class Agent
         tipItem.Text = Localizer.Tip(LayoutState(ConversationAttachedDataControlLayoutItem).ToString()).Replace("%1%", Localizer.Tip(key))
         ' The icon and the text above both read the attached-data layout item, so they follow the
         ' same state.
-        tipItem.Image = AgentImageManager.GetImage(ControlTypes.Configuration, LayoutState(ConversationAttachedDataControlLayoutItem), IconSize.Small)
+        tipItem.Image = AgentImageManager.GetImage(ControlTypes.AttachedData, LayoutState(ConversationAttachedDataControlLayoutItem), IconSize.Small)
         BTN_ConversationAttachedData.SuperTip.Items.AddTitle(Localizer.Tip(key))
         BTN_ConversationAttachedData.SuperTip.Items.Add(Localizer.Tip("ButtonActionDescription").Replace("%1%", Localizer.Tip(key)))
         BTN_ConversationAttachedData.SuperTip.Items.Add(Localizer.Tip("ButtonLayoutDescription").Replace("%1%", Localizer.Tip(key)))
@@ -277,7 +277,7 @@ Partial Public Class Agent
         tipItem.Text = Localizer.Tip(LayoutState(BrowserControlLayoutItem).ToString()).Replace("%1%", Localizer.Tip(key))
         ' The icon and the text above both read the browser layout item, so they follow the same
         ' state.
-        tipItem.Image = AgentImageManager.GetImage(ControlTypes.Configuration, LayoutState(BrowserControlLayoutItem), IconSize.Small)
+        tipItem.Image = AgentImageManager.GetImage(ControlTypes.Browser, LayoutState(BrowserControlLayoutItem), IconSize.Small)
         BTN_Browser.SuperTip.Items.AddTitle(Localizer.Tip(key))
         BTN_Browser.SuperTip.Items.Add(Localizer.Tip("ButtonActionDescription").Replace("%1%", Localizer.Tip(key)))
         BTN_Browser.SuperTip.Items.Add(Localizer.Tip("ButtonLayoutDescription").Replace("%1%", Localizer.Tip(key)))
