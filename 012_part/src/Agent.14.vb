@@ -324,14 +324,15 @@ Partial Public Class Agent
 
     ''' <summary>
     ''' Remembers each form type's ribbon state so the next chat or e-mail form opens the same way.
+    ''' A close that the form cancels keeps the handler, so the final close records the state again.
     ''' </summary>
     Private Sub TextContact_FormClosing(ByVal sender As Object, ByVal e As EventArgs)
         If TypeOf sender Is WebChatClientForm Then
             Me.LastWebChatMenuVisible = DirectCast(sender, WebChatClientForm).RibbonMenuMinimized
-            RemoveHandler DirectCast(sender, WebChatClientForm).FormClosed, AddressOf TextContact_FormClosing
+            If Not DirectCast(e, FormClosingEventArgs).Cancel Then RemoveHandler DirectCast(sender, WebChatClientForm).FormClosing, AddressOf TextContact_FormClosing
         ElseIf TypeOf sender Is EMailEditForm Then
             Me.LastEMailMenuVisible = DirectCast(sender, EMailEditForm).RibbonMenuMinimized
-            RemoveHandler DirectCast(sender, EMailEditForm).FormClosed, AddressOf TextContact_FormClosing
+            If Not DirectCast(e, FormClosingEventArgs).Cancel Then RemoveHandler DirectCast(sender, EMailEditForm).FormClosing, AddressOf TextContact_FormClosing
         End If
     End Sub
 
