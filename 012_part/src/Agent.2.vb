@@ -344,7 +344,7 @@ Partial Public Class Agent
 
                                       ' Every overload named UpdateUI is tried. One whose
                                       ' parameters don't fit ChangeLanguage throws on Invoke, and
-                                      ' the empty Catch below absorbs that.
+                                      ' the Catch below logs and absorbs that.
                                       If Methodname.CompareTo(method.Name) = 0 Then
 
                                           Try
@@ -358,8 +358,8 @@ Partial Public Class Agent
                                                                   End Sub)
 
 
-                                          Catch
-
+                                          Catch ex As Exception
+                                              trace.Error(ex)
                                           End Try
 
                                       End If
