@@ -335,8 +335,8 @@ Partial Public Class Agent
         ConfigurationControl.Size = New System.Drawing.Size(288, 158)
         ConfigurationControl.TabIndex = 6
         StatisticsChartControlLayoutItem = New myCCLayoutControlItem()
-        ControlsArea.Controls.Add(StatisticsChartControl)
         Me.StatisticsChartControl = New myCCControls.StatisticsChartsControl()
+        ControlsArea.Controls.Add(StatisticsChartControl)
 
 
         StatisticsChartControlLayoutItem.Control = StatisticsChartControl
