@@ -213,13 +213,17 @@ Partial Public Class Agent
         Get
             ControlsArea.SuspendLayout()
 
-            Using memoryStream As MemoryStream = New MemoryStream()
-                memoryStream.Seek(0, SeekOrigin.Begin)
-                ControlsArea.SaveLayoutToStream(memoryStream)
-                memoryStream.Flush()
-                ' ToArray returns the whole stream regardless of position.
-                Return memoryStream.ToArray()
-            End Using
+            Try
+                Using memoryStream As MemoryStream = New MemoryStream()
+                    memoryStream.Seek(0, SeekOrigin.Begin)
+                    ControlsArea.SaveLayoutToStream(memoryStream)
+                    memoryStream.Flush()
+                    ' ToArray returns the whole stream regardless of position.
+                    Return memoryStream.ToArray()
+                End Using
+            Finally
+                ControlsArea.ResumeLayout()
+            End Try
         End Get
         Set(value As Byte())
             Try
@@ -228,6 +232,7 @@ Partial Public Class Agent
                     Me.InvokeIfRequired(
                         Sub()
                             ControlsArea.SuspendLayout()
+                            Try
 
                             ' A null or empty layout falls back to the default embedded in
                             ' CCAgent (CCAgent.Resources.defaultLayout.xml). If the resource is
@@ -259,6 +264,9 @@ Partial Public Class Agent
                                     ControlsArea.RestoreLayoutFromStream(memoryStream)
                                 End Using
                             End If
+                            Finally
+                                ControlsArea.ResumeLayout()
+                            End Try
                         End Sub)
                 End If
             Catch ex As Exception
@@ -583,7 +591,7 @@ Partial Public Class Agent
                 InitHotKeys()
                 Update_QualificationEntries()
 
-                If API.Agent IsNot Nothing AndAlso API.Agent.EffectiveAgentProfile.IsSupervisor AndAlso Not API.Agent.EffectiveAgentProfile.IsSupervisor = e.Agent.EffectiveAgentProfile.IsSupervisor Then
+                If API.Agent IsNot Nothing AndAlso API.Agent.EffectiveAgentProfile.IsSupervisor AndAlso Not AgentsControl.SupervisorView Then
                     API.Request_ReportDesigns()
                     API.Request_Reports()
                     API.Request_Agents()
@@ -670,7 +678,7 @@ Partial Public Class Agent
 
         ' The reporting form is marshalled separately, as it is in FormClosing, and gets the same
         ' skin.
-        ReportingForm.InvokeIfRequired(
+        ReportingForm?.InvokeIfRequired(
             Sub()
                 Try
                     If API.Agent IsNot Nothing AndAlso API.Agent.EffectiveAgentProfile IsNot Nothing Then
