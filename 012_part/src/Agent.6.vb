@@ -247,6 +247,7 @@ Partial Public Class Agent
                         representativeClientChannel = relevantClientChannels.Item(VellaTo.SwyxWareRelated.ChannelState.WaitingForDisconnect)
                     ElseIf relevantClientChannels IsNot Nothing AndAlso relevantClientChannels.Count > 0 Then
                         representativeState = CType(relevantClientChannels.Values.FirstOrDefault, Struct_Channel).State
+                        representativeClientChannel = relevantClientChannels.Values.FirstOrDefault
                     End If
 
                     'update icons and tooltips
