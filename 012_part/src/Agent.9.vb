@@ -144,6 +144,7 @@ Partial Public Class Agent
             form.Show()
             ' Docking back from the form raises ItemDocked, which places the item in the docked
             ' layout.
+            RemoveHandler Control.ItemDocked, AddressOf ItemDocked
             AddHandler Control.ItemDocked, AddressOf ItemDocked
             form.Activate()
             form.BringToFront()
@@ -393,7 +394,7 @@ Partial Public Class Agent
     'Event request to clear layout
     Private Sub BTN_ClearLayout_Click(sender As Object, e As EventArgs) Handles BTN_ClearLayout.Click
         Try
-            Dim Dia As New ResetLayoutAcknowledge
+            Using Dia As New ResetLayoutAcknowledge
             If Dia.ShowDialog() = DialogResult.OK Then
                 ' Hidden items are cleared as well as the group, so panels the agent had closed do
                 ' not survive the reset.
@@ -410,6 +411,7 @@ Partial Public Class Agent
                 SetUIButtons()
                 ApplyPermissions()
             End If
+            End Using
         Catch ex As Exception
             trace.Error(ex)
         End Try
