@@ -45,6 +45,10 @@ Public Class ChatForm
             Trace.[Error](ex)
         End Try
     End Sub
+    Private Sub ChatForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Clearing the WithEvents field detaches this window from the shared API's events.
+        Me.API = Nothing
+    End Sub
     Private Sub ChatForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Try
             ' Disabling the history box keeps the agent from editing the transcript.
