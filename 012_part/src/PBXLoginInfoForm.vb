@@ -23,6 +23,8 @@ Public Class PBXLoginInfoForm
 
     Private Offset As Integer
 
+    Private RegisteredSource As BasePhoneManager
+
     ''' <summary>
     ''' Reads and writes go straight to API, so API must be set before this property is used.
     ''' </summary>
@@ -168,6 +170,17 @@ Public Class PBXLoginInfoForm
         ' Called once on show so label and field visibility match the mode loaded in the
         ' constructor. Setting Checked to its current value raises no CheckedChanged.
         CheckEdit_LoginMode_CheckedChanged(Nothing, Nothing)
+        If RegisteredSource Is Nothing Then
+            RegisteredSource = Me.API.PhoneManager
+            AddHandler RegisteredSource.Registered, AddressOf PhoneManager_Registered
+        End If
+    End Sub
+
+    Private Sub PBXLoginInfoForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If RegisteredSource IsNot Nothing Then
+            RemoveHandler RegisteredSource.Registered, AddressOf PhoneManager_Registered
+            RegisteredSource = Nothing
+        End If
     End Sub
 
     ''' <summary>
@@ -201,6 +214,7 @@ Public Class PBXLoginInfoForm
         ' The handler is attached to the PhoneManager present at construction. Assigning a new one
         ' through the PhoneManager property does not subscribe to it.
         AddHandler Me.API.PhoneManager.Registered, AddressOf PhoneManager_Registered
+        RegisteredSource = Me.API.PhoneManager
 
         ' The dialog is filled from the PhoneManager's current settings, so reopening it shows the
         ' last values used.
