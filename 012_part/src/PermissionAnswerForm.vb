@@ -119,6 +119,7 @@ Public Class PermissionAnswerForm
             End If
 
         Catch ex As Exception
+            GeneralTrace.Trace.Error(ex)
         End Try
     End Sub
 
