@@ -47,6 +47,7 @@ Public Class ReportDesignerForm
                                         End If
                                     Next
                                 Catch ex As Exception
+                                    DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, wellevex.Localization.Localizer.Localize("Hint"), MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                                 End Try
                             End Sub)
