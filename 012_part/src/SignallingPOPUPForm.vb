@@ -219,6 +219,13 @@ Public Class SignallingPOPUPForm
 
     End Sub
 
+    Private Sub SignallingPOPUPForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+
+        ' Releasing API detaches its event handlers from this closed form.
+        Me.API = Nothing
+
+    End Sub
+
     Private Sub RemainingSignallingTimeTimer_Tick(sender As Object, e As EventArgs) Handles RemainingSignallingTimeTimer.Tick
 
         ' One second per tick. For example, 20 s reaches 0 after 20 ticks and the form closes.
@@ -243,6 +250,8 @@ Public Class SignallingPOPUPForm
 
     Private Sub API_my_ConversationUnregistered(sender As Object, e As ConversationEventArgs) Handles API.my_ConversationUnregistered
 
+        If _Conversation <> e.Conversation Then Exit Sub
+
         Me.InvokeIfRequired(Sub()
 
                                 Me.Close()
@@ -252,6 +261,8 @@ Public Class SignallingPOPUPForm
     End Sub
 
     Private Sub API_my_ConversationStateChanged(sender As Object, e As ConversationStateChangedEventArgs) Handles API.my_ConversationStateChanged
+
+        If _Conversation <> e.Conversation Then Exit Sub
 
         If e.State = GeneralEnums.ConversationState.Closed Or e.State = GeneralEnums.ConversationState.Rejected Then
             Me.InvokeIfRequired(Sub()
