@@ -215,7 +215,7 @@ Partial Public Class AgentAPI
 
     Dim conversation As Struct_Conversation = Conversations.TryGetValue(Message.GUID)
     If conversation IsNot Nothing Then
-      If conversation.Agent Is Me Then
+      If conversation.Agent = Agent Then
         Dim e As New ConversationIsSupervisedEventArgs With {.Conversation = conversation, .State = conversation.IsSupervised}
         Try
           RaiseEvent my_ConversationIsSupervisedChanged(Me, e)
@@ -231,7 +231,7 @@ Partial Public Class AgentAPI
 
     Dim conversation As Struct_Conversation = Conversations.TryGetValue(Message.GUID)
     If conversation IsNot Nothing Then
-      If conversation.Agent Is Me Then
+      If conversation.Agent = Agent Then
         Dim e As New ConversationInSupervisorReviewEventArgs With {.Conversation = conversation, .State = conversation.IsSupervised}
         Try
           RaiseEvent my_ConversationInSupervisorReviewChanged(Me, e)
