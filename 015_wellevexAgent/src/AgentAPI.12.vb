@@ -91,7 +91,7 @@ Partial Public Class AgentAPI
   Public Sub Request_Wrapup(State As Boolean, Agent As Struct_Agent)
     Dim Request_Wrapup As New MSG_Agent_Wrapup
     Request_Wrapup.WrapupState = State
-    Request_Wrapup.AgentID = ID
+    Request_Wrapup.AgentID = Agent.ID
     SendMessage(Request_Wrapup)
   End Sub
 
@@ -107,7 +107,7 @@ Partial Public Class AgentAPI
     ' This toggles the agent's current wrap-up state: true becomes false, and false becomes
     ' true.
     Request_Wrapup.WrapupState = Not Agent.Wrapup
-    Request_Wrapup.AgentID = ID
+    Request_Wrapup.AgentID = Agent.ID
     SendMessage(Request_Wrapup)
   End Sub
 
