@@ -39,15 +39,15 @@ Partial Public Class AgentAPI
             Try
                 ' CreateSubKey opens each level, or creates it when it is missing, with write
                 ' access to the whole subtree.
-                Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("wellevex Limited", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("myContactCenter", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Agent", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Current", RegistryKeyPermissionCheck.ReadWriteSubTree).CreateSubKey("Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
+                Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\wellevex Limited\myContactCenter\Agent\Current\Options", RegistryKeyPermissionCheck.ReadWriteSubTree)
                 If key IsNot Nothing Then
                     ' A null or empty theme is never written, so the stored value stays
                     ' unchanged.
                     If Not String.IsNullOrEmpty(value) Then
                         key.SetValue("Theme", value, RegistryValueKind.String)
-                        key.Close()
-                        key = Nothing
                     End If
+                    key.Close()
+                    key = Nothing
                 End If
             Catch ex As Exception
                 Trace.Error(ex)
