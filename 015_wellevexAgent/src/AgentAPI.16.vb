@@ -366,11 +366,11 @@ Partial Public Class AgentAPI
 
     Private Function AgentPermittedToSelect(otherAgent As Struct_Agent) As Boolean
         Try
-            ' Only the first skill with any knowledge decides the result; later skills are
-            ' never looked at. No such skill, or an exception, gives False.
+            ' Any skill with any knowledge that the other agent also holds gives True.
+            ' No such skill, or an exception, gives False.
             For Each skillQualificationEntry In Me.Agent.EffectiveSkills.Values
-                If skillQualificationEntry.Qualification.HasAnyKnowledge(Int32.MaxValue) Then
-                    Return otherAgent.HasAnySkillQualification(skillQualificationEntry.SkillID)
+                If skillQualificationEntry.Qualification.HasAnyKnowledge(Int32.MaxValue) AndAlso otherAgent.HasAnySkillQualification(skillQualificationEntry.SkillID) Then
+                    Return True
                 End If
             Next
         Catch ex As Exception
