@@ -53,7 +53,7 @@ Partial Public Class AgentAPI
             Dim Msg As New VellaTo.ConversationMessaging.MSG_Conversation_DefaultTemplate With {.GUID = GUID}
             MyBase.SendMessage(Msg)
         Catch ex As Exception
-            Trace.Error()
+            Trace.Error(ex)
         End Try
     End Sub
 
