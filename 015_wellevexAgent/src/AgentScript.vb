@@ -378,7 +378,7 @@ Public Class AgentScript
     End Sub
 
     Public Overrides Sub my_AgentChatFeedReceived(GUID As String, Feed As IEnumerable(Of ChatMessage))
-        trace.Info($"my Feed received:", GUID, $" containing ", Feed, " entries")
+        trace.Info($"my Feed received:", GUID, $" containing ", If(Feed?.Count(), 0), " entries")
     End Sub
 
     ''' <summary>
