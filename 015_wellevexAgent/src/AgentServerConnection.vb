@@ -15,6 +15,7 @@ Public Class AgentServerConnection
     Public Event DispatcherMessageReceived As EventHandler(Of DispatcherDataEventArgs)
     Public ReadOnly Dispatchers As New List(Of String)
     Private LastDispatcherIndex As Integer = 0
+    Private ReadOnly _dispatcherIndexLock As New Object()
     Public Sub New(MessageHandler As Object)
         MyBase.New()
         Trace = New Trace(TraceFacilities.AgentTraceFacility, TraceSwitches.AgentTraceSwitch, AssemblyChecker.GetAssemblyVersion(Reflection.Assembly.GetExecutingAssembly()))
@@ -35,14 +36,16 @@ Public Class AgentServerConnection
                                           ' An empty Dispatchers list makes the lookup below
                                           ' throw, which is traced, and no further attempt is
                                           ' scheduled here.
-                                          If Me.LastDispatcherIndex >= Dispatchers.Count Then
-                                              Me.LastDispatcherIndex = 0
-                                              RaiseEvent OnNeedAlternativeRegistrationPoint(Me, New EventArgs())
-                                          End If
-                                          DispatcherClient.Connect(Dispatchers(Me.LastDispatcherIndex), String.Empty)
-                                          ' Advances only after Connect returns, so a throwing
-                                          ' Connect leaves the same dispatcher for the next call.
-                                          Me.LastDispatcherIndex += 1
+                                          SyncLock _dispatcherIndexLock
+                                              If Me.LastDispatcherIndex >= Dispatchers.Count Then
+                                                  Me.LastDispatcherIndex = 0
+                                                  RaiseEvent OnNeedAlternativeRegistrationPoint(Me, New EventArgs())
+                                              End If
+                                              DispatcherClient.Connect(Dispatchers(Me.LastDispatcherIndex), String.Empty)
+                                              ' Advances only after Connect returns, so a throwing
+                                              ' Connect leaves the same dispatcher for the next call.
+                                              Me.LastDispatcherIndex += 1
+                                          End SyncLock
                                       Else
                                           Trace.Info("ConnectAllowed: false")
                                       End If
