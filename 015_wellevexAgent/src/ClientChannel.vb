@@ -121,6 +121,9 @@ Public Class ClientChannel
                 ' Conversation must be set; with Nothing the ID read throws, and the exception
                 ' is only traced.
                 Trace.Info("Sending MSG_Contact_SendMimeMessage with GUID ", Conversation.ID, ", SerializedMimeMessage size ", SerializedMimeMessage.Length)
+                If MimeMessageSender IsNot Nothing Then
+                    MimeMessageSender.Close()
+                End If
                 ' The sender is kept in the field so that SetState can close it when the
                 ' channel becomes unassigned.
                 MimeMessageSender = New SingleMessageSender(_agentApi.ServerIP, 6007, "CL-Ag-G:", Trace.Switch, Trace.Head, New MSG_EMail_Send_MimeMessage With
