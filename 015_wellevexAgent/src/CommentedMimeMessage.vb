@@ -36,8 +36,7 @@ Public Class CommentedMimeMessage
     End Sub
 
     ''' <summary>
-    ''' The first exception stops the copy where it occurred and is discarded, so the message can be
-    ''' left partly filled.
+    ''' The first exception stops the copy where it occurred and is passed on to the caller.
     ''' </summary>
     Private Sub createCommentedMessage(Message As MimeMessage)
         Try
@@ -63,6 +62,7 @@ Public Class CommentedMimeMessage
             Subject = Message.Subject
             XPriority = Message.XPriority
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
