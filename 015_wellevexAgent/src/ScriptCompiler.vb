@@ -83,7 +83,7 @@ Public Class ScriptCompiler
                 ccps.GenerateExecutable = False
                 ' Debug information is what produces the Script.pdb that Close removes.
                 ccps.IncludeDebugInformation = True
-                ccps.OutputAssembly = String.Format("{0}\{1}\{2}\Assembly\Script.dll", My.Computer.FileSystem.SpecialDirectories.MyDocuments, "wellevex Limited", "myContactCenter")
+                ccps.OutputAssembly = String.Format("{0}\{1}\Assembly\Script.dll", My.Computer.FileSystem.SpecialDirectories.MyDocuments, OEMSettings.ProjectSpecifics.ProjectConstants.OEMPath())
                 ' The script class must be named AgentScript at the top level, because the
                 ' instance is created by that full name below.
                 ccps.MainClass = "AgentScript"
@@ -118,7 +118,7 @@ Public Class ScriptCompiler
                 Dim results As CodeDom.Compiler.CompilerResults = provider.CompileAssemblyFromSource(ccps, (New String() {Code}))
 
                 'Get the returned errors and warnings
-                If results.Errors.Count = 0 Then
+                If Not results.Errors.HasErrors Then
                     VellaTo.GeneralTrace.Trace.Info(wellevex.Localization.Localizer.Localize("CompilationSuccessVB"))
 
                     Dim _assembly As Reflection.Assembly = results.CompiledAssembly
@@ -155,8 +155,8 @@ Public Class ScriptCompiler
     Private Function HasAssembly(ByVal assembly As String, ByVal parameters As CodeDom.Compiler.CompilerParameters) As Boolean
         Dim filename As New FileInfo(assembly)
         For Each param As String In parameters.ReferencedAssemblies
-            ' The match is a substring test on the path, so "Foo.dll" matches "C:\bin\Foo.dll".
-            If param.Contains(filename.Name) Then
+            ' The match compares the file name only, so "Foo.dll" matches "C:\bin\Foo.dll".
+            If String.Equals(Path.GetFileName(param), filename.Name, StringComparison.OrdinalIgnoreCase) Then
                 Return True
             End If
         Next
