@@ -49,7 +49,7 @@ Public Class ScriptHandler
         Set(Value As String)
             Try
                 ' Empty text, or a profile without scripting permission, installs a new default
-                ' myCCAgentScript every time and leaves _code holding its old text. This line
+                ' myCCAgentScript every time and clears _code. This line
                 ' reads _api.Agent, so with no _api it throws, the error is traced below, and no
                 ' script is set.
                 If Not String.IsNullOrEmpty(Value) AndAlso Me._api.Agent.EffectiveAgentProfile.PermitAgentScripting Then
@@ -65,6 +65,7 @@ Public Class ScriptHandler
                 Else
                     Me._customerScript = New myCCAgentScript
                     Me._customerScript.SetAPI(Me._api)
+                    Me._code = String.Empty
                 End If
             Catch ex As Exception
                 Me.trace.Error(ex)
@@ -79,10 +80,11 @@ Public Class ScriptHandler
             If Not String.IsNullOrEmpty(Code) AndAlso Me._api.Agent.EffectiveAgentProfile.PermitAgentScripting Then
                 Dim sc As New ScriptCompiler
                 sc.CreateScriptFromCode(Code)
-                ' The compiled script becomes current before SetAPI runs, so it stays assigned
-                ' even if SetAPI throws.
-                Me._customerScript = sc.Script
-                Me._customerScript.SetAPI(Me._api)
+                ' SetAPI runs before the compiled script becomes current, so a script whose
+                ' SetAPI throws is never assigned.
+                Dim script As myCCAgentScript = sc.Script
+                script.SetAPI(Me._api)
+                Me._customerScript = script
             End If
         Catch ex As Exception
             Me.trace.Error(ex)
