@@ -462,7 +462,7 @@ Public Class myCCAgentScript
             ' Fallback for an unknown or empty skill name. When several private skills exist,
             ' the first one enumerated is used.
             myskill = (From SK In _api.Skills.Values Where SK.IsPrivate).FirstOrDefault
-            AgentACD = _api.ACDs.TryGetValue(myskill.ID)
+            If myskill IsNot Nothing Then AgentACD = _api.ACDs.TryGetValue(myskill.ID)
         End If
 
         Dim myLanguage As VellaTo.GeneralDefinitions.Struct_Language = (From LG In _api.Languages Where LG.Name = Language).FirstOrDefault
@@ -512,7 +512,7 @@ Public Class myCCAgentScript
                 AgentACD = _api.ACDs.TryGetValue(myskill.ID)
             Else
                 myskill = (From SK In _api.Skills.Values Where SK.IsPrivate).FirstOrDefault
-                AgentACD = _api.ACDs.TryGetValue(myskill.ID)
+                If myskill IsNot Nothing Then AgentACD = _api.ACDs.TryGetValue(myskill.ID)
             End If
 
             Dim myLanguage As VellaTo.GeneralDefinitions.Struct_Language = (From LG In _api.Languages Where LG.Name = Language).FirstOrDefault
