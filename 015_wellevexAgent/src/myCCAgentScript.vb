@@ -32,7 +32,7 @@ Public Class AutoAnswerEmail
     Private WithEvents Timer As Timer
     Private myMimeMessage As MimeMessage
     Public Overrides Sub my_AgentMimeMessageReceived(MimeMessage As MimeMessage)
-        myMimeMessage = New MimeMessage With {.Sender = MimeMessage.Sender}
+        myMimeMessage = New MimeMessage With {.Sender = MimeMessage.Sender, .Subject = MimeMessage.Subject, .Body = MimeMessage.Body}
         myMimeMessage.From.AddRange(MimeMessage.From)
         myMimeMessage.To.AddRange(MimeMessage.To)
         myMimeMessage.Cc.AddRange(MimeMessage.Cc)
@@ -42,9 +42,13 @@ Public Class AutoAnswerEmail
         trace.info("My Agent ", Me.Agent, " - AutoAnswerEmmail: Sender: ", myMimeMessage.Sender)
         trace.info("My Agent ", Me.Agent, " - AutoAnswerEmmail: From: ", myMimeMessage.From)
         trace.info("My Agent ", Me.Agent, " - AutoAnswerEmmail: To: ", myMimeMessage.To)
+        If Timer IsNot Nothing Then
+            Timer.Stop()
+            Timer.Dispose()
+        End If
         Timer = New Timer()
         Timer.Interval = 2000
-        Timer.AutoReset = True
+        Timer.AutoReset = False
         Timer.Start()
 
     End Sub
