@@ -777,8 +777,7 @@ Public Class IconManager
                 End If
             End If
         End If
-        ' This fallback is built from the 16-pixel image whatever size was asked for.
-        Return ImageManipulators.CombineBitmaps(Nothing, My.Resources.Icons16.kontakt_verteilung_gray, My.Resources.Icons8.back_yellow)
+        Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.kontakt_verteilung_gray, My.Resources.Icons32.kontakt_verteilung_gray), My.Resources.Icons8.back_yellow)
     End Function
 
     ''' <summary>
@@ -807,7 +806,7 @@ Public Class IconManager
                         If size = IconSize.Small Then
                             Return My.Resources.Icons16.kampagne_green
                         Else
-                            Return My.Resources.Icons16.kampagne_green
+                            Return My.Resources.Icons32.kampagne_green
                         End If
                     End If
                 Else
@@ -884,7 +883,7 @@ Public Class IconManager
 
     ''' <summary>
     ''' The badge shows how alerts are sent: green for both e-mail and SNMP, yellow for e-mail only,
-    ''' blue for SNMP only. With neither, the plain 16-pixel image is returned for any size.
+    ''' blue for SNMP only. With neither, the plain image of the asked size is returned.
     ''' </summary>
     Public Function GetImage(Severity As Severity, Optional size As IconSize = IconSize.Small) As Bitmap
         If Severity.SendEMail AndAlso Severity.SendSnmp Then
@@ -894,7 +893,7 @@ Public Class IconManager
         ElseIf Severity.SendSnmp Then
             Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.schweregrad_green, My.Resources.Icons32.schweregrad_green), My.Resources.Icons8.back_blue)
         Else
-            Return My.Resources.Icons16.schweregrad_green
+            Return If(size = 0, My.Resources.Icons16.schweregrad_green, My.Resources.Icons32.schweregrad_green)
         End If
     End Function
 
@@ -919,7 +918,7 @@ Public Class IconManager
 
     ''' <summary>
     ''' A red Deleted badge takes priority over a yellow IsPrivate badge. With neither flag set, the
-    ''' 16-pixel green image is returned for any size.
+    ''' green image of the asked size is returned.
     ''' </summary>
     Public Function GetImage(Language As Struct_Language, Optional size As IconSize = IconSize.Small) As Bitmap
         If Language.Deleted Then
@@ -927,7 +926,7 @@ Public Class IconManager
         ElseIf Language.IsPrivate Then
             Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.sprachen_gray, My.Resources.Icons32.sprachen_gray), My.Resources.Icons8.back_yellow)
         Else
-            Return My.Resources.Icons16.sprachen_green
+            Return If(size = 0, My.Resources.Icons16.sprachen_green, My.Resources.Icons32.sprachen_green)
         End If
     End Function
 
@@ -960,7 +959,7 @@ Public Class IconManager
         ElseIf Skill.IsPrivate Then
             Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.sprachen_gray, My.Resources.Icons32.sprachen_gray), My.Resources.Icons8.back_yellow)
         Else
-            Return My.Resources.Icons16.sprachen_green
+            Return If(size = 0, My.Resources.Icons16.sprachen_green, My.Resources.Icons32.sprachen_green)
         End If
     End Function
 
@@ -971,14 +970,14 @@ Public Class IconManager
     Public Function GetImage(SkillGroup As Struct_SkillGroup, Optional size As IconSize = IconSize.Small) As Bitmap
         If Not SkillGroup.Calendar Is Nothing Then
             If SkillGroup.CalendarOpen AndAlso SkillGroup.Active Then
-                Return My.Resources.Icons16.wissensgruppen_green
+                Return If(size = 0, My.Resources.Icons16.wissensgruppen_green, My.Resources.Icons32.wissensgruppen_green)
             ElseIf Not SkillGroup.CalendarOpen Then
                 Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.wissensgruppen_gray, My.Resources.Icons32.wissensgruppen_gray), My.Resources.Icons8.back_red)
             Else
                 Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.wissensgruppen_gray, My.Resources.Icons32.wissensgruppen_gray), My.Resources.Icons8.back_blue)
             End If
         Else
-            Return ImageManipulators.CombineBitmaps(Nothing, My.Resources.Icons16.wissensgruppen_gray, My.Resources.Icons8.back_yellow)
+            Return ImageManipulators.CombineBitmaps(Nothing, If(size = 0, My.Resources.Icons16.wissensgruppen_gray, My.Resources.Icons32.wissensgruppen_gray), My.Resources.Icons8.back_yellow)
         End If
     End Function
 
