@@ -23,9 +23,10 @@ Module ImageManipulators
                         g_Background.DrawImageUnscaled(Image, 0, 0)
                     End If
                     If Not Indicator Is Nothing Then
+                        If Image Is Nothing Then Image = Background
                         Select Case Corner
                             Case IndicatorCorner.BottomLeft
-                                ' Corner offsets use Image's size, not Background's; e.g. a 32x32
+                                ' Corner offsets use Image's size (Background's when Image is absent); e.g. a 32x32
                                 ' Image with a 10x10 Indicator puts BottomLeft at (0,22).
                                 g_Background.DrawImageUnscaled(Indicator, 0, Image.Size.Height - Indicator.Size.Height)
                             Case IndicatorCorner.BottomRight
@@ -129,6 +130,6 @@ Module ImageManipulators
         Finally
             bmSource.Dispose()
         End Try
-        Return bmSource
+        Return Nothing
     End Function
 End Module
