@@ -173,6 +173,7 @@ Public Class WallboardServerConnection
             RaiseDisconnectedEvent(UnregisterReason.ConnectionLost)
             ' Closed before the reference is dropped. The whole lookup then restarts through a
             ' dispatcher, because the server may have changed.
+            RemoveHandler TCPConnection.ConnectionClosedEvent, AddressOf TCPConnection_ConnectionClosedEvent
             TCPConnection.Close(0)
             TCPConnection = Nothing
             Thread.Sleep(500)
