@@ -88,11 +88,13 @@ Public Class FeatureMultiRequester
             ' With no users left, the timer disposes itself and clears the reference. The next
             ' request with amount > 0 then creates a new timer. A pending change is still
             ' raised once below.
-            If FeatureUsers.Count = 0 Then
-                ' all users were removed
-                Me.EventRaiser.Dispose()
-                EventRaiser = Nothing
-            End If
+            SyncLock _lock
+                If FeatureUsers.Count = 0 Then
+                    ' all users were removed
+                    Me.EventRaiser.Dispose()
+                    EventRaiser = Nothing
+                End If
+            End SyncLock
 
             If DoRaiseEvent Then
                 ' The flag is cleared before raising, so a booking that changes during the
@@ -140,7 +142,7 @@ Public Class FeatureMultiRequester
         For i = 1 To amount
             ' Names continue from the current count. With 2 users, requesting 2 more yields
             ' "<feature> - 3" and "<feature> - 4".
-            Dim userName As String = $"{Feature.FeatureType.ToString} - {FeatureUsers.Count + i}"
+            Dim userName As String = $"{Feature.FeatureType.ToString} - {FeatureUsers.Count + 1}"
             Me.FeatureUsers.Push(New FeatureUser(Me.UserType, userName, userName))
             ' this triggers the OnNumberOfBookedLicensesChanged() function after some time
             Me.Feature.RequestLicense(Me.FeatureUsers.Peek)
