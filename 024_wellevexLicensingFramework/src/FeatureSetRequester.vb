@@ -271,9 +271,15 @@ Public Class FeatureSetRequester
         Try
 
             ' stop raising event if no features are requested
-            If (Not RequestedFeatures.Any()) Then
-                _eventRaisingBlock.Dispose()
-                _eventRaisingBlock = Nothing
+            If (Not RequestedFeatures.Any()) AndAlso System.Threading.Monitor.TryEnter(_RequestLock) Then
+                Try
+                    If (Not RequestedFeatures.Any()) AndAlso _eventRaisingBlock IsNot Nothing Then
+                        _eventRaisingBlock.Dispose()
+                        _eventRaisingBlock = Nothing
+                    End If
+                Finally
+                    System.Threading.Monitor.Exit(_RequestLock)
+                End Try
             End If
 
             ' If an event should be raised and a request call is currently not running, raise the 
