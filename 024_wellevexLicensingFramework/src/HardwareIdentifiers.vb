@@ -46,15 +46,19 @@ Public MustInherit Class HardwareIdentifier
     Protected Sub AddIdentifiers(managementClassName As String, itemName As String)
         Try
             Using mc As New ManagementClass(managementClassName)
-                For Each mo As ManagementObject In mc.GetInstances
+                Using moc As ManagementObjectCollection = mc.GetInstances
+                For Each mo As ManagementObject In moc
                     Try
+                        Using mo
                         Dim id = mo.Item(itemName)
                         If id IsNot Nothing Then
                             TryAddIdentifier(id.ToString)
                         End If
+                        End Using
                     Catch exc As Exception
                     End Try
                 Next
+                End Using
             End Using
         Catch exp As Exception
         End Try
