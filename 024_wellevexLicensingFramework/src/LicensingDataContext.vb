@@ -13,7 +13,7 @@ Public Class LicensingDataContext
         Try
             Me.Database.Migrate()
         Catch ex As Exception
-
+            VellaTo.GeneralTrace.Trace.Error(ex)
         End Try
     End Sub
 
