@@ -144,7 +144,7 @@ Public Class SystemInformation
         ' Falls back to the bare type name if building the text throws, so ToString never throws
         ' from here.
         Try
-            Return $"SystemInformation with {Hostname}, {DriveNames}, {Is64BitOS}, {OSVersion}"
+            Return $"SystemInformation with {Hostname}, {String.Join(", ", If(DriveNames, New String() {}))}, {Is64BitOS}, {OSVersion}"
         Catch ex As Exception
 
         End Try
