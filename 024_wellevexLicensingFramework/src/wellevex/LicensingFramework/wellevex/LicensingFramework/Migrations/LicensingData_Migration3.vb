@@ -13,7 +13,7 @@ Namespace Migrations
         ''' already maps Data, so this must run before the new model queries either table.
         ''' </summary>
         Protected Overrides Sub Up(ByVal migrationBuilder As MigrationBuilder)
-            migrationBuilder.RenameColumn("EncryptedData", "dbo.StatisticsData", "Data")
+            migrationBuilder.RenameColumn("EncryptedData", $"StatisticsData", "Data")
             migrationBuilder.RenameColumn("EncryptedData", $"LicensingData", "Data")
         End Sub
 
@@ -22,7 +22,7 @@ Namespace Migrations
         ''' restores EncryptedData in both tables.
         ''' </summary>
         Protected Overrides Sub Down(ByVal migrationBuilder As MigrationBuilder)
-            migrationBuilder.RenameColumn("Data", "dbo.StatisticsData", "EncryptedData")
+            migrationBuilder.RenameColumn("Data", $"StatisticsData", "EncryptedData")
             migrationBuilder.RenameColumn("Data", $"LicensingData", "EncryptedData")
         End Sub
 
