@@ -55,6 +55,8 @@ Public Class ExpressionColumn(Of T)
                 End If
             End If
         Catch ex As Exception
+            Evaluator = Nothing
+            ErrorString = ex.Message
         End Try
     End Sub
 
