@@ -484,8 +484,16 @@ Public Class ExpressionTable(Of TEnumerable)
 		Return False
 	End Function
 
+	Private ReadOnly _addValueLock As New Object()
+
 	Private Sub AddValue(Key As String, Value As TEnumerable)
 		Try
+			SyncLock _addValueLock
+			' Another worker may have added the same key meanwhile; reuse its row.
+			If Data.ContainsKey(Key) Then
+				UpdateRow(Data.Item(Key), Value)
+				Return
+			End If
 			' The row is filled in before it is added to the table. Because UpdateRow sets
 			' Updated, the new row survives RemoveInvalidRows.
 			Control.InvokeIfRequired(Sub()
@@ -502,6 +510,7 @@ Public Class ExpressionTable(Of TEnumerable)
 											 Trace.Error(ex)
 										 End Try
 									 End Sub)
+			End SyncLock
 		Catch ex As Exception
 			Trace.Error(ex)
 		End Try
