@@ -182,7 +182,9 @@ Public Class SwyxPhoneManagerLine
     End Sub
 
     Public Overrides Sub Reject()
-        SwyxLine.DispPressHook()
+        If Not SwyxLine Is Nothing Then
+            SwyxLine.DispPressHook()
+        End If
     End Sub
 
 #End Region
