@@ -127,7 +127,7 @@ Public Class Permissions(Of T)
             If myChangeBox IsNot Nothing Then
                 ' The paired See box is found by name, from the scheme set when the rows were
                 ' generated.
-                Dim mySeeBox As DevExpress.XtraEditors.CheckEdit = Me.Controls(myChangeBox.Name.Replace("Change", "See"))
+                Dim mySeeBox As DevExpress.XtraEditors.CheckEdit = Me.Controls(myChangeBox.Name.Substring(0, myChangeBox.Name.Length - "Change".Length) & "See")
                 If mySeeBox IsNot Nothing Then
                     If myChangeBox.Checked Then
                         mySeeBox.Checked = True
