@@ -167,7 +167,11 @@ Public Class SimpleMessageQueue
                     Do
                         Dim NewAction As Action = Nothing
                         If MessageQueue.TryDequeue(NewAction) Then
-                            NewAction()
+                            Try
+                                NewAction()
+                            Catch ex As Exception
+                                TraceObjects.DefaultTrace.Error("HandleMessages failed ", ex)
+                            End Try
                         End If
                     Loop Until MessageQueue.Count = 0
                 Catch ex As Exception
@@ -251,6 +255,7 @@ Public Class SingleMessageSender
     Private WithEvents TCPConnection As TCPConnection
     Private AnswerReceived As Boolean = False
     Private IsClosed As Boolean = False
+    Private ReadOnly CloseLock As New Object
     Private Attempts As Integer = 0
 
     Private ServerAddress As String
@@ -296,7 +301,13 @@ Public Class SingleMessageSender
             Else
                 ' Assigning the WithEvents field hooks ConnectionLostEvent to this connection.
                 ' Setting it to Nothing in CloseTCPConnection unhooks it.
-                TCPConnection = New TCPConnection(traceLog.Facility.Name, traceLog.Switch)
+                SyncLock CloseLock
+                    If IsClosed Then
+                        traceLog.Info("SingleMessageSender is closed. No message is sent.")
+                        Return
+                    End If
+                    TCPConnection = New TCPConnection(traceLog.Facility.Name, traceLog.Switch)
+                End SyncLock
                 TCPConnection.UpdateTraceHead(traceLog.Head)
                 Attempts += 1
                 TCPConnection.BlockingConnect(
@@ -401,9 +412,11 @@ Public Class SingleMessageSender
             traceLog.Info("Close SingleMessageSender")
             ' IsClosed is set before the connection is closed, so the connection-lost handler
             ' and OnSendFailed see the sender as closed and do not report a failed send.
-            IsClosed = True
-            Threading.Thread.MemoryBarrier()
-            CloseTCPConnection()
+            SyncLock CloseLock
+                IsClosed = True
+                Threading.Thread.MemoryBarrier()
+                CloseTCPConnection()
+            End SyncLock
             Message = Nothing
             SendFailedAction = Nothing
         Catch ex As Exception
