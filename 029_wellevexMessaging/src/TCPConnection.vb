@@ -102,7 +102,8 @@ Public Class TCPConnection
     Public ReadOnly Property ServerIP() As String
         Get
             Try
-                Return RemoteEndPoint.ToString.Split(CChar(":"))(0).Replace("[", "").Replace(":", "")
+                Dim endPoint As String = RemoteEndPoint
+                Return endPoint.Substring(0, Math.Max(0, endPoint.LastIndexOf(":"c))).Replace("[", "").Replace("]", "")
             Catch ex As Exception
                 trace.Error(ex)
             End Try
@@ -308,15 +309,20 @@ Public Class TCPConnection
                 If Socket IsNot Nothing Then
                     SocketIsClosing = True
                     trace.Info("Close socket")
-                    Socket.Shutdown(SocketShutdown.Both)
-                    Socket.Close(Timeout)
+                    Try
+                        Socket.Shutdown(SocketShutdown.Both)
+                    Finally
+                        Socket.Close(Timeout)
+                    End Try
                     SocketIsClosing = False
                 Else
                     trace.Verbose("Socket already closed")
                 End If
             Catch ex As Exception
+                trace.Info("Close socket: ", ex.Message)
             Finally
                 Socket = Nothing
+                SocketIsClosing = False
                 Monitor.Exit(CloseSocketLock)
             End Try
         End If
@@ -559,7 +565,9 @@ Public Class TCPConnection
             Socket.Blocking = False
             WaitConnect.Reset()
             Socket.BeginConnect(New IPEndPoint(Address, Port), AddressOf ConnectSocketCallback, Socket)
-            WaitConnect.WaitOne(CInt(WaitForConnectTimeSpan.TotalMilliseconds))
+            If Not WaitConnect.WaitOne(CInt(WaitForConnectTimeSpan.TotalMilliseconds)) AndAlso Not Connected Then
+                CloseSocket()
+            End If
         Catch ex As Exception
             trace.Error(ex)
         End Try
@@ -569,6 +577,11 @@ Public Class TCPConnection
         Try
             If ar IsNot Nothing Then
                 Dim sock As System.Net.Sockets.Socket = CType(ar.AsyncState, Net.Sockets.Socket)
+                Try
+                    sock.EndConnect(ar)
+                Catch ex As Exception
+                    trace.Info("Socket connect failed ", ex.Message)
+                End Try
                 If sock.Connected Then
                     trace.Info("Socket connected to ", sock.RemoteEndPoint)
                 Else
@@ -785,6 +798,10 @@ Public Class TCPConnection
 
     Private Sub ReceiveCallBack(ByVal ar As IAsyncResult)
         Try
+            If ar.AsyncState IsNot Socket Then
+                trace.Verbose("Receive callback of previous socket ignored")
+                Exit Sub
+            End If
             If Connected Then
                 Dim iReceived As Integer = Socket.EndReceive(ar)
                 If iReceived > 0 Then
