@@ -38,6 +38,7 @@ Partial Public Class ReportDesignerControl
             ' permission other than Full or Read therefore leaves no handler, and this
             ' control gets no new-report, closing or save-all events.
             If Not commandHandler Is Nothing Then
+                Me.ReportDesigner.RemoveCommandHandler(commandHandler)
                 commandHandler = Nothing
             End If
             ' Full shows command 3 again after it was hidden above, and also shows 25.
@@ -102,7 +103,7 @@ Partial Public Class ReportDesignerControl
 	''' </summary>
 	Private Sub commandHandler_onNewReportClicked(sender As Object, e As EventArgs) Handles commandHandler.NewReportClicked
 		Try
-			Dim selector As New ReportSelector
+			Using selector As New ReportSelector
 			Dim Result = selector.ShowDialog
 			If Result = DialogResult.OK Then
 				Dim SelectedReport As myccReport = Nothing
@@ -149,7 +150,7 @@ Partial Public Class ReportDesignerControl
 					Me.ReportDesigner.ActiveDesignPanel.ReportState = ReportState.Changed
 				End If
 			ElseIf Result = DialogResult.Yes Then
-				Dim fileDialog As New OpenFileDialog
+				Using fileDialog As New OpenFileDialog
 				' The filter has an empty description and the single pattern *.repx.
 				fileDialog.Filter = "|*.repx" ' Allow only RepX files
 				If fileDialog.ShowDialog = DialogResult.OK Then
@@ -165,7 +166,9 @@ Partial Public Class ReportDesignerControl
 					' current server.
 					updateReportSchemaToLatest(Me.ReportDesigner.ActiveDesignPanel.Report)
 				End If
+				End Using
 			End If
+			End Using
 		Catch ex As Exception
 			trace.Error(ex)
 		End Try
@@ -231,10 +234,9 @@ Partial Public Class ReportDesignerControl
 				unbound.LoadLayout(reportstream)
 				reportstream.Flush()
 				reportstream.Close()
-				Using convertedstream As New MemoryStream
-					unbound.SaveLayout(convertedstream)
-					Return convertedstream
-				End Using
+				Dim convertedstream As New MemoryStream
+				unbound.SaveLayout(convertedstream)
+				Return convertedstream
 			End Using
 		Catch ex As Exception
 			trace.Error(ex)
