@@ -221,13 +221,15 @@ Partial Public Class ReportDesignerControl
         Try
             If ReportDesigner.ActiveDesignPanel Is Nothing = False Then
                 'Add a handler for the report state changed.
+                RemoveHandler ReportDesigner.ActiveDesignPanel.ReportStateChanged, AddressOf CurrentReportStateChanged
                 AddHandler ReportDesigner.ActiveDesignPanel.ReportStateChanged, AddressOf CurrentReportStateChanged
             End If
 
-            Dim myReport As myccReport = Nothing
+            Dim myReport As XtraReport = Nothing
             If ReportDesigner.ActiveDesignPanel Is Nothing = False AndAlso ReportDesigner.ActiveDesignPanel.Report Is Nothing = False Then
-                myReport = CType(ReportDesigner.ActiveDesignPanel.Report, myccReport)
+                myReport = ReportDesigner.ActiveDesignPanel.Report
             End If
+            If myReport Is Nothing Then Exit Sub
             'The datasource needs to be updated on opening the report. The sqlConnectionParameters are used to dynamically distribute the report to outher databases.
             'We update the data source that was serialized within the layout with sqlConnectionParameters (user-defined).
             Dim sqlDataSource = CType(myReport.DataSource, SqlDataSource)
