@@ -520,6 +520,7 @@ Partial Public Class AdminAPI
     Public Sub Request_Admin_Get_AdministratorProfileRelations(ByVal AdminName As String)
         Try
             Dim Msg As New MSG_Administrator_SkillProfileRelations
+            Msg.AdminName = AdminName
 
             SendMessage(Msg)
         Catch ex As Exception
