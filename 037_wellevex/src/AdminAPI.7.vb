@@ -553,13 +553,17 @@ Partial Public Class AdminAPI
     ''' </summary>
     Public Sub HandleMessage(ByVal Message As MSG_Admin_TraceSettings)
         ' The update runs on a thread-pool task, so the handler returns before the levels change.
-        ' Two settings messages received close together may be applied concurrently and in either
-        ' order.
+        ' Two settings messages received close together are applied one after the other, in
+        ' either order.
         Task.Factory.StartNew(
             Sub()
-                UpdateTraceLevels(Message)
+                SyncLock TraceSettingsUpdateLock
+                    UpdateTraceLevels(Message)
+                End SyncLock
             End Sub)
     End Sub
+
+    Private Shared ReadOnly TraceSettingsUpdateLock As New Object
 
     Public Sub HandleMessage(ByVal message As MSG_Admin_GeneralInfo)
         RaiseEvent GeneralInfoReceived(Me, New GeneralInfoEventArgs With {.InfoType = message.InfoType, .Head = message.InfoHead, .InfoText = message.InfoText, .NumberOfOccurrencesSinceLastMessage = message.NumberOfOccurrencesSinceLastMessage})
@@ -665,7 +669,7 @@ Partial Public Class AdminAPI
                 Else
                     Exit Sub
                 End If
-            Else
+            End If
 
                 ' Trace levels, the syslog host and the saved copy are touched only when the
                 ' received settings differ from CurrentSettings.
@@ -713,7 +717,6 @@ Partial Public Class AdminAPI
                     TraceSettingsHandler.Save(settings)
 
                 End If
-            End If
         Catch ex As Exception
             Trace.Error(ex)
         End Try
