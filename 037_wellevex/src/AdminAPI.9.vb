@@ -282,7 +282,7 @@ Public Class AdminServerConnection
     Sub ConnectToServer()
         ' Each call builds a new connection object and subscribes the four handlers to it. The
         ' reconnect paths call this again from inside a handler.
-        TCPConnection = New TCPConnection("MSG-CL-Agent:", TraceSwitches.AgentMessagingTraceSwitch)
+        TCPConnection = New TCPConnection("MSG-CL-Admin:", TraceSwitches.AdminMessagingTraceSwitch)
         AddHandler TCPConnection.ConnectedEvent, AddressOf TCPConnection_ConnectedEvent
         AddHandler TCPConnection.ConnectionClosedEvent, AddressOf TCPConnection_ConnectionClosedEvent
         AddHandler TCPConnection.ConnectionAttemptFailedEvent, AddressOf TCPConnection_ConnectionAttemptFailedEvent
