@@ -22,6 +22,10 @@ Partial Public Class AdminAPI
             Return _skills
         End Get
         Set(ByVal value As KeyedList(Of Struct_Skill))
+            If _skills IsNot Nothing Then
+                RemoveHandler _skills.ValueAdded, AddressOf Skills_DataChanged
+                RemoveHandler _skills.ValueChanged, AddressOf Skills_DataChanged
+            End If
             _skills = value
             MyBase.Skills = value
 
@@ -211,12 +215,12 @@ Partial Public Class AdminAPI
     End Sub
 
     Public Sub HandleMessage(ByVal Message As VellaTo.AdministratorMessaging.MSG_SkillProfileRelations)
-        AdministratorProfileRelations.Fill(Message.SkillProfileRelations.Values)
+        If Message.SkillProfileRelations IsNot Nothing Then AdministratorProfileRelations.Fill(Message.SkillProfileRelations.Values)
 
         ' The permissions are rebuilt only when the message names the logged-in administrator.
         ' Messages about other administrators only refill the shared relation list and raise the
         ' event.
-        If Message.AdminName = LoggedinAdministrator.Name Then
+        If LoggedinAdministrator IsNot Nothing AndAlso Message.AdminName = LoggedinAdministrator.Name Then
             ' Both permission sets are emptied before the rebuild, so they reflect only the
             ' relations in this message. If the relations or AdministratorProfiles are Nothing,
             ' the administrator is left with empty sets.
@@ -242,7 +246,11 @@ Partial Public Class AdminAPI
 
         ' The event carries the ID of the administrator named in the message, together with the
         ' relations received.
-        RaiseEvent SkillProfileRelationsReceived(Me, New ProfileRelationEventArgs With {.ID = (From admin In Administrators.Values Where admin.Name = Message.AdminName).FirstOrDefault.ID, .Profile = Message.SkillProfileRelations})
+        ' The event is raised only when an administrator with the message's name is known.
+        Dim FoundAdmin As Struct_Administrator = (From admin In Administrators.Values Where admin.Name = Message.AdminName).FirstOrDefault
+        If FoundAdmin IsNot Nothing Then
+            RaiseEvent SkillProfileRelationsReceived(Me, New ProfileRelationEventArgs With {.ID = FoundAdmin.ID, .Profile = Message.SkillProfileRelations})
+        End If
     End Sub
 
     Public Sub HandleMessage(ByVal Message As VellaTo.AdministratorMessaging.MSG_Administrator_SkillProfileRelations)
