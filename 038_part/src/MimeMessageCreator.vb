@@ -137,6 +137,7 @@ Public Class MimeMessageCreator
         ' Passing Me as the IUriProvider makes the export call CreateImageUri once per picture,
         ' which fills InlineRessorces, so the inline parts loop further down must run after this
         ' call.
+        InlineRessorces.Clear()
         Dim body As String = control.Document.GetHtmlText(control.Document.Range, Me)
         ' The plain-text body comes from the same document, so both bodies carry the same content.
         Dim asciiText As String = control.Document.GetText(control.Document.Range)
@@ -160,7 +161,7 @@ Public Class MimeMessageCreator
                     .ContentType.MediaType = info.MimeType.Split("/"c)(0)
                     .ContentType.MediaSubtype = info.MimeType.Split("/"c)(1)
                 End With
-                bodyBuilder.Attachments.Add(part)
+                bodyBuilder.LinkedResources.Add(part)
             Next
         End If
 
