@@ -103,9 +103,8 @@ Public Class ChartFormula
         Try
             Dim sFormula As String = CType(e.Value, String)
             Dim srs As Series = CType(CType(GridView1.GetRow(e.RowHandle), DataRowView).Row("Series"), Series)
-            ' The key comes from CurrentChartControl. IndexOf gives -1 when the series is not in
-            ' that chart, and the formula is then stored under -1.
-            Dim iIndx As Integer = CType(Me.CurrentChartControl, ChartControl).Series.IndexOf(srs)
+            ' The key is the series' position in this page's chart, the same position used on load.
+            Dim iIndx As Integer = Chart.Series.IndexOf(srs)
             If _Formulas.ContainsKey(iIndx) Then
                 _Formulas.Item(iIndx) = sFormula
             Else
