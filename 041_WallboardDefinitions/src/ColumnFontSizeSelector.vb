@@ -54,13 +54,21 @@ Public Class ColumnFontSizeSelector
         Me.Close()
     End Sub
 
+    ' The last font this form created from the size field; fonts passed in by callers are not tracked here.
+    Private _createdFont As Font
+
     Private Sub FontSizeValue_EditValueChanged(sender As Object, e As EventArgs) Handles FontSizeValue.EditValueChanged
         Try
             If MyFont IsNot Nothing Then
                 ' CInt rounds to a whole size, so "12.5" gives a 12-point font, and the setter
                 ' writes "12" back into the field. Empty or non-numeric text throws and is
                 ' ignored, leaving the font unchanged.
-                MyFont = New Font(MyFont.FontFamily.Name, CInt(FontSizeValue.Text), MyFont.Style)
+                Dim oldFont As Font = _createdFont
+                _createdFont = New Font(MyFont.FontFamily.Name, CInt(FontSizeValue.Text), MyFont.Style)
+                MyFont = _createdFont
+                If oldFont IsNot Nothing AndAlso oldFont IsNot _createdFont Then
+                    oldFont.Dispose()
+                End If
             End If
         Catch ex As Exception
 
