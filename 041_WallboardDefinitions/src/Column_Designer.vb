@@ -163,7 +163,7 @@ Public Class Column_Designer
                                         WallboardtableControl.ExprTable.Columns(WallboardtableControl.ContextMenuColumn.FieldName).DataType IsNot GetType(Integer) AndAlso
                                         WallboardtableControl.ExprTable.Columns(WallboardtableControl.ContextMenuColumn.FieldName).DataType IsNot GetType(Double) Then
                                          ColumnDesignerPages.TabPages.Remove(FormatTabPage)
-                                     Else
+                                     ElseIf Not ColumnDesignerPages.TabPages.Contains(FormatTabPage) Then
                                          ColumnDesignerPages.TabPages.Add(FormatTabPage)
                                      End If
                                  Else
@@ -260,6 +260,9 @@ Public Class Column_Designer
                 If WallboardtableControl.ExprTable.ExprColumn(WallboardtableControl.ContextMenuColumn.FieldName).ErrorString = String.Empty Then
                     ' The page is cleared first so it never holds more than one conditions editor.
                     ' A new editor is built each time the Ranges tab is selected.
+                    If ConditionsEditor IsNot Nothing Then
+                        CType(ConditionsEditor, Control).Dispose()
+                    End If
                     RangeTabPage.Controls.Clear()
                     Select Case WallboardtableControl.ExprTable.ExprColumn(WallboardtableControl.ContextMenuColumn.FieldName).DataType
                         ' Each branch first tries the conditions stored for this field. If the
