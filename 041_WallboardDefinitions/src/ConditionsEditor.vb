@@ -22,6 +22,7 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
         Try
             ' Starts from an empty table so the columns below are the only ones present.
             ClearConditions()
+            DataTable.Columns.Clear()
 
             Select Case GetType(ConditionType)
                 ' TimeSpan rules are kept in DateTime columns so the grid can use a time editor;
@@ -94,7 +95,7 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
                     CType(GridView1.Columns(0).ColumnEdit, RepositoryTimeSpanEdit).Mask.BeepOnError = True
                     GridView1.Columns(1).ColumnEdit = New RepositoryTimeSpanEdit()
                     CType(GridView1.Columns(1).ColumnEdit, RepositoryTimeSpanEdit).Mask.BeepOnError = True
-                Case GetType(Int16), GetType(Int32), GetType(Integer)
+                Case GetType(Int16), GetType(Int32), GetType(Integer), GetType(Long)
                     GridView1.Columns(0).ColumnEdit = New DevExpress.XtraEditors.Repository.RepositoryItemTextEdit()
                     CType(GridView1.Columns(0).ColumnEdit, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).Mask.MaskType = DevExpress.XtraEditors.Mask.MaskType.Numeric
                     ' The "d" mask accepts whole numbers only.
@@ -104,7 +105,7 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
                     CType(GridView1.Columns(1).ColumnEdit, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).Mask.MaskType = DevExpress.XtraEditors.Mask.MaskType.Numeric
                     CType(GridView1.Columns(1).ColumnEdit, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).Mask.EditMask = "d"
                     CType(GridView1.Columns(1).ColumnEdit, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).Mask.BeepOnError = True
-                Case GetType(Double), GetType(Single), GetType(Long)
+                Case GetType(Double), GetType(Single)
                     GridView1.Columns(0).ColumnEdit = New DevExpress.XtraEditors.Repository.RepositoryItemTextEdit()
                     CType(GridView1.Columns(0).ColumnEdit, DevExpress.XtraEditors.Repository.RepositoryItemTextEdit).Mask.MaskType = DevExpress.XtraEditors.Mask.MaskType.Numeric
                     ' The "n" mask uses number formatting, so decimals can be typed.
@@ -188,11 +189,8 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
 
     Public Sub ClearConditions()
         Try
+            ' Only the rows are cleared; the layout built in InitConditions is kept.
             DataTable.Rows.Clear()
-            ' The columns are cleared as well as the rows, so the layout built in InitConditions
-            ' is gone; AddCondition and the Conditions setter then fail inside their Try blocks
-            ' and add nothing.
-            DataTable.Columns.Clear()
         Catch ex As Exception
 
         End Try
@@ -233,9 +231,13 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
                             Case Else
                                 If GetType(ConditionType).IsEnum Then
                                     Condition.LowerBound = CType(DataRow(0), ConditionType)
-                                    ' This branch has no fallback colour, so an enum row with an
-                                    ' empty colour cell is dropped.
-                                    Condition.Color = CType(DataRow(1), Color)
+                                    ' A missing or unconvertible colour becomes Red, as in the
+                                    ' other branches.
+                                    Try
+                                        Condition.Color = CType(DataRow(1), Color)
+                                    Catch ex As Exception
+                                        Condition.Color = Color.Red
+                                    End Try
                                 Else
                                     Condition.LowerBound = CType(DataRow(0), ConditionType)
                                     Condition.UpperBound = CType(DataRow(1), ConditionType)
@@ -263,9 +265,10 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
         End Get
         Set(value As VellaTo.Wallboard.Conditions(Of ConditionType))
             Try
-                ' Rows are appended to any rows already in the table, so setting this twice keeps
-                ' both sets.
+                ' Rows already in the table are replaced by the assigned conditions.
+                DataTable.Rows.Clear()
                 For Each Condition As VellaTo.Condition(Of ConditionType) In value.m_Conditions
+                    Try
                     Dim DataRow As Data.DataRow
                     DataRow = DataTable.NewRow()
 
@@ -289,6 +292,9 @@ Public Class ConditionsEditor(Of ConditionType As IComparable)
                     End Select
 
                     DataTable.Rows.Add(DataRow)
+                    Catch ex As Exception
+
+                    End Try
                 Next
             Catch ex As Exception
 
