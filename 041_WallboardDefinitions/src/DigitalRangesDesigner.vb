@@ -98,6 +98,7 @@ Public Class DigitalRangesDesigner
                 ' The old editor is taken off before a new one is created, so that only one editor
                 ' is docked at a time.
                 Me.Controls.Remove(ConditionsEditor)
+                If ConditionsEditor IsNot Nothing Then CType(ConditionsEditor, Control).Dispose()
                 ' Types are matched with =, so each Case must name the exact runtime type. Date
                 ' and DateTime are the same type, as are Integer and Int32.
                 Select Case Me.WallboardDigitalControl.Evaluator.ResultType
