@@ -280,10 +280,11 @@ Public Class DragDropLayoutControl
         Try
             ' Only the direct items of Root are visited; items inside nested groups are not
             ' reached.
-            For Each Item As LayoutControlItem In LayoutControl.Root.Items
+            For Each BaseItem As BaseLayoutItem In LayoutControl.Root.Items
+                Dim Item = TryCast(BaseItem, LayoutControlItem)
                 If Item IsNot Nothing Then
                     If Item.Control IsNot Nothing Then
-                        Dim Control = CType(Item.Control, WallboardControl)
+                        Dim Control = TryCast(Item.Control, WallboardControl)
                         If Control IsNot Nothing Then Control.CanResize = True
                     End If
                 End If
@@ -414,6 +415,7 @@ Public Class DragDropLayoutControl
                 Else
                     ' The direction comes from the last hover with no button pressed. If neither
                     ' edge band matched, the flag keeps its earlier value.
+                    If ControlToResize Is Nothing Then Return
                     If ControlToResizeDirectionHorizontal Then
                         ' The item grows by the change since the last move. Last X 100 and now 112
                         ' add 12 to Width.
@@ -429,14 +431,16 @@ Public Class DragDropLayoutControl
                     With hitinfo.Item
                         Dim ItemBottom = .Y + .Height
                         Dim ItemRight = .X + .Width
-                        ' The edge band lies just past the item's right edge. With ItemRight 200
-                        ' and Padding.Right 5, e.X from 201 to 204 matches.
-                        If (ItemRight > e.X - .Padding.Right AndAlso ItemRight < e.X) Then
+                        ' The edge band lies just inside the item's right edge. With ItemRight 200
+                        ' and Padding.Right 5, e.X from 196 to 200 matches.
+                        If (ItemRight >= e.X AndAlso ItemRight < e.X + .Padding.Right) Then
                             ControlToResizeDirectionHorizontal = True
                             Cursor = Cursors.VSplit
-                        ElseIf (ItemBottom > e.Y - .Padding.Bottom AndAlso ItemBottom < e.Y) Then
+                        ElseIf (ItemBottom >= e.Y AndAlso ItemBottom < e.Y + .Padding.Bottom) Then
                             ControlToResizeDirectionHorizontal = False
                             Cursor = Cursors.HSplit
+                        Else
+                            Cursor = Cursors.Default
                         End If
 
                     End With
@@ -453,7 +457,7 @@ Public Class DragDropLayoutControl
         Try
             If e.Button = MouseButtons.Left Then
                 Dim hitinfo = LayoutControl.CalcHitInfo(e.Location)
-                If hitinfo.Item IsNot Nothing Then
+                If hitinfo.Item IsNot Nothing AndAlso (Cursor = Cursors.VSplit OrElse Cursor = Cursors.HSplit) Then
                     ControlToResize = hitinfo.Item
                     ControlToResizeLastMouseLocation = e.Location
                 Else
