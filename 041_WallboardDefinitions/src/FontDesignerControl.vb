@@ -52,6 +52,7 @@ Public Class FontDesignerControl
                 MyFont = New Font(CStr(FontEdit.SelectedItem), MyFont.Size, MyFont.Style)
             End If
         Catch ex As Exception
+            GetFontData()
         End Try
 
     End Sub
@@ -66,8 +67,9 @@ Public Class FontDesignerControl
             If ItalicsCB.Checked Then Style = Style Or FontStyle.Italic
             If StrikeOutCB.Checked Then Style = Style Or FontStyle.Strikeout
             If UnderlineCB.Checked Then Style = Style Or FontStyle.Underline
-            MyFont = New Font(CStr(FontEdit.SelectedItem), MyFont.Size, Style)
+            MyFont = New Font(CStr(FontEdit.SelectedItem), If(MyFont Is Nothing, Font.Size, MyFont.Size), Style)
         Catch ex As Exception
+            GetFontData()
         End Try
     End Sub
 
