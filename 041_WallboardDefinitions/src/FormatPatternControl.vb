@@ -63,7 +63,7 @@ Public Class FormatPatternControl
             Case GetType(Double)
                 ' Under a culture with a dot decimal separator, "#.00" gives "1.23" and "n1" gives
                 ' "1.2".
-                TestOutputLabel.Text = CDbl("1.23456").ToString(PatternComboBox.Text)
+                TestOutputLabel.Text = CDbl(1.23456).ToString(PatternComboBox.Text)
         End Select
     End Sub
 
@@ -116,7 +116,7 @@ Public Class FormatPatternControl
             .Add("dddd, d MMMM, yyyy h:mm:ss tt")
             .Add("dddd, d MMMM, yyyy hh:mm:ss tt")
             .Add("dddd, d MMMM, yyyy H:mm:ss")
-            .Add("dddd, d MMMM, yyyy Hh:mm:ss")
+            .Add("dddd, d MMMM, yyyy HH:mm:ss")
             .Add("d MMMM, yyyy h:mm:ss tt")
             .Add("d MMMM, yyyy hh:mm:ss tt")
             .Add("d MMMM, yyyy H:mm:ss")
