@@ -667,6 +667,20 @@ Public Class Label_Designer
     End Sub
 
     ''' <summary>
+    ''' Any close other than Save puts the original formula and flag back on the label control.
+    ''' </summary>
+    Private Sub Label_Designer_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        Try
+            If DialogResult <> DialogResult.OK Then
+                WallboardLabelControl.Formula = OrgFormula
+                WallboardLabelControl.BackcolourByRanges = OrgBackColorByRanges
+            End If
+        Catch ex As Exception
+            Trace.Error(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Recompiles before reading the result type, because the formula may have changed since the
     ''' tab was last shown. This keeps the pattern choices in step with the current type.
     ''' </summary>
