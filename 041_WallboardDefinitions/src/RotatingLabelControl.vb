@@ -9,6 +9,11 @@ Public Class RotatingLabelControl
     ''' </summary>
     Dim myg As Graphics
 
+    ''' <summary>
+    ''' The last font this control created and assigned to itself; released when it is replaced.
+    ''' </summary>
+    Dim myOwnFont As Font
+
     Public Function TextWidthHere(Text As String) As Double
         If myg IsNot Nothing Then
             Return myg.MeasureString(Text, Font).Width()
@@ -59,10 +64,17 @@ Public Class RotatingLabelControl
 
                 ' The font is replaced only when the whole-point size changes, ignoring
                 ' fractional differences.
-                If Math.Truncate(Me.Font.Size) <> Math.Truncate(myf.Size) Then Me.Font = myf
+                If Math.Truncate(Me.Font.Size) <> Math.Truncate(myf.Size) Then
+                    Me.Font = myf
+                    If myOwnFont IsNot Nothing Then myOwnFont.Dispose()
+                    myOwnFont = myf
+                Else
+                    myf.Dispose()
+                End If
 
-                Dim mycolor As Brush = New SolidBrush(Me.ForeColor)
-                myg.DrawString(Me.Text, Me.Font, mycolor, 0, 0)
+                Using mycolor As Brush = New SolidBrush(Me.ForeColor)
+                    myg.DrawString(Me.Text, Me.Font, mycolor, 0, 0)
+                End Using
             Catch
 
             End Try
@@ -71,6 +83,13 @@ Public Class RotatingLabelControl
 
     Private Sub RotatingLabelControl_HandleCreated(sender As Object, e As EventArgs) Handles Me.HandleCreated
         myg = Me.CreateGraphics()
+    End Sub
+
+    Private Sub RotatingLabelControl_HandleDestroyed(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
+        If myg IsNot Nothing Then
+            myg.Dispose()
+            myg = Nothing
+        End If
     End Sub
 
 End Class
