@@ -684,12 +684,13 @@ Public Class WallboardChartControl
                 ' element's argument text is shown.
                 For Each element As CrosshairElement In crosshairElement.CrosshairElements
                     SeriesValue = element.SeriesPoint.Values(0).ToString
-                    ' For a TimeSpan-backed series, the argument is read as whole seconds for the
-                    ' header.
+                    ' For a TimeSpan-backed series, the header shows the argument as its plain
+                    ' string unless the table type formats it below.
                     If element.Series.ValueDataMembers(0).Contains(DoubleFromTimeSpan) Then
-                        SeriesArgument = CType(element.SeriesPoint.Argument, Integer).ToString
-                        crosshairElement.HeaderElement.Text = Localization.Localizer.Localize(System.TimeSpan.FromSeconds(CType(element.SeriesPoint.Argument, Integer)))
-                    ElseIf TypeOf _ExprTable Is ExpressionTable(Of ConversationType) Then
+                        SeriesArgument = element.SeriesPoint.Argument.ToString
+                        crosshairElement.HeaderElement.Text = SeriesArgument
+                    End If
+                    If TypeOf _ExprTable Is ExpressionTable(Of ConversationType) Then
                         crosshairElement.HeaderElement.Text = Localization.Localizer.Localize(CType(element.SeriesPoint.Argument, ConversationType))
                     ElseIf TypeOf _ExprTable Is ExpressionTable(Of GeneralEnums.ConversationState) Then
                         crosshairElement.HeaderElement.Text = Localization.Localizer.Localize(CType(element.SeriesPoint.Argument, GeneralEnums.ConversationState))
@@ -806,7 +807,7 @@ Public Class WallboardChartControl
                 Diagram.AxisX.DateTimeScaleOptions.GridSpacing = filteredWallboardData.StatisticsConfiguration.EntryWidth
                 SetDiagrammBarWidth(filteredWallboardData.StatisticsConfiguration.EntryWidth)
             End If
-            CType(ChartControl.Diagram, XYDiagram).AxisX.DateTimeScaleOptions.ScaleMode =
+            Diagram.AxisX.DateTimeScaleOptions.ScaleMode =
                 DevExpress.XtraCharts.ScaleMode.Manual
         Catch ex As Exception
             Trace.Error(ex)
@@ -853,7 +854,7 @@ Public Class WallboardChartControl
                 Diagram.AxisX.DateTimeScaleOptions.GridSpacing = filteredWallboardData.StatisticsConfiguration.EntryWidth
                 SetDiagrammBarWidth(filteredWallboardData.StatisticsConfiguration.EntryWidth)
             End If
-            CType(ChartControl.Diagram, XYDiagram).AxisX.DateTimeScaleOptions.ScaleMode =
+            Diagram.AxisX.DateTimeScaleOptions.ScaleMode =
                 DevExpress.XtraCharts.ScaleMode.Manual
         Catch ex As Exception
             Trace.Error(ex)
@@ -878,7 +879,7 @@ Public Class WallboardChartControl
                 CType(Diagram, RadarDiagram).AxisX.DateTimeScaleOptions.GridSpacing = filteredWallboardData.StatisticsConfiguration.EntryWidth
                 SetDiagrammBarWidth(filteredWallboardData.StatisticsConfiguration.EntryWidth)
             End If
-            CType(ChartControl.Diagram, XYDiagram).AxisX.DateTimeScaleOptions.ScaleMode =
+            CType(Diagram, RadarDiagram).AxisX.DateTimeScaleOptions.ScaleMode =
                 DevExpress.XtraCharts.ScaleMode.Manual
         Catch ex As Exception
             Trace.Error(ex)
@@ -901,7 +902,7 @@ Public Class WallboardChartControl
                 Diagram.AxisX.DateTimeScaleOptions.GridSpacing = filteredWallboardData.StatisticsConfiguration.EntryWidth
                 SetDiagrammBarWidth(filteredWallboardData.StatisticsConfiguration.EntryWidth)
             End If
-            CType(ChartControl.Diagram, XYDiagram).AxisX.DateTimeScaleOptions.ScaleMode =
+            Diagram.AxisX.DateTimeScaleOptions.ScaleMode =
                 DevExpress.XtraCharts.ScaleMode.Manual
         Catch ex As Exception
             Trace.Error(ex)
