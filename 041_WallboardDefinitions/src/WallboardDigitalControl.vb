@@ -374,7 +374,7 @@ Public Class WallboardDigitalControl
                             Case GetType(ConditionsEditor(Of VirtualQueueMode))
                                 Conditions = DirectCast(RangesEditorPage.ConditionsEditor, ConditionsEditor(Of VirtualQueueMode)).Conditions
                             Case Else
-                                Conditions = DirectCast(RangesEditorPage.ConditionsEditor, ConditionsEditor(Of String)).Conditions
+                                Conditions = CType(CallByName(RangesEditorPage.ConditionsEditor, "Conditions", CallType.Get), ConditionsBase)
                         End Select
                     End If
                 Else
@@ -430,6 +430,7 @@ Public Class WallboardDigitalControl
                 Me.InvokeIfRequired(
                     Sub()
                         Try
+                            If IndicationString.Length <= DigitalGauge1.DigitCount Then Return
                             Try
                                 ElapsedCounter += 1
                                 DigitalGauge1.Text = GetStringWithPointer(ElapsedCounter)
@@ -447,7 +448,7 @@ Public Class WallboardDigitalControl
                             End Try
                         Finally
                             Try
-                                If ScrollTimer IsNot Nothing Then
+                                If ScrollTimer IsNot Nothing AndAlso IndicationString.Length > DigitalGauge1.DigitCount Then
                                     ' The timer is one-shot and is re-armed here, after the
                                     ' frame is drawn, so slow UI updates never queue
                                     ' overlapping ticks. It sits in Finally so a failed frame

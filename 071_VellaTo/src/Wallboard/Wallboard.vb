@@ -35,6 +35,12 @@ Namespace Wallboard
 <ProtoInclude(127, GetType(Conditions(Of GeneralEnums.TransferState)))>
 <ProtoInclude(128, GetType(Conditions(Of GeneralEnums.VirtualQueueMode)))>
 <ProtoInclude(129, GetType(Conditions(Of ConversationType)))>
+<ProtoInclude(130, GetType(Conditions(Of GeneralEnums.CTIState)))>
+<ProtoInclude(131, GetType(Conditions(Of GeneralEnums.PBXLoginMode)))>
+<ProtoInclude(132, GetType(Conditions(Of GeneralEnums.SkillQualificationType)))>
+<ProtoInclude(133, GetType(Conditions(Of GeneralEnums.SpecialConversationAttachedDataType)))>
+<ProtoInclude(134, GetType(Conditions(Of GeneralEnums.SpecialPhoneClass)))>
+<ProtoInclude(135, GetType(Conditions(Of GeneralEnums.SpecialVIPClass)))>
 Public Class ConditionsBase
 
     Public Overridable Property Conditions As List(Of Object)
