@@ -136,11 +136,13 @@ Partial Public Class WallboardDigitalGaugeControl
                 ' ranges page.
                 GaugeDesigner.Pages = {DigitalGaugeOverviewDesignerPage1, BackgroundsDesignerPage1, EffectsDesignerPage1, LabelsDesignerPage1, FormulaPage, DesignDigitPage, RangeSettingPage}
 
-                ' On OK only the conditions are copied back; on cancel the formula text the editor
-                ' started with is restored and recompiled.
+                ' On OK the conditions are copied back and the value is repainted with them; on
+                ' cancel the formula text the editor started with is restored and recompiled.
                 If ShowDialog(GaugeDesigner) = Windows.Forms.DialogResult.OK Then
                     Dim Ranges As DigitalGaugeRangesDesigner = GaugeDesigner.Pages.ElementAt(6)
                     Conditions = Ranges.ConditionsEditor.Conditions
+                    Me.DigitalGauge1.Text = String.Empty
+                    Value = _Value
                 Else
                     Dim Formula As FormulaDesignerPage = GaugeDesigner.Pages.ElementAt(4)
                     FormulaString = Formula.FormulaEditior.OrgFormula
