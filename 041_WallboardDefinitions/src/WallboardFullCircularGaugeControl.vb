@@ -36,7 +36,8 @@ Partial Public Class WallboardFullCircularGaugeControl
 
     Public Overrides Property Value() As Double
         Get
-            ' The gauge value is always read from the first scale.
+            ' The gauge value is read from the first scale, or is zero when there is none.
+            If CircularGauge1.Scales.Count = 0 Then Return 0
             Return CircularGauge1.Scales(0).Value
         End Get
         Set(value As Double)
