@@ -178,7 +178,7 @@ Partial Public Class WallboardGaugeControl
     Public Overrides Sub AfterDeserialization()
         Try
             ' An empty array leaves the layout from InitializeComponent in place.
-            If ByteArray.Length > 0 Then GaugeControl.RestoreLayoutFromStream(New MemoryStream(ByteArray) With {.Position = 0})
+            If ByteArray IsNot Nothing AndAlso ByteArray.Length > 0 Then GaugeControl.RestoreLayoutFromStream(New MemoryStream(ByteArray) With {.Position = 0})
         Catch ex As Exception
             Trace.[Error](ex)
         End Try
