@@ -41,11 +41,12 @@ Public Class WallboardHalfCircularGaugeControl
     End Sub
 
     ''' <summary>
-    ''' Both accessors work on the first scale only and assume Scales is not empty. ShowWizard can
-    ''' empty it when its scale page fails to build.
+    ''' Both accessors work on the first scale only. ShowWizard can empty Scales when its scale
+    ''' page fails to build; the getter then reads zero.
     ''' </summary>
     Public Overrides Property Value As Double
         Get
+            If CircularGauge1.Scales.Count = 0 Then Return 0
             Return CType(CircularGauge1.Scales(0), ArcScaleComponent).Value
         End Get
         Set(value As Double)
