@@ -160,7 +160,7 @@ Partial Public Class WallboardIgnisGaugeControl
                 Try
                     images = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.ImageIndicatorComponent)(10, Localizer.Localize("Images"), CircularGauge1.Images.ToArray, CircularGauge1)
                 Catch
-                    CircularGauge1.Labels.Clear()
+                    CircularGauge1.Images.Clear()
                     images = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.ImageIndicatorComponent)(10, Localizer.Localize("Images"), CircularGauge1.Images.ToArray, CircularGauge1)
                 End Try
 
@@ -169,7 +169,7 @@ Partial Public Class WallboardIgnisGaugeControl
                 Try
                     images2 = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.StateImageIndicatorComponent)(11, Localizer.Localize("ImageIndicators"), CircularGauge1.ImageIndicators.ToArray, CircularGauge1)
                 Catch
-                    CircularGauge1.Labels.Clear()
+                    CircularGauge1.ImageIndicators.Clear()
                     images2 = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.StateImageIndicatorComponent)(11, Localizer.Localize("ImageIndicators"), CircularGauge1.ImageIndicators.ToArray, CircularGauge1)
                 End Try
 
