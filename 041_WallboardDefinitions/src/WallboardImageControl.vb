@@ -57,7 +57,9 @@ Public Class WallboardImageControl
                     ' A GDI+ image needs its stream to stay open for the image's lifetime, so the
                     ' stream is not closed here. Bytes that are not an image make this throw out
                     ' of the setter.
+                    Dim oldImage As Image = PictureBox1.Image
                     PictureBox1.Image = Bitmap.FromStream(New MemoryStream(_ImageToShow))
+                    If oldImage IsNot Nothing Then oldImage.Dispose()
                 End If
             End If
 
@@ -89,9 +91,11 @@ Public Class WallboardImageControl
             If OpenFile.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Dim _ImageToShow As Byte() = New Byte() {}
                 ' ReDim takes the upper bound, so the array holds Length + 1 bytes and the last
-                ' one stays zero. Each OpenFile() call opens a new stream at position 0.
-                ReDim _ImageToShow(OpenFile.OpenFile().Length)
-                OpenFile.OpenFile.Read(_ImageToShow, 0, OpenFile.OpenFile().Length)
+                ' one stays zero. The stream from OpenFile() opens at position 0.
+                Using fileStream As Stream = OpenFile.OpenFile()
+                    ReDim _ImageToShow(fileStream.Length)
+                    fileStream.Read(_ImageToShow, 0, fileStream.Length)
+                End Using
                 ' Assigned through the property so the picture is shown straight away.
                 Me.ImageToShow = _ImageToShow
 
