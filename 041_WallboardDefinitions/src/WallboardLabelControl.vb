@@ -76,7 +76,11 @@ Public Class WallboardLabelControl
 
             ' Is compares references. An empty string that is a different instance still
             ' reaches CompileExpression, which skips empty formulas on its own.
-            If Formula Is String.Empty Then Exit Property
+            If Formula Is String.Empty Then
+                Parser = Nothing
+                Evaluator = Nothing
+                Exit Property
+            End If
 
             CompileExpression()
         End Set
@@ -504,6 +508,7 @@ Public Class WallboardLabelControl
 
                     ' Transparent lets range colours set later by SetLabelsColour show
                     ' through.
+                    BackcolourByRanges = MyDesigner.BackgroundColorByRangesCB.Checked
                     If MyDesigner.BackgroundColorByRangesCB.Checked Then
                         LabelControl.BackColor = Color.Transparent
                     Else
