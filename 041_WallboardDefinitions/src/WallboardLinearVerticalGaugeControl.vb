@@ -142,7 +142,7 @@ Public Class WallboardLinearVerticalGaugeControl
                 End If
             End Using
         Catch Ex As Exception
-
+            Trace.Error(Ex)
         End Try
     End Sub
 
