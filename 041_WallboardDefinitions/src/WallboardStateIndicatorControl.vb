@@ -150,7 +150,7 @@ Public Class WallboardStateIndicatorControl
                 Try
                     IndicatorPage = New PrimitiveCustomizationDesignerPage(Of StateIndicatorComponent)(1, wellevex.Localization.Localizer.Localize("StateIndicators"), StateIndicatorGauge.Indicators.ToArray(), StateIndicatorGauge)
                 Catch ex As Exception
-                    StateIndicatorGauge.Labels.Clear()
+                    StateIndicatorGauge.Indicators.Clear()
                     IndicatorPage = New PrimitiveCustomizationDesignerPage(Of StateIndicatorComponent)(1, wellevex.Localization.Localizer.Localize("StateIndicators"), StateIndicatorGauge.Indicators.ToArray(), StateIndicatorGauge)
                 End Try
 
