@@ -166,6 +166,7 @@ Public MustInherit Class TCPListener
 
     Private Sub OnConnectionRequest(ar As IAsyncResult)
         Dim V4Client As Socket = Nothing
+        Dim V4Accepting As Socket = CType(ar.AsyncState, Socket)
         Try
             Try
                 If Not IsListening Then
@@ -175,8 +176,7 @@ Public MustInherit Class TCPListener
 
                 ' The listener is taken from the async state, meaning the socket that issued
                 ' this accept.
-                V4Listener = CType(ar.AsyncState, Socket)
-                V4Client = CType(V4Listener.EndAccept(ar), Socket)
+                V4Client = CType(V4Accepting.EndAccept(ar), Socket)
                 Trace.Info(Name, " New TCP connection [", V4Client.AddressFamily, "] detected for ", V4Client.RemoteEndPoint)
             Catch ex As Exception
                 Trace.Error(ex)
@@ -188,9 +188,9 @@ Public MustInherit Class TCPListener
             Try
                 If IsListening Then
                     ' Start a new listening
-                    If V4Listener IsNot Nothing Then
-                        Trace.Info(Name, " TCP V4 listener waiting for new incoming ", V4Listener.AddressFamily, " connection")
-                        V4Listener.BeginAccept(New AsyncCallback(AddressOf OnConnectionRequest), V4Listener)
+                    If V4Accepting IsNot Nothing Then
+                        Trace.Info(Name, " TCP V4 listener waiting for new incoming ", V4Accepting.AddressFamily, " connection")
+                        V4Accepting.BeginAccept(New AsyncCallback(AddressOf OnConnectionRequest), V4Accepting)
                     End If
                     ' The accepted V4Client is our current connection
                     If V4Client IsNot Nothing Then StartClient(V4Client)
@@ -203,6 +203,7 @@ Public MustInherit Class TCPListener
 
     Private Sub OnConnectionRequestV6(ar As IAsyncResult)
         Dim V6Client As Socket = Nothing
+        Dim V6Accepting As Socket = CType(ar.AsyncState, Socket)
         Try
             Try
                 If Not IsListening Then
@@ -212,8 +213,7 @@ Public MustInherit Class TCPListener
 
                 ' The listener is taken from the async state, meaning the socket that issued
                 ' this accept.
-                V6Listener = CType(ar.AsyncState, Socket)
-                V6Client = CType(V6Listener.EndAccept(ar), Socket)
+                V6Client = CType(V6Accepting.EndAccept(ar), Socket)
                 Trace.Info(Name, " New TCP connection [", V6Client.AddressFamily, "] detected for ", V6Client.RemoteEndPoint)
             Catch ex As Exception
                 Trace.Error(ex)
@@ -224,9 +224,9 @@ Public MustInherit Class TCPListener
             Try
                 If IsListening Then
                     ' Start a new listening
-                    If V6Listener IsNot Nothing Then
-                        Trace.Info(Name, " TCP V6 listener waiting for new incoming ", V6Listener.AddressFamily, " connection")
-                        V6Listener.BeginAccept(New AsyncCallback(AddressOf OnConnectionRequestV6), V6Listener)
+                    If V6Accepting IsNot Nothing Then
+                        Trace.Info(Name, " TCP V6 listener waiting for new incoming ", V6Accepting.AddressFamily, " connection")
+                        V6Accepting.BeginAccept(New AsyncCallback(AddressOf OnConnectionRequestV6), V6Accepting)
                     End If
 
                     ' The accepted V6Client is our current connection
@@ -254,6 +254,7 @@ Public MustInherit Class TCPListener
 
         Catch ex As Exception
             Trace.Error(ex)
+            If Client IsNot Nothing Then Client.Close()
         End Try
     End Sub
 End Class
