@@ -13,10 +13,11 @@ Public Class FileParameters
         Dim Browser As New FolderBrowserDialog
         If Browser.ShowDialog() = DialogResult.OK Then
             SetPath(Browser.SelectedPath)
+            LogPathTXT.Text = Browser.SelectedPath
+        Else
+            ' Runs when the dialog is cancelled, so the box shows FileHelper.Path.
+            LogPathTXT.Text = FileHelper.Path
         End If
-        ' Runs even when the dialog is cancelled, so the box shows FileHelper.Path rather than the
-        ' folder just chosen.
-        LogPathTXT.Text = FileHelper.Path
     End Sub
     Public Sub SetPath(ByVal Path As String)
         Dim regKey As Microsoft.Win32.RegistryKey
