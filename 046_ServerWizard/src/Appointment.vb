@@ -326,6 +326,7 @@ Public Class Appointment(Of T)
                     blnResult = Exception(TestTime)
                     If blnResult Then _OccurringAppointment = Exception
                 ElseIf Exception.ExceptionType = ExceptionType.NoException Then
+                    _OccurringAppointment = Me
                 End If
             Else
                 'OK, every other combination is tested, so simply return true
