@@ -150,11 +150,11 @@ Public MustInherit Class BaseAppointment
                 ' OccurrenceFactorWeekly already includes the count and Periodicity.
                 Return StartDate.AddDays(OccurrenceFactorWeekly() - 1)
             ElseIf (RecurrenceType And AppointmentRecurrenceType.Monthly) <> 0 Then
-                ' No minus one here: 3 monthly occurrences from the 15th end on the 15th three
-                ' months later.
-                Return StartDate.AddMonths(NumberOfOccurrences * Periodicity * OccurrenceFactorMonthly())
+                ' StartDate is the first occurrence: 3 monthly occurrences from the 15th end on the
+                ' 15th two months later.
+                Return StartDate.AddMonths((NumberOfOccurrences - 1) * Periodicity * OccurrenceFactorMonthly())
             ElseIf (RecurrenceType And AppointmentRecurrenceType.Yearly) <> 0 Then
-                Return StartDate.AddYears(NumberOfOccurrences * Periodicity * OccurrenceFactorYearly())
+                Return StartDate.AddYears((NumberOfOccurrences - 1) * Periodicity * OccurrenceFactorYearly())
             End If
         End If
         ' Reached for a count-bounded type other than Daily to Yearly; such an appointment is
@@ -170,13 +170,20 @@ Public MustInherit Class BaseAppointment
     Public Function OccurrenceFactorWeekly() As Integer
         ' The local hides the function name, so Me is needed to call WeekDaySum.
         Dim WeekDaySum As Integer = Me.WeekDaySum
-        ' No single-day bit set: one week, which also avoids dividing by zero below.
+        If WeekDaySum = 0 Then
+            If (Weekdays And AppointmentWeekdays.EveryDay) <> 0 Then
+                WeekDaySum = 7
+            ElseIf (Weekdays And AppointmentWeekdays.WorkDays) <> 0 Then
+                WeekDaySum = 5
+            End If
+        End If
+        ' No day set at all: one week, which also avoids dividing by zero below.
         If WeekDaySum = 0 Then
             Return 7
         Else
-            ' The remainder is smaller than WeekDaySum, so the second term is 0 for non-negative
-            ' counts; e.g. 6 occurrences on 3 weekdays every 2 weeks gives 7*2*2 = 28.
-            Return 7 * Periodicity * (NumberOfOccurrences \ WeekDaySum) + (NumberOfOccurrences Mod WeekDaySum) \ WeekDaySum
+            ' A partial last week counts as a whole period; e.g. 6 occurrences on 3 weekdays
+            ' every 2 weeks gives 7*2*2 = 28.
+            Return 7 * Periodicity * ((NumberOfOccurrences + WeekDaySum - 1) \ WeekDaySum)
         End If
     End Function
     ''' <summary>
@@ -366,9 +373,9 @@ Public MustInherit Class BaseAppointment
     ''' Checks the old Outlook style recurrence pattern "Weekly"
     ''' </summary>
     Public Function CheckWeekly(TestTime As Date) As Boolean
-        ' With the +1 this is the Monday of StartDate's week for a Monday to Saturday start; a
-        ' Sunday start gives the day after.
-        Dim LastMonday As Date = StartDate.AddDays(-StartDate.DayOfWeek + 1)
+        ' This is the Monday of StartDate's Monday-to-Sunday week; a Sunday start steps back six
+        ' days.
+        Dim LastMonday As Date = StartDate.AddDays(-((CInt(StartDate.DayOfWeek) + 6) Mod 7))
         Dim ElapsedDays As Integer = (TestTime.Date - LastMonday).TotalDays
         ' Whole Monday-to-Sunday weeks since that Monday; with Periodicity 2, weeks 0, 2, 4
         ' qualify.
@@ -477,8 +484,15 @@ Public MustInherit Class BaseAppointment
             FirstDay = 22 : LastDay = 28
         End If
         If (MyMonthlyRecurrence And AppointmentRecurrencePattern.Last) <> 0 Then
-            ' Any matching weekday in the last 7 days returns here, before the Weekdays handling
-            ' below; a 30-day month gives days 24 to 30.
+            ' Exactly WorkDays matches only the month's last weekday. Otherwise any matching weekday
+            ' in the last 7 days returns here, before the Weekdays handling below; a 30-day month
+            ' gives days 24 to 30.
+            If Weekdays = AppointmentWeekdays.WorkDays Then
+                Dim LastWeekDay As New Date(TestTime.Year, TestTime.Month, Date.DaysInMonth(TestTime.Year, TestTime.Month))
+                If LastWeekDay.DayOfWeek = DayOfWeek.Sunday Then LastWeekDay = LastWeekDay.AddDays(-2)
+                If LastWeekDay.DayOfWeek = DayOfWeek.Saturday Then LastWeekDay = LastWeekDay.AddDays(-1)
+                If TestTime.Day = LastWeekDay.Day Then Return CheckTime(TestTime) Else Return False
+            End If
             If TestTime.DayOfWeek = DayOfWeek And (Date.DaysInMonth(TestTime.Year, TestTime.Month) - 7) < TestTime.Day Then Return CheckTime(TestTime)
             FirstDay = Date.DaysInMonth(TestTime.Year, TestTime.Month) - 6
             LastDay = Date.DaysInMonth(TestTime.Year, TestTime.Month)
@@ -522,14 +536,14 @@ Public MustInherit Class BaseAppointment
             Case AppointmentRecurrencePattern.None
                 ' A day and month that do not exist in a year, such as 29 February outside leap
                 ' years, never match.
-                If TestTime.Month = YearlyOccurrenceMonth And TestTime.Day = YearlyOccurrenceDay Then If CheckTime(TestTime) Then Return True
+                If TestTime.Month = YearlyOccurrenceMonth And TestTime.Day = YearlyOccurrenceDay And (TestTime.Year - StartDate.Year) Mod Periodicity = 0 Then If CheckTime(TestTime) Then Return True
             Case Else
                 If TestTime.Month = YearlyOccurrenceMonth Then
                     ' Throws only for dates in the occurrence month.
                     If Weekdays = AppointmentWeekdays.WorkDays Then Throw New NotSupportedException(String.Format("{0} not supported in Recurrence Type {1}", Weekdays, RecurrenceType))
-                    ' The ordinal and weekday rules come from CheckMonthly, including its test of
-                    ' elapsed months against Periodicity.
-                    If CheckMonthly(TestTime) Then Return True
+                    ' The elapsed years are tested against Periodicity; the ordinal and weekday
+                    ' rules come from CheckMonthly.
+                    If (TestTime.Year - StartDate.Year) Mod Periodicity = 0 AndAlso CheckMonthly(TestTime) Then Return True
                 End If
         End Select
         Return False
