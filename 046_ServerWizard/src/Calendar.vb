@@ -124,6 +124,7 @@ Imports wellevex
                     End If
                 End If
             Next
+            If TestMode Then Return foundAppontment
             ' This compares references, so listeners are told only when a different instance
             ' becomes current.
             If _CurrentAppointment IsNot foundAppontment Then
@@ -156,7 +157,7 @@ Imports wellevex
                     If Test_Appointment(TestTime, True) IsNot Nothing Then Exit Do
                 Loop Until CurrentDayMinutes >= MaxTimeMinutes
 
-                If CurrentDayMinutes >= MaxTimeMinutes Then Return Nothing
+                If Test_Appointment(TestTime, True) Is Nothing Then Return Nothing
                 CurrentAppointment = Test_Appointment(TestTime, True)
             End If
 
@@ -172,7 +173,7 @@ Imports wellevex
 
             Return tmpNextAppontment
         Catch ex As Exception
-            Return Nothing
+            Throw New Exception("Next appointment exception", ex)
         End Try
     End Function
 
