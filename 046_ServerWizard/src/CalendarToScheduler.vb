@@ -1434,8 +1434,10 @@ Public Module CalendarToScheduler
     ''' </summary>
     Private Sub UpdateSkillVIPFilters()
         Dim vipfiltlList = New List(Of Struct_SkillVIPClassFilter)
+        Dim vipReadComplete As Boolean = False
+        Dim vipMigrated As Boolean = False
         Try
-            Dim mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
+            Using mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
             mySqlConnection.Open()
             If mySqlConnection.State = ConnectionState.Open Then
                 Dim sqlCommand = New SqlClient.SqlCommand("Select * from SkillVIPs", mySqlConnection)
@@ -1487,9 +1489,11 @@ Public Module CalendarToScheduler
                         vipfiltlList.Add(skillFilter)
                     End If
                 End While
+                vipReadComplete = True
                 mySqlConnection.Close()
             End If
             mySqlConnection.Dispose()
+            End Using
 
 
             'New DB Probleme beim weg schreiben alter Tabellen ID(No longer unused)! Daher lösche ich
@@ -1498,35 +1502,25 @@ Public Module CalendarToScheduler
             WriteInfo(e.ToString)
         End Try
 
-        ' Each step has its own Try, so the delete runs even when reading stopped early. Rows not
-        ' collected by then are not inserted again.
+        ' The delete and the inserts share one transaction and run only after a complete read, so
+        ' a failure in either step leaves the table as it was.
+        If vipReadComplete Then
         Try
 
             ' Deletes every SkillVIPs row; only those in vipfiltlList are inserted again.
-            Dim mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
+            Using mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
             mySqlConnection.Open()
             If mySqlConnection.State = ConnectionState.Open Then
-                Dim sqlCommand = New SqlClient.SqlCommand("Delete from SkillVIPs", mySqlConnection)
+                Dim sqlTransaction = mySqlConnection.BeginTransaction()
+                Dim sqlCommand = New SqlClient.SqlCommand("Delete from SkillVIPs", mySqlConnection, sqlTransaction)
                 WriteInfo(sqlCommand.CommandText)
 
                 sqlCommand.ExecuteNonQuery()
-            End If
-            mySqlConnection.Close()
-            mySqlConnection.Dispose()
-
-        Catch e As Exception
-            WriteInfo(e.ToString)
-        End Try
-
-        Try
-            Dim mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
-            mySqlConnection.Open()
-            If mySqlConnection.State = ConnectionState.Open Then
 
                 For Each _vipfiltl In vipfiltlList
                     ' Rows keep their old ID and SkillID. AppliesTo is stored as protobuf bytes of
                     ' the ChannelType to Boolean map.
-                    Dim sqlCommand = New SqlClient.SqlCommand("Insert into SkillVIPs (ID,SkillID,VIPNumber,AppliesTo) Values(@ID,@SkillID,@VIPNumber,@AppliesTo)", mySqlConnection)
+                    sqlCommand = New SqlClient.SqlCommand("Insert into SkillVIPs (ID,SkillID,VIPNumber,AppliesTo) Values(@ID,@SkillID,@VIPNumber,@AppliesTo)", mySqlConnection, sqlTransaction)
                     sqlCommand.Parameters.Add("ID", SqlDbType.Int)
                     sqlCommand.Parameters("ID").Value = _vipfiltl.ID
                     sqlCommand.Parameters.Add("SkillID", SqlDbType.Int)
@@ -1539,16 +1533,22 @@ Public Module CalendarToScheduler
                     WriteInfo(sqlCommand.CommandText)
                     sqlCommand.ExecuteNonQuery()
                 Next
+                sqlTransaction.Commit()
+                vipMigrated = True
 
             End If
             mySqlConnection.Close()
             mySqlConnection.Dispose()
+            End Using
 
         Catch e As Exception
             WriteInfo(e.ToString)
         End Try
+        End If
 
         ' Each drop has its own Try, so a column that is already gone does not stop the others.
+        ' The old columns are dropped only after the rows were written again.
+        If vipMigrated Then
         Try
             Dim mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
             mySqlConnection.Open()
@@ -1579,18 +1579,21 @@ Public Module CalendarToScheduler
         Catch e As Exception
             WriteInfo(e.ToString)
         End Try
+        End If
 
     End Sub
 
     ''' <summary>
     ''' Same four steps as UpdateSkillVIPFilters, applied to SkillPhones with PhoneNumber in place
-    ''' of VIPNumber. The read, delete, insert and drop steps each have their own Try, so the delete
-    ''' runs even after a failed read.
+    ''' of VIPNumber. The delete and the inserts share one transaction and run only after a complete
+    ''' read.
     ''' </summary>
     Private Sub UpdateSkillContactFilter()
         Dim phonefilterlist = New List(Of Struct_SkillConversationClassFilter)
+        Dim phoneReadComplete As Boolean = False
+        Dim phoneMigrated As Boolean = False
         Try
-            Dim mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
+            Using mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
             mySqlConnection.Open()
             If mySqlConnection.State = ConnectionState.Open Then
                 Dim sqlCommand = New SqlClient.SqlCommand("Select * from SkillPhones", mySqlConnection)
@@ -1638,37 +1641,31 @@ Public Module CalendarToScheduler
                         phonefilterlist.Add(phonefilter)
                     End If
                 End While
+                phoneReadComplete = True
                 mySqlConnection.Close()
             End If
             mySqlConnection.Dispose()
+            End Using
 
         Catch e As Exception
             WriteInfo(e.ToString)
         End Try
 
+        If phoneReadComplete Then
         Try
             ' Deletes every SkillPhones row; only those in phonefilterlist are inserted again.
-            Dim mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
+            ' The delete and the inserts share one transaction.
+            Using mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
             mySqlConnection.Open()
             If mySqlConnection.State = ConnectionState.Open Then
-                Dim sqlCommand = New SqlClient.SqlCommand("Delete from SkillPhones", mySqlConnection)
+                Dim sqlTransaction = mySqlConnection.BeginTransaction()
+                Dim sqlCommand = New SqlClient.SqlCommand("Delete from SkillPhones", mySqlConnection, sqlTransaction)
                 WriteInfo(sqlCommand.CommandText)
 
                 sqlCommand.ExecuteNonQuery()
-            End If
-            mySqlConnection.Close()
-            mySqlConnection.Dispose()
-        Catch e As Exception
-            WriteInfo(e.ToString)
-        End Try
-
-        Try
-            Dim mySqlConnection As New SqlClient.SqlConnection(_mySqlConnectionString)
-            mySqlConnection.Open()
-            If mySqlConnection.State = ConnectionState.Open Then
 
                 For Each _vipfiltl In phonefilterlist
-                    Dim sqlCommand = New SqlClient.SqlCommand("Insert into SkillPhones (ID,SkillID,PhoneNumber,AppliesTo) Values(@ID,@SkillID,@PhoneNumber,@AppliesTo)", mySqlConnection)
+                    sqlCommand = New SqlClient.SqlCommand("Insert into SkillPhones (ID,SkillID,PhoneNumber,AppliesTo) Values(@ID,@SkillID,@PhoneNumber,@AppliesTo)", mySqlConnection, sqlTransaction)
                     sqlCommand.Parameters.Add("ID", SqlDbType.Int)
                     sqlCommand.Parameters("ID").Value = _vipfiltl.ID
                     sqlCommand.Parameters.Add("SkillID", SqlDbType.Int)
@@ -1681,15 +1678,20 @@ Public Module CalendarToScheduler
                     WriteInfo(sqlCommand.CommandText)
                     sqlCommand.ExecuteNonQuery()
                 Next
+                sqlTransaction.Commit()
+                phoneMigrated = True
 
             End If
             mySqlConnection.Close()
             mySqlConnection.Dispose()
+            End Using
 
         Catch e As Exception
             WriteInfo(e.ToString)
         End Try
+        End If
 
+        If phoneMigrated Then
         Try
             ' Each column is dropped in its own Try, so one missing column does not stop the
             ' others.
@@ -1722,6 +1724,7 @@ Public Module CalendarToScheduler
         Catch e As Exception
             WriteInfo(e.ToString)
         End Try
+        End If
     End Sub
 
 #End Region
