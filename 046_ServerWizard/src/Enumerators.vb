@@ -69,9 +69,11 @@ Public Module Enumerators
         May = &H5
         June = &H6
         July = &H7
-        October = &H8
-        November = &H9
-        December = &HA
+        August = &H8
+        September = &H9
+        October = &HA
+        November = &HB
+        December = &HC
     End Enum
 #End Region
 End Module
