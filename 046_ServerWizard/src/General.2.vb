@@ -26,7 +26,7 @@ Public Module General
                 If (ForCreate) Then
                     ' ForCreate targets master so the login can be tested before the product
                     ' database exists.
-                    connectionString = String.Format("Server={0};Initial Catalog={1};UID={2};PWD={3}", myCCMsSqlServerSetupData.SQLServers.Text, "master", myCCMsSqlServerSetupData.UserName.Text.Trim, myCCMsSqlServerSetupData.Password.Text.Trim)
+                    connectionString = String.Format("Server={0};Initial Catalog={1};UID={2};PWD={3}", myCCMsSqlServerSetupData.SQLServers.Text, "master", myCCMsSqlServerSetupData.UserName.Text.Trim, QuoteConnectionValue(myCCMsSqlServerSetupData.Password.Text.Trim))
                     ' Only the masked form is logged. The returned string still holds the real
                     ' password.
                     WriteInfo(HidePassword(connectionString))
@@ -34,7 +34,7 @@ Public Module General
                 Else
                     ' If no database is selected, CStr gives Nothing and Trim throws. The catch
                     ' logs it and the function returns String.Empty.
-                    connectionString = String.Format("Server={0};Initial Catalog={1};UID={2};PWD={3}", myCCMsSqlServerSetupData.SQLServers.Text, CStr(myCCMsSqlServerSetupData.DataBaseNameComboBox.SelectedItem).Trim, myCCMsSqlServerSetupData.UserName.Text.Trim, myCCMsSqlServerSetupData.Password.Text.Trim)
+                    connectionString = String.Format("Server={0};Initial Catalog={1};UID={2};PWD={3}", myCCMsSqlServerSetupData.SQLServers.Text, CStr(myCCMsSqlServerSetupData.DataBaseNameComboBox.SelectedItem).Trim, myCCMsSqlServerSetupData.UserName.Text.Trim, QuoteConnectionValue(myCCMsSqlServerSetupData.Password.Text.Trim))
                     WriteInfo(HidePassword(connectionString))
                     Return connectionString
                 End If
@@ -61,11 +61,11 @@ Public Module General
             Dim connectionString As String
             If monitoringMsSqlServerSetupData.UseSQLLoginCheckBox.Checked Then
                 If (ForCreate) Then
-                    connectionString = String.Format("Server={0};Initial Catalog={1};UID={2};PWD={3}", monitoringMsSqlServerSetupData.SQLServers.Text, "master", monitoringMsSqlServerSetupData.UserName.Text.Trim, monitoringMsSqlServerSetupData.Password.Text.Trim)
+                    connectionString = String.Format("Server={0};Initial Catalog={1};UID={2};PWD={3}", monitoringMsSqlServerSetupData.SQLServers.Text, "master", monitoringMsSqlServerSetupData.UserName.Text.Trim, QuoteConnectionValue(monitoringMsSqlServerSetupData.Password.Text.Trim))
                     WriteInfo(HidePassword(connectionString))
                     Return connectionString
                 Else
-                    connectionString = String.Format("Server={0};Initial Catalog={1};UID={2};PWD={3}", monitoringMsSqlServerSetupData.SQLServers.Text, CStr(monitoringMsSqlServerSetupData.DataBaseNameComboBox.SelectedItem).Trim, monitoringMsSqlServerSetupData.UserName.Text.Trim, monitoringMsSqlServerSetupData.Password.Text.Trim)
+                    connectionString = String.Format("Server={0};Initial Catalog={1};UID={2};PWD={3}", monitoringMsSqlServerSetupData.SQLServers.Text, CStr(monitoringMsSqlServerSetupData.DataBaseNameComboBox.SelectedItem).Trim, monitoringMsSqlServerSetupData.UserName.Text.Trim, QuoteConnectionValue(monitoringMsSqlServerSetupData.Password.Text.Trim))
                     WriteInfo(HidePassword(connectionString))
                     Return connectionString
                 End If
@@ -84,6 +84,10 @@ Public Module General
             WriteInfo(ex.ToString)
         End Try
         Return String.Empty
+    End Function
+
+    Private Function QuoteConnectionValue(value As String) As String
+        Return """" & value.Replace("""", """""") & """"
     End Function
 
     Private Function HidePassword(connectionString As String) As String
@@ -146,6 +150,8 @@ Public Module General
         Catch ex As Exception
             WriteInfo(ex.ToString)
             Ok = False
+        Finally
+            SQLCon.Dispose()
         End Try
         ' Success or failure is shown on the server field through InvokeIfRequired, because the
         ' check may run off the UI thread. A later success clears an earlier error.
@@ -177,6 +183,8 @@ Public Module General
         Catch ex As Exception
             WriteInfo(ex.ToString)
             Ok = False
+        Finally
+            SqlCon.Dispose()
         End Try
 
         monitoringMsSqlServerSetupData.InvokeIfRequired(
