@@ -46,6 +46,7 @@ Public Module Helper
             ' Fill appends rows, or merges them when a key is defined. Clearing first keeps rows
             ' deleted in the database from lingering in the cache.
             Agent_Table.Clear()
+            AllAgentIDs.Clear()
             Agent_DataAdapter.Fill(Agent_Table)
 
             For Each R As DataRow In Agent_Table.Rows
