@@ -14,6 +14,9 @@ Public Class MonitoringDataBaseConfigurator
   End Property
 
   Private Sub RadioGroup1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles DatabaseTypeRadioButton.SelectedIndexChanged
+    Do While PanelControl1.Controls.Count > 0
+      PanelControl1.Controls(0).Dispose()
+    Loop
     PanelControl1.Controls.Clear()
 
     ' Indexes follow the designer's item order, 0 for MS Sql Server and 1 for PostgreSQL, not the
