@@ -35,6 +35,7 @@ Public Class ServerWizardForm
     Private serverManager As New Wizard.Helper.ServiceManager("wellevex.Tickets.Service.exe")
     Private waitForSQLUpdates As New AutoResetEvent(False)
     Private _isNewInstall As Boolean = False
+    Private _finishStarted As Boolean = False
 
     Private waitTime As New AutoResetEvent(False)
     Private SQLRuntimStop As Boolean = False
@@ -126,13 +127,14 @@ Public Class ServerWizardForm
             ' the next page, and that page's block has already been passed in this click, so
             ' one click moves forward exactly one page. Reversing the order would let a page
             ' just shown run its own check, such as CheckSQLLogin, in the same click.
-            If HostPanel.Controls.Contains(MyFinish) Then
+            If HostPanel.Controls.Contains(MyFinish) AndAlso Not _finishStarted Then
                 General.WriteInfo("-----> Reached Finish up")
                 CommandsCountProgressbar.LookAndFeel.SetSkinStyle("Whiteprint")
                 CommandsCountProgressbar.Visible = True
                 NextButton.Enabled = False
                 BackButton.Enabled = False
                 ' Finish runs on a pool thread, so its UI updates go through InvokeIfRequired.
+                _finishStarted = True
                 Task.Factory.StartNew(AddressOf Finish)
                 NextButton.Enabled = True
                 BackButton.Enabled = True
@@ -714,12 +716,13 @@ Public Class ServerWizardForm
     Private Function GetScript(ScriptName As String) As String
         Try
             Dim AsmBlub As Assembly = Assembly.GetExecutingAssembly()
-            Dim Rd As New StreamReader(ScriptName)
+            Using Rd As New StreamReader(ScriptName)
 
-            With Rd
+                With Rd
 
-                Return .ReadToEnd()
-            End With
+                    Return .ReadToEnd()
+                End With
+            End Using
 
         Catch ex As Exception
             WriteInfo(ex.ToString)
@@ -848,7 +851,7 @@ Public Class ServerWizardForm
                 End Try
 
                 Try
-                    SqlCmd.CommandText = String.Format("sp_addrolemember dbcreator, [{0}]", MyUsers.SelectedUser)
+                    SqlCmd.CommandText = String.Format("sp_addsrvrolemember [{0}\{1}], dbcreator", MyUsers.SelectedDomain, MyUsers.SelectedUser)
                     General.WriteInfo(SqlCmd.CommandText)
                     SqlCmd.ExecuteNonQuery()
                 Catch ex As Exception
@@ -1600,7 +1603,7 @@ Public Class ServerWizardForm
             WriteInfo(ex.ToString)
         End Try
         Try
-            Dim MyCon As New SqlConnection(SQLConnectionString(False))
+            Using MyCon As New SqlConnection(SQLConnectionString(False))
             MyCon.Open()
             If MyCon.State = ConnectionState.Open Then
                 With PBXClusterMember
@@ -1624,6 +1627,7 @@ Public Class ServerWizardForm
                     CreateCommand.ExecuteNonQuery()
                 End With
             End If
+            End Using
         Catch ex As Exception
             WriteInfo(ex.ToString)
         End Try
@@ -1790,7 +1794,7 @@ Public Class ServerWizardForm
 
     Function ServerPath(Optional ReRead As Boolean = False) As String
         Try
-            Dim S As String = Application.StartupPath
+            Dim S As String = _Path
             If _Path = String.Empty Or ReRead = True Then
                 Dim OptionsKey As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Server").OpenSubKey("Current").OpenSubKey("Options")
                 S = CStr(OptionsKey.GetValue("Path"))
