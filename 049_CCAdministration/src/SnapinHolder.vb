@@ -155,6 +155,9 @@ Public Class SnapinHolder
         Finally
             Try
                 MyBase.OnShutdown(status)
+                If components IsNot Nothing Then
+                    components.Dispose()
+                End If
                 Dim Current = Process.GetCurrentProcess()
                 ' Ends the whole MMC host process, not just this snap-in. It must stay after
                 ' MyBase.OnShutdown so the base shutdown finishes first; nothing placed after
