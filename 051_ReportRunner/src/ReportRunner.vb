@@ -29,8 +29,7 @@ Public Module ReportGeneral
     ''' </remarks>
     Public Function CreateFile(ByVal Report As Struct_CrystalReport) As String
         ' Only the definition itself is checked here. A missing SerializedReportFile is caught
-        ' inside ReportFilePath, which then returns an empty string, and the write fails on that
-        ' path.
+        ' inside ReportFilePath, which traces the error and throws it on to the caller.
         If Not Report Is Nothing Then
             Dim FullTempReportFilePath As String = ReportFilePath(Report)
             ' Existing bytes are overwritten, not appended. Definitions with the same ID share one
@@ -68,6 +67,7 @@ Try
         End If
 Catch exc As Exception
     Trace.Error(exc)
+    Throw
 End Try
         Return String.Empty
     End Function
@@ -87,6 +87,7 @@ Try
         End If
 Catch exc As Exception
     Trace.Error(exc)
+    Throw
 End Try
         Return String.Empty
     End Function
@@ -132,11 +133,10 @@ Public Class CrystalReportManager
         Me.ReportDefinition.DateParameters.Item("Select_Begin_Time") = StartTime
         Me.ReportDefinition.DateParameters.Item("Select_End_Time") = EndTime
         ' ExportFilePath has no extension, so one is added from the export type. For report ID 12
-        ' and a PDF export the name is Report12.PDF. If the path lookup fails, it returns an empty
-        ' string and the name is only ".PDF".
+        ' and a PDF export the name is Report12.PDF. If the path lookup fails, its error is thrown
+        ' to the caller.
         Dim ExportFileName As String = String.Format("{0}.{1}", ReportGeneral.ExportFilePath(Me.ReportDefinition), GetFileExtension(ExportType))
-        ' CreateReportDocument returns Nothing when any step fails. ExportToDisk on that result
-        ' then throws to the caller.
+        ' CreateReportDocument traces any failing step and throws its error to the caller.
         Dim Report As ReportDocument = Me.CreateReportDocument(UserName, Password, Server, Database, Culture)
         Report.ExportToDisk(ExportType, ExportFileName)
         Return ExportFileName
@@ -205,6 +205,7 @@ Public Class CrystalReportManager
             Return ReportDocument
         Catch ex As Exception
             Trace.Error(ex)
+            Throw
         End Try
         Return Nothing
     End Function
