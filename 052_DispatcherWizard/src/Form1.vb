@@ -24,6 +24,7 @@ Public Class Form1
 
     Public Sub New()
         ' Errors while setting fonts, skin or culture are ignored so the wizard still opens.
+        Dim argumentCaption As String = Nothing
         Try
             myCCControls.FormHelper.SetFontFamily()
             VellaTo.LookAndFeel.InitLookAndFeel(Application.StartupPath)
@@ -41,7 +42,7 @@ Public Class Form1
                         Case "fr-FR"
                             VellaTo.GeneralFunctions.CurrentCulture = New System.Globalization.CultureInfo("fr")
                         Case Else
-                            Me.Text = argument.ToUpper
+                            argumentCaption = argument.ToUpper
                             'reset to System-Language
                             VellaTo.GeneralFunctions.CurrentCulture = System.Threading.Thread.CurrentThread.CurrentUICulture
                     End Select
@@ -63,6 +64,7 @@ Public Class Form1
         ShowButtons(BTNStates.OnlyNext)
 
         Me.Text = wellevex.Localization.Localizer.Localize("Wizard").Replace("%P%", "myContactCenter Dispatcher")
+        If argumentCaption IsNot Nothing Then Me.Text = argumentCaption
         BTNBack.Text = wellevex.Localization.Localizer.Localize("Back")
         BTNNext.Text = wellevex.Localization.Localizer.Localize("Forward")
 
@@ -181,6 +183,7 @@ Public Class Form1
 
         End Try
         ' Cleared so the second block never works on the first key.
+        If KEY IsNot Nothing Then KEY.Close()
         KEY = Nothing
         Try
             KEY = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\T-Com\IpPbxSrv\CurrentVersion\Options", True)
@@ -196,6 +199,7 @@ Public Class Form1
         Catch ex As Exception
 
         End Try
+        If KEY IsNot Nothing Then KEY.Close()
 
 
         Call Shell("net start ""myContactCenter Dispatcher""", AppWinStyle.Hide, True)
