@@ -1,19 +1,19 @@
 Imports System.Management
 
 ''' <summary>
-''' Shared fields mean every instance reads and writes the same values.
+''' Each instance holds its own version values.
 ''' </summary>
 Public Class OSVersionInfo
-    Private Shared _Major As Integer
-    Private Shared _Minor As Integer
-    Private Shared _Build As Integer
-    Private Shared _Revision As Integer
-    Private Shared _OSVersionNumberString As String
-    Private Shared _Architecture As OSArchitecture
-    Private Shared _ProductType As OSProductType
-    Private Shared _Platform As System.PlatformID
+    Private _Major As Integer
+    Private _Minor As Integer
+    Private _Build As Integer
+    Private _Revision As Integer
+    Private _OSVersionNumberString As String
+    Private _Architecture As OSArchitecture
+    Private _ProductType As OSProductType
+    Private _Platform As System.PlatformID
 
-    Private Shared _OSVersionName As String
+    Private _OSVersionName As String
 
     Public ReadOnly Property Major As Integer
         Get
@@ -109,7 +109,7 @@ Public Class OSVersionInfo
             _Platform = Environment.OSVersion.Platform
             _Architecture = If(Environment.Is64BitOperatingSystem, OSArchitecture.x64, OSArchitecture.x86)
         End If
-        ' Runs the lookup only while Major is still 0, so later instances reuse the stored values.
+        ' Runs the lookup only while Major is still 0.
         If _Major = 0 Then
             Dim SystemDir As String = Environment.SystemDirectory
             ' The product version of kernel32.dll supplies all four version parts.
