@@ -21,6 +21,8 @@ Public Class RentaRen(Of T As Class)
     ''' </summary>
     Private WithEvents _checkTimer As System.Timers.Timer
 
+    Private ReadOnly _checkLock As New Object()
+
     ''' <summary>
     ''' Event that will be fired off when the 'current' appointment
     ''' has changed.
@@ -35,9 +37,12 @@ Public Class RentaRen(Of T As Class)
 
     <ProtoBeforeSerialization()>
     Private Sub BeforeSerialization()
-        ' Takes the snapshot just before protobuf writes member 1. If export fails this is
-        ' Nothing, and nothing is restored on load.
+        ' Takes the snapshot just before protobuf writes member 1. If export fails,
+        ' serialization stops with an error.
         Me._serialized = Me.ToICalendar()
+        If Me._serialized Is Nothing Then
+            Throw New InvalidOperationException("The appointments could not be exported.")
+        End If
     End Sub
 
     <ProtoAfterDeserialization()>
@@ -97,13 +102,14 @@ Public Class RentaRen(Of T As Class)
     ''' <param name="time">time to start searching, 'now' </param>
     ''' <returns>Appointment</returns>
     Public Function GetNextAppointment(time As Date) As Appointment
+        Dim nextApp As Appointment = Nothing
         Try
-            ' Appointments are scanned in collection order with no sorting. The first one starting
-            ' at or after time is returned.
+            ' All appointments are scanned, and the one with the earliest start at or after time
+            ' is returned.
             For Each app In AllAppointments
                 If app.IsRecurring Then
-                    Dim index As Integer = 0
-                    ' Only occurrence indices 1 through 1000 are examined. Indices that return
+                    Dim index As Integer = -1
+                    ' Only occurrence indices 0 through 1000 are examined. Indices that return
                     ' Nothing are passed over.
                     Do
                         index += 1
@@ -111,7 +117,8 @@ Public Class RentaRen(Of T As Class)
                         If Not occurance Is Nothing Then
                             ' An occurrence starting exactly at time counts as next.
                             If occurance.Start >= time Then
-                                Return occurance
+                                If nextApp Is Nothing OrElse occurance.Start < nextApp.Start Then nextApp = occurance
+                                Exit Do
                             End If
                         End If
                     Loop While index < 1000
@@ -119,7 +126,7 @@ Public Class RentaRen(Of T As Class)
 
 
                     If app.Start >= time Then
-                        Return app
+                        If nextApp Is Nothing OrElse app.Start < nextApp.Start Then nextApp = app
                     End If
                 End If
             Next
@@ -127,7 +134,7 @@ Public Class RentaRen(Of T As Class)
             TraceObjects.DefaultTrace.Error(ex)
         End Try
 
-        Return Nothing
+        Return nextApp
     End Function
 
     Public ReadOnly Property HasActiveAppointment() As Boolean
@@ -248,12 +255,20 @@ Public Class RentaRen(Of T As Class)
     ''' </summary>
     Private Sub checkTimer_Elapsed(sender As Object, e As ElapsedEventArgs) Handles _checkTimer.Elapsed
         Try
-            Dim app = Me.GetAppointment()
-            ' Fires on any change in the active appointment, including to or from none. When none
-            ' is active, the data passed is Nothing.
-            If Not Me.AppointmentsAreEqual(_currentAppointment, app) Then
-                _currentAppointment = app
-                RaiseEvent OnAppointmentDataChanged(Me, Me.CurrentAppointmentData)
+            Dim changed As Boolean = False
+            Dim data As T = Nothing
+            SyncLock _checkLock
+                Dim app = Me.GetAppointment()
+                ' Fires on any change in the active appointment, including to or from none. When none
+                ' is active, the data passed is Nothing.
+                If Not Me.AppointmentsAreEqual(_currentAppointment, app) Then
+                    _currentAppointment = app
+                    data = Me.CurrentAppointmentData
+                    changed = True
+                End If
+            End SyncLock
+            If changed Then
+                RaiseEvent OnAppointmentDataChanged(Me, data)
             End If
         Catch ex As Exception
             TraceObjects.DefaultTrace.Error(ex)
@@ -277,8 +292,10 @@ Public Class RentaRen(Of T As Class)
             ' scheduled.
             If appointment_A Is Nothing And appointment_B Is Nothing Then Return True
             If appointment_A Is Nothing OrElse appointment_B Is Nothing Then Return False
-            ' Equality is decided by RecurrenceIndex alone. No other property is compared.
-            If appointment_A.RecurrenceIndex = appointment_B.RecurrenceIndex Then Return True
+            ' The same appointment, or occurrences of the same pattern with the same RecurrenceIndex,
+            ' count as equal.
+            If appointment_A Is appointment_B Then Return True
+            If appointment_A.RecurrencePattern IsNot Nothing AndAlso appointment_A.RecurrencePattern Is appointment_B.RecurrencePattern AndAlso appointment_A.RecurrenceIndex = appointment_B.RecurrenceIndex Then Return True
 
             Return False
         Catch ex As Exception
@@ -292,6 +309,15 @@ Public Class RentaRen(Of T As Class)
         ' Re-runs the check immediately when appointments change, without waiting for the next
         ' tick.
         checkTimer_Elapsed(Nothing, Nothing)
+    End Sub
+
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing AndAlso _checkTimer IsNot Nothing Then
+            _checkTimer.Stop()
+            _checkTimer.Dispose()
+            _checkTimer = Nothing
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class

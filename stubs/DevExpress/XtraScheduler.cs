@@ -149,6 +149,8 @@ namespace DevExpress.XtraScheduler
         public RecurrenceInfo RecurrenceInfo { get; private set; }
         /// <summary>Zero-based position of an occurrence in its series; -1 for other appointments.</summary>
         public int RecurrenceIndex { get; private set; } = -1;
+        /// <summary>The pattern an occurrence belongs to; null for other appointments.</summary>
+        public Appointment RecurrencePattern { get; private set; }
         public bool IsRecurring => Type != AppointmentType.Normal;
 
         public DateTime Start { get { return allDay ? start.Date : start; } set { start = value; Changed(); } }
@@ -188,7 +190,7 @@ namespace DevExpress.XtraScheduler
             var o = new Appointment(AppointmentType.Occurrence)
             {
                 start = at, duration = End - Start, allDay = allDay, subject = subject, description = description,
-                RecurrenceIndex = index, Id = Id, CustomFields = CustomFields
+                RecurrenceIndex = index, Id = Id, CustomFields = CustomFields, RecurrencePattern = this
             };
             o.RecurrenceInfo = RecurrenceInfo;
             return o;
