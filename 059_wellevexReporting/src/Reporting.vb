@@ -233,20 +233,19 @@ Public Class Reporting
 
     ''' <summary>
     ''' Writes the .rpt file from Report.SerializedReportFile on every call, then makes sure
-    ''' ReportDocument is loaded. An existing document is dropped only when its FilePath is empty or
-    ''' reading it throws. Reload or a missing FileName loads a new one.
+    ''' ReportDocument is loaded. An existing document is dropped when its FilePath is empty or
+    ''' differs from the written file, or reading it throws. Reload or a missing FileName loads a
+    ''' new one.
     ''' </summary>
     Public Sub PrepareReportDocument(Reload As Boolean)
         Try
             Dim ReportFile As String = CreateFile(Report?.SerializedReportFile)
             If ReportDocument IsNot Nothing Then
                 Try
-                    If String.IsNullOrEmpty(ReportDocument.FilePath) Then
-                        If String.IsNullOrEmpty(ReportDocument.FilePath) OrElse ReportDocument.FilePath <> ReportFile Then
-                            ReportDocument.Close()
-                            ReportDocument.Dispose()
-                            ReportDocument = Nothing
-                        End If
+                    If String.IsNullOrEmpty(ReportDocument.FilePath) OrElse ReportDocument.FilePath <> ReportFile Then
+                        ReportDocument.Close()
+                        ReportDocument.Dispose()
+                        ReportDocument = Nothing
                     End If
                 Catch ex As Exception
                     ReportDocument.Close()
@@ -257,6 +256,10 @@ Public Class Reporting
             ' Loads from the file written above. If CreateFile failed, ReportFile is empty and the
             ' load fails into the Catch.
             If ReportDocument Is Nothing Or Reload OrElse ReportDocument.FileName Is Nothing Then
+                If ReportDocument IsNot Nothing Then
+                    ReportDocument.Close()
+                    ReportDocument.Dispose()
+                End If
                 ReportDocument = New ReportDocument
                 ReportDocument.Load(ReportFile)
             End If
@@ -312,8 +315,8 @@ Public Class Reporting
                     End Try
                 End Sub)
 
-            ' Detaches ChangeHandler from the Validated event of the controls tracked so far,
-            ' before new rows are built.
+            ' Detaches ChangeHandler from the controls tracked so far and forgets them, before new
+            ' rows are built.
             RemoveHandlers()
             PrepareReportDocument(Reload)
             ' ReportDocument is Nothing here if PrepareReportDocument failed. The exception then
@@ -821,7 +824,7 @@ Public Class Reporting
                                 End If
                                 ' Runs before this row joins ParameterPanel, so only rows built
                                 ' earlier are checked.
-                                Group_Time_Count_TextChanged(Me, New EventArgs)
+                                InvokeIfRequired(Me, Sub() Group_Time_Count_TextChanged(Me, New EventArgs))
                                 ControlObject = ResultBox
                             Else
                                 InvokeIfRequired(Me, Sub()
@@ -1141,7 +1144,12 @@ Public Class Reporting
                      With CrystalReportViewer
                          .Visible = True
                          .EnableRefresh = False
+                         Dim PreviousSource As ReportDocument = TryCast(.ReportSource, ReportDocument)
                          .ReportSource = CreatedReportDocument
+                         If PreviousSource IsNot Nothing AndAlso PreviousSource IsNot CreatedReportDocument Then
+                             PreviousSource.Close()
+                             PreviousSource.Dispose()
+                         End If
                          .Visible = True
                          .Zoom(1)
                      End With
@@ -1194,20 +1202,23 @@ Public Class Reporting
     Public Function CreateReport(ByVal StartTime As Date, ByVal EndTime As Date, ByVal ExportFormatType As ExportFormatType) As String
         Try
             ' #12:00:00 AM# is the default Date value, so a caller passing New Date gets the times
-            ' stored under "Select_Begin_Time" and "Select_End_Time". With the dictionary created
-            ' in _RenderReport this lookup is case-sensitive, while the parameter match below
-            ' ignores case. Report.DateParameters must not be Nothing here, or the call fails and
-            ' raises ReportCreationFailed.
-            If StartTime = #12:00:00 AM# AndAlso Report.DateParameters.ContainsKey("Select_Begin_Time") Then
-                StartTime = Report.DateParameters("Select_Begin_Time")
+            ' stored under "Select_Begin_Time" and "Select_End_Time". These keys are matched
+            ' ignoring case, like the parameter match below. Report.DateParameters must not be
+            ' Nothing here, or the call fails and raises ReportCreationFailed.
+            If StartTime = #12:00:00 AM# AndAlso Report.DateParameters.Keys.Any(Function(k) String.Equals(k, "Select_Begin_Time", StringComparison.OrdinalIgnoreCase)) Then
+                StartTime = Report.DateParameters.First(Function(p) String.Equals(p.Key, "Select_Begin_Time", StringComparison.OrdinalIgnoreCase)).Value
                 Trace.Info("Start time extracted from Parameters")
             End If
-            If EndTime = #12:00:00 AM# AndAlso Report.DateParameters.ContainsKey("Select_End_Time") Then
-                EndTime = Report.DateParameters("Select_End_Time")
+            If EndTime = #12:00:00 AM# AndAlso Report.DateParameters.Keys.Any(Function(k) String.Equals(k, "Select_End_Time", StringComparison.OrdinalIgnoreCase)) Then
+                EndTime = Report.DateParameters.First(Function(p) String.Equals(p.Key, "Select_End_Time", StringComparison.OrdinalIgnoreCase)).Value
                 Trace.Info("End time extracted from Parameters")
 
             End If
             Trace.Info("Render Report ", Me.Name, "(", Report.Name, ") StartTime = ", StartTime, ", EndTime = ", EndTime)
+            If ReportDocument IsNot Nothing Then
+                ReportDocument.Close()
+                ReportDocument.Dispose()
+            End If
             ReportDocument = New ReportDocument
             Trace.Info("Render Report ", Me.Name, "(", Report.Name, ") Report Document created")
             Dim ReportFile As String = GetFileName()
@@ -1243,7 +1254,7 @@ Public Class Reporting
                     If ReportParameter.Name IsNot Nothing Then
                         Trace.Info("Render Report ", Me.Name, "(", Report.ID, ") Parameter: ", ReportParameter.Name, " with type ", ReportParameter.ParameterValueType)
                         ' Each parameter is set inside its own Try. An exception from one is
-                        ' dropped without tracing, and the loop carries on with the next.
+                        ' traced, and the loop carries on with the next.
                         Try
                             Select Case ReportParameter.ParameterValueType
                                 Case ParameterValueKind.BooleanParameter
@@ -1261,7 +1272,7 @@ Public Class Reporting
                                     ' Only a parameter named exactly Select_Begin_Time or
                                     ' Select_End_Time, in any case, takes StartTime or EndTime.
                                     ' Other date parameters read Report.DateParameters. A missing
-                                    ' key there throws into the empty Catch, so that parameter is
+                                    ' key there throws into the Catch, so that parameter is
                                     ' left unset.
                                     If ReportParameter.Name.ToUpper = ("SELECT_BEGIN_TIME") Then
                                         Call TraceParam(ReportParameter, StartTime, Report)
@@ -1324,7 +1335,7 @@ Public Class Reporting
                                     ReportDocument.SetParameterValue(ReportParameter.Name, Report.Parameters(ReportParameter.Name))
                             End Select
                         Catch ex As Exception
-
+                            Trace.Error(ex)
                         End Try
                     End If
                 Next
@@ -1408,6 +1419,7 @@ Public Class Reporting
                 ' later loads the exported copy, not this document.
                 ReportDocument.Close()
                 ReportDocument.Dispose()
+                ReportDocument = Nothing
                 Trace.Info("Report ", Me.Name, "(", Report.ID, ") Exported file to ", ExportedFile)
                 Return ExportedFile
             Else
@@ -1415,6 +1427,15 @@ Public Class Reporting
             End If
         Catch ex As Exception
             Trace.Error(ex)
+            Try
+                If ReportDocument IsNot Nothing Then
+                    ReportDocument.Close()
+                    ReportDocument.Dispose()
+                    ReportDocument = Nothing
+                End If
+            Catch ex2 As Exception
+                Trace.Error(ex2)
+            End Try
             RaiseEvent ReportCreationFailed()
         End Try
         Return String.Empty
@@ -1444,7 +1465,7 @@ Public Class Reporting
     End Sub
 
     ''' <summary>
-    ''' Holds every control passed to AddChangeHandler, across rebuilds of the rows.
+    ''' Holds every control passed to AddChangeHandler since the rows were last rebuilt.
     ''' </summary>
     Private HandlerList As New List(Of Control)
     Private Sub AddChangeHandler(ByVal HandlerControl As Control)
@@ -1480,13 +1501,29 @@ Public Class Reporting
     End Sub
 
     ''' <summary>
-    ''' Detaches ChangeHandler from Validated on every tracked control.
+    ''' Detaches ChangeHandler from the event each tracked control was given, then clears the list.
     ''' </summary>
     Private Sub RemoveHandlers()
         Try
             For Each HandlerControl In HandlerList
-                RemoveHandler HandlerControl.Validated, AddressOf ChangeHandler
+                Select Case HandlerControl.GetType
+                    Case GetType(ListBoxControl)
+                        RemoveHandler CType(HandlerControl, ListBoxControl).SelectedIndexChanged, AddressOf ChangeHandler
+                    Case GetType(ComboBoxEdit)
+                        RemoveHandler CType(HandlerControl, ComboBoxEdit).SelectedIndexChanged, AddressOf ChangeHandler
+                    Case GetType(CheckEdit)
+                        RemoveHandler CType(HandlerControl, CheckEdit).CheckedChanged, AddressOf ChangeHandler
+                    Case GetType(DateEdit)
+                        RemoveHandler CType(HandlerControl, DateEdit).EditValueChanged, AddressOf ChangeHandler
+                    Case GetType(TimeEdit)
+                        RemoveHandler CType(HandlerControl, TimeEdit).EditValueChanged, AddressOf ChangeHandler
+                    Case GetType(TextEdit)
+                        RemoveHandler CType(HandlerControl, TextEdit).EditValueChanged, AddressOf ChangeHandler
+                    Case Else
+                        RemoveHandler HandlerControl.Validated, AddressOf ChangeHandler
+                End Select
             Next
+            HandlerList.Clear()
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -1681,7 +1718,7 @@ Public Class Reporting
                                         TextObjectItem.Color = GetSpecificColor(ElementType.Report, ColorLocation.Front)
                                     ElseIf ReportArea.Kind = AreaSectionKind.PageHeader Or ReportArea.Kind = AreaSectionKind.PageFooter Then
                                         TextObjectItem.Color = GetSpecificColor(ElementType.Page, ColorLocation.Front)
-                                    ElseIf ReportArea.Kind = AreaSectionKind.ReportHeader Or ReportArea.Kind = AreaSectionKind.ReportFooter Then
+                                    ElseIf CInt(ReportArea.Kind) = 255 Then
                                         TextObjectItem.Color = GetSpecificColor(ElementType.WholeReport, ColorLocation.Front)
                                     Else
                                         TextObjectItem.Color = Color.Black
@@ -1706,7 +1743,7 @@ Public Class Reporting
                                             FieldObjectItem.Color = GetSpecificColor(ElementType.Report, ColorLocation.Front)
                                         ElseIf ReportArea.Kind = AreaSectionKind.PageHeader Or ReportArea.Kind = AreaSectionKind.PageFooter Then
                                             FieldObjectItem.Color = GetSpecificColor(ElementType.Page, ColorLocation.Front)
-                                        ElseIf ReportArea.Kind = AreaSectionKind.ReportHeader Or ReportArea.Kind = AreaSectionKind.ReportFooter Then
+                                        ElseIf CInt(ReportArea.Kind) = 255 Then
                                             FieldObjectItem.Color = GetSpecificColor(ElementType.WholeReport, ColorLocation.Front)
                                         Else
                                             FieldObjectItem.Color = Color.Black
@@ -1886,7 +1923,7 @@ Public Class Reporting
         DD.Y = 0.2126729 * CDbl(Col.R) + 0.7151522 * CDbl(Col.G) + 0.072175 * CDbl(Col.B)
         DD.Z = 0.0193339 * CDbl(Col.R) + 0.119192 * CDbl(Col.G) + 0.9503041 * CDbl(Col.B)
         Dim Res As New CIELab
-        Res.L = 1.16 * ((DD.Y / Yn) ^ (1 / 3)) - 16
+        Res.L = 116 * ((DD.Y / Yn) ^ (1 / 3)) - 16
         Res.a = 500 * (((DD.X / Xn) ^ (1 / 3)) - ((DD.Y / Yn) ^ (1 / 3)))
         Res.b = 200 * (((DD.Y / Yn) ^ (1 / 3)) - ((DD.Z / Zn) ^ (1 / 3)))
         Return Res
@@ -1926,11 +1963,12 @@ Public Class Reporting
 
     Private Function GetPixelColor(ByVal Image As Image) As Color
         Try
-            Dim map As Bitmap = New Bitmap(Image)
-            ' Reads the pixel at (1,1). An image smaller than 2 by 2 throws, and black is
-            ' returned.
-            Dim col As Color = map.GetPixel(1, 1)
-            Return col
+            Using map As Bitmap = New Bitmap(Image)
+                ' Reads the pixel at (1,1). An image smaller than 2 by 2 throws, and black is
+                ' returned.
+                Dim col As Color = map.GetPixel(1, 1)
+                Return col
+            End Using
         Catch ex As Exception
             Trace.Error(ex)
         End Try
