@@ -644,12 +644,12 @@ Public Class ACD
                 ' Texts of 10 characters or fewer after trimming are ignored: "Timeout!" (8) is
                 ' dropped, while "CallID is ZERO" (14) is kept.
                 If (Not String.IsNullOrEmpty(Value) AndAlso Value.Trim.Length > 10) Then
-                    ' The first text is stored as is. Each later one is appended to it, followed
-                    ' by a line break.
+                    ' The first text is stored as is. Each later one is appended to it after a
+                    ' line break.
                     If String.IsNullOrEmpty(Me.m_HasError.Trim) Then
                         Me.m_HasError = Value.Trim
                     Else
-                        Me.m_HasError += Value.Trim + Environment.NewLine
+                        Me.m_HasError += Environment.NewLine + Value.Trim
                     End If
 
                     If Not String.IsNullOrEmpty(Me.m_HasError.Trim) Then
@@ -699,9 +699,8 @@ Public Class ACD
 
             Dim VirtialQueueMsg As New MSG_InboundCall_QueueVirtually With {.VirtualQueueMode = Mode, .PhoneNumber = PhoneNumber, .CallBackStartTime = CallBackStartTime}
 
-            Me.SendMessage(VirtialQueueMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(VirtialQueueMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(VirtialQueueMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(VirtialQueueMsg)
             If (Not Me.FunctionSynchronizer(VirtialQueueMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, VirtialQueueMsg, " by TimeOut")
             Else
@@ -2051,9 +2050,8 @@ Public Class ACD
         Try
             Dim ReOpensAtMsg As New MSG_ACD_ReopensAt
             ReOpensAtMsg.ACD = Skill
-            Me.SendMessage(ReOpensAtMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(ReOpensAtMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(ReOpensAtMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(ReOpensAtMsg)
             If (Not Me.FunctionSynchronizer(ReOpensAtMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, ReOpensAtMsg, " by TimeOut")
             Else
@@ -2078,9 +2076,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask NumberOfAgents Skill(", Skill, ") Language(", Language, ") Available(", Available, ") useEscalatableAgentsOnly(", useEscalatableAgentsOnly, ")")
             Dim AVGWaitTimeMsg As New MSG_ACD_GetNumberOfAgents With {.Available = Available, .useEscalatableAgentsOnly = useEscalatableAgentsOnly, .Language = Language, .Skill = Skill}
-            Me.SendMessage(AVGWaitTimeMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(AVGWaitTimeMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(AVGWaitTimeMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(AVGWaitTimeMsg)
             If (Not Me.FunctionSynchronizer(AVGWaitTimeMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, AVGWaitTimeMsg, " by TimeOut")
             Else
@@ -2104,9 +2101,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask NumberOfCalls Skill(", Skill, ")")
             Dim AVGWaitTimeMsg As New MSG_ACD_GetNumberOfConversations With {.Skill = Skill}
-            Me.SendMessage(AVGWaitTimeMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(AVGWaitTimeMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(AVGWaitTimeMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(AVGWaitTimeMsg)
             If (Not Me.FunctionSynchronizer(AVGWaitTimeMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, AVGWaitTimeMsg, " by TimeOut")
             Else
@@ -2129,9 +2125,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask NumberOfConnectedCalls Skill(", Skill, ")")
             Dim AVGWaitTimeMsg As New MSG_ACD_GetNumberOfConnectedCalls With {.Skill = Skill}
-            Me.SendMessage(AVGWaitTimeMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(AVGWaitTimeMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(AVGWaitTimeMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(AVGWaitTimeMsg)
             If (Not Me.FunctionSynchronizer(AVGWaitTimeMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, AVGWaitTimeMsg, " by TimeOut")
             Else
@@ -2154,9 +2149,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask NumberOfWaitingCalls Skill(", Skill, ")")
             Dim AVGWaitTimeMsg As New MSG_ACD_GetNumberOfWaitingCalls With {.Skill = Skill}
-            Me.SendMessage(AVGWaitTimeMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(AVGWaitTimeMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(AVGWaitTimeMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(AVGWaitTimeMsg)
             If (Not Me.FunctionSynchronizer(AVGWaitTimeMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, AVGWaitTimeMsg, " by TimeOut")
             Else
@@ -2180,9 +2174,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask AVGWaitTime Skill(", Skill, ")")
             Dim AVGWaitTimeMsg As New MSG_ACD_GetAVGWaitTime With {.Skill = Skill}
-            Me.SendMessage(AVGWaitTimeMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(AVGWaitTimeMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(AVGWaitTimeMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(AVGWaitTimeMsg)
             If (Not Me.FunctionSynchronizer(AVGWaitTimeMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, AVGWaitTimeMsg, " by TimeOut")
             Else
@@ -2205,9 +2198,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask AVGConnectTime Skill(", Skill, ")")
             Dim AVGConnectTimeMsg As New MSG_ACD_GetAVGConnectTime With {.Skill = Skill}
-            Me.SendMessage(AVGConnectTimeMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(AVGConnectTimeMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(AVGConnectTimeMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(AVGConnectTimeMsg)
             If (Not Me.FunctionSynchronizer(AVGConnectTimeMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, AVGConnectTimeMsg, " by TimeOut")
             Else
@@ -2230,9 +2222,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask ExpectedWaitTime Skill(", Skill, ")")
             Dim ExpectedWaitTimeMsg As New MSG_ACD_GetExpectedWaitTime With {.Skill = Skill}
-            Me.SendMessage(ExpectedWaitTimeMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(ExpectedWaitTimeMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(ExpectedWaitTimeMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(ExpectedWaitTimeMsg)
             If (Not Me.FunctionSynchronizer(ExpectedWaitTimeMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, ExpectedWaitTimeMsg, " by TimeOut")
             Else
@@ -2256,9 +2247,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask NumberOfAllowedCalls Skill(", Skill, ") Language(", Language, ")")
             Dim NumberOfAllowedCallsMsg As New MSG_ACD_GetNumberOfAllowedCallsWithLanguage With {.Skill = Skill, .Language = Language}
-            Me.SendMessage(NumberOfAllowedCallsMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(NumberOfAllowedCallsMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(NumberOfAllowedCallsMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(NumberOfAllowedCallsMsg)
             If (Not Me.FunctionSynchronizer(NumberOfAllowedCallsMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, NumberOfAllowedCallsMsg, " by TimeOut")
             Else
@@ -2281,9 +2271,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask NumberOfWaitingPlaces Skill(", Skill, ")")
             Dim NumberOfWaitingPlacesMsg As New MSG_ACD_GetNumberOfWaitingPlaces With {.Skill = Skill}
-            Me.SendMessage(NumberOfWaitingPlacesMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(NumberOfWaitingPlacesMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(NumberOfWaitingPlacesMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(NumberOfWaitingPlacesMsg)
             If (Not Me.FunctionSynchronizer(NumberOfWaitingPlacesMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, NumberOfWaitingPlacesMsg, " by TimeOut")
             Else
@@ -2307,9 +2296,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask AgentAvailable Extension(", Extension, ")")
             Dim IsAgentAvailableMsg As New MSG_AgentWithExtension_IsAvailable With {.Extension = Extension}
-            Me.SendMessage(IsAgentAvailableMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(IsAgentAvailableMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(IsAgentAvailableMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(IsAgentAvailableMsg)
             If (Not Me.FunctionSynchronizer(IsAgentAvailableMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, IsAgentAvailableMsg, " by TimeOut")
             Else
@@ -2333,9 +2321,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask AgentInSkillLanguage Extension(", Extension, ") Skill(", Skill, ") Language(", Language, ")")
             Dim IsAgentInSkillLanguageMsg As New MSG_AgentWithExtension_IsInSkillLanguage With {.Skill = Skill, .Language = Language, .Extension = Extension}
-            Me.SendMessage(IsAgentInSkillLanguageMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(IsAgentInSkillLanguageMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(IsAgentInSkillLanguageMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(IsAgentInSkillLanguageMsg)
             If (Not Me.FunctionSynchronizer(IsAgentInSkillLanguageMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, IsAgentInSkillLanguageMsg, " by TimeOut")
             Else
@@ -2358,9 +2345,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask SkillOpen Skill(", Skill, ")")
             Dim IsSkillOpenMsg As New MSG_ACD_IsOpen With {.Skill = Skill}
-            Me.SendMessage(IsSkillOpenMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(IsSkillOpenMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(IsSkillOpenMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(IsSkillOpenMsg)
             If (Not Me.FunctionSynchronizer(IsSkillOpenMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, IsSkillOpenMsg, " by TimeOut")
             Else
@@ -2383,9 +2369,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask SkillCalendarOpen Skill(", Skill, ")")
             Dim IsSkillCalendarOpenMsg As New MSG_ACD_IsCalendarOpen With {.Skill = Skill}
-            Me.SendMessage(IsSkillCalendarOpenMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(IsSkillCalendarOpenMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(IsSkillCalendarOpenMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(IsSkillCalendarOpenMsg)
             If (Not Me.FunctionSynchronizer(IsSkillCalendarOpenMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, IsSkillCalendarOpenMsg, " by TimeOut")
             Else
@@ -2408,9 +2393,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask SkillHolidayOpen Skill(", Skill, ")")
             Dim IsSkillHolidayOpenMsg As New MSG_ACD_IsHolidayOpen With {.Skill = Skill}
-            Me.SendMessage(IsSkillHolidayOpenMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(IsSkillHolidayOpenMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(IsSkillHolidayOpenMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(IsSkillHolidayOpenMsg)
             If (Not Me.FunctionSynchronizer(IsSkillHolidayOpenMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, IsSkillHolidayOpenMsg, " by TimeOut")
             Else
@@ -2433,9 +2417,8 @@ Public Class ACD
             If Me.MyCall Is Nothing Then Exit Function
             GlobalElements.ECRTrace.Info(Me.TraceHead, "Ask SkillManualOpen Skill(", Skill, ")")
             Dim IsSkillManualOpenMsg As New MSG_ACD_IsManualOpen With {.Skill = Skill}
-            Me.SendMessage(IsSkillManualOpenMsg)
-
             If (Not Me.FunctionSynchronizer.ContainsKey(IsSkillManualOpenMsg.GetType)) Then Me.FunctionSynchronizer.TryAdd(IsSkillManualOpenMsg.GetType, New AutoResetEvent(False))
+            Me.SendMessage(IsSkillManualOpenMsg)
             If (Not Me.FunctionSynchronizer(IsSkillManualOpenMsg.GetType).WaitOne(10000)) Then
                 GlobalElements.ECRTrace.Info(Me.TraceHead, IsSkillManualOpenMsg, " by TimeOut")
             Else
