@@ -27,7 +27,6 @@ Module GlobalElements
             ' Reference comparison: passing the instance already applied skips both reapplying and
             ' saving, even if its fields have changed.
             If Not Settings Is CurrentSettings Then
-                CurrentSettings = Settings
 				'2020-04-30 #FD4579 - [Internal][Traces] add new tracelevel settings to PBX_Interface
                 If Not Settings.TraceSettings Is Nothing Then
                     Registry.UpdateTraceLevel(TraceSwitches.DefaultTraceSwitch, Settings.TraceSettings(PBXScript_TraceKeys.Calls))
@@ -55,6 +54,7 @@ Module GlobalElements
                     End If
                 End If
                 TraceSettingsHandler.Save(Settings)
+                CurrentSettings = Settings
             End If
         Catch ex As Exception
 
