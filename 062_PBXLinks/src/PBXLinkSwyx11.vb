@@ -29,9 +29,10 @@ Public Class PBXLinkSwyx11
 
         Dim agent As New GeneralDefinitions.Struct_Agent
         Dim agents As New Dictionary(Of Long, GeneralDefinitions.Struct_Agent)
+        Dim ssLib As SWConfigDataClientLib.LibManager = Nothing
         Try
 
-            Dim ssLib As SWConfigDataClientLib.LibManager = Me.GetLinkStatusToPBX(PBX, UseWindowsLogon, UserName, Password)
+            ssLib = Me.GetLinkStatusToPBX(PBX, UseWindowsLogon, UserName, Password)
             ' The standby is tried only when the primary returned no connection.
             If ssLib Is Nothing Then
                 ssLib = Me.GetLinkStatusToPBX(PBXStandby, UseWindowsLogon, UserName, Password)
@@ -99,6 +100,12 @@ Public Class PBXLinkSwyx11
             End Try
         Catch ex As Exception
             Trace.Error(ex)
+        Finally
+            If Not ssLib Is Nothing Then
+                ssLib.ClearPool()
+                ssLib.Dispose()
+                ssLib = Nothing
+            End If
         End Try
         ' An empty result gives Nothing, not an empty dictionary. After a caught exception, any
         ' agents gathered so far are still returned.
@@ -116,8 +123,17 @@ Public Class PBXLinkSwyx11
     ''' <returns>Boolean</returns>
     Public Overrides Function GetLinkStatus(PBX As String, PBXStandby As String, Optional UseWindowsLogon As Boolean = True, Optional UserName As String = "", Optional Password As String = "") As Boolean
         Try
-            ' OrElse stops early, so the standby is probed only when the primary fails.
-            Return (Me.GetLinkStatusToPBX(PBX, UseWindowsLogon, UserName, Password) IsNot Nothing) OrElse (Me.GetLinkStatusToPBX(PBXStandby, UseWindowsLogon, UserName, Password) IsNot Nothing)
+            ' The standby is probed only when the primary fails.
+            Dim ssLib As SWConfigDataClientLib.LibManager = Me.GetLinkStatusToPBX(PBX, UseWindowsLogon, UserName, Password)
+            If ssLib Is Nothing Then
+                ssLib = Me.GetLinkStatusToPBX(PBXStandby, UseWindowsLogon, UserName, Password)
+            End If
+            If ssLib Is Nothing Then
+                Return False
+            End If
+            ssLib.ClearPool()
+            ssLib.Dispose()
+            Return True
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -131,8 +147,9 @@ Public Class PBXLinkSwyx11
     ''' <param name="PBX">IP or Name of PBX (MCC Probe)</param>
     ''' <returns>SWConfigDataClientLib.LibManager</returns>
     Private Function GetLinkStatusToPBX(PBX As String, Optional ByVal UseWindowsLogon As Boolean = True, Optional ByVal UserName As String = "", Optional ByVal Password As String = "") As SWConfigDataClientLib.LibManager
+        Dim pbxLib As SWConfigDataClientLib.LibManager = Nothing
         Try
-            Dim pbxLib As New SWConfigDataClientLib.LibManager
+            pbxLib = New SWConfigDataClientLib.LibManager
             pbxLib.ClearUserCredentials()
             pbxLib.ClearPool()
             pbxLib.BaseProtocol = SWConfigDataClientLib.SProxyObject.BaseProtocol.Http
@@ -154,6 +171,10 @@ Public Class PBXLinkSwyx11
             Return pbxLib
         Catch ex As Exception
             Trace.Error(ex)
+            If Not pbxLib Is Nothing Then
+                pbxLib.ClearPool()
+                pbxLib.Dispose()
+            End If
         End Try
         Return Nothing
     End Function
