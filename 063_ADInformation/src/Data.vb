@@ -49,14 +49,17 @@ Public Module Data
 
     Public Function GetDomainUsers(Dom As DirectoryServices.ActiveDirectory.Domain) As DirectoryServices.SearchResultCollection
         Try
-            Dim searcher As New DirectoryServices.DirectorySearcher(Dom.GetDirectoryEntry())
-            ' This class match also returns computer accounts, since they derive from user.
-            searcher.Filter = "(objectClass=user)"
-            ' A nonzero PageSize turns on paged searching, so results beyond the server's size
-            ' limit are still returned.
-            searcher.PageSize = 1000
-            ' Nothing is returned on failure. The caller owns the disposable collection.
-            Return searcher.FindAll()
+            Using entry As DirectoryServices.DirectoryEntry = Dom.GetDirectoryEntry()
+                Using searcher As New DirectoryServices.DirectorySearcher(entry)
+                    ' This class match also returns computer accounts, since they derive from user.
+                    searcher.Filter = "(objectClass=user)"
+                    ' A nonzero PageSize turns on paged searching, so results beyond the server's size
+                    ' limit are still returned.
+                    searcher.PageSize = 1000
+                    ' Nothing is returned on failure. The caller owns the disposable collection.
+                    Return searcher.FindAll()
+                End Using
+            End Using
         Catch ex As Exception
             WriteInfo(ex.ToString)
         End Try
