@@ -9,6 +9,7 @@ Public Class NewUser
     Public User As String
     Public Domain As String
     Public Password As String
+    Private guestAccountAdded As Boolean
 
     Private Sub Password_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
@@ -66,12 +67,13 @@ Public Class NewUser
     End Sub
 
     Private Function AddLocalUser(ByVal Username As String, ByVal Password As String, ByVal Description As String) As Boolean
+        Dim saved As Boolean = False
         Try
             WriteInfo("-----> Add Local user " & Username)
 
             ' ContextType.Machine targets the local account store, not a domain.
-            Dim ctx As New PrincipalContext(ContextType.Machine)
-            Dim userPrincipal As New UserPrincipal(ctx)
+            Using ctx As New PrincipalContext(ContextType.Machine)
+            Using userPrincipal As New UserPrincipal(ctx)
 
             With userPrincipal
                 ' user logon name
@@ -95,7 +97,10 @@ Public Class NewUser
 
                 ' Commit changes to Directory Store
                 .Save()
+                saved = True
             End With
+            End Using
+            End Using
 
             ' The right is granted by account name, so it must follow Save. Without it the service
             ' cannot log on as this account.
@@ -105,9 +110,13 @@ Public Class NewUser
 
         Catch ex As Exception
             WriteInfo(ex.ToString())
-            ' If the AccountManagement path throws, the WinNT provider retries with the same
-            ' settings. The function still returns False afterwards.
-            AddGuestAccount(Username, Password, Description)
+            ' If the AccountManagement path throws before the account is saved, the WinNT provider
+            ' retries with the same settings. The function returns True only if that retry succeeds.
+            If Not saved Then
+                guestAccountAdded = False
+                AddGuestAccount(Username, Password, Description)
+                If guestAccountAdded Then Return True
+            End If
         End Try
         Return False
 
@@ -116,8 +125,8 @@ Public Class NewUser
         Try
             WriteInfo("-----> Add Guest Account " & Username)
 
-            Dim dirEntry As New System.DirectoryServices.DirectoryEntry("WinNT://" & Environment.MachineName & ",computer")
-            Dim user As DirectoryEntry = dirEntry.Children.Add(Username, "user")
+            Using dirEntry As New System.DirectoryServices.DirectoryEntry("WinNT://" & Environment.MachineName & ",computer")
+            Using user As DirectoryEntry = dirEntry.Children.Add(Username, "user")
 
             user.Invoke("SetPassword", New Object() {Password})
             user.Invoke("Put", New Object() {"Description", Description})
@@ -125,8 +134,11 @@ Public Class NewUser
             ' settings as in AddLocalUser.
             user.Invoke("Put", New Object() {"UserFlags", 65536 Or 64})
             user.CommitChanges()
+            End Using
+            End Using
 
             LsaUtility.SetRight(Username, "SeServiceLogonRight")
+            guestAccountAdded = True
 
         Catch ex As Exception
             WriteInfo(ex.ToString())

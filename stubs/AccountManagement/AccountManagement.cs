@@ -61,7 +61,7 @@ namespace System.DirectoryServices.AccountManagement
         }
     }
 
-    public abstract class Principal
+    public abstract class Principal : IDisposable
     {
         protected Principal(PrincipalContext context) { Context = context; }
         public PrincipalContext Context { get; }
@@ -70,6 +70,7 @@ namespace System.DirectoryServices.AccountManagement
         public string DisplayName { get; set; }
         public string Description { get; set; }
         public override string ToString() => Name;
+        public void Dispose() { }
     }
 
     /// <summary>A local account; Save creates it with useradd and sets its password with chpasswd.</summary>
