@@ -55,9 +55,12 @@ Public Class UserDataControl
             UserSelect = New UserSelector
             UserSelect.LookAndFeel.SetSkinStyle(Me.LookAndFeel.ActiveSkinName)
             UserSelect.ShowDialog()
-            UserTXT.Text = UserSelect.SelectedDomain & "\" & UserSelect.SelectedUser
-            _SelectedDomain = UserSelect.SelectedDomain
-            _SelectedUser = UserSelect.SelectedUser
+            If Not String.IsNullOrEmpty(UserSelect.SelectedUser) Then
+                UserTXT.Text = UserSelect.SelectedDomain & "\" & UserSelect.SelectedUser
+                _SelectedDomain = UserSelect.SelectedDomain
+                _SelectedUser = UserSelect.SelectedUser
+            End If
+            UserSelect.Dispose()
 
 
         Catch ex As Exception
@@ -123,6 +126,7 @@ Public Class UserDataControl
                 _SelectedDomain = UserNEw.Domain
                 _SelectedUser = UserNEw.User
             End If
+            UserNEw.Dispose()
 
         Catch ex As Exception
             General.WriteInfo(ex.ToString)
