@@ -14,6 +14,7 @@ Public Class UserSelector
 
     Private _SelectedUser As String
     Private _SelectedDomain As String
+    Private ReadOnly _LoadLock As New Object
 
     ''' <summary>
     ''' Returns Nothing until a user has been double-clicked.
@@ -51,8 +52,12 @@ Public Class UserSelector
 
             ' Loading runs on a worker task so the dialog stays responsive; every control update
             ' goes through InvokeIfRequired.
+            If DomainLB.SelectedItem Is Nothing Then Exit Sub
+
             Task.Factory.StartNew(Sub()
-                                      CreateUserList()
+                                      SyncLock _LoadLock
+                                          CreateUserList()
+                                      End SyncLock
                                   End Sub)
 
         Catch ex As Exception
@@ -72,12 +77,14 @@ Public Class UserSelector
 
             Dim UserDaten As New List(Of Object)
             Dim _Domain As Domain = Nothing
+            Dim SelItem As Object = Nothing
+            Me.Invoke(New MethodInvoker(Sub() SelItem = DomainLB.SelectedItem))
 
             ' Domains are listed as Domain objects and the local computer as a plain String, so
             ' anything that is not a Domain means local accounts.
-            If DomainLB.SelectedItem.GetType Is GetType(Domain) Then
+            If SelItem.GetType Is GetType(Domain) Then
 
-                _Domain = CType(DomainLB.SelectedItem, Domain)
+                _Domain = CType(SelItem, Domain)
                 WriteInfo("-----> Selected Domain is " & _Domain.Name)
 
                 ' On a domain controller only the first label of the DNS name is kept, e.g.
@@ -92,11 +99,11 @@ Public Class UserSelector
                                          UserLBL.Text = Localizer.Localize("User").Replace("%D%", _SelectedDomain)
                                      End Sub)
 
-                Dim UserCol As DirectoryServices.SearchResultCollection = GetDomainUsers(_Domain)
+                Using UserCol As DirectoryServices.SearchResultCollection = GetDomainUsers(_Domain)
 
                 For Each __user As DirectoryServices.SearchResult In UserCol
 
-                    Dim Usr As DirectoryServices.DirectoryEntry = __user.GetDirectoryEntry
+                    Using Usr As DirectoryServices.DirectoryEntry = __user.GetDirectoryEntry
 
                     If Usr IsNot Nothing Then
 
@@ -120,7 +127,11 @@ Public Class UserSelector
 
                     End If
 
+                    End Using
+
                 Next
+
+                End Using
 
             Else
 
@@ -134,6 +145,7 @@ Public Class UserSelector
                 For Each __user As DirectoryServices.DirectoryEntry In GetLocalUsers()
                     UserDaten.Add(__user.Name)
                     WriteInfo("-----> User on Host found: " & __user.Name)
+                    __user.Dispose()
                 Next
 
             End If
@@ -150,11 +162,16 @@ Public Class UserSelector
                                  End Sub)
 
         Catch ex As Exception
+            WriteInfo(ex.ToString)
+            InvokeIfRequired(Me, Sub()
+                                     Me.Cursor = Cursors.Default
+                                 End Sub)
         End Try
     End Sub
 
     Private Sub UsersLB_MouseDoubleClick(sender As Object, e As EventArgs) Handles UsersLB.DoubleClick
         Try
+            If UsersLB.SelectedItem Is Nothing Then Exit Sub
             Hide()
             _SelectedUser = UsersLB.SelectedItem
             WriteInfo("-----> User DBLClick on " & _SelectedUser)
