@@ -53,7 +53,7 @@ Namespace Versioning
         ''' </summary>
         Public ReadOnly Property AdminCompareVersion As VersionNumber
             Get
-                Return New VersionNumber(Me.Major, Me.Minor, Me.Build, Revision:=0)
+                Return New VersionNumber(Me.Major, Me.Minor, Math.Max(Me.Build, 0), Revision:=0)
             End Get
         End Property
 
