@@ -140,10 +140,11 @@ Public MustInherit Class BasePhoneManager
     ''' <param name="PhoneLine">The created line.</param>
     ''' <remarks></remarks>
     Public Sub Raise_LineCreated(ByVal PhoneLine As BasePhoneManagerLine)
-        ' Attaches the manager's own RecordingError forwarder. This is a separate subscription
-        ' from the one Lines_ValueAdded makes when the line enters Lines. Raise_LineRemoved undoes
-        ' only this one, so keep the two methods paired.
+        ' Attaches the manager's own RecordingError forwarder. It shares one subscription with
+        ' the one Lines_ValueAdded makes when the line enters Lines. Raise_LineRemoved undoes
+        ' it, so keep the two methods paired.
         If PhoneLine IsNot Nothing Then
+            RemoveHandler PhoneLine.RecordingError, AddressOf RaiseEvent_RecordingError
             AddHandler PhoneLine.RecordingError, AddressOf RaiseEvent_RecordingError
         End If
         Try
@@ -435,6 +436,7 @@ Public MustInherit Class BasePhoneManager
     Private Sub Lines_ValueAdded(sender As Object, e As ValueEventArgs(Of BasePhoneManagerLine)) Handles Lines.ValueAdded
         AddHandler e.Value.RecordingStarted, AddressOf RaiseEvent_RecordingStarted
         AddHandler e.Value.RecordingStopped, AddressOf RaiseEvent_RecordingStopped
+        RemoveHandler e.Value.RecordingError, AddressOf RaiseEvent_RecordingError
         AddHandler e.Value.RecordingError, AddressOf RaiseEvent_RecordingError
     End Sub
 
