@@ -9,12 +9,14 @@ Namespace AdministratorMessaging
 
     ''' <summary>
     ''' Two Nothing operands compare unequal. Only keys present in both dictionaries are compared,
-    ''' so a key missing from one side does not make the messages differ.
+    ''' so a key missing from one side does not make the messages differ. A dictionary that is
+    ''' Nothing on one side only makes them differ; Nothing on both sides counts as equal.
     ''' </summary>
     Public Shared Operator =(ByVal A As MSG_Admin_TraceSettings, ByVal B As MSG_Admin_TraceSettings) As Boolean
 
         If (A IsNot Nothing) AndAlso (B IsNot Nothing) Then
             If A.Sysloghost <> B.Sysloghost Then Return False
+            If (A.TraceSettings Is Nothing) OrElse (B.TraceSettings Is Nothing) Then Return A.TraceSettings Is B.TraceSettings
             For Each Entry1 In A.TraceSettings
                 For Each Entry2 In B.TraceSettings
                     If Entry1.Key = Entry2.Key Then
