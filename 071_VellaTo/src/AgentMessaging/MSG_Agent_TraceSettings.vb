@@ -35,13 +35,17 @@ Public Class MSG_Agent_TraceSettings
     ''' <summary>
     ''' Returns False when either side is Nothing, even when both are. Otherwise the two are equal
     ''' when Sysloghost matches and every key present in both dictionaries has the same level. A key
-    ''' found in only one side is ignored, so {X: Error} equals {X: Error, Y: Info}.
+    ''' found in only one side is ignored, so {X: Error} equals {X: Error, Y: Info}. A dictionary
+    ''' that is Nothing on one side only makes them unequal; Nothing on both sides counts as equal.
     ''' </summary>
     Public Shared Operator =(A As MSG_Agent_TraceSettings, B As MSG_Agent_TraceSettings) As Boolean
         If A IsNot Nothing AndAlso B IsNot Nothing Then
             'Check Trace Settings
             If A.Sysloghost <> B.Sysloghost Then
                 Return False
+            End If
+            If A.TraceSettings Is Nothing OrElse B.TraceSettings Is Nothing Then
+                Return A.TraceSettings Is B.TraceSettings
             End If
             For Each k In A.TraceSettings
                 For Each l In B.TraceSettings
