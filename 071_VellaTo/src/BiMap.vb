@@ -22,6 +22,7 @@ Public Class BiMap(Of TFirst, TSecond)
             If Not Dict1.ContainsKey(Value1) AndAlso Not Dict2.ContainsKey(Value2) Then
                 Dict1.Add(Value1, Value2)
                 Dict2.Add(Value2, Value1)
+                Return True
             End If
 
         Catch ex As Exception
