@@ -20,11 +20,11 @@ Public Class BoundsKey
     End Property
 
     ''' <summary>
-    ''' Equals uses the base reference check, so two separate keys with equal bounds are equal
-    ''' under = but not under Equals.
+    ''' Equals compares both bounds, so two separate keys with equal bounds are equal
+    ''' under = and under Equals.
     ''' </summary>
     Public Overrides Function Equals(obj As Object) As Boolean
-        Return MyBase.Equals(obj)
+        Return TypeOf obj Is BoundsKey AndAlso Me = DirectCast(obj, BoundsKey)
     End Function
 
     Public Shared Operator =(A As BoundsKey, B As BoundsKey) As Boolean
