@@ -79,9 +79,10 @@ Public Module CertificateCheck
         If sslPolicyError = SslPolicyErrors.None Then Return True
 
         'Do not allow this client to communicate with unauthentivated servers
-        If (sslPolicyError And System.Net.Security.SslPolicyErrors.RemoteCertificateChainErrors) Then
-            ' If the chain or its status list is Nothing, no status is checked and the method
-            ' returns True.
+        If sslPolicyError = System.Net.Security.SslPolicyErrors.RemoteCertificateChainErrors Then
+            ' If the chain or its status list is Nothing, no status can be checked and the
+            ' method returns False.
+            If chain Is Nothing OrElse chain.ChainStatus Is Nothing Then Return False
             If Not (chain Is Nothing) Then
                 If Not (chain.ChainStatus Is Nothing) Then
                     For Each chainstatus In chain.ChainStatus
@@ -110,8 +111,8 @@ Public Module CertificateCheck
             ' for default Exchange server installations, so return true.
             Return True
         Else
-            ' Any policy error without a chain error, such as a name mismatch or a missing
-            ' certificate, is rejected.
+            ' Any other policy error, such as a name mismatch or a missing certificate, alone
+            ' or together with a chain error, is rejected.
             Return False
         End If
     End Function
