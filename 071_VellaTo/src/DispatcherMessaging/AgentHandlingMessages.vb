@@ -88,10 +88,6 @@ Namespace DispatcherMessaging
     <ProtoContract()>
     Public Class MSG_Dispatcher_TraceSettings
         Inherits MessageBase
-        ''' <summary>
-        ''' Must not be Nothing on either side when the operators below run, because their For Each
-        ''' loops would throw a NullReferenceException.
-        ''' </summary>
         <ProtoMember(1)>
         Public TraceSettings As Dictionary(Of wellevex.Tracing.Dispatcher_TraceKeys, TraceLevel)
         <ProtoMember(2)>
@@ -111,8 +107,10 @@ Namespace DispatcherMessaging
                 ' VB string = treats Nothing and "" as equal, so an unset host matches an empty
                 ' one.
                 If (Not A.Sysloghost = B.Sysloghost) Then Return False
-                ' If either dictionary is empty, the loops do nothing, and the result depends only
-                ' on Sysloghost.
+                ' A dictionary that is Nothing on one side only makes the settings unequal; Nothing
+                ' on both sides counts as equal, as in Struct_TraceSettings. If either dictionary is
+                ' empty, the loops do nothing, and the result depends only on Sysloghost.
+                If (A.TraceSettings Is Nothing) OrElse (B.TraceSettings Is Nothing) Then Return A.TraceSettings Is B.TraceSettings
                 For Each a1 In A.TraceSettings
                     For Each b1 In B.TraceSettings
                         If (a1.Key = b1.Key) AndAlso (Not a1.Value = b1.Value) Then
