@@ -77,6 +77,7 @@ Namespace EMail
         ''' </summary>
         Public Function TryCreatePopClient() As MailKit.Net.Pop3.Pop3Client
             Dim Client As New MailKit.Net.Pop3.Pop3Client
+            Try
             With Client
                 ' Passes this instance so the check can consult these settings.
                 .ServerCertificateValidationCallback = New RemoteCertificateValidationCallback(
@@ -94,6 +95,10 @@ Namespace EMail
                     .Authenticate(User, Password)
                 End If
             End With
+            Catch
+                Client.Dispose()
+                Throw
+            End Try
             Return Client
         End Function
     End Class
