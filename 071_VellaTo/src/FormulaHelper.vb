@@ -16,10 +16,10 @@ Public Module FormulaHelper
         listViewFilterString = startsWithPattern.Replace(listViewFilterString, "$2.StartsWith(""$4")
 
         ' Runs before the TimeSpan pattern so a date's time part is already comma-separated
-        ' and is not wrapped again. Arguments come out as day, month, year, hour, minute,
+        ' and is not wrapped again. Arguments come out as year, month, day, hour, minute,
         ' second.
         Dim dateTimePattern As New Regex("([0-3][0-9])\.([0-1][0-9])\.([0-9][0-9][0-9][0-9])\ ([0-3][0-9]|[0-9]):([0-5][0-9]|[0-9]):([0-5][0-9]|[0-9])")
-        listViewFilterString = dateTimePattern.Replace(listViewFilterString, "DateTime( $1, $2, $3, $4, $5, $6)")
+        listViewFilterString = dateTimePattern.Replace(listViewFilterString, "DateTime( $3, $2, $1, $4, $5, $6)")
 
         Dim timespanPattern As New Regex("(([0-9][0-9][0-9][0-9])||([0-9][0-9][0-9])|([0-9][0-9])|([2][0-3])):([0-5][0-9]):([0-5][0-9])")
         'Create a valid timespan object from the string that is passed in
