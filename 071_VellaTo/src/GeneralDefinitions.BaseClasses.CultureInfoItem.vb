@@ -19,8 +19,8 @@ Public Class CultureInfoItem
     End Property
 
     ''' <summary>
-    ''' Matches the exact name case-sensitively, e.g. "de-DE" but not "de-de". No match leaves
-    ''' the culture unset.
+    ''' Matches the exact name case-sensitively, e.g. "de-DE" but not "de-de". No match falls
+    ''' back to the invariant culture.
     ''' </summary>
     Public Sub New(ByVal Culture As String)
         Try
@@ -30,6 +30,9 @@ Public Class CultureInfoItem
                     Exit For
                 End If
             Next
+            If CultureInfo Is Nothing Then
+                CultureInfo = CultureInfo.InvariantCulture
+            End If
         Catch ex As Exception
             CultureInfo = CultureInfo.InvariantCulture
         End Try
