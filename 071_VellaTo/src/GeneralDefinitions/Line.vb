@@ -21,7 +21,7 @@ Public Class Line
     End Sub
     Public Sub New(lineTrace As wellevex.Tracing.Trace)
         Me.Trace = If(lineTrace IsNot Nothing, lineTrace, New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.AgentTraceFacility, wellevex.Tracing.TraceSwitches.AgentTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion))
-        PastChannelStates = New PastChannelStates(lineTrace)
+        PastChannelStates = New PastChannelStates(Me.Trace)
 
     End Sub
 
@@ -321,8 +321,8 @@ Public Class Line
     ''' <summary>
     ''' SetState runs first so the event and history see the change. The direct copies below then
     ''' overwrite the previous state and change time with data's values. Because PeerName is
-    ''' assigned after LastPeerName, a differing PeerName replaces the copied LastPeerName with this
-    ''' line's old PeerName. For example, own A, data B with last X gives a result of A.
+    ''' assigned before LastPeerName, data's non-empty LastPeerName replaces the value the PeerName
+    ''' setter stored. For example, own A, data B with last X gives a result of X.
     ''' </summary>
     Public Sub Update(data As Line)
         SetState(data.Linestate, data.LineStateChangeTime)
@@ -334,10 +334,10 @@ Public Class Line
             Me.IsCurrentLine = .IsCurrentLine
             Me.IsDirectCall = .IsDirectCall
             Me.IsOutgoingCall = .IsOutgoingCall
-            Me.LastPeerName = .LastPeerName
-            Me.LastPeerNumber = .LastPeerNumber
             Me.PeerName = .PeerName
             Me.PeerNumber = .PeerNumber
+            Me.LastPeerName = .LastPeerName
+            Me.LastPeerNumber = .LastPeerNumber
             Me.Running = .Running
             Me._Linestate = ._Linestate
             Me._LineStateChangeTime = ._LineStateChangeTime
