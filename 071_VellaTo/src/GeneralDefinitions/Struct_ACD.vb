@@ -614,7 +614,8 @@ Public Class Struct_ACD
 
     ''' <summary>
     ''' Copies all settings from data but keeps this queue's own ID, Name and Description. Those
-    ''' three are saved first because Update overwrites them.
+    ''' three are saved first because Update overwrites them. The business and constraint hour
+    ''' schedulers are deep cloned, so disposing data does not dispose this queue's schedulers.
     ''' </summary>
     Public Sub UpdateConfiguration(data As Struct_ACD)
         If data IsNot Nothing Then
@@ -622,6 +623,8 @@ Public Class Struct_ACD
             Dim Name As String = Me.Name
             Dim Description As String = Me.Description
             Me.Update(data)
+            If Business_Hours IsNot Nothing Then Business_Hours = ProtoBuf.Meta.RuntimeTypeModel.Default.DeepClone(Business_Hours)
+            If Constraint_Hours IsNot Nothing Then Constraint_Hours = ProtoBuf.Meta.RuntimeTypeModel.Default.DeepClone(Constraint_Hours)
             ' Restoring after Update keeps Key and filter matches pointing at this queue rather
             ' than at the source queue.
             Me.ID = ID
