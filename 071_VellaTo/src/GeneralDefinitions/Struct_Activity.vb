@@ -60,8 +60,8 @@ Namespace GeneralDefinitions
 
         Public Shared Operator =(A As Struct_Activity, B As Struct_Activity) As Boolean
             If Not A Is Nothing And Not B Is Nothing Then
-                ' SkipInEscalation is not compared, so two activities differing only in that flag
-                ' are equal.
+                ' SkipInEscalation is compared too, so two activities differing only in that flag
+                ' are not equal.
                 Return (A.AllowCalls = B.AllowCalls) AndAlso
                         (A.AnswerBySupervisor = B.AnswerBySupervisor) AndAlso
                         (A.AutomaticRelease = B.AutomaticRelease) AndAlso
@@ -70,6 +70,7 @@ Namespace GeneralDefinitions
                         (A.ErrorType = B.ErrorType) AndAlso
                         (A.ID = B.ID) AndAlso
                         (A.IsBusyTime = B.IsBusyTime) AndAlso
+                        (A.SkipInEscalation = B.SkipInEscalation) AndAlso
                         (A.Name = B.Name)
             ElseIf Not A Is Nothing Or Not B Is Nothing Then
                 ' Exactly one side is Nothing here; two Nothing references reach the Else branch
