@@ -46,7 +46,7 @@ Public Class Struct_Administrator
         Return Name
     End Function
     ''' <summary>
-    ''' Never returns 0, so equal names also give -1. Nothing gives -1, and any other type throws.
+    ''' Equal names give 0. Nothing gives -1, and any other type throws.
     ''' Sorting by this order puts names in descending order, e.g. "B" before "A".
     ''' </summary>
     Public Function CompareTo(ByVal obj As Object) As Integer Implements IComparable.CompareTo
@@ -56,6 +56,8 @@ Public Class Struct_Administrator
                 ' case sensitivity.
                 If CType(obj, Struct_Administrator).Name > Name Then
                     Return 1
+                ElseIf CType(obj, Struct_Administrator).Name = Name Then
+                    Return 0
                 Else
                     Return -1
                 End If
