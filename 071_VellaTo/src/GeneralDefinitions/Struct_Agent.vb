@@ -152,7 +152,11 @@ Public Class Struct_Agent
                     If Not RealtimeAgentStatistics Is Nothing Then
                         ' Statistics get the old start time before it is reset below. Reversing
                         ' the order would report the span from DateTime.MinValue.
-                        RealtimeAgentStatistics.EnqueueActivity(Me, _ActivityStartTime, stateChangeTime)
+                        Try
+                            RealtimeAgentStatistics.EnqueueActivity(Me, _ActivityStartTime, stateChangeTime)
+                        Catch ex As Exception
+                            Trace.Error(ex)
+                        End Try
                     End If
                     ' The ending type is kept so LastActivityType still answers after the activity
                     ' has ended.
@@ -167,6 +171,7 @@ Public Class Struct_Agent
                 End If
                 _Activity = state
             Catch ex As Exception
+                Trace.Error(ex)
             Finally
                 ' Because this is in Finally, LastStateChangeTime is stamped on every real change,
                 ' even if the statistics call threw.
@@ -201,7 +206,11 @@ Public Class Struct_Agent
                     If Not RealtimeAgentStatistics Is Nothing Then
                         ' Reported before the start time is reset, for the same reason as in
                         ' SetActivity.
-                        RealtimeAgentStatistics.EnqueueWrapup(Me, _WrapupStartTime, stateChangeTime)
+                        Try
+                            RealtimeAgentStatistics.EnqueueWrapup(Me, _WrapupStartTime, stateChangeTime)
+                        Catch ex As Exception
+                            Trace.Error(ex)
+                        End Try
                     End If
                     _WrapupStartTime = DateTime.MinValue
                 Else
@@ -209,6 +218,7 @@ Public Class Struct_Agent
                 End If
                 _Wrapup = state
             Catch ex As Exception
+                Trace.Error(ex)
             Finally
                 StateChanging = False
             End Try
@@ -448,7 +458,9 @@ Public Class Struct_Agent
             Else
                 ' Ending idle reports the span from IdleStartTime to stateChangeTime.
                 ' IdleStartTime is not reset afterwards.
-                RealtimeAgentStatistics.EnqueueIdle(Me, IdleStartTime, stateChangeTime)
+                If Not RealtimeAgentStatistics Is Nothing Then
+                    RealtimeAgentStatistics.EnqueueIdle(Me, IdleStartTime, stateChangeTime)
+                End If
             End If
         End If
     End Sub
@@ -766,9 +778,12 @@ Public Class Struct_Agent
     End Function
 
     Public Function GetEffectiveState(ByVal ChannelType As ChannelType) As ChannelState
-        ' Only the first channel of the requested type is consulted. With no channels at all the
-        ' result is Inactive.
-        If Channels.Count > 0 Then Return Channels.Values.Where(Function(Channel As Struct_Channel) Channel.ChannelType = ChannelType).FirstOrDefault.State
+        ' Only the first channel of the requested type is consulted. With no channel of that type
+        ' the result is Inactive.
+        If Channels.Count > 0 Then
+            Dim firstChannel As Struct_Channel = Channels.Values.Where(Function(Channel As Struct_Channel) Channel.ChannelType = ChannelType).FirstOrDefault
+            If Not firstChannel Is Nothing Then Return firstChannel.State
+        End If
         Return ChannelState.Inactive
     End Function
 
@@ -1236,9 +1251,9 @@ Public Class Struct_Agent
                 ' values then overwrite the stored ones.
                 Version = .Version
                 SetWrapup(.Wrapup, .WrapupStartTime)
-                ' This runs after SetWrapup and always sets the wrapup start time to the current
-                ' server time, replacing the start time SetWrapup took from the source.
-                SetDynamicWrapupUntil(ServerTime.Now, .WrapupUntil)
+                ' This runs after SetWrapup and takes over the source's wrapup start time together
+                ' with its WrapupUntil.
+                SetDynamicWrapupUntil(.WrapupStartTime, .WrapupUntil)
             End With
         End If
     End Sub
