@@ -223,7 +223,7 @@ Public Class Struct_AgentProfile
         tmp &= String.Format("AllowHotKeyChange : {0}{1}", AllowHotKeyChange, vbNewLine)
         tmp &= String.Format("ShowConversationAttachedData : {0}{1}", ShowConversationAttachedData, vbNewLine)
         tmp &= String.Format("Theme : {0}{1}", Theme, vbNewLine)
-        tmp &= String.Format("URLFilters : {0}{1}", If(URLFilters IsNot Nothing, URLFilters.ToString, String.Empty), vbNewLine)
+        tmp &= String.Format("URLFilters : {0}{1}", If(URLFilters IsNot Nothing, String.Join(", ", URLFilters), String.Empty), vbNewLine)
         tmp &= String.Format("Culture : {0}{1}", Culture, vbNewLine)
         tmp &= String.Format("AllowCultureChange : {0}{1}", AllowCultureChange, vbNewLine)
         tmp &= String.Format("StartPage : {0}{1}", StartPage, vbNewLine)
@@ -341,6 +341,7 @@ Public Class Struct_AgentProfile
         ' Phonecall values. When only one exists, the profiles are unequal, even if that one is
         ' empty. When both are Nothing, this step passes.
         If ProfileA.QualifiedContactMatrix IsNot Nothing AndAlso ProfileB.QualifiedContactMatrix IsNot Nothing Then
+            If Not ProfileA.QualifiedContactMatrix.Count = ProfileB.QualifiedContactMatrix.Count Then Return False
             For Each kvp As KeyValuePair(Of Integer, Struct_QualifiedContactMatrixEntry) In ProfileA.QualifiedContactMatrix
                 If ProfileB.QualifiedContactMatrix.ContainsKey(kvp.Key) Then
                     If Not ProfileB.QualifiedContactMatrix(kvp.Key).EMail = kvp.Value.EMail Then Return False
