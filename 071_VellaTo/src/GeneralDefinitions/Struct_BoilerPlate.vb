@@ -89,17 +89,20 @@ Namespace GeneralDefinitions
 
         Dim LastMessage As String = String.Empty
         Dim LastMatchLevel As Integer
+        <NonSerialized>
+        Dim LastLanguage As Struct_Language
 
         ''' <summary>
-        ''' Recalculated only when Message differs from the last message seen. A change of Language
-        ''' alone returns the cached value. The score is the sum of Relevance over the filters that
+        ''' Recalculated when Message or Language differs from the last pair seen. Otherwise the
+        ''' cached value is returned. The score is the sum of Relevance over the filters that
         ''' match, compared in upper case. Example: filters with relevance 3 and 5 both match,
         ''' giving 8.
         ''' </summary>
         Public ReadOnly Property MatchLevel As Integer
             Get
-                If LastMessage <> Message Then
+                If LastMessage <> Message OrElse Not Object.Equals(LastLanguage, Language) Then
                     LastMessage = Message
+                    LastLanguage = Language
                     If BestMatchFilterList IsNot Nothing AndAlso BestMatchFilterList.Count > 0 Then
                         Dim Level As Integer = 0
                         If BestMatchFilterList.ContainsKey(Language) Then
@@ -110,6 +113,7 @@ Namespace GeneralDefinitions
                         LastMatchLevel = Level
                         Return Level
                     Else
+                        LastMatchLevel = 0
                         Return 0
                     End If
                 Else
@@ -120,9 +124,10 @@ Namespace GeneralDefinitions
 
         ''' <summary>
         ''' Ascending by MatchLevel, so a default sort puts the best match last. Throws for another
-        ''' type, and also when obj is this same instance.
+        ''' type; returns 0 when obj is this same instance.
         ''' </summary>
         Function CompareTo(obj As Object) As Integer Implements IComparable.CompareTo
+            If obj Is Me Then Return 0
             If obj.GetType Is GetType(Struct_BoilerPlate) AndAlso obj IsNot Me Then
                 If MatchLevel < CType(obj, Struct_BoilerPlate).MatchLevel Then
                     Return -1
