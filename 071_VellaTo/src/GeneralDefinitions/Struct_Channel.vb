@@ -30,8 +30,8 @@ Public Class Struct_Channel
     End Sub
 
     Public Sub New(ByVal channelID As String, ByVal channelType As ChannelType)
-        Me.ID = channelID
         Me.ChannelType = channelType
+        Me.ID = channelID
 
         PastChannelStates = New PastChannelStates(_trace)
 
