@@ -57,7 +57,7 @@ Namespace GeneralDefinitions
                 For Each Element In Elements
                     ' Existing keys are left unchanged, not updated; within one batch the first
                     ' element with a key wins.
-                    If Not Me.ContainsKey(Element.Key) Then Me.AddOrUpdate(Element)
+                    If (Element IsNot Nothing) AndAlso (Element.Key IsNot Nothing) AndAlso Not Me.ContainsKey(Element.Key) Then Me.AddOrUpdate(Element)
                 Next
             End If
         End Sub
