@@ -150,6 +150,8 @@ Namespace GeneralDefinitions
         Public Shared Operator =(A As Struct_Skill, B As Struct_Skill) As Boolean
 
             ' Every serialized field must match for two skills to be equal.
+            If A Is B Then Return True
+            If A Is Nothing OrElse B Is Nothing Then Return False
             If A.Deleted <> B.Deleted Then Return False
             If A.Description <> B.Description Then Return False
             If A.ID <> B.ID Then Return False
