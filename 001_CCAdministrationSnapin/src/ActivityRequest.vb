@@ -17,7 +17,7 @@ Public Class ActivityRequest
             UserNameLBL.Text = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Agent"), Agent.Name)
             If Not Activity Is Nothing Then
                 ActivityNameLBL.Text = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Activity"), Activity.Name)
-                If Not Activity.[Description] Is String.Empty Then
+                If Not String.IsNullOrEmpty(Activity.[Description]) Then
                     ActivityDescriptionLBL.Text = String.Format("{0}: {1}", wellevex.Localization.Localizer.Localize("Description"), Activity.[Description])
                 Else
                     ActivityDescriptionLBL.Text = ""
