@@ -476,11 +476,13 @@ Namespace ConversationMessaging
 
         ''' <summary>
         ''' These equality rules match MSG_Dispatcher_TraceSettings: keys only one side has are
-        ''' ignored, Nothing gives False, and a null dictionary throws. Keep both in step.
+        ''' ignored, Nothing gives False, and a dictionary that is Nothing on one side only gives
+        ''' False. Keep both in step.
         ''' </summary>
         Public Overloads Shared Operator =(ByVal A As MSG_PBXScript_TraceSettings, ByVal B As MSG_PBXScript_TraceSettings) As Boolean
             If (Not A Is Nothing) AndAlso (Not B Is Nothing) Then
                 If (Not A.Sysloghost = B.Sysloghost) Then Return False
+                If (A.TraceSettings Is Nothing) OrElse (B.TraceSettings Is Nothing) Then Return A.TraceSettings Is B.TraceSettings
                 For Each a1 In A.TraceSettings
                     For Each b1 In B.TraceSettings
                         If (a1.Key = b1.Key) AndAlso (Not a1.Value = b1.Value) Then
