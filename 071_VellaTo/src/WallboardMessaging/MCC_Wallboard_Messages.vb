@@ -69,12 +69,13 @@ Namespace WallboardMessaging
         ''' Two Nothing messages compare unequal, so &lt;&gt; gives True for them. VB string
         ''' comparison treats Nothing and "" as the same Sysloghost. Only keys present in both
         ''' dictionaries are compared, so a key found in just one of them does not make the messages
-        ''' unequal.
+        ''' unequal. A dictionary that is Nothing on one side only makes them unequal.
         ''' </summary>
         Public Shared Operator =(ByVal a As MSG_Wallboard_TraceSettings, ByVal b As MSG_Wallboard_TraceSettings) As Boolean
 
             If a IsNot Nothing AndAlso b IsNot Nothing Then
                 If a.Sysloghost <> b.Sysloghost Then Return False
+                If (a.TraceSettings Is Nothing) OrElse (b.TraceSettings Is Nothing) Then Return a.TraceSettings Is b.TraceSettings
                 For Each itemA In a.TraceSettings
                     For Each itemB In b.TraceSettings
                         If itemA.Key = itemB.Key Then
