@@ -75,6 +75,7 @@ Public Class SMTPServerSettings
     ''' </summary>
     Public Function TryCreateSmtpClient() As SmtpClient
         Dim SMTPClient As New SmtpClient()
+        Try
         With SMTPClient
             ' Certificate validation is delegated, and these settings are passed along with each
             ' check.
@@ -98,6 +99,10 @@ Public Class SMTPServerSettings
             End If
 
         End With
+        Catch
+            SMTPClient.Dispose()
+            Throw
+        End Try
         Return SMTPClient
     End Function
 
