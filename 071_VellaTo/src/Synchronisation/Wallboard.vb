@@ -466,7 +466,7 @@ Public Class Struct_WallboardConfiguration
 
 
     ''' <summary>
-    ''' CompareTo never returns 0. Equal names give -1, a Nothing argument gives -1, and any
+    ''' Equal names give 0, a Nothing argument gives -1, and any
     ''' other type, including a subclass, throws NotImplementedException. Returning 1 when the
     ''' other name is greater means a sort puts configurations in descending Name order.
     ''' </summary>
@@ -476,6 +476,8 @@ Public Class Struct_WallboardConfiguration
 
                 If CType(obj, Struct_WallboardConfiguration).Name > Me.Name Then
                     Return 1
+                ElseIf CType(obj, Struct_WallboardConfiguration).Name = Me.Name Then
+                    Return 0
                 Else
                     Return -1
                 End If
