@@ -21,10 +21,11 @@ Public Class Struct_HolidayCalendar
         If obj Is Nothing Then Return -1
         If obj.GetType Is GetType(Struct_HolidayCalendar) Then
             ' Returns 1 when the other name compares greater, so calendars sort by Name
-            ' descending. Equal names give -1.
+            ' descending. Equal names give 0.
             If CType(obj, Struct_HolidayCalendar).Name > Name Then
                 Return 1
             End If
+            If CType(obj, Struct_HolidayCalendar).Name = Name Then Return 0
             Return -1
         End If
         ' Comparing with any other type throws.
