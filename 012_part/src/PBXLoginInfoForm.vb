@@ -181,6 +181,8 @@ Public Class PBXLoginInfoForm
             RemoveHandler RegisteredSource.Registered, AddressOf PhoneManager_Registered
             RegisteredSource = Nothing
         End If
+        ' Clearing the WithEvents field detaches this closed window from the API's logon event.
+        Me.API = Nothing
     End Sub
 
     ''' <summary>
