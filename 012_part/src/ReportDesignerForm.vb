@@ -109,6 +109,11 @@ Public Class ReportDesignerForm
         ReportDesignerControl.StopPageBuilding()
     End Sub
 
+    Private Sub ReportDesignerForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Clearing the WithEvents field detaches this closed window from the shared API's events.
+        Me.API = Nothing
+    End Sub
+
     Private Sub ReportDesignerForm_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
 
         ' The list keeps a fixed width, so the designer takes the rest. For example, 1731 - 348 =
