@@ -15,4 +15,9 @@ Public Class AgentReportForm
         DefaultLookAndFeel1.LookAndFeel.SetSkinStyle(API.Agent.EffectiveAgentProfile.Theme)
         AgentReportControl.API = API
     End Sub
+
+    Private Sub AgentReportForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Clearing the control's API detaches this closed window from the shared API's events.
+        AgentReportControl.API = Nothing
+    End Sub
 End Class
