@@ -141,6 +141,23 @@ Public Class HandlerTests
     End Sub
 
     <Fact>
+    Public Sub TheSignalledCallsPopupClosesOnlyForItsOwnCall()
+        Dim signalled = Register(VellaTo.ConversationType.InboundCall)
+        Session.API.HandleMessage(New MSG_Conversation_State With {.GUID = signalled.GUID, .State = VellaTo.GeneralEnums.ConversationState.Alerting})
+        Dim popup = Session.Opens(Of SignallingPOPUPForm)()
+        ' Another call of the agent connects and ends: the signalled call still waits for an answer.
+        Dim other = Register(VellaTo.ConversationType.InboundCall)
+        Session.API.HandleMessage(New MSG_Conversation_State With {.GUID = other.GUID, .State = VellaTo.GeneralEnums.ConversationState.Connected})
+        Session.API.HandleMessage(New MSG_Conversation_Unregister With {.GUID = other.GUID})
+        Threading.Thread.Sleep(1000)
+        Assert.False(popup.IsDisposed, "another call closed the popup")
+        Session.API.HandleMessage(New MSG_Conversation_State With {.GUID = signalled.GUID, .State = VellaTo.GeneralEnums.ConversationState.Connected})
+        Assert.True(AgentSession.Until(Function() popup.IsDisposed))
+        Assert.Equal(DialogResult.OK, popup.DialogResult)
+        Session.API.HandleMessage(New MSG_Conversation_Unregister With {.GUID = signalled.GUID})
+    End Sub
+
+    <Fact>
     Public Sub TheAgentsStateFromTheServerIsShown()
         Dim api = Session.API
         api.HandleMessage(New VellaTo.AgentMessaging.MSG_Agent_MicrophoneState With {.AgentID = api.ID, .Muted = True})
