@@ -62,6 +62,28 @@ Public Class RentaRenTests
     End Sub
 
     <Fact>
+    Public Sub MovingTheCurrentAppointmentAwayRaisesTheNextOnesData()
+        Using calendar As New RentaRen.RentaRen(Of OpeningPayload)()
+            Dim raised As OpeningPayload = Nothing
+            AddHandler calendar.OnAppointmentDataChanged, Sub(s, data) raised = data
+            Dim first = calendar.CreateAppointment(AppointmentType.Normal), second = calendar.CreateAppointment(AppointmentType.Normal)
+            For Each ap In {first, second}
+                ap.Start = Now.AddMinutes(-5)
+                ap.End = Now.AddMinutes(5)
+            Next
+            first.CustomFields("DataTag") = New OpeningPayload With {.Name = "early"}
+            second.CustomFields("DataTag") = New OpeningPayload With {.Name = "late"}
+            calendar.Appointments.AddRange({first, second})
+            Assert.Equal("early", raised.Name)
+
+            first.Start = Now.AddDays(1)
+
+            Assert.Equal("late", raised.Name)
+            Assert.Equal("late", calendar.CurrentAppointmentData.Name)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MalformedCalendarLeavesAppointmentsUntouched()
         Using calendar As New RentaRen.RentaRen(Of OpeningPayload)()
             calendar.FromICalendar(Encoding.UTF8.GetBytes("BEGIN:VCALENDAR" & vbCrLf & "BEGIN:VEVENT" & vbCrLf & "DTSTART:tomorrow" & vbCrLf & "END:VEVENT" & vbCrLf))
