@@ -295,16 +295,12 @@ Namespace Tracing
 
                     End Try
                 Loop While Not (Not ThreadRunning AndAlso Queue.Count = 0)
-                If Socket IsNot Nothing Then
-                    Socket.Shutdown(SocketShutdown.Both)
-                    Socket.Close()
-                End If
-                Socket = Nothing
+                SendMessage("LOGGING Stopped")
+                Close()
 
             Catch ex As Exception
 
             End Try
-            SendMessage("LOGGING Stopped")
         End Sub
 
         Private Sub [Send](ByVal Message As String)
@@ -537,7 +533,6 @@ Namespace Tracing
                                 SendMessage(System.Environment.NewLine & LogFileHead)
 
                             Else
-                                Socket.Shutdown(SocketShutdown.Both)
                                 Socket.Close()
                                 Socket = Nothing
                             End If
@@ -553,7 +548,10 @@ Namespace Tracing
         Public Sub Close()
             Try
                 If Socket IsNot Nothing Then
-                    Socket.Shutdown(SocketShutdown.Both)
+                    Try
+                        Socket.Shutdown(SocketShutdown.Both)
+                    Catch
+                    End Try
                     Socket.Close()
                 End If
                 If Not RegistryTimer Is Nothing Then
