@@ -16,4 +16,9 @@ Public Class VersionNumberTests
         Assert.Equal(New VersionNumber(0, 0, 0, 0), New VersionNumber("not a version"))
         Assert.Equal(New VersionNumber(0, 0, 0, 0), New VersionNumber(1, 2, 3, -1))
     End Sub
+
+    <Fact>
+    Public Sub AdminCompareVersionOfATwoPartVersionKeepsItsNumbers()
+        Assert.Equal(New VersionNumber(1, 2, 0, 0), New VersionNumber("1.2").AdminCompareVersion)
+    End Sub
 End Class
