@@ -11,6 +11,13 @@ Public Class IconManagerTests
     End Sub
 
     <Fact>
+    Public Sub SkillGroupImagesComeInTheAskedSize()
+        Dim icons As New IconManager()
+        Assert.Equal(New Size(32, 32), icons.GetImage(New VellaTo.GeneralDefinitions.Struct_SkillGroup(), IconSize.Medium).Size)
+        Assert.Equal(New Size(16, 16), icons.GetImage(New VellaTo.GeneralDefinitions.Struct_SkillGroup(), IconSize.Small).Size)
+    End Sub
+
+    <Fact>
     Public Sub ActivityImageHasNoThirdSize()
         Dim icons As New IconManager()
         Assert.Throws(Of ImageNotFoundExeption)(Function() icons.GetImage(ActivityType.Manual, CType(2, IconSize)))
