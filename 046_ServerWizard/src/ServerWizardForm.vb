@@ -426,6 +426,7 @@ Public Class ServerWizardForm
                     If Version >= New VersionNumber("9.0.0.0") Then
                         CurrentRegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\" & ProjectConstants.OEMPath & "\Server\Current\Options", True)
                         CurrentRegistryKey.SetValue("TrackingCorrection", "1", RegistryValueKind.DWord)
+                        CurrentRegistryKey.Close()
                     End If
 
                     CurrentRegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\" & ProjectConstants.OEMPath & "\Server\Current\Options", True)
@@ -435,6 +436,7 @@ Public Class ServerWizardForm
             Catch ex As Exception
                 General.WriteInfo(ex.ToString)
             End Try
+            If CurrentRegistryKey IsNot Nothing Then CurrentRegistryKey.Close()
             CurrentRegistryKey = Nothing
             Try
                 ' For each of the two option keys, a missing key is created with
@@ -449,6 +451,7 @@ Public Class ServerWizardForm
             Catch ex As Exception
                 General.WriteInfo(ex.ToString)
             End Try
+            If CurrentRegistryKey IsNot Nothing Then CurrentRegistryKey.Close()
             CurrentRegistryKey = Nothing
             Try
                 CurrentRegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("Software\T-Com\Client Line Manager\CurrentVersion\Options", True)
@@ -461,6 +464,7 @@ Public Class ServerWizardForm
             Catch ex As Exception
                 General.WriteInfo(ex.ToString)
             End Try
+            If CurrentRegistryKey IsNot Nothing Then CurrentRegistryKey.Close()
 
             ' start cc server
             StartCCServer()
@@ -690,6 +694,7 @@ Public Class ServerWizardForm
             RegSec.AddAccessRule(New RegistryAccessRule(MyUsers.SelectedDomain & "\" & MyUsers.SelectedUser, RegistryRights.QueryValues Or RegistryRights.SetValue Or RegistryRights.CreateSubKey Or RegistryRights.EnumerateSubKeys Or RegistryRights.Notify Or RegistryRights.ReadPermissions, InheritanceFlags.ContainerInherit, PropagationFlags.InheritOnly, Security.AccessControl.AccessControlType.Allow))
 
             If RegKey IsNot Nothing Then RegKey.SetAccessControl(RegSec)
+            If RegKey IsNot Nothing Then RegKey.Close()
         Catch ex As Exception
             WriteInfo(ex.ToString)
         End Try
