@@ -212,6 +212,7 @@ Public Class Form1
             If Not tmpkey Is Nothing Then
                 tmpkey.SetAccessControl(RegSecurity)
             End If
+            If tmpkey IsNot Nothing Then tmpkey.Close()
         Catch ex As Exception
 
         End Try
