@@ -76,6 +76,45 @@ Public Class ScriptRunnerTests
         Assert.False(hostPanel.Controls.Contains(General.myCCMsSqlServerSetupData))
     End Sub
 
+    <Fact>
+    Public Sub PasswordWithSemicolonLogsIn()
+        Dim server As New SqlServerStandIn.TdsServer(0, standIn.Postgres, "pa;ss")
+        server.Start()
+        Try
+            Using wizard As New ServerWizardForm
+                wizard.Show()
+                Dim hostPanel = CType(GetType(ServerWizardForm).GetProperty("HostPanel", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(wizard), Control)
+                Dim nextButton = wizard.Controls.Find("NextButton", True).First()
+                ClickAndWait(nextButton, Function() hostPanel.Controls.Contains(General.myCCMsSqlServerSetupData))
+                With General.myCCMsSqlServerSetupData
+                    .SQLServers.Text = "127.0.0.1," & server.Port
+                    .UseSQLLoginCheckBox.Checked = True
+                    .UserName.Text = "sa"
+                    .Password.Text = "pa;ss"
+                End With
+
+                ClickAndWait(nextButton, Function() Not hostPanel.Controls.Contains(General.myCCMsSqlServerSetupData))
+                Assert.False(hostPanel.Controls.Contains(General.myCCMsSqlServerSetupData))
+            End Using
+        Finally
+            server.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>Clicks through the X server and pumps messages until done holds, 30 s at most.</summary>
+    Private Shared Sub ClickAndWait(button As Control, done As Func(Of Boolean))
+        Dim limit = DateTime.Now.AddSeconds(30)
+        While Not button.Visible AndAlso DateTime.Now < limit
+            Application.DoEvents()
+        End While
+        Application.DoEvents()
+        XClick.At(button)
+        While Not done() AndAlso DateTime.Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
     ''' <summary>
     ''' Runs ExecuteSql on a new wizard, as Finish does. The update hint it shows is a message box,
     ''' closed here as a user would.
