@@ -49,4 +49,44 @@ Public Class WizardTests
         Directory.Delete(store, True)
     End Sub
 
+    ''' <summary>
+    ''' The wizards' account page (063's UserDataControl): the user types an account, opens the
+    ''' account search and closes it without choosing one; the typed account stays.
+    ''' </summary>
+    <Fact>
+    Public Sub ClosingTheAccountSearchKeepsTheTypedAccount()
+        Using form As New Windows.Forms.Form, page As New ADInformation.UserDataControl With {.Dock = Windows.Forms.DockStyle.Fill}
+            form.Controls.Add(page)
+            form.Show()
+            Windows.Forms.Application.DoEvents()
+            Dim find = Function(name As String) page.Controls.Find(name, True).First()
+            find("UserTXT").Focus()
+            Windows.Forms.Application.DoEvents()
+            find("UserTXT").Text = ".\agent1"
+            find("PasswordTXT").Focus()
+            Windows.Forms.Application.DoEvents()
+
+            Dim closed = False
+            Using closer As New Windows.Forms.Timer With {.Interval = 500}
+                AddHandler closer.Tick, Sub()
+                                            For Each dialog In Windows.Forms.Application.OpenForms.OfType(Of ADInformation.UserSelector)().ToList()
+                                                dialog.Close()
+                                                closed = True
+                                            Next
+                                        End Sub
+                closer.Start()
+                XClick.At(find("BTNSearch"))
+                Dim limit = DateTime.Now.AddSeconds(30)
+                While Not closed AndAlso DateTime.Now < limit
+                    Windows.Forms.Application.DoEvents()
+                End While
+            End Using
+            Windows.Forms.Application.DoEvents()
+
+            Assert.True(closed)
+            Assert.Equal(".\agent1", find("UserTXT").Text)
+            Assert.Equal("agent1", page.SelectedUser)
+        End Using
+    End Sub
+
 End Class
