@@ -90,7 +90,7 @@ Public Class Swyx_PhoneManager
         End Get
         Set(ByVal value As Boolean)
             Try
-                If Not value = UseInCTIMode Then
+                If Not value = UseInCTIMode OrElse Not value = (CTIMaster <> 0) Then
                     ' CTIChanging lets RestartSwyxLogin signal a new registration even while the
                     ' softphone runs. It is cleared only when SIP registration succeeds.
                     CTIChanging = True
@@ -1233,9 +1233,10 @@ Public Class Swyx_PhoneManager
         End Try
     End Sub
     ''' <summary>
-    ''' Repeats every 100 ms until each line is idle or on hold. Lines connected to the agent's
-    ''' extension are hung up, and all others are held. There is no retry limit, so the dial below
-    ''' follows only once no line is in another state.
+    ''' Repeats every 100 ms while a line to the agent's extension or an active line is still
+    ''' neither idle nor on hold. Lines connected to the agent's extension are hung up, and all
+    ''' others are held. There is no retry limit; lines in states that cannot be held do not delay
+    ''' the dial below.
     ''' </summary>
     Private Sub SetMonitoring(ByVal conversation As GeneralDefinitions.Struct_Conversation, ByVal magicCode As String)
         Try
@@ -1256,10 +1257,11 @@ Public Class Swyx_PhoneManager
 
                                 If Line.DispPeerNumber = conversation.Agent.Extension Then
                                     Line.DispHookOn()
+                                    WaitingForChange = True
                                 Else
                                     Line.DispHold()
+                                    If ChannelState = SwyxWareRelated.ChannelState.Active Then WaitingForChange = True
                                 End If
-                                WaitingForChange = True
                             End If
                         End If
                     Catch ex As Exception
@@ -1542,11 +1544,11 @@ Public Class Swyx_PhoneManager
     ''' </summary>
     Private Function CheckSoundFile(ByVal Filename As String) As Boolean
         Try
-            Dim WaveReader As New WaveFileReader(Filename)
-
-            If WaveReader.WaveFormat.Channels = 1 Then
-                Return True
-            End If
+            Using WaveReader As New WaveFileReader(Filename)
+                If WaveReader.WaveFormat.Channels = 1 Then
+                    Return True
+                End If
+            End Using
             Return False
         Catch ex As Exception
             Trace.Error(ex)
