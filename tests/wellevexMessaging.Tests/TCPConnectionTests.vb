@@ -87,4 +87,31 @@ Public Class TCPConnectionTests
             listener.StopListening(wellevex.UnregisterReason.Normal)
         End Try
     End Sub
+
+    ''' <summary>"localhost" is tried over IPv6 first: ServerIP is then the address in brackets, without them.</summary>
+    <Fact>
+    Public Sub ServerIPIsTheAddressConnectedTo()
+        Dim port = FreePort()
+        Dim listener As New EchoListener(port)
+        listener.StartListening()
+        Dim client As New TCPConnection("MSG-Test:", TestSwitch)
+        Try
+            Dim connected As New ManualResetEventSlim
+            AddHandler client.ConnectedEvent, Sub() connected.Set()
+            Thread.Sleep(500) ' both of the listener's sockets are up, so the IPv6 attempt is taken
+            client.Connect("localhost", port, Nothing, 0, New MessageDispatcher(New Receiver, wellevex.Tracing.TraceObjects.DefaultTrace))
+            Assert.True(connected.Wait(10000))
+            Assert.True(IPAddress.IsLoopback(IPAddress.Parse(client.ServerIP)), client.RemoteEndPoint & " gives " & client.ServerIP)
+        Finally
+            client.Close()
+            listener.StopListening(wellevex.UnregisterReason.Normal)
+        End Try
+    End Sub
+
+    Private Shared Function FreePort() As Integer
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        FreePort = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+    End Function
 End Class
