@@ -29,8 +29,8 @@ Public Class WallboardHazeGaugeControl
     ''' </summary>
     Public Overrides Property Value() As Double
         Get
-            ' Reads the first scale with no guard. If Scales is empty, the getter throws, unlike
-            ' the setter, which catches and traces.
+            ' Reads the first scale, or zero when Scales is empty.
+            If CircularGauge1.Scales.Count = 0 Then Return 0
             Return DirectCast(CircularGauge1.Scales(0), ArcScaleComponent).Value
         End Get
         Set(ByVal value As Double)
