@@ -34,8 +34,9 @@ Partial Public Class WallboardIgnisGaugeControl
     Public Overrides Property Value() As Double
 
         Get
-            ' Reads Scales(0), the same scale the setter writes, so the gauge must keep at least
-            ' one scale. The getter is not marshalled to the UI thread.
+            ' Reads Scales(0), the same scale the setter writes, or zero when there is no scale.
+            ' The getter is not marshalled to the UI thread.
+            If CircularGauge1.Scales.Count = 0 Then Return 0
             Return CType(CircularGauge1.Scales(0), DevExpress.XtraGauges.Core.Model.ArcScale).Value
         End Get
         Set(ByVal Value As Double)
