@@ -30,6 +30,7 @@ Partial Public Class WallboardLinearGaugeControl : Inherits WallboardGaugeContro
     ''' </summary>
     Public Overrides Property Value() As Double
         Get
+            If LinearGauge1.Scales.Count = 0 Then Return 0
             Return DirectCast(LinearGauge1.Scales(0), LinearScale).Value
         End Get
         Set(value As Double)
