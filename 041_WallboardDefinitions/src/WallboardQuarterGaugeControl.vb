@@ -27,8 +27,9 @@ Public Class WallboardQuarterGaugeControl
     ''' </summary>
     Public Overrides Property Value As Double
         Get
-            ' Scales(0) is the only scale this property reads or writes. The gauge needs at least
-            ' one scale for it to work.
+            ' Scales(0) is the only scale this property reads or writes. Without a scale the
+            ' getter reads zero.
+            If CircularGauge1.Scales.Count = 0 Then Return 0
             Return CircularGauge1.Scales(0).Value
         End Get
         Set(value As Double)
