@@ -41,7 +41,8 @@ Public Class WallboardLinearVerticalGaugeControl
             End Try
         End Set
         Get
-            ' Returns the scale's Single value widened to Double.
+            ' Returns the scale's Single value widened to Double, or zero without a scale.
+            If LinearGauge1.Scales.Count = 0 Then Return 0
             Return CType(LinearGauge1.Scales.Item(0), LinearScaleComponent).Value
         End Get
     End Property
