@@ -131,14 +131,14 @@ Public Class WallboardHazeGaugeControl
                 Try
                     imagesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.ImageIndicatorComponent)(10, wellevex.Localization.Localizer.Localize("Images"), CircularGauge1.Images.ToArray(), CircularGauge1)
                 Catch ex As Exception
-                    CircularGauge1.Labels.Clear()
+                    CircularGauge1.Images.Clear()
                     imagesPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.ImageIndicatorComponent)(10, wellevex.Localization.Localizer.Localize("Images"), CircularGauge1.Images.ToArray(), CircularGauge1)
                 End Try
                 Dim imageIndicatorsPage As Object
                 Try
                     imageIndicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.StateImageIndicatorComponent)(11, wellevex.Localization.Localizer.Localize("ImageIndicators"), CircularGauge1.ImageIndicators.ToArray(), CircularGauge1)
                 Catch ex As Exception
-                    CircularGauge1.Labels.Clear()
+                    CircularGauge1.ImageIndicators.Clear()
                     imageIndicatorsPage = New DevExpress.XtraGauges.Win.Wizard.PrimitiveCustomizationDesignerPage(Of DevExpress.XtraGauges.Win.Base.StateImageIndicatorComponent)(11, wellevex.Localization.Localizer.Localize("ImageIndicators"), CircularGauge1.ImageIndicators.ToArray(), CircularGauge1)
                 End Try
 
