@@ -590,7 +590,7 @@ Public Class WallboardChartControl
                                     ' The settings below apply only when a layout was loaded.
                                     ' Afterwards, data is re-read only through RefreshData in
                                     ' UpdateDataInternal, not on every repaint.
-                                    If Me.ByteArray.Length > 0 Then
+                                    If Me.ByteArray IsNot Nothing AndAlso Me.ByteArray.Length > 0 Then
                                         Me.ChartControl.LoadFromStream(New IO.MemoryStream(Me.ByteArray) With {.Position = 0})
                                         Me.ChartControl.RefreshDataOnRepaint = False
                                         Me.ChartControl.CacheToMemory = True
