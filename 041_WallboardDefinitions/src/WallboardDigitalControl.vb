@@ -128,7 +128,7 @@ Public Class WallboardDigitalControl
         Try
             Me.InvokeIfRequired(
                 Sub()
-                    If LayoutByteArray.Length > 0 Then
+                    If LayoutByteArray IsNot Nothing AndAlso LayoutByteArray.Length > 0 Then
                         GaugeControl.RestoreLayoutFromStream(New MemoryStream(LayoutByteArray) With {.Position = 0})
                     End If
                     ' The brush is read after the layout is restored, so the "no range
