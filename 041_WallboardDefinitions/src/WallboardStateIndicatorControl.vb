@@ -205,9 +205,9 @@ Public Class WallboardStateIndicatorControl
     Public Overrides Sub AfterDeserialization()
         Try
             Me.InvokeIfRequired(Sub()
-                                    ' An empty array skips the restore and keeps the current
-                                    ' layout. A null array throws, and the catch below traces it.
-                                    If ByteArray.Length > 0 Then
+                                    ' An empty or null array skips the restore and keeps the
+                                    ' current layout.
+                                    If ByteArray IsNot Nothing AndAlso ByteArray.Length > 0 Then
                                         GaugeControl1.RestoreLayoutFromStream(New MemoryStream(ByteArray) With {.Position = 0})
                                     End If
                                 End Sub)
