@@ -933,7 +933,7 @@ Public Class WallboardTableControl
 
             Me.InvokeIfRequired(Sub()
 
-                                    If ByteArray.Length > 0 Then
+                                    If ByteArray IsNot Nothing AndAlso ByteArray.Length > 0 Then
                                         GridView1.RestoreLayoutFromStream(New MemoryStream(ByteArray) With {
                                                                      .Position = 0}, Nothing)
 
