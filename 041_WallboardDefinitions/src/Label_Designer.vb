@@ -270,6 +270,7 @@ Public Class Label_Designer
                 WallboardLabelControl.CompileExpression()
 
                 If WallboardLabelControl.Parser.ErrorString = String.Empty Then
+                    If ConditionsEditor IsNot Nothing Then CType(ConditionsEditor, Control).Dispose()
                     RangeTabPage.Controls.Clear()
 
                     Select Case WallboardLabelControl.Evaluator.ResultType
