@@ -575,7 +575,7 @@ Public Class WallboardLabelControl
                         ' Any editor type not listed above fails this cast. The exception is
                         ' traced, and the settings already applied above stay.
                         Case Else
-                            Conditions = CType(MyDesigner.ConditionsEditor, ConditionsEditor(Of String)).Conditions
+                            Conditions = CType(CallByName(MyDesigner.ConditionsEditor, "Conditions", CallType.Get), VellaTo.Wallboard.ConditionsBase)
                     End Select
 
                 End If
