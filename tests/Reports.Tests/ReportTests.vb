@@ -190,4 +190,12 @@ Public Class ReportTests
             Assert.StartsWith("%PDF", System.IO.File.ReadAllText(exported))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CrystalReportWithoutDesignDataFailsWithItsCause()
+        Using manager As New ReportRunner.CrystalReportManager With {.ReportDefinition = New Struct_CrystalReport With {.ID = 4243}}
+            Dim failure = Assert.Throws(Of ArgumentException)(Function() manager.CreateReportExportFile(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, "sa", "pw", "127.0.0.1", "db", Globalization.CultureInfo.InvariantCulture, #2026-03-01#, #2026-03-02#))
+            Assert.Equal("Serialized report data is empty", failure.Message)
+        End Using
+    End Sub
 End Class
