@@ -316,6 +316,7 @@ Public Class AdminServerConnection
                 RaiseDisconnectedEvent(UnregisterReason.ConnectionLost)
                 ' The old connection is closed and dropped before a new one is built, so a single
                 ' connection object is active after the reconnect.
+                RemoveHandler TCPConnection.ConnectionClosedEvent, AddressOf TCPConnection_ConnectionClosedEvent
                 TCPConnection.Close()
                 TCPConnection = Nothing
                 ' Both sleeps block the thread that raised the event: 500 ms after a lost link,
