@@ -143,9 +143,13 @@ Namespace GeneralDefinitions
                     If languageSetA.Count <> languageSetB.Count Then Return False
                     For Each lqeA As Struct_LanguageQualificationEntry In languageSetA
                         Dim lqeB As Struct_LanguageQualificationEntry = languageSetB.Where(Function(value) value.LanguageID = lqeA.LanguageID).FirstOrDefault
+                        If lqeB Is Nothing AndAlso lqeA.IsQualified Then Return False
                         If lqeB Is Nothing Then Continue For
                         If lqeA.IsQualified AndAlso lqeB.HasNoQualificationAtAll Then Return False
                         If lqeA.HasNoQualificationAtAll AndAlso lqeB.IsQualified Then Return False
+                    Next
+                    For Each lqeB As Struct_LanguageQualificationEntry In languageSetB
+                        If lqeB.IsQualified AndAlso Not languageSetA.Any(Function(value) value.LanguageID = lqeB.LanguageID) Then Return False
                     Next
                 Else
                     Return languageSetA Is Nothing AndAlso languageSetB Is Nothing
