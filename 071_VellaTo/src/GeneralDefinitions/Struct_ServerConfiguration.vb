@@ -343,6 +343,8 @@ Namespace GeneralDefinitions
         ''' </summary>
         Private OldSNMPServerName As String = String.Empty
         Private OldSNMPserverIP As IPAddress = IPAddress.Loopback
+        Private OldSNMPServerV6Name As String = String.Empty
+        Private OldSNMPserverV6IP As IPAddress = IPAddress.Loopback
 
         ''' <summary>
         ''' Returns the configured SNMPServer adress or 127.0.0.1 on resolving issues
@@ -363,7 +365,13 @@ Namespace GeneralDefinitions
                         Return OldSNMPserverIP
                     Else
                         ' A host name returning no IPv4 address falls through to Loopback below.
-                        Dim addresses As List(Of IPAddress) = Dns.GetHostAddresses(SNMPServer).ToList
+                        Dim addresses As List(Of IPAddress)
+                        Try
+                            addresses = Dns.GetHostAddresses(SNMPServer).ToList
+                        Catch ex As SocketException
+                            OldSNMPserverIP = IPAddress.Loopback
+                            Return OldSNMPserverIP
+                        End Try
                         ' returned Addresses
                         For Each address In addresses
                             If address.AddressFamily = AddressFamily.InterNetwork Then
@@ -386,29 +394,35 @@ Namespace GeneralDefinitions
         ''' </summary>
         Public ReadOnly Property SNMPServerV6IP() As IPAddress
             Get
-                If Not OldSNMPServerName = SNMPServer Then
-                    OldSNMPServerName = SNMPServer
+                If Not OldSNMPServerV6Name = SNMPServer Then
+                    OldSNMPServerV6Name = SNMPServer
                     ' A literal address is returned here whatever its family, including an IPv4
                     ' literal.
-                    If (IPAddress.TryParse(SNMPServer, OldSNMPserverIP)) Then
-                        Return OldSNMPserverIP
+                    If (IPAddress.TryParse(SNMPServer, OldSNMPserverV6IP)) Then
+                        Return OldSNMPserverV6IP
                     Else
-                        Dim addresses As List(Of IPAddress) = Dns.GetHostAddresses(SNMPServer).ToList
+                        Dim addresses As List(Of IPAddress)
+                        Try
+                            addresses = Dns.GetHostAddresses(SNMPServer).ToList
+                        Catch ex As SocketException
+                            OldSNMPserverV6IP = IPAddress.Loopback
+                            Return OldSNMPserverV6IP
+                        End Try
                         ' returned Addresses
                         For Each address In addresses
                             ' Only the first IPv6 address is used. A host with only IPv4 addresses
                             ' gives Loopback below.
                             If address.AddressFamily = AddressFamily.InterNetworkV6 Then
-                                OldSNMPserverIP = address
-                                Return OldSNMPserverIP
+                                OldSNMPserverV6IP = address
+                                Return OldSNMPserverV6IP
                             End If
                         Next
-                        OldSNMPserverIP = IPAddress.Loopback
+                        OldSNMPserverV6IP = IPAddress.Loopback
                         ' no addresses were found for the hostname
-                        Return OldSNMPserverIP
+                        Return OldSNMPserverV6IP
                     End If
                 Else
-                    Return OldSNMPserverIP
+                    Return OldSNMPserverV6IP
                 End If
             End Get
         End Property
