@@ -314,6 +314,10 @@ Namespace GeneralDefinitions
 							End If
 						Next
 
+					Else
+
+						Return False
+
 					End If
 
 				Next
