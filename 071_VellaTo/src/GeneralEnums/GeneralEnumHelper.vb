@@ -182,11 +182,11 @@ Public Module GeneralEnumHelper
         ' which then becomes the suffix and misses the table.
         Dim str() As String = FileName.Split(".")
         If str.Length > 0 Then
-            ' The key must match the stored form exactly, "*." plus the extension. For example,
+            ' The key must match the stored form, "*." plus the extension, ignoring case. For example,
             ' "notes.txt" becomes "*.txt" and returns "text/plain".
             Dim Suf = "*." & str(str.Length - 1)
             For Each MyMimeType In SupportedMimeTypes
-                If MyMimeType.FileSuffix = Suf Then
+                If String.Equals(MyMimeType.FileSuffix, Suf, System.StringComparison.OrdinalIgnoreCase) Then
                     Return MyMimeType.MimeType
                 End If
             Next
