@@ -282,7 +282,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -309,7 +309,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -336,7 +336,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -363,7 +363,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -390,7 +390,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -466,7 +466,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -493,7 +493,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -520,7 +520,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -547,7 +547,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -574,7 +574,7 @@ Public Module GeneralFunctions
 
             If RetVal.Length > 0 Then
                 If (SetApostrophes) Then
-                    RetVal = Mid(RetVal, 1, RetVal.Length - 2)
+                    RetVal = If(RetVal.Length > 1, Mid(RetVal, 1, RetVal.Length - 2), String.Empty)
                 Else
                     RetVal = Mid(RetVal, 1, RetVal.Length - 1)
                 End If
@@ -839,11 +839,11 @@ Public Module GeneralFunctions
     End Function
 
     ''' <summary>
-    ''' Value must not be Nothing. Returns True at the first character whose Asc code is above 127.
+    ''' Value must not be Nothing. Returns True at the first character whose code is above 127.
     ''' </summary>
     Public Function ContainsUnicodeCharacters(Value As String) As Boolean
         For Each V As Char In Value.ToCharArray()
-            If Asc(V) <= 127 Then
+            If AscW(V) <= 127 Then
                 'Do Nothing
             Else
                 Return True
@@ -928,7 +928,10 @@ Public Module GeneralFunctions
         ' A foreground wider than the background gives a negative x, so its left part is cut off.
         Dim locationpoint As New Point((BackGround.Size.Width - ForeGround.Size.Width), 0)
 
-        mg.DrawImage(ForeGround, locationpoint)
+        mg.DrawImage(ForeGround, New Rectangle(locationpoint, ForeGround.Size), 0, 0, ForeGround.Width, ForeGround.Height, GraphicsUnit.Pixel, ImgAttributes)
+
+        ImgAttributes.Dispose()
+        mg.Dispose()
 
         Return BackGround
     End Function
