@@ -14,13 +14,12 @@ Imports ProtoBuf
     End Sub
 
     Public Overrides Function Equals(obj As Object) As Boolean
-        ' Only an exact IntegerTuple is accepted. Any other type throws ArgumentException, and
-        ' Nothing throws from GetType.
-        If obj.GetType Is GetType(IntegerTuple) Then
+        ' Only an exact IntegerTuple can be equal. Any other type, and Nothing, give False.
+        If obj IsNot Nothing AndAlso obj.GetType Is GetType(IntegerTuple) Then
             Dim Other As IntegerTuple = CType(obj, IntegerTuple)
             Return (Me.a = Other.a AndAlso Me.b = Other.b)
         Else
-            Throw New ArgumentException("Equals failed, type of argument has to be IntegerTuple")
+            Return False
         End If
     End Function
 
