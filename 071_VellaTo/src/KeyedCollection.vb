@@ -50,7 +50,7 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     End Property
     Public Overridable ReadOnly Property SyncRoot As Object Implements ICollection.SyncRoot
         Get
-            Return DirectCast(_Dictionary, ICollection).SyncRoot
+            Return _Dictionary
         End Get
     End Property
 
@@ -62,7 +62,7 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     Public Sub New()
         ' The name comes from the type argument. For KeyedCollection(Of Order), Name is
         ' "Order".
-        Name = Me.GetType.GetGenericArguments(0).Name
+        Name = GetType(T).Name
         Trace.Head = String.Format("{0}: ", Name)
     End Sub
 
@@ -144,8 +144,12 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     Public Overridable Sub Update(NewValue As T)
         Try
             If NewValue Is Nothing = False AndAlso String.IsNullOrEmpty(NewValue.Key) = False Then
-                If _Dictionary.ContainsKey(NewValue.Key) Then
-                    _Dictionary(NewValue.Key) = NewValue
+                Dim Updated As Boolean = False
+                Dim OldValue As T = Nothing
+                Do While Not Updated AndAlso _Dictionary.TryGetValue(NewValue.Key, OldValue)
+                    Updated = _Dictionary.TryUpdate(NewValue.Key, NewValue, OldValue)
+                Loop
+                If Updated Then
                     RaiseValueChangedEvent(NewValue)
                 Else
                     Trace.Info("Update failed. Table does not contain value with key ", NewValue.Key)
