@@ -56,13 +56,12 @@ Public Class LastConversationTerminationKey
     End Property
 
     Public Overrides Function Equals(obj As Object) As Boolean
-        ' An argument of any other type throws instead of returning False. A Nothing argument
-        ' also fails at GetType.
-        If GetType(LastConversationTerminationKey) Is obj.GetType Then
+        ' An argument of any other type, or Nothing, returns False.
+        If obj IsNot Nothing AndAlso GetType(LastConversationTerminationKey) Is obj.GetType Then
             Dim key As LastConversationTerminationKey = DirectCast(obj, LastConversationTerminationKey)
             Return Me = key
         Else
-            Throw New ArgumentException("Equals failed, type of argument has to be agentStatisticsKey.")
+            Return False
         End If
     End Function
 
