@@ -135,12 +135,13 @@ Public Class LinkedHashList(Of T)
 
     Public ReadOnly Property SyncRoot As Object Implements System.Collections.ICollection.SyncRoot
         Get
-            Return Me.IsSynchronized
+            Return CType(_linkedList, ICollection).SyncRoot
         End Get
     End Property
 
     Private Function IList_Add(ByVal value As Object) As Integer Implements System.Collections.IList.Add
-        Me.Add(CType(value, T))
+        Dim node As LinkedListNode(Of T) = Me.AddLast(CType(value, T))
+        Return If(node IsNot Nothing, Count - 1, -1)
     End Function
 
     Private Sub IList_Clear() Implements System.Collections.IList.Clear
