@@ -131,7 +131,7 @@ Public Class KeyedList(Of T As {Class, IHasStringKey})
                 SyncLock Lock
                     For Each Value In Enumerable
                         If _Dictionary.TryAdd(Value.Key, Value) Then
-                            _List.Insert(StartIndex + i, Value)
+                            _List.Insert(Math.Min(StartIndex + i, _List.Count), Value)
                             i += 1
                         End If
                     Next
@@ -535,12 +535,14 @@ Public Class KeyedList(Of T As {Class, IHasStringKey})
     Private Function IList_Add(Value As Object) As Integer Implements IList.Add
         Try
             If Value IsNot Nothing Then
-                Me.Add(TryCast(Value, T))
+                Dim v = TryCast(Value, T)
+                Me.Add(v)
+                Return Me.IndexOf(v)
             End If
         Catch ex As Exception
             Trace.Error(ex)
         End Try
-
+        Return -1
     End Function
     Private Sub IList_Remove(value As Object) Implements IList.Remove
         Try
