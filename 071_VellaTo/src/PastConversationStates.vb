@@ -577,11 +577,11 @@ Public Class PastConversationStates
                     Any(GeneralEnums.ConversationState.TooManyWaiting, ID) Or _
                     Any(GeneralEnums.ConversationState.TransferExternal, ID) Or _
                     Any(GeneralEnums.ConversationState.TransferInternal, ID) Then
-                ' In this overload, an outcome state for the ID gives True.
-                Return True
+                ' In this overload, an outcome state for the ID gives False.
+                Return False
             ElseIf Not Any(GeneralEnums.ConversationState.CustomerConnected, ID) AndAlso Any(GeneralEnums.ConversationState.DialPending, ID) Then
-                ' DialPending without CustomerConnected for the ID is the only case that gives
-                ' False, apart from an exception being caught.
+                ' DialPending without CustomerConnected for the ID also gives False, as does an
+                ' exception being caught.
                 Return False
             Else
                 ' An ID with no entries at all lands here and gives True.
@@ -616,7 +616,7 @@ Public Class PastConversationStates
                     Any(GeneralEnums.ConversationState.TooManyWaiting, ID, skill) Or _
                     Any(GeneralEnums.ConversationState.TransferExternal, ID, skill) Or _
                     Any(GeneralEnums.ConversationState.TransferInternal, ID, skill) Then
-                Return True
+                Return False
             ElseIf Not Any(GeneralEnums.ConversationState.CustomerConnected, ID, skill) AndAlso Any(GeneralEnums.ConversationState.DialPending, ID, skill) Then
                 Return False
             Else
@@ -651,7 +651,7 @@ Public Class PastConversationStates
                  Any(GeneralEnums.ConversationState.TooManyWaiting, ID, language) Or _
                  Any(GeneralEnums.ConversationState.TransferExternal, ID, language) Or _
                  Any(GeneralEnums.ConversationState.TransferInternal, ID, language) Then
-                Return True
+                Return False
             ElseIf Not Any(GeneralEnums.ConversationState.CustomerConnected, ID, language) AndAlso Any(GeneralEnums.ConversationState.DialPending, ID, language) Then
                 Return False
             Else
