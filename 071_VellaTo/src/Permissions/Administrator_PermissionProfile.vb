@@ -56,24 +56,14 @@ Namespace Permissions
     ''' an ID wins.
     ''' </summary>
     Public Sub Add(ByVal PermissionSet As PermissionSet(Of Base.ACD_PermissionElement), ByVal ID As Integer)
-        If _ACD_PermissionSet.ContainsKey(ID) Then
-            _ACD_PermissionSet.TryRemove(ID, Nothing)
-            _ACD_PermissionSet.TryAdd(ID, PermissionSet)
-        Else
-            _ACD_PermissionSet.TryAdd(ID, PermissionSet)
-        End If
+        _ACD_PermissionSet(ID) = PermissionSet
     End Sub
 
     ''' <summary>
-    ''' Same rule for campaigns: an existing entry for ID is removed before the new set is added.
+    ''' Same rule for campaigns: an existing entry for ID is replaced by the new set.
     ''' </summary>
     Public Sub Add(ByVal PermissionSet As PermissionSet(Of Base.Campaign_PermissionElement), ByVal ID As Integer)
-        If _Campaign_PermissionSet.ContainsKey(ID) Then
-            _Campaign_PermissionSet.TryRemove(ID, Nothing)
-            _Campaign_PermissionSet.TryAdd(ID, PermissionSet)
-        Else
-            _Campaign_PermissionSet.TryAdd(ID, PermissionSet)
-        End If
+        _Campaign_PermissionSet(ID) = PermissionSet
     End Sub
 
 
@@ -237,10 +227,9 @@ Namespace Permissions
                 Return New Permission() With {.Permission = Base.Permission.Full}
             Else
                 Dim FinalPermission As Permission = _Base_PermissionSet.Permission(Base.General_PermissionElement.ACD_Configuration)
-                ' Indexing a ConcurrentDictionary with a missing key throws KeyNotFoundException,
-                ' so ID must already have a set. The ID-only overload returns the general value
-                ' instead.
-                Dim CheckedElement As PermissionSet(Of Base.ACD_PermissionElement) = _ACD_PermissionSet(ID)
+                ' An ID with no set returns the general value, the same as the ID-only overload.
+                Dim CheckedElement As PermissionSet(Of Base.ACD_PermissionElement) = Nothing
+                If Not _ACD_PermissionSet.TryGetValue(ID, CheckedElement) Then Return FinalPermission
                 For Each Element In CheckedElement.PermissionElements
                     If Array.IndexOf(UnCheckedElements, Element) = -1 Then
                         If FinalPermission < CheckedElement.Permission(Element) Then FinalPermission = CheckedElement.Permission(Element)
@@ -347,8 +336,9 @@ Namespace Permissions
                 Return New Permission() With {.Permission = Base.Permission.Full}
             Else
                 Dim FinalPermission As Permission = _Base_PermissionSet.Permission(Base.General_PermissionElement.Campaign_Configuration)
-                ' Throws KeyNotFoundException when ID has no campaign set.
-                Dim CheckedElement As PermissionSet(Of Base.Campaign_PermissionElement) = _Campaign_PermissionSet(ID)
+                ' Returns the general value when ID has no campaign set.
+                Dim CheckedElement As PermissionSet(Of Base.Campaign_PermissionElement) = Nothing
+                If Not _Campaign_PermissionSet.TryGetValue(ID, CheckedElement) Then Return FinalPermission
                 For Each Element In CheckedElement.PermissionElements
                     If Array.IndexOf(UnCheckedElements, Element) = -1 Then
                         If FinalPermission < CheckedElement.Permission(Element) Then FinalPermission = CheckedElement.Permission(Element)
