@@ -32,16 +32,14 @@ Namespace Permissions
         Get
             ' Reading an unknown element stores it as None, so a lookup changes the dictionary and
             ' what gets serialized.
-            If Not _Permissions.ContainsKey(Element) Then Add(Element, Base.Permission.None)
-            Return _Permissions.Item(Element)
+            Return _Permissions.GetOrAdd(Element, New Permission With {.Permission = Base.Permission.None})
         End Get
     End Property
 
     Default Public ReadOnly Property Permission(ByVal Element As T, ByVal TestPermission As Base.Permission) As Boolean
         Get
             Dim mTestPermission As New Permission With {.Permission = TestPermission}
-            If Not _Permissions.ContainsKey(Element) Then Add(Element, Base.Permission.None)
-            Return _Permissions.Item(Element) = mTestPermission
+            Return _Permissions.GetOrAdd(Element, New Permission With {.Permission = Base.Permission.None}) = mTestPermission
         End Get
     End Property
 
