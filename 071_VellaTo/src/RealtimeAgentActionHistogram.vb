@@ -39,16 +39,16 @@ Public Class RealtimeAgentActionHistogram
                         Return Me.Entries(ul)
                     Else
                         re = New RealtimeAgentActionHistogramEntry With {.Bin = ul}
-                        Me.Entries.AddOrUpdate(ul, re, Function() re)
+                        re = Me.Entries.GetOrAdd(ul, re)
                     End If
                 End If
                 ll = ul
             Next
-            ' This is reached when v is at or above Integer.MaxValue or when no bins exist. A new
-            ' entry is stored under Integer.MaxValue, replacing any entry held there.
+            ' This is reached when v is at or above Integer.MaxValue or when no bins exist. The
+            ' entry held under Integer.MaxValue is returned, and a new one is stored if none exists.
             If re Is Nothing Then
                 re = New RealtimeAgentActionHistogramEntry With {.Bin = Integer.MaxValue}
-                Me.Entries.AddOrUpdate(Integer.MaxValue, re, Function() re)
+                re = Me.Entries.GetOrAdd(Integer.MaxValue, re)
             End If
             Return re
         End Get
@@ -62,14 +62,15 @@ Public Class RealtimeAgentActionHistogram
     End Sub
 
     ''' <summary>
-    ''' Returns the first key below v met while enumerating the entries. With no entries, or none
-    ''' below v, Integer.MaxValue is used.
+    ''' Returns the smallest entry key at or above v. With no entries, or none at or above v,
+    ''' Integer.MaxValue is used.
     ''' </summary>
     Private Function getBin(v As Double) As Integer
+        Dim bin As Integer = Integer.MaxValue
         For Each item In Me.Entries
-            If v > item.Key Then Return item.Key
+            If v <= item.Key AndAlso item.Key < bin Then bin = item.Key
         Next
-        Return Integer.MaxValue
+        Return bin
     End Function
 
     Public Sub SetToChanged()
@@ -129,8 +130,8 @@ Public Class RealtimeAgentActionHistogram
     Public Function AverageWrapupDuration() As TimeSpan
         ' This averages the per-entry ratio of ticks to count, not total ticks over total count.
         ' Entries of 600 s over 3 and 300 s over 1 give (200 + 300) / 2 = 250 s, not 900 / 4 = 225
-        ' s. A zero count makes the ratio infinite or NaN, and CLng then throws.
-        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Select Entry.WrapupDuration.Ticks / Entry.Wrapup).Average)), New TimeSpan(0))
+        ' s. Entries with a zero count are left out of the average.
+        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Where Entry.Wrapup <> 0 Select CDbl(Entry.WrapupDuration.Ticks / Entry.Wrapup)).DefaultIfEmpty(0.0).Average)), New TimeSpan(0))
     End Function
 
     Public Function Activity() As Integer
@@ -176,7 +177,7 @@ Public Class RealtimeAgentActionHistogram
         Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Activity).Average, 0)
     End Function
     Public Function AverageActivityDuration() As TimeSpan
-        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Select Entry.ActivityDuration.Ticks / Entry.Activity).Average)), New TimeSpan(0))
+        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Where Entry.Activity <> 0 Select CDbl(Entry.ActivityDuration.Ticks / Entry.Activity)).DefaultIfEmpty(0.0).Average)), New TimeSpan(0))
     End Function
 
     Public Function Idle() As Integer
@@ -222,6 +223,6 @@ Public Class RealtimeAgentActionHistogram
         Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Idle).Average, 0)
     End Function
     Public Function AverageIdleDuration() As TimeSpan
-        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Select Entry.IdleDuration.Ticks / Entry.Idle).Average)), New TimeSpan(0))
+        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Where Entry.Idle <> 0 Select CDbl(Entry.IdleDuration.Ticks / Entry.Idle)).DefaultIfEmpty(0.0).Average)), New TimeSpan(0))
     End Function
 End Class
