@@ -75,10 +75,9 @@ Public Class RealtimeAgentConversationHistogram
                         Entry = New RealtimeAgentConversationHistogramEntry With {
                             .Bin = Bin
                         }
-                        ' The update delegate returns this new Entry, so AddOrUpdate stores it
-                        ' whether or not the key is present by then. An entry already under that
-                        ' key would be replaced, not merged.
-                        Entries.AddOrUpdate(Bin, Entry, Function(index, value) Entry)
+                        ' GetOrAdd stores this new Entry only if the key is still absent. If an
+                        ' entry is already under that key by then, that entry is kept and returned.
+                        Entry = Entries.GetOrAdd(Bin, Entry)
                     End If
                 End If
                 ' Each edge becomes the inclusive lower bound of the next range. This keeps the
@@ -93,8 +92,8 @@ Public Class RealtimeAgentConversationHistogram
                 Entry = New RealtimeAgentConversationHistogramEntry With {
                     .Bin = Int32.MaxValue
                 }
-                ' Stored under Int32.MaxValue by the same AddOrUpdate rule as in the loop.
-                Entries.AddOrUpdate(Int32.MaxValue, Entry, Function(index, value) Entry)
+                ' Stored under Int32.MaxValue by the same GetOrAdd rule as in the loop.
+                Entry = Entries.GetOrAdd(Int32.MaxValue, Entry)
             End If
             ' Never Nothing here. Either the loop returned an existing entry, or the loop or the
             ' fallback created one.
@@ -120,18 +119,19 @@ Public Class RealtimeAgentConversationHistogram
     End Sub
 
     ''' <summary>
-    ''' Maps a value onto a key that already exists in Entries. It does not use Bins, so it also
-    ''' works on an instance with no edges. It returns the first key met while enumerating for which
-    ''' v is strictly greater. If no key qualifies, or Entries is empty, the result is
-    ''' Int32.MaxValue. Example with keys {30, Int32.MaxValue}: v = 45 gives 30, and v = 30 gives
+    ''' Maps a value onto a bucket key by the same rule as GetEntry: the edge in Bins whose range
+    ''' [previous edge, edge) holds v. If no range holds v, or Bins is empty, the result is
+    ''' Int32.MaxValue. Example with edges {30, Int32.MaxValue}: v = 25 gives 30, and v = 30 gives
     ''' Int32.MaxValue.
     ''' </summary>
     Private Function getBin(v As Double) As Integer
-        For Each entry In Entries
-            ' The test is strictly greater, so a value equal to a key never maps to that key.
-            If v > entry.Key Then
-                Return entry.Key
+        Dim Lower = Integer.MinValue
+        For Each Bin In Bins
+            ' The edge is exclusive, so a value equal to an edge never maps to that edge.
+            If Lower <= v AndAlso v < Bin Then
+                Return Bin
             End If
+            Lower = Bin
         Next
         ' GetEntry uses the same key for its catch-all bucket, so unmatched values from both paths
         ' end up in one entry.
@@ -285,7 +285,7 @@ Public Class RealtimeAgentConversationHistogram
     ''' not just the data.
     ''' </summary>
     Private Function getAveragePresentedDuration(lower As Integer, upper As Integer) As TimeSpan
-        Dim Entries = getEntries(lower, upper)
+        Dim Entries = getEntries(lower, upper).Where(Function(Entry) Entry.TotalPresented <> 0)
         If Entries.Count Then
             ' A Long divided by an Integer with / yields a Double, so each per-entry mean keeps
             ' fractions of a tick. The Double average is then narrowed to Long for the TimeSpan
@@ -498,7 +498,7 @@ Public Class RealtimeAgentConversationHistogram
     ''' before the equal-weight average is taken.
     ''' </summary>
     Private Function getAverageOnHoldDuration(lower As Integer, upper As Integer) As TimeSpan
-        Dim Entries = getEntries(lower, upper)
+        Dim Entries = getEntries(lower, upper).Where(Function(Entry) Entry.TotalOnHold <> 0)
         If Entries.Count Then
             Return New TimeSpan(Entries.Average(Function(Entry) Entry.OnHoldDuration.Ticks / Entry.TotalOnHold))
         End If
@@ -601,7 +601,7 @@ Public Class RealtimeAgentConversationHistogram
     ''' give 20 s and 10 s, so the result is 15 s.
     ''' </summary>
     Private Function getAverageRejectedDuration(lower As Integer, upper As Integer) As TimeSpan
-        Dim Entries = getEntries(lower, upper)
+        Dim Entries = getEntries(lower, upper).Where(Function(Entry) Entry.TotalRejected <> 0)
         If Entries.Count Then
             Return New TimeSpan(Entries.Average(Function(Entry) Entry.RejectedDuration.Ticks / Entry.TotalRejected))
         End If
