@@ -107,6 +107,7 @@ Partial Public Class RealtimeAgentStatistics
     ''' their next read.
     ''' </summary>
     Public Sub ResetFilter()
+        SetChanged()
         AppliedFilter = Nothing
             _Filtered = False
         _ActionData = Nothing
