@@ -31,7 +31,7 @@ Public Class RealtimeConversationOutcomeHistogram
     ''' </summary>
     <ProtoAfterDeserialization()>
     Private Sub Init()
-        Bins = Entries?.Keys?.ToList
+        Bins = Entries?.Keys?.OrderBy(Function(Bin) Bin).ToList
     End Sub
     ''' <summary>
     ''' Used by deserialization. Bins stays empty until Init runs.
@@ -57,8 +57,8 @@ Public Class RealtimeConversationOutcomeHistogram
                     Else
                         Entry = New RealtimeConversationOutcomeHistogramEntry With {.Bin = Bin}
                         ' The loop is not left here, but no later range can match, so Entry keeps
-                        ' this new entry.
-                        Entries.AddOrUpdate(Bin, Entry, Function(k, existing) Entry)
+                        ' this entry.
+                        Entry = Entries.GetOrAdd(Bin, Entry)
                     End If
                 End If
                 LowerBin = Bin
@@ -67,7 +67,7 @@ Public Class RealtimeConversationOutcomeHistogram
             ' Bins list. The value then goes to the Integer.MaxValue bin.
             If Entry Is Nothing Then
                 Entry = New RealtimeConversationOutcomeHistogramEntry With {.Bin = Integer.MaxValue}
-                Entries.AddOrUpdate(Integer.MaxValue, Entry, Function(k, existing) Entry)
+                Entry = Entries.GetOrAdd(Integer.MaxValue, Entry)
             End If
             Return Entry
         End Get
@@ -83,14 +83,15 @@ Public Class RealtimeConversationOutcomeHistogram
         Entries.AddOrUpdate(Bin, item, Function(k, v) item)
     End Sub
     ''' <summary>
-    ''' Returns the first existing key that is strictly below v, in the dictionary's enumeration
-    ''' order. If no key is below v, or there are no entries, it returns Integer.MaxValue.
+    ''' Returns the smallest existing key that is at or above v. If no key is at or above v, or
+    ''' there are no entries, it returns Integer.MaxValue.
     ''' </summary>
     Private Function getBin(v As Double) As Integer
+        Dim Best As Integer = Integer.MaxValue
         For Each Entry In Entries
-            If v > Entry.Key Then Return Entry.Key
+            If v <= Entry.Key AndAlso Entry.Key < Best Then Best = Entry.Key
         Next
-        Return Integer.MaxValue
+        Return Best
     End Function
     ''' <summary>
     ''' Selects bins with lower &lt; Bin &lt;= upper. Example: bins {10, 20, 30} with lower = 10 and
