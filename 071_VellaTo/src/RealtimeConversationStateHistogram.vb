@@ -60,8 +60,7 @@ Public Class RealtimeConversationStateHistogram
                     Return Entries.Item(Bin)
                 Else
                     Entry = New RealtimeConversationStateHistogramEntry With {.Bin = Bin}
-                    Entries.AddOrUpdate(Bin, Entry,
-                                        Function(EntryKey, EntryValue) Entry)
+                    Entry = Entries.GetOrAdd(Bin, Entry)
                 End If
             Next
             Return Entry
@@ -317,7 +316,7 @@ Public Class RealtimeConversationStateHistogram
     ''' going to even, so 2.5 ticks becomes 2.
     ''' </summary>
     Public Function AverageDuration() As TimeSpan
-        Dim Entries As IEnumerable(Of RealtimeConversationStateHistogramEntry) = getEntries(GeneralEnums.ConversationState.Finalized)
+        Dim Entries As IEnumerable(Of RealtimeConversationStateHistogramEntry) = getEntries(GeneralEnums.ConversationState.Finalized).Where(Function(Entry) Entry.Count > 0)
         If Entries.Count > 0 Then
             Return New TimeSpan(CType(Entries.Average(Function(Entry) CType(Entry.Duration.Ticks, Double) / Entry.Count), Long))
         Else
@@ -330,7 +329,7 @@ Public Class RealtimeConversationStateHistogram
     ''' result is that entry's duration divided by its count.
     ''' </summary>
     Public Function AverageDuration(State As GeneralEnums.ConversationState) As TimeSpan
-        Dim Entries As IEnumerable(Of RealtimeConversationStateHistogramEntry) = getEntries(State)
+        Dim Entries As IEnumerable(Of RealtimeConversationStateHistogramEntry) = getEntries(State).Where(Function(Entry) Entry.Count > 0)
         If Entries.Count > 0 Then
             Return New TimeSpan(CType(Entries.Average(Function(Entry) CType(Entry.Duration.Ticks, Double) / Entry.Count), Long))
         Else
