@@ -164,6 +164,7 @@ Partial Public Class RealtimeConversationStatistics
             Next
             If changed Then
                 applyCurrentFilter()
+                SetChanged()
             End If
 
         Catch ex As Exception
@@ -224,7 +225,7 @@ Partial Public Class RealtimeConversationStatistics
 
                 Next
             Else
-                GeneralTrace.Trace.Info("Ignore entry for Change[", conversation.StateChangeTime, "]")
+                GeneralTrace.Trace.Info("Ignore entry for Change[", If(conversation Is Nothing, Nothing, CObj(conversation.StateChangeTime)), "]")
             End If
         Catch ex As Exception
             GeneralTrace.Trace.[Error](ex)
@@ -455,6 +456,8 @@ Partial Public Class RealtimeConversationStatistics
     Public Sub ResetFilter()
         AppliedFilter = Nothing
         _Filtered = False
+        _Data = Nothing
+        SetChanged()
     End Sub
 
 
