@@ -89,7 +89,7 @@ Namespace SNMP
             WriteLine(3, String.Format("SYNTAX{0}{0}{0}{1}", vbTab, SNMPSyntax.DisplayName))
             ' Underscores become the hyphens MIB keywords use, for example not_accessible becomes
             ' not-accessible.
-            WriteLine(3, String.Format("MAX-ACCESS{0}{0}{0}{1}", vbTab, SNMPAccessLevel.not_accessible.ToString().Replace("_", "-")))
+            WriteLine(3, String.Format("MAX-ACCESS{0}{0}{0}{1}", vbTab, AccessLevel.ToString().Replace("_", "-")))
             WriteLine(3, String.Format("STATUS{0}{0}{0}{1}", vbTab, SNMPObjectStatus.current))
             WriteLine(3, "DESCRIPTION")
             WriteLine(4, String.Format("""{0}""", Description))
