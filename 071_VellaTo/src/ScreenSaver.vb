@@ -34,10 +34,22 @@ Public Class ScreenSaver
     Private OldState As Boolean = False
 
     Public Sub New()
-        Timer.Start()
+        StartPolling(Timer, New WeakReference(Me))
     End Sub
 
-    Private Sub Timer_Elapsed(sender As Object, e As Timers.ElapsedEventArgs) Handles Timer.Elapsed
+    Private Shared Sub StartPolling(pollTimer As Timers.Timer, owner As WeakReference)
+        AddHandler pollTimer.Elapsed, Sub(sender As Object, e As Timers.ElapsedEventArgs)
+                                          Dim target As ScreenSaver = TryCast(owner.Target, ScreenSaver)
+                                          If target Is Nothing Then
+                                              pollTimer.Dispose()
+                                          Else
+                                              target.Timer_Elapsed(sender, e)
+                                          End If
+                                      End Sub
+        pollTimer.Start()
+    End Sub
+
+    Private Sub Timer_Elapsed(sender As Object, e As Timers.ElapsedEventArgs)
         Try
             ' Writes the result straight into _ScreenSaverState through ByRef; the return
             ' value is ignored.
