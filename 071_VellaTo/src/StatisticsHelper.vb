@@ -51,6 +51,7 @@ Public Module StatisticsHelper
                         End With
 
                     Next
+                    Exit For
                 Next
             End With
             If WithHeader Then
