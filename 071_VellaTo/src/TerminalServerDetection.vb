@@ -91,9 +91,12 @@ Public Module TerminalServerDetection
             ' A missing key anywhere in this chain makes OpenSubKey return Nothing and throws into
             ' the catch, leaving the flag unchanged; a missing value converts to 0, which keeps
             ' detection on.
-            Dim localKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software").OpenSubKey("wellevex Limited").OpenSubKey("myContactCenter").OpenSubKey("Agent").OpenSubKey("Current").OpenSubKey("Options")
-            _TerminalServerDetectionEnabled = CType(localKey.GetValue("DisableTerminalServerDetection"), Integer) = 0
-            localKey.Close()
+            Dim localKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\wellevex Limited\myContactCenter\Agent\Current\Options")
+            Try
+                _TerminalServerDetectionEnabled = CType(localKey.GetValue("DisableTerminalServerDetection"), Integer) = 0
+            Finally
+                If localKey IsNot Nothing Then localKey.Close()
+            End Try
             localKey = Nothing
 
         Catch ex As Exception
