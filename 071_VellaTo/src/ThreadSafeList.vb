@@ -26,7 +26,9 @@ Public Class ThreadSafeList(Of T)
         End SyncLock
     End Sub
     Public Function Contains(Item As T) As Boolean
-        Return _List.Contains(Item)
+        SyncLock Lock
+            Return _List.Contains(Item)
+        End SyncLock
     End Function
     Public ReadOnly Property Count As Integer
         Get
@@ -86,15 +88,17 @@ Public Class ThreadSafeList(Of T)
     End Sub
     Default Public Property Item(index As Integer) As T
         Get
-            Try
-                ' An index past the end returns the default of T.
-                If _List.Count > index Then
-                    Return _List(index)
-                Else
-                    Return Nothing
-                End If
-            Catch ex As Exception
-            End Try
+            SyncLock Lock
+                Try
+                    ' An index past the end returns the default of T.
+                    If _List.Count > index Then
+                        Return _List(index)
+                    Else
+                        Return Nothing
+                    End If
+                Catch ex As Exception
+                End Try
+            End SyncLock
         End Get
         Set(value As T)
             SyncLock Lock
