@@ -148,6 +148,10 @@ Namespace Tracing
                             End If
                         End If
                     Next
+                Else
+                    If A IsNot Nothing OrElse B IsNot Nothing Then
+                        Return False
+                    End If
                 End If
             Catch ex As Exception
 
