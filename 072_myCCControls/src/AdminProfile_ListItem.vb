@@ -15,18 +15,20 @@ Public Class AdminProfile_ListItem
     End Function
 
     ''' <summary>
-    ''' Orders items by their display text. This never returns 0, so equal texts are never treated
-    ''' as equal. Nothing gives -1.
+    ''' Orders items by their display text. Equal texts return 0.
+    ''' Nothing gives -1.
     ''' </summary>
     Public Function CompareTo(obj As Object) As Integer Implements IComparable.CompareTo
         If obj IsNot Nothing Then
             ' Only exact AdminProfile_ListItem instances compare. Any other type, including
             ' subclasses, throws.
             If obj.GetType Is GetType(AdminProfile_ListItem) Then
-                If CType(obj, AdminProfile_ListItem).ToString > ToString() Then
+                If CType(obj, AdminProfile_ListItem).ToString < ToString() Then
                     Return 1
-                Else
+                ElseIf CType(obj, AdminProfile_ListItem).ToString > ToString() Then
                     Return -1
+                Else
+                    Return 0
                 End If
             Else
                 Throw New NotImplementedException
