@@ -62,6 +62,12 @@ Public Class AgentLanguageSetCreatorControl
     End Sub
 
     Private Sub AgentLanguageSetCreatorControl_HandleDestroyed(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
+        If Not API Is Nothing Then
+            RemoveHandler API.Languages.Reset, AddressOf UpdateLanguageSetCreate
+            RemoveHandler API.Languages.ValueAdded, AddressOf UpdateLanguageSetCreate
+            RemoveHandler API.Languages.ValueChanged, AddressOf UpdateLanguageSetCreate
+            RemoveHandler API.Languages.ValueRemoved, AddressOf UpdateLanguageSetCreate
+        End If
         ' Assigning Nothing to the WithEvents field also unhooks the Handles-bound config handler;
         ' UpdateLanguageSetCreate checks for Nothing and then does nothing.
         API = Nothing
