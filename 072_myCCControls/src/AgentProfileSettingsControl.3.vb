@@ -10,8 +10,8 @@ Partial Public Class AgentProfileSettingsControl
 
     ''' <summary>
     ''' This fills the controls from _AgentProfile, or sets fixed defaults when there is none. An
-    ''' exception stops the load where it occurs, and the remaining controls keep whatever they held
-    ''' before.
+    ''' exception stops the load where it occurs and reaches the caller; the remaining controls keep
+    ''' whatever they held before.
     ''' </summary>
     Private Sub ReadTag()
         Try
@@ -171,7 +171,7 @@ Partial Public Class AgentProfileSettingsControl
             ' This runs in both branches, after the default scheme index above has been set.
             Me.FillColorScheme()
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -199,7 +199,7 @@ Partial Public Class AgentProfileSettingsControl
 
     Private Sub SaveAgentProfile()
         ' Settings are written straight into AgentProfile one after another. An exception anywhere
-        ' stops the save there, leaving the profile partly updated with no rollback.
+        ' stops the save there and reaches the caller, leaving the profile partly updated with no rollback.
         Try
             With AgentProfile
                 ' Conversation Permission Settings
@@ -373,15 +373,20 @@ Partial Public Class AgentProfileSettingsControl
                 .ShowClassifierTopMost = ShowClassifierTopMostCheckEdit.Checked
                 .PermitChangeSignallingPOPUp = PermitChangeSignallingPOPUPCheckEdit.Checked
                 .ShowSignallingPOPUP = ShowSignallingPOPUPCheckEdit.Checked
-                ' SkillVisibility is cleared and rebuilt from the table. CBool on a DBNull
-                ' visibility cell throws and ends the save here.
-                .SkillVisibility.Clear()
+                ' SkillVisibility is cleared and rebuilt from the table. The table is read first,
+                ' so CBool on a DBNull visibility cell throws and ends the save before the clear.
+                Dim SkillVisibilityEntries As New List(Of KeyValuePair(Of Integer, Boolean))
                 For Each VisibilityRow As DataRow In SkillVisibilityTable.Rows
-                    .SkillVisibility.Add(CType(VisibilityRow("Skill"), Struct_Skill).ID, CBool(VisibilityRow("Visibility")))
+                    SkillVisibilityEntries.Add(New KeyValuePair(Of Integer, Boolean)(CType(VisibilityRow("Skill"), Struct_Skill).ID, CBool(VisibilityRow("Visibility"))))
+                Next
+                .SkillVisibility.Clear()
+                For Each SkillVisibilityEntry As KeyValuePair(Of Integer, Boolean) In SkillVisibilityEntries
+                    .SkillVisibility.Add(SkillVisibilityEntry.Key, SkillVisibilityEntry.Value)
                 Next
                 .PermitAttachedDataChange = PermitAttachedDataChangeCheckEdit.Checked
             End With
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
