@@ -108,7 +108,8 @@ Partial Public Class AgentProfileSettingsControl
     Private Sub StartPageValue_EditValueChanged(sender As Object, e As EventArgs) Handles StartPageValue.EditValueChanged
         Try
             ' The start page text is matched against each pattern from the filter list on the
-            ' browser pages tab. A mismatch colors the field and sets the error text.
+            ' browser pages tab. The first match clears the error; matching none colors the field and
+            ' sets the error text.
             For Each f In URLFilter.Filters
                 If Not RegExParser.RegExpressionMatches(StartPageValue.Text, f) Then
                     StartPageValue.BackColor = Color.Coral
@@ -117,6 +118,7 @@ Partial Public Class AgentProfileSettingsControl
                 Else
                     StartPageValue.ResetBackColor()
                     StartPageValue.ErrorText = ""
+                    Exit For
                 End If
             Next
         Catch ex As Exception
