@@ -76,6 +76,9 @@ Public Class AgentSkillSetCreatorControl : Inherits SkillSetCreatorControl
     End Sub
 
     Private Function getVisibleSkills() As KeyedList(Of Struct_Skill)
+        If ReferenceEquals(_api.Agent, Nothing) Then
+            Return New KeyedList(Of Struct_Skill)
+        End If
         If _api.Agent.EffectiveAgentProfile.IsSupervisor Then
             ' Supervisors get the shared skill collection itself, not a filtered copy.
             Return _api.Skills
