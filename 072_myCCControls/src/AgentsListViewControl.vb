@@ -594,7 +594,7 @@ Public Class AgentsListViewControl
                                 ' The target is only derived when a recipient is present. The
                                 ' skill is then set again from the ACD whenever one exists.
                                 If Not cs Is Nothing AndAlso Not String.IsNullOrEmpty(cs.Recipient) Then
-                                    .ToSkill = API.Skills.TryGetValue(cs.ACD.ID)
+                                    If Not cs.ACD Is Nothing Then .ToSkill = API.Skills.TryGetValue(cs.ACD.ID)
                                     .Target = API.SkillLanguageTargets.Item(cs.PBXOffset, .ToSkill, .ToLanguage)
                                 End If
                                 ' If the Conversation is portion of an ACD do the Routing to the ACD 
