@@ -72,7 +72,8 @@ Public Class AlarmsGridControl
         End Get
         Set(value As Boolean)
             _ShowClosed = value
-            Me.ListView.Columns("CloseTime").Visible = Me.ShowClosed
+            Dim CloseColumn = Me.ListView.Columns.ColumnByFieldName("CloseTime")
+            If CloseColumn IsNot Nothing Then CloseColumn.Visible = Me.ShowClosed
         End Set
     End Property
 
@@ -157,7 +158,7 @@ Public Class AlarmsGridControl
     Private Sub ListView_CustomDrawCell(sender As Object, e As RowCellCustomDrawEventArgs) Handles ListView.CustomDrawCell
         Try
             Select Case e.Column.FieldName
-                Case "Type".ToUpper
+                Case "Type"
                     e.DisplayText = Localizer.Localize(CType(e.CellValue, VellaTo.AlarmSystem.PerformanceIndicatorType))
                 Case "RaiseTime", "ChangeTime", "CloseTime"
                     ' A value that can't convert to a date throws here. It is logged and the cell
