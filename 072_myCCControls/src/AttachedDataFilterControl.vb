@@ -30,6 +30,7 @@ Public Class AttachedDataFilterControl
         Get
             Dim retValue As New Dictionary(Of VellaTo.GeneralDefinitions.ContactDataElement, List(Of String))
             For Each r As DataRow In FilterTable.Rows
+                If IsDBNull(r("AttachedData")) Then Continue For
                 ' When two rows hold the same element, the first row wins and later ones are
                 ' dropped. A DBNull Filters cell comes back as Nothing.
                 If retValue.ContainsKey(CType(r("AttachedData"), VellaTo.GeneralDefinitions.ContactDataElement)) = False Then
