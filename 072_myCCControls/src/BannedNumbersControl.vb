@@ -79,7 +79,7 @@ Public Class BannedNumbersControl
     Private Sub Remove_Click(sender As Object, e As EventArgs) Handles Remove.Click
         XtraMessageBox.AllowCustomLookAndFeel = True
         ' %BN% in the localized text is replaced with the selected filter.
-        Dim res = XtraMessageBox.Show(Me.LookAndFeel.ActiveLookAndFeel, Localizer.Localize("DeleteFilterEntry").Replace("%BN%", CStr(FiltersLB.SelectedItem)))
+        Dim res = XtraMessageBox.Show(Me.LookAndFeel.ActiveLookAndFeel, Localizer.Localize("DeleteFilterEntry").Replace("%BN%", CStr(FiltersLB.SelectedItem)), Localizer.Localize("Delete"), MessageBoxButtons.OKCancel)
         If res = DialogResult.OK Then
             FiltersLB.Items.Remove(FiltersLB.SelectedItem)
         End If
