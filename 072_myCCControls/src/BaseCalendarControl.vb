@@ -251,9 +251,10 @@ Public Class BaseCalendarControl(Of T As Class)
             End If
 
 
-            Dim AppointmentForm As AppointmentForm = New AppointmentForm(Scheduler, Appointment, API) With {.Permission = Permissions}
+            Using AppointmentForm As AppointmentForm = New AppointmentForm(Scheduler, Appointment, API) With {.Permission = Permissions}
 
-            AppointmentForm.ShowDialog()
+                AppointmentForm.ShowDialog()
+            End Using
 
         Catch ex As Exception
             ControlsTrace.Trace.[Error](ex)
