@@ -248,7 +248,7 @@ Public Class BaseConfigurationControl : Inherits myCCLayoutControl : Implements 
                                                         ForceFeedCB.Checked = Agent.EffectiveAgentProfile.ForceFeed
                                                         SkinCB.Enabled = Agent.EffectiveAgentProfile.AllowChangeColorscheme
                                                         LBLColor.Enabled = Agent.EffectiveAgentProfile.AllowChangeColorscheme
-                                                        SkinCB.SelectedItem = Agent.EffectiveAgentProfile.Theme
+                                                        If SkinCB.Properties.Items.Contains(Agent.EffectiveAgentProfile.Theme) Then SkinCB.SelectedItem = Agent.EffectiveAgentProfile.Theme
                                                         If Agent.EffectiveAgentProfile.AllowCultureChange = False Then
                                                             CultureCB.Enabled = False
                                                             LBLCulture.Enabled = False
@@ -298,9 +298,9 @@ Public Class BaseConfigurationControl : Inherits myCCLayoutControl : Implements 
     End Sub
 
     Private Sub SaveConfig()
-        ' Saving runs as a task. Any exception is traced and never reaches the event handler that
-        ' triggered it.
-        Task.Factory.StartNew(New Action(Sub()
+        ' Saving runs on the control's thread. Any exception is traced and never reaches the event
+        ' handler that triggered it.
+        Me.BeginInvokeIfRequired(New Action(Sub()
                                              Try
                                                  ' Nothing is written or sent until InitUI has
                                                  ' completed once. Reload clears the flag again.
@@ -325,7 +325,6 @@ Public Class BaseConfigurationControl : Inherits myCCLayoutControl : Implements 
                                                              If Not CultureCB.SelectedItem Is Nothing Then
                                                                  .Culture = DirectCast(CultureCB.SelectedItem, CultureInfoItem).Name
                                                              End If
-                                                             .Theme = CStr(SkinCB.SelectedItem)
                                                              .HotKeys = HotKeyManagerControl.HotkeyDefinition
                                                          End With
                                                          .HighlightAndDialImmediately = HighlightAndDialImmediatelyCB.Checked
