@@ -331,10 +331,11 @@ Public MustInherit Class BaseGridControl
             InvokeIfRequired(Sub()
                                  With ListViewControl
                                      Dim createdFields As Boolean = False
-                                     If SupportedFields Is Nothing Or SupportedFields.Length = 0 Then
+                                     If SupportedFields Is Nothing OrElse SupportedFields.Length = 0 Then
                                          createdFields = True
-                                         ReDim Preserve SupportedFields(.Columns.Count)
+                                         ReDim Preserve SupportedFields(.Columns.Count - 1)
                                      End If
+                                     Dim fieldIndex As Integer = 0
 
                                      ' Every column starts hidden and out of the customization
                                      ' form. Only columns named in SupportedFields are brought
@@ -343,7 +344,8 @@ Public MustInherit Class BaseGridControl
                                          Column.Visible = False
                                          Column.OptionsColumn.ShowInCustomizationForm = False
                                          If createdFields Then
-                                             SupportedFields(SupportedFields.Length - 1) = Column.FieldName
+                                             SupportedFields(fieldIndex) = Column.FieldName
+                                             fieldIndex += 1
                                          End If
                                      Next
                                      Dim VisibleIndex As Integer = 0
@@ -380,7 +382,9 @@ Public MustInherit Class BaseGridControl
                                      ' An unbound picture column, fixed at 20 pixels and kept
                                      ' first. It cannot be hidden, moved, sorted or grouped. The
                                      ' draw handler blanks its text.
-                                     With ListViewControl.Columns.AddField("Image")
+                                     Dim ImageColumn As DevExpress.XtraGrid.Columns.GridColumn = ListViewControl.Columns.ColumnByFieldName("Image")
+                                     If ImageColumn Is Nothing Then ImageColumn = ListViewControl.Columns.AddField("Image")
+                                     With ImageColumn
                                          .VisibleIndex = 0
                                          .UnboundType = DevExpress.Data.UnboundColumnType.Object
                                          .DisplayFormat.FormatType = DevExpress.Utils.FormatType.None
@@ -406,12 +410,18 @@ Public MustInherit Class BaseGridControl
                                      If _forTransferOnly Then
                                          For Each Column As String In SupportedFields
                                              If Column <> "Name" Then
-                                                 ListViewControl.Columns.RemoveAt(ListViewControl.Columns(Column).AbsoluteIndex)
+                                                 Dim removeColumn As DevExpress.XtraGrid.Columns.GridColumn = ListViewControl.Columns(Column)
+                                                 If Not removeColumn Is Nothing Then
+                                                     ListViewControl.Columns.RemoveAt(removeColumn.AbsoluteIndex)
+                                                 End If
                                              End If
                                          Next
 
                                      Else
-                                         ListViewControl.Columns.RemoveAt(ListViewControl.Columns("ID").AbsoluteIndex)
+                                         Dim idColumn As DevExpress.XtraGrid.Columns.GridColumn = ListViewControl.Columns("ID")
+                                         If Not idColumn Is Nothing Then
+                                             ListViewControl.Columns.RemoveAt(idColumn.AbsoluteIndex)
+                                         End If
                                      End If
                                  End With
                              End Sub)
