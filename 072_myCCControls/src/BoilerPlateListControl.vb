@@ -21,6 +21,12 @@ Public Class BoilerPlateListControl
         Set(ByVal value As AgentAPI)
             ' Each change to the boilerplate collection refills the list, ranked against the last
             ' message kept in _Content.
+            If Not _API Is Nothing Then
+                RemoveHandler _API.BoilerPlates.ValueAdded, AddressOf OnBoilerPlatesUpdated
+                RemoveHandler _API.BoilerPlates.ValueChanged, AddressOf OnBoilerPlatesUpdated
+                RemoveHandler _API.BoilerPlates.ValueRemoved, AddressOf OnBoilerPlatesUpdated
+                RemoveHandler _API.BoilerPlates.Reset, AddressOf OnBoilerPlatesUpdated
+            End If
             _API = value
             If Not Me.API Is Nothing Then
                 AddHandler Me.API.BoilerPlates.ValueAdded, AddressOf OnBoilerPlatesUpdated
@@ -54,8 +60,10 @@ Public Class BoilerPlateListControl
         Get
             Dim row As DataRow
             Try
-                ' With no rows the lookup fails; the error is logged and Nothing is returned.
-                row = Me.BoilerPlateView.GetRow(Me.BoilerPlateView.GetSelectedRows.FirstOrDefault)
+                ' With no selected row, Nothing is returned.
+                Dim Selected As Integer() = Me.BoilerPlateView.GetSelectedRows
+                If Selected Is Nothing OrElse Selected.Length = 0 Then Return Nothing
+                row = Me.BoilerPlateView.GetDataRow(Selected(0))
                 Return CType(row("Boilerplate"), GeneralDefinitions.Struct_BoilerPlate)
             Catch ex As Exception
                 Trace.Error(ex)

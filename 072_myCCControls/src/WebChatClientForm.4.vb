@@ -299,7 +299,8 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub BoilerPlates_DoubleClick() Handles BoilerPlates.ItemSelected
+    ' The list's ItemSelected is handled by BoilerPlates_OnItemSelected, with the double-clicked boilerplate.
+    Private Sub BoilerPlates_DoubleClick()
         Me.BoilerPlates_OnItemSelected(Me.BoilerPlates.SelectedBoilerPlate)
     End Sub
 
