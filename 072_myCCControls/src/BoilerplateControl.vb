@@ -169,7 +169,7 @@ Public Class BoilerplateControl
     End Sub
 
     Private Sub FilterTextEdit_TextChanged(sender As Object, e As EventArgs) Handles FilterTextEdit.TextChanged
-        If LayoutView.RowCount = 0 Then
+        If BoilerplateGridControl.DataSource Is Nothing OrElse Not CType(BoilerplateGridControl.DataSource, IEnumerable(Of Struct_BoilerPlate)).Any() Then
             LayoutView.ActiveFilterString = ""
             LayoutView.Columns("Name").ClearFilter()
         Else
