@@ -24,19 +24,22 @@ Public Class ButtonPanelControl
                                     Dim Count As Integer = 0
                                     ' Every child control must be a SimpleButton. Any other
                                     ' control makes the cast fail, and the rest of the arrangement
-                                    ' is skipped.
-                                    For Each Button As SimpleButton In Me.Controls
+                                    ' is skipped. Buttons are placed from the last added to the
+                                    ' first, so the last added sits at the edge.
+                                    For Each Button As SimpleButton In Me.Controls.Cast(Of Control)().Reverse()
                                         If Me.ButtonDock = DockStyle.Right Then
                                             If Button.Visible Then
-                                                Button.Dock = DockStyle.Right
+                                                Button.Dock = DockStyle.None
+                                                Button.Anchor = AnchorStyles.Top Or AnchorStyles.Right
                                                 Count += 1
                                                 ' With a 468 wide panel, 34 wide buttons and padding
-                                                ' 2, the first button goes at 432 and the second at
-                                                ' 396.
+                                                ' 2, the last added button goes at 432 and the one
+                                                ' before it at 396.
                                                 Button.Location = New Point(Me.ClientSize.Width - (Button.Width + Me.ButtonPadding) * Count, 0)
                                             End If
                                         ElseIf Button.Visible Then
-                                            Button.Dock = DockStyle.Left
+                                            Button.Dock = DockStyle.None
+                                            Button.Anchor = AnchorStyles.Top Or AnchorStyles.Left
                                             ' Count is incremented after placing, so the left
                                             ' positions are 0, 36, 72 and so on.
                                             Button.Location = New Point((Button.Width + Me.ButtonPadding) * Count, 0)
