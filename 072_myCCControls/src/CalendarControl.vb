@@ -5,5 +5,8 @@ Public Class CalendarControl
 
     Public Sub New()
 
+        ' This call is required by the designer.
+        InitializeComponent()
+
     End Sub
 End Class
