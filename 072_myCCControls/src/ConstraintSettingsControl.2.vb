@@ -5,12 +5,12 @@ Partial Public Class ConstraintSettingsControl
     ''' Copies every constraint setting into its editor, then refreshes which editors are enabled.
     ''' There are ten groups, one for each action and level, and each group is a CheckEdit followed
     ''' by nine value editors. If any line throws, the copy stops there. Earlier groups keep the new
-    ''' values, later groups keep whatever they showed before, and the caller is not told.
+    ''' values, later groups keep whatever they showed before, and the error is logged.
     ''' </summary>
     Private Sub ReadTag()
         Try
             ' When Constraints is Nothing, the first member access throws a
-            ' NullReferenceException. The Catch absorbs it, so no editor changes at all.
+            ' NullReferenceException. The Catch logs it, and no editor changes at all.
             With Constraints
 
                 ' Each group follows the same order: checkbox, then values, then the handler call.
@@ -158,7 +158,7 @@ Partial Public Class ConstraintSettingsControl
 
             End With
         Catch ex As Exception
-
+            Trace.Error(ex)
         End Try
     End Sub
 
