@@ -218,7 +218,9 @@ Public Class ConversationAttachedDataGridControl
         BeginInvokeIfRequired(
             Sub()
                 Try
-                    _attachedDataTable.Rows.Clear()
+                    For Each oldRow As DataRow In _attachedDataTable.Select("GUID = '" & Replace(conversation.GUID, "'", "''") & "'")
+                        _attachedDataTable.Rows.Remove(oldRow)
+                    Next
                     For Each element As ContactDataElement In conversationAttachedData.Elements
                         Dim row As DataRow = _attachedDataTable.NewRow()
                         row(_GuidColumnName) = conversation.GUID
