@@ -94,9 +94,10 @@ Public Class ConversationListViewControl
             If API.Agent.EffectiveAgentProfile.IsSupervisor Then
                 Dim View As GridView = CType(sender, GridView)
                 If e.HitInfo.InRow Then
-                    e.Menu.Items.Clear()
                     Dim Index = View.ViewRowHandleToDataSourceIndex(e.HitInfo.RowHandle)
                     Dim Conversation = API.Conversations.TryGetValue(CStr(ExpressionTable.Rows(Index)("ID")))
+                    If Conversation Is Nothing Then Exit Sub
+                    e.Menu.Items.Clear()
                     Select Case Conversation.State
                         ' Menu content depends on state. States before connection get dispatch,
                         ' queue, language, position, transfer and terminate entries. Connected and
@@ -167,7 +168,7 @@ Public Class ConversationListViewControl
                     ' when it is the user's own or the user is a supervisor. Every other
                     ' double-click sends a quick-pick request.
                     If Conversation.State = ConversationState.DestinationSelected AndAlso
-                        (API.Agent.ID = Conversation.Agent.ID _
+                        ((Conversation.Agent IsNot Nothing AndAlso API.Agent.ID = Conversation.Agent.ID) _
                         OrElse API.Agent.EffectiveAgentProfile.IsSupervisor) Then
                         API.Request_ConversationRecipients(Conversation)
                     Else
@@ -205,7 +206,7 @@ Public Class ConversationListViewControl
                             e.Appearance.ForeColor = ListViewControl.Appearance.FocusedCell.ForeColor
                             ' Keeps the current font family and point size; only the style
                             ' changes.
-                            e.Appearance.Font = New Font(e.Appearance.Font.FontFamily, e.Appearance.Font.SizeInPoints, FontStyle.Bold)
+                            e.Appearance.Font = GetStyledFont(e.Appearance.Font, FontStyle.Bold)
                             e.Appearance.Options.UseForeColor = True
                             e.Appearance.Options.UseTextOptions = True
                         ElseIf (Conversation.ParkingAgent IsNot Nothing) AndAlso Conversation.ParkingAgent.ID = API.Agent.ID _
@@ -230,7 +231,7 @@ Public Class ConversationListViewControl
                         ElseIf Not Conversation.MatchesLocalResponsibilityFilter Then
                             ' WindowText
                             e.Appearance.ForeColor = ListViewControl.Appearance.FocusedCell.ForeColor
-                            e.Appearance.Font = New Font(e.Appearance.Font.FontFamily, e.Appearance.Font.SizeInPoints, FontStyle.Italic)
+                            e.Appearance.Font = GetStyledFont(e.Appearance.Font, FontStyle.Italic)
                             e.Appearance.Options.UseForeColor = True
                             e.Appearance.Options.UseTextOptions = True
                         Else
@@ -247,6 +248,18 @@ Public Class ConversationListViewControl
             Trace.Error(ex)
         End Try
     End Sub
+
+    Private Shared ReadOnly StyledFonts As New Dictionary(Of String, Font)
+
+    Friend Shared Function GetStyledFont(Base As Font, Style As FontStyle) As Font
+        Dim Key = Base.FontFamily.Name & "|" & Base.SizeInPoints.ToString() & "|" & Style.ToString()
+        Dim Result As Font = Nothing
+        If Not StyledFonts.TryGetValue(Key, Result) Then
+            Result = New Font(Base.FontFamily, Base.SizeInPoints, Style)
+            StyledFonts(Key) = Result
+        End If
+        Return Result
+    End Function
 
     Private Sub ControlPopupMenu_BeforePopup(sender As Object, e As CancelEventArgs) Handles PopupMenu.BeforePopup
         Try
