@@ -137,6 +137,7 @@ Public Class CreateTextBasedContactForm
         Sub()
             Try
                 SkillComboBox.Properties.Items.Clear()
+                Dim lastSkillName As String = _registryManager.String("LastQualifiedCallSkill")
 
                 For Each S As GeneralDefinitions.Struct_Skill In _agentApi.Skills
                     If Not S.Deleted Then
@@ -152,7 +153,7 @@ Public Class CreateTextBasedContactForm
                             AddComboBoxItem(S)
                         End If
 
-                        If _registryManager.String("LastQualifiedCallSkill") = S.Name Then
+                        If lastSkillName = S.Name Then
                             ' Select the remembered skill only if it was actually added to the
                             ' list. A remembered skill the agent is no longer qualified for stays
                             ' unselected.
@@ -198,7 +199,7 @@ Public Class CreateTextBasedContactForm
         Try
             ' Private choices are never saved, so the stored value stays the last non-private one,
             ' which Private = False restores.
-            If Not CType(SkillComboBox.SelectedItem, GeneralDefinitions.Struct_Skill).IsPrivate Then
+            If SkillComboBox.SelectedItem IsNot Nothing AndAlso Not CType(SkillComboBox.SelectedItem, GeneralDefinitions.Struct_Skill).IsPrivate Then
                 _registryManager.String("LastQualifiedCallSkill") = CType(SkillComboBox.SelectedItem, GeneralDefinitions.Struct_Skill).Name
             End If
             UpdateOkButtonEnableState()
