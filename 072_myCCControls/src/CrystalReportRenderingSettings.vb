@@ -146,8 +146,8 @@ Public Class CrystalReportRenderingSettings
     End Property
     Public Sub SaveSettings()
         Try
-            ' The flag is reset on every save and only the count check below clears it. Callers
-            ' read ConfigurationOK after calling SaveSettings.
+            ' The flag is reset on every save and cleared by the count check below or by a failed
+            ' save. Callers read ConfigurationOK after calling SaveSettings.
             _ConfigurationOK = True
             RenderTimeBaseCount.ErrorText = ""
             With RenderingSettings
@@ -177,7 +177,7 @@ Public Class CrystalReportRenderingSettings
                 .Render_Receivers_SMTPServer = EMailConfig.SMTPServer.Host
                 .Render_Receivers_SMTPServer_Password = EMailConfig.SMTPServer.Password
                 .Render_Receivers_SMTPServer_Username = EMailConfig.SMTPServer.User
-                .Render_Receivers_SMTPServer_SendFrom = EMailConfig.SmtpSenderMailboxAddress.ToString
+                .Render_Receivers_SMTPServer_SendFrom = If(EMailConfig.SmtpSenderMailboxAddress?.ToString, String.Empty)
                 .Render_Receivers_SMTPServer_Port = EMailConfig.SMTPServer.Port
                 .Render_Receivers_SMTPServer_EneableSSL = EMailConfig.SMTPServer.EnableSSL
                 ' With no format selected, PDF is stored so the configuration always carries a
@@ -190,6 +190,7 @@ Public Class CrystalReportRenderingSettings
 
             End With
         Catch ex As Exception
+            _ConfigurationOK = False
             Trace.Error(ex)
         End Try
     End Sub
