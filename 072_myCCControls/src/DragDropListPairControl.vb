@@ -33,7 +33,7 @@ Public Class DragDropListPairControl(Of ElementType As IComparable)
 
     ''' <summary>
     ''' Both lists use this handler, and sender is the list that was dropped on. The drag data
-    ''' is not read: what moves is the current selection of the opposite list.
+    ''' names the source list; what moves is the current selection of the opposite list.
     ''' </summary>
     Private Sub AvailableElements_DragDrop(ByVal sender As Object, _
                                        ByVal e As DragEventArgs) Handles AvailableElements.DragDrop, SelectedElements.DragDrop
@@ -41,7 +41,7 @@ Public Class DragDropListPairControl(Of ElementType As IComparable)
             Dim newAvailableElements As New List(Of ElementType)
             Dim newSelectedElements As New List(Of ElementType)
 
-            If sender Is AvailableElements Then
+            If sender Is AvailableElements AndAlso e.Data.GetData(SelectedElements.GetType()) Is SelectedElements Then
 
                 ' Moved items go into the new target list first. The other list keeps only
                 ' elements the target does not contain, so no element ends up in both lists.
@@ -58,7 +58,7 @@ Public Class DragDropListPairControl(Of ElementType As IComparable)
                     ' in the target also leaves this list.
                     If Not newAvailableElements.Contains(Element) Then newSelectedElements.Add(Element)
                 Next
-            ElseIf sender Is SelectedElements Then
+            ElseIf sender Is SelectedElements AndAlso e.Data.GetData(AvailableElements.GetType()) Is AvailableElements Then
 
                 For Each Element As ElementType In AvailableElements.SelectedItems
                     newSelectedElements.Add(Element)
@@ -73,6 +73,8 @@ Public Class DragDropListPairControl(Of ElementType As IComparable)
                         newAvailableElements.Add(Element)
                     End If
                 Next
+            Else
+                Return
             End If
 
 
@@ -170,8 +172,8 @@ Public Class DragDropListPairControl(Of ElementType As IComparable)
           (Math.Abs(e.X - MousePositionAtMouseDown.X) > SystemInformation.DragSize.Width OrElse
            Math.Abs(e.Y - MousePositionAtMouseDown.Y) > SystemInformation.DragSize.Height) Then
                 If sender Is AvailableElements Then
-                    ' The list itself is passed as drag data; the drop handler does not read
-                    ' it.
+                    ' The list itself is passed as drag data; the drop handler reads it to
+                    ' find the source list.
                     AvailableElements.DoDragDrop(sender, DragDropEffects.Move)
                 Else
                     SelectedElements.DoDragDrop(sender, DragDropEffects.Move)
