@@ -12,6 +12,7 @@ Partial Public Class EMailRichEditor
 
     Private _viewMode As ViewMode = ViewMode.Edit
     Private WithEvents _api As wellevex.Agent.AgentAPI
+    Private _awaitedBoilerPlateID As Integer
 
     ''' <summary>
     ''' Edit mode shows the boilerplates, the split view and the ribbon. DisplayOnly keeps only the
@@ -177,6 +178,7 @@ Partial Public Class EMailRichEditor
             Else
                 Cursor.Current = Cursors.WaitCursor
                 Me.BoilerplateControl.Enabled = False
+                _awaitedBoilerPlateID = BoilerPlate.ID
                 AwaitContent = True
                 ' The reply comes asynchronously through API.BoilerPlates.ValueChanged and is
                 ' handled by UpdateMissingContent.
@@ -223,9 +225,9 @@ Partial Public Class EMailRichEditor
     End Sub
 
     ''' <summary>
-    ''' This runs for every boilerplate change, but acts only while AwaitContent is set. It
-    ''' re-enables the panel and clears the flag even when the language has no content, so the panel
-    ''' is not left disabled.
+    ''' This runs for every boilerplate change, but acts only on the awaited one while
+    ''' AwaitContent is set. It re-enables the panel and clears the flag even when the language has
+    ''' no content, so the panel is not left disabled.
     ''' </summary>
     Public Sub UpdateMissingContent(sender As Object, e As ValueEventArgs(Of GeneralDefinitions.Struct_BoilerPlate))
         Try
@@ -234,7 +236,7 @@ Partial Public Class EMailRichEditor
             ' the event.
             Me.BeginInvokeIfRequired(Sub()
                                          Try
-                                             If AwaitContent Then
+                                             If AwaitContent AndAlso e.Value.ID = _awaitedBoilerPlateID Then
                                                  Dim BoilerPlate As GeneralDefinitions.Struct_BoilerPlate = API.BoilerPlates.TryGetValue(e.Value.ID)
                                                  If Not BoilerPlate Is Nothing AndAlso Not BoilerPlate.Content Is Nothing AndAlso BoilerPlate.Content.ContainsKey(Conversation.Language) Then
                                                      ReplyRichEdit.Document.InsertHtmlText(ReplyRichEdit.Document.CaretPosition, EMailEditorHelpers.ReplaceTemplateVariables(Conversation, BoilerPlate.Content.Item(Conversation.Language), API))
