@@ -180,28 +180,28 @@ Public Class FindControl
 
 
     Private Sub SenderTextEdit_EditValueChanging(sender As Object, e As DevExpress.XtraEditors.Controls.ChangingEventArgs) Handles SenderTextEdit.EditValueChanging
-        ' A trailing * is rewritten to %, and Return skips the % checks for this value; only the %
-        ' form is validated.
+        ' A trailing * is rewritten to % in the new value, which is then validated in its % form.
         If e.NewValue.ToString.EndsWith("*") Then
-            SenderTextEdit.Text = SenderTextEdit.Text.Replace("*", "%")
-            Return
+            e.NewValue = e.NewValue.ToString.Replace("*", "%")
         End If
-        If e.NewValue.ToString.Contains("%") Then
-            ' The length includes the %, so "abc%" (4) passes and "ab%" (3) is rejected.
-            If Not e.NewValue.ToString.Length > 3 Then
-                SenderTextEdit.ErrorText = "Must have at least 3 Characters before using %"
-                BTN_Find.Enabled = False
-                Return
-            End If
-            ' Text after the first % fails, e.g. "abc%" splits into "abc" and "", but "abc%d"
-            ' leaves "d".
-            If e.NewValue.ToString.Split("%")(1).Length > 0 Then
-                SenderTextEdit.ErrorText = "After the % no other characters are possible"
-                BTN_Find.Enabled = False
-                Return
-            End If
+        For Each senderName As String In e.NewValue.ToString.Split(","c)
+            If senderName.Contains("%") Then
+                ' The length includes the %, so "abc%" (4) passes and "ab%" (3) is rejected.
+                If Not senderName.Length > 3 Then
+                    SenderTextEdit.ErrorText = "Must have at least 3 Characters before using %"
+                    BTN_Find.Enabled = False
+                    Return
+                End If
+                ' Text after the first % fails, e.g. "abc%" splits into "abc" and "", but "abc%d"
+                ' leaves "d".
+                If senderName.Split("%")(1).Length > 0 Then
+                    SenderTextEdit.ErrorText = "After the % no other characters are possible"
+                    BTN_Find.Enabled = False
+                    Return
+                End If
 
-        End If
+            End If
+        Next
         SenderTextEdit.ErrorText = String.Empty
         BTN_Find.Enabled = True
     End Sub

@@ -1740,7 +1740,7 @@ namespace DevExpress.XtraEditors
         protected override void OnTextChanged(EventArgs e) { base.OnTextChanged(e); if (!(this is TimeEdit) && !(this is TimeSpanEdit) && !(this is DateEdit)) RaiseEditValueChanged(); }
         protected override void OnValidating(CancelEventArgs e)
         {
-            if (EditValueChanging != null) { var args = new DevExpress.XtraEditors.Controls.ChangingEventArgs(null, Text); EditValueChanging(this, args); e.Cancel = args.Cancel; }
+            if (EditValueChanging != null) { var args = new DevExpress.XtraEditors.Controls.ChangingEventArgs(null, Text); EditValueChanging(this, args); e.Cancel = args.Cancel; if (!args.Cancel && !Equals(args.NewValue, Text)) Text = Convert.ToString(args.NewValue); }
             base.OnValidating(e);
         }
     }
