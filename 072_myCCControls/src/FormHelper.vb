@@ -88,7 +88,7 @@ Public Module FormHelper
                 Form.Location = New Point(CInt(x), CInt(y))
 
                 ' Additional logic for showing form
-                If Not Form.IsHandleCreated Then
+                If Not Form.Visible Then
                     Form.Show()
                     Form.Focus()
                     Form.BringToFront()
@@ -101,6 +101,7 @@ Public Module FormHelper
                 End If
             End If
         Catch ex As Exception
+            Trace.Error(ex)
         End Try
     End Sub
 
