@@ -22,7 +22,7 @@ Public Class HolidaySettingsControl
                     Dim tmpLine = TextTemplateTable.NewRow
                     tmpLine("Skill") = Skill
                     Dim tmpTmp As Struct_BaseHolidayCalendarSettings = Nothing
-                    If _HolidaySettings.Data.ContainsKey(Skill) Then
+                    If _HolidaySettings IsNot Nothing AndAlso _HolidaySettings.Data IsNot Nothing AndAlso _HolidaySettings.Data.ContainsKey(Skill) Then
                         tmpTmp = _HolidaySettings.Data(Skill)
                     End If
 
