@@ -139,6 +139,7 @@ Public Class HotKeyManagerControl
     Private Sub HotKeyChanged(sender As Object, e As EventArgs)
         With DirectCast(sender, ComboBoxEdit)
             Dim CurKey As AvailableHotKeys = CType(.Tag, AvailableHotKeys)
+            If HotKeys Is Nothing Then HotkeyDefinition.ConfiguredHotKeys = New Dictionary(Of AvailableHotKeys, Integer)
             ' A Keys selection adds or replaces the action's entry, so each action holds at most
             ' one key.
             If .SelectedItem.GetType() Is GetType(Keys) Then
