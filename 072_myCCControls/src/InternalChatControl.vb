@@ -40,7 +40,7 @@ Public Class InternalChatControl
     Public Function HasActiveChat(supervisor As DisplayAgent) As Boolean
         If _chatPartner Is Nothing Then Return False
         If Not TypeOf _chatPartner Is DisplayAgent Then Return False
-        Return True
+        Return supervisor IsNot Nothing AndAlso DirectCast(_chatPartner, DisplayAgent).ID = supervisor.ID
     End Function
 
     ''' <summary>
@@ -52,7 +52,7 @@ Public Class InternalChatControl
     Public Function HasActiveChat(administrator As Struct_Administrator) As Boolean
         If _chatPartner Is Nothing Then Return False
         If Not TypeOf (_chatPartner) Is Struct_Administrator Then Return False
-        Return True
+        Return administrator IsNot Nothing AndAlso DirectCast(_chatPartner, Struct_Administrator).ID = administrator.ID
     End Function
 
     ''' <summary>
