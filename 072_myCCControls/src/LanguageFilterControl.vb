@@ -135,9 +135,9 @@ Public Class LanguageFilterControl
                 Dim RepositoryItem As New FilterClasses.FilterPopupControl(New BannedNumbersControl)
 
                 AddHandler RepositoryItem.OnLeave, AddressOf On_Leave
-                ' On_Leave uses this row handle as a DataTable row index, so it only finds the
-                ' right row while grid order matches table order.
-                RepositoryItem.Tag = e.RowHandle
+                ' On_Leave writes back into this data row, which stays the same whatever the grid
+                ' sort or filter order.
+                RepositoryItem.Tag = FilterGridView.GetDataRow(e.RowHandle)
 
                 If Not IsDBNull(e.CellValue) Then
                     RepositoryItem.BN.FilterList = CType(e.CellValue, List(Of String))
@@ -146,6 +146,7 @@ Public Class LanguageFilterControl
                 End If
                 e.RepositoryItem = RepositoryItem
             Else
+                e.RepositoryItem.Tag = FilterGridView.GetDataRow(e.RowHandle)
                 CType(e.RepositoryItem, FilterClasses.FilterPopupControl).BN.FilterList = CType(e.CellValue, List(Of String))
             End If
         End If
@@ -157,7 +158,7 @@ Public Class LanguageFilterControl
     Sub On_Leave(sender As Object, e As System.EventArgs)
         If sender.GetType Is GetType(FilterClasses.FilterPopupControl) Then
             With CType(sender, FilterClasses.FilterPopupControl)
-                Dim DR As DataRow = FilterTable.Rows(CInt(.Tag))
+                Dim DR As DataRow = CType(.Tag, DataRow)
                 DR("Filters") = .BN.FilterList
             End With
         End If
