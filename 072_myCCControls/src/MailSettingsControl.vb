@@ -419,8 +419,6 @@ Public Class MailSettingsControl
 
     End Sub
     Private Function ArePopSettingsOK() As Boolean
-        Dim result As Boolean = False
-
         Dim SettingsOK As Boolean = True
         If String.IsNullOrEmpty(POPServerTB.EditValue) Then
             SettingsOK = False
@@ -453,7 +451,7 @@ Public Class MailSettingsControl
                 End If
                 POPPortEB.ResetBackColor()
             Else
-                SettingsOK = SettingsOK Or result
+                SettingsOK = False
                 POPPortEB.BackColor = Color.Coral
             End If
 
