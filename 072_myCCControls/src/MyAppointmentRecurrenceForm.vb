@@ -10,6 +10,7 @@ Public Class MyAppointmentRecurrenceForm
     ''' </summary>
     Public Sub New(ByVal pattern As Appointment, ByVal FirstDayOfWeek As DevExpress.XtraScheduler.FirstDayOfWeek, ByVal Controller As AppointmentFormControllerBase, ByVal State As Boolean)
         MyBase.New(pattern, FirstDayOfWeek, Controller)
+        InitializeComponent()
         If Not State Then
             SetControlsEnabledState(Me, State)
             ' This must follow the recursive call, which has just disabled both buttons.
