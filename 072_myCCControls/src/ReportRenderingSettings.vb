@@ -86,9 +86,10 @@ Public Class ReportRenderingSettings
 
             RenderTimeBaseCount.EditValue = _Settings.Report_Group_Time_Count
             FormatCB.Properties.Items.Clear()
-            ' This list has every ExportFormat value, while Load keeps all but NativeFormat and
-            ' Xls.
-            FormatCB.Properties.Items.AddRange(System.Enum.GetValues(GetType(ExportFormat)))
+            ' Like Load, this list keeps every ExportFormat value but NativeFormat and Xls.
+            For Each item As ExportFormat In System.Enum.GetValues(GetType(ExportFormat))
+                If Not item = ExportFormat.NativeFormat And Not item = ExportFormat.Xls Then FormatCB.Properties.Items.Add(item)
+            Next
             FormatCB.SelectedItem = CType(_Settings.Render_Receivers_SMTPServer_ExportFormat, ExportFormat)
 
             SeperatorTextEdit.Text = _Settings.TextFileSeperator
@@ -213,6 +214,7 @@ Public Class ReportRenderingSettings
 
             End With
         Catch ex As Exception
+            _ConfigurationOK = False
             Trace.Error(ex)
         End Try
     End Sub
