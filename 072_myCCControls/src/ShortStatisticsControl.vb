@@ -208,6 +208,11 @@ Public Class ShortStatisticsControl
     Private updateAutoresetEvent As AutoResetEvent = New AutoResetEvent(False)
 
     ''' <summary>
+    ''' The worker started by HandleCreated; a new one is started only when this one has ended.
+    ''' </summary>
+    Private updaterThread As System.Threading.Thread
+
+    ''' <summary>
     ''' Refreshes at once on the event's thread instead of signalling the worker.
     ''' </summary>
     Private Sub AgentStatisticsChanged(sender As Object, e As EventArgs) Handles _API.my_RealtimeAgentStatisticsReceived
@@ -497,11 +502,15 @@ Public Class ShortStatisticsControl
     Private Sub ShortStatisticsControl_HandleCreated(sender As Object, e As EventArgs) Handles Me.HandleCreated
         Try
 
-            ' A new worker starts each time a handle is created, and Windows Forms can recreate a
-            ' control's handle. The thread is a foreground thread by default, so it keeps the
-            ' process alive until Running becomes False through Stop.
-            Dim myThread As System.Threading.Thread = New System.Threading.Thread(AddressOf Updater)
-            myThread.Start()
+            ' Windows Forms can recreate a control's handle, so a worker starts only when none is
+            ' still running. The thread is a background thread, so it does not keep the process
+            ' alive.
+            If updaterThread Is Nothing OrElse Not updaterThread.IsAlive Then
+                Dim myThread As System.Threading.Thread = New System.Threading.Thread(AddressOf Updater)
+                myThread.IsBackground = True
+                updaterThread = myThread
+                myThread.Start()
+            End If
         Catch ex As Exception
             ControlsTrace.Trace.Error(ex)
         End Try
