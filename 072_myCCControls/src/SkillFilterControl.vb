@@ -130,9 +130,9 @@ Public Class SkillFilterControl
             If Not e.RepositoryItem.GetType Is GetType(FilterClasses.FilterPopupControl) Then
                 Dim F As New FilterClasses.FilterPopupControl(New BannedNumbersControl)
                 AddHandler F.OnLeave, AddressOf On_Leave
-                ' On_Leave uses this row handle as the index into FilterTable.Rows, so grid row
-                ' handles must match the table's row order.
-                F.Tag = e.RowHandle
+                ' On_Leave writes the edited list to the DataRow stored here, so sorting or
+                ' filtering the grid does not change which row is updated.
+                F.Tag = FilterGridView.GetDataRow(e.RowHandle)
                 If Not IsDBNull(e.CellValue) Then
                     F.BN.FilterList = DirectCast(e.CellValue, List(Of String))
                 Else
@@ -140,7 +140,8 @@ Public Class SkillFilterControl
                 End If
                 e.RepositoryItem = F
             Else
-                DirectCast(e.RepositoryItem, FilterClasses.FilterPopupControl).BN.FilterList = DirectCast(e.CellValue, List(Of String))
+                e.RepositoryItem.Tag = FilterGridView.GetDataRow(e.RowHandle)
+                DirectCast(e.RepositoryItem, FilterClasses.FilterPopupControl).BN.FilterList = If(IsDBNull(e.CellValue), Nothing, DirectCast(e.CellValue, List(Of String)))
             End If
         End If
     End Sub
@@ -148,7 +149,7 @@ Public Class SkillFilterControl
     Public Sub On_Leave(sender As Object, e As System.EventArgs)
         If sender.GetType Is GetType(FilterPopupControl) Then
             Dim RIBase As FilterPopupControl = DirectCast(sender, FilterPopupControl)
-            Dim CurRow As DataRow = FilterTable.Rows(CInt(RIBase.Tag))
+            Dim CurRow As DataRow = DirectCast(RIBase.Tag, DataRow)
             CurRow.Item("Filters") = RIBase.BN.FilterList
         End If
     End Sub
