@@ -372,9 +372,11 @@ Public Class SoftPhoneControl
     Private Sub Timer_Elapsed(sender As Object, e As System.Timers.ElapsedEventArgs) Handles Timer.Elapsed
         If API IsNot Nothing AndAlso API.Agent IsNot Nothing Then
             Try
-                If Not String.IsNullOrEmpty(Me.DialStringEdit.Text) Then
+                Dim DialText As String = String.Empty
+                Me.InvokeIfRequired(Sub() DialText = Me.DialStringEdit.Text)
+                If Not String.IsNullOrEmpty(DialText) Then
                     SetDisplayText(Me.DisplayLine1, Localizer.Localize(API.Agent.EffectiveLineState))
-                    SetDisplayText(Me.DisplayLine2, String.Format("{0} {1}", Localizer.Localize("Dialing"), Me.DialStringEdit.Text))
+                    SetDisplayText(Me.DisplayLine2, String.Format("{0} {1}", Localizer.Localize("Dialing"), DialText))
                 Else
                     If API.Agent.EffectiveLineState = ChannelState.Inactive Then
                         SetDisplayText(Me.DisplayLine1, Localizer.Localize(wellevex.ServerTime.Now.ToLocalTime().TimeOfDay))
@@ -485,10 +487,10 @@ Public Class SoftPhoneControl
                                 Next
                             End If
                         End If
-                        If SkillComboBox.SelectedItem Is Nothing Then
-                            Me.SkillComboBox.SelectedItem = API.Skills.Values.Where(Function(SK) Not SK.IsPrivate).FirstOrDefault
-                        End If
                     Next
+                    If SkillComboBox.SelectedItem Is Nothing Then
+                        Me.SkillComboBox.SelectedItem = API.Skills.Values.Where(Function(SK) Not SK.IsPrivate).FirstOrDefault
+                    End If
                 Catch ex As Exception
                     Trace.Error(ex)
                 End Try
