@@ -211,7 +211,12 @@ Public Class SoftPhoneLineControl
         Try
             ' Tags are upper-cased before matching. A tag with text not listed here does nothing.
             Select Case CType(DirectCast(sender, MenuItem).Tag, String).ToUpper
-                Case "HOOKOFF" : ClientLine.HookOffLine()
+                Case "HOOKOFF"
+                    If ClientLine IsNot Nothing Then
+                        ClientLine.HookOffLine()
+                    Else
+                        API.PhoneManager.HookOffLine()
+                    End If
                 Case "HOOKON" : ClientLine.HookOnLine()
                 Case "HOLD" : ClientLine.HoldLine()
                 Case "ACTIVATE" : ClientLine.ActivateLine()
