@@ -31,6 +31,12 @@ Friend Class SwitchBoardControl
         End Get
         Set(value As AgentAPI)
             If value IsNot Nothing Then
+                If API IsNot Nothing Then
+                    RemoveHandler API.Conversations.ValueChanged, AddressOf ContactStateChanged
+                    RemoveHandler API.Conversations.ValueAdded, AddressOf ContactStateChanged
+                    RemoveHandler API.Conversations.ValueRemoved, AddressOf ContactStateChanged
+                    RemoveHandler API.my_AgentSkillLanguageTargetsChanged, AddressOf ResetItems
+                End If
                 ' Adding, changing and removing a conversation all go to ContactStateChanged,
                 ' which decides whether the board needs clearing.
                 AddHandler value.Conversations.ValueChanged, AddressOf ContactStateChanged
@@ -88,6 +94,7 @@ Friend Class SwitchBoardControl
                     For Each Language As GeneralDefinitions.Struct_Language In _API.Languages
                         If Not Language.IsPrivate And Not Language.Deleted Then
                             Dim ACD As VellaTo.GeneralDefinitions.Struct_ACD = API.ACDs.TryGetValue(Skill.ID.ToString)
+                            If ACD Is Nothing Then Continue For
                             ' A pair counts only if another agent who is logged in passes the
                             ' ACD's minimum language and skill levels for this conversation's
                             ' qualification type. The current agent alone never qualifies.
@@ -158,7 +165,7 @@ Friend Class SwitchBoardControl
 
     Private Sub SwitchBoard_HandleDestroyed(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
         Try
-            _API = Nothing
+            API = Nothing
             CurrentConversation = Nothing
             If _channelSwitchBoard IsNot Nothing Then
                 _channelSwitchBoard.Clear()
@@ -171,9 +178,20 @@ Friend Class SwitchBoardControl
 
     Private Sub ResetItems(sender As Object, e As EventArgs)
         Try
-            If _channelSwitchBoard IsNot Nothing Then
-                _channelSwitchBoard.Clear()
-            End If
+            Me.InvokeIfRequired(Sub()
+                                    Try
+                                        If _channelSwitchBoard IsNot Nothing Then
+                                            For Each P As DevExpress.XtraEditors.PanelControl In _channelSwitchBoard.Values
+                                                P.Dispose()
+                                            Next
+                                            _channelSwitchBoard.Clear()
+                                            ' The board of a current conversation goes on in a new panel.
+                                            UsedPanel = If(CurrentConversation IsNot Nothing, GetContactSwitchPanel(), Nothing)
+                                        End If
+                                    Catch ex As Exception
+                                        Trace.Error(ex)
+                                    End Try
+                                End Sub)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -260,6 +278,7 @@ Friend Class SwitchBoardControl
                                                                         ' tiles, column 2 of row 1 lands at x = 405, y = 5 +
                                                                         ' one tile height.
                                                                         SOI.Location = New System.Drawing.Point(5 + (ColValue * SOI.Width), 5 + (RowValue * SOI.Height))
+                                                                        SOI.Visible = True
                                                                         SOI.Skill = Skill
                                                                         ' Skill and languages are set on every pass, so
                                                                         ' reused tiles show the table just built.
@@ -282,6 +301,8 @@ Friend Class SwitchBoardControl
                                                                         Else
                                                                             SOI.Open = False
                                                                         End If
+                                                                    ElseIf UsedPanel.Controls.ContainsKey(Skill.Name) AndAlso CType(UsedPanel.Controls(Skill.Name), SwitchBoardItemControl).Skill = Skill Then
+                                                                        UsedPanel.Controls(Skill.Name).Visible = False
                                                                     End If
                                                                 Next
                                                             End If
