@@ -27,7 +27,7 @@ Class SwitchBoardItemControl : Inherits DevExpress.XtraEditors.XtraUserControl
             Context.Items.Clear()
             If _Open Then
                 For Each Lang In _Languages.Keys
-                    If Not Context.Items.ContainsKey(Lang.Name) Then Context.Items.Add(Lang.Name)
+                    If Not Context.Items.ContainsKey(Lang.Name) Then Context.Items.Add(Lang.Name).Name = Lang.Name
                 Next
                 Target.ContextMenuStrip = Context
             End If
