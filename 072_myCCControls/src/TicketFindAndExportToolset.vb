@@ -61,6 +61,7 @@ Public Class TicketFindAndExportToolset
                 For Each t In FindControl.TicketView.Tickets
                     If t.EMails IsNot Nothing Then
                         For Each em In t.EMails
+                            waitForEmailContent.Reset()
                             _Api.Request_ConversationContent(em.GUID, em.ID)
                             ' Each wait is capped at 10000 ms. The loop moves on whether or not
                             ' the content arrived.
@@ -86,6 +87,8 @@ Public Class TicketFindAndExportToolset
 
         Catch ex As Exception
             Trace.Error(ex)
+        Finally
+            shouldExport = False
         End Try
     End Sub
 
@@ -153,7 +156,7 @@ Public Class TicketFindAndExportToolset
                         fs.Write(p.PhoneCallData.Data, 0, p.PhoneCallData.Data.Length)
                     End Using
                 Else
-                    Dim tempFile = Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\Recording." + RecordingExtension(p.FileExtension)
+                    Dim tempFile = Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\Recording" + i.ToString() + "." + RecordingExtension(p.FileExtension)
                     Using fs As New FileStream(tempFile, FileMode.Create)
                         fs.Write(p.PhoneCallData.Data, 0, p.PhoneCallData.Data.Length)
                     End Using
@@ -192,7 +195,7 @@ Public Class TicketFindAndExportToolset
 
     ''' <summary>
     ''' Writes one paragraph per message, shaded by participant type, with the message added as
-    ''' HTML. Errors are logged, not passed to the caller.
+    ''' HTML. Errors are logged and passed to the caller.
     ''' </summary>
     Private Sub CreateChatExport(chatData As IEnumerable(Of ChatData), fileName As String)
         Try
@@ -213,6 +216,7 @@ Public Class TicketFindAndExportToolset
             End Using
         Catch ex As Exception
             Trace.Error(ex)
+            Throw
         End Try
     End Sub
 
