@@ -167,7 +167,7 @@ Partial Public Class WebChatClientForm
                 ' flags set, matches neither test and sends like plain Enter.
                 If Not e.Modifiers = Keys.Control And Not e.Modifiers = Keys.Shift Then
                     ' The HTML text is sent, so formatting made in the editor reaches the peer.
-                    If Not String.IsNullOrEmpty(RichEditMyText.Document.HtmlText) Then
+                    If Not String.IsNullOrEmpty(RichEditMyText.Document.Text) Then
                         SendAgentMessage(RichEditMyText.Document.HtmlText)
                     End If
                 End If

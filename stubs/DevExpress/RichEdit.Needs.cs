@@ -324,6 +324,9 @@ namespace DevExpress.XtraRichEdit.API.Native
             set { if (control != null) control.Select(Clamp(value.ToInt()), 0); else caret = Clamp(value.ToInt()); }
         }
 
+        /// <summary>The document's plain text.</summary>
+        public string Text => Content;
+
         /// <summary>The document as HTML; set, the HTML's text replaces the document.</summary>
         public string HtmlText
         {
