@@ -66,7 +66,7 @@ Partial Public Class WebChatClientForm
 #Region "Methods"
 
     Private Sub PrepareConversationData()
-        ' An exception ends the setup at that step without a trace entry. Captions and settings
+        ' An exception ends the setup at that step and is traced. Captions and settings
         ' after it keep their designer values.
         Try
             'Überschrift
@@ -102,7 +102,7 @@ Partial Public Class WebChatClientForm
                 Next
             End If
         Catch ex As Exception
-
+            Trace.Error(ex)
         End Try
     End Sub
 
@@ -212,8 +212,6 @@ Partial Public Class WebChatClientForm
                                 e.Cancel = True
                             End If
                         End If
-                    Else
-                        e.Cancel = True
                     End If
                 Next
             End If
@@ -324,8 +322,8 @@ Partial Public Class WebChatClientForm
             ' The page follows the control size less 30 pixels, with zero margins, so text wraps
             ' to the visible area. For example, at 96 dpi a control 430 px high gives 400 px,
             ' which is 400 × 300 / 96 = 1250 document units (1/300 inch).
-            Me.RichEditMyText.Document.Sections(0).Page.Height = DevExpress.Office.Utils.Units.PixelsToDocuments(Me.RichEditMyText.Height - 30, Me.RichEditMyText.DpiX)
-            Me.RichEditMyText.Document.Sections(0).Page.Width = DevExpress.Office.Utils.Units.PixelsToDocuments(Me.RichEditMyText.Width - 30, Me.RichEditMyText.DpiY)
+            Me.RichEditMyText.Document.Sections(0).Page.Height = DevExpress.Office.Utils.Units.PixelsToDocuments(Me.RichEditMyText.Height - 30, Me.RichEditMyText.DpiY)
+            Me.RichEditMyText.Document.Sections(0).Page.Width = DevExpress.Office.Utils.Units.PixelsToDocuments(Me.RichEditMyText.Width - 30, Me.RichEditMyText.DpiX)
 
             Me.RichEditMyText.Document.Sections(0).Margins.Bottom = 0
             Me.RichEditMyText.Document.Sections(0).Margins.Top = 0
