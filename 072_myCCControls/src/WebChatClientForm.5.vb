@@ -37,24 +37,29 @@ Partial Public Class WebChatClientForm
             Return getComments()
         End Get
         Set(value As IEnumerable(Of Struct_Comment))
+            If Me.InvokeRequired Then
+                Me.Invoke(New Action(Sub() Comments = value))
+                Return
+            End If
             commentsTable.Rows.Clear()
             ' Null or empty input leaves the table cleared and returns before the grid is rebound.
             If value Is Nothing OrElse value.Count <= 0 Then Return
-            Dim document As New RichEditDocumentServer()
-            For Each comment As Struct_Comment In value
-                Dim row As DataRow = commentsTable.NewRow()
-                row("Agent") = comment.AgentName
-                row("Date") = comment.CommentDate
-                ' Comments arrive as HTML and are stored as RTF so the grid can show formatted
-                ' text, and getComments converts them back to HTML. One document server is reused
-                ' for every row.
-                document.HtmlText = comment.Comment
-                row("Comment") = document.RtfText
-                commentsTable.Rows.Add(row)
-                ' Accepting changes after each add marks loaded rows as Unchanged, so only the
-                ' rows agents add afterwards count as new.
-                commentsTable.AcceptChanges()
-            Next comment
+            Using document As New RichEditDocumentServer()
+                For Each comment As Struct_Comment In value
+                    Dim row As DataRow = commentsTable.NewRow()
+                    row("Agent") = comment.AgentName
+                    row("Date") = comment.CommentDate
+                    ' Comments arrive as HTML and are stored as RTF so the grid can show formatted
+                    ' text, and getComments converts them back to HTML. One document server is reused
+                    ' for every row.
+                    document.HtmlText = comment.Comment
+                    row("Comment") = document.RtfText
+                    commentsTable.Rows.Add(row)
+                    ' Accepting changes after each add marks loaded rows as Unchanged, so only the
+                    ' rows agents add afterwards count as new.
+                    commentsTable.AcceptChanges()
+                Next comment
+            End Using
 
             ' The setter may run off the UI thread, so binding and refresh are marshalled to it.
             Me.InvokeIfRequired(
@@ -68,22 +73,25 @@ Partial Public Class WebChatClientForm
 
     Private Function getComments() As IEnumerable(Of Struct_Comment)
         Dim list As New List(Of Struct_Comment)()
-        Dim document As New RichEditDocumentServer()
-        For Each row As DataRow In commentsTable.Rows
-            Dim comment As New Struct_Comment()
-            If Not IsDBNull(row("Agent")) Then comment.AgentName = CStr(row("Agent"))
-            If Not IsDBNull(row("Date")) Then comment.CommentDate = CDate(row("Date"))
-            If Not IsDBNull(row("Comment")) Then
-                document.RtfText = CStr(row("Comment"))
-                comment.Comment = document.HtmlText
-            End If
-            list.Add(comment)
-        Next row
+        Using document As New RichEditDocumentServer()
+            For Each row As DataRow In commentsTable.Rows
+                Dim comment As New Struct_Comment()
+                If Not IsDBNull(row("Agent")) Then comment.AgentName = CStr(row("Agent"))
+                If Not IsDBNull(row("Date")) Then comment.CommentDate = CDate(row("Date"))
+                If Not IsDBNull(row("Comment")) Then
+                    document.RtfText = CStr(row("Comment"))
+                    comment.Comment = document.HtmlText
+                End If
+                list.Add(comment)
+            Next row
+        End Using
         Return list
     End Function
 
     Private Sub CommentsGridView_ShowingEditor(sender As Object, e As CancelEventArgs) Handles CommentsGridView.ShowingEditor
         Try
+            ' The new-item row is filled with the current agent by InitNewRow.
+            If CommentsGridView.IsNewItemRow(CommentsGridView.FocusedRowHandle) Then Return
             ' Row handles follow the view's sort order, not the table's, so the cached handle is
             ' mapped to a table index first.
             Dim index As Integer = CommentsGridView.GetDataSourceRowIndex(FocusedRowHandle)
@@ -97,6 +105,7 @@ Partial Public Class WebChatClientForm
         Catch ex As Exception
             ' A stale index, for example after a row is deleted, lands here and refocuses the
             ' first row.
+            e.Cancel = True
             CommentsGridView.FocusedRowHandle = 0 'Prepare for deleted lines
         End Try
     End Sub

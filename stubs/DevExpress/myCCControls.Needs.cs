@@ -684,6 +684,8 @@ namespace DevExpress.XtraGrid.Views.Base
         }
         public GridColumn FocusedColumn => Grid?.CurrentCell == null ? null : Columns.FirstOrDefault(c => c.Shown == Grid.CurrentCell.OwningColumn);
         public bool IsValidRowHandle(int rowHandle) => rowHandle >= 0 && rowHandle < RowCount;
+        /// <summary>The grid's row for new records (DataGridView's new row).</summary>
+        public bool IsNewItemRow(int rowHandle) => IsValidRowHandle(rowHandle) && Grid.Rows[rowHandle].IsNewRow;
         public object GetRow(int rowHandle) => IsValidRowHandle(rowHandle) ? Grid.Rows[rowHandle].DataBoundItem : null;
         public object GetFocusedRow() => GetRow(FocusedRowHandle);
         public DataRow GetDataRow(int rowHandle) => (GetRow(rowHandle) as DataRowView)?.Row;
