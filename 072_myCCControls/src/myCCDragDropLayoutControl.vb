@@ -39,7 +39,7 @@ Public Class myCCDragDropLayoutControl
             If My.Computer.Keyboard.CtrlKeyDown And Api.Agent.EffectiveAgentProfile.PermitSizeAndMoveLayoutElements Then
                 If e.Button = MouseButtons.Left Then
                     Dim c = CalcHitInfo(e.Location)
-                    If c.Item IsNot Nothing Then
+                    If c.Item IsNot Nothing AndAlso (Cursor Is Cursors.VSplit OrElse Cursor Is Cursors.HSplit) Then
                         ControlToResize = c.Item
                         ControlToResizeLastMouseLocation = e.Location
                     Else
@@ -103,6 +103,8 @@ Public Class myCCDragDropLayoutControl
                         ElseIf _Bottom > (e.Y - _Item.Padding.Bottom) AndAlso _Bottom < e.Y Then
                             ControlToResizeDirectionHorizontal = False
                             Cursor = Cursors.HSplit
+                        Else
+                            Cursor = Cursors.Default
                         End If
                     Else
                         Cursor = Cursors.Default
