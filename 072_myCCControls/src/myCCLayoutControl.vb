@@ -76,8 +76,8 @@ Public Class myCCLayoutControl
         Try
 
             If My.Computer.Keyboard.CtrlKeyDown Then
-                ' Started blocks a second DoDragDrop while the same press keeps moving; only
-                ' MouseUp clears it, so without a drag host no retry happens per move.
+                ' Started blocks a second DoDragDrop while the same press keeps moving; the drag's
+                ' end or MouseUp clears it, so without a drag host no retry happens per move.
                 If e.Button = MouseButtons.Left And Not Started Then
 
 
@@ -89,6 +89,7 @@ Public Class myCCLayoutControl
                         Dim DragItem As myCCLayoutControlItem = CType(ParentLayout.GetItemByControl(Me), myCCLayoutControlItem)
                         ParentLayout.DragItem = DragItem
                         DoDragDrop(ParentLayout.DragItem, DragDropEffects.All)
+                        Started = False
                     End If
 
                 End If
