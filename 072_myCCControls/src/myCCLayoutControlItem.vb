@@ -67,7 +67,7 @@ Public Class myCCLayoutControlItem
 
     ''' <summary>
     ''' Call this only after MoveToLayout. Visibility and ItemDocked are applied about 500 ms later
-    ''' on the owner's thread, and any exception there is swallowed, so the event may not fire.
+    ''' on the owner's thread; an exception there is traced, and the event may then not fire.
     ''' </summary>
     Sub RestoreToLayout()
         Me.Owner = OriginalOwner
@@ -81,7 +81,7 @@ Public Class myCCLayoutControlItem
                                                                          RaiseEvent ItemDocked(Me, Me)
                                                                      End Sub)
                                   Catch ex As Exception
-
+                                      Trace.Error(ex)
                                   End Try
                               End Sub)
     End Sub
