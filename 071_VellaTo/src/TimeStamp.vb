@@ -23,7 +23,7 @@ Imports VellaTo.GeneralDefinitions
     Public Overrides Function Equals(obj As Object) As Boolean
         ' Equality depends only on the time and the exact type. Together with GetHashCode, this
         ' lets List.Contains in TimeStamps skip slots that are already present.
-        If obj.GetType() Is GetType(TimeStamp) Then
+        If obj IsNot Nothing AndAlso obj.GetType() Is GetType(TimeStamp) Then
             Return Me.TimeStamp.Equals(DirectCast(obj, TimeStamp).TimeStamp)
         End If
         Return False
