@@ -24,15 +24,15 @@ Public Class CacheKey : Inherits RealtimeConversationStatisticsKey
 
 
     Public Overrides Function Equals(obj As Object) As Boolean
-        ' The type must match exactly. A plain RealtimeConversationStatisticsKey throws instead of
-        ' returning False. Nothing throws NullReferenceException.
-        If GetType(CacheKey) Is obj.GetType Then
+        ' The type must match exactly. A plain RealtimeConversationStatisticsKey, any other type
+        ' and Nothing give False.
+        If obj IsNot Nothing AndAlso GetType(CacheKey) Is obj.GetType Then
             Dim otherKey As CacheKey = obj
             ' Both sides are typed CacheKey, so this operator = compares the state too, not the
             ' base operator.
             Return Me = otherKey
         Else
-            Throw New ArgumentException("Equals failed, type of argument has to be RealtimeConversationStatisticsKeyWithState.")
+            Return False
         End If
     End Function
 
@@ -113,13 +113,12 @@ Public Class CacheKeyWithBounds
     End Sub
 
     Public Overrides Function Equals(obj As Object) As Boolean
-        ' The type must match exactly, otherwise ArgumentException is thrown. Nothing throws
-        ' NullReferenceException.
-        If GetType(CacheKeyWithBounds) Is obj.GetType Then
+        ' The type must match exactly, otherwise, and for Nothing, the result is False.
+        If obj IsNot Nothing AndAlso GetType(CacheKeyWithBounds) Is obj.GetType Then
             Dim otherKey As CacheKeyWithBounds = obj
             Return Me = otherKey
         Else
-            Throw New ArgumentException("Equals failed, type of argument has to be RealtimeConversationStatisticsKeyWithStateAndBounds.")
+            Return False
         End If
     End Function
 
