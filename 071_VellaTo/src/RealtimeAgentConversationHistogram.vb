@@ -394,7 +394,7 @@ Public Class RealtimeAgentConversationHistogram
     ''' means are then averaged with equal weight, as in the presented case.
     ''' </summary>
     Private Function getAverageConnectedDuration(lower As Integer, upper As Integer) As TimeSpan
-        Dim Entries = getEntries(lower, upper)
+        Dim Entries = getEntries(lower, upper).Where(Function(Entry) Entry.TotalConnected <> 0)
         If Entries.Count Then
             Return New TimeSpan(Entries.Average(Function(Entry) Entry.ConnectedDuration.Ticks / Entry.TotalConnected))
         End If
@@ -705,7 +705,7 @@ Public Class RealtimeAgentConversationHistogram
     ''' weight.
     ''' </summary>
     Private Function getAverageIgnoredDuration(lower As Integer, upper As Integer) As TimeSpan
-        Dim Entries = getEntries(lower, upper)
+        Dim Entries = getEntries(lower, upper).Where(Function(Entry) Entry.TotalIgnored <> 0)
         If Entries.Count Then
             Return New TimeSpan(Entries.Average(Function(Entry) Entry.IgnoredDuration.Ticks / Entry.TotalIgnored))
         End If
@@ -809,7 +809,7 @@ Public Class RealtimeAgentConversationHistogram
     ''' equal weight.
     ''' </summary>
     Private Function getAverageTransferredDuration(lower As Integer, upper As Integer) As TimeSpan
-        Dim Entries = getEntries(lower, upper)
+        Dim Entries = getEntries(lower, upper).Where(Function(Entry) Entry.TotalTransferred <> 0)
         If Entries.Count Then
             Return New TimeSpan(Entries.Average(Function(Entry) Entry.TransferredDuration.Ticks / Entry.TotalTransferred))
         End If
@@ -913,7 +913,7 @@ Public Class RealtimeAgentConversationHistogram
     ''' weight.
     ''' </summary>
     Private Function getAveragePickedDuration(lower As Integer, upper As Integer) As TimeSpan
-        Dim Entries = getEntries(lower, upper)
+        Dim Entries = getEntries(lower, upper).Where(Function(Entry) Entry.TotalPicked <> 0)
         If Entries.Count Then
             Return New TimeSpan(Entries.Average(Function(Entry) Entry.PickedDuration.Ticks / Entry.TotalPicked))
         End If
@@ -1018,7 +1018,7 @@ Public Class RealtimeAgentConversationHistogram
     ''' equal weight.
     ''' </summary>
     Private Function getAverageQuickPickedDuration(lower As Integer, upper As Integer) As TimeSpan
-        Dim Entries = getEntries(lower, upper)
+        Dim Entries = getEntries(lower, upper).Where(Function(Entry) Entry.TotalQuickPicked <> 0)
         If Entries.Count Then
             Return New TimeSpan(Entries.Average(Function(Entry) Entry.QuickPickedDuration.Ticks / Entry.TotalQuickPicked))
         End If
@@ -1122,7 +1122,7 @@ Public Class RealtimeAgentConversationHistogram
     ''' weight.
     ''' </summary>
     Private Function getAveragePushedDuration(lower As Integer, upper As Integer) As TimeSpan
-        Dim Entries = getEntries(lower, upper)
+        Dim Entries = getEntries(lower, upper).Where(Function(Entry) Entry.TotalPushed <> 0)
         If Entries.Count Then
             Return New TimeSpan(Entries.Average(Function(Entry) Entry.PushedDuration.Ticks / Entry.TotalPushed))
         End If
