@@ -195,6 +195,101 @@ Partial Public Class RealtimeAgentStatistics
         MinTransferredDurationResults.Clear()
         MaxTransferredDurationResults.Clear()
         AverageTransferredDurationResults.Clear()
+
+        IdleResults.Clear()
+        MinIdleResults.Clear()
+        MaxIdleResults.Clear()
+        AverageIdleResults.Clear()
+
+        IdleDurationResults.Clear()
+        MinIdleDurationResults.Clear()
+        MaxIdleDurationResults.Clear()
+        AverageIdleDurationResults.Clear()
+
+        RejectedResults.Clear()
+        MinRejectedResults.Clear()
+        MaxRejectedResults.Clear()
+        AverageRejectedResults.Clear()
+
+        RejectedDurationResults.Clear()
+        MinRejectedDurationResults.Clear()
+        MaxRejectedDurationResults.Clear()
+        AverageRejectedDurationResults.Clear()
+
+        PickedResults.Clear()
+        MinPickedResults.Clear()
+        MaxPickedResults.Clear()
+        AveragePickedResults.Clear()
+
+        PickedDurationResults.Clear()
+        MinPickedDurationResults.Clear()
+        MaxPickedDurationResults.Clear()
+        AveragePickedDurationResults.Clear()
+
+        QuickPickedResults.Clear()
+        MinQuickPickedResults.Clear()
+        MaxQuickPickedResults.Clear()
+        AverageQuickPickedResults.Clear()
+
+        QuickPickedDurationResults.Clear()
+        MinQuickPickedDurationResults.Clear()
+        MaxQuickPickedDurationResults.Clear()
+        AverageQuickPickedDurationResults.Clear()
+
+        PushedResults.Clear()
+        MinPushedResults.Clear()
+        MaxPushedResults.Clear()
+        AveragePushedResults.Clear()
+
+        PushedDurationResults.Clear()
+        MinPushedDurationResults.Clear()
+        MaxPushedDurationResults.Clear()
+        AveragePushedDurationResults.Clear()
+
+        UniqueConnectedResults.Clear()
+        MinUniqueConnectedResults.Clear()
+        MaxUniqueConnectedResults.Clear()
+        AverageUniqueConnectedResults.Clear()
+
+        UniquePresentedResults.Clear()
+        MinUniquePresentedResults.Clear()
+        MaxUniquePresentedResults.Clear()
+        AverageUniquePresentedResults.Clear()
+
+        UniqueOnHoldResults.Clear()
+        MinUniqueOnHoldResults.Clear()
+        MaxUniqueOnHoldResults.Clear()
+        AverageUniqueOnHoldResults.Clear()
+
+        UniqueIgnoredResults.Clear()
+        MinUniqueIgnoredResults.Clear()
+        MaxUniqueIgnoredResults.Clear()
+        AverageUniqueIgnoredResults.Clear()
+
+        UniqueTransferredResults.Clear()
+        MinUniqueTransferredResults.Clear()
+        MaxUniqueTransferredResults.Clear()
+        AverageUniqueTransferredResults.Clear()
+
+        UniqueRejectedResults.Clear()
+        MinUniqueRejectedResults.Clear()
+        MaxUniqueRejectedResults.Clear()
+        AverageUniqueRejectedResults.Clear()
+
+        UniquePickedResults.Clear()
+        MinUniquePickedResults.Clear()
+        MaxUniquePickedResults.Clear()
+        AverageUniquePickedResults.Clear()
+
+        UniqueQuickPickedResults.Clear()
+        MinUniqueQuickPickedResults.Clear()
+        MaxUniqueQuickPickedResults.Clear()
+        AverageUniqueQuickPickedResults.Clear()
+
+        UniquePushedResults.Clear()
+        MinUniquePushedResults.Clear()
+        MaxUniquePushedResults.Clear()
+        AverageUniquePushedResults.Clear()
     End Sub
     ''' <summary>
     ''' Replacing the configuration and the available lists invalidates all cached results.
