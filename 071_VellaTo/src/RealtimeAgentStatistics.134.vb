@@ -559,6 +559,7 @@ Partial Public Class RealtimeAgentStatistics
             ' than removeTill.
             If anyRemoved Then
                 applyCurrentFilter()
+                SetChanged()
             End If
 
         Catch ex As Exception
