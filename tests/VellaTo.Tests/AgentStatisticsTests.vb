@@ -35,4 +35,26 @@ Public Class AgentStatisticsTests
         Assert.Equal(1, statistics.Connected(0, Integer.MaxValue))
     End Sub
 
+    <Fact>
+    Public Sub AveragesPresentedDurationWhenConnectedAndPresentedLandInDifferentBins()
+        Dim agent As New Struct_Agent With {.ID = 7}
+        Dim skill As New Struct_Skill With {.ID = 1}
+        Dim language As New Struct_Language With {.ID = 1}
+        Dim statistics As New RealtimeAgentStatistics
+        statistics.Init({agent}, {skill}, {language}, New Struct_StatisticsConfiguration With {.EntryWidth = 900, .HistogramBins = {10, 20, 30}})
+
+        ' Connected 5 s (bin 10), presented 25 s (bin 30): the bin 10 entry holds no presented count.
+        Using added As New CountdownEvent(1)
+            AddHandler statistics.RealtimeAgentConversationStatisticsDataAdded, Sub(s, e) added.Signal()
+            statistics.AddOrUpdateEntry(New RealtimeAgentConversationStatisticsData With {
+                .Agent = agent, .Skill = skill, .Language = language, .ConversationType = ConversationType.InboundCall,
+                .StartTime = #2024-03-01 10:01:00#, .StopTime = #2024-03-01 10:01:30#,
+                .ConnectedDuration = TimeSpan.FromSeconds(5), .TotalConnectedCount = 1, .UniqueConnectedCount = 1,
+                .PresentedDuration = TimeSpan.FromSeconds(25), .TotalPresentedCount = 1, .UniquePresentedCount = 1})
+            Assert.True(added.Wait(TimeSpan.FromSeconds(10)))
+        End Using
+
+        Assert.Equal(TimeSpan.FromSeconds(25), statistics.AveragePresentedDuration())
+    End Sub
+
 End Class

@@ -53,4 +53,28 @@ Public Class ConversationStatisticsTests
         Assert.Equal(1, statistics.Received(0, Integer.MaxValue))
     End Sub
 
+    <Fact>
+    Public Sub CachedCountsFollowRemovedSlots()
+        Dim statistics = NewStatistics()
+        Add(statistics, Conversation(#2024-03-01 10:01:00#, 5), Conversation(#2024-03-01 10:20:00#, 15))
+        Assert.Equal(2, statistics.Received(0, Integer.MaxValue))
+
+        statistics.RemoveEntries(#2024-03-01 10:30:00#)
+
+        Assert.Equal(1, statistics.Received(0, Integer.MaxValue))
+    End Sub
+
+    <Fact>
+    Public Sub ResetFilterBringsBackTheUnfilteredCounts()
+        Dim statistics = NewStatistics()
+        Add(statistics, Conversation(#2024-03-01 10:01:00#, 5), Conversation(#2024-03-01 10:20:00#, 15))
+        ' A new filter names no skill, so it matches nothing.
+        statistics.ApplyFilter(New MCCFilter)
+        Assert.Equal(0, statistics.Received(0, Integer.MaxValue))
+
+        statistics.ResetFilter()
+
+        Assert.Equal(2, statistics.Received(0, Integer.MaxValue))
+    End Sub
+
 End Class
