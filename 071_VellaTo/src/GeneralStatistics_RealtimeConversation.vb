@@ -56,14 +56,12 @@ Public Class RealtimeConversationStatisticsKey
     End Sub
 
     Public Overrides Function Equals(obj As Object) As Boolean
-        ' The type must match exactly. A CacheKey or any other type throws ArgumentException
-        ' instead of returning False. Passing Nothing throws NullReferenceException from
-        ' obj.GetType.
-        If GetType(RealtimeConversationStatisticsKey) Is obj.GetType Then
+        ' The type must match exactly. A CacheKey, any other type and Nothing give False.
+        If obj IsNot Nothing AndAlso GetType(RealtimeConversationStatisticsKey) Is obj.GetType Then
             Dim otherKey As RealtimeConversationStatisticsKey = obj
             Return Me = otherKey
         Else
-            Throw New ArgumentException("Equals failed, type of argument has to be ConversationStatisticsKey.")
+            Return False
         End If
     End Function
 
