@@ -75,6 +75,15 @@ Public Class AgentSkillSetCreatorControl : Inherits SkillSetCreatorControl
         UpdateSkillSetCreate(sender, e)
     End Sub
 
+    Private Sub AgentSkillSetCreatorControl_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If ReferenceEquals(_api, Nothing) = False Then
+            RemoveHandler _api.Skills.Reset, AddressOf UpdateSkillSetCreate
+            RemoveHandler _api.Skills.ValueAdded, AddressOf UpdateSkillSetCreate
+            RemoveHandler _api.Skills.ValueChanged, AddressOf UpdateSkillSetCreate
+            RemoveHandler _api.Skills.ValueRemoved, AddressOf UpdateSkillSetCreate
+        End If
+    End Sub
+
     Private Function getVisibleSkills() As KeyedList(Of Struct_Skill)
         If ReferenceEquals(_api.Agent, Nothing) Then
             Return New KeyedList(Of Struct_Skill)
