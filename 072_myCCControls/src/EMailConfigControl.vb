@@ -166,6 +166,7 @@ Public Class EMailConfigControl
     ''' The message is built on the UI thread. Connecting and sending run on a background task.
     ''' </summary>
     Private Sub BTNTest_Click(sender As Object, e As EventArgs) Handles BTNTest.Click
+        Dim sendStarted As Boolean = False
         Try
             BTNTest.Enabled = False
             ' An empty body is replaced by a sample text so the test mail is never blank.
@@ -181,8 +182,8 @@ Public Class EMailConfigControl
             message.To.AddRange(wellevex.EMail.MimeExtensions.GetInternetAddressList(Me.Receivers.EditValue))
             message.Cc.AddRange(wellevex.EMail.MimeExtensions.GetInternetAddressList(Me.CCReceivers.EditValue))
             message.Bcc.AddRange(wellevex.EMail.MimeExtensions.GetInternetAddressList(Me.BCCReceivers.EditValue))
-            ' The Finally below runs as soon as the task is queued, so the button comes back on
-            ' before the send finishes.
+            ' Once the task is queued, the task turns the button back on when the send finishes.
+            ' Otherwise the Finally below does.
             Task.Factory.StartNew(Sub()
                                       Try
                                           Using client = New MailKit.Net.Smtp.SmtpClient
@@ -227,13 +228,16 @@ Public Class EMailConfigControl
                                           ' so it can be called from the task.
                                           ShowExceptionMessage(ex)
                                           Trace.Error(ex)
+                                      Finally
+                                          Me.InvokeIfRequired(Sub() BTNTest.Enabled = True)
                                       End Try
                                   End Sub)
+            sendStarted = True
         Catch ex As Exception
             ShowExceptionMessage(ex)
             Trace.Error(ex)
         Finally
-            BTNTest.Enabled = True
+            If Not sendStarted Then BTNTest.Enabled = True
         End Try
     End Sub
 
