@@ -432,7 +432,7 @@ Public Class ConversationAttachedDataGridControl
                     ' the focused-cell colour. All other rows reset to the default appearance.
                     If conversation IsNot Nothing AndAlso conversation.Agent IsNot Nothing AndAlso conversation.Agent.ID = Me.API.Agent.ID Then
                         e.Appearance.ForeColor = GridView.Appearance.FocusedCell.ForeColor
-                        e.Appearance.Font = New Font(e.Appearance.Font.FontFamily, e.Appearance.Font.SizeInPoints, FontStyle.Bold)
+                        e.Appearance.Font = ConversationListViewControl.GetStyledFont(e.Appearance.Font, FontStyle.Bold)
                         e.Appearance.Options.UseForeColor = True
                         e.Appearance.Options.UseTextOptions = True
                     Else
