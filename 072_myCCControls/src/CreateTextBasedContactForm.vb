@@ -175,12 +175,13 @@ Public Class CreateTextBasedContactForm
         Sub()
             Try
                 LanguageComboBox.Properties.Items.Clear()
+                Dim lastLanguageName As String = _registryManager.String("LastQualifiedCallLanguage")
 
                 For Each S As GeneralDefinitions.Struct_Language In _agentApi.Languages
                     If Not S.Deleted Then
                         AddComboBox(S)
 
-                        If _registryManager.String("LastQualifiedCallLanguage") = S.Name Then
+                        If lastLanguageName = S.Name Then
                             For Each Lang As GeneralDefinitions.Struct_Language In LanguageComboBox.Properties.Items
                                 If Lang Is S Then
                                     LanguageComboBox.SelectedItem = S
@@ -209,7 +210,7 @@ Public Class CreateTextBasedContactForm
     End Sub
     Private Sub LanguageComboBox_SelectedValueChanged(sender As Object, e As EventArgs) Handles LanguageComboBox.SelectedValueChanged
         Try
-            If Not CType(LanguageComboBox.SelectedItem, GeneralDefinitions.Struct_Language).IsPrivate Then
+            If LanguageComboBox.SelectedItem IsNot Nothing AndAlso Not CType(LanguageComboBox.SelectedItem, GeneralDefinitions.Struct_Language).IsPrivate Then
                 _registryManager.String("LastQualifiedCallLanguage") = CType(LanguageComboBox.SelectedItem, GeneralDefinitions.Struct_Language).Name
             End If
             UpdateOkButtonEnableState()
