@@ -180,6 +180,9 @@ Public Class InternalChatControl
 
     Private Sub API_ChatMessageReceived(sender As Object, e As AgentInternalChatMessageEventArgs) Handles API.my_AgentInternalChatMessageReceived
         Try
+            ' Only the partner's messages belong to this conversation.
+            If TypeOf _chatPartner Is Struct_Agent AndAlso e.Peer <> DirectCast(_chatPartner, Struct_Agent).ID.ToString Then Return
+            If TypeOf _chatPartner Is Struct_Administrator AndAlso e.Peer <> DirectCast(_chatPartner, Struct_Administrator).ID.ToString Then Return
             AddChatResponse(e.Message)
         Catch ex As Exception
             Trace.Error(ex)
