@@ -147,7 +147,7 @@ Public Class LanguageFilterControl
                 e.RepositoryItem = RepositoryItem
             Else
                 e.RepositoryItem.Tag = FilterGridView.GetDataRow(e.RowHandle)
-                CType(e.RepositoryItem, FilterClasses.FilterPopupControl).BN.FilterList = CType(e.CellValue, List(Of String))
+                CType(e.RepositoryItem, FilterClasses.FilterPopupControl).BN.FilterList = If(IsDBNull(e.CellValue), Nothing, CType(e.CellValue, List(Of String)))
             End If
         End If
     End Sub
