@@ -70,12 +70,14 @@ Public Class TicketFindAndExportToolset
                     End If
                     If t.PhoneCalls IsNot Nothing Then
                         For Each pc In t.PhoneCalls
+                            waitForPhonecallContent.Reset()
                             _Api.Request_ConversationContent(pc.GUID, pc.ID)
                             waitForPhonecallContent.WaitOne(10000)
                         Next
                     End If
                     If t.Chats IsNot Nothing Then
                         For Each c In t.Chats
+                            waitForChatContent.Reset()
                             _Api.Request_ConversationContent(c.GUID, c.ID)
                             waitForChatContent.WaitOne(10000)
                         Next
