@@ -221,7 +221,15 @@ Public Class WebChatJobTests
                 hub.On(Of String, String)("AddMessage", Sub(participant, html) answers.Enqueue(participant & ": " & html))
                 visitor.Start().Wait()
                 Assert.True(hub.Invoke(Of Boolean)("Register", "Oscar", "Sales", "English").Result)
-                Dim bobs = Function(state As VellaTo.SwyxWareRelated.ChannelState) bob.Agent.Channels.Values.OfType(Of wellevex.Agent.ClientChannel)().FirstOrDefault(Function(c) c.Conversation?.Sender = "Oscar" AndAlso c.State = state)
+                ' Bob's connection changes his channels meanwhile: read again when it did.
+                Dim bobs = Function(state As VellaTo.SwyxWareRelated.ChannelState)
+                               Do
+                                   Try
+                                       Return bob.Agent.Channels.Values.OfType(Of wellevex.Agent.ClientChannel)().FirstOrDefault(Function(c) c.Conversation?.Sender = "Oscar" AndAlso c.State = state)
+                                   Catch ex As InvalidOperationException
+                                   End Try
+                               Loop
+                           End Function
                 Assert.True(AgentSession.Until(Function() bobs(VellaTo.SwyxWareRelated.ChannelState.Alerting) IsNot Nothing, 60), "the chat was not offered to Bob")
                 bob.AcceptSignalledTextBasedConversation()
                 ' He asks for its lines, as his chat window does: new lines reach him from then on.
