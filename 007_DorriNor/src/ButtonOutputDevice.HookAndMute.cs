@@ -1,4 +1,4 @@
-sealed class ButtonOutputDevice : DeviceSession
+sealed partial class ButtonOutputDevice : DeviceSession
 {
     private const ushort GN_BTN_GROUP_PHONE = 8;
     private const ushort GN_BTN_ID_OffHook = 42;

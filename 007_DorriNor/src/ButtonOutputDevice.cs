@@ -6,7 +6,7 @@ using Microsoft.Win32.SafeHandles;
 /// Device session that resends the light state every 3 seconds while dialling, and maps the ringer
 /// to mic mute on devices with a display.
 /// </summary>
-internal sealed class ButtonOutputDevice : DeviceSession
+internal sealed partial class ButtonOutputDevice : DeviceSession
 {
     private Timer refreshTimer;
     public ButtonOutputDevice(string devicePath, string name)
