@@ -400,8 +400,7 @@ namespace IpPbx.Script.Model
 
                 writer.Close();
 
-                string serial = stringwriter.ToString();
-                return serial;
+                return stringwriter.ToString();
             }
         }
 

@@ -12,8 +12,7 @@ namespace IpPbx.Script.Model.Components
 
         public Point Clone()
         {
-            Point ret = MemberwiseClone() as Point;
-            return ret;
+            return MemberwiseClone() as Point;
         }
     }
 
@@ -37,8 +36,7 @@ namespace IpPbx.Script.Model.Components
         /// </summary>
         public Rect Clone()
         {
-            Rect ret = MemberwiseClone() as Rect;
-            return ret;
+            return MemberwiseClone() as Rect;
         }
     }
 }

@@ -69,8 +69,7 @@ namespace IpPbx.Script.Model.Components
         /// </summary>
         public virtual object Clone()
         {
-            var clon = MemberwiseClone() as RuleDeclaration;
-            return clon;
+            return MemberwiseClone();
         }
 
         #endregion

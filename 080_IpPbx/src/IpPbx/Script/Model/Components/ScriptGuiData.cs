@@ -129,8 +129,7 @@ namespace IpPbx.Script.Model.Components
         /// </summary>
         public ScriptGuiData Clone()
         {
-            ScriptGuiData guiData = this.MemberwiseClone() as ScriptGuiData;
-            return guiData;
+            return this.MemberwiseClone() as ScriptGuiData;
         }
     }
 }

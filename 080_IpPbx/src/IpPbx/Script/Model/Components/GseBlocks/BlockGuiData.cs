@@ -21,8 +21,7 @@ namespace IpPbx.Script.Model.Components.GseBlocks
         /// <returns>New instance of this object</returns>
         public BlockGuiData Clone()
         {
-            var clon = MemberwiseClone() as BlockGuiData;
-            return clon;
+            return MemberwiseClone() as BlockGuiData;
         }
     }
 }

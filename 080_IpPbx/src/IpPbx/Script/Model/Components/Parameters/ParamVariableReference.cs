@@ -84,8 +84,7 @@ namespace IpPbx.Script.Model.Components.Parameters
 
         public override ValidationResult  Validate(IValidationContext validationContext)
         {
-            var res = ValidateValue(validationContext, this.Value);
-            return res;
+            return ValidateValue(validationContext, this.Value);
         }
 
         /// <summary>
