@@ -82,8 +82,7 @@ namespace IpPbx.Cloud.Configuration.Model.Info
             {
                 // Malformed XML or a different root element throws InvalidOperationException from
                 // the serializer.
-                MigrationInfo mi = xmlSerializer.Deserialize(reader) as MigrationInfo;
-                return mi;
+                return xmlSerializer.Deserialize(reader) as MigrationInfo;
             }
         }
     }
