@@ -232,8 +232,8 @@ namespace IpPbx.Script.Model.Defaults
       /// Shifts a parameter's Order by 18 in place and changes nothing else. Running it twice on
       /// the same parameter adds 36.
       /// </summary>
-      private static void du(Param x)
-      { x.Order += 18; }//du
+      private static void ShiftOrder(Param x)
+      { x.Order += 18; }//ShiftOrder
 
    }//class BlockTypeDefaults
 }//ns
