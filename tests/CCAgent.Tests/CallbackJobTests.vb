@@ -1,7 +1,7 @@
 Imports Microsoft.AspNet.SignalR.Client
 
 ''' <summary>
-''' Callbacks (issue 85): the routing script queues its call virtually for a callback (the ACD library), or a web
+''' Callbacks: the routing script queues its call virtually for a callback (the ACD library), or a web
 ''' visitor asks for one (callBackCallHub); the server offers it to Alice, and her accept dials the number from her
 ''' line; the PBX user at that number answers and hangs up.
 ''' </summary>

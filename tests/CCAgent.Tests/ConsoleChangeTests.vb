@@ -2,7 +2,7 @@ Imports Microsoft.AspNet.SignalR.Client
 Imports VellaTo.GeneralDefinitions
 
 ''' <summary>
-''' Alice's windows follow what the console changes while her client runs, without a new logon (issue 58): the
+''' Alice's windows follow what the console changes while her client runs, without a new logon: the
 ''' console's API (037 AdminAPI, as the console's lists and forms send their jobs) deletes a boilerplate and an
 ''' activity and adds a skill; the server broadcasts them to every agent.
 ''' </summary>

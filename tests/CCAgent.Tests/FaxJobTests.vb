@@ -2,7 +2,7 @@ Imports MimeKit
 Imports VellaTo.SwyxWareRelated
 
 ''' <summary>
-''' Faxes (issue 84): a fax gateway delivers a received fax as a mail with its PDF to the fax mailbox of the ACD Sales
+''' Faxes: a fax gateway delivers a received fax as a mail with its PDF to the fax mailbox of the ACD Sales
 ''' (mccfax, .ci/mail-setup.sh); the server fetches it by POP3 and offers it to Alice, whose window opens it. A fax Alice
 ''' creates opens its window, and sent, it goes out as a mail by SMTP.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports DotNetty.Transport.Channels
 Imports wellevex.Netty.Nipo
 
 ''' <summary>
-''' A NIPO campaign (issue 86): the NIPO master, played here with part 069's messages and codec on the server's NIPO port
+''' A NIPO campaign: the NIPO master, played here with part 069's messages and codec on the server's NIPO port
 ''' 8007, opens Survey's campaign, logs Alice on and hands it numbers when the server asks for them; the server's dialer
 ''' (the predictive dialer's server, with the PBX in a process of its own) dials them and reports back.
 ''' </summary>

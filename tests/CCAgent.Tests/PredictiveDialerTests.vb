@@ -1,5 +1,5 @@
 ''' <summary>
-''' Sales's campaign as a predictive dialer or a broadcast (issue 86): the server's dialer, PBX user 299 on the PBX
+''' Sales's campaign as a predictive dialer or a broadcast: the server's dialer, PBX user 299 on the PBX
 ''' cluster member used for the dialer, dials the contacts of the table CampaignContacts from its own lines; the contacts'
 ''' phones (PBX users 201 and 202) are line managers of the test process, signed on at the PBX in a process of its own
 ''' with the server's dialer and Alice's window. Each mode has its own server: the dialer, once logged on, stays logged on.

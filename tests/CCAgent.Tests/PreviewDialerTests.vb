@@ -1,5 +1,5 @@
 ''' <summary>
-''' A preview dialer campaign (issue 65): Sales's campaign reads its contacts through unixODBC and FreeTDS from a table
+''' A preview dialer campaign: Sales's campaign reads its contacts through unixODBC and FreeTDS from a table
 ''' of the SQL Server stand-in, presents a contact to Alice and dials it from her line when she accepts.
 ''' </summary>
 <Collection("Agent")>

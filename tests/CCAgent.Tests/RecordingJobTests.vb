@@ -1,5 +1,5 @@
 ''' <summary>
-''' Alice's soft phone (issue 97): a call she records with her toolbar's Record button reaches the ticket service, and
+''' Alice's soft phone: a call she records with her toolbar's Record button reaches the ticket service, and
 ''' under her profile's ForceFeed (AutoCallPick) a direct call is answered without a click and its end leaves her lines
 ''' on hook.
 ''' </summary>

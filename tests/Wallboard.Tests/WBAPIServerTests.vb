@@ -92,7 +92,7 @@ Public Class WBAPIServerTests
     ''' <summary>
     ''' The wallboard program (003) started by its Sub Main as WB-SKILLS: its display shows the number of
     ''' skills; a skill the console adds (AdminAPI, as the console sends it) makes it one more without a new
-    ''' start (issue 58, item 5). Its statistics' time stamps follow the server's next fill (item 6).
+    ''' start. Its statistics' time stamps follow the server's next fill.
     ''' </summary>
     <Fact>
     Public Sub TheRunningWallboardFollowsANewSkillAndTheServersFills()
