@@ -722,7 +722,7 @@ namespace DevExpress.XtraReports.Parameters
             set
             {
                 object v = Type == typeof(DateTime) ? DateTime.Parse(value, System.Globalization.CultureInfo.InvariantCulture)
-                    : Type == typeof(string) ? (object)value : Convert.ChangeType(value, Type, System.Globalization.CultureInfo.InvariantCulture);
+                    : Type == typeof(string) ? value : Convert.ChangeType(value, Type, System.Globalization.CultureInfo.InvariantCulture);
                 if (MultiValue) { var a = Array.CreateInstance(Type, 1); a.SetValue(v, 0); Value = a; } else Value = v;
             }
         }
@@ -888,7 +888,7 @@ namespace DevExpress.DataAccess.Sql
         public string ValueInfo
         {
             get => Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture);
-            set => Value = Type == typeof(string) || Type == typeof(DevExpress.DataAccess.Expression) ? (object)value : Convert.ChangeType(value, Type, System.Globalization.CultureInfo.InvariantCulture);
+            set => Value = Type == typeof(string) || Type == typeof(DevExpress.DataAccess.Expression) ? value : Convert.ChangeType(value, Type, System.Globalization.CultureInfo.InvariantCulture);
         }
     }
 }

@@ -1757,7 +1757,7 @@ namespace DevExpress.XtraEditors
     public partial class ComboBoxEdit
     {
         public event EventHandler EditValueChanged;
-        public object EditValue { get { return SelectedItem ?? (object)Text; } set { if (value != null && Items.Contains(value)) SelectedItem = value; else Text = Convert.ToString(value); } }
+        public object EditValue { get { return SelectedItem ?? Text; } set { if (value != null && Items.Contains(value)) SelectedItem = value; else Text = Convert.ToString(value); } }
         protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); EditValueChanged?.Invoke(this, EventArgs.Empty); }
     }
 }
