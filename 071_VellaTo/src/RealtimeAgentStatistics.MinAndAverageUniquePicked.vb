@@ -129,11 +129,9 @@ Partial Public Class RealtimeAgentStatistics
 			' like any other minimum.
 			If result.Count > 0 Then
 				' Takes the smallest unique picked count over all matching entries; for example 4, 2
-				' and 9 give 2. CInt throws OverflowException if a value falls outside the Integer
-				' range, and the exception leaves the method before AddOrUpdate, so nothing is
-				' cached for this key.
+				' and 9 give 2.
 				minValue = result.Min(Function(e As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
-						  Return CInt(e.Value.ConversationHistogram.MinUniquePicked(lower, upper))
+						  Return e.Value.ConversationHistogram.MinUniquePicked(lower, upper)
 					  End Function)
 			Else
 				minValue = 0

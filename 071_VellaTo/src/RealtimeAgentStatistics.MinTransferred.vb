@@ -341,8 +341,7 @@ Partial Public Class RealtimeAgentStatistics
       If TransferredResults.Count > 0 Then
         Result = TransferredResults.Min(
           Function(x As KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
-            ' The histogram's count is already an Integer, so CInt does not change it.
-            Return CInt(x.Value.ConversationHistogram.MinTotalTransferred(lower, upper))
+            Return x.Value.ConversationHistogram.MinTotalTransferred(lower, upper)
           End Function)
       Else
         ' No matching conversations gives 0. This is indistinguishable from a real minimum of zero
