@@ -25,24 +25,24 @@ Partial Public Class RealtimeAgentStatistics
         ' The key carries all seven arguments, including the range. A cache hit depends on keys
         ' built from the same arguments comparing equal.
         Dim key As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
-        Dim souceData As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
+        Dim sourceData As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
         ' A cached value is returned as it is. This method only computes a result for a key it has
         ' not stored yet, so a change in the underlying entries does not show through here while
         ' the key stays in the dictionary.
         If AveragePushedDurationResults.TryGetValue(key, result) = False Then
             ' The key supplies the filters for the source entries. The range is also applied to
             ' each entry's histogram below.
-            souceData = getConversationResultData(key)
+            sourceData = getConversationResultData(key)
             ' Enumerable.Average throws InvalidOperationException on an empty sequence, so the
             ' count has to be checked first. Count can enumerate the query once, and Average then
             ' enumerates it again.
-            If souceData.Count > 0 Then
+            If sourceData.Count > 0 Then
                 ' Ticks are averaged as a Double and narrowed back to whole ticks for the
                 ' TimeSpan. For example, pushes of 1 s and 2 s are 10,000,000 and 20,000,000
                 ' ticks, which average to 15,000,000 ticks, or 1.5 s. Every entry in the source
                 ' counts, so an entry whose PushedDuration is zero lowers the average rather than
                 ' being skipped.
-                result = New TimeSpan(souceData.Average(Function(x) x.Value.ConversationHistogram.AveragePushedDuration(lower, upper).Ticks))
+                result = New TimeSpan(sourceData.Average(Function(x) x.Value.ConversationHistogram.AveragePushedDuration(lower, upper).Ticks))
             Else
                 ' When no entries match, the result is zero, and that zero is cached below like a
                 ' real average. Later calls with the same key return zero without reading the data

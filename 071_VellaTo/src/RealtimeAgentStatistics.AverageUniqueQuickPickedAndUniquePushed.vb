@@ -39,14 +39,14 @@ Partial Public Class RealtimeAgentStatistics
         Dim returnValue As Double
         ' The key carries all seven arguments, including lower and upper. The same filters with a
         ' different value range are therefore computed and cached separately.
-        Dim keybdi As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
+        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         ' Once a key has been stored, this method returns the stored value without reading the
         ' conversation data again. Later changes to the conversations do not show up for a key
         ' that has already been asked for.
-        If Not AverageUniqueQuickPickedResults.TryGetValue(keybdi, returnValue) Then
+        If Not AverageUniqueQuickPickedResults.TryGetValue(conversationKey, returnValue) Then
             ' getConversationResultData receives the whole key, so it sees exactly the filters and
             ' range that the result is cached under.
-            Dim data = getConversationResultData(keybdi)
+            Dim data = getConversationResultData(conversationKey)
             ' Enumerable.Average throws InvalidOperationException on an empty sequence, and this
             ' guard is what stops a filter with no matching conversations from failing.
             If data.Count > 0 Then
@@ -64,7 +64,7 @@ Partial Public Class RealtimeAgentStatistics
             ' lookup above and compute the same key. A plain insert would fail for the second
             ' thread, but here the later write just replaces the earlier one. The update function
             ' ignores the old value, so whichever thread finishes last decides what is cached.
-            AverageUniqueQuickPickedResults.AddOrUpdate(keybdi, returnValue, Function(key, oldvalue) returnValue)
+            AverageUniqueQuickPickedResults.AddOrUpdate(conversationKey, returnValue, Function(key, oldvalue) returnValue)
         End If
         Return returnValue
     End Function

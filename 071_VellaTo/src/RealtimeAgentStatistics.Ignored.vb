@@ -271,13 +271,13 @@ Partial Public Class RealtimeAgentStatistics
     Public Function Ignored(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         ' The key holds all seven arguments, including both bounds. Ranges 0 to 10 and 0 to 11
         ' are therefore separate entries, and each is computed and stored on its own.
-        Dim rasek As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
+        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         ' On a hit, TryGetValue writes straight into the function's return variable Ignored.
         ' The method then exits with that value.
-        If Not IgnoredResults.TryGetValue(rasek, Ignored) Then
+        If Not IgnoredResults.TryGetValue(conversationKey, Ignored) Then
             ' On a miss, the data for this key is fetched and summed. Two threads that miss at
             ' the same time both fetch and both compute; nothing here stops that.
-            Dim result = getConversationResultData(rasek)
+            Dim result = getConversationResultData(conversationKey)
             ' An empty result gives 0, and that 0 is stored like any other count. A later call
             ' with an equal key returns 0 without fetching again, even if matching data
             ' appears afterwards.
@@ -293,7 +293,7 @@ Partial Public Class RealtimeAgentStatistics
 
             ' If another thread stored this key after the TryGetValue above, the update
             ' delegate replaces that value with the count computed here. The last writer wins.
-            IgnoredResults.AddOrUpdate(rasek, Ignored, Function(key, value) Ignored)
+            IgnoredResults.AddOrUpdate(conversationKey, Ignored, Function(key, value) Ignored)
         End If
     End Function
 

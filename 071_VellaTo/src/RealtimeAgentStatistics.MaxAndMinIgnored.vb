@@ -72,14 +72,14 @@ Partial Public Class RealtimeAgentStatistics
         ' On a hit the stored value is returned without querying. This includes a stored 0 from an
         ' earlier empty result.
         If Not MaxIgnoredResults.TryGetValue(key, value) Then
-            Dim l As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
-            ' Count and Max below each enumerate l, so a lazily evaluated sequence is filtered
+            Dim data As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry))
+            ' Count and Max below each enumerate data, so a lazily evaluated sequence is filtered
             ' twice.
-            l = getConversationResultData(key)
+            data = getConversationResultData(key)
             ' Max over an empty sequence of Integer throws InvalidOperationException, so the empty
             ' case has to be settled before Max is called.
-            If l.Count > 0 Then
-                value = l.Max(Function(x) x.Value.ConversationHistogram.MaxTotalIgnored(lower, upper))
+            If data.Count > 0 Then
+                value = data.Max(Function(x) x.Value.ConversationHistogram.MaxTotalIgnored(lower, upper))
             Else
                 ' The 0 for an empty result is cached like any other value. Callers cannot tell
                 ' "no matching entries" from entries whose highest Ignored count is 0.

@@ -53,11 +53,11 @@ Partial Public Class RealtimeAgentStatistics
         ' The time stamp, every filter and both range bounds go into the key. Each combination is
         ' computed and cached on its own, so the same filters with a different range cost another
         ' lookup.
-        Dim tRealtimeAgentConversationStatisticsKey1 As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, tTempLower, tTempUpper)
+        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, tTempLower, tTempUpper)
         ' On a hit the stored maximum is returned without calling GetConversationResultData again.
         ' Nothing in this method refreshes an entry once it is stored.
-        If Not Me.MaxPresentedResults.TryGetValue(tRealtimeAgentConversationStatisticsKey1, tMax) Then
-            Dim tResultData = GetConversationResultData(tRealtimeAgentConversationStatisticsKey1)
+        If Not Me.MaxPresentedResults.TryGetValue(conversationKey, tMax) Then
+            Dim tResultData = GetConversationResultData(conversationKey)
             ' The Count check keeps Max from running on an empty sequence, which throws when the
             ' selected value is a non-nullable type.
             If tResultData.Count > 0 Then
@@ -72,7 +72,7 @@ Partial Public Class RealtimeAgentStatistics
             ' AddOrUpdate replaces any entry another caller stored for the same key after the
             ' TryGetValue miss, so the last computation to finish is kept. Two callers that miss
             ' at the same time both run GetConversationResultData for that key.
-            Me.MaxPresentedResults.AddOrUpdate(tRealtimeAgentConversationStatisticsKey1, tMax, Function(key, value) tMax)
+            Me.MaxPresentedResults.AddOrUpdate(conversationKey, tMax, Function(key, value) tMax)
         End If
         Return tMax
     End Function

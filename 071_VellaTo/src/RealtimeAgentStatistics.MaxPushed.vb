@@ -271,16 +271,16 @@ Partial Public Class RealtimeAgentStatistics
         ' combination gets its own cache entry. A new key is built on every call, so a hit
         ' requires the key type to compare equal by value. MaxPushed(agent, 10) and
         ' MaxPushed(agent, 0, 10) build equal keys, because the first passes lower as 0.
-        Dim rcsd = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
+        Dim conversationKey = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         Dim oRes As Integer
         ' A hit returns the stored value and skips the lookup entirely. Nothing in this method
         ' refreshes or removes an entry, so a figure stays as first computed for that key until
         ' the dictionary is changed elsewhere.
-        If Not MaxPushedResults.TryGetValue(rcsd, oRes) Then
+        If Not MaxPushedResults.TryGetValue(conversationKey, oRes) Then
 
-            ' The key itself is passed as the whole filter, so rcsd must carry every criterion the
-            ' lookup needs.
-            Dim oStatSet As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = getConversationResultData(rcsd)
+            ' The key itself is passed as the whole filter, so conversationKey must carry every
+            ' criterion the lookup needs.
+            Dim oStatSet As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = getConversationResultData(conversationKey)
 
             ' Enumerable.Max on an empty Integer sequence throws InvalidOperationException, so the
             ' empty case has to be caught here.
@@ -298,7 +298,7 @@ Partial Public Class RealtimeAgentStatistics
             ' AddOrUpdate rather than a plain add, because another thread may store a value for
             ' the same key between TryGetValue and this line. If that happens, the update function
             ' overwrites it with this call's oRes instead of failing.
-            MaxPushedResults.AddOrUpdate(rcsd, oRes, Function(p1, p2) oRes)
+            MaxPushedResults.AddOrUpdate(conversationKey, oRes, Function(p1, p2) oRes)
         End If
         Return oRes
 

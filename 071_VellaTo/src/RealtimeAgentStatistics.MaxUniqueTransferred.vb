@@ -431,43 +431,43 @@ Partial Public Class RealtimeAgentStatistics
                                          language As VellaTo.GeneralDefinitions.Struct_Language,
                                          lower As Integer,
                                          upper As Integer) As Integer
-        Dim mr As Integer
+        Dim result As Integer
         ' The key holds all seven arguments, including lower and upper. Calls that differ only in
         ' their bounds, such as 0 to 10 and 0 to Integer.MaxValue, are therefore computed and
         ' cached separately. Every overload ends up here, so overloads that produce the same seven
         ' arguments build equal constructor input for the key.
-        Dim pk As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
+        Dim key As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         ' A hit returns the stored value without reading the data again. Nothing in this file
         ' removes or refreshes entries, so a key keeps the first result computed for it unless the
         ' dictionary is changed elsewhere.
-        If MaxUniqueTransferredResults.TryGetValue(pk, mr) Then
-            Return mr
+        If MaxUniqueTransferredResults.TryGetValue(key, result) Then
+            Return result
         End If
         ' The whole key is handed over, so filtering by time slot, agent, conversation type,
         ' skill, language and the two bounds happens inside getConversationResultData, not in this
         ' method.
-        Dim rt As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = getConversationResultData(pk)
+        Dim data As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = getConversationResultData(key)
         ' The Count guard is what keeps Max below from throwing InvalidOperationException, since
         ' Max over an empty Integer sequence has no value to return. Count on an IEnumerable walks
         ' the whole sequence unless it is a collection, and Max walks it a second time. Both
         ' passes must therefore see the same entries.
-        If rt.Count > 0 Then
+        If data.Count > 0 Then
             ' The result is the highest unique transferred count among the returned entries; for entries with
             ' 2, 5 and 3 it is 5. lower and upper select the histogram bins of each entry and are also
-            ' part of pk.
-            mr = rt.Max(Function(x) x.Value.ConversationHistogram.MaxUniqueTransferred(lower, upper))
+            ' part of key.
+            result = data.Max(Function(x) x.Value.ConversationHistogram.MaxUniqueTransferred(lower, upper))
         Else
             ' No matching entries gives 0, the same value as a real maximum of 0, and it is cached
             ' like any other result. A caller cannot tell an empty match from conversations that
             ' were never transferred.
-            mr = 0
+            result = 0
         End If
-        ' The update delegate ignores the stored value and returns this call's mr. If two callers
+        ' The update delegate ignores the stored value and returns this call's result. If two callers
         ' miss the cache for the same key at the same time, both read the data and the later write
-        ' wins. Each caller still returns its own computed mr, which can differ from what the
+        ' wins. Each caller still returns its own computed result, which can differ from what the
         ' dictionary holds afterwards if the data changed between the two reads.
-        MaxUniqueTransferredResults.AddOrUpdate(pk, mr, Function(mrKey As RealtimeAgentConversationStatisticsKey, mrOld As Integer) mr)
-        Return mr
+        MaxUniqueTransferredResults.AddOrUpdate(key, result, Function(existingKey As RealtimeAgentConversationStatisticsKey, oldResult As Integer) result)
+        Return result
     End Function
     ''' <summary>
     ''' The minimum overloads take no bounds and always pass 0 and Integer.MaxValue as lower and

@@ -34,15 +34,15 @@ Partial Public Class RealtimeAgentStatistics
         ' On a hit the stored count is returned without querying again, so this method never
         ' recomputes a key it has already cached.
         If Not MinUniqueIgnoredResults.TryGetValue(conversationStatisticsKey, intMinUniqueIgnored) Then
-            Dim queryEnumberatot As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = getConversationResultData(conversationStatisticsKey)
+            Dim data As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = getConversationResultData(conversationStatisticsKey)
             ' This emptiness check must stay ahead of Min. Min over an empty sequence of
             ' Integer throws InvalidOperationException instead of returning a value.
-            If queryEnumberatot.Count > 0 Then
+            If data.Count > 0 Then
                 ' Each entry scores the smallest unique ignored count of its histogram bins in
                 ' lower..upper. The smallest score across all entries is kept. For example,
                 ' an entry with bins holding 3 and 7 scores 3, and an entry with bins holding
                 ' 1 and 9 scores 1, so the result is 1.
-                intMinUniqueIgnored = queryEnumberatot.Min(Function(x) x.Value.ConversationHistogram.MinUniqueIgnored(lower, upper))
+                intMinUniqueIgnored = data.Min(Function(x) x.Value.ConversationHistogram.MinUniqueIgnored(lower, upper))
             Else
                 ' When no entries come back the result is 0. That 0 is cached like any
                 ' computed value.

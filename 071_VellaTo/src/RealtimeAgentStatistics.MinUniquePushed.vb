@@ -236,14 +236,14 @@ Partial Public Class RealtimeAgentStatistics
         Dim zLower As Integer = lower
         ' The range is part of the key, so the same filters with different ranges are cached
         ' separately. For example, agent A with 0..10 and agent A with 0..20 are two entries.
-        Dim CASKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, zLower, zUpper)
+        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, zLower, zUpper)
         Dim result As Integer
         ' On a hit the stored minimum is returned as is and getConversationResultData is not
         ' called. An empty result that was cached as 0 is returned the same way.
-        If MinUniquePushedResults.TryGetValue(CASKey, result) Then Return result
+        If MinUniquePushedResults.TryGetValue(conversationKey, result) Then Return result
         ' getConversationResultData receives the whole key, so filtering by time slot, agent,
         ' type, skill, language and range happens there, not in this method.
-        Dim data = getConversationResultData(CASKey)
+        Dim data = getConversationResultData(conversationKey)
 
         ' Enumerable.Min throws InvalidOperationException on an empty sequence, so this check must
         ' come before the Min call.
@@ -262,9 +262,9 @@ Partial Public Class RealtimeAgentStatistics
         ' AddOrUpdate rather than TryAdd: two threads that miss the cache for the same key both
         ' compute, and the later write replaces the earlier one. Both results come from the same
         ' filter, so which one wins only matters if the data changed between the two reads.
-        MinUniquePushedResults.AddOrUpdate(CASKey, result, Function()
-                                                               Return result
-                                                           End Function)
+        MinUniquePushedResults.AddOrUpdate(conversationKey, result, Function()
+                                                                        Return result
+                                                                    End Function)
         ' This returns the value this call computed, even if another thread's AddOrUpdate for the
         ' same key lands just after it.
         Return result
