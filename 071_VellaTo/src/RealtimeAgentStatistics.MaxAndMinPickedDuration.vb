@@ -177,15 +177,13 @@ Partial Public Class RealtimeAgentStatistics
     ''' 10).
     ''' </summary>
     Public Function MaxPickedDuration(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, ConversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As TimeSpan
-        Dim localLower As Integer = lower
-        Dim localupper As Integer = upper
         Dim key As RealtimeAgentConversationStatisticsKey
         Dim result As TimeSpan
         ' The size bounds are part of the key. The same filters with lower 0 and upper 10, and
         ' with lower 0 and upper 20, are computed and cached separately. ConcurrentDictionary
         ' finds entries through the key's Equals and GetHashCode, so any filter added here must
         ' also take part in those for cache hits to stay correct.
-        key = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, localLower, localupper)
+        key = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         ' A hit returns the stored value without looking at the data again. A maximum therefore
         ' stays as it was first computed for this key until the entry is replaced or removed.
         If MaxPickedDurationResults.TryGetValue(key, result) = False Then
@@ -199,7 +197,7 @@ Partial Public Class RealtimeAgentStatistics
                 ' Each entry carries its own maximum, and the overall maximum is the largest of
                 ' these. For entries whose maxima are 00:00:12, 00:01:05 and 00:00:40 the result
                 ' is 00:01:05.
-                result = data.Max(Function(p) p.Value.ConversationHistogram.MaxPickedDuration(localLower, localupper))
+                result = data.Max(Function(p) p.Value.ConversationHistogram.MaxPickedDuration(lower, upper))
             Else
                 result = TimeSpan.Zero
             End If

@@ -48,12 +48,10 @@ Partial Public Class RealtimeAgentStatistics
     ''' </summary>
     Public Function MaxPresented(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
         Dim tMax As Integer
-        Dim tTempLower As Integer = lower
-        Dim tTempUpper As Integer = upper
         ' The time stamp, every filter and both range bounds go into the key. Each combination is
         ' computed and cached on its own, so the same filters with a different range cost another
         ' lookup.
-        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, tTempLower, tTempUpper)
+        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         ' On a hit the stored maximum is returned without calling GetConversationResultData again.
         ' Nothing in this method refreshes an entry once it is stored.
         If Not Me.MaxPresentedResults.TryGetValue(conversationKey, tMax) Then
@@ -63,7 +61,7 @@ Partial Public Class RealtimeAgentStatistics
             If tResultData.Count > 0 Then
                 ' This is the largest single per-entry maximum among the returned entries, not a
                 ' total across them. For example, entries with 3, 7 and 5 give 7.
-                tMax = Aggregate tempConversationResultData In tResultData Into Max(tempConversationResultData.Value.ConversationHistogram.MaxTotalPresented(tTempLower, tTempUpper))
+                tMax = Aggregate tempConversationResultData In tResultData Into Max(tempConversationResultData.Value.ConversationHistogram.MaxTotalPresented(lower, upper))
             Else
                 ' An empty result gives 0. That 0 is cached like any other value, so later calls
                 ' for the same key also get 0 while the entry stays.

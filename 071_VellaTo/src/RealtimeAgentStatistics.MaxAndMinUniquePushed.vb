@@ -336,16 +336,14 @@ Partial Public Class RealtimeAgentStatistics
 
         ' Stays 0 until TryGetValue or the calculation below sets it.
         Dim maxPushed As Integer
-        ' The bounds are copied unchanged. No check that lower <= upper or that either is
+        ' The bounds are used unchanged. No check that lower <= upper or that either is
         ' non-negative is made here, so a reversed pair such as 10 and 5 is still used, and
         ' cached, under its own key.
-        Dim nestedlowerbound As Integer = lower
-        Dim nesteduperbound As Integer = upper
 
         ' The key is built from the arguments as received, including Nothing filters and Undefined
         ' type. Two calls match the same entry only when all seven values are equal. For example,
         ' agent A with bounds 0 and 5 and agent A with bounds 0 and 10 are two entries.
-        Dim resultdic As RealtimeAgentConversationStatisticsKey = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, nestedlowerbound, nesteduperbound)
+        Dim resultdic As RealtimeAgentConversationStatisticsKey = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
 
         ' A hit returns the stored value straight away, and this method never refreshes an
         ' existing entry. A value found once for a key is returned for that key from then on, even
@@ -358,7 +356,7 @@ Partial Public Class RealtimeAgentStatistics
             ' the empty case is handled separately.
             If data.Count > 0 Then
                 'save result
-                maxPushed = data.Max(Function(a) a.Value.ConversationHistogram.MaxUniquePushed(nestedlowerbound, nesteduperbound))
+                maxPushed = data.Max(Function(a) a.Value.ConversationHistogram.MaxUniquePushed(lower, upper))
             Else
                 ' With no data the result is 0, and that 0 is cached like any other result. A
                 ' later call with the same key returns 0 without querying again.

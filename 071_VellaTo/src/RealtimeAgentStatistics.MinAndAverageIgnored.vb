@@ -247,13 +247,11 @@ Partial Public Class RealtimeAgentStatistics
                             lower As Integer, upper As Integer) As Integer
         ' Neither bound is checked or swapped here; a lower above upper goes into the key and the
         ' data query as given.
-        Dim lowerBound = lower
-        Dim upperBound = upper
         ' All seven values, both bounds included, make up the cache key. Calls that differ only in
         ' a bound, such as 0 to 60 and 0 to 61, get separate entries, and each is computed once.
         ' Whether two keys count as the same depends on how RealtimeAgentConversationStatisticsKey
         ' compares them.
-        Dim conversationRequestKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lowerBound, upperBound)
+        Dim conversationRequestKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         Dim value As Integer
         ' The lookup and the store below are two separate steps. Two threads that miss at the same
         ' moment both run getConversationResultData, and only one of their results stays in the
@@ -264,7 +262,7 @@ Partial Public Class RealtimeAgentStatistics
             If values.Count > 0 Then
                 ' Smallest ignored count among the matches: entries with minima 45, 12 and
                 ' 30 give 12.
-                value = values.Min(Function(k) k.Value.ConversationHistogram.MinTotalIgnored(lowerBound, upperBound))
+                value = values.Min(Function(k) k.Value.ConversationHistogram.MinTotalIgnored(lower, upper))
             Else
                 ' Min throws InvalidOperationException on an empty sequence, which is why this
                 ' branch exists. A result of 0 means either no matching entries or a shortest

@@ -232,11 +232,9 @@ Partial Public Class RealtimeAgentStatistics
     ''' is cached per filter key, so a repeated call with an equal key skips the data read.
     ''' </summary>
     Public Function MinUniquePushed(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
-        Dim zUpper As Integer = upper
-        Dim zLower As Integer = lower
         ' The range is part of the key, so the same filters with different ranges are cached
         ' separately. For example, agent A with 0..10 and agent A with 0..20 are two entries.
-        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, zLower, zUpper)
+        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
         Dim result As Integer
         ' On a hit the stored minimum is returned as is and getConversationResultData is not
         ' called. An empty result that was cached as 0 is returned the same way.
@@ -251,7 +249,7 @@ Partial Public Class RealtimeAgentStatistics
             ' Only UniquePushed of each entry's Value is compared. The entry keys play no part in
             ' the minimum.
             result = data.Min(Function(x)
-                                  Return x.Value.ConversationHistogram.MinUniquePushed(zLower, zUpper)
+                                  Return x.Value.ConversationHistogram.MinUniquePushed(lower, upper)
                               End Function)
         Else
             ' Zero therefore means either "no matching data" or "the smallest value really is 0".

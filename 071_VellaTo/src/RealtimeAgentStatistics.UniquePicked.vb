@@ -489,12 +489,10 @@ Partial Class RealtimeAgentStatistics
     Public Overloads Function UniquePicked(timeStamp As TimeStamp, agent As GeneralDefinitions.Struct_Agent, ConversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
 		' No check orders lower and upper. A pair with lower above upper goes into the key as
 		' given and is cached like any other.
-		Dim UpperBound = upper
-		Dim LowerBound = lower
 		' The key holds all seven values in this order. A cache hit depends on the key type
 		' treating keys built from equal values as equal. Without that, every call misses and adds
 		' another entry.
-		Dim key = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, LowerBound, UpperBound)
+		Dim key = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
 		Dim resultData As Integer
 		 ' Between this check and AddOrUpdate another thread may compute and store the same key.
 		 ' Both calls then do the full computation, and the later write is the one kept.
@@ -511,7 +509,7 @@ Partial Class RealtimeAgentStatistics
 				' no check across entries for repeats. For example, three entries whose counts are
 				' 3, 0 and 5 give 8. LINQ's Integer Sum is checked, so a total above
 				' Integer.MaxValue throws OverflowException and nothing is cached for the key.
-				resultData = conversationResults.Sum(Function(x) x.Value.ConversationHistogram.UniquePicked(LowerBound, UpperBound))
+				resultData = conversationResults.Sum(Function(x) x.Value.ConversationHistogram.UniquePicked(lower, upper))
 			Else
 				' An empty result is stored as 0 like any other result. A combination with no data
 				' is therefore answered from the cache on the next call instead of being queried
