@@ -343,15 +343,15 @@ Partial Public Class RealtimeAgentStatistics
         ' The key is built from the arguments as received, including Nothing filters and Undefined
         ' type. Two calls match the same entry only when all seven values are equal. For example,
         ' agent A with bounds 0 and 5 and agent A with bounds 0 and 10 are two entries.
-        Dim resultdic As RealtimeAgentConversationStatisticsKey = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
+        Dim conversationKey As RealtimeAgentConversationStatisticsKey = New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
 
         ' A hit returns the stored value straight away, and this method never refreshes an
         ' existing entry. A value found once for a key is returned for that key from then on, even
         ' if the underlying conversation data changes.
-        If Not MaxUniquePushedResults.TryGetValue(resultdic, maxPushed) Then
+        If Not MaxUniquePushedResults.TryGetValue(conversationKey, maxPushed) Then
             ' There is no lock between the miss above and the store below. Two threads missing on
             ' the same key can both run this query and both compute a value.
-            Dim data = getConversationResultData(resultdic)
+            Dim data = getConversationResultData(conversationKey)
             ' Enumerable.Max on an empty sequence of Integer throws InvalidOperationException, so
             ' the empty case is handled separately.
             If data.Count > 0 Then
@@ -365,7 +365,7 @@ Partial Public Class RealtimeAgentStatistics
             ' AddOrUpdate is used instead of TryAdd, so if another thread stored this key since
             ' the miss, its value is overwritten with this thread's result. The update delegate
             ' ignores the existing value. The last writer wins.
-            MaxUniquePushedResults.AddOrUpdate(resultdic, maxPushed, Function(k, v) maxPushed)
+            MaxUniquePushedResults.AddOrUpdate(conversationKey, maxPushed, Function(k, v) maxPushed)
         End If
 
         ' Returns either the cached value or the one just computed. On a race it can differ from
