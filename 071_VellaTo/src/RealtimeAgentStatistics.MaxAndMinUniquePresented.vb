@@ -194,36 +194,36 @@ Partial Public Class RealtimeAgentStatistics
     ''' method the name ConversationType refers to the parameter, not the type.
     ''' </summary>
     Public Function MaxUniquePresented(timeStamp As TimeStamp, agent As Struct_Agent, ConversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower As Integer, upper As Integer) As Integer
-        Dim x As New With {.lower = lower, .upper = upper, .maxUniquePresented = Integer.MinValue}
+        Dim maxValue As Integer = Integer.MinValue
         ' The key holds all seven arguments, including lower and upper, so each distinct range is
         ' its own cache entry. For example, (0, 10) and (0, 20) for the same agent are computed
         ' and stored separately. Key equality alone decides whether a call hits the cache.
-        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, x.lower, x.upper)
-        ' TryGetValue writes back into the anonymous type's maxUniquePresented property through a
-        ' ByRef copy. On a hit the cached value lands there, so the starting Integer.MinValue is
-        ' never returned. On a miss it is set to 0 and then overwritten below.
-        If (Not Me.MaxUniquePresentedResults.TryGetValue(conversationKey, x.maxUniquePresented)) Then
+        Dim conversationKey As New RealtimeAgentConversationStatisticsKey(timeStamp, agent, ConversationType, skill, language, lower, upper)
+        ' TryGetValue writes back into maxValue. On a hit the cached value lands there, so the
+        ' starting Integer.MinValue is never returned. On a miss it is set to 0 and then
+        ' overwritten below.
+        If (Not Me.MaxUniquePresentedResults.TryGetValue(conversationKey, maxValue)) Then
             Dim result As IEnumerable(Of KeyValuePair(Of RealtimeAgentConversationStatisticsKey, RealtimeAgentConversationStatisticsEntry)) = getConversationResultData(conversationKey)
             ' Enumerable.Max throws InvalidOperationException on an empty sequence, so the count
             ' is checked before taking the maximum.
             If result.Count() > 0 Then
                 ' Example: matched entries with UniquePresented 3, 7 and 5 give 7. That 7 is
                 ' stored, and any later call with an equal key returns it without querying again.
-                x.maxUniquePresented = result.Max(Function(entry)
-                                                      Return entry.Value.ConversationHistogram.MaxUniquePresented(x.lower, x.upper)
-                                                  End Function)
+                maxValue = result.Max(Function(entry)
+                                          Return entry.Value.ConversationHistogram.MaxUniquePresented(lower, upper)
+                                      End Function)
             Else
                 ' A filter that matches nothing yields 0, and that 0 is cached too. Callers cannot
                 ' tell "no entries" apart from a real maximum of 0.
-                x.maxUniquePresented = 0
+                maxValue = 0
             End If
             ' AddOrUpdate overwrites any value another thread stored for the same key between the
             ' TryGetValue above and this line. The last writer's value is the one kept.
-            Me.MaxUniquePresentedResults.AddOrUpdate(conversationKey, x.maxUniquePresented, Function(key, oldValue)
-                                                                                                Return x.maxUniquePresented
-                                                                                            End Function)
+            Me.MaxUniquePresentedResults.AddOrUpdate(conversationKey, maxValue, Function(key, oldValue)
+                                                                                    Return maxValue
+                                                                                End Function)
         End If
-        Return x.maxUniquePresented
+        Return maxValue
     End Function
 
 
