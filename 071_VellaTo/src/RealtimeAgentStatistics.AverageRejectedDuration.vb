@@ -147,29 +147,26 @@ Partial Public Class RealtimeAgentStatistics
     ''' not give arrives as Nothing, ConversationType.Undefined, or a lower bound of 0.
     ''' </summary>
     Public Function AverageRejectedDuration(timeStamp As TimeStamp, agent As Struct_Agent, conversationType As ConversationType, skill As Struct_Skill, language As Struct_Language, lower%, upper% ) As TimeSpan
-        Dim RejectedLower% = lower%
-        Dim RejectedUpper% = upper%
-
         ' All seven filter values, including both bounds, make up the cache key. A new key object
         ' is built on every call, so a repeated call only hits the cache if equal filter values
         ' give equal keys.
-        Dim Statistics = New RealtimeAgentConversationStatisticsKey( _
+        Dim conversationKey = New RealtimeAgentConversationStatisticsKey( _
             timeStamp,
             agent,
             conversationType,
             skill,
             language,
-            RejectedLower%,
-            RejectedUpper%)
+            lower%,
+            upper%)
 
         Dim AverageResult As TimeSpan
         ' A cached result is returned without reading the data again. Newer conversations only
         ' count once this key's entry is removed or replaced. Two threads that miss the cache at
         ' the same time both compute the average.
-        If Not Me.AverageRejectedDurationResults.TryGetValue(Statistics, AverageResult) Then
+        If Not Me.AverageRejectedDurationResults.TryGetValue(conversationKey, AverageResult) Then
             ' getConversationResultData gets the same key that the cache uses, so the cached value
             ' and the data it came from share identical filter values.
-            Dim Results = Me.getConversationResultData(Statistics)
+            Dim Results = Me.getConversationResultData(conversationKey)
 
             ' Each entry adds its own rejected average once, so the result is a mean of means and
             ' is not weighted by how many conversations an entry holds. Two entries averaging 60 s
@@ -178,7 +175,7 @@ Partial Public Class RealtimeAgentStatistics
             ' halves going to even, so 12.5 ticks becomes 12.
             If Results.Count > 0 Then
                 'Überlauf von average verhindern
-                AverageResult = TimeSpan.FromTicks(CLng(Results.Average(Function(entry) entry.Value.ConversationHistogram.AverageRejectedDuration(RejectedLower%, RejectedUpper%).Ticks)))
+                AverageResult = TimeSpan.FromTicks(CLng(Results.Average(Function(entry) entry.Value.ConversationHistogram.AverageRejectedDuration(lower%, upper%).Ticks)))
             Else
                 ' An empty result set yields zero, and that zero is cached like any other value.
                 ' Callers cannot tell "no matching rejected conversations" from a real average of
@@ -188,7 +185,7 @@ Partial Public Class RealtimeAgentStatistics
             ' The update delegate ignores the value already stored. If another thread stored a
             ' result for the same key after the TryGetValue, this call's value replaces it and the
             ' last writer wins.
-            Me.AverageRejectedDurationResults.AddOrUpdate(Statistics, AverageResult, Function(key, value) AverageResult)
+            Me.AverageRejectedDurationResults.AddOrUpdate(conversationKey, AverageResult, Function(key, value) AverageResult)
         End If
 
         Return AverageResult

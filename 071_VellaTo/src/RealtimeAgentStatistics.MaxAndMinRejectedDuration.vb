@@ -40,8 +40,6 @@ Partial Public Class RealtimeAgentStatistics
     Public Overloads Function MaxRejectedDuration(ByVal timeStamp As TimeStamp, ByVal agent As Struct_Agent, ByVal ConversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Int32, ByVal upper As Int32) As TimeSpan
         ' The bounds go into the key exactly as passed. Calls that differ only in lower or upper
         ' get separate cache entries.
-        Dim lowerDefault As Int32 = lower
-        Dim upperDefault As Int32 = upper
         ' The key holds every filter, including the range bounds. Two calls share a cached result
         ' only when the key treats all seven values as equal.
         Dim searchKey As New RealtimeAgentConversationStatisticsKey(timeStamp, _
@@ -49,8 +47,8 @@ Partial Public Class RealtimeAgentStatistics
                                                                 ConversationType, _
                                                                 skill, _
                                                                 language,
-                                                                lowerDefault,
-                                                                upperDefault)
+                                                                lower,
+                                                                upper)
         Dim result As TimeSpan
         ' A cache hit returns straight away without reading any conversation data. Two threads can
         ' both miss on the same key, and each then computes its own result before storing it.
@@ -62,7 +60,7 @@ Partial Public Class RealtimeAgentStatistics
             ' This guard is required. Enumerable.Max over an empty sequence of non-nullable
             ' TimeSpan throws InvalidOperationException instead of returning a value.
             If conversationResults.Count > 0 Then
-                result = conversationResults.Max(Function(pair) pair.Value.ConversationHistogram.MaxRejectedDuration(lowerDefault, upperDefault))
+                result = conversationResults.Max(Function(pair) pair.Value.ConversationHistogram.MaxRejectedDuration(lower, upper))
             Else
                 ' With no matching conversations the result is zero. A caller cannot tell this
                 ' apart from matches whose longest rejected duration is itself zero. The zero is
