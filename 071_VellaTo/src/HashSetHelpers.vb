@@ -96,17 +96,14 @@ Public Module HashSetHelpers
     End Function
 
     Public Function CreateSkillsDescription(IDs As HashSet(Of Integer), UseAll As Boolean) As String
-        Dim SkillsDescription = "CreateSkillsDescription Must be corrected"
-        Return SkillsDescription
+        Return "CreateSkillsDescription Must be corrected"
     End Function
 
     Public Function CreateLanguagesDescription(IDs As HashSet(Of Integer), UseAll As Boolean) As String
-        Dim LanguagesDescription = "CreateLanguagesDescription Must be corrected"
-        Return LanguagesDescription
+        Return "CreateLanguagesDescription Must be corrected"
     End Function
 
     Public Function CreateAgentsDescription(IDs As HashSet(Of Long), UseAll As Boolean) As String
-        Dim AgentsDescription = "CreateAgentsDescription Must be corrected"
-        Return AgentsDescription
+        Return "CreateAgentsDescription Must be corrected"
     End Function
 End Module

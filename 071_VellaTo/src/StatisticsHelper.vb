@@ -17,8 +17,7 @@ Public Module StatisticsHelper
         Try
             Dim LeftBound = If(I1LeftBound > I2LeftBound, I1LeftBound, I2LeftBound)
             Dim RightBound = If(I1RightBound < I2RightBound, I1RightBound, I2RightBound)
-            Dim Seconds = CInt(If(LeftBound > RightBound, 0, (RightBound - LeftBound).TotalSeconds))
-            Return Seconds
+            Return CInt(If(LeftBound > RightBound, 0, (RightBound - LeftBound).TotalSeconds))
         Catch ex As Exception
             Trace.Error(ex)
         End Try
@@ -134,8 +133,7 @@ Public Class Struct_StatisticsConfiguration
     ''' The added second moves a boundary time into the next slot, so 10:15:00 gives 10:30:00.
     ''' </summary>
     Public Function GetNextTimeStamp(d As Date) As Date
-        Dim NextTimeStamp = GetTimeStamp(d.AddSeconds(1))
-        Return NextTimeStamp
+        Return GetTimeStamp(d.AddSeconds(1))
     End Function
     ''' <summary>
     ''' Uses &lt; where Histogram.GetEntry uses &lt;=, so a value equal to a bin goes to the next

@@ -835,8 +835,7 @@ Public Class Struct_Agent
         Try
             ' Min over an empty sequence throws. The Catch then returns DateTime.MaxValue, so "no
             ' history" reads as "never".
-            Dim Retval As DateTime = _channelStateChanges(channelType).Min(Function(pastStates As PastChannelStates) pastStates.GetFirstOccurrence(state))
-            Return Retval
+            Return _channelStateChanges(channelType).Min(Function(pastStates As PastChannelStates) pastStates.GetFirstOccurrence(state))
         Catch
         End Try
         Return DateTime.MaxValue
@@ -845,8 +844,7 @@ Public Class Struct_Agent
 
     Public Function ChannelCycleFirstOccurence(ByVal channelType As ChannelType) As DateTime
         Try
-            Dim Retval As DateTime = _channelStateChanges(channelType).Min(Function(pastStates As PastChannelStates) pastStates.Min(Function(E As Struct_ChannelStateEntry) E.startTimeStamp))
-            Return Retval
+            Return _channelStateChanges(channelType).Min(Function(pastStates As PastChannelStates) pastStates.Min(Function(E As Struct_ChannelStateEntry) E.startTimeStamp))
         Catch
         End Try
         Return DateTime.MaxValue
@@ -871,8 +869,7 @@ Public Class Struct_Agent
     Public Function ChannelCycleLastOccurence(ByVal channelType As ChannelType, ByVal state As ChannelState) As DateTime
         Try
             ' For the same reason, an empty sequence returns DateTime.MinValue here.
-            Dim retVal As DateTime = _channelStateChanges(channelType).Max(Function(pastStates As PastChannelStates) pastStates.GetLastOccurrence(state))
-            Return retVal
+            Return _channelStateChanges(channelType).Max(Function(pastStates As PastChannelStates) pastStates.GetLastOccurrence(state))
         Catch
         End Try
         Return DateTime.MinValue
