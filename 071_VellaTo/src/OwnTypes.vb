@@ -19,7 +19,7 @@ Public Class EnumerableDelegate(Of T)
     End Sub
 
     Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
-        Return CType(f.Invoke(), IEnumerable(Of T)).GetEnumerator()
+        Return f.Invoke().GetEnumerator()
     End Function
 
     Public Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator

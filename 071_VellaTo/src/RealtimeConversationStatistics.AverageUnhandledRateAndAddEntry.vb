@@ -363,12 +363,12 @@ Partial Public Class RealtimeConversationStatistics
         Try
             If Not conversationType = ConversationType.Undefined Then
                 Dim myData = New RealtimeConversationStateData()
-                myData.LanguageId = If(language Is Nothing, CType(0, Integer), language.ID)
+                myData.LanguageId = If(language Is Nothing, 0, language.ID)
                 myData.ConversationStartTime = conversationStartTime
                 myData.StateEndTime = endTime
                 myData.StateStartTime = startTime
                 myData.ConversationType = conversationType
-                myData.SkillId = If(skill Is Nothing, CType(0, Integer), skill.ID)
+                myData.SkillId = If(skill Is Nothing, 0, skill.ID)
                 myData.State = conversationState
                 ' Adding to the store happens in the block's handler, not in this method.
                 AddStatusActionBlock.Post(myData)

@@ -319,7 +319,7 @@ Partial Public Class RealtimeConversationStatistics
                 ' entries whose totals are 4, 9 and 10 give 4, which is cached under these
                 ' exact bounds. _resultData is enumerated twice, once by Count and once by
                 ' Min, so a lazy sequence runs its selection twice.
-                _result = CType(_resultData.Min(Function(y) y.Value.StateHistogram.Total(conversationState, lower, upper)), Integer)
+                _result = _resultData.Min(Function(y) y.Value.StateHistogram.Total(conversationState, lower, upper))
             Else
                 ' An empty match gives 0, and that 0 is cached like any other result. A later
                 ' call with the same key returns 0 from the cache even if matching entries
