@@ -28,8 +28,6 @@ Partial Public Class RealtimeConversationStatistics
     Private Function getAverageReceived(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Double
         Try
 
-            Dim d As Double
-
             Dim result As Double
             ' The key holds the bounds as well as the filters. The same filters with lower 0,
             ' upper 10 and with lower 0, upper 20 are two separate entries. A filter passed as
@@ -62,9 +60,7 @@ Partial Public Class RealtimeConversationStatistics
                 averageReceivedResults.AddOrUpdate(key, result, Function(k, value) result)
             End If
 
-            d = result
-
-            Return d
+            Return result
 
         Catch ex As Exception
             ' Any exception raised while building the key, querying or caching is logged and

@@ -313,16 +313,16 @@ Partial Public Class RealtimeConversationStatistics
             ' the averaging are skipped entirely. The bounds are packed into the key alongside the
             ' filters because the averaged value depends on them.
             If Not averageUnhandledResults.TryGetValue(key, result) Then
-                Dim tmpResult = Me.getResultData(key)
+                Dim entries = Me.getResultData(key)
                 ' Enumerable.Average throws InvalidOperationException on an empty sequence, and
                 ' this check returns 0 instead. That 0 is cached like any other result, so a key
                 ' that first had no data keeps returning 0.
-                If tmpResult.Count > 0 Then
+                If entries.Count > 0 Then
                     ' This is an unweighted mean of each entry's own UnhandledAverage, so every
                     ' entry counts the same whatever its size. For example, entries giving 2.0,
                     ' 4.0 and 9.0 yield 5.0. The lambda uses the same lower and upper that went
                     ' into the key, which keeps the stored value tied to those bounds.
-                    result = tmpResult.Average(Function(entry)
+                    result = entries.Average(Function(entry)
                                                    Return entry.Value.OutcomeHistogram.Unhandled(lower, upper)
                                                End Function)
                 Else

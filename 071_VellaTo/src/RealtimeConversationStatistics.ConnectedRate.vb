@@ -97,8 +97,8 @@ Partial Public Class RealtimeConversationStatistics
             If Not ConnectedRateResults.TryGetValue(cacheKey, rate) Then
                 ' The same key that identifies the cache entry also selects the data. The cached
                 ' value and the computed value therefore describe the same filter.
-                Dim qf = getResultData(cacheKey)
-                Dim count As Integer = qf.Count
+                Dim entries = getResultData(cacheKey)
+                Dim count As Integer = entries.Count
                 ' With no matching entries the rate is 0 and that 0 is cached, so an empty result
                 ' looks the same to the caller as a zero share. It also looks the same as the
                 ' error path below.
@@ -110,7 +110,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' EntryWidth of 1 the same data gives 0.25. The / operator in Visual Basic
                     ' does not truncate, so the fraction survives even when both operands are
                     ' whole numbers.
-                    rate = (qf.Sum(Function(kvp) kvp.Value.OutcomeHistogram.Connected(lower, upper)) / (count * StatisticsConfiguration.EntryWidth))
+                    rate = (entries.Sum(Function(kvp) kvp.Value.OutcomeHistogram.Connected(lower, upper)) / (count * StatisticsConfiguration.EntryWidth))
                 Else
                     rate = 0
                 End If

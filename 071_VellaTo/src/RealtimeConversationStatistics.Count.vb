@@ -124,13 +124,13 @@ Partial Public Class RealtimeConversationStatistics
             ' The key is built from all seven arguments exactly as received. Any two calls
             ' whose arguments produce an equal key share one cached count, whichever overload
             ' they came through.
-            Dim reCacq As CacheKeyWithBounds = New CacheKeyWithBounds(timestamp, conversationState, conversationType, skill, language, lower, upper)
+            Dim cacheKey As CacheKeyWithBounds = New CacheKeyWithBounds(timestamp, conversationState, conversationType, skill, language, lower, upper)
             ' On a hit the stored value is returned and getResultData is not called. Within
             ' this method a stored count is never recomputed, so a repeated query returns the
             ' first value stored for that key.
-            If Not Results.TryGetValue(reCacq, retVal) Then
+            If Not Results.TryGetValue(cacheKey, retVal) Then
                 ' Create or update cache entry.
-                Dim list = getResultData(reCacq)
+                Dim list = getResultData(cacheKey)
 
                 If list.Count > 0 Then
                     ' Each item's count comes from Value.CachedCount. For example, two
@@ -148,7 +148,7 @@ Partial Public Class RealtimeConversationStatistics
                 ' computed. Two threads that miss on the same key at the same time may both
                 ' call getResultData. Whichever stores last wins, and the value returned to
                 ' each caller is its own computed one.
-                Results.AddOrUpdate(reCacq, retVal, Function(k, v) retVal)
+                Results.AddOrUpdate(cacheKey, retVal, Function(k, v) retVal)
             End If
 
             Return retVal

@@ -74,15 +74,15 @@ Partial Public Class RealtimeConversationStatistics
             If MinResults.TryGetValue(cacheKeyWithBounds, resultIntegerValue) Then
 
             Else
-                Dim ds = getResultData(cacheKeyWithBounds)
+                Dim entries = getResultData(cacheKeyWithBounds)
                 ' Enumerable.Min throws InvalidOperationException on an empty sequence of
                 ' integers, so the count is checked first. An empty result set is cached and
                 ' returned as 0, which means a minimum of 0 can stand for either no matching row
                 ' or a real smallest value of 0.
-                If ds.Count > 0 Then
+                If entries.Count > 0 Then
                     ' The minimum is taken over HoldWaitingExData on each row's Key. For example,
                     ' rows whose keys hold 40, 12 and 95 give 12.
-                    resultIntegerValue = ds.Min(Function(row) row.Value.OutcomeHistogram.Count(lower, upper))
+                    resultIntegerValue = entries.Min(Function(row) row.Value.OutcomeHistogram.Count(lower, upper))
                 Else : resultIntegerValue = 0
                 End If
 

@@ -228,9 +228,9 @@ Partial Public Class RealtimeConversationStatistics
 				' seven values the total is stored under. Building the query from the loose
 				' parameters instead would let the two drift apart and file a total under a key
 				' that does not describe it.
-				Dim r = getResultData(key)
-				If r.Count > 0 Then
-					sum = r.Sum(Function(i) i.Value.OutcomeHistogram.Rejected(lower, upper))
+				Dim entries = getResultData(key)
+				If entries.Count > 0 Then
+					sum = entries.Sum(Function(i) i.Value.OutcomeHistogram.Rejected(lower, upper))
 				Else
 					' An empty result is stored as 0 like any other total, so a filter with no
 					' matching data is not queried again on the next call.

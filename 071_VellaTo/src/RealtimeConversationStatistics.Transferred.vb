@@ -350,36 +350,36 @@ Partial Public Class RealtimeConversationStatistics
         language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Try
 
-            Dim tmp As Integer
+            Dim result As Integer
             ' All seven arguments are part of the key. Calls that differ only in lower or
             ' upper get separate cache entries.
             Dim key As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
             ' TryGetValue and AddOrUpdate are two separate operations. Two threads missing on
             ' the same key can both compute it, and the later AddOrUpdate wins.
-            If TransferredResults.TryGetValue(key, tmp) = False Then
+            If TransferredResults.TryGetValue(key, result) = False Then
                 ' The data source for the count. The key decides which time slot, filters and
                 ' bounds apply, and that is resolved inside getResultData.
-                Dim r As IEnumerable(Of KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) = getResultData(key)
-                ' Count and Sum each enumerate r. If getResultData returns a deferred
+                Dim entries As IEnumerable(Of KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) = getResultData(key)
+                ' Count and Sum each enumerate entries. If getResultData returns a deferred
                 ' sequence, it is evaluated twice, and both passes must see the same data for
                 ' the total to match the check.
-                If r.Count > 0 Then
+                If entries.Count > 0 Then
                     ' Enumerable.Sum over Integer uses checked arithmetic. If the total goes
                     ' past Integer.MaxValue it throws OverflowException, which the Catch below
                     ' turns into 0. For example, three entries of 1,000,000,000 each overflow,
                     ' because 3,000,000,000 is more than 2,147,483,647.
-                    tmp = r.Sum(Function(te) te.Value.OutcomeHistogram.Transferred(lower, upper))
+                    result = entries.Sum(Function(te) te.Value.OutcomeHistogram.Transferred(lower, upper))
                 Else
                     ' An empty result is cached as 0 like any other count. A filter with no
                     ' matching entries is not queried again while its key stays in the cache.
-                    tmp = 0
+                    result = 0
                 End If
                 ' The update delegate ignores the existing value and returns this call's
                 ' result. A value stored meanwhile by another thread for the same key is
                 ' overwritten.
-                TransferredResults.AddOrUpdate(key, tmp, Function(k, v) tmp)
+                TransferredResults.AddOrUpdate(key, result, Function(k, v) result)
             End If
-            Return tmp
+            Return result
         Catch ex As Exception
             ' The exception goes only to the trace. Callers receive the 0 below and cannot
             ' tell a failure apart from a real count of zero.
