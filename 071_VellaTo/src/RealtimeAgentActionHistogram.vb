@@ -28,29 +28,29 @@ Public Class RealtimeAgentActionHistogram
     End Sub
     Default Public ReadOnly Property GetEntry(v As Double) As RealtimeAgentActionHistogramEntry
         Get
-            Dim re As RealtimeAgentActionHistogramEntry = Nothing
-            Dim ll As Integer = Integer.MinValue
-            For Each ul In Me.Bins
+            Dim entry As RealtimeAgentActionHistogramEntry = Nothing
+            Dim lower As Integer = Integer.MinValue
+            For Each bin In Me.Bins
                 ' Ranges are half-open, [previous bound, bound), and each entry is keyed by its
                 ' upper bound. With bins {10, 30}, a value of 15 goes to key 30 and a value of -5
                 ' goes to key 10, since the first lower bound is Integer.MinValue.
-                If ll <= v AndAlso v < ul Then
-                    If Me.Entries.ContainsKey(ul) Then
-                        Return Me.Entries(ul)
+                If lower <= v AndAlso v < bin Then
+                    If Me.Entries.ContainsKey(bin) Then
+                        Return Me.Entries(bin)
                     Else
-                        re = New RealtimeAgentActionHistogramEntry With {.Bin = ul}
-                        re = Me.Entries.GetOrAdd(ul, re)
+                        entry = New RealtimeAgentActionHistogramEntry With {.Bin = bin}
+                        entry = Me.Entries.GetOrAdd(bin, entry)
                     End If
                 End If
-                ll = ul
+                lower = bin
             Next
             ' This is reached when v is at or above Integer.MaxValue or when no bins exist. The
             ' entry held under Integer.MaxValue is returned, and a new one is stored if none exists.
-            If re Is Nothing Then
-                re = New RealtimeAgentActionHistogramEntry With {.Bin = Integer.MaxValue}
-                re = Me.Entries.GetOrAdd(Integer.MaxValue, re)
+            If entry Is Nothing Then
+                entry = New RealtimeAgentActionHistogramEntry With {.Bin = Integer.MaxValue}
+                entry = Me.Entries.GetOrAdd(Integer.MaxValue, entry)
             End If
-            Return re
+            Return entry
         End Get
     End Property
     Public Sub Add(item As RealtimeAgentActionHistogramEntry)
