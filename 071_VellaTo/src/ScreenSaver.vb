@@ -78,9 +78,8 @@ Public Class ScreenSaver
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
         Try
 
-            ' &H112 is WM_SYSCOMMAND; for SC_MONITORPOWER, LParam carries the monitor power
-            ' state.
-            If m.Msg = &H112 Then
+            ' For SC_MONITORPOWER, LParam carries the monitor power state.
+            If m.Msg = WindowsMessageCodes.WindowsSystemMessage.WM_SYSCOMMAND Then
                 Dim command As WindowsMessageCodes.WM_SYSCOMMAND = CType(CInt(m.WParam), WindowsMessageCodes.WM_SYSCOMMAND)
 
                 Select Case command
