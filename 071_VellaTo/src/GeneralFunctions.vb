@@ -458,9 +458,9 @@ Public Module GeneralFunctions
 
             For Each E As Struct_Skill In Skills
                 If (SetApostrophes) Then
-                    RetVal &= CStr(E.Name) & "','"
+                    RetVal &= E.Name & "','"
                 Else
-                    RetVal &= CStr(E.Name) & ","
+                    RetVal &= E.Name & ","
                 End If
             Next
 
@@ -485,9 +485,9 @@ Public Module GeneralFunctions
 
             For Each E As Struct_Language In Languages
                 If (SetApostrophes) Then
-                    RetVal &= CStr(E.Name) & "','"
+                    RetVal &= E.Name & "','"
                 Else
-                    RetVal &= CStr(E.Name) & ","
+                    RetVal &= E.Name & ","
                 End If
             Next
 

@@ -131,7 +131,7 @@ Public Class RealtimeAgentActionHistogram
         ' This averages the per-entry ratio of ticks to count, not total ticks over total count.
         ' Entries of 600 s over 3 and 300 s over 1 give (200 + 300) / 2 = 250 s, not 900 / 4 = 225
         ' s. Entries with a zero count are left out of the average.
-        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Where Entry.Wrapup <> 0 Select CDbl(Entry.WrapupDuration.Ticks / Entry.Wrapup)).DefaultIfEmpty(0.0).Average)), New TimeSpan(0))
+        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Where Entry.Wrapup <> 0 Select Entry.WrapupDuration.Ticks / Entry.Wrapup).DefaultIfEmpty(0.0).Average)), New TimeSpan(0))
     End Function
 
     Public Function Activity() As Integer
@@ -177,7 +177,7 @@ Public Class RealtimeAgentActionHistogram
         Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Activity).Average, 0)
     End Function
     Public Function AverageActivityDuration() As TimeSpan
-        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Where Entry.Activity <> 0 Select CDbl(Entry.ActivityDuration.Ticks / Entry.Activity)).DefaultIfEmpty(0.0).Average)), New TimeSpan(0))
+        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Where Entry.Activity <> 0 Select Entry.ActivityDuration.Ticks / Entry.Activity).DefaultIfEmpty(0.0).Average)), New TimeSpan(0))
     End Function
 
     Public Function Idle() As Integer
@@ -223,6 +223,6 @@ Public Class RealtimeAgentActionHistogram
         Return If(Me.Entries.Count > 0, (From Entry In Me.Entries.Values Select Entry.Idle).Average, 0)
     End Function
     Public Function AverageIdleDuration() As TimeSpan
-        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Where Entry.Idle <> 0 Select CDbl(Entry.IdleDuration.Ticks / Entry.Idle)).DefaultIfEmpty(0.0).Average)), New TimeSpan(0))
+        Return If(Me.Entries.Count > 0, New TimeSpan(CLng((From Entry In Me.Entries.Values Where Entry.Idle <> 0 Select Entry.IdleDuration.Ticks / Entry.Idle).DefaultIfEmpty(0.0).Average)), New TimeSpan(0))
     End Function
 End Class

@@ -117,7 +117,7 @@ Public Class Struct_StatisticsConfiguration
     Public Function GetTimeStamp(ActualTime As Date) As Date
         Try
             Dim Offset = (ActualTime.Minute * 60 + ActualTime.Second) \ Me.EntryWidth
-            If CInt(((ActualTime.Minute * 60 + ActualTime.Second) Mod Me.EntryWidth)) <> 0 Then
+            If ((ActualTime.Minute * 60 + ActualTime.Second) Mod Me.EntryWidth) <> 0 Then
                 Offset += 1
             End If
 
