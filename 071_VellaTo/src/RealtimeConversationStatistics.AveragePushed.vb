@@ -277,14 +277,14 @@ Partial Public Class RealtimeConversationStatistics
         ' into 0. Nothing is cached for that call, so the next call with the same arguments tries
         ' again.
         Try
-            Dim averageAsync As Double
+            Dim result As Double
             ' The key is built from all five filters and both bounds. Whether two calls share an
             ' entry is therefore decided by CacheKeyWithBounds equality over those seven values.
             Dim cacheKey As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
             ' On a hit, the stored average is returned without calling getResultData. Nothing in
             ' this method refreshes or expires an entry, so the cached value stays the answer for
             ' that key even if the underlying data changes later.
-            If Not averagePushedResults.TryGetValue(cacheKey, averageAsync) Then
+            If Not averagePushedResults.TryGetValue(cacheKey, result) Then
                 ' Runs only on a cache miss. getResultData receives the key itself, so the filters
                 ' it applies are exactly the ones the result is stored under.
                 Dim resultData = getResultData(cacheKey)
@@ -294,7 +294,7 @@ Partial Public Class RealtimeConversationStatistics
                 If resultData.Count > 0 Then
                     ' Each entry counts once. For example, pushed values 1, 2 and 4 give about
                     ' 2.33. The result is a Double and is not truncated to a whole count.
-                    averageAsync = resultData.Average(Function(entry)
+                    result = resultData.Average(Function(entry)
                                                            ' Only each entry's Value.pushed is read. The keys
                                                            ' of resultData play no part in the mean.
                                                            Return entry.Value.OutcomeHistogram.Pushed(lower, upper)
@@ -303,14 +303,14 @@ Partial Public Class RealtimeConversationStatistics
                     ' This 0 is cached just like a real average, so later calls with an equal key
                     ' keep getting 0 from the cache. It also looks the same as a set whose entries
                     ' all have pushed = 0.
-                    averageAsync = 0
+                    result = 0
                 End If
                 ' The update delegate ignores any value already stored and writes this call's
                 ' result. If two threads miss on the same key at once, both compute, each returns
                 ' its own value, and the later write is what stays cached.
-                averagePushedResults.AddOrUpdate(cacheKey, averageAsync, Function(key, value) averageAsync)
+                averagePushedResults.AddOrUpdate(cacheKey, result, Function(key, value) result)
             End If
-            Return averageAsync
+            Return result
         Catch ex As Exception
             GeneralTrace.Trace.Error(ex)
         End Try

@@ -176,14 +176,14 @@ Partial Public Class RealtimeConversationStatistics
   ''' </summary>
   Private Function getMaxPushedRate(ByVal timeStamp As TimeStamp, ByVal conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, ByVal skill As GeneralDefinitions.Struct_Skill, ByVal language As GeneralDefinitions.Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Double
     Try
-      Dim minPushedRateResult As Double
+      Dim maxPushedRateResult As Double
       ' The bounds are part of the key, so the same filter with different lower or upper values
       ' gets its own entry. Two calls share an entry only when all seven values match, and the
       ' fixed defaults the overloads pass make different overloads land on the same entry.
       Dim cacheKey As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
       ' A hit returns the stored value without calling getResultData again. This includes a stored
       ' 0.0 from an empty result.
-      If Not MaxPushedRateResults.TryGetValue(cacheKey, minPushedRateResult) Then
+      If Not MaxPushedRateResults.TryGetValue(cacheKey, maxPushedRateResult) Then
         ' The whole key is handed over as the filter. The lower and upper values are also passed
         ' to PushedCalls below for each entry.
         Dim resultData = getResultData(cacheKey)
@@ -192,17 +192,17 @@ Partial Public Class RealtimeConversationStatistics
           ' The highest bounded pushed count among the entries is divided by the entry count times
           ' StatisticsConfiguration.EntryWidth. For example, 4 entries, an EntryWidth of 15 and a
           ' highest count of 9 give 9 / (4 * 15) = 0.15.
-          minPushedRateResult = CDbl(resultData.Max(Function(x) x.Value.OutcomeHistogram.Pushed(lower, upper))) / (resultData.Count * StatisticsConfiguration.EntryWidth)
+          maxPushedRateResult = CDbl(resultData.Max(Function(x) x.Value.OutcomeHistogram.Pushed(lower, upper))) / (resultData.Count * StatisticsConfiguration.EntryWidth)
         Else
           ' An empty result is stored in the cache as 0.0, the same way as a computed rate.
-          minPushedRateResult = 0.0
+          maxPushedRateResult = 0.0
         End If
         ' Two callers that miss the same key at once both compute the value. The update delegate
         ' lets the later write replace the earlier one, so the stored value is from whichever
         ' finished last.
-        MaxPushedRateResults.AddOrUpdate(cacheKey, minPushedRateResult, Function(oldkey, oldvalue) minPushedRateResult)
+        MaxPushedRateResults.AddOrUpdate(cacheKey, maxPushedRateResult, Function(oldkey, oldvalue) maxPushedRateResult)
       End If
-      Return minPushedRateResult
+      Return maxPushedRateResult
     Catch ex As Exception
       ' A failure is logged and falls through to return 0.0 without writing to the cache, so the
       ' next call for the same key computes again. Callers get the same 0.0 as for an empty result
