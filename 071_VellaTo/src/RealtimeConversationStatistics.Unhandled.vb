@@ -203,15 +203,15 @@ Partial Public Class RealtimeConversationStatistics
             If Not UnhandledResults.TryGetValue(cacheKey, result) Then
                 ' getResultData receives only the key, so a filter reaches the data query only if
                 ' CacheKeyWithBounds carries it.
-                Dim queues As IEnumerable(Of KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) = getResultData(cacheKey)
+                Dim entries As IEnumerable(Of KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) = getResultData(cacheKey)
                 ' Sum over an empty sequence is 0 as well, so both branches give 0 when no data
                 ' matches.
-                If queues.Count > 0 Then
+                If entries.Count > 0 Then
                     ' Each entry counts within lower and upper. The total is an
                     ' Integer sum, and LINQ Sum checks for overflow. A total above
                     ' Integer.MaxValue therefore throws, is caught below and yields 0, and nothing
                     ' is cached for that key.
-                    result = queues.Sum(Function(item As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) item.Value.OutcomeHistogram.Unhandled(lower, upper))
+                    result = entries.Sum(Function(item As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) item.Value.OutcomeHistogram.Unhandled(lower, upper))
                 Else
                     result = 0
                 End If
