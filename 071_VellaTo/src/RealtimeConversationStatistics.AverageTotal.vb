@@ -303,16 +303,13 @@ Partial Public Class RealtimeConversationStatistics
                                      conversationType As ConversationType,
                                      skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Int32, upper As Int32) As Double
 
-        Dim lowerLocal As Int32 = lower
-        Dim upperLocal As Int32 = upper
-
         Try
             Dim averageTotal As Double
             ' The key is built from all seven arguments and is also the only thing getResultData
             ' receives. A new filter therefore has to go into the key for both the cache lookup
             ' and the data selection to take it into account.
             Dim key As New CacheKeyWithBounds(timeStamp, conversationState,
-                                              conversationType, skill, language, lowerLocal, upperLocal)
+                                              conversationType, skill, language, lower, upper)
 
             ' A hit returns the stored value without calling getResultData. A value computed
             ' earlier is returned even if the data it came from has changed since then.

@@ -181,9 +181,6 @@ Partial Public Class RealtimeConversationStatistics
     ''' these apart.
     ''' </summary>
     Private Function getMaxRejected(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
-        ' The Max lambda below captures these copies.
-        Dim RealLower = lower
-        Dim RealUpper = upper
 
         Try
             Dim result As Integer
@@ -197,7 +194,7 @@ Partial Public Class RealtimeConversationStatistics
             result = 0
             ' The key holds the bounds as well as the filters. It is both the cache key and the
             ' argument to getResultData, so lookup and computation always see the same filter.
-            key = New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, RealLower, RealUpper)
+            key = New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
             ' On a hit, TryGetValue writes the cached value into result and nothing below it runs.
             ' On a miss, result is set to 0 and then recomputed.
             If Not MaxRejectedResults.TryGetValue(key, result) Then
@@ -211,7 +208,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' Each entry is reduced to one integer by countRejected with the same bounds,
                     ' and the largest one is kept. For example, three entries giving 2, 7 and 4
                     ' yield 7.
-                    result = entries.Max(Function(entry) entry.Value.OutcomeHistogram.Rejected(RealLower, RealUpper))
+                    result = entries.Max(Function(entry) entry.Value.OutcomeHistogram.Rejected(lower, upper))
                 Else
                     result = defaultValue
                 End If

@@ -228,9 +228,6 @@ Partial Public Class RealtimeConversationStatistics
   ''' </summary>
   Private Function getMinPickedRate(timeStamp As TimeStamp, conversationState As ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Double
 
-    Dim lowerLoc As Integer = lower
-    Dim upperLoc As Integer = upper
-
     Try
 
       Dim minPickedRateValue As Double
@@ -238,7 +235,7 @@ Partial Public Class RealtimeConversationStatistics
       ' Overloads that omit a filter pass ConversationState.Initialized,
       ' ConversationType.Undefined or Nothing in its place. An explicit call with those same
       ' values therefore reaches this method with identical arguments and the same key.
-      Dim cacheKey As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lowerLoc, upperLoc)
+      Dim cacheKey As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
 
       ' The check and the later add are separate steps, so two threads that miss at the same
       ' moment may both compute the same key. On a hit the stored value is returned without

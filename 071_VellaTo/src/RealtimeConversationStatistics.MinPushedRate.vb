@@ -328,8 +328,6 @@ Partial Public Class RealtimeConversationStatistics
                                     ByVal lower As Integer, ByVal upper As Integer) As Double
 
     Dim pushedRate As Double
-    Dim bound As Integer = lower
-    Dim maxBound As Integer = upper
 
     Try
       pushedRate = 0
@@ -340,7 +338,7 @@ Partial Public Class RealtimeConversationStatistics
       ' entry, including each different lower or upper. The same key object is handed to
       ' getResultData, so the filters used to find a cached result cannot drift from the ones used
       ' to compute it.
-      Dim cacheKey As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, bound, maxBound)
+      Dim cacheKey As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
 
       ' On a hit, the stored value goes straight into pushedRate and the data is not consulted at
       ' all. On a miss, TryGetValue sets pushedRate to 0, and the branch below overwrites it.

@@ -172,15 +172,13 @@ Partial Public Class RealtimeConversationStatistics
 	Private Function getMinRejected(ByVal timeStamp As TimeStamp, ByVal conversationState As ConversationState, ByVal conversationType As ConversationType, ByVal skill As Struct_Skill, ByVal language As Struct_Language, ByVal lower As Integer, ByVal upper As Integer) As Integer
 		' The bounds pass through unchanged. Nothing here checks that lower is at most upper or
 		' that either one is non-negative.
-		Dim fpLower = lower
-		Dim fpUpper = upper
 
 		Try
 			Dim totalResult As Integer
 			' Both bounds are part of the key, so the same filter asked with different ranges
 			' takes separate cache entries. Whether two calls share an entry depends on how
 			' CacheKeyWithBounds compares its fields.
-			Dim cacheKey = New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, fpLower, fpUpper)
+			Dim cacheKey = New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
 			' A hit returns the stored value without calling getResultData. The result therefore
 			' reflects the data as it was when the entry was written, for as long as that entry
 			' stays in the dictionary.

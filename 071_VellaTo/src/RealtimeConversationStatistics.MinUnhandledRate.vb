@@ -877,9 +877,6 @@ Partial Public Class RealtimeConversationStatistics
         ' The bounds are used as given and go straight into the cache key. No ordering or sign
         ' check is made here, so a pair such as 5 and 2 still gets its own cache entry and its own
         ' call to getResultData.
-        Dim MinimumResultCount As Integer = lower
-
-        Dim MaximumResultCount As Integer = upper
 
         ' Any exception from the cache lookup, getResultData, Min or the division is logged and
         ' swallowed. The method then returns 0, so to callers a failure looks the same as an empty
@@ -895,7 +892,7 @@ Partial Public Class RealtimeConversationStatistics
             ' shares an entry with a call that passes that same default explicitly. The same key
             ' object is handed to getResultData, so the filtering works on exactly the values the
             ' result is cached under.
-            Dim CacheKey As CacheKeyWithBounds = New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, MinimumResultCount, MaximumResultCount)
+            Dim CacheKey As CacheKeyWithBounds = New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
 
             'try to get it from the cache
             If MinUnhandledRateResults.TryGetValue(CacheKey, Result) = False Then

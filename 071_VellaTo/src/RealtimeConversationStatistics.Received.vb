@@ -306,16 +306,12 @@ Partial Public Class RealtimeConversationStatistics
                              ByVal skill As GeneralDefinitions.Struct_Skill,
                              ByVal language As GeneralDefinitions.Struct_Language,
                              ByVal lower As Integer, ByVal upper As Integer) As Integer
-        ' The key and the Sum lambda both read these copies, so a cached count always belongs to
-        ' the bounds stored in its key.
-        Dim localLower As Integer = lower
-        Dim localUpper As Integer = upper
         Try
             Dim localResult As Integer = 0
             ' The key is built from all seven arguments, the bounds included. Received(0, 10) and
             ' Received(0, 20) therefore build keys from different data and are looked up
             ' separately.
-            Dim key As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, localLower, localUpper)
+            Dim key As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
             ' On a hit the stored count is returned without calling getResultData. A count stays
             ' as first computed until its entry is replaced or removed outside this method.
             If Not ReceivedResults.TryGetValue(key, localResult) Then
@@ -329,7 +325,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' 7 give 11. The Integer sum is checked, so a total past Integer.MaxValue
                     ' throws OverflowException. That lands in the Catch, returns 0 and stores
                     ' nothing.
-                    localResult = resultData.Sum(Function(x) x.Value.OutcomeHistogram.Received(localLower, localUpper))
+                    localResult = resultData.Sum(Function(x) x.Value.OutcomeHistogram.Received(lower, upper))
                 Else
                     ' An empty result is stored as 0 like any other count. Later calls with the
                     ' same key read that 0 from the cache rather than asking getResultData again.

@@ -351,15 +351,11 @@ Partial Public Class RealtimeConversationStatistics
                                      ByVal conversationState As ConversationState, ByVal conversationType As ConversationType,
                                      ByVal skill As Struct_Skill, ByVal language As Struct_Language,
                                      ByVal lower As Integer, ByVal upper As Integer) As Double
-        ' From here on only these locals are used, by both the cache key and the Sum lambda, so
-        ' the bounds that are cached always match the bounds that are counted.
-        Dim boundLower = lower
-        Dim boundUpper = upper
         Try
             Dim value As Double
             ' The key is built inside the Try so that a failure while building it also ends in the
             ' log and a 0.0 result.
-            Dim key = New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, boundLower, boundUpper)
+            Dim key = New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
             ' The key includes every filter and both bounds, so the same filters with different
             ' bounds are computed and cached separately. On a hit the stored value is returned and
             ' getResultData is not called.
@@ -378,7 +374,7 @@ Partial Public Class RealtimeConversationStatistics
                     ' times StatisticsConfiguration.EntryWidth. For example, three entries
                     ' counting 6, 9 and 3 with an EntryWidth of 2 give 18 / (3 * 2) = 3.0. The VB
                     ' / operator never does integer division, so a fractional rate is kept.
-                    value = entries.Sum(Function(p) p.Value.OutcomeHistogram.Received(boundLower, boundUpper)) / (entries.Count * StatisticsConfiguration.EntryWidth)
+                    value = entries.Sum(Function(p) p.Value.OutcomeHistogram.Received(lower, upper)) / (entries.Count * StatisticsConfiguration.EntryWidth)
                 Else
                     value = 0.0
                 End If
