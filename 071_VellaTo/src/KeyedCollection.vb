@@ -124,8 +124,8 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     Public Overridable Sub Add(Value As T) Implements ICollection(Of T).Add, IRepository(Of T).Add
         Try
             If Value Is Nothing = False AndAlso String.IsNullOrEmpty(Value.Key) = False Then
-                Dim t As Boolean = _Dictionary.TryAdd(Value.Key, Value)
-                If t Then
+                Dim added As Boolean = _Dictionary.TryAdd(Value.Key, Value)
+                If added Then
                     RaiseAddEvent(Value)
                     Trace.Info("Value with ID ", Value.Key, " added (", Count, ")")
                 Else
@@ -167,10 +167,10 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     ''' </summary>
     Public Overridable Sub Update(Key As String, PropertySetter As Action(Of T))
         Try
-            Dim t As T = Nothing
-            If Me.TryGetValue(Key, t) Then
-                PropertySetter.Invoke(t)
-                RaiseValueChangedEvent(t)
+            Dim stored As T = Nothing
+            If Me.TryGetValue(Key, stored) Then
+                PropertySetter.Invoke(stored)
+                RaiseValueChangedEvent(stored)
             End If
 
 
@@ -221,14 +221,14 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     ''' </summary>
     Public Overridable Function Remove(Key As String) As Boolean
         Try
-            Dim t As T = Nothing
+            Dim removed As T = Nothing
             If String.IsNullOrEmpty(Key) = False Then
 
-                If _Dictionary.TryRemove(Key, t) Then
+                If _Dictionary.TryRemove(Key, removed) Then
                     Trace.Info("Value with ID ", Key, " was removed")
                     ' Raised after removal with the instance that was stored, which may differ
                     ' from the one the caller passed.
-                    RaiseValueRemoveEvent(t)
+                    RaiseValueRemoveEvent(removed)
                     Return True
                 Else
                     Trace.Warning("Value with ID ", Key, " was NOT removed")
@@ -455,8 +455,8 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
     Public Function TryAdd(value As T) As Boolean Implements wellevex.IRepository(Of T).TryAdd
         Try
             If value Is Nothing = False AndAlso String.IsNullOrEmpty(value.Key) = False Then
-                Dim t As Boolean = _Dictionary.TryAdd(value.Key, value)
-                If t Then
+                Dim added As Boolean = _Dictionary.TryAdd(value.Key, value)
+                If added Then
                     RaiseAddEvent(value)
                     Trace.Info("Value with ID ", value.Key, " added (", Count, ")")
                 Else
@@ -474,12 +474,12 @@ Public Class KeyedCollection(Of T As {Class, IHasStringKey})
 
     Public Function TryRemove(key As String) As Boolean Implements wellevex.IRepository(Of T).TryRemove
         Try
-            Dim t As T = Nothing
+            Dim removed As T = Nothing
             If String.IsNullOrEmpty(key) = False Then
 
-                If _Dictionary.TryRemove(key, t) Then
+                If _Dictionary.TryRemove(key, removed) Then
                     Trace.Info("Value with ID ", key, " was removed")
-                    RaiseValueRemoveEvent(t)
+                    RaiseValueRemoveEvent(removed)
                     Return True
                 Else
                     Trace.Warning("Value with ID ", key, " was NOT removed")
