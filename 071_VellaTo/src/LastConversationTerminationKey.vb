@@ -77,11 +77,10 @@ Public Class LastConversationTerminationKey
     ''' Both operands are dereferenced, so a Nothing key on either side throws.
     ''' </summary>
     Public Shared Operator =(KeyA As LastConversationTerminationKey, KeyB As LastConversationTerminationKey) As Boolean
-        Dim result As Boolean = (KeyA.key.Item1 = KeyB.key.Item1 AndAlso
+        Return (KeyA.key.Item1 = KeyB.key.Item1 AndAlso
                KeyA.key.Item2 = KeyB.key.Item2 AndAlso
                KeyA.key.Item3 = KeyB.key.Item3 AndAlso
                KeyA.key.Item4 = KeyB.key.Item4)
-        Return result
     End Operator
 
     Public Shared Operator <>(KeyA As LastConversationTerminationKey, KeyB As LastConversationTerminationKey) As Boolean
