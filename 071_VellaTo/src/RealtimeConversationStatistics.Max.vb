@@ -82,34 +82,34 @@ Partial Public Class RealtimeConversationStatistics
     ''' <param name="conversationState"> should be initialized</param>
     Private Function getMax(timeStamp As TimeStamp, conversationState As GeneralEnums.ConversationState, conversationType As ConversationType, skill As GeneralDefinitions.Struct_Skill, language As GeneralDefinitions.Struct_Language, lower As Integer, upper As Integer) As Integer
         Try
-            Dim tResult As Integer
+            Dim result As Integer
             ' The key holds all seven arguments, including lower and upper, so the same filter
             ' with different bounds is cached separately. For example, Max(skill, 0, 10) and
             ' Max(skill, 0, 20) make two entries. A Nothing time stamp also forms its own key.
             Dim key As New CacheKeyWithBounds(timeStamp, conversationState, conversationType, skill, language, lower, upper)
             ' On a hit the stored value is returned without calling getResultData again. A
             ' maximum, once stored for a key, is served until that dictionary entry changes.
-            If Not MaxResults.TryGetValue(key, tResult) Then
+            If Not MaxResults.TryGetValue(key, result) Then
                 ' getResultData receives the same key object that indexes the cache, so the
                 ' computed value and the cache entry always refer to the same filter and bounds.
-                Dim res = getResultData(key)
+                Dim entries = getResultData(key)
                 ' Enumerable.Max throws InvalidOperationException on an empty sequence, so the
                 ' count has to be checked before Max is called.
-                If res.Count > 0 Then
+                If entries.Count > 0 Then
                     ' The maximum is taken over Value of each entry, not over the keys. For
                     ' example, values 3, 7 and 5 give 7.
-                    tResult = res.Max(Function(p As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) p.Value.OutcomeHistogram.Count(lower, upper))
+                    result = entries.Max(Function(p As KeyValuePair(Of RealtimeConversationStatisticsKey, RealtimeConversationStatisticsEntry)) p.Value.OutcomeHistogram.Count(lower, upper))
                 Else
                     ' No matching entry gives 0. A caller cannot tell this from a real maximum of
                     ' 0, and this 0 is cached like any other result.
-                    tResult = 0
+                    result = 0
                 End If
-                ' Add and update both store tResult. If two threads miss on the same key at once,
+                ' Add and update both store result. If two threads miss on the same key at once,
                 ' the one that writes last wins, and its value may replace a result the other
                 ' thread has just stored.
-                MaxResults.AddOrUpdate(key, tResult, Function(k As CacheKeyWithBounds, v As Integer) tResult)
+                MaxResults.AddOrUpdate(key, result, Function(k As CacheKeyWithBounds, v As Integer) result)
             End If
-            Return tResult
+            Return result
         Catch ex As Exception
             ' Any exception, whether from building the key, the query or the cache, is logged here
             ' and not rethrown.

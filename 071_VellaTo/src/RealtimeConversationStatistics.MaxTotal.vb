@@ -249,14 +249,14 @@ Partial Public Class RealtimeConversationStatistics
 			' The lookup and the later store are two separate steps. Two threads missing on the
 			' same key can both compute a value, and the last one to store it wins.
 			If Not MaxTotalResults.TryGetValue(cacheKey, ret) Then
-				Dim res = getResultData(cacheKey)
+				Dim entries = getResultData(cacheKey)
 				' This guard is needed because Enumerable.Max over an empty sequence of Integer
 				' throws InvalidOperationException. Without it, an empty result set would go
 				' through the catch block instead of returning 0 directly.
-				If res.Count > 0 Then
+				If entries.Count > 0 Then
 					' Each entry counts the state's occurrences in the bins within lower to upper,
 					' and the largest of those totals is kept. With totals 3, 12 and 7 the result is 12.
-					ret = res.Max(Function(x) x.Value.StateHistogram.Total(conversationState, lower, upper))
+					ret = entries.Max(Function(x) x.Value.StateHistogram.Total(conversationState, lower, upper))
 				Else
 					' A zero result for an empty set is stored in the cache like any other result.
 					' Later calls with the same key return 0 without querying the results again.
