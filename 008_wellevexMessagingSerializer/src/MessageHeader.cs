@@ -47,7 +47,7 @@ namespace wellevex.Messaging.Serializer
     public static byte[] GetMessageBytesWithHeader(byte[] SerializedMessageWithoutHeader, short MessageID, SerializerType SerializerType)
     {
 
-      MemoryStream Stream = new MemoryStream(checked(7 + SerializedMessageWithoutHeader.Length));
+      MemoryStream Stream = new MemoryStream(checked(HeaderLength + SerializedMessageWithoutHeader.Length));
       Write(Stream, SerializedMessageWithoutHeader, MessageID, SerializerType);
       Stream.Write(SerializedMessageWithoutHeader, 0, SerializedMessageWithoutHeader.Length);
       return Stream.ToArray();
