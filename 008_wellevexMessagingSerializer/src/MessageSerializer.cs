@@ -244,14 +244,12 @@ namespace wellevex.Messaging.Serializer
         }
         byte[] MessageWithoutHeaderBytes = new byte[Header.MessageLength];
         Stream.Read(MessageWithoutHeaderBytes, 0, Header.MessageLength);
-        MessageToDeserialize Desialized = new MessageToDeserialize
+        return new MessageToDeserialize
         {
           Message = MessageWithoutHeaderBytes,
           MessageID = Header.MessageID,
           SerializerType = Header.Serializer
         };
-
-        return Desialized;
 
       }
       catch (Exception ex)
@@ -275,8 +273,7 @@ namespace wellevex.Messaging.Serializer
 
         ParameterExpression MessageParameter = Expression.Parameter(typeof(object));
         MethodCallExpression Call_Ser = Expression.Call(SerializeMethodInfo.MakeGenericMethod(MessageType), MessageParameter, Expression.Constant(Tag));
-        Func<object, byte[]> Result = (Func<object, byte[]>)Expression.Lambda(Call_Ser, MessageParameter).Compile();
-        return Result;
+        return (Func<object, byte[]>)Expression.Lambda(Call_Ser, MessageParameter).Compile();
 
       }
       catch (Exception ex)
