@@ -16,9 +16,9 @@ Imports System.Reflection
 ''' </summary>
 Public Class AttachementInfo
 
-    Private stream_Renamed As Stream
-    Private mimeType_Renamed As String
-    Private contentId_Renamed As String
+    Private _stream As Stream
+    Private _mimeType As String
+    Private _contentId As String
 
     ''' <summary>
     ''' Consturctor for the class AttachementInfo
@@ -27,9 +27,9 @@ Public Class AttachementInfo
     ''' <param name="mimeType">the MIME type such as "image/bmp"</param>
     ''' <param name="contentId">the CID index using for reference the attachement by the message body</param>
     Sub New(stream As Stream, mimeType As String, contentId As String)
-        Me.stream_Renamed = stream
-        Me.mimeType_Renamed = mimeType
-        Me.contentId_Renamed = contentId
+        Me._stream = stream
+        Me._mimeType = mimeType
+        Me._contentId = contentId
     End Sub
 
     ''' <summary>
@@ -37,7 +37,7 @@ Public Class AttachementInfo
     ''' </summary>
     ReadOnly Property Stream As Stream
         Get
-            Return stream_Renamed
+            Return _stream
         End Get
     End Property
 
@@ -46,7 +46,7 @@ Public Class AttachementInfo
     ''' </summary>
     ReadOnly Property MimeType As String
         Get
-            Return Me.mimeType_Renamed
+            Return Me._mimeType
         End Get
     End Property
 
@@ -55,7 +55,7 @@ Public Class AttachementInfo
     ''' </summary>
     ReadOnly Property ContentId As String
         Get
-            Return contentId_Renamed
+            Return _contentId
         End Get
     End Property
 
