@@ -1966,8 +1966,7 @@ Public Class Reporting
             Using map As Bitmap = New Bitmap(Image)
                 ' Reads the pixel at (1,1). An image smaller than 2 by 2 throws, and black is
                 ' returned.
-                Dim col As Color = map.GetPixel(1, 1)
-                Return col
+                Return map.GetPixel(1, 1)
             End Using
         Catch ex As Exception
             Trace.Error(ex)
