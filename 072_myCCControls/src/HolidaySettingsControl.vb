@@ -19,11 +19,11 @@ Public Class HolidaySettingsControl
                 ' There is one text row per skill in API.Skills. Stored skills missing from that
                 ' list get no row, so Get_Entries drops them on the next save.
                 For Each Skill As Struct_Skill In API.Skills
-                    Dim tmpLine = TextTemplateTable.NewRow
-                    tmpLine("Skill") = Skill
-                    Dim tmpTmp As Struct_BaseHolidayCalendarSettings = Nothing
+                    Dim textRow = TextTemplateTable.NewRow
+                    textRow("Skill") = Skill
+                    Dim skillSettings As Struct_BaseHolidayCalendarSettings = Nothing
                     If _HolidaySettings IsNot Nothing AndAlso _HolidaySettings.Data IsNot Nothing AndAlso _HolidaySettings.Data.ContainsKey(Skill) Then
-                        tmpTmp = _HolidaySettings.Data(Skill)
+                        skillSettings = _HolidaySettings.Data(Skill)
                     End If
 
                     For Each visCType As ChannelType In [Enum].GetValues(GetType(ChannelType))
@@ -34,16 +34,16 @@ Public Class HolidaySettingsControl
 
 
                         ' ReSharper disable once AccessToModifiedClosure
-                        If tmpTmp IsNot Nothing AndAlso tmpTmp.BoilerPlate IsNot Nothing AndAlso tmpTmp.BoilerPlate.ContainsKey(visCType) Then
+                        If skillSettings IsNot Nothing AndAlso skillSettings.BoilerPlate IsNot Nothing AndAlso skillSettings.BoilerPlate.ContainsKey(visCType) Then
                             ' A stored ID that matches no boilerplate gives Nothing from
                             ' FirstOrDefault, the same as an unset channel.
-                            tmpLine(visCType.ToString) = (From BP In API.BoilerPlates.Values Where BP.ID = tmpTmp.BoilerPlate(visCType)).FirstOrDefault
+                            textRow(visCType.ToString) = (From BP In API.BoilerPlates.Values Where BP.ID = skillSettings.BoilerPlate(visCType)).FirstOrDefault
                         Else
-                            tmpLine(visCType.ToString) = Nothing
+                            textRow(visCType.ToString) = Nothing
                         End If
                     Next
 
-                    TextTemplateTable.Rows.Add(tmpLine)
+                    TextTemplateTable.Rows.Add(textRow)
                 Next
 
 
@@ -54,34 +54,34 @@ Public Class HolidaySettingsControl
                     For Each skill As Struct_Skill In API.Skills
                         ' Audio rows are the product of languages and skills; for example, 3
                         ' languages and 4 skills give 12 rows.
-                        Dim tmp = AudioTemplatesTable.NewRow
-                        tmp("Skill") = skill
-                        tmp("Language") = lang
+                        Dim audioRow = AudioTemplatesTable.NewRow
+                        audioRow("Skill") = skill
+                        audioRow("Language") = lang
                         If _HolidaySettings IsNot Nothing AndAlso _HolidaySettings.Data IsNot Nothing AndAlso _HolidaySettings.Data.ContainsKey(skill) AndAlso
                             _HolidaySettings.Data(skill).AudioFileNames IsNot Nothing AndAlso _HolidaySettings.Data(skill).AudioFileNames.ContainsKey(lang) Then
-                            tmp("Filename") = _HolidaySettings.Data(skill).AudioFileNames(lang)
+                            audioRow("Filename") = _HolidaySettings.Data(skill).AudioFileNames(lang)
                         Else
-                            tmp("Filename") = String.Empty
+                            audioRow("Filename") = String.Empty
                         End If
-                        AudioTemplatesTable.Rows.Add(tmp)
+                        AudioTemplatesTable.Rows.Add(audioRow)
                     Next
 
                     ' Read Holidayname 
-                    Dim tmpName = NameTable.NewRow
-                    tmpName("Language") = lang
+                    Dim nameRow = NameTable.NewRow
+                    nameRow("Language") = lang
                     Try
                         If _HolidaySettings.Data IsNot Nothing AndAlso _HolidaySettings.Data.Count > 0 Then
                             ' The name comes only from the first skill's entry. Get_Entries writes
                             ' the same name to every skill, so any entry serves. A missing
                             ' language key lands in the Catch and shows an empty name.
-                            tmpName("HolidayName") = _HolidaySettings.Data.First.Value.HolidayName(lang)
+                            nameRow("HolidayName") = _HolidaySettings.Data.First.Value.HolidayName(lang)
                         Else
-                            tmpName("HolidayName") = String.Empty
+                            nameRow("HolidayName") = String.Empty
                         End If
                     Catch ex As Exception
-                        tmpName("HolidayName") = String.Empty
+                        nameRow("HolidayName") = String.Empty
                     End Try
-                    NameTable.Rows.Add(tmpName)
+                    NameTable.Rows.Add(nameRow)
                 Next
             Catch ex As Exception
                 ControlsTrace.Trace.Error(ex)
@@ -151,9 +151,9 @@ Public Class HolidaySettingsControl
 
     Private Function CreatBoilerPlateSelector() As RepositoryItemComboBox
 
-        Dim tmp = New RepositoryItemComboBox
-        tmp.Items.AddRange(API.BoilerPlates)
-        Return tmp
+        Dim selector = New RepositoryItemComboBox
+        selector.Items.AddRange(API.BoilerPlates)
+        Return selector
 
 
     End Function
