@@ -9,15 +9,15 @@ Public Module Extensions
     Private Sub DisposeAllIDisposable(ByVal Obj As Object)
         For Each p As System.Reflection.PropertyInfo In Obj.GetType().GetProperties
             If (p IsNot Nothing) AndAlso (p.PropertyType Is GetType(IDisposable)) Then
-                Dim a As IDisposable = p.GetValue(Obj)
-                If a IsNot Nothing Then a.Dispose()
+                Dim disposable As IDisposable = p.GetValue(Obj)
+                If disposable IsNot Nothing Then disposable.Dispose()
             End If
         Next
 
         For Each F As System.Reflection.FieldInfo In Obj.GetType().GetFields()
             If (F IsNot Nothing) AndAlso (F.FieldType Is GetType(IDisposable)) Then
-                Dim a As IDisposable = F.GetValue(Obj)
-                If a IsNot Nothing Then a.Dispose()
+                Dim disposable As IDisposable = F.GetValue(Obj)
+                If disposable IsNot Nothing Then disposable.Dispose()
             End If
         Next
     End Sub
