@@ -33,7 +33,7 @@ Public Class Reporting
     ''' <summary>
     ''' X, Y and Z values that RGBToLAB computes before deriving the CIELab result.
     ''' </summary>
-    Private Structure Lab
+    Private Structure CIEXYZ
         Dim X As Double
         Dim Y As Double
         Dim Z As Double
@@ -1618,17 +1618,17 @@ Public Class Reporting
 
                         If SkinContainer.SkinName = Report.Theme Then
 
-                            Dim SC As Integer = 0
-                            Dim SCC As Integer = 0
+                            Dim SkinVariantIndex As Integer = 0
+                            Dim MaxElementCount As Integer = 0
                             For Each SkinVariant As Skin In SkinContainer.GetSkins()
                                 ' The variant with the most elements is chosen. On a tie the
                                 ' earlier one stays, since the test is strictly greater.
-                                If SkinVariant.GetElements.Count > SCC Then
-                                    SCC = SkinVariant.GetElements.Count
-                                    SC = CInt(SkinVariant.GetProductId)
+                                If SkinVariant.GetElements.Count > MaxElementCount Then
+                                    MaxElementCount = SkinVariant.GetElements.Count
+                                    SkinVariantIndex = CInt(SkinVariant.GetProductId)
                                 End If
                             Next
-                            CurrentSkin = SkinContainer.GetSkins()(SC)
+                            CurrentSkin = SkinContainer.GetSkins()(SkinVariantIndex)
                             Trace.Info("Skin used for Report: ", CurrentSkin.Name)
                             Exit For
                         End If
@@ -1918,14 +1918,14 @@ Public Class Reporting
     ''' Converts a colour for ColorsSimilar, which only uses the distance between two results.
     ''' </summary>
     Private Function RGBToLAB(ByVal Col As Color) As CIELab
-        Dim DD As New Lab
-        DD.X = 0.4124564 * CDbl(Col.R) + 0.35757561 * CDbl(Col.G) + 0.1804375 * CDbl(Col.B)
-        DD.Y = 0.2126729 * CDbl(Col.R) + 0.7151522 * CDbl(Col.G) + 0.072175 * CDbl(Col.B)
-        DD.Z = 0.0193339 * CDbl(Col.R) + 0.119192 * CDbl(Col.G) + 0.9503041 * CDbl(Col.B)
+        Dim XYZ As New CIEXYZ
+        XYZ.X = 0.4124564 * CDbl(Col.R) + 0.35757561 * CDbl(Col.G) + 0.1804375 * CDbl(Col.B)
+        XYZ.Y = 0.2126729 * CDbl(Col.R) + 0.7151522 * CDbl(Col.G) + 0.072175 * CDbl(Col.B)
+        XYZ.Z = 0.0193339 * CDbl(Col.R) + 0.119192 * CDbl(Col.G) + 0.9503041 * CDbl(Col.B)
         Dim Res As New CIELab
-        Res.L = 116 * ((DD.Y / Yn) ^ (1 / 3)) - 16
-        Res.a = 500 * (((DD.X / Xn) ^ (1 / 3)) - ((DD.Y / Yn) ^ (1 / 3)))
-        Res.b = 200 * (((DD.Y / Yn) ^ (1 / 3)) - ((DD.Z / Zn) ^ (1 / 3)))
+        Res.L = 116 * ((XYZ.Y / Yn) ^ (1 / 3)) - 16
+        Res.a = 500 * (((XYZ.X / Xn) ^ (1 / 3)) - ((XYZ.Y / Yn) ^ (1 / 3)))
+        Res.b = 200 * (((XYZ.Y / Yn) ^ (1 / 3)) - ((XYZ.Z / Zn) ^ (1 / 3)))
         Return Res
     End Function
 
