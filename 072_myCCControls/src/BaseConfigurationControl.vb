@@ -345,7 +345,7 @@ Public Class BaseConfigurationControl : Inherits myCCLayoutControl : Implements 
     ''' All four boxes share one handler. Any single change saves and sends the complete
     ''' configuration.
     ''' </summary>
-    Private Sub WindowsLoginCB_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnswerRequestsCB.CheckedChanged,
+    Private Sub OptionCheckBoxes_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AnswerRequestsCB.CheckedChanged,
         TrayNotifyCB.CheckedChanged, ForceFeedCB.CheckedChanged, BringToFrontCB.CheckedChanged
         SaveConfig()
     End Sub
@@ -353,7 +353,7 @@ Public Class BaseConfigurationControl : Inherits myCCLayoutControl : Implements 
     ''' <summary>
     ''' A change of language or colour scheme saves and sends the complete configuration as well.
     ''' </summary>
-    Private Sub HotKeyModifierCB_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CultureCB.SelectedIndexChanged, SkinCB.SelectedIndexChanged
+    Private Sub CultureOrSkinCB_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CultureCB.SelectedIndexChanged, SkinCB.SelectedIndexChanged
         SaveConfig()
     End Sub
 

@@ -144,7 +144,7 @@ Partial Public Class ConstraintSettingsControl
         End If
     End Sub
 
-    Private Sub ConstraintBuilder_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub ConstraintSettingsControl_Load(sender As Object, e As EventArgs) Handles Me.Load
         SetUI()
         ReadTag()
     End Sub

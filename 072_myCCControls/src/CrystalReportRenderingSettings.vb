@@ -195,7 +195,7 @@ Public Class CrystalReportRenderingSettings
         End Try
     End Sub
 
-    Private Sub ConstraintBuilder_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub CrystalReportRenderingSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             FormatCB.Properties.Items.Clear()
             For Each Format As CrystalDecisions.Shared.ExportFormatType In [Enum].GetValues(GetType(CrystalDecisions.Shared.ExportFormatType))

@@ -643,7 +643,7 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
         End Try
     End Sub
 
-    Private Sub EMailEditControl_HandleCreated(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub EMailEditForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             setIcons()
             Attachments_Accordion.Expanded = False

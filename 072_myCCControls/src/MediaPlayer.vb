@@ -210,7 +210,7 @@ Public Class MediaPlayer
         Next
     End Sub
 
-    Private Sub Pause_SimpleButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_PlayToMe.Click
+    Private Sub BTN_PlayToMe_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_PlayToMe.Click
 
         Try
             If Player.PlaybackState = NAudio.Wave.PlaybackState.Playing Then

@@ -220,7 +220,7 @@ Public Class ReportRenderingSettings
     End Sub
 
 
-    Private Sub ConstraintBuilder_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub ReportRenderingSettings_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
             FormatCB.Properties.Items.Clear()
 

@@ -314,7 +314,7 @@ Partial Public Class WebChatClientForm
         End Try
     End Sub
 
-    Private Sub TextEdit_SizeChanged(sender As Object, e As EventArgs) Handles RichEditMyText.SizeChanged
+    Private Sub RichEditMyText_SizeChanged(sender As Object, e As EventArgs) Handles RichEditMyText.SizeChanged
         Try
             Me.RichEditMyText.Document.Sections(0).Page.PaperKind = DevExpress.Drawing.Printing.DXPaperKind.Custom
             Me.RichEditMyText.Document.Unit = DevExpress.Office.DocumentUnit.Document

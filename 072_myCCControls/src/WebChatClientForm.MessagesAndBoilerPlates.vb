@@ -160,7 +160,7 @@ Partial Public Class WebChatClientForm
     End Sub
 
 
-    Private Sub TextEdit_Enter(sender As Object, e As KeyEventArgs) Handles RichEditMyText.KeyDown
+    Private Sub RichEditMyText_KeyDown(sender As Object, e As KeyEventArgs) Handles RichEditMyText.KeyDown
         Try
             If e.KeyCode = Keys.Enter Then
                 ' Only exactly Ctrl or exactly Shift holds Enter back. Ctrl+Shift+Enter has both
@@ -194,7 +194,7 @@ Partial Public Class WebChatClientForm
     Private Sub RichEditMyText_KeyUp(sender As Object, e As KeyEventArgs) Handles RichEditMyText.KeyUp
         Try
             If e.KeyCode = Keys.Enter Then
-                ' This uses the same modifier test as TextEdit_Enter, so the editor is cleared
+                ' This uses the same modifier test as RichEditMyText_KeyDown, so the editor is cleared
                 ' only for the keys that send.
                 If Not e.Modifiers = Keys.Control And Not e.Modifiers = Keys.Shift Then
                     Me.RichEditMyText.Document.HtmlText = String.Empty
@@ -298,7 +298,7 @@ Partial Public Class WebChatClientForm
         ' 0,0 never starts a drag.
         MousePositionAtMouseDown = e.Location
     End Sub
-    Private Sub AvailableElements_MouseMove(sender As Object, e As MouseEventArgs) Handles BoilerPlates.MouseMoved
+    Private Sub BoilerPlates_OnMouseMove(sender As Object, e As MouseEventArgs) Handles BoilerPlates.MouseMoved
         Try
             CurrentMousePosition = e.Location
             If e.Button = System.Windows.Forms.MouseButtons.Left Then
