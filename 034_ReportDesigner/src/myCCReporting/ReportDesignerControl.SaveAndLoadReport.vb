@@ -251,7 +251,7 @@ Partial Public Class ReportDesignerControl
     ''' Writes the layout to a .repx file the user chooses, separate from the bytes handed to the
     ''' host. Changed reports are refused, so the file matches what was last saved.
     ''' </summary>
-    Private Sub ExportBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles ExportCommandBarItem.ItemClick
+    Private Sub ExportCommandBarItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles ExportCommandBarItem.ItemClick
         Try
             If ReportDesigner.ActiveDesignPanel Is Nothing = False AndAlso ReportDesigner.ActiveDesignPanel.Report Is Nothing = False Then
                 If ReportDesigner.ActiveDesignPanel.ReportState = ReportState.Changed Then
