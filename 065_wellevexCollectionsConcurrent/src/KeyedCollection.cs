@@ -33,8 +33,7 @@ namespace wellevex.Collections.Concurrent
         /// </summary>
         public bool TryRemove(TValue value)
         {
-            TValue val;
-            return _dictionary.TryRemove(value.Key, out val);
+            return _dictionary.TryRemove(value.Key, out _);
         }
 
         IEnumerator IEnumerable.GetEnumerator()
