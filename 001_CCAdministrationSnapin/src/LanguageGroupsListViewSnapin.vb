@@ -164,7 +164,7 @@ Public Class LanguageGroupsListViewSnapin
             If e.Clicks = 2 And e.Button = MouseButtons.Left Then
                 ' The grid row handle changes with sorting and filtering, so it is mapped to the
                 ' data source index before the group is looked up.
-                Dim row As Integer = DirectCast(ListViewControl, ListViewControl).GetDataSourceRowIndex(e.RowHandle)
+                Dim row As Integer = ListViewControl.GetDataSourceRowIndex(e.RowHandle)
                 Dim PartnerGroup As Struct_LanguageGroup = AdminAPI.LanguageGroups(row)
                 SnapIn.BeginInvokeIfRequired(Sub()
                                                  Try
