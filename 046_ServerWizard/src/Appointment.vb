@@ -236,7 +236,7 @@ Public Class Appointment(Of T)
             Dim BaseException As New Dictionary(Of Integer, BaseAppointment)
             ' Keys of the given dictionary are ignored; entries are rekeyed by ExceptionIndex.
             For Each i As Appointment(Of T) In Value.Values
-                BaseException.Add(i.ExceptionIndex, CType(i, BaseAppointment))
+                BaseException.Add(i.ExceptionIndex, i)
             Next
             BaseExceptions = BaseException
         End Set

@@ -1080,7 +1080,7 @@ Public Module CalendarToScheduler
     ''' </summary>
     Public Function Convert(oldAppointment As BaseAppointment, newCalendar As SchedulerStorage) As Appointment
 
-        Dim retVal = If(oldAppointment.RecurrenceType = AppointmentRecurrenceType.None, CType(newCalendar.CreateAppointment(AppointmentType.Normal), Appointment), CType(newCalendar.CreateAppointment(AppointmentType.Pattern), Appointment))
+        Dim retVal = If(oldAppointment.RecurrenceType = AppointmentRecurrenceType.None, newCalendar.CreateAppointment(AppointmentType.Normal), newCalendar.CreateAppointment(AppointmentType.Pattern))
         With retVal
             If oldAppointment.RecurrenceType <> AppointmentRecurrenceType.None Then
                 ' Only exceptions whose HasExceptions is set are recreated, and only their
