@@ -128,9 +128,8 @@ Public MustInherit Class BaseAppointment
     ''' Calculates the end date of this appointment.
     ''' </summary>
     Public Function OccurrenceEndDate() As Date
-        ' Zero matches no defined recurrence type (None is 2), so such an appointment ends on
-        ' EndDate.
-        If RecurrenceType = 0 Then
+        ' An appointment without recurrence ends on EndDate.
+        If RecurrenceType = AppointmentRecurrenceType.None Then
             Return EndDate
         End If
         ' An exception ends on its own EndDate whatever its range says.
