@@ -414,9 +414,9 @@ Partial Public Class AdministrationSnapin
                     Me.ActionsPaneItems.Add(CreateAction("Config"))
 
                     If API.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.ServerConfiguration) = VellaTo.Permissions.Base.Permission.Full Then
-                        ' Type 1 gets the Database group plus the state switch. Type 2 gets only
-                        ' the switch.
-                        If API.ServerConfiguration.ServerType = 1 Then
+                        ' A master gets the Database group plus the state switch. A standby gets
+                        ' only the switch.
+                        If API.ServerConfiguration.ServerType = wellevex.ServerType.Master Then
                             Dim Database As New Microsoft.ManagementConsole.ActionGroup(Localizer.Localize("Database"), Localizer.Localize("Database"))
                             Me.ActionsPaneItems.Add(Database)
                             Database.Items.Add(CreateAction("MAINTENANCE"))
@@ -424,23 +424,23 @@ Partial Public Class AdministrationSnapin
                             Database.Items.Add(CreateAction("CreateBackup"))
                             Database.Items.Add(CreateAction("CleanBackup"))
 
-                            If API.ServerConfiguration.ServerType = 1 Then
-                                ' State 0 offers Passive and state 1 offers Active. Any other
+                            If API.ServerConfiguration.ServerType = wellevex.ServerType.Master Then
+                                ' Active offers Passive and Passive offers Active. Any other
                                 ' state offers neither.
-                                If API.ServerConfiguration.State = 0 Then
+                                If API.ServerConfiguration.State = VellaTo.GeneralEnums.ServerState.Active Then
                                     Me.ActionsPaneItems.Add(CreateAction("Passive"))
                                 End If
-                                If API.ServerConfiguration.State = 1 Then
+                                If API.ServerConfiguration.State = VellaTo.GeneralEnums.ServerState.Passive Then
                                     Me.ActionsPaneItems.Add(CreateAction("Active"))
                                 End If
 
                             End If
                         End If
-                        If API.ServerConfiguration.ServerType = 2 Then
-                            If API.ServerConfiguration.State = 0 Then
+                        If API.ServerConfiguration.ServerType = wellevex.ServerType.Standby Then
+                            If API.ServerConfiguration.State = VellaTo.GeneralEnums.ServerState.Active Then
                                 Me.ActionsPaneItems.Add(CreateAction("Passive"))
                             End If
-                            If API.ServerConfiguration.State = 1 Then
+                            If API.ServerConfiguration.State = VellaTo.GeneralEnums.ServerState.Passive Then
                                 Me.ActionsPaneItems.Add(CreateAction("Active"))
                             End If
 
