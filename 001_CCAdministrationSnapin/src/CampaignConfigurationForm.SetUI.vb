@@ -247,7 +247,7 @@ Partial Public Class CampaignConfigurationForm
 	End Sub
 
 	''' <summary>
-	''' Builds the ODBC connection string only when lastDataSourceType is 0; for any other value
+	''' Builds the ODBC connection string only when lastDataSourceType is ODBC; for any other value
 	''' DataSource is left as it was. Any failure while building leaves DataSource as an empty
 	''' string.
 	''' </summary>
@@ -255,7 +255,7 @@ Partial Public Class CampaignConfigurationForm
 
 		Dim CURRENTCAMPAIGN As VellaTo.GeneralDefinitions.Struct_Campaign = CampaignConfiguration
 		Try
-			If lastDataSourceType = 0 Then
+			If lastDataSourceType = GeneralEnums.ContactDatasourceType.ODBC Then
 				' OdbcConnectionStringBuilder quotes values that need it, so a user name or
 				' password containing a semicolon or brace stays one value instead of
 				' splitting the string.
@@ -284,11 +284,11 @@ Partial Public Class CampaignConfigurationForm
 	End Sub
 
 	''' <summary>
-	''' Does nothing unless lastDataSourceType is 0. The connection string is rebuilt first, so
+	''' Does nothing unless lastDataSourceType is ODBC. The connection string is rebuilt first, so
 	''' the saved data source matches the current DSN, user and password fields.
 	''' </summary>
 	Private Sub SaveContactData()
-		If lastDataSourceType = 0 Then
+		If lastDataSourceType = GeneralEnums.ContactDatasourceType.ODBC Then
 			Dim CURRENTCAMPAIGN As VellaTo.GeneralDefinitions.Struct_Campaign = CampaignConfiguration
 			CreateDSNString()
 			' If the selected table cannot be converted to a string, the table name falls back
