@@ -594,10 +594,10 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
         DefaultFields = {"Name", "Active", "Activity", "Idle", "InternalNumberString", "PublicNumberString", "Login", "Wrapup", "ACDMembership", "CampaignMembership", "LanguageMembership", "ProfileGroupMembership", "SkillGroupMembership", "LanguageGroupMembership"}
 
         Dim ls As List(Of String) = SupportedFields.ToList
-        ' Adds one "<ChannelType>State" field per non-zero ChannelType value. These are names such
+        ' Adds one "<ChannelType>State" field per ChannelType value but Undefined. These are names such
         ' as PhoneCallState, which GridView_CustomDrawCell localizes as ChannelState.
         For Each Type As ChannelType In [Enum].GetValues(GetType(ChannelType))
-            If Not Type = 0 Then ls.Add(Type.ToString & "State")
+            If Not Type = ChannelType.Undefined Then ls.Add(Type.ToString & "State")
         Next
         SupportedFields = ls.ToArray
 
