@@ -6,31 +6,31 @@ Public Module Data
     Public Function ValidateCredential(ByVal Username As String, ByVal Password As String, Optional ByVal Domain As String = "") As Boolean
         Try
             WriteInfo("Check Credentials for Username: " & Username)
-            Dim c As Boolean = False
+            Dim Valid As Boolean = False
             Try
                 Using ctx As PrincipalContext = New PrincipalContext(ContextType.Domain, Domain)
                     WriteInfo("Check Credentials for Username: " & Username & " in domain " & Domain)
-                    c = ctx.ValidateCredentials(Username, Password)
-                    WriteInfo("Credentials for Username: " & Username & " in domain " & Domain & " valid (" & c & ")")
+                    Valid = ctx.ValidateCredentials(Username, Password)
+                    WriteInfo("Credentials for Username: " & Username & " in domain " & Domain & " valid (" & Valid & ")")
                 End Using
             Catch ex As Exception
-                WriteInfo("Credentials for Username: " & Username & " in domain " & Domain & " valid (" & c & ")" & " [" & ex.ToString & "]")
+                WriteInfo("Credentials for Username: " & Username & " in domain " & Domain & " valid (" & Valid & ")" & " [" & ex.ToString & "]")
             End Try
             Try
                 ' Reached even when the domain check threw, so an unreachable domain falls back to
                 ' a local account check. A local account is tried only when the domain rejected
                 ' the credentials.
-                If Not c Then
+                If Not Valid Then
                     Using ctx As PrincipalContext = New PrincipalContext(ContextType.Machine, System.Environment.MachineName)
                         WriteInfo("Check Credentials for Username: " & Username & " on machine " & System.Environment.MachineName)
-                        c = ctx.ValidateCredentials(Username, Password)
-                        WriteInfo("Credentials for Username: " & Username & " on machine " & System.Environment.MachineName & " valid (" & c & ")")
+                        Valid = ctx.ValidateCredentials(Username, Password)
+                        WriteInfo("Credentials for Username: " & Username & " on machine " & System.Environment.MachineName & " valid (" & Valid & ")")
                     End Using
                 End If
             Catch ex As Exception
-                WriteInfo("Credentials for Username: " & Username & " on machine " & System.Environment.MachineName & " valid (" & c & ")" & " [" & ex.ToString & "]")
+                WriteInfo("Credentials for Username: " & Username & " on machine " & System.Environment.MachineName & " valid (" & Valid & ")" & " [" & ex.ToString & "]")
             End Try
-            Return c
+            Return Valid
         Catch ex As Exception
             ' Falling out here returns the Boolean default, False, so an error reads as invalid
             ' credentials.
