@@ -405,7 +405,6 @@ Public Class Appointment(Of T)
     ''' T, the same AppointmentData object.
     ''' </summary>
     Public Function MemberwiseClone() As Appointment(Of T)
-        Dim Appointment As Appointment(Of T) = CType(MyBase.MemberwiseClone(), Appointment(Of T))
-        Return Appointment
+        Return CType(MyBase.MemberwiseClone(), Appointment(Of T))
     End Function
 End Class

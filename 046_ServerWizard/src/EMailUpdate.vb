@@ -218,7 +218,6 @@ Module EMailUpdate
     ''' </summary>
     Private Function LoadMessageWithMetaData(MessageLocation As String) As MessageWithMetadata
         Dim MessageBytes As Byte() = File.ReadAllBytes(MessageLocation)
-        Dim MessageData As MessageWithMetadata = ProtoBufSerializer.Deserialize(Of MessageWithMetadata)(MessageBytes)
-        Return MessageData
+        Return ProtoBufSerializer.Deserialize(Of MessageWithMetadata)(MessageBytes)
     End Function
 End Module

@@ -1789,8 +1789,7 @@ Public Class ServerWizardForm
 
     Function Path() As String
         Try
-            Dim S As String = Application.StartupPath
-            Return S
+            Return Application.StartupPath
         Catch ex As Exception
             WriteInfo(ex.ToString)
         End Try
