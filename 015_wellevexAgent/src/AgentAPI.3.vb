@@ -1,6 +1,0 @@
-Imports wellevex.Client
-
-Partial Public Class AgentAPI
-    Inherits ClientAPI
-
-End Class
