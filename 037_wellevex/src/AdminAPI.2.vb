@@ -1,6 +1,0 @@
-Imports wellevex.Client
-
-Partial Public Class AdminAPI
-    Inherits ClientAPI
-
-End Class
