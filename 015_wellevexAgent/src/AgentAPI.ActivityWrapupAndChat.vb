@@ -59,7 +59,7 @@ Partial Public Class AgentAPI
       ' An ActivityType ID of -2 is reported as an agent error instead of a break. If the
       ' message has no ActivityType, the null-conditional makes the comparison Nothing, so no
       ' error event is raised.
-      If Message?.ActivityType?.ID = -2 Then
+      If Message?.ActivityType?.ID = SpecialActivity.AgentError Then
         Try
           RaiseEvent my_AgentErrorReceived(Me, New AgentErrorEventArgs With {.Agent = Me.Agent, .ErrorType = Message.ActivityType.ErrorType})
         Catch ex As Exception

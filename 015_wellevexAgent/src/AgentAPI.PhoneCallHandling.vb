@@ -29,9 +29,9 @@ Partial Public Class AgentAPI
 						' Clearing forwarding ends the current activity only if it is one of
 						' the three forwarding IDs, so an activity the agent chose by hand is
 						' kept.
-						If Me.Agent.ActivityType.ID = -300 _
-						Or Me.Agent.ActivityType.ID = -302 _
-						Or Me.Agent.ActivityType.ID = -301 Then
+						If Me.Agent.ActivityType.ID = SpecialActivity.DefaultForward _
+						Or Me.Agent.ActivityType.ID = SpecialActivity.ForwardOnNoAnswer _
+						Or Me.Agent.ActivityType.ID = SpecialActivity.ForwardOnBusy Then
 							Dim msg As New VellaTo.AgentMessaging.MSG_Agent_Activity
 							msg.ActivityState = False
 							msg.ActivityType = Nothing
@@ -53,7 +53,7 @@ Partial Public Class AgentAPI
 							' other activity is left alone.
 							If Me.Agent.Activity = False Then
 								'activate
-								Dim localActivity As New Struct_Activity With {.AllowCalls = False, .ID = -301, .IsBusyTime = True}
+								Dim localActivity As New Struct_Activity With {.AllowCalls = False, .ID = SpecialActivity.ForwardOnBusy, .IsBusyTime = True}
 								' AllowCalls False and IsBusyTime True mark the forwarded time
 								' as busy time without new calls.
 								Dim msg As New VellaTo.AgentMessaging.MSG_Agent_Activity
@@ -63,7 +63,7 @@ Partial Public Class AgentAPI
 								Me.SendMessage(msg)
 							Else
 								If Me.Agent.ActivityType IsNot Nothing Then
-									If Me.Agent.ActivityType.ID = -301 Then
+									If Me.Agent.ActivityType.ID = SpecialActivity.ForwardOnBusy Then
 										Dim msg As New VellaTo.AgentMessaging.MSG_Agent_Activity
 										msg.ActivityState = False
 										msg.ActivityType = Nothing
@@ -84,7 +84,7 @@ Partial Public Class AgentAPI
 						If Me.Agent.EffectiveAgentProfile.UseForwardOnNoAnswer Then
 							If Me.Agent.Activity = False Then
 								'activate
-								Dim localActivity As New Struct_Activity With {.AllowCalls = False, .ID = -302, .IsBusyTime = True}
+								Dim localActivity As New Struct_Activity With {.AllowCalls = False, .ID = SpecialActivity.ForwardOnNoAnswer, .IsBusyTime = True}
 								Dim msg As New VellaTo.AgentMessaging.MSG_Agent_Activity
 								msg.ActivityState = True
 								msg.ActivityType = localActivity
@@ -92,7 +92,7 @@ Partial Public Class AgentAPI
 								Me.SendMessage(msg)
 							Else
 								If Me.Agent.ActivityType IsNot Nothing Then
-									If Me.Agent.ActivityType.ID = -302 Then
+									If Me.Agent.ActivityType.ID = SpecialActivity.ForwardOnNoAnswer Then
 										Dim msg As New VellaTo.AgentMessaging.MSG_Agent_Activity
 										msg.ActivityState = False
 										msg.ActivityType = Nothing
@@ -112,7 +112,7 @@ Partial Public Class AgentAPI
 						If Me.Agent.EffectiveAgentProfile.UseForwardDefault Then
 							If Me.Agent.Activity = False Then
 								'activate
-								Dim localActivity As New Struct_Activity With {.AllowCalls = False, .ID = -300, .IsBusyTime = True}
+								Dim localActivity As New Struct_Activity With {.AllowCalls = False, .ID = SpecialActivity.DefaultForward, .IsBusyTime = True}
 								Dim msg As New VellaTo.AgentMessaging.MSG_Agent_Activity
 								msg.ActivityState = True
 								msg.ActivityType = localActivity
@@ -120,7 +120,7 @@ Partial Public Class AgentAPI
 								Me.SendMessage(msg)
 							Else
 								If Me.Agent.ActivityType IsNot Nothing Then
-									If Me.Agent.ActivityType.ID = -300 Then
+									If Me.Agent.ActivityType.ID = SpecialActivity.DefaultForward Then
 										Dim msg As New VellaTo.AgentMessaging.MSG_Agent_Activity
 										msg.ActivityState = False
 										msg.ActivityType = Nothing
