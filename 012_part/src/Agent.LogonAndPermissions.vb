@@ -391,7 +391,7 @@ Partial Public Class Agent
     Try
       ' A disabled line triggers the activity request before the tooltip refresh.
       If e.line.Linestate = SwyxWareRelated.ChannelState.Disabled Then
-        Dim activity As New Struct_Activity With {.ID = -3}
+        Dim activity As New Struct_Activity With {.ID = SpecialActivity.DisabledLine}
         API.Request_Activity(True, activity)
       End If
 

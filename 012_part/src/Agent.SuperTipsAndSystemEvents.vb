@@ -821,7 +821,7 @@ Partial Public Class Agent
                             ' activity the agent is in stays active after the session comes back.
                             If Not API.Agent.ActivityType Is Nothing Then
                                 ' Fall 1.2
-                                If API.Agent.ActivityType.ID = -6 Then
+                                If API.Agent.ActivityType.ID = SpecialActivity.SessionLock Then
                                     'Sperre deaktivieren
                                     Me.API.SendMessage(New MSG_Agent_Activity With
                                           {
@@ -830,7 +830,7 @@ Partial Public Class Agent
                                           })
                                 End If
                                 'Fall 2.2
-                                If API.Agent.ActivityType.ID = -5 Then
+                                If API.Agent.ActivityType.ID = SpecialActivity.Screensaver Then
                                     ' The message carries no ActivityType; only ActivityState
                                     ' False is needed to end the current activity.
                                     Me.API.SendMessage(New MSG_Agent_Activity With
@@ -853,7 +853,7 @@ Partial Public Class Agent
                             ' agent already on another break keeps it. -6 is the same ID the
                             ' unlock branch checks, which lets unlock clear only the break it can
                             ' recognise.
-                            Dim LockActivity = New Struct_Activity With {.ID = -6}
+                            Dim LockActivity = New Struct_Activity With {.ID = SpecialActivity.SessionLock}
                             Me.API.SendMessage(New MSG_Agent_Activity With
                              {
                              .AgentID = API.Agent.ID,
