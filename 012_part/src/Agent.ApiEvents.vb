@@ -60,8 +60,8 @@ Partial Public Class Agent
 						' A screen-saver break is not started while the agent is already in an
 						' activity or in wrap-up, so that state is not overwritten.
 						If Not API.Agent.Activity AndAlso Not API.Agent.Wrapup Then
-							Dim tmp As New Struct_Activity() With {.ID = SpecialActivity.Screensaver, .AllowCalls = False, .AutomaticRelease = False}
-							API.SendMessage(New MSG_Agent_Activity() With {.AgentID = API.Agent.ID, .ActivityState = True, .ActivityType = tmp})
+							Dim screensaverActivity As New Struct_Activity() With {.ID = SpecialActivity.Screensaver, .AllowCalls = False, .AutomaticRelease = False}
+							API.SendMessage(New MSG_Agent_Activity() With {.AgentID = API.Agent.ID, .ActivityState = True, .ActivityType = screensaverActivity})
 						End If
 					Else
 						If API.Agent.ActivityType IsNot Nothing AndAlso API.Agent.ActivityType.ID = SpecialActivity.Screensaver Then
