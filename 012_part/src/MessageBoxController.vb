@@ -23,7 +23,7 @@ Public Class MessageBoxController
     ''' A line above the text, localized.
     ''' </summary>
     Public Function AddHeader(ByVal Header As Object) As MessageBoxController
-        Me.Header = Localizer.Localize(CStr(Header.ToString()))
+        Me.Header = Localizer.Localize(Header.ToString())
         Return Me
     End Function
 
