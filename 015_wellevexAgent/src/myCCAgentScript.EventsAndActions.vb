@@ -395,7 +395,7 @@ Public Class myCCAgentScript
         ' Nothing in a comparison is the default value of the compared type, zero for a
         ' TimeSpan. The terminate request is therefore sent only when a positive dynamic
         ' wrapup span remains. Otherwise the call is only traced.
-        If CType(_api.Agent, VellaTo.GeneralDefinitions.Struct_Agent).WrapupTillTimeSpan > Nothing Then
+        If _api.Agent.WrapupTillTimeSpan > Nothing Then
             _api.Request_TerminateDynamicWrapup()
         End If
     End Sub
@@ -405,7 +405,7 @@ Public Class myCCAgentScript
         trace.Info("Wrapup state:", State)
         ' No-op when the agent is already in the requested wrapup state, so repeated calls
         ' send nothing.
-        If CType(_api.Agent, VellaTo.GeneralDefinitions.Struct_Agent).Wrapup = State Then
+        If _api.Agent.Wrapup = State Then
             Return
         Else
             ' Entering wrapup only requests permission and does not set the state. Leaving
@@ -475,7 +475,7 @@ Public Class myCCAgentScript
         ' The line is dialed before it is added to the agent's Lines. AddOrUpdate then
         ' registers or refreshes the line that has already been dialed.
         L.DialTo(Number, AgentACD, myLanguage)
-        CType(_api.Agent, VellaTo.GeneralDefinitions.Struct_Agent).Lines.AddOrUpdate(L)
+        _api.Agent.Lines.AddOrUpdate(L)
     End Sub
 
     ''' <summary>
@@ -523,7 +523,7 @@ Public Class myCCAgentScript
             ' Every request gets a fresh GUID as its channel ID, so two requests never share
             ' one, even with identical subject and recipient.
             Dim manualConversation As New VellaTo.AgentMessaging.MSG_Agent_TryCreateManualConversation With {
-                .AgentID = CType(_api.Agent, VellaTo.GeneralDefinitions.Struct_Agent).ID,
+                .AgentID = _api.Agent.ID,
                 .Language = myLanguage,
                 .Skill = myskill,
                 .Recipient = [To],
