@@ -174,7 +174,7 @@ Public Class ExpressionTable
     Public Property TraceHeader As String = "WBData Table "
     Public Overridable ReadOnly Property TraceString As String
         Get
-            Return Trace.CreateString(GeneralFunctions.DataTableToString(DirectCast(Me, DataTable), TraceHeader))
+            Return Trace.CreateString(GeneralFunctions.DataTableToString(Me, TraceHeader))
         End Get
     End Property
     Public Overridable ReadOnly Property ColumnFormulaTraceString As String
