@@ -1076,7 +1076,7 @@ Public Class Swyx_PhoneManager
                     Dim TargetLine As BasePhoneManagerLine = Lines.TryGetValue(GUID)
 
                     If TargetLine IsNot Nothing Then
-                        TargetLine.ChannelState = CType(NewLineState, SwyxWareRelated.ChannelState)
+                        TargetLine.ChannelState = NewLineState
                         RaiseLineStateChangedEvent(TargetLine)
                     End If
 
