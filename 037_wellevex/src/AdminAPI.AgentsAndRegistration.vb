@@ -206,7 +206,7 @@ Partial Public Class AdminAPI
                         ' throwing.
                         r.UserName = a?.Name
                     ElseIf r.ReportType = ReportType.Supervisor Then
-                        Dim a = CType(Me.Agents.TryGetValue(r.OwnerID), Struct_Agent)
+                        Dim a = Me.Agents.TryGetValue(r.OwnerID)
                         r.UserName = a?.Name
                     End If
                 End If
@@ -295,7 +295,7 @@ Partial Public Class AdminAPI
         ' The lookup is keyed by the ID as a string. Files are stored only on an agent that is
         ' already known.
         If Agents.ContainsKey(Message.ID.ToString) Then
-            CType(Me.Agents.TryGetValue(Message.ID.ToString), Struct_Agent).GreetingAudioFiles = Message.InboundGreetingAudioFiles
+            Me.Agents.TryGetValue(Message.ID.ToString).GreetingAudioFiles = Message.InboundGreetingAudioFiles
         End If
 
         ' The event is raised even for an unknown agent. In that case its Agent may be Nothing.

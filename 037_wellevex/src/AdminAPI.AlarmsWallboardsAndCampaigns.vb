@@ -410,7 +410,7 @@ Partial Public Class AdminAPI
         If Campaigns.ContainsKey(Message.SkillID.ToString) Then
             ' If EffectiveOverdial is fractional, CInt rounds to the nearest integer and sends
             ' halves to the even neighbour. So 2.5 becomes 2 and 3.5 becomes 4.
-            CType(Campaigns.TryGetValue(Message.SkillID.ToString), VellaTo.GeneralDefinitions.Struct_Campaign).OverdialFactor = CInt(Message.EffectiveOverdial)
+            Campaigns.TryGetValue(Message.SkillID.ToString).OverdialFactor = CInt(Message.EffectiveOverdial)
         End If
     End Sub
     Public Sub HandleMessage(Message As VellaTo.CampaignMessaging.MSG_Campaign_CachedData)
@@ -418,8 +418,8 @@ Partial Public Class AdminAPI
             ' Both counters are written before the event fires. The event carries no data, so
             ' listeners must read the updated values back from Campaigns. It fires only when the
             ' campaign is held locally.
-            CType(Campaigns.TryGetValue(Message.SkillID.ToString), Client.GeneralDefinitions.DisplayCampaign).CachedNewContacts = Message.CachedNew
-            CType(Campaigns.TryGetValue(Message.SkillID.ToString), Client.GeneralDefinitions.DisplayCampaign).CachedRedialContacts = Message.CachedRedialers
+            Campaigns.TryGetValue(Message.SkillID.ToString).CachedNewContacts = Message.CachedNew
+            Campaigns.TryGetValue(Message.SkillID.ToString).CachedRedialContacts = Message.CachedRedialers
             RaiseEvent CampaignCacheUpdateReceived(Me, New EventArgs)
         End If
     End Sub
