@@ -19,8 +19,7 @@ Public Class ColumnExpressionParser(Of TParameter)
             Compile()
             If ResultType IsNot Nothing AndAlso LambdaExpression IsNot Nothing Then
                 Dim EvaluatorType As Type = GetType(ColumnExpressionEvaluator(Of ,)).MakeGenericType(New Type() {GetType(TParameter), ResultType})
-                Dim Evaluator As Object = Activator.CreateInstance(EvaluatorType, New Object() {LambdaExpression})
-                Return Evaluator
+                Return Activator.CreateInstance(EvaluatorType, New Object() {LambdaExpression})
             End If
         Catch ex As Exception
             _ErrorString = ex.ToString
