@@ -147,8 +147,7 @@ Public Class SwyxPhoneManagerLine
                 ' nonzero id is seen.
                 If SwyxLine.DispCallId > 0 AndAlso CStr(SwyxLine.DispCallId) <> _conversationID Then
                     _conversationID = CStr(SwyxLine.DispCallId)
-                    Dim retConvId As String = _conversationID
-                    Return retConvId
+                    Return _conversationID
                 Else
                     Return _conversationID
                 End If
