@@ -101,8 +101,7 @@ Public Module PhoneManagerHelpers
         Try
             Dim arr As Byte() = BitConverter.GetBytes(Value)
             Dim raw As Byte = arr(1)
-            Dim result As Integer = CByte(raw >> 2)
-            Return result
+            Return CByte(raw >> 2)
         Catch ex As Exception
             trace.[Error](ex)
         End Try
