@@ -413,11 +413,11 @@ Public Class iCalendarCustomFieldExchanger(Of T As Class)
         Dim fullTagName As String = Me.GetFullPropertyName("DataTag")
         ' Serialize returns Nothing for Nothing data. The check below then adds no property, so
         ' appointments without data export no DataTag.
-        Dim rv = Serialize(Of T)(data)
+        Dim serializedData = Serialize(Of T)(data)
         If Not data Is Nothing Then
             ' Two lowercase hex digits per byte. For example, bytes 0A FF become "0aff".
-            Dim st = byteToString(rv)
-            Dim customProp As DevExpress.XtraScheduler.iCalendar.Components.CustomProperty = New DevExpress.XtraScheduler.iCalendar.Components.CustomProperty(fullTagName, st)
+            Dim hexData = byteToString(serializedData)
+            Dim customProp As DevExpress.XtraScheduler.iCalendar.Components.CustomProperty = New DevExpress.XtraScheduler.iCalendar.Components.CustomProperty(fullTagName, hexData)
             customProperties.Add(customProp)
         End If
     End Sub
