@@ -200,9 +200,9 @@ Partial Public Class Agent
                             BTN_Record.Enabled = False
                             BTN_Record_Statusbar.Glyph = FormHelper.IconsManager.GetImage(ControlTypes.Recording, ControlState.RED, IconSize.Small)
                         Else
-                            Dim tmpRecordingState As VellaTo.RecordingState = API.GetRecordingState()
+                            Dim currentRecordingState As VellaTo.RecordingState = API.GetRecordingState()
                             ' A state not listed here leaves the button exactly as it was before.
-                            Select Case tmpRecordingState
+                            Select Case currentRecordingState
                                 Case VellaTo.RecordingState.RecordingPossible
                                     'set button to be clickable and not changed
                                     BTN_Record.Enabled = True
