@@ -86,7 +86,7 @@ Partial Public Class Agent
 			' preview-dialable, and for presenting ones that are.
 			If (Conversation.State = ConversationState.Alerting AndAlso Not Conversation.IsPreviewDialableCall) Or Conversation.State = ConversationState.OnHold Or (Conversation.State = ConversationState.Presenting And Conversation.IsPreviewDialableCall) Or Conversation.State = ConversationState.Waiting Then
 				Me.InvokeIfRequired(Sub()
-					SetEnteringConversatioPopMenu(Conversation)
+					SetEnteringConversationPopMenu(Conversation)
 				End Sub)
 			End If
 		End If

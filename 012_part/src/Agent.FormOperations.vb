@@ -99,7 +99,7 @@ Partial Public Class Agent
     ''' Building the Alertcontrol Window for the New incomming Conversation
     ''' </summary>
     ''' <param name="co"></param>
-    Private Sub SetEnteringConversatioPopMenu(co As Struct_Conversation)
+    Private Sub SetEnteringConversationPopMenu(co As Struct_Conversation)
         Try
             If co.ACD IsNot Nothing Then
                 ' The signalling and alerting times are in seconds and AutoFormDelay is in

@@ -300,7 +300,7 @@ Partial Public Class Agent
                     trace.Error(ex)
                 Finally
                     ' Runs on success and on both error paths, so the supertip is always rebuilt.
-                    CreateSuperTip_SoftphoneoftphoneState()
+                    CreateSuperTip_SoftphoneState()
                 End Try
             End Sub
         )

@@ -648,7 +648,7 @@ Partial Public Class Agent
 
     End Sub
 
-    Private Sub CreateSuperTip_SoftphoneoftphoneState()
+    Private Sub CreateSuperTip_SoftphoneState()
         Me.InvokeIfRequired(
             Sub()
                 If ICON_SoftphoneState_Statusbar.SuperTip Is Nothing Then
@@ -744,7 +744,7 @@ Partial Public Class Agent
                     CreateSuperTip_LogoffButton()
                     CreateSuperTip_SupervisorIndicator()
                     CreateSuperTip_FindeModule()
-                    CreateSuperTip_SoftphoneoftphoneState()
+                    CreateSuperTip_SoftphoneState()
                     CreateSuperTip_ServerState()
 
                 Catch ex As Exception
