@@ -133,44 +133,44 @@ Public Class PerformanceIndicatorData
             ' Keys match case-insensitively, so a formula may write "inboundcalls" or
             ' "InboundCalls". Two keys that differ only in case would make Add throw
             ' ArgumentException and fail the whole getter.
-            Dim _d As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+            Dim symbolTable As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
             ' "Contacts" and "Conversations" are two names for the same collection, so a formula
             ' using either one sees identical items.
-            _d.Add("Contacts", Me.Conversations)
-            _d.Add("Conversations", Me.Conversations)
-            _d.Add("PhoneCalls", Me.PhoneCalls)
-            _d.Add("InboundCalls", Me.InboundCalls)
-            _d.Add("OutboundCalls", Me.OutboundCalls)
+            symbolTable.Add("Contacts", Me.Conversations)
+            symbolTable.Add("Conversations", Me.Conversations)
+            symbolTable.Add("PhoneCalls", Me.PhoneCalls)
+            symbolTable.Add("InboundCalls", Me.InboundCalls)
+            symbolTable.Add("OutboundCalls", Me.OutboundCalls)
 
-            _d.Add("EMails", Me.EMails)
-            _d.Add("InboundEMails", Me.InboundEMails)
-            _d.Add("OutboundEMails", Me.OutboundEMails)
+            symbolTable.Add("EMails", Me.EMails)
+            symbolTable.Add("InboundEMails", Me.InboundEMails)
+            symbolTable.Add("OutboundEMails", Me.OutboundEMails)
 
-            _d.Add("Faxes", Me.Faxes)
-            _d.Add("InboundFaxes", Me.InboundFaxes)
-            _d.Add("OutboundFaxes", Me.OutboundFaxes)
+            symbolTable.Add("Faxes", Me.Faxes)
+            symbolTable.Add("InboundFaxes", Me.InboundFaxes)
+            symbolTable.Add("OutboundFaxes", Me.OutboundFaxes)
 
-            _d.Add("WebChats", Me.WebChats)
+            symbolTable.Add("WebChats", Me.WebChats)
 
-            _d.Add("Agents", Me.Agents)
-            _d.Add("Skills", Me.Skills)
-            _d.Add("SkillQualifications", Me.SkillQualifications)
-            _d.Add("Languages", Me.Languages)
-            _d.Add("LanguageQualifications", Me.LanguageQualifications)
+            symbolTable.Add("Agents", Me.Agents)
+            symbolTable.Add("Skills", Me.Skills)
+            symbolTable.Add("SkillQualifications", Me.SkillQualifications)
+            symbolTable.Add("Languages", Me.Languages)
+            symbolTable.Add("LanguageQualifications", Me.LanguageQualifications)
 
-            _d.Add("ACDs", Me.ACDs)
-            _d.Add("Campaigns", Me.Campaigns)
+            symbolTable.Add("ACDs", Me.ACDs)
+            symbolTable.Add("Campaigns", Me.Campaigns)
 
-            _d.Add("Alarms", Me.Alarms)
+            symbolTable.Add("Alarms", Me.Alarms)
 
             'Realtime Conversation Statistics
-            _d.Add("ConversationStatistics", Me.RealtimeConversationStatistics)
+            symbolTable.Add("ConversationStatistics", Me.RealtimeConversationStatistics)
 
             'Realtime Agent Statistics
-            _d.Add("AgentStatistics", Me.RealtimeAgentStatistics)
+            symbolTable.Add("AgentStatistics", Me.RealtimeAgentStatistics)
 
-            Return _d
+            Return symbolTable
         End Get
     End Property
 
