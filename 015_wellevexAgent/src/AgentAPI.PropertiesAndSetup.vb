@@ -83,12 +83,12 @@ Partial Public Class AgentAPI
     Private Sub DispatcherMessageReceived(sender As Object, e As DispatcherDataEventArgs)
 
         If Me.PhoneManager IsNot Nothing Then
-            Dim r As Long
-            If Long.TryParse(Me.PhoneManager.UserID, r) Then
+            Dim numericUserID As Long
+            If Long.TryParse(Me.PhoneManager.UserID, numericUserID) Then
                  ' ID is the phone manager's numeric UserID plus the dispatcher's offset, so
                  ' UserID "4021" with offset 100000 gives 104021. If UserID is not numeric, ID
                  ' keeps its previous value.
-                 Me.ID = r + e.Offset
+                 Me.ID = numericUserID + e.Offset
             End If
         End If
 
