@@ -498,16 +498,16 @@ Public Class TCPConnection
                 If (LastEndPoint Is Nothing) OrElse (LastEndPoint IsNot Socket.RemoteEndPoint) Then
                     If Socket IsNot Nothing AndAlso Socket.RemoteEndPoint IsNot Nothing Then
                         LastEndPoint = CType(Socket.RemoteEndPoint, System.Net.IPEndPoint)
-                        LastHosteName = System.Net.Dns.GetHostEntry(CType(Socket.RemoteEndPoint, System.Net.IPEndPoint).Address).HostName
+                        LastHostName = System.Net.Dns.GetHostEntry(CType(Socket.RemoteEndPoint, System.Net.IPEndPoint).Address).HostName
                     End If
                 End If
-                Return LastHosteName
+                Return LastHostName
             Catch ex As Exception
                 Try
                     If Socket IsNot Nothing AndAlso Socket.RemoteEndPoint IsNot Nothing Then
-                        LastHosteName = (CType(Socket.RemoteEndPoint, System.Net.IPEndPoint)).Address.ToString
+                        LastHostName = (CType(Socket.RemoteEndPoint, System.Net.IPEndPoint)).Address.ToString
                     End If
-                    Return LastHosteName
+                    Return LastHostName
                 Catch ex1 As Exception
                     Return "Localhost"
                 End Try
@@ -605,7 +605,7 @@ Public Class TCPConnection
     Private _IsConnecting As Boolean = False
     Private _SocketIsClosing As Boolean = False
     Private LastEndPoint As System.Net.IPEndPoint = Nothing
-    Private LastHosteName As String = "Localhost"
+    Private LastHostName As String = "Localhost"
 #End Region
 
 #Region "   Methods   "
