@@ -32,8 +32,7 @@ namespace CCLogger
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex2 = ex;
-                VellaTo.EventLogWriter.WriteEventLog(ex2.ToString(), VellaTo.EventLogWriter.LogSources.Logger, VellaTo.AlarmSystem.EventLogType.Error);
+                VellaTo.EventLogWriter.WriteEventLog(ex.ToString(), VellaTo.EventLogWriter.LogSources.Logger, VellaTo.AlarmSystem.EventLogType.Error);
                 ProjectData.ClearProjectError();
             }
 
@@ -53,8 +52,7 @@ namespace CCLogger
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex2 = ex;
-                VellaTo.EventLogWriter.WriteEventLog(ex2.ToString(), VellaTo.EventLogWriter.LogSources.Logger, VellaTo.AlarmSystem.EventLogType.Error);
+                VellaTo.EventLogWriter.WriteEventLog(ex.ToString(), VellaTo.EventLogWriter.LogSources.Logger, VellaTo.AlarmSystem.EventLogType.Error);
                 ProjectData.ClearProjectError();
             }
         }
@@ -74,8 +72,7 @@ namespace CCLogger
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex2 = ex;
-                VellaTo.EventLogWriter.WriteEventLog(ex2.ToString(), VellaTo.EventLogWriter.LogSources.Logger, VellaTo.AlarmSystem.EventLogType.Error);
+                VellaTo.EventLogWriter.WriteEventLog(ex.ToString(), VellaTo.EventLogWriter.LogSources.Logger, VellaTo.AlarmSystem.EventLogType.Error);
                 ProjectData.ClearProjectError();
             }
 

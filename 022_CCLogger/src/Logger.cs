@@ -205,7 +205,7 @@ namespace CCLogger
                     {
                         byte[] Msg = new byte[Message.Length - MessageWithoutHeader.Length - 1 - MessageHeaderSize + 1];
                         Buffer.BlockCopy(Message, MessageWithoutHeader.Length + MessageHeaderSize, Msg, 0, Msg.Length);
-                        Message = (byte[])Msg;
+                        Message = Msg;
                         if (Msg.Length >= MessageHeaderSize)
                             DataLengh = ReadDataLength(Msg);
                         else

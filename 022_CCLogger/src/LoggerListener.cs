@@ -88,8 +88,7 @@ namespace CCLogger
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var ex2 = ex;
-                EventLogWriter.WriteEventLog(ex2.ToString(),
+                EventLogWriter.WriteEventLog(ex.ToString(),
                     EventLogWriter.LogSources.CCLogger,
                     AlarmSystem.EventLogType.Error);
 
@@ -122,8 +121,7 @@ namespace CCLogger
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var ex2 = ex;
-                EventLogWriter.WriteEventLog(ex2.ToString(),
+                EventLogWriter.WriteEventLog(ex.ToString(),
                     EventLogWriter.LogSources.CCLogger,
                     AlarmSystem.EventLogType.Error);
 
@@ -160,8 +158,7 @@ namespace CCLogger
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                var ex2 = ex;
-                EventLogWriter.WriteEventLog(ex2.ToString(),
+                EventLogWriter.WriteEventLog(ex.ToString(),
                     EventLogWriter.LogSources.CCLogger,
                     AlarmSystem.EventLogType.Error);
 
@@ -179,8 +176,7 @@ namespace CCLogger
                 catch (Exception ex3)
                 {
                     ProjectData.SetProjectError(ex3);
-                    var ex4 = ex3;
-                    EventLogWriter.WriteEventLog(ex4.ToString(),
+                    EventLogWriter.WriteEventLog(ex3.ToString(),
                         EventLogWriter.LogSources.CCLogger,
                         AlarmSystem.EventLogType.Error);
 
@@ -228,9 +224,8 @@ namespace CCLogger
                 catch (Exception ex3)
                 {
                     ProjectData.SetProjectError(ex3);
-                    var ex4 = ex3;
                     EventLogWriter.WriteEventLog(
-                        ex4.ToString(),
+                        ex3.ToString(),
                         EventLogWriter.LogSources.CCLogger,
                         AlarmSystem.EventLogType.Error);
                     ProjectData.ClearProjectError();
