@@ -122,7 +122,7 @@ namespace CCLogger
                     iAsyncBytes = MySocket.EndReceive(ar, out iAsySocketError);
                     if (iAsyncBytes > 0)
                     {
-                        Message = (byte[])Microsoft.VisualBasic.CompilerServices.Utils.CopyArray(Message, new byte[Message.Length + iAsyncBytes - 1 + 1]);
+                        Message = (byte[])Microsoft.VisualBasic.CompilerServices.Utils.CopyArray(Message, new byte[Message.Length + iAsyncBytes]);
                         Buffer.BlockCopy(_MessageBuffer, 0, Message, Message.Length - iAsyncBytes, iAsyncBytes);
 
                         if (DataLengh == 0)
@@ -170,9 +170,8 @@ namespace CCLogger
         {
             byte[] LengthByte = new byte[4];
             Buffer.BlockCopy(arrBytes, 0, LengthByte, 0, LengthByte.Length);
-            var ReturnInt = BitConverter.ToInt32(LengthByte, 0);
-            // ReturnInt is the length from myContactCenterLib
-            return ReturnInt;
+            // The length from myContactCenterLib
+            return BitConverter.ToInt32(LengthByte, 0);
         }
 
         private int ReadDataLength(byte[] arrBytes)
@@ -196,14 +195,14 @@ namespace CCLogger
                 // Check if full data
                 if (Message.Length >= DataLengh + MessageHeaderSize)
                 {
-                    byte[] MessageWithoutHeader = new byte[DataLengh - 1 + 1];
+                    byte[] MessageWithoutHeader = new byte[DataLengh];
                     Buffer.BlockCopy(Message, MessageHeaderSize, MessageWithoutHeader, 0, MessageWithoutHeader.Length);
                     ReceiveMessage(MessageWithoutHeader);
                     // Determines what to rebuild the message variable as, if there is more data then construct it by
                     // taking out the data that has already been processed.
                     if (Message.Length > DataLengh + MessageHeaderSize)
                     {
-                        byte[] Msg = new byte[Message.Length - MessageWithoutHeader.Length - 1 - MessageHeaderSize + 1];
+                        byte[] Msg = new byte[Message.Length - MessageWithoutHeader.Length - MessageHeaderSize];
                         Buffer.BlockCopy(Message, MessageWithoutHeader.Length + MessageHeaderSize, Msg, 0, Msg.Length);
                         Message = Msg;
                         if (Msg.Length >= MessageHeaderSize)
