@@ -1062,8 +1062,7 @@ Public Module ACDAdminTasks
         Dim str As Stream = New MemoryStream()
         CheckACD.Business_Hours.ExportToICalendar(str)
         str.Position = 0
-        Dim calString As String = System.Text.Encoding.UTF8.GetString(CType(str, MemoryStream).ToArray())
-        Return calString
+        Return System.Text.Encoding.UTF8.GetString(CType(str, MemoryStream).ToArray())
     End Function
 
     ''' <summary>
@@ -1079,8 +1078,7 @@ Public Module ACDAdminTasks
         Dim str As Stream = New MemoryStream()
         CheckACD.Business_Hours.ExportToVCalendar(str)
         str.Position = 0
-        Dim calString As String = System.Text.Encoding.UTF8.GetString(CType(str, MemoryStream).ToArray())
-        Return calString
+        Return System.Text.Encoding.UTF8.GetString(CType(str, MemoryStream).ToArray())
     End Function
 
     ''' <summary>
@@ -1096,8 +1094,7 @@ Public Module ACDAdminTasks
         Dim str As Stream = New MemoryStream()
         effectiveHds.ExportToICalendar(str)
         str.Position = 0
-        Dim calString As String = System.Text.Encoding.UTF8.GetString(CType(str, MemoryStream).ToArray())
-        Return calString
+        Return System.Text.Encoding.UTF8.GetString(CType(str, MemoryStream).ToArray())
     End Function
 
     ''' <summary>
@@ -1111,8 +1108,7 @@ Public Module ACDAdminTasks
         Dim str As Stream = New MemoryStream
         effectiveHds.ExportToVCalendar(str)
         str.Position = 0
-        Dim calString As String = Encoding.UTF8.GetString(CType(str, MemoryStream).ToArray())
-        Return calString
+        Return Encoding.UTF8.GetString(CType(str, MemoryStream).ToArray())
     End Function
 
     ''' <summary>

@@ -109,8 +109,7 @@ Public Module ConversationAdminTasks
         Try
             Dim conv As Conversation = Nothing
             If Conversations.TryGetValue(id, conv) Then
-                Dim res As WebChat = TryCast(conv, WebChat)
-                Return res
+                Return TryCast(conv, WebChat)
             End If
         Catch ex As Exception
             ServerTrace.Error(ex)
@@ -122,8 +121,7 @@ Public Module ConversationAdminTasks
         Try
             Dim conv As Conversation = Nothing
             If Conversations.TryGetValue(id, conv) Then
-                Dim res As WebCallBackCall = TryCast(conv, WebCallBackCall)
-                Return res
+                Return TryCast(conv, WebCallBackCall)
             End If
         Catch ex As Exception
             ServerTrace.Error(ex)

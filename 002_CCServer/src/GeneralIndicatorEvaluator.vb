@@ -23,8 +23,7 @@ Public MustInherit Class GeneralIndicatorEvaluator
                 ' For example, a ResultType of Integer builds GeneralIndicatorEvaluator(Of
                 ' Integer). A type that is not IComparable makes this throw.
                 Dim SpecificType = GetType(GeneralIndicatorEvaluator(Of )).MakeGenericType(Indicator.ResultType)
-                Dim Instance = CType(Activator.CreateInstance(SpecificType, Indicator), GeneralIndicatorEvaluator)
-                Return Instance
+                Return CType(Activator.CreateInstance(SpecificType, Indicator), GeneralIndicatorEvaluator)
             End If
         Catch ex As Exception
             Call New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.AlarmTraceFacility, wellevex.Tracing.TraceSwitches.AlarmTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion).Error(ex)

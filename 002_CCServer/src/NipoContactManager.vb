@@ -233,9 +233,7 @@ Public Class NipoContactManager
     End Function
 
     Public Overrides Function ToString() As String
-        Dim info As String = Campaign.ToString() & "-Cache"
-
-        Return info
+        Return Campaign.ToString() & "-Cache"
     End Function
 
 #Region "IDisposable Support"

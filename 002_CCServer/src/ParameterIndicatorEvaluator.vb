@@ -27,8 +27,7 @@ Public MustInherit Class ParameterIndicatorEvaluator(Of TParameter)
                 ' ParameterIndicatorEvaluator(Of Struct_Agent, Integer), constructed from the
                 ' indicator and the enumerable. Any failure returns Nothing.
                 Dim SpecificType = GetType(ParameterIndicatorEvaluator(Of ,)).MakeGenericType(GetType(TParameter), Indicator.ResultType)
-                Dim Instance = CType(Activator.CreateInstance(SpecificType, Indicator, Enumerable), ParameterIndicatorEvaluator(Of TParameter))
-                Return Instance
+                Return CType(Activator.CreateInstance(SpecificType, Indicator, Enumerable), ParameterIndicatorEvaluator(Of TParameter))
             End If
         Catch ex As Exception
             Call New wellevex.Tracing.Trace(wellevex.Tracing.TraceFacilities.AlarmTraceFacility, wellevex.Tracing.TraceSwitches.AlarmTraceSwitch, wellevex.Versioning.AssemblyChecker.GetAssemblyVersion).Error(ex)
