@@ -176,7 +176,7 @@ Public MustInherit Class TCPListener
 
                 ' The listener is taken from the async state, meaning the socket that issued
                 ' this accept.
-                V4Client = CType(V4Accepting.EndAccept(ar), Socket)
+                V4Client = V4Accepting.EndAccept(ar)
                 Trace.Info(Name, " New TCP connection [", V4Client.AddressFamily, "] detected for ", V4Client.RemoteEndPoint)
             Catch ex As Exception
                 Trace.Error(ex)
@@ -213,7 +213,7 @@ Public MustInherit Class TCPListener
 
                 ' The listener is taken from the async state, meaning the socket that issued
                 ' this accept.
-                V6Client = CType(V6Accepting.EndAccept(ar), Socket)
+                V6Client = V6Accepting.EndAccept(ar)
                 Trace.Info(Name, " New TCP connection [", V6Client.AddressFamily, "] detected for ", V6Client.RemoteEndPoint)
             Catch ex As Exception
                 Trace.Error(ex)
