@@ -39,7 +39,7 @@ Public Class WallboardTableControl
     ''' The field initializer does not run the TableType setter. ExprTable stays Nothing until
     ''' TableType is assigned.
     ''' </summary>
-    Private _tableType As GeneralEnums.TableType = CType(0, GeneralEnums.TableType)
+    Private _tableType As GeneralEnums.TableType = GeneralEnums.TableType.Undefined
     ''' <summary>
     ''' Grid layout bytes written by BeforeSerialization and read back by AfterDeserialization.
     ''' </summary>
