@@ -61,9 +61,7 @@ Module GlobalElements
         End Try
     End Sub
     Public Function IPAddress() As String
-        Dim tmp As String
-        tmp = Registry.GetString("Software\" & ProjectSpecifics.ProjectConstants.OEMPath() & "\Engine\Current\Options\", "IPAddress")
-        Return tmp
+        Return Registry.GetString("Software\" & ProjectSpecifics.ProjectConstants.OEMPath() & "\Engine\Current\Options\", "IPAddress")
     End Function
 
 End Module
