@@ -162,7 +162,7 @@ Partial Public Class Agent
     Public Sub Logon(agentLines As KeyedCollection(Of Line), version As wellevex.Versioning.VersionNumber, pbxServer As String)
         ' One timestamp is shared by line states, login time and the logon action so they all
         ' agree.
-        Dim SDQMLAst As DateTime = ServerTime.Now
+        Dim logonTime As DateTime = ServerTime.Now
 
         HasManualEffectiveLanguages = False
         HasManualEffectiveSkills = False
@@ -204,7 +204,7 @@ Partial Public Class Agent
                 Lines = agentLines
                 For Each l In Lines.Values
                     ' Each line keeps its state but is restamped with the logon time.
-                    l.SetState(l.Linestate, SDQMLAst)
+                    l.SetState(l.Linestate, logonTime)
                 Next
                 Trace.Verbose("Number of lines: ", Lines.Count)
 
@@ -212,7 +212,7 @@ Partial Public Class Agent
                 ' Actions left open from an earlier session are closed before the new LoginTime is
                 ' set.
                 AgentActionsWriter.AddMissingStopTimes(Me)
-                LoginTime = SDQMLAst
+                LoginTime = logonTime
                 Login = True
 
                 ' This runs after Login is set, so the idle check and broadcast see the agent as
@@ -225,12 +225,12 @@ Partial Public Class Agent
                     ' The client flag takes the configured logon wrap-up value before the activity
                     ' is stopped.
                     Me.Wrapup(ActionActivator.ByAgent) = GlobalElements.LogonWrapupState
-                    StopActivity(ActionActivator.ByAgent, SDQMLAst)
+                    StopActivity(ActionActivator.ByAgent, logonTime)
                 ElseIf GlobalElements.LogonToActivity IsNot Nothing Then
                     StartActivity(GlobalElements.LogonToActivity(), ActionActivator.ByAgent, ServerTime.Now)
                 Else
                     Me.Wrapup(ActionActivator.ByAgent) = False
-                    StopActivity(ActionActivator.ByAgent, SDQMLAst)
+                    StopActivity(ActionActivator.ByAgent, logonTime)
                 End If
 
                 Response_ServerData()
@@ -309,23 +309,23 @@ Partial Public Class Agent
 
     Public Sub CheckAndSetIdleState()
         Try
-            Dim SDIST As DateTime = ServerTime.Now
+            Dim idleStateTime As DateTime = ServerTime.Now
 
             ' An agent becomes idle only if not blocked by the client, not in an activity, past
             ' wrap-up, and available on at least one channel type.
             If Not Me.Wrapup(ActionActivator.ByAgent) AndAlso Not Activity AndAlso WrapupUntil < ServerTime.Now AndAlso IsAvailableForAtLeastOneChannelType() Then
                 Trace.Info("Agent becomes idle and can receive contacts")
-                SetIdle(True, SDIST)
+                SetIdle(True, idleStateTime)
             ElseIf Idle Then
                 ' The idle period from IdleStartTime to now is recorded before the agent leaves
                 ' idle.
-                GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.Idle, ActionActivator.ByAgent, IdleStartTime, SDIST))
+                GlobalElements.ActionWriter.WriteAgentAction(New AgentAction(Me, AgentActionType.Idle, ActionActivator.ByAgent, IdleStartTime, idleStateTime))
                 Trace.Info("Agent becomes busy and can not receive contacts")
-                SetIdle(False, SDIST)
+                SetIdle(False, idleStateTime)
             End If
 
             ' The idle state is broadcast on every call, even when it did not change.
-            Dim msg As New MSG_Agent_Idle With {.AgentID = ID, .ChangeTime = SDIST, .IdleState = Idle}
+            Dim msg As New MSG_Agent_Idle With {.AgentID = ID, .ChangeTime = idleStateTime, .IdleState = Idle}
             SendMessagesToAll.SendAll(msg)
 
         Catch ex As Exception
