@@ -265,7 +265,7 @@ Partial Public Class Agent
                 CType(conversation, Conversation).ConversationID = message.MessageId
                 ' Conversation ID, ID and initiating GUID all take the message's Message-Id,
                 ' so the ticket service and the conversation list share one key.
-                CType(conversation, EMailBase).ID = message.MessageId
+                conversation.ID = message.MessageId
                 conversation.InitiatingConversationGUID = conversation.ID
                 CType(conversation, Conversation).StartTime = TimeOfCreation
                 conversation.IsManuallyCreated = True
