@@ -324,7 +324,7 @@ Public Module SNMPAnswer
                                 Trace.Info("SNMP System OID requested: ", oidkey.Key.PadRight(15), OID)
                                 Select Case oidkey.Key
                                     Case "sysUpTime"
-                                        Dim Value2 As UInt32 = CInt(CType(wellevex.ServerTime.Now - ServerData.StartTime, TimeSpan).TotalMilliseconds / 10)
+                                        Dim Value2 As UInt32 = CInt((wellevex.ServerTime.Now - ServerData.StartTime).TotalMilliseconds / 10)
                                         vbColl.Add(OID, New SnmpSharpNet.TimeTicks(Value2))
                                     Case "sysDescr"
                                         vbColl.Add(OID, New SnmpSharpNet.OctetString(String.Format("My Contact Center [{0}]", ServerData.Version)))
