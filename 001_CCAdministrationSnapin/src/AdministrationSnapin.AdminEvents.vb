@@ -34,9 +34,9 @@ Partial Public Class AdministrationSnapin
     ''' Dispatches server notifications by the type of their event data. The lock only covers choosing the
     ''' case and queuing the work. Each queued item runs later on a thread-pool thread, after the
     ''' lock is released, so two pop-ups can be built at the same time.
-    ''' The login and admin error cases run from .4's Server_OnRegister and .8's Server_OnAdminErrorReceived;
+    ''' The login and admin error cases run from RegisterAndAgentRequests's Server_OnRegister and ServerEvents's Server_OnAdminErrorReceived;
     ''' the error form is built on the snap-in's thread, whose message loop shows it. The wrap-up,
-    ''' logoff, chat and synchronization events are handled in .4 and .8.
+    ''' logoff, chat and synchronization events are handled in RegisterAndAgentRequests and ServerEvents.
     ''' </summary>
     Private Sub ClsAdmin_AdminEvent(sender As Object, e As EventArgs) Handles API.CampaignExceptionReceived, API.PowerDialerInfoReceived, API.GeneralInfoReceived
         SyncLock OnAdminEventLockObject

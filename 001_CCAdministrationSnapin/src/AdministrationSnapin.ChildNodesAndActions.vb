@@ -6,7 +6,7 @@ Imports VellaTo.Permissions.Base
 
 Partial Public Class AdministrationSnapin
 
-    ' The node builders _CreateNodes calls, in the pattern of the builders in .5 to .7: a node is
+    ' The node builders _CreateNodes calls, in the pattern of the builders in CreateNodes, GlobalElementNodes and ReportingAndGDPRNodes: a node is
     ' added once under its parent with its view description (the list view and its control, the
     ' API in both tags); a later call renames it; without the permission it is removed and its
     ' fields are cleared.
@@ -292,8 +292,8 @@ End Class
 Partial Public Class AdministrationSnapin
 
     ''' <summary>
-    ''' Joins the handlers of .10, which show their forms and notices, to their events; like the
-    ''' handlers of .4 and .8 they run on the snap-in's thread.
+    ''' Joins the handlers of DatabaseAndAlarmEvents, which show their forms and notices, to their events; like the
+    ''' handlers of RegisterAndAgentRequests and ServerEvents they run on the snap-in's thread.
     ''' </summary>
     Private Sub JoinServerMessageHandlers()
         AddHandler API.StandbyLicensingErrorReceived, Sub(s, e) SnapIn.BeginInvokeIfRequired(Sub() API_StandbyLicensing(s, e))

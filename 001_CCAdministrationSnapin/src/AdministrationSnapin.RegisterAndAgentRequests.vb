@@ -247,7 +247,7 @@ Partial Public Class AdministrationSnapin
 #End Region
 
     ''' <summary>
-    ''' Registration runs in .9's Register case: RealRegister (which takes its form and splash
+    ''' Registration runs in AdminEvents's Register case: RealRegister (which takes its form and splash
     ''' screen work to the snap-in thread), then the culture, the help callback, the server time and
     ''' the trace heads.
     ''' </summary>

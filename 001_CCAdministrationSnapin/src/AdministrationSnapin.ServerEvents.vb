@@ -47,7 +47,7 @@ Partial Public Class AdministrationSnapin
             AdminTrace.Verbose("AdminErrorReceived: ", ErrorType.ToString, ", ", ErrorSeverity.ToString)
             SnapIn.BeginInvokeIfRequired(Sub()
                                              ' License errors are traced but show no error form
-                                             ' here. Every other error type opens .9's error form
+                                             ' here. Every other error type opens AdminEvents's error form
                                              ' with its details.
                                              If ErrorType = AdminErrorType.LicenseLimitSaveFailed Then
                                              Else
