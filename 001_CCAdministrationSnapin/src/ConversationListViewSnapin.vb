@@ -335,24 +335,24 @@ Public Class ConversationListViewSnapin
                     Dim [Dispatch] As Boolean = False
                     If conversation.ACD IsNot Nothing Then
                         If (conversation.ConversationType = ConversationType.InboundCall) Or (conversation.ConversationType = ConversationType.OutboundCall) Or (conversation.ConversationType = ConversationType.PredictiveDialer) Or (conversation.ConversationType = ConversationType.PreviewDialer) Or (conversation.ConversationType = ConversationType.OutboundCall) Or (conversation.ConversationType = ConversationType.InternalCall) Then
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.None Then Transfer = True
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.None Then [Dispatch] = True
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.Full Then Transfer = True
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.Full Then [Dispatch] = True
                         End If
                         If (conversation.ConversationType = ConversationType.InboundFax) Or (conversation.ConversationType = ConversationType.InboundEMail) Or (conversation.ConversationType = ConversationType.WebChat) Or (conversation.ConversationType = ConversationType.Consultation) Or (conversation.ConversationType = ConversationType.WebChat) Or (conversation.ConversationType = ConversationType.WebChat) Then
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.None Then Transfer = True
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.None Then [Dispatch] = True
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.Full Then Transfer = True
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(ACD_PermissionElement.Contact_Dispatching, conversation.ACD.ID) = Permission.Full Then [Dispatch] = True
                         End If
                     ElseIf conversation.Campaign IsNot Nothing Then
                         If (conversation.ConversationType = ConversationType.OutboundCall) Or (conversation.ConversationType = ConversationType.OutboundCall) Or (conversation.ConversationType = ConversationType.InboundFax) Or (conversation.ConversationType = ConversationType.InboundEMail) Then
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.Contact_Dispatching, conversation.Campaign.ID) = Permission.None Then Transfer = True
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.Contact_Dispatching, conversation.Campaign.ID) = Permission.Full Then Transfer = True
                             ' For campaign faxes this check is skipped, so Dispatch stays
                             ' False.
                             If conversation.ConversationType <> ConversationType.InboundFax Then
-                                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.Contact_Dispatching, conversation.Campaign.ID) = Permission.None Then [Dispatch] = True
+                                If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.Contact_Dispatching, conversation.Campaign.ID) = Permission.Full Then [Dispatch] = True
                             End If
                         End If
                         If conversation.ConversationType = ConversationType.DialIn Then
-                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.Contact_Dispatching, conversation.Campaign.ID) = Permission.None Then Transfer = True
+                            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(Campaign_PermissionElement.Contact_Dispatching, conversation.Campaign.ID) = Permission.Full Then Transfer = True
                         End If
                     Else
                         If AdminAPI.LoggedinAdministrator.IsRootAdmin = True Then
