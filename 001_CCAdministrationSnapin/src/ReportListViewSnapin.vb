@@ -107,7 +107,7 @@ Public Class ReportListViewSnapin
             Try
                 Dim RF As New ReportForm(SharedFunctions.Path)
                 With RF
-                    .Permission = Permission.Full
+                    .Permission = If(AdminAPI.LoggedinAdministrator.PermissionProfile.BestACDPermission(ACD_PermissionElement.Report) = Permission.Full Or AdminAPI.LoggedinAdministrator.PermissionProfile.BestCampaignPermission(Campaign_PermissionElement.Report) = Permission.Full, Permission.Full, Permission.Read)
                     .API = AdminAPI
                     .Report = Report
 
