@@ -170,6 +170,8 @@ Public Module UserManager
           sPass = CStr(rkSwyxSubKey.GetValue("Password"))
           rkSwyxSubKey.Close()
           rkSwyxSubKey = Nothing
+          ' Stored encrypted for the Windows user (DPAPI); a value stored in plain text before fails here and is returned as it is.
+          If Not String.IsNullOrEmpty(sPass) Then sPass = System.Text.Encoding.UTF8.GetString(System.Security.Cryptography.ProtectedData.Unprotect(Convert.FromBase64String(sPass), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser))
         End If
       Catch ex As Exception
         trace.Error(ex)
@@ -187,7 +189,7 @@ Public Module UserManager
                                 CreateSubKey("Options", Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
         If rkSky IsNot Nothing Then
           If Not String.IsNullOrEmpty(Value) Then
-            rkSky.SetValue("Password", Value, Microsoft.Win32.RegistryValueKind.String)
+            rkSky.SetValue("Password", Convert.ToBase64String(System.Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(Value), Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser)), Microsoft.Win32.RegistryValueKind.String)
             rkSky.Close()
           Else
             rkSky.SetValue("Password", String.Empty, Microsoft.Win32.RegistryValueKind.String)
