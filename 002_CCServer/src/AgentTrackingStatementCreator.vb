@@ -52,8 +52,8 @@ Public Class AgentTrackingStatementCreator
             'Then convert the console actions
             'burn conversation such as transfer and so on
             For Each action In Actions
-                ' updateAgentConversations deletes every row it reads, so this loop only sees rows
-                ' of this agent still left in OLDReportAgentTracking after it.
+                ' updateAgentConversations deletes every ChannelState row it reads, so this loop only
+                ' sees the other rows of this agent still left in OLDReportAgentTracking after it.
                 Try
                     AgentTrackingEntriedIds.Clear()
                     actualConversation = Nothing
@@ -231,7 +231,7 @@ Public Class AgentTrackingStatementCreator
 
     ''' <summary>
     ''' Groups an agent's rows by CallID, builds entries in start order, writes them and then
-    ''' deletes the rows read. A failing CallID is logged and skipped.
+    ''' deletes the ChannelState rows read. A failing CallID is logged and skipped.
     ''' </summary>
     Private Sub updateAgentConversations(AgentID As Long)
 
@@ -249,7 +249,9 @@ Public Class AgentTrackingStatementCreator
                     Dim result = command.Command.ExecuteReader
                     Dim currentEntry As AgentTrackingEntry = Nothing
                     Do While result.Read
-                        AgentTrackingEntriedIds.Add(getInteger(result("ID")))
+                        ' Rows whose Action is not a ChannelState name are not written in this pass,
+                        ' so they are kept for the per-action pass instead of being deleted below.
+                        If [Enum].TryParse(Of SwyxWareRelated.ChannelState)(getString(result("Action")), Nothing) Then AgentTrackingEntriedIds.Add(getInteger(result("ID")))
                         ' A new entry starts when the row has EventStarted set, when there is no
                         ' entry yet, or when its Action differs from the current entry. Any other
                         ' row only widens the current entry. With no current entry the left side
