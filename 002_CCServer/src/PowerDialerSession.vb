@@ -1748,10 +1748,10 @@ Public Class PowerDialerSession
                     Me.CustomerData.RedialTime = wellevex.ServerTime.Now.AddSeconds(Me.Campaign.RedialTimeAtAbandon)
                 End If
             Else
-                ' The timeout counts from the start of alerting. Example: alerting from 10:00:00,
-                ' now 10:00:45 and MaxAlertingTime 40 gives 45 >= 40, so the flag is true and
-                ' NoDialing is stored below.
-                Me.AlertingTimeoutReached = (wellevex.ServerTime.Now - Me.CustomerLine_AlertingStartTime).TotalSeconds >= Me.Campaign.MaxAlertingTime
+                ' The timeout counts the alerting time already booked on the call plus any alerting
+                ' still running. Example: alerting from 10:00:00 to 10:00:45 and MaxAlertingTime 40
+                ' gives 45 >= 40, so the flag is true and NoDialing is stored below.
+                Me.AlertingTimeoutReached = (If(Me.PhoneCall Is Nothing, TimeSpan.Zero, Me.PhoneCall.CustomerLine_AlertingTime) + If(Me.CustomerLine_AlertingStartTime > Nothing, wellevex.ServerTime.Now - Me.CustomerLine_AlertingStartTime, TimeSpan.Zero)).TotalSeconds >= Me.Campaign.MaxAlertingTime
                 ' A call last set to Interruption (customer line Knocking) is stored as
                 ' Interruption, with the redial delay for a secondary call.
                 If (Not Me.PhoneCall Is Nothing) AndAlso Me.PhoneCall.State = ConversationState.Interruption Then
