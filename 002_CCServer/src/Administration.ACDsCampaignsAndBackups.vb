@@ -410,6 +410,7 @@ Partial Public Class Administration
             Dim SQLConnect As New SqlConnection(SQLConnectionString)
             Dim SQLBuilder As New SqlConnectionStringBuilder(SQLConnectionString)
             Dim SQLCommand As SqlCommand = New SqlCommand()
+            Dim PortsClosed As Boolean = False
             Try
                 AdminTrace.Info("Restoring Backup ", FileName)
                 ' The name is checked before the ports close and before any SQL runs. A rejected
@@ -417,6 +418,7 @@ Partial Public Class Administration
                 FileName = GetBackupFilePath(FileName)
 
                 ClosePorts(UnregisterReason.RestoringBackup)
+                PortsClosed = True
 
                 ' No limit, for the same reason as the backup: a restore can take longer than the
                 ' default 30 seconds.
@@ -478,6 +480,9 @@ Partial Public Class Administration
                     SQLCommand.ExecuteNonQuery()
                 Catch ex2 As Exception
                 End Try
+                ' The ports closed above open again, so a failed restore does not keep the
+                ' clients out.
+                If PortsClosed Then TCPListeners.OpenPorts()
 
                 AdminTrace.Error(TraceHead, ex)
             End Try
