@@ -271,12 +271,11 @@ Partial Public Class AdminAPI
 
                                 Else
 
-                                    ' A PredictiveCall qualification sets the flag with no permission
-                                    ' check; PreviewCall also needs
+                                    ' A campaign qualification (PredictiveCall or PreviewCall) counts
+                                    ' only if the administrator also has
                                     ' Agent_AdminTheCampaignsToBeProcessed allowed on the skill.
-                                    If SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.PredictiveCall) OrElse
-                                        (SkillQualificationEntry.IsQualified(VellaTo.GeneralEnums.SkillQualificationType.PreviewCall) And
-                                        LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.Campaign_PermissionElement.Agent_AdminTheCampaignsToBeProcessed, SkillQualificationEntry.SkillID) = VellaTo.Permissions.Base.Permission.Full) Then
+                                    If SkillQualificationEntry.HasAnyCampaignQualification() And
+                                        LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.Campaign_PermissionElement.Agent_AdminTheCampaignsToBeProcessed, SkillQualificationEntry.SkillID) = VellaTo.Permissions.Base.Permission.Full Then
 
                                         flag = True
 
