@@ -107,6 +107,8 @@ Partial Public Class ReportPrintPreviewControl
                             For Each v As Long In param.Value
                                 CType(r, ReportMultiValueParameter(Of Long)).Value.Add(v)
                             Next
+                        Else
+                            r = New ReportMultiValueParameter(Of String)
                         End If
                         r.Name = param.Name
                         r.Description = param.Description
@@ -275,7 +277,7 @@ Partial Public Class ReportPrintPreviewControl
         RaiseEvent ReportSaved(Me, New System.EventArgs)
     End Sub
 
-    Private Sub SaveReportBarButtonItem_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs)
+    Private Sub SaveReportBarButtonItem_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles SaveReportBarButtonItem.ItemClick
 
         SaveReport()
 
