@@ -302,9 +302,9 @@ Public Class AdministratorForm
     End Sub
     Private Sub _ApplyProfile()
         Try
-            ' If the logged-in administrator has SystemDenied for this element, the form is left
+            ' If the logged-in administrator has full rights for this element, the form is left
             ' as created; otherwise every control takes that permission.
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission = VellaTo.Permissions.Base.Permission.None Then
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission = VellaTo.Permissions.Base.Permission.Full Then
                 Return
             End If
             CTRHelpers.SetControlState(Me, Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission)
