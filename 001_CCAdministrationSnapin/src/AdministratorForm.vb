@@ -221,6 +221,7 @@ Public Class AdministratorForm
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
