@@ -42,10 +42,10 @@ Public Class ContactClassFilterForm
     Private Sub _ApplyProfile()
         Try
 
-            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill_Configuration) = VellaTo.Permissions.Base.Permission.None Then Exit Sub
+            If AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill_Configuration) = VellaTo.Permissions.Base.Permission.Full Then Exit Sub
 
             ' Applies the Skill permission to every control, then re-enables Cancel so the form
-            ' can always be closed. NotAllowed returns early and leaves control states untouched.
+            ' can always be closed. Full rights return early and leave control states untouched.
             CTRHelpers.SetControlState(Me, AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Skill_Configuration).Permission)
             BTNCancel.Enabled = True
 
