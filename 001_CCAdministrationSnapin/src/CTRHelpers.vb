@@ -7,7 +7,7 @@ Imports CCAdministrationShared.SharedFunctions
 Public Module CTRHelpers
 
     ''' <summary>
-    ''' USE enables and shows, NONE shows disabled, REMOVED hides. Child controls get the same state
+    ''' Full enables and shows, Read shows disabled, None hides. Child controls get the same state
     ''' recursively.
     ''' </summary>
     Public Sub SetControlState(ByVal Control As Control, ByVal State As Permission)
@@ -16,8 +16,9 @@ Public Module CTRHelpers
             If Control Is Nothing Then Return
 
             ' Exact type checks, except direct XtraForm subclasses. Listed types other than
-            ' ComboBoxEdit are left unchanged, and their children are not visited. Subclasses of
-            ' listed types take this branch.
+            ' ComboBoxEdit are left unchanged; of these only tab pages, tab controls, group controls
+            ' and forms pass the state on to their children. Subclasses of listed types take this
+            ' branch.
             If Not Control.GetType Is GetType(XtraTabPage) And _
                Not Control.GetType Is GetType(XtraTabControl) And _
                Not Control.GetType Is GetType(GroupControl) And _
@@ -35,7 +36,7 @@ Public Module CTRHelpers
                     Case Permission.Full
                         Control.Enabled = True
                         Control.Visible = True
-                    Case Permission.NONE
+                    Case Permission.Read
                         Control.Enabled = False
                         Control.Visible = True
                     Case Permission.None
@@ -53,13 +54,19 @@ Public Module CTRHelpers
                     Case Permission.Full
                         DirectCast(Control, ComboBoxEdit).ReadOnly = False
                         DirectCast(Control, ComboBoxEdit).Visible = True
-                    Case Permission.NONE
+                    Case Permission.Read
                         DirectCast(Control, ComboBoxEdit).ReadOnly = True
                         DirectCast(Control, ComboBoxEdit).Visible = True
                     Case Permission.None
                         DirectCast(Control, ComboBoxEdit).ReadOnly = True
                         DirectCast(Control, ComboBoxEdit).Visible = False
                 End Select
+
+            ElseIf TypeOf Control Is XtraTabPage Or TypeOf Control Is XtraTabControl Or TypeOf Control Is GroupControl Or TypeOf Control Is XtraForm Then
+
+                For Each ctr As Control In Control.Controls
+                    SetControlState(ctr, State)
+                Next
 
             End If
 
