@@ -305,12 +305,11 @@ Public Class AdministratorForm
         Try
             ' If the logged-in administrator has full rights for this element, the form is left
             ' as created; otherwise every control takes that permission.
-            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission = VellaTo.Permissions.Base.Permission.Full Then
-                Return
+            If Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission <> VellaTo.Permissions.Base.Permission.Full Then
+                CTRHelpers.SetControlState(Me, Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission)
             End If
-            CTRHelpers.SetControlState(Me, Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission)
             ' When the logged-in administrator edits their own record, passwords, language, Save
-            ' and Cancel are set to SystemDenied.
+            ' and Cancel are hidden (None).
             If Me.AdminAPI.LoggedinAdministrator.ID = Me.Administrator.ID Then
                 'The logged In manager is configuring his own access profile
                 'Disable AdministratorPermisions
@@ -322,7 +321,8 @@ Public Class AdministratorForm
                 CTRHelpers.SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.None)
                 CTRHelpers.SetControlState(Me.CultureLBL, VellaTo.Permissions.Base.Permission.None)
                 CTRHelpers.SetControlState(Me.CultureCB, VellaTo.Permissions.Base.Permission.None)
-            Else
+            ElseIf Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission = VellaTo.Permissions.Base.Permission.Full Then
+                ' Only full rights offer Save on another administrator's record.
                 CTRHelpers.SetControlState(Me.BTNSave, VellaTo.Permissions.Base.Permission.Full)
                 CTRHelpers.SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.None)
             End If
