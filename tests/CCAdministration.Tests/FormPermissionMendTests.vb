@@ -46,4 +46,44 @@ Public Class FormPermissionMendTests
                 Assert.False(ConsoleHostTests.Pump(Function() form.IsDisposed OrElse Not form.Visible, 10), "the form closed though nothing was saved")
             End Sub)
     End Sub
+
+    ''' <summary>
+    ''' An administrator who may only read contact classes opens a new one from the list's menu:
+    ''' the name field on the data tab stays locked.
+    ''' </summary>
+    <Fact>
+    Public Sub AReadOnlyAdministratorCannotEditAContactClass()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                ReadOnlyFor(serverNode, VellaTo.Permissions.Base.General_PermissionElement.ContactClass_Configuration)
+                Dim form = ConsoleFormTests.Open(Of CCAdministrationSnapin.ContactClassForm)(window, serverNode, "ContactClasses", Nothing, "Add")
+                Dim name = form.Controls.Find("NameValue", True).Single()
+                Assert.True(ConsoleHostTests.Pump(Function() Not name.Enabled, 5), "the name field is editable for a read-only administrator")
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' An administrator who may only read administrators adds a new one from the list's menu: the
+    ''' form offers no Save.
+    ''' </summary>
+    <Fact>
+    Public Sub AReadOnlyAdministratorCannotSaveANewAdministrator()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                ReadOnlyFor(serverNode, VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration)
+                Dim form = ConsoleFormTests.Open(Of CCAdministrationSnapin.AdministratorForm)(window, serverNode, "Administrators", ServerDatabase.AdministratorName, "ADD")
+                Dim save = form.Controls.Find("BTNSave", True).Single()
+                Assert.True(ConsoleHostTests.Pump(Function() Not save.Enabled, 5), "Save is offered to a read-only administrator")
+            End Sub)
+    End Sub
+
+    ''' <summary>The logged-in administrator's profile, made non-root, reads only the element.</summary>
+    Private Shared Sub ReadOnlyFor(serverNode As Windows.Forms.TreeNode, element As VellaTo.Permissions.Base.General_PermissionElement)
+        Dim node = DirectCast(serverNode.Tag, CCAdministrationSnapin.AdministrationSnapin)
+        Dim api = CType(node.GetType().GetField("_API", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(node), wellevex.AdminAPI)
+        Dim permissions = New VellaTo.Permissions.PermissionSet(Of VellaTo.Permissions.Base.General_PermissionElement)
+        permissions.Add(element, VellaTo.Permissions.Base.Permission.Read)
+        api.LoggedinAdministrator.PermissionProfile.IsRoot = False
+        api.LoggedinAdministrator.PermissionProfile.Add(permissions)
+    End Sub
 End Class
