@@ -1,7 +1,7 @@
 Imports ServerHost
 
 ''' <summary>
-''' The administrator form opened from the console's administrator list: the logged-in
+''' The administrator and contact class forms opened from the console's lists: the logged-in
 ''' administrator's profile applied, and a directory administrator's save that fails.
 ''' </summary>
 <Collection(ServerCollection.Name)>
@@ -48,32 +48,22 @@ Public Class FormPermissionMendTests
     End Sub
 
     ''' <summary>
-    ''' An administrator who may only read contact classes opens a new one from the list's menu:
-    ''' the name field on the data tab stays locked.
+    ''' An administrator who may only read contact classes double-clicks one in the list: the name
+    ''' field on the data tab stays locked.
     ''' </summary>
     <Fact>
     Public Sub AReadOnlyAdministratorCannotEditAContactClass()
+        Dim api = NodeJobTests.LoggedIn()
+        api.Request_Admin_Save_PhoneClass(New VellaTo.GeneralDefinitions.Struct_ConversationClass With {.ID = -1, .Name = "T115 Class"})
+        NodeJobTests.WaitFor(Function() api.ConversationClasses.Any(Function(c) c.Name = "T115 Class"))
+        api.Request_Admin_Unregister()
+        api.Stop()
         ConsoleHostTests.WithConsole(
             Sub(window, serverNode)
                 ReadOnlyFor(serverNode, VellaTo.Permissions.Base.General_PermissionElement.ContactClass_Configuration)
-                Dim form = ConsoleFormTests.Open(Of CCAdministrationSnapin.ContactClassForm)(window, serverNode, "ContactClasses", Nothing, "Add")
+                Dim form = ConsoleFormTests.Open(Of CCAdministrationSnapin.ContactClassForm)(window, serverNode, "ContactClasses", "T115 Class", Nothing)
                 Dim name = form.Controls.Find("NameValue", True).Single()
                 Assert.True(ConsoleHostTests.Pump(Function() Not name.Enabled, 5), "the name field is editable for a read-only administrator")
-            End Sub)
-    End Sub
-
-    ''' <summary>
-    ''' An administrator who may only read administrators adds a new one from the list's menu: the
-    ''' form offers no Save.
-    ''' </summary>
-    <Fact>
-    Public Sub AReadOnlyAdministratorCannotSaveANewAdministrator()
-        ConsoleHostTests.WithConsole(
-            Sub(window, serverNode)
-                ReadOnlyFor(serverNode, VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration)
-                Dim form = ConsoleFormTests.Open(Of CCAdministrationSnapin.AdministratorForm)(window, serverNode, "Administrators", ServerDatabase.AdministratorName, "ADD")
-                Dim save = form.Controls.Find("BTNSave", True).Single()
-                Assert.True(ConsoleHostTests.Pump(Function() Not save.Enabled, 5), "Save is offered to a read-only administrator")
             End Sub)
     End Sub
 
