@@ -84,7 +84,7 @@ Public Module SNMPAnswer
                         .Pdu.SetVbList(vbColl)
                         .Pdu.ErrorIndex = 0
                     Else
-                        .Pdu.ErrorIndex = 14 'reportGeneralError
+                        .Pdu.ErrorStatus = 5 'reportGeneralError
                     End If
                 Else
                     If SystemOIDs.Count > 0 AndAlso SystemOIDs.Values.Contains(OID) Then
@@ -94,7 +94,7 @@ Public Module SNMPAnswer
                             .Pdu.SetVbList(vbColl)
                             .Pdu.ErrorIndex = 0
                         Else
-                            .Pdu.ErrorIndex = 14 'reportGeneralError
+                            .Pdu.ErrorStatus = 5 'reportGeneralError
                         End If
                     Else
                         .Pdu.ErrorStatus = 2 'noSuchName
@@ -116,7 +116,7 @@ Public Module SNMPAnswer
                 .Community.Set(ServerData.SNMPComunity)
                 .Pdu.Set(New SnmpSharpNet.Pdu(PduType.Response))
                 .Pdu.Type = PduType.Response
-                .Pdu.ErrorIndex = 14 'reportGeneralError
+                .Pdu.ErrorStatus = 5 'reportGeneralError
                 .Pdu.RequestId = RequestID
             End With
             Trace.Info("Response: ", response)
@@ -198,7 +198,7 @@ Public Module SNMPAnswer
                         .Pdu.SetVbList(vbColl)
                         .Pdu.ErrorIndex = 0
                     Else
-                        .Pdu.ErrorIndex = 14 'reportGeneralError
+                        .Pdu.ErrorStatus = 5 'reportGeneralError
                     End If
                 Else
                     If SystemOIDs.Count > 0 AndAlso SystemOIDs.Values.Contains(OID) Then
@@ -208,7 +208,7 @@ Public Module SNMPAnswer
                             .Pdu.SetVbList(vbColl)
                             .Pdu.ErrorIndex = 0
                         Else
-                            .Pdu.ErrorIndex = 14 'reportGeneralError
+                            .Pdu.ErrorStatus = 5 'reportGeneralError
                         End If
                     Else
                         .Pdu.ErrorStatus = 2 'noSuchName
@@ -230,7 +230,7 @@ Public Module SNMPAnswer
                 .Community.Set(ServerData.SNMPComunity)
                 .Pdu.Set(New SnmpSharpNet.Pdu(PduType.Response))
                 .Pdu.Type = PduType.Response
-                .Pdu.ErrorIndex = 14 'reportGeneralError
+                .Pdu.ErrorStatus = 5 'reportGeneralError
                 .Pdu.RequestId = RequestID
             End With
             Trace.Info("Response: ", response)
@@ -268,7 +268,7 @@ Public Module SNMPAnswer
                         .Pdu.SetVbList(vbColl)
                         .Pdu.ErrorIndex = 0
                     Else
-                        .Pdu.ErrorIndex = 14 'reportGeneralError
+                        .Pdu.ErrorStatus = 5 'reportGeneralError
                     End If
                 Else
                     .Pdu.ErrorStatus = 2 'noSuchName

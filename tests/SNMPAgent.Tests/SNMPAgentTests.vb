@@ -22,11 +22,11 @@ Public Class SNMPAgentTests
         SNMPGeneral.ServerData = New VellaTo.GeneralDefinitions.Struct_ServerConfiguration With {.SNMPComunity = "public"}
     End Sub
 
-    ''' <summary>Sends a v1 GET through the wire format and decodes the answer.</summary>
-    Private Function Ask(OID As String, RequestID As Integer) As SnmpV1Packet
+    ''' <summary>Sends a v1 GET (or the given request type) through the wire format and decodes the answer.</summary>
+    Private Function Ask(OID As String, RequestID As Integer, Optional Type As PduType = PduType.Get) As SnmpV1Packet
         Dim Request As New SnmpV1Packet
         Request.Community.Set("public")
-        Request.Pdu.Type = PduType.Get
+        Request.Pdu.Type = Type
         Request.Pdu.RequestId = RequestID
         Request.Pdu.VbList.Add(New Oid(OID), New Null)
         Dim Bytes = Request.encode()
