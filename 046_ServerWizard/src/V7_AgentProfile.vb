@@ -249,7 +249,7 @@ Public Class V7_AgentProfile
     Public Property AllowQuickACDTransfer As Boolean
 
     <ProtoMember(81, IsRequired:=False)>
-    Public Property HotKeyQualifiedCall As String
+    Public Property AllowShowQualificationForACDChat As Boolean
 
     <ProtoMember(82, IsRequired:=False)>
     Public Property AllowChangeQualificationForACDChat As Boolean
