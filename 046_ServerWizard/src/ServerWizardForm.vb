@@ -1167,7 +1167,7 @@ Public Class ServerWizardForm
 
             ' Only for databases updated from a version below 7. This runs after the scripts,
             ' so PBXClusterMembers must already exist.
-            If GetServerVersionToUpdate() < New VersionNumber("7") Then
+            If Not _isNewInstall AndAlso GetServerVersionToUpdate() < New VersionNumber("7.0.0.0") Then
                 'create PBX cluster member
                 SetPBXClusterMember()
             End If
@@ -1623,6 +1623,7 @@ Public Class ServerWizardForm
                     CreateCommand.Parameters.Add("@PBXPassword", SqlDbType.NVarChar)
                     CreateCommand.Parameters.Add("@OEMManufacturerType", SqlDbType.NVarChar)
                     CreateCommand.Parameters.Add("@UseForDialer", SqlDbType.Bit)
+                    CreateCommand.Parameters("@Offset").Value = .Offset
                     CreateCommand.Parameters("@PBXServer").Value = .PBXServer
                     CreateCommand.Parameters("@PBXStandby").Value = .PBXStandby
                     CreateCommand.Parameters("@PBXUserName").Value = .PBXUsername
