@@ -75,16 +75,16 @@ Public Class SQLCommand
     ''' Nothing here stops the stopwatch. It keeps running until EndExecuteNonQuery or a later
     ''' ExecuteNonQuery stops it.
     ''' </summary>
-    Sub BeginExecuteNonQuery()
+    Function BeginExecuteNonQuery() As IAsyncResult
         _ExecutionCount += 1
         StopWatch.Start()
-        MyCommand.BeginExecuteNonQuery()
-    End Sub
-    Sub BeginExecuteNonQuery(callback As AsyncCallback, stateObject As Object)
+        BeginExecuteNonQuery = MyCommand.BeginExecuteNonQuery()
+    End Function
+    Function BeginExecuteNonQuery(callback As AsyncCallback, stateObject As Object) As IAsyncResult
         _ExecutionCount += 1
         StopWatch.Start()
-        MyCommand.BeginExecuteNonQuery(callback, stateObject)
-    End Sub
+        BeginExecuteNonQuery = MyCommand.BeginExecuteNonQuery(callback, stateObject)
+    End Function
     Function ExecuteNonQuery() As Integer
         _ExecutionCount += 1
         StopWatch.Start()
