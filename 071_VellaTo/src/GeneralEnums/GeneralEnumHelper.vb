@@ -236,7 +236,7 @@ Public Module GeneralEnumHelper
         Public ReadOnly Property MediaTypeName() As MediaTypes
             Get
                 Dim stockpart = MimeType.Split("/")(0)
-                Return CInt(stockpart)
+                Return [Enum].Parse(GetType(MediaTypes), stockpart.Replace("-", "_"), True)
             End Get
         End Property
         ''' <summary>

@@ -49,6 +49,7 @@ Namespace GeneralEnums
         video
         text
         drawing
+        workbook
     End Enum
 
     Public Enum ConversationState
