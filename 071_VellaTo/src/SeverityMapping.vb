@@ -106,9 +106,8 @@ Public Class SeverityMapping(Of TValue As IComparable)
     End Function
 
     ''' <summary>
-    ''' For each index, keeps the larger of the two thresholds, or the only one present. Indices
-    ''' missing in both still get an entry holding TValue's default value. Example: 10 and 15
-    ''' give 15.
+    ''' For each index, keeps the larger of the two thresholds, or the only one present.
+    ''' Indices missing in both are left out. Example: 10 and 15 give 15.
     ''' </summary>
     Private Function CombineMappingToHigherThresholds(Mapping As SeverityMapping(Of TValue)) As SeverityMapping(Of TValue)
         Dim ret As New SeverityMapping(Of TValue)
@@ -132,8 +131,6 @@ Public Class SeverityMapping(Of TValue As IComparable)
             Else
                 If Mapping.Thresholds.ContainsKey(SV.Index) Then
                     ret.AddOrUpdate(SV, Mapping.Thresholds(SV.Index))
-                Else
-                    ret.AddOrUpdate(SV, Nothing)
                 End If
             End If
         Next
