@@ -191,10 +191,11 @@ namespace NorvoLor
 
         private void HandleSuccess(Tuple<string, string> tuple)
         {
-            // Item1 is the token and Item2 the meeting id. Both are set before OnOpen, so handlers
-            // that read InvitationString get the pin.
+            // Item1 is the token and Item2 the meeting id. Both, and the Connected state, are set
+            // before OnOpen, so handlers that read InvitationString get the pin.
             this.Token = tuple.Item1;
             this.MeetingId = tuple.Item2;
+            this.sessionState = SessionStates.Connected;
 
             if (this.OnOpen != null)
                 this.OnOpen();
