@@ -129,11 +129,12 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                // The per-type average waits are added, not averaged. For example, waits of 10 s,
-                // 20 s and 0 s give 30 s rather than 10 s.
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebCallBack, this.Skill)
-                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundCall, this.Skill)
-                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.CallBack, this.Skill);
+                // The per-type average waits are averaged over the types that have any; a type
+                // with none gives zero and is left out. For example, waits of 10 s, 20 s and 0 s
+                // give 15 s.
+                return AverageOverTypes(API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.WebCallBack, this.Skill),
+                    API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.InboundCall, this.Skill),
+                    API.RealtimeConversationStatistics.AverageDuration(ConversationState.Waiting, ConversationType.CallBack, this.Skill));
             }
         }
 
@@ -141,10 +142,17 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.WebCallBack, this.Skill)
-                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.InboundCall, this.Skill)
-                    + API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.CallBack, this.Skill);
+                return AverageOverTypes(API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.WebCallBack, this.Skill),
+                    API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.InboundCall, this.Skill),
+                    API.RealtimeConversationStatistics.AverageDuration(ConversationState.Connected, ConversationType.CallBack, this.Skill));
             }
+        }
+
+        /// <summary>Mean of the given per-type averages that are above zero; zero if none is.</summary>
+        internal static TimeSpan AverageOverTypes(params TimeSpan[] averages)
+        {
+            var present = averages.Where(average => average > TimeSpan.Zero).ToList();
+            return present.Count > 0 ? new TimeSpan((long)present.Average(average => average.Ticks)) : TimeSpan.Zero;
         }
 
         public int TotalFaxes

@@ -138,9 +138,9 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                // This is the sum of three per-type averages, not an average over all calls. Two
-                // types averaging 10 s each and one averaging 0 give 20 s.
-                return API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.PredictiveBroadcast, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.PredictiveDialer, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.PreviewDialer, this.Skill);
+                // The mean of the three per-type averages that are above zero, as for an ACD. Two
+                // types averaging 10 s each and one averaging 0 give 10 s.
+                return DisplayACD.AverageOverTypes(API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.PredictiveBroadcast, this.Skill), API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.PredictiveDialer, this.Skill), API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Waiting, ConversationType.PreviewDialer, this.Skill));
             }
         }
 
@@ -148,7 +148,7 @@ namespace wellevex.Client.GeneralDefinitions
         {
             get
             {
-                return API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connected, ConversationType.PredictiveBroadcast, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connected, ConversationType.PredictiveDialer, this.Skill) + API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connected, ConversationType.PreviewDialer, this.Skill);
+                return DisplayACD.AverageOverTypes(API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connected, ConversationType.PredictiveBroadcast, this.Skill), API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connected, ConversationType.PredictiveDialer, this.Skill), API.RealtimeConversationStatistics.AverageDuration(VellaTo.GeneralEnums.ConversationState.Connected, ConversationType.PreviewDialer, this.Skill));
             }
         }
 
