@@ -60,8 +60,8 @@ namespace IpPbx.Script.Model.Components.Expressions
         }
 
         /// <summary>
-        /// Lower numbers are split first, so they bind most loosely. "and" ranks below "or", so it
-        /// is split ahead of "or". Values not listed return int.MaxValue and are never chosen over
+        /// Lower numbers are split first, so they bind most loosely. "or" ranks below "and", so it
+        /// is split ahead of "and". Values not listed return int.MaxValue and are never chosen over
         /// a listed operator.
         /// </summary>
         public static int GetEvalutationOrder(this EBinaryOperatorType type)
@@ -69,9 +69,9 @@ namespace IpPbx.Script.Model.Components.Expressions
             switch (type)
             {
                 case EBinaryOperatorType.BooleanAnd:
-                    return 0;
-                case EBinaryOperatorType.BooleanOr:
                     return 1;
+                case EBinaryOperatorType.BooleanOr:
+                    return 0;
                 case EBinaryOperatorType.GreaterThan:
                 case EBinaryOperatorType.GreaterThanOrEqual:
                 case EBinaryOperatorType.LessThan:
