@@ -297,7 +297,7 @@ Public Class AppointmentForm : Inherits DevExpress.XtraScheduler.UI.AppointmentF
                             With DirectCast(Me.Settings, ReportRenderingSettings)
                                 .SaveSettings()
                                 If .ConfigurationOK = True Then
-                                    _Appointment.CustomFields("Data") = .RenderingSettings
+                                    _Appointment.CustomFields("DataTag") = .RenderingSettings
                                 Else
                                     If OKBtnClicked Then e.Cancel = True
                                 End If
