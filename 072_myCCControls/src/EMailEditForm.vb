@@ -1174,7 +1174,12 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
                 Next
 
                 If Not SelectedCommentedMimePart Is Nothing Then
-                    DirectCast(api.CommentedCorrespondingMimeMessages.Item(conversationGUID), CommentedMimeMessage).Attachments.ToList.Remove(SelectedCommentedMimePart)
+                    ' Attachments only lists the body's parts, so the part leaves the multipart that holds it.
+                    Using iter As New MimeIterator(api.CommentedCorrespondingMimeMessages.Item(conversationGUID))
+                        While iter.MoveNext()
+                            If iter.Current Is SelectedCommentedMimePart Then TryCast(iter.Parent, Multipart)?.Remove(SelectedCommentedMimePart) : Exit While
+                        End While
+                    End Using
                 End If
             End If
             attachmentTable.Rows.Remove(FocusedDataRow)
