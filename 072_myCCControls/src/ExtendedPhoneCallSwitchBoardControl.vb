@@ -19,10 +19,14 @@ Public Class ExtendedPhoneCallSwitchBoardControl
         End Set
     End Property
 
+    Private ReadOnly UpdateLock As New Object
+
     Private Sub UpdateSwitchBoard(ByVal sender As Object, ByVal e As EventArgs) Handles _API.my_ConversationStateChanged, _API.ConversationUnregistered, _API.ConversationAgentChanged
         ' The lookup runs on a pool task that nothing awaits, so any exception is traced here
-        ' rather than surfacing to a caller.
+        ' rather than surfacing to a caller. The lock lets one task at a time read and set, so
+        ' the last one sets what it read last.
         Task.Factory.StartNew(Sub()
+                                  SyncLock UpdateLock
                                   Try
                                       Select Case (From Contact In API.Conversations.Values
                                                    Where Contact.Agent = API.Agent AndAlso Contact.IsCall).Count
@@ -41,6 +45,7 @@ Public Class ExtendedPhoneCallSwitchBoardControl
                                   Catch ex As Exception
                                       ControlsTrace.Trace.Error(ex)
                                   End Try
+                                  End SyncLock
                               End Sub)
     End Sub
 
