@@ -251,6 +251,11 @@ Public Class MediaPlayer
 
             If PhoneCall Is Nothing Then Exit Sub
 
+            ' The previous recording's reader is stopped and released, so the next play opens the selected file.
+            Player.Stop()
+            AudioFileReader?.Dispose()
+            AudioFileReader = Nothing
+
             ' Removes every earlier file for this conversation, including a "cut.wav" copy, before
             ' the recording is written out fresh.
             Dim Files = System.IO.Directory.GetFiles(RecordingsDirectory)
@@ -294,8 +299,8 @@ Public Class MediaPlayer
                 If Player IsNot Nothing Then
                     Player.Stop()
                 End If
-                ' The reader and output device are created on first play only. Later plays reuse
-                ' them and just reposition.
+                ' The reader is created on the first play of a selected recording. Later plays reuse
+                ' it and just reposition.
                 If AudioFileReader Is Nothing Then
                     AudioFileReader = New NAudio.Wave.AudioFileReader(FileName)
                     ' The slider's unit is whole seconds of the recording.
