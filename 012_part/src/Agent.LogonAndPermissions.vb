@@ -478,7 +478,7 @@ Partial Public Class Agent
     ' An agent already in an activity leaves it on click (Not True gives False); otherwise the
     ' activity selection starts.
     If CType(API.Agent, Struct_Agent).Activity = True Then
-      If API.PhoneManager.ForwardingState = SpecialActivity.Default Then
+      If API.PhoneManager Is Nothing OrElse API.PhoneManager.ForwardingState = SpecialActivity.Default Then
         API.Request_Activity(Not CType(API.Agent, Struct_Agent).Activity, Nothing)
       Else
         API.Request_Activity(Not CType(API.Agent, Struct_Agent).Activity, Nothing)
