@@ -82,13 +82,14 @@ Partial Public Class AgentAPI
         End Try
     End Sub
     Overloads Sub HandleMessage(ByVal Message As MSG_Change_ConversationID)
+        Dim PreviousContactID = Conversations.TryGetValue(Message.GUID)?.ConversationID
         MyBase.HandleMessage(Message)
         Dim C = Conversations.TryGetValue(Message.GUID)
         If C Is Nothing Then Return
         If Not (C.Agent = Agent) Then Return
         Try
-            ' PreviousContactID is read from the conversation after the base handler has run.
-            RaiseEvent my_ConversationContactIDChanged(Me, New ConversationContactIDEventArgs() With {.Conversation = C, .PreviousContactID = C.ConversationID, .ContactID = Message.NewConversationID})
+            ' PreviousContactID is read from the conversation before the base handler has run.
+            RaiseEvent my_ConversationContactIDChanged(Me, New ConversationContactIDEventArgs() With {.Conversation = C, .PreviousContactID = PreviousContactID, .ContactID = Message.NewConversationID})
         Catch ex As Exception
             Trace.[Error](ex)
         End Try
