@@ -372,8 +372,10 @@ Partial Public Class AgentAPI
         For Each line In PhoneManager.PhoneLines.Values.Where(Function(phoneline) phoneline.ChannelState = SwyxWareRelated.ChannelState.Active OrElse phoneline.ChannelState = SwyxWareRelated.ChannelState.PARTNER_AVAILABLE)
             If String.IsNullOrEmpty(line.RecordingFileName) Then
                 Dim conv As Struct_Conversation = Conversations.Values.Where(Function(c) c.ConversationID = line.ConversationID).FirstOrDefault
-                line.ConversationGuid = conv.GUID
-                line.RecordingFileName = GetRecordingFileName(conv)
+                If conv IsNot Nothing Then
+                    line.ConversationGuid = conv.GUID
+                    line.RecordingFileName = GetRecordingFileName(conv)
+                End If
             End If
             line.StartRecording()
             Trace.Verbose("phone line start recording")
