@@ -365,7 +365,7 @@ Public Class ClientLine
             ' Only a real call ID, meaning not empty and not "0", is pushed to a conversation that
             ' still lacks one.
             If Not String.IsNullOrEmpty(ChangedLine.ConversationID) AndAlso ChangedLine.ConversationID <> "0" AndAlso _Conversation IsNot Nothing AndAlso (String.IsNullOrEmpty(_Conversation.ConversationID) OrElse _Conversation.ConversationID = "0") Then
-                Api.Request_ConversationIDChange(_Conversation, _Conversation.ConversationID)
+                Api.Request_ConversationIDChange(_Conversation, ChangedLine.ConversationID)
             End If
             ' A connected line, or a move from Offering to Accepted, counts as answered.
             If (ChangedLine.Linestate = ChannelState.Active OrElse
