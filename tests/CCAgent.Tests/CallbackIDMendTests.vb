@@ -51,9 +51,11 @@ Public Class CallbackIDMendTests
                                            End Function), "Alice's line is not connected")
             Dim callback = api.Conversations.Values.First(Function(c) c.GUID = offered.GUID)
             Assert.True(AgentSession.Until(Function() callback.ConversationID = line.ConversationID, 10), "the callback's ID is " & callback.ConversationID & ", its line's " & line.ConversationID)
-            ' The server sets the ID as the line dials and on the client's request, which it also passes on: no change
-            ' takes another ID, and the first names the ID before.
-            Assert.True(AgentSession.Until(Function() changes.Where(Function(c) c.Conversation.GUID = offered.GUID).Count() >= 2, 10), "the client's change did not come")
+            ' The server sets the ID as the line dials, and on the client's request (which it also passes on) when the line
+            ' reports its call ID before that change reached the client: no change takes another ID, and the first names
+            ' the ID before.
+            Assert.True(AgentSession.Until(Function() changes.Any(Function(c) c.Conversation.GUID = offered.GUID), 10), "no change came")
+            Threading.Thread.Sleep(2000)
             Assert.All(changes.Where(Function(c) c.Conversation.GUID = offered.GUID), Sub(c) Assert.Equal(line.ConversationID, c.ContactID))
             Assert.Equal(before, changes.First(Function(c) c.Conversation.GUID = offered.GUID).PreviousContactID)
             phone.DispHookOn()
