@@ -324,7 +324,7 @@ Public Class AdministratorForm
             ElseIf Me.AdminAPI.LoggedinAdministrator.PermissionProfile.Permission(VellaTo.Permissions.Base.General_PermissionElement.Admin_Configuration).Permission = VellaTo.Permissions.Base.Permission.Full Then
                 ' Only full rights offer Save on another administrator's record.
                 CTRHelpers.SetControlState(Me.BTNSave, VellaTo.Permissions.Base.Permission.Full)
-                CTRHelpers.SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.None)
+                CTRHelpers.SetControlState(Me.BTNCancel, VellaTo.Permissions.Base.Permission.Full)
             End If
         Catch ex As Exception
             AdminTrace.Error(ex)
