@@ -102,9 +102,10 @@ Public Class AdministratorProfileForm
 
             AdminAPI.Request_Admin_Save_AdministratorProfile(AdministratorProfile)
         Catch ex As Exception
-            ' Exceptions are only traced, so BTNSave_Click goes on to close the form whether or
-            ' not the request succeeded.
+            ' Exceptions are traced and passed on, so BTNSave_Click keeps the form open and its
+            ' edits.
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 #Region "Localize"
