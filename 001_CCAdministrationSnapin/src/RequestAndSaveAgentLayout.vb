@@ -44,9 +44,10 @@ Public Class RequestAndSaveAgentLayout
             End If
             Me.LayoutApi = Nothing
             ' For example, path C:\Out and agent name Desk1 give C:\Out\Desk1.layout,
-            ' overwriting any existing file. Errors are not reported to the caller.
+            ' overwriting any existing file. Errors are traced, not reported to the caller.
             File.WriteAllBytes(path + "\" + agent.Name + ".layout", ProtoBufSerializer.Serialize(e.Layout))
         Catch ex As Exception
+            AdminTrace.Error(ex)
         End Try
     End Sub
 End Class
