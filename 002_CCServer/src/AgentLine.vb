@@ -1408,7 +1408,7 @@ Public Class AgentLine
   Private Sub HandleSwyxPush(newLineData As GeneralDefinitions.Line, targetName As String)
     'Push call, set also here the pick mode like in SwyxPick
     'At here the important setting for the statistic is to set the picking agents PickMode to Push, set also the targetName (the original called number)
-    Conversation.Agent.PickMode = PickMode.PBXPush
+    If HasConversation Then Conversation.Agent.PickMode = PickMode.PBXPush
     Agent.TargetName = targetName
     CreateStatistics(newLineData)
 
