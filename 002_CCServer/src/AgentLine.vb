@@ -615,7 +615,7 @@ Public Class AgentLine
         ' Predictive ring limit comes from the dialer campaign's MaxAlertingTime, in seconds.
         If HasPredictiveDialerCall Then
           If Agent.DialerCall IsNot Nothing _
-          Then
+          AndAlso Agent.DialerCall.Campaign IsNot Nothing Then
             StartAlertingTimer(Agent.DialerCall.Campaign.MaxAlertingTime)
           End If
         End If
