@@ -470,7 +470,7 @@ Public Module SkillAdminTasks
     End Sub
 
     ''' <summary>
-    ''' Only these five level columns pass through mapSkillQualification. NULL levels stay NULL.
+    ''' All eight level columns pass through mapSkillQualification. NULL levels stay NULL.
     ''' </summary>
     Public Sub CorrectSkillQualification(levelToRemove As Integer, ByVal localOnly As Boolean)
         Try
@@ -491,6 +491,15 @@ Public Module SkillAdminTasks
                     End If
                     If Not IsDBNull(Row("SkillLevelOutbound")) Then
                         Row("SkillLevelOutbound") = mapSkillQualification(CInt(Row("SkillLevelOutbound")), levelToRemove)
+                    End If
+                    If Not IsDBNull(Row("SkillLevelPreviewCall")) Then
+                        Row("SkillLevelPreviewCall") = mapSkillQualification(CInt(Row("SkillLevelPreviewCall")), levelToRemove)
+                    End If
+                    If Not IsDBNull(Row("SkillLevelVirtualQueuedCalls")) Then
+                        Row("SkillLevelVirtualQueuedCalls") = mapSkillQualification(CInt(Row("SkillLevelVirtualQueuedCalls")), levelToRemove)
+                    End If
+                    If Not IsDBNull(Row("SkillLevelWebCallback")) Then
+                        Row("SkillLevelWebCallback") = mapSkillQualification(CInt(Row("SkillLevelWebCallback")), levelToRemove)
                     End If
                 Next
                 AgentSkill_DataAdapter.Update(AgentSkill_Table)
