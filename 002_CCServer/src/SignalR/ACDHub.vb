@@ -116,7 +116,11 @@ Public Class ACDHub
            Return Task.Run(Function() ConversationAdminTasks.GetNumberOfConversations(skill, language, conversationState, conversationType))
     End Function
 
-    Public Function GetNumberOfConversations(skill As String, language As String, conversationState As GeneralEnums.ConversationState) As Task(Of Integer)
+    ''' <summary>
+    ''' Named apart from the three-argument type count, because SignalR matches hub overloads by
+    ''' argument count only, so a second three-argument overload could not be reached.
+    ''' </summary>
+    Public Function GetNumberOfConversationsInState(skill As String, language As String, conversationState As GeneralEnums.ConversationState) As Task(Of Integer)
            Return Task.Run(Function() ConversationAdminTasks.GetNumberOfConversations(skill, language, conversationState))
     End Function
 
