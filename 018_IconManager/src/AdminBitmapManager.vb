@@ -137,11 +137,13 @@ Public Class AdminBitmapManager
 
     ''' <summary>
     ''' GetHicon creates an unmanaged icon handle, and an Icon made with FromHandle does not own it,
-    ''' so disposing the Icon does not release the handle. If the bitmap lookup returns Nothing, the
-    ''' GetHicon call throws.
+    ''' so disposing the Icon does not release the handle. If the bitmap lookup returns Nothing, so
+    ''' does this.
     ''' </summary>
     Public Function GetAdminSmallIcon(Type As AdminBitmapElementType, State As ElementSelectionState) As Icon
-        Return Icon.FromHandle(GetAdminSmallBitmap(Type, State).GetHicon)
+        Dim bm As Bitmap = GetAdminSmallBitmap(Type, State)
+        If bm Is Nothing Then Return Nothing
+        Return Icon.FromHandle(bm.GetHicon)
     End Function
 
     ''' <summary>
