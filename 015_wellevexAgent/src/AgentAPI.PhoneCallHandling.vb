@@ -465,17 +465,15 @@ Partial Public Class AgentAPI
 					End If
 				Next
 				' Cleanup pass: a file is deleted when no greeting with its skill and language
-				' pair remains on the agent. The pair is read from the first two "_"-separated
-				' parts of the file name, and unknown names map to the private skill or
-				' language.
+				' pair remains on the agent. The pair is the skill and language whose names give
+				' the file name as written above (names may hold "_"), and any other name maps to
+				' the private skill and language.
 				Dim Files As String() = Directory.GetFiles(GreetingFilesPath)
 				For Each _file In Files
 					Dim i As New System.IO.FileInfo(_file)
-					Dim Skill = i.Name.Split("_"c)(0)
-					Dim Language = i.Name.Split("_"c)(1)
-					Dim FSkill As Struct_Skill = Me.Skills.Values.Where(Function(SK) SK.Name = Skill).FirstOrDefault
+					Dim FSkill As Struct_Skill = Me.Skills.Values.Where(Function(SK) Me.Languages.Values.Any(Function(LG) i.Name = $"{SK.Name}_{LG.Name}_Greeting.wav")).FirstOrDefault
 					If FSkill Is Nothing Then FSkill = Me.Skills.Values.Where(Function(SK) SK.IsPrivate).FirstOrDefault
-					Dim FLanguage As Struct_Language = Me.Languages.Values.Where(Function(SK) SK.Name = Language).FirstOrDefault
+					Dim FLanguage As Struct_Language = Me.Languages.Values.Where(Function(SK) i.Name = $"{FSkill?.Name}_{SK.Name}_Greeting.wav").FirstOrDefault
 					If FLanguage Is Nothing Then FLanguage = Me.Languages.Values.Where(Function(LG) LG.IsPrivate).FirstOrDefault
 					If Me.Agent.GreetingAudioFiles Is Nothing OrElse Me.Agent.GreetingAudioFiles.Where(Function(AF) AF.Skill.ID = FSkill.ID AndAlso AF.Language.ID = FLanguage.ID).Count = 0 Then
 						If File.Exists(_file) Then File.Delete(_file) 'cleanup the unwanted
