@@ -331,13 +331,13 @@ Public Class ClientLine
                                                                   .PeerNumber = SoftPhoneLine.PeerNumber, _
                                                                   .PeerName = SoftPhoneLine.PeerName}
             NewLineState.SetState(e.State, ServerTime.Now)
-            Request_LineStateChange(NewLineState)
             Dim LineConversation As Struct_Conversation = (From C In Api.Conversations.Values
                                                            Where C.ConversationID = SoftPhoneLine.ConversationID).FirstOrDefault
             If LineConversation IsNot Nothing Then
                 NewLineState.ConversationType = LineConversation.ConversationType
                 If _Conversation Is Nothing Then _Conversation = LineConversation
             End If
+            Request_LineStateChange(NewLineState)
         Catch ex As Exception
             Trace.Error(ex)
         End Try
