@@ -30,8 +30,8 @@ namespace wellevex.Tickets
                 return -1;
         }
         /// <summary>
-        /// Collects every digit in the text, however far apart, and parses them as one number;
-        /// example: "A1-b2 3" gives 123.
+        /// Reads the first run of digits in the text, skipping commas inside it, and parses it as one
+        /// number; later digits are not joined to it. Example: "A1,2-b3" gives 12.
         /// </summary>
         private static int GetIdFromString(string Text)
         {
@@ -47,6 +47,8 @@ namespace wellevex.Tickets
                     {
                         strResult += character.ToString();
                     }
+                    else if (strResult.Length > 0 && character != ',')
+                        break;
                 }
 
                 int Result = -1;
