@@ -17,9 +17,8 @@ Public Class DigitCountDesigner
 
     Protected Overrides Sub ApplyChanges()
         Try
-            ' Text is converted to Integer on assignment, so non-numeric text throws, and the
-            ' assignments after it in this Try are then skipped.
-            Gauge.DigitCount = DesignerUserControl.DigitCount.Text
+            ' Non-numeric text keeps the gauge's digit count; the other settings are still applied.
+            If IsNumeric(DesignerUserControl.DigitCount.Text) Then Gauge.DigitCount = DesignerUserControl.DigitCount.Text
             Gauge.DisplayMode = DesignerUserControl.DigitDesign.SelectedItem
             ' Both brushes are replaced with solid brushes of the picked colours.
             Gauge.AppearanceOn.ContentBrush = New SolidBrushObject(DesignerUserControl.OnColorEB.Color)
