@@ -145,14 +145,14 @@ Public Class EMailConfigControl
     Private Sub SMTPSSLCB_CheckedChanged(sender As Object, e As EventArgs) Handles SMTPSSLCB.CheckedChanged
         Try
             If SMTPSSLCB.Checked Then
-                ' Switches between the default ports 25 and 443 only when the port is empty or
+                ' Switches between the default ports 25 and 587 only when the port is empty or
                 ' still at the other default. A custom port is kept. A value CInt cannot convert
                 ' is logged by the Catch.
                 If String.IsNullOrEmpty(PortTB.EditValue) OrElse CInt(PortTB.EditValue) = 25 Then
-                    PortTB.EditValue = "443"
+                    PortTB.EditValue = "587"
                 End If
             Else
-                If String.IsNullOrEmpty(PortTB.EditValue) OrElse CInt(PortTB.EditValue) = 443 Then
+                If String.IsNullOrEmpty(PortTB.EditValue) OrElse CInt(PortTB.EditValue) = 587 Then
                     PortTB.EditValue = "25"
                 End If
             End If
