@@ -1090,10 +1090,10 @@ Public Class WallboardTableControl
     ''' </summary>
     Private Sub GridView1_RowCellStyle(ByVal sender As Object, ByVal e As RowCellStyleEventArgs) Handles GridView1.RowCellStyle
         Try
+            GridView1.BeginUpdate()
             Try
                 Dim CellTypeSrc As Type = DirectCast(Me.ExprTable.ExprColumn(e.Column.Name), DataColumn).DataType
                 If e.CellValue IsNot Nothing Then
-                    GridView1.BeginUpdate()
                     e.Column.ColumnEdit = New RepositoryItemTextEdit()
 
                     If Conditions.ContainsKey(e.Column.Name) Then
