@@ -90,10 +90,11 @@ Partial Public Class WebChatClientForm
                                 N = Me.RichEditFeed.Document.Tables(0)
                                 Dim P As SubDocument
                                 P = Me.RichEditFeed.Document
+                                N.Rows.Append()
                                 P.InsertSingleLineText(N(N.Rows.Count - 1, 0).Range.Start, [Time].ToString)
                                 P.InsertSingleLineText(N(N.Rows.Count - 1, 1).Range.Start, Peer)
                                 P.InsertSingleLineText(N(N.Rows.Count - 1, 2).Range.Start, VellaTo.Enum_Extensions.ToFriendlyString(IntrusionMode))
-                                P.AppendHtmlText(Message)
+                                P.InsertHtmlText(N(N.Rows.Count - 1, 3).Range.Start, Message)
                             End Sub)
     End Sub
     Private Sub AddMessage(ByVal Peer As String, ByVal Message As String, ByVal Direction As VellaTo.ParticipantType, ByVal IntrusionMode As IntrusionMode)
@@ -125,10 +126,11 @@ Partial Public Class WebChatClientForm
                                                 N = Me.RichEditFeed.Document.Tables(0)
                                                 Dim P As SubDocument
                                                 P = Me.RichEditFeed.Document
+                                                N.Rows.Append()
                                                 P.InsertSingleLineText(N(N.Rows.Count - 1, 0).Range.Start, dataEntry.Time.ToString())
                                                 P.InsertSingleLineText(N(N.Rows.Count - 1, 1).Range.Start, dataEntry.PeerName)
                                                 P.InsertSingleLineText(N(N.Rows.Count - 1, 2).Range.Start, VellaTo.Enum_Extensions.ToFriendlyString(dataEntry.IntrusionMode))
-                                                P.AppendHtmlText(dataEntry.Message)
+                                                P.InsertHtmlText(N(N.Rows.Count - 1, 3).Range.Start, dataEntry.Message)
                                             End Sub)
                     Next
                 Catch ex As Exception

@@ -200,10 +200,13 @@ namespace DevExpress.XtraRichEdit.API.Native
         public DocumentRange InsertSingleLineText(DocumentPosition position, string text) =>
             InsertText(position, (text ?? string.Empty).Replace("\r\n", " ").Replace('\n', ' ').Replace('\r', ' ').Replace('\t', ' '));
 
-        /// <summary>Inserts the HTML's text (one paragraph a block), its last paragraph ended by a break as the others; its formatting is not kept, so both insert options give the same text.</summary>
+        /// <summary>Inserts the HTML's text (one paragraph a block), its last paragraph ended by a break as the others (in a table cell: on one line); its formatting is not kept, so both insert options give the same text.</summary>
         public DocumentRange InsertHtmlText(DocumentPosition position, string html, InsertOptions options = InsertOptions.KeepSourceFormatting)
         {
             string text = HtmlToText(html);
+            int at = position.ToInt();
+            // A table cell is held on one line here, so its paragraphs are joined as one.
+            if (Anchors.Any(a => a.Owner is Table && a.Start <= at && at < a.Start + a.Length)) return InsertSingleLineText(position, text);
             return InsertText(position, text.Length == 0 ? text : text + "\n");
         }
 
@@ -369,7 +372,7 @@ namespace DevExpress.XtraRichEdit.API.Native
         private readonly SubDocument document;
         internal Anchor Anchor;
 
-        internal Table(SubDocument document, int rowCount, int columnCount) { this.document = document; Rows = new TableRowCollection(rowCount); ColumnCount = columnCount; }
+        internal Table(SubDocument document, int rowCount, int columnCount) { this.document = document; Rows = new TableRowCollection(this, rowCount); ColumnCount = columnCount; }
 
         public TableRowCollection Rows { get; }
         internal int ColumnCount { get; }
@@ -394,12 +397,22 @@ namespace DevExpress.XtraRichEdit.API.Native
 
         public void BeginUpdate() { }
         public void EndUpdate() { }
+
+        /// <summary>Adds an empty row's text at the table's end.</summary>
+        internal void AppendRow()
+        {
+            string row = new string('\t', ColumnCount - 1) + document.Break;
+            document.Replace(Anchor.Start + Anchor.Length, 0, row);
+            Anchor.Length += row.Length;
+        }
     }
 
     public class TableRowCollection
     {
-        internal TableRowCollection(int count) { Count = count; }
-        public int Count { get; }
+        private readonly Table table;
+        internal TableRowCollection(Table table, int count) { this.table = table; Count = count; }
+        public int Count { get; private set; }
+        public void Append() { table.AppendRow(); Count++; }
     }
 
     public class TableCell

@@ -92,6 +92,8 @@ Public Class WebChatJobTests
             ' The visitor's text shows there; Alice's answer, typed there, reaches the visitor.
             hub.Invoke("AddMessage", "Is anyone there?").Wait()
             Assert.True(AgentSession.Until(Function() Text(chat, "RichEditFeed").Contains("Is anyone there?")))
+            ' It stands in a row of its own below the header: time, peer, intrusion mode, then the text in its column.
+            Assert.Matches("\tEve\t[^\t\r\n]*\tIs anyone there\?", Text(chat, "RichEditFeed"))
             Answer(chat, "Alice here, how can I help?")
             Assert.True(AgentSession.Until(Function() answers.Any(Function(a) a.StartsWith("Alice: ") AndAlso a.Contains("Alice here, how can I help?"))), String.Join(" | ", answers))
             ' Closing the window asks whether to end the chat: No keeps it open, Yes ends Alice's channel.
