@@ -807,19 +807,23 @@ Public Module CampaignAdminTasks
 
                 If AllCampaigns.ContainsKey(skill.ID) Then
                     Dim campaign As Campaign = AllCampaigns(skill.ID)
-                    ' AudioData is cleared through the campaign held in AllCampaigns; no copy is
-                    ' made here.
+                    Dim listed As Struct_Campaign = campaign
+                    ' Without audio the list gets a copy whose audio files carry no AudioData; the
+                    ' campaign held in AllCampaigns keeps its own. ManualOpen is set first, as
+                    ' Update cannot write Campaign's override onto a Struct_Campaign.
                     If WithAudioStream = False Then
-                        If Not campaign.BroadcastAudio Is Nothing Then
-                            campaign.BroadcastAudio.AudioData = Nothing
+                        listed = New Struct_Campaign With {.ManualOpen = campaign.ManualOpen}
+                        listed.Update(campaign)
+                        If Not listed.BroadcastAudio Is Nothing Then
+                            listed.BroadcastAudio = listed.BroadcastAudio.CloneWithoutAudioData
                         End If
 
-                        If Not campaign.ConnectWaitAudio Is Nothing Then
-                            campaign.ConnectWaitAudio.AudioData = Nothing
+                        If Not listed.ConnectWaitAudio Is Nothing Then
+                            listed.ConnectWaitAudio = listed.ConnectWaitAudio.CloneWithoutAudioData
                         End If
                     End If
 
-                    ReturnList.Add(campaign.ID, CType(campaign, Struct_Campaign))
+                    ReturnList.Add(campaign.ID, listed)
                 Else
                     If skill.ID > 0 Then
                         Dim campaignstruct As Struct_Campaign = GetCampaignStruct(skill.ID)
@@ -1076,23 +1080,26 @@ Public Module CampaignAdminTasks
 
     ''' <summary>
     ''' Unlike Get_Campaign_Dict, this returns every entry of AllCampaigns, including dummies of
-    ''' deleted skills, and never reads the table. AudioData is cleared in the same way.
+    ''' deleted skills, and never reads the table. Without audio it lists copies in the same way.
     ''' </summary>
     Public Function Get_Campaign_List(Optional ByVal WithAudioStream As Boolean = False) As List(Of Struct_Campaign)
         Try
             Dim ReturnList As New List(Of Struct_Campaign)
             For Each campaign As Campaign In AllCampaigns.Values
+                Dim listed As Struct_Campaign = campaign
                 If WithAudioStream = False Then
-                    If Not campaign.BroadcastAudio Is Nothing Then
-                        campaign.BroadcastAudio.AudioData = Nothing
+                    listed = New Struct_Campaign With {.ManualOpen = campaign.ManualOpen}
+                    listed.Update(campaign)
+                    If Not listed.BroadcastAudio Is Nothing Then
+                        listed.BroadcastAudio = listed.BroadcastAudio.CloneWithoutAudioData
                     End If
 
-                    If Not campaign.ConnectWaitAudio Is Nothing Then
-                        campaign.ConnectWaitAudio.AudioData = Nothing
+                    If Not listed.ConnectWaitAudio Is Nothing Then
+                        listed.ConnectWaitAudio = listed.ConnectWaitAudio.CloneWithoutAudioData
                     End If
 
                 End If
-                ReturnList.Add(CType(campaign, Struct_Campaign))
+                ReturnList.Add(listed)
             Next
             Return ReturnList
         Catch ex As Exception
