@@ -144,10 +144,9 @@ Public Class ConversationTrackingStatementCreator
 
                                     ' This flag groups rows into entries: an event-start row
                                     ' opens a new entry, and each following row only widens
-                                    ' its time range and adds flags. If a GUID's first row is
-                                    ' not an event start, cte is still Nothing; the exception
-                                    ' is logged and the next GUID follows.
-                                    If getBoolean(dRead("EventStarted")) Then
+                                    ' its time range and adds flags. A GUID's first row opens
+                                    ' the first entry even when it is not an event start.
+                                    If getBoolean(dRead("EventStarted")) OrElse cte Is Nothing Then
                                         cte = New ConversationTrackingDatabaseEntry(dRead)
                                         cte.ConversationStartTime = cte.ConversationStartTime.ToUniversalTime
                                         cte.StartTime = cte.StartTime.ToUniversalTime
