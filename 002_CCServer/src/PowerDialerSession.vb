@@ -1337,16 +1337,18 @@ Public Class PowerDialerSession
                                 Trace.Info("No Agent available")
                             Else
                                 ' SelectLock serialises sessions picking the same agent. A marked
-                                ' agent or an agent whose line is not Inactive triggers a new
-                                ' search round instead of a dial.
+                                ' agent or an agent whose line is not Inactive is dropped and
+                                ' triggers a new search round instead of a dial.
                                 SyncLock Me.Agent.SelectLock
                                     Trace.Info("Agent found ", Me.Agent)
                                     If Me.Agent.Marked Then
                                         Trace.Info(Me.Agent, " is already marked. Restart agent search.")
+                                        Me.Agent = Nothing
                                         Me.PlayToRTP()
                                         PowerDialerGeneral.GetNextAgentForCampaigns.Set()
                                     ElseIf Not Me.Agent.EffectiveLineState = ChannelState.Inactive Then
                                         Trace.Info(Me.Agent, " line state is not inactive. Restart agent search.")
+                                        Me.Agent = Nothing
                                         Me.PlayToRTP()
                                         PowerDialerGeneral.GetNextAgentForCampaigns.Set()
                                     ElseIf Not (Me.CustomerLineLastState = ChannelState.Alerting Or Me.CustomerLineLastState = ChannelState.Active Or Me.CustomerLineLastState = ChannelState.OnHold Or Me.CustomerLineLastState = ChannelState.Connecting) Then
