@@ -1000,8 +1000,10 @@ Public Class EMailEditForm : Inherits XtraForm : Implements IUITranslation
         InvokeIfRequired(Me,
             Sub()
                 Try
-                    setReceivedMimeMessage(api.CommentedCorrespondingMimeMessages.Item(conversationGUID), True)
-                    fillReceivedAttachmentsTable(api.CommentedCorrespondingMimeMessages.Item(conversationGUID), False)
+                    If e.GUID = conversationGUID Then
+                        setReceivedMimeMessage(api.CommentedCorrespondingMimeMessages.Item(conversationGUID), True)
+                        fillReceivedAttachmentsTable(api.CommentedCorrespondingMimeMessages.Item(conversationGUID), False)
+                    End If
                 Catch ex As Exception
                     Trace.Error(ex)
                 End Try
