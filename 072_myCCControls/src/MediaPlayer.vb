@@ -28,6 +28,9 @@ Public Class MediaPlayer
     End Sub
 
     Sub New(ByVal Data As IEnumerable(Of PhoneCall))
+        If Not System.IO.Directory.Exists(RecordingsDirectory) Then
+            System.IO.Directory.CreateDirectory(RecordingsDirectory)
+        End If
         InitializeComponent()
 
         PreparePlayer()
