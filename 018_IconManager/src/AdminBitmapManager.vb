@@ -124,12 +124,14 @@ Public Class AdminBitmapManager
     ''' lookup, only Selected and Unselected are mapped, so Unconfigured returns -1.
     ''' </summary>
     Public Function GetLargeBitmapIndex(Type As AdminBitmapElementType, State As ElementSelectionState) As Integer
+        ' As in the small lookup, a type with no cached large bitmap in this state gets -1.
+        Dim bm As Bitmap = Nothing
         If (State = ElementSelectionState.Selected) Then
-            ' This throws KeyNotFoundException if the type has no cached large bitmap in this
-            ' state.
-            Return LargeBitmap_List.IndexOf(Selected_LargeBitmapList(Type))
+            If Not Selected_LargeBitmapList.TryGetValue(Type, bm) Then Return -1
+            Return LargeBitmap_List.IndexOf(bm)
         ElseIf (State = ElementSelectionState.Unselected) Then
-            Return LargeBitmap_List.IndexOf(Unselected_LargeBitmapList(Type))
+            If Not Unselected_LargeBitmapList.TryGetValue(Type, bm) Then Return -1
+            Return LargeBitmap_List.IndexOf(bm)
         Else
             Return -1
         End If
@@ -516,8 +518,7 @@ Public Class AdminBitmapManager
                     Return Unselected_LargeBitmapList(Type)
                 Else
                     ' This stays Nothing for types without a Case below, including RoutingGroup,
-                    ' ADD and Remove. Calling GetLargeBitmapIndex for them in this state throws
-                    ' KeyNotFoundException.
+                    ' ADD and Remove. GetLargeBitmapIndex gives them -1 in this state.
                     Dim bm As Bitmap = Nothing
                     Select Case Type
                         Case AdminBitmapElementType.Copy

@@ -9,4 +9,12 @@ Public Class AdminBitmapManagerMendTests
         Assert.Null(bitmaps.GetAdminSmallIcon(AdminBitmapElementType.myCC, ElementSelectionState.Unconfigured))
         Assert.NotNull(bitmaps.GetAdminSmallIcon(AdminBitmapElementType.myCC, ElementSelectionState.Selected))
     End Sub
+
+    ''' <summary>A type without a large image gets no slot (-1), as in the small lookup.</summary>
+    <Fact>
+    Public Sub ATypeWithoutALargeImageGetsNoIndex()
+        Dim bitmaps As New AdminBitmapManager()
+        Assert.Equal(-1, bitmaps.GetLargeBitmapIndex(AdminBitmapElementType.RoutingGroup, ElementSelectionState.Selected))
+        Assert.Equal(-1, bitmaps.GetLargeBitmapIndex(AdminBitmapElementType.ADD, ElementSelectionState.Unselected))
+    End Sub
 End Class
