@@ -142,6 +142,15 @@ Public MustInherit Class BaseAppointment
             Return EndDate
         ElseIf RecurrenceRange = RecurrenceRange.OccurenceCount Then
             If (RecurrenceType And AppointmentRecurrenceType.Daily) <> 0 Then
+                If Weekdays = AppointmentWeekdays.WorkDays Then
+                    ' Workdays only: the last occurrence is the (count - 1) * Periodicity-th
+                    ' workday after StartDate; each weekend on the way adds its two days.
+                    Dim LastDay As Date = StartDate
+                    For Workday As Integer = 1 To (NumberOfOccurrences - 1) * Periodicity
+                        LastDay = LastDay.AddDays(If(LastDay.DayOfWeek = DayOfWeek.Friday, 3, If(LastDay.DayOfWeek = DayOfWeek.Saturday, 2, 1)))
+                    Next
+                    Return LastDay
+                End If
                 ' The minus one counts StartDate as the first day, e.g. 5 occurrences every 2 days
                 ' with factor 1 end 9 days after StartDate.
                 Return StartDate.AddDays(NumberOfOccurrences * Periodicity * OccurrenceFactorDaily() - 1)
