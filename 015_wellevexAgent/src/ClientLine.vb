@@ -432,8 +432,9 @@ Public Class ClientLine
     Private Sub TryCreateCall(ContactType As ConversationType, Line As Line, Sender As String, Recipient As String, Skill As GeneralDefinitions.Struct_Skill, Language As GeneralDefinitions.Struct_Language)
         Try
             ' Nothing is sent when the conversation is already known to the API, or when the peer
-            ' number is a skill-language target for the agent's cluster member offset.
-            If _Conversation IsNot Nothing AndAlso (Api.Conversations.ContainsKey(_Conversation.ID) OrElse Api.SkillLanguageTargets.Any(Api.Agent.PBXClusterMember.Offset, Line.PeerNumber)) Then Exit Sub
+            ' number is a skill-language target for the agent's cluster member offset (an agent in no
+            ' cluster member has none).
+            If (_Conversation IsNot Nothing AndAlso Api.Conversations.ContainsKey(_Conversation.ID)) OrElse (Api.Agent.PBXClusterMember IsNot Nothing AndAlso Api.SkillLanguageTargets.Any(Api.Agent.PBXClusterMember.Offset, Line.PeerNumber)) Then Exit Sub
             Dim Target As String = String.Empty
             If ACD IsNot Nothing Then Target = ACD.NumberToPresent
             Dim CreateMessage As New MSG_Agent_TryCreateManualConversation With {.AgentID = Api.Agent.ID, _
