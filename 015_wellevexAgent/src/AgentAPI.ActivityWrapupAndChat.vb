@@ -232,7 +232,7 @@ Partial Public Class AgentAPI
     Dim conversation As Struct_Conversation = Conversations.TryGetValue(Message.GUID)
     If conversation IsNot Nothing Then
       If conversation.Agent = Agent Then
-        Dim e As New ConversationInSupervisorReviewEventArgs With {.Conversation = conversation, .State = conversation.IsSupervised}
+        Dim e As New ConversationInSupervisorReviewEventArgs With {.Conversation = conversation, .State = conversation.InSupervisorReview}
         Try
           RaiseEvent my_ConversationInSupervisorReviewChanged(Me, e)
         Catch ex As Exception
