@@ -188,8 +188,9 @@ Partial Public Class ReportPrintPreviewControl
                 Report.Name = If(Not String.IsNullOrEmpty(Report.Name), Report.Name.Trim(), Localizer.Localize("NewReport"))
                 Report.Description = If(Not String.IsNullOrEmpty(Report.Description), Report.Description.Trim(), String.Empty)
             End If
-            ' bindReport runs on every assignment and builds a fresh myccReport each time.
-            bindReport()
+            ' bindReport runs on every assignment of a report and builds a fresh myccReport each
+            ' time; Nothing only clears the property.
+            If value IsNot Nothing Then bindReport()
         End Set
     End Property
 
