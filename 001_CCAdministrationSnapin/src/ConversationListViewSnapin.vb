@@ -45,6 +45,7 @@ Public Class ConversationListViewSnapin
     Private needFullUpdate As Boolean = True
     Private ShortColumnList, LongColumnList As List(Of String)
     Private _disposed As Boolean = False
+    Private _shutDown As Boolean = False
     Private ContactListHelpers As ConversationListHelpers
 
     Private ContextMenu_SelectedContacts As New List(Of Struct_Conversation)
@@ -108,8 +109,10 @@ Public Class ConversationListViewSnapin
     End Sub
 
     Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
-        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here and
+        ' the updater ends.
         Try
+            _shutDown = True
             RemoveHandler AdminAPI.Conversations.Reset, AddressOf CountChanged
             RemoveHandler AdminAPI.Conversations.ValueAdded, AddressOf CountChanged
             RemoveHandler AdminAPI.Conversations.ValueChanged, AddressOf Refresh
@@ -145,11 +148,12 @@ Public Class ConversationListViewSnapin
 
     ''' <summary>
     ''' Runs on the thread started in the constructor. It updates only while the view is visible
-    ''' and the table exists; errors are logged and the loop goes on.
+    ''' and the table exists; errors are logged and the loop goes on until the view is shut down
+    ''' or disposed.
     ''' </summary>
     Private Sub Updater()
         Try
-            While True
+            While Not _shutDown AndAlso Not _disposed
                 Try
                     ' Waits for a signal or at most one second, so the time-span columns keep
                     ' advancing about once per second even when no event arrives.
