@@ -40,6 +40,7 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
     Private ShortColumnList As List(Of String)
     Private LongColumnList As List(Of String)
     Private _disposed As Boolean = False
+    Private _shutDown As Boolean = False
     ''' <summary>
     ''' Starts True, so the first update after a show covers LongColumnList.
     ''' </summary>
@@ -128,8 +129,10 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
     End Sub
 
     Protected Overrides Sub OnShutdown(ByVal status As Microsoft.ManagementConsole.SyncStatus)
-        ' A shut-down view is not shown again, so the handlers from On_Show are removed here.
+        ' A shut-down view is not shown again, so the handlers from On_Show are removed here and
+        ' the updater ends.
         Try
+            _shutDown = True
             RemoveHandler AdminAPI.Agents.ValueAdded, AddressOf CountChanged
             RemoveHandler AdminAPI.Agents.ValueChanged, AddressOf Refresh
             RemoveHandler AdminAPI.Agents.ValueRemoved, AddressOf CountChanged
@@ -199,14 +202,15 @@ Public Class UsersListViewSnapin : Inherits ListViewSnapin
     End Sub
 
     ''' <summary>
-    ''' Runs for the lifetime of the dedicated thread started in the constructor. It wakes on every
-    ''' UpdateEvent.Set or after at most 1000 ms, so time span and counter columns refresh about
-    ''' once per second even when no event arrives. It only updates while the view is visible and
-    ''' the ExpressionTable exists. The inner Catch logs an update error and keeps the loop running.
+    ''' Runs on the dedicated thread started in the constructor until the view is shut down or
+    ''' disposed. It wakes on every UpdateEvent.Set or after at most 1000 ms, so time span and
+    ''' counter columns refresh about once per second even when no event arrives. It only updates
+    ''' while the view is visible and the ExpressionTable exists. The inner Catch logs an update
+    ''' error and keeps the loop running.
     ''' </summary>
     Private Sub Updater()
         Try
-            While True
+            While Not _shutDown AndAlso Not _disposed
                 Try
                     UpdateEvent.WaitOne(1000)
                     Try
