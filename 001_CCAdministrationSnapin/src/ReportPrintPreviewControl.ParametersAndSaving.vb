@@ -229,6 +229,8 @@ Partial Public Class ReportPrintPreviewControl
                 StartDate = myccReport.StartTimeElement(Now, TimeGroupBase, TimeGroupCount)
                 myccReport.Parameters("StartTime").Value = StartDate
                 Trace.Info("Set StartTime to ", StartDate)
+            Else
+                StartDate = CType(myccReport.Parameters("StartTime").Value, Date)
             End If
             If myccReport.Parameters("EndTime").Value Is Nothing Then
                 ' EndDate is derived from StartDate, so the start has to be worked out before the
