@@ -58,8 +58,8 @@ Partial Public Class ServerDataForm
     ''' <summary>
     ''' Copies every control value into the server configuration and sends it with
     ''' Request_Admin_Set_ServerData. When CancelClicked is set, nothing is written or sent, but
-    ''' _hasChanges is still reset. Errors are logged and not rethrown, so the caller cannot
-    ''' tell whether the request went out.
+    ''' _hasChanges is still reset. Errors are logged and passed on, so the caller keeps the
+    ''' form open with its edits.
     ''' </summary>
     Private Sub SaveData()
         Dim ServerConfiguration As Struct_ServerConfiguration
@@ -337,6 +337,7 @@ Partial Public Class ServerDataForm
             _hasChanges = False
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
@@ -358,8 +359,8 @@ Partial Public Class ServerDataForm
                                     End If
 
                                     ' CancelClicked has to be False here, or SaveData skips
-                                    ' everything. Close runs after SaveData, even if the save
-                                    ' failed and was only logged.
+                                    ' everything. Close runs only after SaveData succeeded; a
+                                    ' failed save keeps the form open.
                                     CancelClicked = False
                                     _hasChanges = True
                                     SaveData()
