@@ -589,7 +589,7 @@ Public Class UsersForm
                     ' Columns are looked up by lang.Name, so this must be the same language list,
                     ' with the same arguments, that built the columns in
                     ' AgentGreetingFilesReceived. A name with no column makes row.Item throw, and
-                    ' the whole save is only logged.
+                    ' the whole save fails.
                     For Each lang As Struct_Language In AdminAPI.GetAllLanguages(False, True).Values
                         ' Empty cells are DBNull and greetings without a name are skipped, so only
                         ' filled cells are sent. Each one is stamped with its row's skill and its
@@ -608,12 +608,13 @@ Public Class UsersForm
                 Next
                 .GreetingAudioFiles = onlyGreetings
             End With
-            ' Greetings are sent before the agent record. Errors in either request are only
-            ' logged, and BTNSave_Click still closes the form.
+            ' Greetings are sent before the agent record. Errors are logged and passed on, so
+            ' BTNSave_Click keeps the form open with its edits.
             AdminAPI.Request_Admin_Save_AgentGreetingFiles(Agent.ID, Agent.GreetingAudioFiles)
             AdminAPI.Request_Admin_Save_Agent(Agent, ForceSkillLanguageCB.Checked)
         Catch ex As Exception
             AdminTrace.Error(ex)
+            Throw
         End Try
     End Sub
 
