@@ -1,7 +1,7 @@
 Imports ServerHost
 Imports wellevex.Localization
 
-''' <summary>A save that fails in the server settings and the agent's form: the Save click keeps the form open.</summary>
+''' <summary>A save that fails in the server settings, the agent's or the VIP class's form: the Save click keeps the form open.</summary>
 <Collection(ServerCollection.Name)>
 Public Class FailedSaveMendTests
 
@@ -81,6 +81,21 @@ Public Class FailedSaveMendTests
                 Assert.True(ConsoleHostTests.Pump(Function() greetings.DataSource IsNot Nothing), "the form shows no greetings")
                 ConsoleFormTests.ClickButton(form.Controls.Find("BTNSave", True).Single())
                 Assert.True(ConsoleHostTests.Pump(Function() form.IsDisposed OrElse Not form.Visible, 10), "a good save left the form open")
+            End Sub)
+    End Sub
+
+    ''' <summary>A new VIP class (Add in the list's menu) saved with its level emptied stays open.</summary>
+    <Fact>
+    Public Sub AVIPClassWithAnEmptyLevelStaysOpen()
+        ConsoleHostTests.WithConsole(
+            Sub(window, serverNode)
+                Dim form = ConsoleFormTests.Open(Of CCAdministrationSnapin.VIPClassForm)(window, serverNode, "VIPClasses", Nothing, "Add")
+                ConsoleHostTests.Pump(Function() False, 2) ' the class's values shown
+                ConsoleFormTests.Type(form, "NameValue", "T121 VIP")
+                ConsoleFormTests.Type(form, "LevelValue", "")
+                ConsoleFormTests.ClickButton(form.Controls.Find("BTNSave", True).Single())
+                Assert.False(ConsoleHostTests.Pump(Function() form.IsDisposed OrElse Not form.Visible, 5), "the form closed though nothing was saved")
+                ConsoleFormTests.ClickButton(form.Controls.Find("BTNCancel", True).Single())
             End Sub)
     End Sub
 End Class
