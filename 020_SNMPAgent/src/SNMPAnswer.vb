@@ -38,7 +38,7 @@ Public Module SNMPAnswer
                     Case PduType.Get
                         Trace.Info("** SNMPv1 GET")
                         Trace.Info("Request: ", pkt)
-                        Return CreateV1GetResponse(pkt.Pdu.VbList(0).Oid, pkt.Pdu.RequestId)
+                        Return CreateV1GetResponse(pkt.Pdu.VbList, pkt.Pdu.RequestId)
                     Case PduType.GetBulk
                         Trace.Info("** SNMPv1 GETBULK")
                         Return CreateV1NotSupportedResponse(pkt.Pdu.VbList(0).Oid, pkt.Pdu.RequestId, pkt.Pdu.Type)
@@ -66,7 +66,7 @@ Public Module SNMPAnswer
         Return Nothing
     End Function
 
-    Private Function CreateV1GetResponse(OID As SnmpSharpNet.Oid, RequestID As Integer) As SnmpSharpNet.SnmpV1Packet
+    Private Function CreateV1GetResponse(VbList As VbCollection, RequestID As Integer) As SnmpSharpNet.SnmpV1Packet
         Try
             If SystemOIDs.Count = 0 Then
                 CreateSystemOIDs()
@@ -76,30 +76,34 @@ Public Module SNMPAnswer
                 .Community.Set(ServerData.SNMPComunity)
                 .Pdu.Set(New SnmpSharpNet.Pdu(PduType.Response))
                 .Pdu.Type = PduType.Response
-                Dim oValue As Object = GetValueFromPerformanceIndicator(OID.ToString)
-                If oValue IsNot Nothing Then
-                    'The OID is related to a PerformanceIndicator and we report the value 
-                    Dim vbColl As VbCollection = GetVariableBinding(OID, oValue)
-                    If vbColl IsNot Nothing Then
-                        .Pdu.SetVbList(vbColl)
-                        .Pdu.ErrorIndex = 0
-                    Else
-                        .Pdu.ErrorStatus = 5 'reportGeneralError
-                    End If
-                Else
-                    If SystemOIDs.Count > 0 AndAlso SystemOIDs.Values.Contains(OID) Then
-                        'The OID is related to an SNMP System Parameter
+                For Each requested As Vb In VbList
+                    Dim OID As SnmpSharpNet.Oid = requested.Oid
+                    Dim oValue As Object = GetValueFromPerformanceIndicator(OID.ToString)
+                    If oValue IsNot Nothing Then
+                        'The OID is related to a PerformanceIndicator and we report the value 
                         Dim vbColl As VbCollection = GetVariableBinding(OID, oValue)
                         If vbColl IsNot Nothing Then
-                            .Pdu.SetVbList(vbColl)
+                            .Pdu.SetVbList(New VbCollection(.Pdu.VbList.Concat(vbColl)))
                             .Pdu.ErrorIndex = 0
                         Else
                             .Pdu.ErrorStatus = 5 'reportGeneralError
                         End If
                     Else
-                        .Pdu.ErrorStatus = 2 'noSuchName
+                        If SystemOIDs.Count > 0 AndAlso SystemOIDs.Values.Contains(OID) Then
+                            'The OID is related to an SNMP System Parameter
+                            Dim vbColl As VbCollection = GetVariableBinding(OID, oValue)
+                            If vbColl IsNot Nothing Then
+                                .Pdu.SetVbList(New VbCollection(.Pdu.VbList.Concat(vbColl)))
+                                .Pdu.ErrorIndex = 0
+                            Else
+                                .Pdu.ErrorStatus = 5 'reportGeneralError
+                            End If
+                        Else
+                            .Pdu.ErrorStatus = 2 'noSuchName
+                        End If
                     End If
-                End If
+                    If .Pdu.ErrorStatus <> 0 Then Exit For
+                Next
                 .Pdu.RequestId = RequestID
             End With
             Trace.Info("Response: ", response)
@@ -152,7 +156,7 @@ Public Module SNMPAnswer
                     Case PduType.Get
                         Trace.Info("** SNMPv2 GET")
                         Trace.Info("Request: ", pkt)
-                        Return CreateV2GetResponse(pkt.Pdu.VbList(0).Oid, pkt.Pdu.RequestId)
+                        Return CreateV2GetResponse(pkt.Pdu.VbList, pkt.Pdu.RequestId)
                     Case PduType.GetBulk
                         Trace.Info("** SNMPv2 GETBULK")
                         Return CreateV2NotSupportedResponse(pkt.Pdu.VbList(0).Oid, pkt.Pdu.RequestId, pkt.Pdu.Type)
@@ -180,7 +184,7 @@ Public Module SNMPAnswer
         Return Nothing
     End Function
 
-    Private Function CreateV2GetResponse(OID As SnmpSharpNet.Oid, RequestID As Integer) As SnmpSharpNet.SnmpV2Packet
+    Private Function CreateV2GetResponse(VbList As VbCollection, RequestID As Integer) As SnmpSharpNet.SnmpV2Packet
         Try
             If SystemOIDs.Count = 0 Then
                 CreateSystemOIDs()
@@ -190,30 +194,34 @@ Public Module SNMPAnswer
                 .Community.Set(ServerData.SNMPComunity)
                 .Pdu.Set(New SnmpSharpNet.Pdu(PduType.Response))
                 .Pdu.Type = PduType.Response
-                Dim oValue As Object = GetValueFromPerformanceIndicator(OID.ToString)
-                If oValue IsNot Nothing Then
-                    'The OID is related to a PerformanceIndicator and we report the value 
-                    Dim vbColl As VbCollection = GetVariableBinding(OID, oValue)
-                    If vbColl IsNot Nothing Then
-                        .Pdu.SetVbList(vbColl)
-                        .Pdu.ErrorIndex = 0
-                    Else
-                        .Pdu.ErrorStatus = 5 'reportGeneralError
-                    End If
-                Else
-                    If SystemOIDs.Count > 0 AndAlso SystemOIDs.Values.Contains(OID) Then
-                        'The OID is related to an SNMP System Parameter
+                For Each requested As Vb In VbList
+                    Dim OID As SnmpSharpNet.Oid = requested.Oid
+                    Dim oValue As Object = GetValueFromPerformanceIndicator(OID.ToString)
+                    If oValue IsNot Nothing Then
+                        'The OID is related to a PerformanceIndicator and we report the value 
                         Dim vbColl As VbCollection = GetVariableBinding(OID, oValue)
                         If vbColl IsNot Nothing Then
-                            .Pdu.SetVbList(vbColl)
+                            .Pdu.SetVbList(New VbCollection(.Pdu.VbList.Concat(vbColl)))
                             .Pdu.ErrorIndex = 0
                         Else
                             .Pdu.ErrorStatus = 5 'reportGeneralError
                         End If
                     Else
-                        .Pdu.ErrorStatus = 2 'noSuchName
+                        If SystemOIDs.Count > 0 AndAlso SystemOIDs.Values.Contains(OID) Then
+                            'The OID is related to an SNMP System Parameter
+                            Dim vbColl As VbCollection = GetVariableBinding(OID, oValue)
+                            If vbColl IsNot Nothing Then
+                                .Pdu.SetVbList(New VbCollection(.Pdu.VbList.Concat(vbColl)))
+                                .Pdu.ErrorIndex = 0
+                            Else
+                                .Pdu.ErrorStatus = 5 'reportGeneralError
+                            End If
+                        Else
+                            .Pdu.ErrorStatus = 2 'noSuchName
+                        End If
                     End If
-                End If
+                    If .Pdu.ErrorStatus <> 0 Then Exit For
+                Next
                 .Pdu.RequestId = RequestID
             End With
             Trace.Info("Response: ", response)
