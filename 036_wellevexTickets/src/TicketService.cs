@@ -348,8 +348,7 @@ namespace wellevex.Tickets
         {
             List<int> selectedTicketIDs = new List<int>();
 
-            // A null or empty ID list leads to an empty selectedTicketIDs being passed on, not
-            // null.
+            // A null or empty ID list leads to null being passed on, so no ticket ID filter applies.
             if (TicketIDs != null &&
                 TicketIDs.Any())
             {
@@ -368,9 +367,7 @@ namespace wellevex.Tickets
             }
             else
             {
-                // This only clears the local parameter; the call below uses selectedTicketIDs,
-                // which stays empty in this branch.
-                TicketIDs = null;
+                selectedTicketIDs = null;
             }
 
             return this.GetTickets(selectedTicketIDs, LowerTimeBound, UpperTimeBound, ChannelTypes, Helper.ToIDList(Skills), Helper.ToIDList(Languages), Senders, WorkingStates, null);
@@ -388,8 +385,8 @@ namespace wellevex.Tickets
         {
             List<int> selectedTicketIDs = new List<int>();
 
-            // Unlike the Struct_Skill overload, a null or empty ID list here ignores the time,
-            // channel, skill, language and working-state filters and searches by senders only.
+            // As in the Struct_Skill overload, a null or empty ID list leads to null being passed
+            // on, so no ticket ID filter applies and the other filters still do.
             if (TicketIDs != null &&
                 TicketIDs.Any())
             {
@@ -407,9 +404,7 @@ namespace wellevex.Tickets
             }
             else
             {
-                // The sender-only search passes Senders straight on and iterates it for e-mail and
-                // SMS, so Senders must not be null on this path.
-                return this.GetTickets(Senders);
+                return this.GetTickets(null, LowerTimeBound, UpperTimeBound, ChannelTypes, Skills, Languages, Senders, WorkingStates, null);
             }
         }
 
