@@ -2,6 +2,8 @@ Imports Microsoft.Win32
 Imports wellevex.PhoneManager
 
 ''' <summary>The agent's PBX login password as the login form keeps it in the user's registry.</summary>
+' In the agents' collection, so the test servers' private registry is chosen before this test first reads one.
+<Collection("Agent")>
 Public Class UserManagerMendTests
 
     <Fact>
